@@ -1,0 +1,9 @@
+''' <summary>
+''' Values run 1 to 4, and 0 names no member.
+''' </summary>
+Public Enum enuFiltroTipoRegistro
+    enuFiltroTipoRegistro_Movimento_Periodo = 1
+    enuFiltroTipoRegistro_Movimento_Encerrado_Parcial = 2
+    enuFiltroTipoRegistro_Movimento_Encerrado_Final = 3
+    enuFiltroTipoRegistro_Movimento_Completo = 4
+End Enum

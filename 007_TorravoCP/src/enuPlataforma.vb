@@ -1,0 +1,7 @@
+Public Enum enuPlataforma
+    ''' <summary>
+    ''' Access is 1 and SQLServer is 2; 0 names neither platform.
+    ''' </summary>
+    Access = 1
+    SQLServer = 2
+End Enum

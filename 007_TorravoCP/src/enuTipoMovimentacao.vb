@@ -1,0 +1,7 @@
+''' <summary>
+''' Unilateral is 0, so a variable never assigned reads as enuUnilateral.
+''' </summary>
+Public Enum enuTipoMovimentacao
+    enuUnilateral = 0
+    enuBilateral = 1
+End Enum

@@ -1,0 +1,7 @@
+''' <summary>
+''' Despesa is 1 and Receita is 2, the reverse of enuTipoRecDesp. Convert by name.
+''' </summary>
+Public Enum enuTipoNatureza
+    Despesa = 1
+    Receita = 2
+End Enum

@@ -1,0 +1,7 @@
+''' <summary>
+''' Not used is 1 and used is 2. Compare against members, not against True.
+''' </summary>
+Public Enum enuidUtilizaSecundaria
+    enuNaoUsaSecundaria = 1
+    enuUsaSecundaria = 2
+End Enum

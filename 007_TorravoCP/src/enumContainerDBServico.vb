@@ -1,0 +1,13 @@
+''' <summary>
+''' Insert is 0, so an unset operation variable reads as enuInsert.
+''' </summary>
+Public Enum enumContainerDBServico
+    enuInsert = 0
+    enuUpdate = 1
+    enuSelect = 2
+    enuSelectNoLock = 3
+    enuValidate = 4
+    enuDelete = 5
+    enuUpdateInsert = 6
+    enuSomenteInsert = 7
+End Enum

@@ -1,0 +1,13 @@
+''' <summary>
+''' System codes are 1 to 6. An unset variable holds 0, which is no member.
+''' </summary>
+Public Enum enumSistema
+
+    TORRAVO_CP = 1
+    TORRAVO_PL = 2
+    TORRAVO_ST = 3
+    TORRAVO_RF = 4
+    TORRAVO_IA = 5
+    TORRAVO_AD = 6
+
+End Enum

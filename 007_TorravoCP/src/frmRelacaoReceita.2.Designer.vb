@@ -1,0 +1,4 @@
+Partial Class frmRelacaoReceita
+    Inherits SUControls.SUForm
+
+End Class

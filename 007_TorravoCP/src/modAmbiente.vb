@@ -1,0 +1,15 @@
+Imports GARMETIX.Financeira.CP.Dominio
+
+Module modAmbiente
+
+    ''' <summary>
+    ''' Utilitários de Interface do Usuário para uso geral
+    ''' </summary>
+    Public ReadOnly Property glbAmbienteUI() As GARMETIX.Financeira.Dominio.clsUtilitariosUI
+        Get
+            ' Every access creates a new instance; state never carries between reads.
+            Return New GARMETIX.Financeira.Dominio.clsUtilitariosUI
+        End Get
+    End Property
+
+End Module

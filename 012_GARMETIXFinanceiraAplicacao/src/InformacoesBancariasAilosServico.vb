@@ -1,0 +1,36 @@
+''' <summary>
+''' Lengths for this bank: branch 3 digits with a 1-digit check digit, account 7 digits with a
+''' 1-digit check digit. No branch check digit is calculated; CalcularDigitoAgencia always
+''' returns an empty string.
+''' </summary>
+Public Class InformacoesBancariasAilosServico
+    Implements IInformacoesBancariasServico
+
+    Protected Overridable Sub Dispose(disposing As Boolean)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
+    Public Function ObterTamanhoCampoDVAgencia() As Integer Implements IInformacoesBancariasServico.ObterTamanhoCampoDVAgencia
+        Return 1
+    End Function
+
+    Public Function ObterTamanhoCampoAgencia() As Integer Implements IInformacoesBancariasServico.ObterTamanhoCampoAgencia
+        Return 3
+    End Function
+
+    Public Function ObterTamanhoCampoDVConta() As Integer Implements IInformacoesBancariasServico.ObterTamanhoCampoDVConta
+        Return 1
+    End Function
+
+    Public Function ObterTamanhoCampoConta() As Integer Implements IInformacoesBancariasServico.ObterTamanhoCampoConta
+        Return 7
+    End Function
+
+    Public Function CalcularDigitoAgencia(parAgencia As String) As String Implements IInformacoesBancariasServico.CalcularDigitoAgencia
+        Return ""
+    End Function
+End Class

@@ -1,0 +1,29 @@
+Partial Class frmPhobosGera
+    Inherits frmBase
+
+    Public WithEvents Frame3D1_010 As SUControls.SUFrame
+    Public WithEvents chkAtualizaMovimento As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_000 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_007 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_006 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_005 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_002 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_003 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_012 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_011 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_010 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_009 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_008 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_004 As SUControls.SUCheckBox
+    Public WithEvents chkArquivo_001 As SUControls.SUCheckBox
+    Public WithEvents cmdCancelaProcesso As SUControls.SUCommandButton
+    Public WithEvents Frame3D2 As SUControls.SUFrame
+    Public WithEvents txtNMArquivo As SUControls.SUMask
+    Public WithEvents cmd As SUControls.SUCommonDialog
+    Public WithEvents pnlAviso As SUControls.SUSSPanel
+    Public WithEvents Frame3D1_001 As SUControls.SUFrame
+    Public WithEvents mskdtInicio As SUControls.SUMask
+    Public WithEvents mskDtFim As SUControls.SUMask
+    Public WithEvents MskDtNumerica As SUControls.SUMask
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+End Class

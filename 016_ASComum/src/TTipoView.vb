@@ -1,0 +1,13 @@
+''' <summary>
+''' Todas is 0, so it is the value of an unset variable.
+''' </summary>
+Public Enum TTipoView
+    Todas
+    Normal
+    IntegracaoAF
+    IntegracaoCM
+    IntegracaoCP
+    IntegracaoLC
+    IntegracaoPP
+
+End Enum

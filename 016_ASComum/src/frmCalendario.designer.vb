@@ -1,0 +1,177 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmCalendario
+#Region "Código gerado pelo Windows Form Designer"
+
+    Inherits SUControls.SUForm
+
+    'Descartar substituições do formulário para limpar a lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Exigido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'OBSERVAÇÃO: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel3D1 = New SUControls.SUPictureBox()
+        Me.cmdAnterior = New SUControls.SUFocusButton()
+        Me.cmdProximo = New SUControls.SUFocusButton()
+        Me.Fig0 = New SUControls.SUPictureBox()
+        Me.cmdConfigura = New SUControls.SUCommandButton()
+        Me.lblMesAno = New SUControls.SULabel()
+        Me.Label2 = New SUControls.SULabel()
+        CType(Me.Panel3D1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel3D1.SuspendLayout()
+        CType(Me.Fig0, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Fig0.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Panel3D1
+        '
+        Me.Panel3D1.BackColor = System.Drawing.SystemColors.Control
+        Me.Panel3D1.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbBSNone
+        Me.Panel3D1.Controls.Add(Me.cmdAnterior)
+        Me.Panel3D1.Controls.Add(Me.cmdProximo)
+        Me.Panel3D1.Controls.Add(Me.Fig0)
+        Me.Panel3D1.Controls.Add(Me.lblMesAno)
+        Me.Panel3D1.Controls.Add(Me.Label2)
+        Me.Panel3D1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Panel3D1.ForeColor = System.Drawing.SystemColors.Control
+        Me.Panel3D1.Location = New System.Drawing.Point(3, 4)
+        Me.Panel3D1.Name = "Panel3D1"
+        Me.Panel3D1.Size = New System.Drawing.Size(153, 148)
+        Me.Panel3D1.TabIndex = 2
+        '
+        'cmdAnterior
+        '
+        Me.cmdAnterior.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdAnterior.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdAnterior.ForeColor = System.Drawing.Color.Black
+        Me.cmdAnterior.Location = New System.Drawing.Point(3, 2)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Size = New System.Drawing.Size(14, 23)
+        Me.cmdAnterior.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdAnterior.TabIndex = 5
+        Me.cmdAnterior.Text = "<"
+        Me.cmdAnterior.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdAnterior.UseVisualStyleBackColor = False
+        '
+        'cmdProximo
+        '
+        Me.cmdProximo.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdProximo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdProximo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdProximo.ForeColor = System.Drawing.Color.Black
+        Me.cmdProximo.Location = New System.Drawing.Point(137, 3)
+        Me.cmdProximo.Name = "cmdProximo"
+        Me.cmdProximo.Size = New System.Drawing.Size(14, 22)
+        Me.cmdProximo.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdProximo.TabIndex = 4
+        Me.cmdProximo.Text = ">"
+        Me.cmdProximo.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdProximo.UseVisualStyleBackColor = False
+        '
+        'Fig0
+        '
+        Me.Fig0.Appearance = VBLibrary.VB6AppearanceConstants.vbFlat
+        Me.Fig0.AutoRedraw = True
+        Me.Fig0.BackColor = System.Drawing.SystemColors.Window
+        Me.Fig0.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.Fig0.Controls.Add(Me.cmdConfigura)
+        Me.Fig0.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Fig0.ForeColor = System.Drawing.SystemColors.Control
+        Me.Fig0.Location = New System.Drawing.Point(1, 47)
+        Me.Fig0.Name = "Fig0"
+        Me.Fig0.ScaleHeight = 1441.467!
+        Me.Fig0.ScaleMode = VBLibrary.VBRUN.ScaleModeConstants.vbUser
+        Me.Fig0.ScaleWidth = 2217.857!
+        Me.Fig0.Size = New System.Drawing.Size(152, 101)
+        Me.Fig0.TabIndex = 3
+        '
+        'cmdConfigura
+        '
+        Me.cmdConfigura.BackColor = System.Drawing.SystemColors.Control
+        Me.cmdConfigura.Enabled = False
+        Me.cmdConfigura.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdConfigura.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.cmdConfigura.Location = New System.Drawing.Point(0, 0)
+        Me.cmdConfigura.Name = "cmdConfigura"
+        Me.cmdConfigura.Size = New System.Drawing.Size(81, 21)
+        Me.cmdConfigura.TabIndex = 6
+        Me.cmdConfigura.TabStop = False
+        Me.cmdConfigura.Text = "&Configura"
+        Me.cmdConfigura.UseVisualStyleBackColor = False
+        Me.cmdConfigura.Visible = False
+        '
+        'lblMesAno
+        '
+        Me.lblMesAno.BackColor = System.Drawing.SystemColors.Control
+        Me.lblMesAno.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblMesAno.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.lblMesAno.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblMesAno.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblMesAno.Location = New System.Drawing.Point(21, 6)
+        Me.lblMesAno.Name = "lblMesAno"
+        Me.lblMesAno.Size = New System.Drawing.Size(111, 16)
+        Me.lblMesAno.TabIndex = 0
+        Me.lblMesAno.Text = "Janeiro"
+        Me.lblMesAno.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.White
+        Me.Label2.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.Label2.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label2.Location = New System.Drawing.Point(2, 26)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(149, 18)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = " D     S     T    Q     Q    S     S"
+        '
+        'frmCalendario
+        '
+        Me.AutoRedraw = True
+        Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.vbFixedDouble
+        Me.ClientSize = New System.Drawing.Size(163, 168)
+        Me.Controls.Add(Me.Panel3D1)
+        Me.LinkMode = VBLibrary.VBRUN.LinkModeConstants.vbLinkSource
+        Me.LinkTopic = "Form1"
+        Me.Location = New System.Drawing.Point(182, 181)
+        Me.MaxButton = False
+        Me.MinButton = False
+        Me.MinimizeBox = False
+        Me.Name = "frmCalendario"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Calendário"
+        CType(Me.Panel3D1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel3D1.ResumeLayout(False)
+        CType(Me.Fig0, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Fig0.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+#End Region
+
+    Public WithEvents Panel3D1 As SUControls.SUPictureBox
+    Public WithEvents cmdAnterior As SUControls.SUFocusButton
+    Public WithEvents cmdProximo As SUControls.SUFocusButton
+    Public WithEvents Fig0 As SUControls.SUPictureBox
+    Public WithEvents cmdConfigura As SUControls.SUCommandButton
+    Public WithEvents lblMesAno As SUControls.SULabel
+    Public WithEvents Label2 As SUControls.SULabel
+
+End Class

@@ -1,0 +1,278 @@
+Public Module modEnuProcessoLC
+  ''' <summary>
+  ''' Stored as Short and numbered 1 to 25 in line order, so ServicoEspecialEngenharia is 25. Add
+  ''' new purposes at the end, since inserting one renumbers all that follow. No member is 0, so
+  ''' an unset value matches none.
+  ''' </summary>
+  Public Enum enuFinalidadeProcesso As Short
+    <EnumValue("Compra")>
+    Compra = 1
+    <EnumValue("Serviço")>
+    Servico
+    <EnumValue("Obra")>
+    Obra
+    <EnumValue("Serviço de Engenharia")>
+    ServicoEngenharia
+    <EnumValue("Concessão")>
+    Concessao
+    <EnumValue("Locação de imóvel")>
+    LocacaoImovel
+    <EnumValue("Permissão")>
+    Permissao
+    <EnumValue("Trabalho Técnico")>
+    TrabalhoTecnico
+    <EnumValue("Trabalho Científico")>
+    TrabalhoCientifico
+    <EnumValue("Trabalho Artístico")>
+    TrabalhoArtistico
+    <EnumValue("Alienação de Bens")>
+    AlienacaoBens
+    <EnumValue("Compras de TI")>
+    ComprasTI
+    <EnumValue("Serviços de TI")>
+    ServicosTI
+    <EnumValue("Compras para Obras e/ou Serviços de Engenharia")>
+    CompraObraServicoEngenharia_SomenteMG
+    <EnumValue("Concessão e Permissão de Uso de Bem Público")>
+    ConcessaoPermissaoUsoBemPublico
+    <EnumValue("Concessão e Permissão de Serviço Público")>
+    ConcessaoPermissaoServicoPublico
+    <EnumValue("Compra e outros Serviços")>
+    CompraOutroServico
+    <EnumValue("Alienação de Bem Móvel")>
+    AlienacaoBemMovel
+    <EnumValue("Alienação de Bem Imóvel")>
+    AlienacaoBemImovel
+    <EnumValue("Serviço de Saúde")>
+    ServicoSaude
+    <EnumValue("Serviço de Manutenação de Veículos")>
+    ServicoManutencaoVeiculo
+    <EnumValue("Contratação de Profissional do Setor Artístico")>
+    ContratacaoProfissionalArtistico
+    <EnumValue("Aquisição de imóvel")>
+    AquisicaoImovel
+    <EnumValue("Serviço Comum de engenharia")>
+    ServicoComumEngenharia
+    <EnumValue("Serviço Especial de Engenharia")>
+    ServicoEspecialEngenharia
+  End Enum
+
+  ''' <summary>
+  ''' Codes 1–10 are explicit and do not depend on line order.
+  ''' </summary>
+  Public Enum enuCategoriaProcessoPNCP As Short
+    <EnumValue("Cessão")>
+    Cessao = 1
+    <EnumValue("Compras")>
+    Compras = 2
+    <EnumValue("Informática (TIC)")>
+    Informatica_TIC = 3
+    <EnumValue("Internacional")>
+    Internacional = 4
+    <EnumValue("Locação Imóveis")>
+    LocacaoImoveis = 5
+    <EnumValue("Mão de Obra")>
+    MaoDeObra = 6
+    <EnumValue("Obras")>
+    Obras = 7
+    <EnumValue("Serviços")>
+    Servicos = 8
+    <EnumValue("Serviços de Engenharia")>
+    ServicosEngenharia = 9
+    <EnumValue("Serviços de Saúde")>
+    ServicosSaude = 10
+  End Enum
+
+
+  Public Enum enuTipoProcesso
+    <EnumValue("Dispensa por Limite")>
+    DISPENSA_POR_LIMITE = 1
+    <EnumValue("Dispensa por Justificativa")>
+    DISPENSA_POR_JUSTIFICATIVA = 2
+    <EnumValue("Inexigibilidade")>
+    inexigibilidade = 3
+    <EnumValue("Processo Licitatório")>
+    Licitatorio = 4
+    <EnumValue("Requisição")>
+    REQUISICAO = 99
+    <EnumValue("Todos")>
+    TODOS = 999
+    <EnumValue("Nenhum")>
+    NENHUM = 0
+  End Enum
+
+  ''' <summary>
+  ''' Phase numbers are explicit and not contiguous, so a new phase needs a number not already in
+  ''' use.
+  ''' </summary>
+  Public Enum enuFaseProcesso
+    EDITAL_DISPENSAVEL = 12
+    PARECER_JURIDICO = 13
+    DELIBERACAO_SUPERIOR = 14
+    EDITAL_LICITACAO = 15
+    SOLICITACAO_RESERVA_RECURSO = 16
+    LAUDO_ANALISE_TECNICA_JURIDICA = 17
+    DIVULGACAO_EDITAL = 21
+    DIVULGACAO_CONTRATO = 22
+    PROPOSTA = 25
+    CLASSIFICACAO_PROPOSTA = 28
+    RECIBO_ENTREGA = 30
+    DISPENSA_RESERVA_RECURSO = 32
+    EXTRATO_JUSTIFICATIVA = 33
+    AVISO_LICITACAO = 34
+    EDITAL_CONVOCACAO = 35
+    COMISSAO_LICITACAO = 41
+    EXTRATO_HABILITACAO = 42
+    PARECER_TECNICO = 43
+    PARECER_MODALIDADE = 44
+    ADJUDICACAO = 45
+    HOMOLOGACAO = 46
+    PUBLICACAO_HOMOLOGACAO = 47
+    INSTRUMENTO_CONTRATUAL = 50
+    SOLICITACAO_RESERVA = 91
+    SOLICITACAO_RESERVA_CONFIRMACAO = 92
+    SOLICITACAO_RESERVA_ESTORNO = 93
+    SOLICITACAO_RESERVA_ESTORNO_CONFIRMACAO = 94
+    REVOGACAO = 98
+    ANULACAO_DESCARTE = 99
+    LICITACAO_DESERTA = 100
+    SUSPENSAO_PROCESSO = 101
+    CREDENCIAMENTO_FORNECEDOR = 110
+    CREDENCIAMENTO_ITENS = 111
+  End Enum
+
+  ''' <summary>
+  ''' No member has value 1. NENHUMA (0) is the only member without an EnumValue label.
+  ''' </summary>
+  Public Enum enuPncpModalidadeCompra
+    NENHUMA = 0
+    <EnumValue("Diálogo Competitivo")>
+    DIALOGO_COMPETITIVO = 2
+    <EnumValue("Concurso")>
+    CONCURSO = 3
+    <EnumValue("Concorrência - Eletrônica")>
+    CONCORRENCIA_ELETRONICA = 4
+    <EnumValue("Concorrência - Presencial")>
+    CONCORRENCIA_PRESENCIAL = 5
+    <EnumValue("Pregão - Eletrônico")>
+    PREGAO_ELETRONICO = 6
+    <EnumValue("Pregão - Presencial")>
+    PREGAO_PRESENCIAL = 7
+    <EnumValue("Dispensa de Licitação")>
+    DISPENSA_LICITACAO = 8
+    <EnumValue("Inexigibilidade")>
+    INEXIGIBILIDADE = 9
+    <EnumValue("Manifestação de Interesse")>
+    MANIFESTACAO_INTERESSE = 10
+    <EnumValue("Pré-qualificação")>
+    PRE_QUALIFICACAO = 11
+    <EnumValue("Credenciamento")>
+    CREDENCIAMENTO = 12
+  End Enum
+
+  Public Enum enuPncpTipoDocumentoAnexo
+    <EnumValue("Aviso de Contratação Direta")>
+    AvisoContratacaoDireta = 1
+    <EnumValue("Edital")>
+    Edital = 2
+    <EnumValue("Minuta do Contrato")>
+    MinutaContrato = 3
+    <EnumValue("Termo de Referência")>
+    TermoReferencia = 4
+    <EnumValue("Anteprojeto")>
+    Anteprojeto = 5
+    <EnumValue("Projeto Básico")>
+    ProjetoBasico = 6
+    <EnumValue("Estudo Técnico Preliminar")>
+    EstudoTecnicoPreliminar = 7
+    <EnumValue("Projeto Executivo")>
+    ProjetoExecutivo = 8
+    <EnumValue("Mapa de Riscos")>
+    MapaRiscos = 9
+    <EnumValue("DOD")>
+    DOD = 10
+    <EnumValue("Ata de Registro de Preço")>
+    AtaRegistroPreco = 11
+    <EnumValue("Contrato")>
+    Contrato = 12
+    <EnumValue("Termo de Rescisão")>
+    TermoRescisao = 13
+    <EnumValue("Termo Aditivo")>
+    TermoAditivo = 14
+    <EnumValue("Termo de Apostilamento")>
+    TermoApostilamento = 15
+    <EnumValue("Outros")>
+    Outros = 16
+  End Enum
+
+  Public Enum enuPncpModoDisputa
+    <EnumValue("Aberto")>
+    Aberto = 1
+    <EnumValue("Fechado")>
+    Fechado = 2
+    <EnumValue("Aberto/Fechado")>
+    AbertoFechado = 3
+    <EnumValue("Dispensa Com Disputa")>
+    DispensaComDisputa = 4
+    <EnumValue(" Não se Aplica")>
+    NaoSeAplica = 5
+  End Enum
+
+  ''' <summary>
+  ''' Same text as the EnumValue label on enuTipoModalidade.CONCORRENCIA.
+  ''' </summary>
+  Public Const CNT_MODALIDADE_CONCORRENCIA As String = "Concorrência"
+
+
+  Public Enum enuTipoModalidade
+    NENHUMA = 0
+    ''' <summary>
+    ''' CONCORRENCIA and CHAMAMENTO_CREDENCIAMENTO are both 1, so a stored 1 cannot tell them
+    ''' apart. Only their labels differ.
+    ''' </summary>
+    <EnumValue("Concorrência")>
+    CONCORRENCIA = 1
+    <EnumValue("Chamamento Público/Credenciamento")>
+    CHAMAMENTO_CREDENCIAMENTO = 1
+    <EnumValue("Tomada de Preço")>
+    TOMADA_PRECO = 2
+    <EnumValue("Convite")>
+    CONVITE = 3
+    <EnumValue("Concurso")>
+    CONCURSO = 4
+    <EnumValue("Leilão")>
+    LEILAO = 5
+    <EnumValue("Concorrência - Alienação de Bens")>
+    ALIENACAO_BENS_CONCORRENCIA = 6
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    ALIENACAO_BENS_TOMADA_PRECO = 7
+    <EnumValue("Pregão")>
+    PREGAO = 8
+    ''' <summary>
+    ''' 999 lies outside the 0–8 range of the other members.
+    ''' </summary>
+    TODOS = 999
+  End Enum
+
+  ''' <summary>
+  ''' Each member carries two labels. CREDENCIAMENTO_PR, CREDENCIAMENTO_DEMAIS_ESTADOS and
+  ''' CREDENCIAMENTO_MG share the first label, so only the second one tells them apart.
+  ''' NAO_CREDENCIAMENTO is 0, the value of any unset variable, and CREDENCIAMENTO_PR is -1, below
+  ''' it.
+  ''' </summary>
+  Public Enum enuTipoCredenciamento
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    NAO_CREDENCIAMENTO = 0
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento PR)")>
+    CREDENCIAMENTO_PR = -1
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    CREDENCIAMENTO_DEMAIS_ESTADOS = 1
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    CREDENCIAMENTO_MG = 2
+    <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
+    CHAMAMENTO_PUBLICO = 3
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    CARONA = 4
+  End Enum
+
+End Module

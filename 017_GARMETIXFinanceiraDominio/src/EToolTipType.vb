@@ -1,0 +1,9 @@
+''' <summary>
+''' eErroContabilizacao is a fourth kind, kept apart from the generic eError.
+''' </summary>
+Public Enum EToolTipType As Integer
+    eInfo = 1
+    eWarning = 2
+    eError = 3
+    eErroContabilizacao = 4
+End Enum

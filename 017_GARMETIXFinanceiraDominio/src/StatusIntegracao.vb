@@ -1,0 +1,8 @@
+''' <summary>
+''' Declared in reverse order: zero means not used, and enabled is 2.
+''' </summary>
+Public Enum StatusIntegracao As Integer
+    HABILITADA = 2
+    DESABILITADA = 1
+    NAO_UTILIZA = 0
+End Enum

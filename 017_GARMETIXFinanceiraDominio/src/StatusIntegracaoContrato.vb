@@ -1,0 +1,11 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' Zero is Inativa, so an unset status reads as inactive.
+''' </summary>
+Public Enum StatusIntegracaoContrato
+
+    <Description("Inativa")> Inativa = 0
+    <Description("Ativa")> Ativa = 1
+
+End Enum

@@ -1,0 +1,22 @@
+Public Enum TipoConsultaFiltro
+
+    ''' <summary>
+    ''' Zero is the default of an unset field, so an unset field reads as NaoInformado.
+    ''' </summary>
+    NaoInformado = 0
+
+    TipoConsulta1 = 1
+
+    TipoConsulta2 = 2
+
+    TipoConsulta3 = 3
+
+    TipoConsulta4 = 4
+
+    TipoConsulta5 = 5
+
+    AlteracoesOrcamentarias = 6
+
+    SaldoDetalhadoDespesa = 7
+
+End Enum

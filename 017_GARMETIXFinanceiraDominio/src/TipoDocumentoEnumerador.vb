@@ -1,0 +1,15 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' Restos is 3 here but 4 in TipoEmpenhoEnum, so a cast between the two enums does not line up.
+''' </summary>
+Public Enum TipoDocumentoEnumerador
+    <Description("Orçamentário")>
+    EmpenhoOrcamentario = 1
+
+    <Description("Extraorçamentário")>
+    DocumentoExtra = 2
+
+    <Description("Restos a Pagar")>
+    EmpenhoRestos = 3
+End Enum

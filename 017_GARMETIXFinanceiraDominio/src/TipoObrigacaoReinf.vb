@@ -1,0 +1,14 @@
+Imports System.ComponentModel
+
+Public Enum TipoObrigacaoReinf
+    <Description("Todos")>
+    Todos = 0
+    <Description("Nota Fiscal de Serviço")>
+    NFS = 1
+    <Description("Recibo Provisório de Serviço")>
+    RPS = 2
+    <Description("Associação Desportiva")>
+    AssociacaoDesportiva = 3
+    <Description("Produtor Rural")>
+    ProdutorRural = 4
+End Enum

@@ -1,0 +1,10 @@
+Public Enum TipoOperacaoLiquidacao
+
+    ''' <summary>
+    ''' enuIndefinido is -1, so an unset field reads as enuLiquidacao, not as undefined.
+    ''' </summary>
+    enuIndefinido = -1
+    enuLiquidacao = 0
+    enuEstorno = 1
+
+End Enum

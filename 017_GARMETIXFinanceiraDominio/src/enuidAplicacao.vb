@@ -1,0 +1,8 @@
+''' <summary>
+''' NaoUtiliza is 0, so an unset value means neither option is used.
+''' </summary>
+Public Enum enuidAplicacao
+  enuNaoUtiliza = 0
+  enuUtilizaCodigoAplicacao = 1
+  enuUtilizaDetalhamentoFonteRecursos = 2
+End Enum

@@ -1,0 +1,8 @@
+''' <summary>
+''' Starts at 1, so an unset value 0 selects no model.
+''' </summary>
+Public Enum enumAnexo12Modelo
+    MODELOAnexo12_PCASP = 1
+    MODELOAnexo12_ANTERIOR = 2
+    MODELOAnexo12_TCEES = 3
+End Enum

@@ -1,0 +1,16 @@
+Imports System.ComponentModel
+
+Public Enum enumSistemaOrigem As Integer
+    ''' <summary>
+    ''' Each Description is the display text; 99 keeps third-party origin apart from subsystems 1 to
+    ''' 7.
+    ''' </summary>
+    <Description("GARMETIX CP")> enuSistemaCP = 1
+    <Description("GARMETIX AR")> enuSistemaAR = 2
+    <Description("GARMETIX PP")> enuSistemaPP = 3
+    <Description("GARMETIX GP")> enuSistemaGP = 4
+    <Description("GARMETIX CM")> enuSistemaCM = 5
+    <Description("GARMETIX LC")> enuSistemaLC = 6
+    <Description("GARMETIX AD")> enuSistemaAD = 7
+    <Description("Terceiro")> enuSistemaTerceiro = 99
+End Enum

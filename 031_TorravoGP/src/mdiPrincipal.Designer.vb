@@ -1,0 +1,314 @@
+Imports VBLibrary
+
+Imports VBLibrary.Compatibility
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class mdiPrincipal
+    Inherits SUControls.SUMdiForm
+
+    'NOTA: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub InitializeComponents()
+        MyBase.ObjectIsInitializing = True
+        InitializeComponent()
+        MyBase.ObjectIsInitializing = False
+    End Sub
+    <System.Diagnostics.DebuggerNonUserCode()> _
+     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+    'Exigido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    <DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim SuButtonBarButton1 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(mdiPrincipal))
+        Dim SuStatusBarPanel1 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel2 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel3 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel4 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel5 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel6 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel7 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel8 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel9 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel10 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel11 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel12 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Me.sbbButtonBar = New SUControls.SUButtonBar()
+        Me.stbMDI = New SUControls.SUStatusBar()
+        Me.MenuStrip1 = New SUControls.SUMainMenu()
+        Me.menuEsp_E13 = New SUControls.SUMenu()
+        Me.menuEsp1_E13 = New SUControls.SUMenu()
+        Me.mnut1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnusaida_E13 = New SUControls.SUMenu()
+        Me.mnuSup = New SUControls.SUMenu()
+        Me.mnuEventos_E13 = New SUControls.SUMenu()
+        Me.mnuSupGrupo = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuSupVisualiza_E13 = New SUControls.SUMenu()
+        Me.mnusobre = New SUControls.SUMenu()
+        Me.mnusobreajuda_E13 = New SUControls.SUMenu()
+        Me.mnusobretrs = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnusobresobre_E13 = New SUControls.SUMenu()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.stbMDI, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MenuStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = VBRUN.AlignConstants.vbAlignTop
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SuButtonBarButton1.Picture = CType(resources.GetObject("SuButtonBarButton1.Picture"), System.Drawing.Image)
+        SuButtonBarButton1.Text = "Retornar ao Módulo Principal"
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton1)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 24)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(626, 33)
+        Me.sbbButtonBar.TabIndex = 0
+        '
+        'stbMDI
+        '
+        Me.stbMDI.Align = VBRUN.AlignConstants.vbAlignBottom
+        Me.stbMDI.AutoRedraw = True
+        Me.stbMDI.BackColor = System.Drawing.SystemColors.Control
+        Me.stbMDI.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.stbMDI.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.stbMDI.Location = New System.Drawing.Point(0, 157)
+        Me.stbMDI.Name = "stbMDI"
+        SuStatusBarPanel1.HasBorder = False
+        SuStatusBarPanel1.Name = "Logomarca"
+        SuStatusBarPanel1.Picture = CType(resources.GetObject("SuStatusBarPanel1.Picture"), System.Drawing.Image)
+        SuStatusBarPanel1.Visible = False
+        SuStatusBarPanel1.Width = 1230
+        SuStatusBarPanel2.AutoSize = True
+        SuStatusBarPanel2.Name = "DataRef"
+        SuStatusBarPanel2.Text = "MM/YYYY"
+        SuStatusBarPanel2.ToolTipText = "Data de referência da folha de pagamento"
+        SuStatusBarPanel2.Width = 825
+        SuStatusBarPanel3.AutoSize = True
+        SuStatusBarPanel3.Name = "Admitidos"
+        SuStatusBarPanel3.Picture = CType(resources.GetObject("SuStatusBarPanel3.Picture"), System.Drawing.Image)
+        SuStatusBarPanel3.RightOriented = True
+        SuStatusBarPanel3.ToolTipText = "Seleciona somente de funcionários ativos"
+        SuStatusBarPanel3.Width = 109
+        SuStatusBarPanel4.AutoSize = True
+        SuStatusBarPanel4.Name = "Demitidos"
+        SuStatusBarPanel4.Picture = CType(resources.GetObject("SuStatusBarPanel4.Picture"), System.Drawing.Image)
+        SuStatusBarPanel4.RightOriented = True
+        SuStatusBarPanel4.ToolTipText = "Seleciona funcionários ativos e inativos"
+        SuStatusBarPanel4.Width = 110
+        SuStatusBarPanel5.HasBorder = False
+        SuStatusBarPanel5.Name = "Descrição"
+        SuStatusBarPanel5.Width = 3000
+        SuStatusBarPanel6.AutoSize = True
+        SuStatusBarPanel6.Name = "AcessoRestrito"
+        SuStatusBarPanel6.Picture = CType(resources.GetObject("SuStatusBarPanel6.Picture"), System.Drawing.Image)
+        SuStatusBarPanel6.RightOriented = True
+        SuStatusBarPanel6.ToolTipText = "Usuário com acesso restrito por lotação"
+        SuStatusBarPanel6.Width = 106
+        SuStatusBarPanel7.AutoSize = True
+        SuStatusBarPanel7.Name = "Usuário"
+        SuStatusBarPanel7.Picture = CType(resources.GetObject("SuStatusBarPanel7.Picture"), System.Drawing.Image)
+        SuStatusBarPanel7.RightOriented = True
+        SuStatusBarPanel7.Width = 106
+        SuStatusBarPanel8.AutoSize = True
+        SuStatusBarPanel8.Name = "Enter+Tab"
+        SuStatusBarPanel8.Picture = CType(resources.GetObject("SuStatusBarPanel8.Picture"), System.Drawing.Image)
+        SuStatusBarPanel8.RightOriented = True
+        SuStatusBarPanel8.Text = "Enter+Tab"
+        SuStatusBarPanel8.Width = 871
+        SuStatusBarPanel9.AutoSize = True
+        SuStatusBarPanel9.Name = "Plataforma"
+        SuStatusBarPanel9.Picture = CType(resources.GetObject("SuStatusBarPanel9.Picture"), System.Drawing.Image)
+        SuStatusBarPanel9.RightOriented = True
+        SuStatusBarPanel9.Width = 106
+        SuStatusBarPanel10.AutoSize = True
+        SuStatusBarPanel10.Name = "Versão"
+        SuStatusBarPanel10.Picture = CType(resources.GetObject("SuStatusBarPanel10.Picture"), System.Drawing.Image)
+        SuStatusBarPanel10.RightOriented = True
+        SuStatusBarPanel10.Width = 106
+        SuStatusBarPanel11.AutoSize = True
+        SuStatusBarPanel11.Name = "Surotinas"
+        SuStatusBarPanel11.Picture = CType(resources.GetObject("SuStatusBarPanel11.Picture"), System.Drawing.Image)
+        SuStatusBarPanel11.RightOriented = True
+        SuStatusBarPanel11.ToolTipText = "Versão Surotinas"
+        SuStatusBarPanel11.Width = 106
+        SuStatusBarPanel12.AutoSize = True
+        SuStatusBarPanel12.Name = "Executavel"
+        SuStatusBarPanel12.Picture = CType(resources.GetObject("SuStatusBarPanel12.Picture"), System.Drawing.Image)
+        SuStatusBarPanel12.RightOriented = True
+        SuStatusBarPanel12.ToolTipText = "Data do executável"
+        SuStatusBarPanel12.Width = 106
+        Me.stbMDI.Panels.Add(SuStatusBarPanel1)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel2)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel3)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel4)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel5)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel6)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel7)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel8)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel9)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel10)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel11)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel12)
+        Me.stbMDI.Size = New System.Drawing.Size(626, 21)
+        Me.stbMDI.TabIndex = 1
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuEsp_E13, Me.mnuSup, Me.mnusobre})
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(626, 24)
+        Me.MenuStrip1.TabIndex = 2
+        '
+        'menuEsp_E13
+        '
+        Me.menuEsp_E13.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuEsp1_E13, Me.mnut1, Me.mnusaida_E13})
+        Me.menuEsp_E13.Name = "menuEsp_E13"
+        Me.menuEsp_E13.Size = New System.Drawing.Size(70, 20)
+        Me.menuEsp_E13.Tag = "menuEsp_E13"
+        Me.menuEsp_E13.Text = "&Específico"
+        '
+        'menuEsp1_E13
+        '
+        Me.menuEsp1_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuEsp1_E13.HelpContextID = 99550
+        Me.menuEsp1_E13.Name = "menuEsp1_E13"
+        Me.menuEsp1_E13.Size = New System.Drawing.Size(212, 22)
+        Me.menuEsp1_E13.Tag = "menuEsp1_E13"
+        Me.menuEsp1_E13.Text = "&Gera Arquivo ContraCheques"
+        '
+        'mnut1
+        '
+        Me.mnut1.Name = "mnut1"
+        Me.mnut1.Size = New System.Drawing.Size(209, 6)
+        '
+        'mnusaida_E13
+        '
+        Me.mnusaida_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusaida_E13.Name = "mnusaida_E13"
+        Me.mnusaida_E13.Size = New System.Drawing.Size(212, 22)
+        Me.mnusaida_E13.Tag = "mnusaida_E13"
+        Me.mnusaida_E13.Text = "&Saída"
+        '
+        'mnuSup
+        '
+        Me.mnuSup.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuEventos_E13, Me.mnuSupGrupo, Me.mnuSupVisualiza_E13})
+        Me.mnuSup.Name = "mnuSup"
+        Me.mnuSup.Size = New System.Drawing.Size(56, 20)
+        Me.mnuSup.Tag = "mnuSup"
+        Me.mnuSup.Text = "&Suporte"
+        '
+        'mnuEventos_E13
+        '
+        Me.mnuEventos_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuEventos_E13.HelpContextID = 990120000
+        Me.mnuEventos_E13.Name = "mnuEventos_E13"
+        Me.mnuEventos_E13.Size = New System.Drawing.Size(198, 22)
+        Me.mnuEventos_E13.Tag = "mnuEventos_E13"
+        Me.mnuEventos_E13.Text = "Eve&ntos"
+        '
+        'mnuSupGrupo
+        '
+        Me.mnuSupGrupo.Name = "mnuSupGrupo"
+        Me.mnuSupGrupo.Size = New System.Drawing.Size(195, 6)
+        '
+        'mnuSupVisualiza_E13
+        '
+        Me.mnuSupVisualiza_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupVisualiza_E13.HelpContextID = 990060000
+        Me.mnuSupVisualiza_E13.Name = "mnuSupVisualiza_E13"
+        Me.mnuSupVisualiza_E13.Size = New System.Drawing.Size(198, 22)
+        Me.mnuSupVisualiza_E13.Tag = "mnuSupVisualiza_E13"
+        Me.mnuSupVisualiza_E13.Text = "Visualização de Re&latórios"
+        '
+        'mnusobre
+        '
+        Me.mnusobre.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnusobreajuda_E13, Me.mnusobretrs, Me.mnusobresobre_E13})
+        Me.mnusobre.Name = "mnusobre"
+        Me.mnusobre.Size = New System.Drawing.Size(25, 20)
+        Me.mnusobre.Tag = "mnuSobre"
+        Me.mnusobre.Text = "&?"
+        '
+        'mnusobreajuda_E13
+        '
+        Me.mnusobreajuda_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobreajuda_E13.Name = "mnusobreajuda_E13"
+        Me.mnusobreajuda_E13.Size = New System.Drawing.Size(134, 22)
+        Me.mnusobreajuda_E13.Tag = "mnusobreajuda_E13"
+        Me.mnusobreajuda_E13.Text = "&Ajuda do GP"
+        '
+        'mnusobretrs
+        '
+        Me.mnusobretrs.Name = "mnusobretrs"
+        Me.mnusobretrs.Size = New System.Drawing.Size(131, 6)
+        '
+        'mnusobresobre_E13
+        '
+        Me.mnusobresobre_E13.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobresobre_E13.Name = "mnusobresobre_E13"
+        Me.mnusobresobre_E13.Size = New System.Drawing.Size(134, 22)
+        Me.mnusobresobre_E13.Tag = "mnusobresobre_E13"
+        Me.mnusobresobre_E13.Text = "&Sobre o GP"
+        '
+        'mdiPrincipal
+        '
+        Me.BackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(626, 178)
+        Me.Controls.Add(Me.stbMDI)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.LinkMode = 1
+        Me.LinkTopic = "MDIForm1"
+        Me.Location = New System.Drawing.Point(198, 144)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "mdiPrincipal"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Tag = "Gestão Pessoal E13"
+        Me.Text = "ES13"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.Controls.SetChildIndex(Me.MenuStrip1, 0)
+        Me.Controls.SetChildIndex(Me.sbbButtonBar, 0)
+        Me.Controls.SetChildIndex(Me.stbMDI, 0)
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.stbMDI, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents stbMDI As SUControls.SUStatusBar
+    Public WithEvents MenuStrip1 As SUControls.SUMainMenu
+    Public WithEvents menuEsp_E13 As SUControls.SUMenu
+    Public WithEvents menuEsp1_E13 As SUControls.SUMenu
+    Public WithEvents mnut1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnusaida_E13 As SUControls.SUMenu
+    Public WithEvents mnuSup As SUControls.SUMenu
+    Public WithEvents mnuEventos_E13 As SUControls.SUMenu
+    Public WithEvents mnuSupGrupo As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuSupVisualiza_E13 As SUControls.SUMenu
+    Public WithEvents mnusobre As SUControls.SUMenu
+    Public WithEvents mnusobreajuda_E13 As SUControls.SUMenu
+    Public WithEvents mnusobretrs As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnusobresobre_E13 As SUControls.SUMenu
+End Class

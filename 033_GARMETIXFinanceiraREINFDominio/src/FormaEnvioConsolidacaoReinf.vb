@@ -1,0 +1,9 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' No member is zero; an unset field holds 0, naming no mode.
+''' </summary>
+Public Enum FormaEnvioConsolidacaoReinf
+    <Description("Prefeitura/Consolidado")> ContribuintePrefeitura = 1I
+    <Description("Contribuinte Individual")> ContribuinteIndividual = 2I
+End Enum

@@ -1,0 +1,330 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class mdiPrincipal
+    Inherits SUControls.SUMdiForm
+
+    'Form substitui Dispose para limpar a lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Exigido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'OBSERVAÇÃO: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Ele pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim SuButtonBarButton1 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(mdiPrincipal))
+        Dim SuStatusBarPanel1 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel2 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel3 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel4 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel5 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel6 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel7 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel8 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel9 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Dim SuStatusBarPanel10 As SUControls.SUStatusBarPanel = New SUControls.SUStatusBarPanel()
+        Me.sbbButtonBar = New SUControls.SUButtonBar()
+        Me.stbMDI = New SUControls.SUStatusBar()
+        Me.MenuStrip1 = New SUControls.SUMainMenu()
+        Me.menuTabelas = New SUControls.SUMenu()
+        Me.menuNaturezaCargo = New SUControls.SUMenu()
+        Me.menuCategoriaSit = New SUControls.SUMenu()
+        Me.menuVerbas = New SUControls.SUMenu()
+        Me.mnut1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnusaida_1377 = New SUControls.SUMenu()
+        Me.menuGeracao = New SUControls.SUMenu()
+        Me.menuGeracaoArquivo = New SUControls.SUMenu()
+        Me.menuSuporte = New SUControls.SUMenu()
+        Me.mnuEventos_1377 = New SUControls.SUMenu()
+        Me.mnuSupGrupo = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuSupVisualiza_1377 = New SUControls.SUMenu()
+        Me.mnusobre = New SUControls.SUMenu()
+        Me.mnusobreajuda_1377 = New SUControls.SUMenu()
+        Me.mnusobretrs = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnusobresobre_1377 = New SUControls.SUMenu()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.stbMDI, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MenuStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SuButtonBarButton1.Picture = CType(resources.GetObject("SuButtonBarButton1.Picture"), System.Drawing.Image)
+        SuButtonBarButton1.Text = "Saida"
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton1)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 24)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(625, 33)
+        Me.sbbButtonBar.TabIndex = 0
+        '
+        'stbMDI
+        '
+        Me.stbMDI.Align = VBLibrary.VBRUN.AlignConstants.vbAlignBottom
+        Me.stbMDI.AutoRedraw = True
+        Me.stbMDI.BackColor = System.Drawing.SystemColors.Control
+        Me.stbMDI.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.stbMDI.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.stbMDI.Interval = 100
+        Me.stbMDI.Location = New System.Drawing.Point(0, 157)
+        Me.stbMDI.Name = "stbMDI"
+        SuStatusBarPanel1.Enabled = False
+        SuStatusBarPanel1.HasBorder = False
+        SuStatusBarPanel1.Name = "Logomarca"
+        SuStatusBarPanel1.Picture = CType(resources.GetObject("SuStatusBarPanel1.Picture"), System.Drawing.Image)
+        SuStatusBarPanel1.Visible = False
+        SuStatusBarPanel1.Width = 1230
+        SuStatusBarPanel2.AutoSize = True
+        SuStatusBarPanel2.Name = "DataRef"
+        SuStatusBarPanel2.Text = "MM/YYYY"
+        SuStatusBarPanel2.ToolTipText = "Data de referência da folha de pagamento"
+        SuStatusBarPanel2.Width = 825
+        SuStatusBarPanel3.AutoSize = True
+        SuStatusBarPanel3.Name = "Admitidos"
+        SuStatusBarPanel3.Picture = CType(resources.GetObject("SuStatusBarPanel3.Picture"), System.Drawing.Image)
+        SuStatusBarPanel3.RightOriented = True
+        SuStatusBarPanel3.ToolTipText = "Seleciona somente de funcionários ativos"
+        SuStatusBarPanel3.Width = 109
+        SuStatusBarPanel4.AutoSize = True
+        SuStatusBarPanel4.Name = "Demitidos"
+        SuStatusBarPanel4.Picture = CType(resources.GetObject("SuStatusBarPanel4.Picture"), System.Drawing.Image)
+        SuStatusBarPanel4.RightOriented = True
+        SuStatusBarPanel4.ToolTipText = "Seleciona funcionários ativos e inativos"
+        SuStatusBarPanel4.Width = 110
+        SuStatusBarPanel5.HasBorder = False
+        SuStatusBarPanel5.Name = "Descrição"
+        SuStatusBarPanel5.Width = 3000
+        SuStatusBarPanel6.AutoSize = True
+        SuStatusBarPanel6.Name = "AcessoRestrito"
+        SuStatusBarPanel6.Picture = CType(resources.GetObject("SuStatusBarPanel6.Picture"), System.Drawing.Image)
+        SuStatusBarPanel6.RightOriented = True
+        SuStatusBarPanel6.ToolTipText = "Usuário com acesso restrito por lotação"
+        SuStatusBarPanel6.Width = 106
+        SuStatusBarPanel7.AutoSize = True
+        SuStatusBarPanel7.Name = "Usuário"
+        SuStatusBarPanel7.Picture = CType(resources.GetObject("SuStatusBarPanel7.Picture"), System.Drawing.Image)
+        SuStatusBarPanel7.RightOriented = True
+        SuStatusBarPanel7.Width = 106
+        SuStatusBarPanel8.AutoSize = True
+        SuStatusBarPanel8.Name = "Enter+Tab"
+        SuStatusBarPanel8.Picture = CType(resources.GetObject("SuStatusBarPanel8.Picture"), System.Drawing.Image)
+        SuStatusBarPanel8.RightOriented = True
+        SuStatusBarPanel8.Text = "Enter+Tab"
+        SuStatusBarPanel8.Width = 871
+        SuStatusBarPanel9.AutoSize = True
+        SuStatusBarPanel9.Name = "Plataforma"
+        SuStatusBarPanel9.Picture = CType(resources.GetObject("SuStatusBarPanel9.Picture"), System.Drawing.Image)
+        SuStatusBarPanel9.RightOriented = True
+        SuStatusBarPanel9.Width = 106
+        SuStatusBarPanel10.AutoSize = True
+        SuStatusBarPanel10.Name = "Versão"
+        SuStatusBarPanel10.Picture = CType(resources.GetObject("SuStatusBarPanel10.Picture"), System.Drawing.Image)
+        SuStatusBarPanel10.RightOriented = True
+        SuStatusBarPanel10.Width = 106
+        Me.stbMDI.Panels.Add(SuStatusBarPanel1)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel2)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel3)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel4)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel5)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel6)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel7)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel8)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel9)
+        Me.stbMDI.Panels.Add(SuStatusBarPanel10)
+        Me.stbMDI.Size = New System.Drawing.Size(625, 21)
+        Me.stbMDI.TabIndex = 1
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuTabelas, Me.menuGeracao, Me.menuSuporte, Me.mnusobre})
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(625, 24)
+        Me.MenuStrip1.TabIndex = 2
+        '
+        'menuTabelas
+        '
+        Me.menuTabelas.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuNaturezaCargo, Me.menuCategoriaSit, Me.menuVerbas, Me.mnut1, Me.mnusaida_1377})
+        Me.menuTabelas.Name = "menuTabelas"
+        Me.menuTabelas.Size = New System.Drawing.Size(57, 20)
+        Me.menuTabelas.Tag = "menuEsp_1377"
+        Me.menuTabelas.Text = "&Tabelas"
+        '
+        'menuNaturezaCargo
+        '
+        Me.menuNaturezaCargo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuNaturezaCargo.Name = "menuNaturezaCargo"
+        Me.menuNaturezaCargo.Size = New System.Drawing.Size(179, 22)
+        Me.menuNaturezaCargo.Tag = "menuNaturezaCargo"
+        Me.menuNaturezaCargo.Text = "&Natureza do Cargo"
+        '
+        'menuCategoriaSit
+        '
+        Me.menuCategoriaSit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuCategoriaSit.Name = "menuCategoriaSit"
+        Me.menuCategoriaSit.Size = New System.Drawing.Size(179, 22)
+        Me.menuCategoriaSit.Tag = "menuCategoriaSit"
+        Me.menuCategoriaSit.Text = "&Categoria da Situação"
+        '
+        'menuVerbas
+        '
+        Me.menuVerbas.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuVerbas.Name = "menuVerbas"
+        Me.menuVerbas.Size = New System.Drawing.Size(179, 22)
+        Me.menuVerbas.Tag = "menuVerbas"
+        Me.menuVerbas.Text = "&Verbas"
+        '
+        'mnut1
+        '
+        Me.mnut1.Name = "mnut1"
+        Me.mnut1.Size = New System.Drawing.Size(176, 6)
+        '
+        'mnusaida_1377
+        '
+        Me.mnusaida_1377.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusaida_1377.Name = "mnusaida_1377"
+        Me.mnusaida_1377.Size = New System.Drawing.Size(179, 22)
+        Me.mnusaida_1377.Tag = "mnusaida_1377"
+        Me.mnusaida_1377.Text = "&Saída"
+        '
+        'menuGeracao
+        '
+        Me.menuGeracao.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.menuGeracaoArquivo})
+        Me.menuGeracao.Name = "menuGeracao"
+        Me.menuGeracao.Size = New System.Drawing.Size(60, 20)
+        Me.menuGeracao.Tag = "menuGeracao"
+        Me.menuGeracao.Text = "&Geração"
+        '
+        'menuGeracaoArquivo
+        '
+        Me.menuGeracaoArquivo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuGeracaoArquivo.Name = "menuGeracaoArquivo"
+        Me.menuGeracaoArquivo.Size = New System.Drawing.Size(169, 22)
+        Me.menuGeracaoArquivo.Tag = "menuGeracaoArquivo"
+        Me.menuGeracaoArquivo.Text = "&Geração do Arquivo"
+        '
+        'menuSuporte
+        '
+        Me.menuSuporte.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuEventos_1377, Me.mnuSupGrupo, Me.mnuSupVisualiza_1377})
+        Me.menuSuporte.Name = "menuSuporte"
+        Me.menuSuporte.Size = New System.Drawing.Size(56, 20)
+        Me.menuSuporte.Tag = "menuSuporte"
+        Me.menuSuporte.Text = "&Suporte"
+        '
+        'mnuEventos_1377
+        '
+        Me.mnuEventos_1377.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuEventos_1377.HelpContextID = 990120000
+        Me.mnuEventos_1377.Name = "mnuEventos_1377"
+        Me.mnuEventos_1377.Size = New System.Drawing.Size(160, 22)
+        Me.mnuEventos_1377.Tag = "mnuEventos_1377"
+        Me.mnuEventos_1377.Text = "Eve&ntos"
+        '
+        'mnuSupGrupo
+        '
+        Me.mnuSupGrupo.Name = "mnuSupGrupo"
+        Me.mnuSupGrupo.Size = New System.Drawing.Size(157, 6)
+        '
+        'mnuSupVisualiza_1377
+        '
+        Me.mnuSupVisualiza_1377.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupVisualiza_1377.Name = "mnuSupVisualiza_1377"
+        Me.mnuSupVisualiza_1377.Size = New System.Drawing.Size(160, 22)
+        Me.mnuSupVisualiza_1377.Tag = "mnuSupVisualiza_1377"
+        Me.mnuSupVisualiza_1377.Text = "Visualiza Re&latório"
+        '
+        'mnusobre
+        '
+        Me.mnusobre.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnusobreajuda_1377, Me.mnusobretrs, Me.mnusobresobre_1377})
+        Me.mnusobre.Name = "mnusobre"
+        Me.mnusobre.Size = New System.Drawing.Size(25, 20)
+        Me.mnusobre.Tag = "mnuSobre"
+        Me.mnusobre.Text = "&?"
+        '
+        'mnusobreajuda_1377
+        '
+        Me.mnusobreajuda_1377.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobreajuda_1377.Name = "mnusobreajuda_1377"
+        Me.mnusobreajuda_1377.Size = New System.Drawing.Size(153, 22)
+        Me.mnusobreajuda_1377.Tag = "mnusobreajuda_1377"
+        Me.mnusobreajuda_1377.Text = "&Ajuda do GPcetil"
+        '
+        'mnusobretrs
+        '
+        Me.mnusobretrs.Name = "mnusobretrs"
+        Me.mnusobretrs.Size = New System.Drawing.Size(150, 6)
+        '
+        'mnusobresobre_1377
+        '
+        Me.mnusobresobre_1377.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobresobre_1377.Name = "mnusobresobre_1377"
+        Me.mnusobresobre_1377.Size = New System.Drawing.Size(153, 22)
+        Me.mnusobresobre_1377.Tag = "mnusobresobre_1377"
+        Me.mnusobresobre_1377.Text = "&Sobre o GPcetil"
+        '
+        'mdiPrincipal
+        '
+        Me.BackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(625, 178)
+        Me.Controls.Add(Me.stbMDI)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.LinkMode = CType(1, Short)
+        Me.LinkTopic = "MDIForm1"
+        Me.Location = New System.Drawing.Point(138, 148)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "mdiPrincipal"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Tag = "Gestão Pessoal 1377"
+        Me.Text = "ES1377"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.Controls.SetChildIndex(Me.MenuStrip1, 0)
+        Me.Controls.SetChildIndex(Me.sbbButtonBar, 0)
+        Me.Controls.SetChildIndex(Me.stbMDI, 0)
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.stbMDI, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents stbMDI As SUControls.SUStatusBar
+    Public WithEvents MenuStrip1 As SUControls.SUMainMenu
+    Public WithEvents menuTabelas As SUControls.SUMenu
+    Public WithEvents menuNaturezaCargo As SUControls.SUMenu
+    Public WithEvents menuCategoriaSit As SUControls.SUMenu
+    Public WithEvents menuVerbas As SUControls.SUMenu
+    Public WithEvents mnut1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnusaida_1377 As SUControls.SUMenu
+    Public WithEvents menuGeracao As SUControls.SUMenu
+    Public WithEvents menuGeracaoArquivo As SUControls.SUMenu
+    Public WithEvents menuSuporte As SUControls.SUMenu
+    Public WithEvents mnuEventos_1377 As SUControls.SUMenu
+    Public WithEvents mnuSupGrupo As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuSupVisualiza_1377 As SUControls.SUMenu
+    Public WithEvents mnusobre As SUControls.SUMenu
+    Public WithEvents mnusobreajuda_1377 As SUControls.SUMenu
+    Public WithEvents mnusobretrs As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnusobresobre_1377 As SUControls.SUMenu
+End Class

@@ -1,0 +1,25 @@
+using System.Data.Common;
+using GARMETIX.eSocial.eSocialFila.Operacoes.Generico;
+using GARMETIX.GP.AcessoDados;
+using GARMETIX.eSocial.Layouts;
+using GARMETIX.eSocial.Model;
+using GARMETIX.eSocial.Utils;
+using Hangfire;
+using GARMETIX.GP.Utils;
+using Newtonsoft.Json;
+
+namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
+{
+    /// <summary>
+    /// Only the match test is overridden; everything else comes from HandlerLayoutTabela.
+    /// </summary>
+    class Versao02_05_00_Handler : HandlerLayoutTabela
+    {
+        public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
+        {
+            // Both must match: a different layout version of ES1000 gets no processing from this
+            // handler, and v02_05_00 of another event doesn't either.
+            return evento == EnumEvento.ES1000 && versaoLayout == EnumVersaoLayout.v02_05_00;
+        }
+    }
+}

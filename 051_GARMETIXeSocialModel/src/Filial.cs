@@ -1,0 +1,9 @@
+namespace GARMETIX.eSocial.Model
+{
+    public class Filial
+    {
+        public int CdFilial { get; set; }
+
+        public string NrInscFilial { get; set; }
+    }
+}

@@ -1,0 +1,481 @@
+Partial Class mdiPrincipal
+    Inherits GPMdiForm
+
+    'NOTA: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponentPart12()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(mdiPrincipal))
+        Me.mnuTrocaUsuario.Text = "&Troca de Usuário"
+        Me.mnuHifenLicencaUso.Name = "mnuHifenLicencaUso"
+        Me.mnuHifenLicencaUso.Size = New System.Drawing.Size(380, 6)
+        Me.mnuLicencaUso.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuLicencaUso.HelpContextID = 990300000
+        Me.mnuLicencaUso.Name = "mnuLicencaUso"
+        Me.mnuLicencaUso.Size = New System.Drawing.Size(383, 26)
+        Me.mnuLicencaUso.Tag = "mnuSupLicencaUso"
+        Me.mnuLicencaUso.Text = "&Licença de Uso"
+        Me.tr2a.Name = "tr2a"
+        Me.tr2a.Size = New System.Drawing.Size(380, 6)
+        Me.mnusupconfigimp.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusupconfigimp.Name = "mnusupconfigimp"
+        Me.mnusupconfigimp.Size = New System.Drawing.Size(383, 26)
+        Me.mnusupconfigimp.Tag = "mnusupconfigimp"
+        Me.mnusupconfigimp.Text = "&Configuração de Impressora"
+        Me.mnusupconfigimp.Visible = False
+        Me.mnuDefinicaoRelatorios.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuDefinicaoRelatorios.HelpContextID = 990070000
+        Me.mnuDefinicaoRelatorios.Name = "mnuDefinicaoRelatorios"
+        Me.mnuDefinicaoRelatorios.Size = New System.Drawing.Size(383, 26)
+        Me.mnuDefinicaoRelatorios.Tag = "mnuSupRelatorio"
+        Me.mnuDefinicaoRelatorios.Text = "&Definição de Relatórios"
+        Me.mnuEquivalenciaFontes.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuEquivalenciaFontes.HelpContextID = 990080000
+        Me.mnuEquivalenciaFontes.Name = "mnuEquivalenciaFontes"
+        Me.mnuEquivalenciaFontes.Size = New System.Drawing.Size(383, 26)
+        Me.mnuEquivalenciaFontes.Tag = "mnuequivalenciafonte"
+        Me.mnuEquivalenciaFontes.Text = "&Equivalência de Fontes"
+        Me.mnuRelatoriosCustomizados.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuRelatoriosCustomizados.HelpContextID = 990231000
+        Me.mnuRelatoriosCustomizados.Name = "mnuRelatoriosCustomizados"
+        Me.mnuRelatoriosCustomizados.Size = New System.Drawing.Size(383, 26)
+        Me.mnuRelatoriosCustomizados.Tag = "990231000"
+        Me.mnuRelatoriosCustomizados.Text = "Relatórios Customi&zados"
+        Me.mnuVisualizacaoRelatorios.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuVisualizacaoRelatorios.HelpContextID = 990060000
+        Me.mnuVisualizacaoRelatorios.Name = "mnuVisualizacaoRelatorios"
+        Me.mnuVisualizacaoRelatorios.Size = New System.Drawing.Size(383, 26)
+        Me.mnuVisualizacaoRelatorios.Tag = "mnuSupVisualiza"
+        Me.mnuVisualizacaoRelatorios.Text = "&Visualização de Relatórios"
+        Me.mnuHifenSuporte01.Name = "mnuHifenSuporte01"
+        Me.mnuHifenSuporte01.Size = New System.Drawing.Size(380, 6)
+        Me.mnuSupPermissaoEmp.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupPermissaoEmp.HelpContextID = 1040
+        Me.mnuSupPermissaoEmp.Name = "mnuSupPermissaoEmp"
+        Me.mnuSupPermissaoEmp.Size = New System.Drawing.Size(383, 26)
+        Me.mnuSupPermissaoEmp.Tag = "mnuSupPermissaoEmp"
+        Me.mnuSupPermissaoEmp.Text = "&Permissão de Empresa"
+        Me.mnuSupPermissaoLot.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupPermissaoLot.HelpContextID = 228000
+        Me.mnuSupPermissaoLot.Name = "mnuSupPermissaoLot"
+        Me.mnuSupPermissaoLot.Size = New System.Drawing.Size(383, 26)
+        Me.mnuSupPermissaoLot.Tag = "mnuSupPermissaoLot"
+        Me.mnuSupPermissaoLot.Text = "Permissão de L&otação"
+        Me.mnuSupPermissaoLotIF.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupPermissaoLotIF.Name = "mnuSupPermissaoLotIF"
+        Me.mnuSupPermissaoLotIF.Size = New System.Drawing.Size(383, 26)
+        Me.mnuSupPermissaoLotIF.Tag = "mnuSupPermissaoLotIF"
+        Me.mnuSupPermissaoLotIF.Text = "Permissão de Lotação por Indicador &Funcional"
+        Me.traco1.Name = "traco1"
+        Me.traco1.Size = New System.Drawing.Size(380, 6)
+        Me.mnuConversao.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuConversaoD, Me.mnuEspecificos})
+        Me.mnuConversao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConversao.HelpContextID = 200000
+        Me.mnuConversao.Name = "mnuConversao"
+        Me.mnuConversao.Size = New System.Drawing.Size(383, 26)
+        Me.mnuConversao.Tag = "mnuConversao"
+        Me.mnuConversao.Text = "Conve&rsão"
+        Me.mnuConversaoD.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConversaoD.HelpContextID = 200000
+        Me.mnuConversaoD.Name = "mnuConversaoD"
+        Me.mnuConversaoD.Size = New System.Drawing.Size(223, 26)
+        Me.mnuConversaoD.Tag = "GPPRSEEM"
+        Me.mnuConversaoD.Text = "&Conversão de Dados"
+        Me.mnuEspecificos.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBAC0023, Me.mnuBAC0031, Me.mnuConversaoAdmissao, Me.mnuConversaoLogradouro, Me.mnuConversaoPais, Me.mnuGPDtReferenciaFolha, Me.mnuGPCARGA, Me.mnuGPES0001, Me.mnuGPES0005, Me.mnuGPES0006, Me.mnuGPES0018, Me.mnuGPES0019, Me.mnuGPES0020, Me.mnuGPES0031, Me.mnuGPES0035, Me.mnuGPES0041, Me.mnuGPES0049, Me.mnuGPEXPIMP, Me.mnuGPPMSS, Me.menuInicializaICN})
+        Me.mnuEspecificos.Name = "mnuEspecificos"
+        Me.mnuEspecificos.Size = New System.Drawing.Size(223, 26)
+        Me.mnuEspecificos.Tag = "mnuEspecificos"
+        Me.mnuEspecificos.Text = "&Específicos"
+        Me.mnuBAC0023.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBAC0023a, Me.mnuBAC0023b})
+        Me.mnuBAC0023.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0023.Name = "mnuBAC0023"
+        Me.mnuBAC0023.Size = New System.Drawing.Size(464, 26)
+        Me.mnuBAC0023.Tag = "mnuBAC0023"
+        Me.mnuBAC0023.Text = "&BAC0023"
+        Me.mnuBAC0023a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0023a.HelpContextID = 800000
+        Me.mnuBAC0023a.Name = "mnuBAC0023a"
+        Me.mnuBAC0023a.Size = New System.Drawing.Size(353, 26)
+        Me.mnuBAC0023a.Tag = "mnuBAC0023a"
+        Me.mnuBAC0023a.Text = "&Importa Ficha Financeira"
+        Me.mnuBAC0023b.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0023b.HelpContextID = 801000
+        Me.mnuBAC0023b.Name = "mnuBAC0023b"
+        Me.mnuBAC0023b.Size = New System.Drawing.Size(353, 26)
+        Me.mnuBAC0023b.Tag = "mnuBAC0023b"
+        Me.mnuBAC0023b.Text = "Refaz &Totalização das Fichas Financeiras"
+        Me.mnuBAC0031.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuBAC0031b, Me.mnuBAC0031c, Me.mnuBAC0031a, Me.mnuBAC0031d, Me.mnuBAC0031h, Me.mnuBAC0031f, Me.mnuBAC0031e, Me.mnuBAC0031g})
+        Me.mnuBAC0031.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031.Name = "mnuBAC0031"
+        Me.mnuBAC0031.Size = New System.Drawing.Size(464, 26)
+        Me.mnuBAC0031.Tag = "mnuBAC0031"
+        Me.mnuBAC0031.Text = "B&AC0031"
+        Me.mnuBAC0031b.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031b.HelpContextID = 804000
+        Me.mnuBAC0031b.Name = "mnuBAC0031b"
+        Me.mnuBAC0031b.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031b.Tag = "mnuBAC0031b"
+        Me.mnuBAC0031b.Text = "A&tualiza Verba 1158(sem Valor Mensal)"
+        Me.mnuBAC0031c.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031c.HelpContextID = 797000
+        Me.mnuBAC0031c.Name = "mnuBAC0031c"
+        Me.mnuBAC0031c.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031c.Tag = "mnuBAC0031c"
+        Me.mnuBAC0031c.Text = "&Dependentes IRRF"
+        Me.mnuBAC0031a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031a.HelpContextID = 803000
+        Me.mnuBAC0031a.Name = "mnuBAC0031a"
+        Me.mnuBAC0031a.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031a.Tag = "mnuBAC0031a"
+        Me.mnuBAC0031a.Text = "&Gera Verba 1158 a partir do arquivo"
+        Me.mnuBAC0031d.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031d.HelpContextID = 805000
+        Me.mnuBAC0031d.Name = "mnuBAC0031d"
+        Me.mnuBAC0031d.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031d.Tag = "mnuBAC0031d"
+        Me.mnuBAC0031d.Text = "Gera Verba 1377(Dedução IRRF &65 Anos)"
+        Me.mnuBAC0031h.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031h.Name = "mnuBAC0031h"
+        Me.mnuBAC0031h.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031h.Tag = "mnuBAC0031h"
+        Me.mnuBAC0031h.Text = "Gera Verba 14&50 (Dedução IRRF Moléstia Grave (DIRF))"
+        Me.mnuBAC0031f.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031f.HelpContextID = 807000
+        Me.mnuBAC0031f.Name = "mnuBAC0031f"
+        Me.mnuBAC0031f.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031f.Tag = "mnuBAC0031f"
+        Me.mnuBAC0031f.Text = "Grava &Verba 1158 a partir dos Dependentes"
+        Me.mnuBAC0031e.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031e.HelpContextID = 806000
+        Me.mnuBAC0031e.Name = "mnuBAC0031e"
+        Me.mnuBAC0031e.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031e.Tag = "mnuBAC0031e"
+        Me.mnuBAC0031e.Text = "&Incluir Adiantamento Sal.(IR Caixa)"
+        Me.mnuBAC0031g.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuBAC0031g.HelpContextID = 808000
+        Me.mnuBAC0031g.Name = "mnuBAC0031g"
+        Me.mnuBAC0031g.Size = New System.Drawing.Size(450, 26)
+        Me.mnuBAC0031g.Tag = "mnuBAC0031g"
+        Me.mnuBAC0031g.Text = "Verba 1377 &Exclusão"
+        Me.mnuConversaoAdmissao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConversaoAdmissao.Name = "mnuConversaoAdmissao"
+        Me.mnuConversaoAdmissao.Size = New System.Drawing.Size(464, 26)
+        Me.mnuConversaoAdmissao.Tag = "mnuConversaoAdmissao"
+        Me.mnuConversaoAdmissao.Text = "Conversão do &Indicativo de Admissão de Reintegrados"
+        Me.mnuConversaoLogradouro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConversaoLogradouro.Name = "mnuConversaoLogradouro"
+        Me.mnuConversaoLogradouro.Size = New System.Drawing.Size(464, 26)
+        Me.mnuConversaoLogradouro.Tag = "mnuConversaoLogradouro"
+        Me.mnuConversaoLogradouro.Text = "Conversão do &Logradouro da Pessoa"
+        Me.mnuConversaoPais.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConversaoPais.Name = "mnuConversaoPais"
+        Me.mnuConversaoPais.Size = New System.Drawing.Size(464, 26)
+        Me.mnuConversaoPais.Tag = "mnuConversaoPais"
+        Me.mnuConversaoPais.Text = "Co&nversão do País"
+        Me.mnuGPDtReferenciaFolha.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPDtReferenciaFolha.Name = "mnuGPDtReferenciaFolha"
+        Me.mnuGPDtReferenciaFolha.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPDtReferenciaFolha.Tag = "mnuGPDtReferenciaFl"
+        Me.mnuGPDtReferenciaFolha.Text = "Data de Re&ferência da Folha"
+        Me.mnuGPCARGA.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPCARGAa})
+        Me.mnuGPCARGA.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPCARGA.Name = "mnuGPCARGA"
+        Me.mnuGPCARGA.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPCARGA.Tag = "mnuGPCARGA"
+        Me.mnuGPCARGA.Text = "GP&CARGA"
+        Me.mnuGPCARGAa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPCARGAa.Name = "mnuGPCARGAa"
+        Me.mnuGPCARGAa.Size = New System.Drawing.Size(167, 26)
+        Me.mnuGPCARGAa.Tag = "mnuGPCARGAa"
+        Me.mnuGPCARGAa.Text = "Carga &Inicial"
+        Me.mnuGPES0001.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0001a})
+        Me.mnuGPES0001.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0001.Name = "mnuGPES0001"
+        Me.mnuGPES0001.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0001.Tag = "mnuGPES0001"
+        Me.mnuGPES0001.Text = "GPES000&1"
+        Me.mnuGPES0001a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0001a.Name = "mnuGPES0001a"
+        Me.mnuGPES0001a.Size = New System.Drawing.Size(267, 26)
+        Me.mnuGPES0001a.Tag = "mnuGPES0001a"
+        Me.mnuGPES0001a.Text = "&Atualiza Data de Referência"
+        Me.mnuGPES0005.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0005.Name = "mnuGPES0005"
+        Me.mnuGPES0005.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0005.Tag = "mnuGPES0005"
+        Me.mnuGPES0005.Text = "GPES000&5"
+        Me.mnuGPES0006.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuAtualiza_FFH, Me.mnuGPES0006d, Me.mnuGPES0006b, Me.mnuLocaisNVinc, Me.mnuGPES0006a, Me.mnuGPES0006c, Me.mnuSalarioFaixaHeader})
+        Me.mnuGPES0006.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0006.Name = "mnuGPES0006"
+        Me.mnuGPES0006.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0006.Tag = "mnuGPES0006"
+        Me.mnuGPES0006.Text = "GPES000&6"
+        Me.mnuAtualiza_FFH.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuAtualiza_FFH.HelpContextID = 748000
+        Me.mnuAtualiza_FFH.Name = "mnuAtualiza_FFH"
+        Me.mnuAtualiza_FFH.Size = New System.Drawing.Size(446, 26)
+        Me.mnuAtualiza_FFH.Tag = "mnuAtualiza_FFH"
+        Me.mnuAtualiza_FFH.Text = "Atualiza &Informações do Empregado na Ficha Financeira"
+        Me.mnuGPES0006d.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0006d.HelpContextID = 456000
+        Me.mnuGPES0006d.Name = "mnuGPES0006d"
+        Me.mnuGPES0006d.Size = New System.Drawing.Size(446, 26)
+        Me.mnuGPES0006d.Tag = "mnuGPES0006d"
+        Me.mnuGPES0006d.Text = "Atualiza &Verba De/Para na Ficha Financeira"
+        Me.mnuGPES0006b.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0006b.HelpContextID = 454000
+        Me.mnuGPES0006b.Name = "mnuGPES0006b"
+        Me.mnuGPES0006b.Size = New System.Drawing.Size(446, 26)
+        Me.mnuGPES0006b.Tag = "mnuGPES0006b"
+        Me.mnuGPES0006b.Text = "&Atualização da Verba de 13º Salário "
+        Me.mnuLocaisNVinc.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuLocaisNVinc.HelpContextID = 749000
+        Me.mnuLocaisNVinc.Name = "mnuLocaisNVinc"
+        Me.mnuLocaisNVinc.Size = New System.Drawing.Size(446, 26)
+        Me.mnuLocaisNVinc.Tag = "mnuLocaisNVinc"
+        Me.mnuLocaisNVinc.Text = "&Cria Locais não Vinculados"
+        Me.mnuGPES0006a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0006a.HelpContextID = 202000
+        Me.mnuGPES0006a.Name = "mnuGPES0006a"
+        Me.mnuGPES0006a.Size = New System.Drawing.Size(446, 26)
+        Me.mnuGPES0006a.Tag = "mnuGPES0006a"
+        Me.mnuGPES0006a.Text = "&Diversos"
+        Me.mnuGPES0006c.Enabled = False
+        Me.mnuGPES0006c.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0006c.Name = "mnuGPES0006c"
+        Me.mnuGPES0006c.Size = New System.Drawing.Size(446, 26)
+        Me.mnuGPES0006c.Tag = "mnuGPES0006c"
+        Me.mnuGPES0006c.Text = "Gera Fundo de &Previdência"
+        Me.mnuGPES0006c.Visible = False
+        Me.mnuSalarioFaixaHeader.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSalarioFaixaHeader.Name = "mnuSalarioFaixaHeader"
+        Me.mnuSalarioFaixaHeader.Size = New System.Drawing.Size(446, 26)
+        Me.mnuSalarioFaixaHeader.Tag = "mnuSalarioFaixaHeader"
+        Me.mnuSalarioFaixaHeader.Text = "&Gera Salário Faixa Histórico a partir da Ficha Financeira"
+        Me.mnuGPES0018.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0018a, Me.mnuGPES0018b})
+        Me.mnuGPES0018.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0018.Name = "mnuGPES0018"
+        Me.mnuGPES0018.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0018.Tag = "mnuGPES0018"
+        Me.mnuGPES0018.Text = "GPES001&8"
+        Me.mnuGPES0018a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0018a.HelpContextID = 800000
+        Me.mnuGPES0018a.Name = "mnuGPES0018a"
+        Me.mnuGPES0018a.Size = New System.Drawing.Size(341, 26)
+        Me.mnuGPES0018a.Tag = "mnuGPES0018a"
+        Me.mnuGPES0018a.Text = "&Atualiza Incidências"
+        Me.mnuGPES0018b.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0018b.Name = "mnuGPES0018b"
+        Me.mnuGPES0018b.Size = New System.Drawing.Size(341, 26)
+        Me.mnuGPES0018b.Tag = "mnuGPES0018b"
+        Me.mnuGPES0018b.Text = "&Listas Incidências Contábeis-Diferenças"
+        Me.mnuGPES0019.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0019a})
+        Me.mnuGPES0019.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0019.Name = "mnuGPES0019"
+        Me.mnuGPES0019.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0019.Tag = "mnuGPES0019"
+        Me.mnuGPES0019.Text = "GPES001&9"
+        Me.mnuGPES0019a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0019a.Name = "mnuGPES0019a"
+        Me.mnuGPES0019a.Size = New System.Drawing.Size(238, 26)
+        Me.mnuGPES0019a.Tag = "mnuGPES0019a"
+        Me.mnuGPES0019a.Text = "&Importação Logradouro"
+        Me.mnuGPES0020.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0020a})
+        Me.mnuGPES0020.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0020.Name = "mnuGPES0020"
+        Me.mnuGPES0020.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0020.Tag = "mnuGPES0020"
+        Me.mnuGPES0020.Text = "GPES00&20"
+        Me.mnuGPES0020a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0020a.Name = "mnuGPES0020a"
+        Me.mnuGPES0020a.Size = New System.Drawing.Size(225, 26)
+        Me.mnuGPES0020a.Tag = "mnuGPES0020a"
+        Me.mnuGPES0020a.Text = "&Importação de Dados"
+        Me.mnuGPES0031.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0031a})
+        Me.mnuGPES0031.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0031.Name = "mnuGPES0031"
+        Me.mnuGPES0031.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0031.Tag = "mnuGPES0031"
+        Me.mnuGPES0031.Text = "GPES00&31"
+        Me.mnuGPES0031a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0031a.Name = "mnuGPES0031a"
+        Me.mnuGPES0031a.Size = New System.Drawing.Size(204, 26)
+        Me.mnuGPES0031a.Tag = "mnuGPES0031a"
+        Me.mnuGPES0031a.Text = "&Pessoa Duplicada"
+        Me.mnuGPES0035.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0035a})
+        Me.mnuGPES0035.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0035.Name = "mnuGPES0035"
+        Me.mnuGPES0035.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0035.Tag = "mnuGPES0035"
+        Me.mnuGPES0035.Text = "&GPES0035"
+        Me.mnuGPES0035a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0035a.Name = "mnuGPES0035a"
+        Me.mnuGPES0035a.Size = New System.Drawing.Size(248, 26)
+        Me.mnuGPES0035a.Tag = "mnuGPES0035a"
+        Me.mnuGPES0035a.Text = "&Vincula Matrícula Pessoa"
+        Me.mnuGPES0041.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0041a})
+        Me.mnuGPES0041.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0041.Name = "mnuGPES0041"
+        Me.mnuGPES0041.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0041.Tag = "mnuGPES0041"
+        Me.mnuGPES0041.Text = "GPES00&41"
+        Me.mnuGPES0041a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0041a.Name = "mnuGPES0041a"
+        Me.mnuGPES0041a.Size = New System.Drawing.Size(187, 26)
+        Me.mnuGPES0041a.Tag = "mnuGPES0041a"
+        Me.mnuGPES0041a.Text = "&Altera Empresa"
+        Me.mnuGPES0049.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPES0049a})
+        Me.mnuGPES0049.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0049.Name = "mnuGPES0049"
+        Me.mnuGPES0049.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPES0049.Tag = "mnuGPES0049"
+        Me.mnuGPES0049.Text = "G&PES0049"
+        Me.mnuGPES0049a.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPES0049a.Name = "mnuGPES0049a"
+        Me.mnuGPES0049a.Size = New System.Drawing.Size(203, 26)
+        Me.mnuGPES0049a.Tag = "mnuGPES0049a"
+        Me.mnuGPES0049a.Text = "&Matrícula De/Para"
+        Me.mnuGPEXPIMP.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuGPEXPIMPa})
+        Me.mnuGPEXPIMP.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPEXPIMP.Name = "mnuGPEXPIMP"
+        Me.mnuGPEXPIMP.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPEXPIMP.Tag = "mnuGPEXPIMP"
+        Me.mnuGPEXPIMP.Text = "GPE&XPIMP"
+        Me.mnuGPEXPIMPa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPEXPIMPa.Name = "mnuGPEXPIMPa"
+        Me.mnuGPEXPIMPa.Size = New System.Drawing.Size(189, 26)
+        Me.mnuGPEXPIMPa.Tag = "mnuGPEXPIMPa"
+        Me.mnuGPEXPIMPa.Text = "&Exporta/Importa"
+        Me.mnuGPPMSS.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuGPPMSS.Name = "mnuGPPMSS"
+        Me.mnuGPPMSS.Size = New System.Drawing.Size(464, 26)
+        Me.mnuGPPMSS.Tag = "mnuGPPMSS"
+        Me.mnuGPPMSS.Text = "GPPM&SS"
+        Me.menuInicializaICN.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.menuInicializaICN.Name = "menuInicializaICN"
+        Me.menuInicializaICN.Size = New System.Drawing.Size(464, 26)
+        Me.menuInicializaICN.Tag = "menuInicializaICN"
+        Me.menuInicializaICN.Text = "&Verifica Estrutura das Tabelas da Integração Contábil Nova"
+        Me.mnuSupPrograma.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuSupPrograma.HelpContextID = 112410
+        Me.mnuSupPrograma.Name = "mnuSupPrograma"
+        Me.mnuSupPrograma.Size = New System.Drawing.Size(383, 26)
+        Me.mnuSupPrograma.Tag = "mnuSupPrograma"
+        Me.mnuSupPrograma.Text = "Pro&grama Específico"
+        Me.tr2.Name = "tr2"
+        Me.tr2.Size = New System.Drawing.Size(380, 6)
+        Me.mnuConexaoServidorDados.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuConexaoServidorDados.HelpContextID = 990260018
+        Me.mnuConexaoServidorDados.Name = "mnuConexaoServidorDados"
+        Me.mnuConexaoServidorDados.Size = New System.Drawing.Size(383, 26)
+        Me.mnuConexaoServidorDados.Tag = "mnuConServDad"
+        Me.mnuConexaoServidorDados.Text = "Conexões &ao Servidor de Dados"
+        Me.tr3.Name = "tr3"
+        Me.tr3.Size = New System.Drawing.Size(380, 6)
+        Me.mnusupanexa.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusupanexa.Name = "mnusupanexa"
+        Me.mnusupanexa.Size = New System.Drawing.Size(383, 26)
+        Me.mnusupanexa.Tag = "mnusupanexa"
+        Me.mnusupanexa.Text = "Ane&xação de Tabelas"
+        Me.mnuReverba.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuReverba.Name = "mnuReverba"
+        Me.mnuReverba.Size = New System.Drawing.Size(383, 26)
+        Me.mnuReverba.Tag = "mnuReverba"
+        Me.mnuReverba.Text = "Resequencializa Verba&s"
+        Me.tr4.Name = "tr4"
+        Me.tr4.Size = New System.Drawing.Size(380, 6)
+        Me.mnuActiveDirectory.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuActiveDirectory.Name = "mnuActiveDirectory"
+        Me.mnuActiveDirectory.Size = New System.Drawing.Size(383, 26)
+        Me.mnuActiveDirectory.Tag = "mnuActiveDirectory"
+        Me.mnuActiveDirectory.Text = "Parâmetros do Active Director&y"
+        Me.mnuParametros.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuParametros.HelpContextID = 991010000
+        Me.mnuParametros.Name = "mnuParametros"
+        Me.mnuParametros.Size = New System.Drawing.Size(383, 26)
+        Me.mnuParametros.Tag = "mnuParametros"
+        Me.mnuParametros.Text = "Parâmetros do Usuár&io"
+        Me.mnusobre.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnusobreAjuda, Me.mnuNovidades, Me.mnusobretrs, Me.mnusobresobre})
+        Me.mnusobre.Name = "mnusobre"
+        Me.mnusobre.Size = New System.Drawing.Size(30, 21)
+        Me.mnusobre.Tag = "mnuSobreMdi"
+        Me.mnusobre.Text = "&?"
+        Me.mnusobreAjuda.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobreAjuda.Name = "mnusobreAjuda"
+        Me.mnusobreAjuda.Size = New System.Drawing.Size(170, 26)
+        Me.mnusobreAjuda.Tag = "mnusobreAjuda"
+        Me.mnusobreAjuda.Text = "&Ajuda do GP"
+        Me.mnuNovidades.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnuNovidades.Name = "mnuNovidades"
+        Me.mnuNovidades.Size = New System.Drawing.Size(170, 26)
+        Me.mnuNovidades.Tag = "mnuNovidades"
+        Me.mnuNovidades.Text = "&Novidades"
+        Me.mnusobretrs.Name = "mnusobretrs"
+        Me.mnusobretrs.Size = New System.Drawing.Size(167, 6)
+        Me.mnusobresobre.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mnusobresobre.Name = "mnusobresobre"
+        Me.mnusobresobre.Size = New System.Drawing.Size(170, 26)
+        Me.mnusobresobre.Tag = "mnusobresobre"
+        Me.mnusobresobre.Text = "&Sobre o GP"
+        Me.lblProjetoHomologacao.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lblProjetoHomologacao.AutoSize = True
+        Me.lblProjetoHomologacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblProjetoHomologacao.ForeColor = System.Drawing.Color.Maroon
+        Me.lblProjetoHomologacao.Location = New System.Drawing.Point(12, 160)
+        Me.lblProjetoHomologacao.Name = "lblProjetoHomologacao"
+        Me.lblProjetoHomologacao.Size = New System.Drawing.Size(141, 18)
+        Me.lblProjetoHomologacao.TabIndex = 3
+        Me.lblProjetoHomologacao.Text = "Piloto do Projeto:"
+        Me.lblProjetoHomologacao.Visible = False
+        Me.TimerTransacaoAberta.Enabled = True
+        Me.pnTransacaoAberta.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.pnTransacaoAberta.BackColor = System.Drawing.Color.Red
+        Me.pnTransacaoAberta.Controls.Add(Me.lblTransacaoAberta)
+        Me.pnTransacaoAberta.Location = New System.Drawing.Point(4, 160)
+        Me.pnTransacaoAberta.Name = "pnTransacaoAberta"
+        Me.pnTransacaoAberta.Size = New System.Drawing.Size(1019, 37)
+        Me.pnTransacaoAberta.TabIndex = 4
+        Me.pnTransacaoAberta.Visible = False
+        Me.lblTransacaoAberta.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblTransacaoAberta.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTransacaoAberta.ForeColor = System.Drawing.Color.White
+        Me.lblTransacaoAberta.Location = New System.Drawing.Point(0, 0)
+        Me.lblTransacaoAberta.Name = "lblTransacaoAberta"
+        Me.lblTransacaoAberta.Size = New System.Drawing.Size(1019, 37)
+        Me.lblTransacaoAberta.TabIndex = 4
+        Me.lblTransacaoAberta.Text = "TRANSAÇÃO DO BANCO DE DADOS ABERTA"
+        Me.lblTransacaoAberta.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.BackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(1028, 224)
+        Me.Controls.Add(Me.lblProjetoHomologacao)
+        Me.Controls.Add(Me.stbMDI)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.Controls.Add(Me.pnTransacaoAberta)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(123, 220)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "mdiPrincipal"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Tag = "Gestão de Pessoal"
+        Me.Text = " "
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        Me.Controls.SetChildIndex(Me.pnTransacaoAberta, 0)
+        Me.Controls.SetChildIndex(Me.MenuStrip1, 0)
+        Me.Controls.SetChildIndex(Me.sbbButtonBar, 0)
+        Me.Controls.SetChildIndex(Me.stbMDI, 0)
+        Me.Controls.SetChildIndex(Me.lblProjetoHomologacao, 0)
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.stbMDI, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.pnTransacaoAberta.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

@@ -1,0 +1,42 @@
+Partial Class mdiPrincipal
+    Inherits Torravo.GP.GPMdiForm
+    Public WithEvents MenuPE_CPE As SUControls.SUMenu
+    Public WithEvents MenuTT_CPE As SUControls.SUMenu
+    Public WithEvents menuTTO_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTE_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTR_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTF_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTG_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTI_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTP_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTB_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTV_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTN_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTA_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTS_CPE As SUControls.SUMenu
+    Public WithEvents MenuTTD_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDG_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDI_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDP_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDB_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDU_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDV_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDA_CPE As SUControls.SUMenu
+    Public WithEvents MenuTDE_ESC As SUControls.SUMenu
+    Public WithEvents MenuTDS_CPE As SUControls.SUMenu
+    Public WithEvents MenuTG_CPE As SUControls.SUMenu
+    Public WithEvents MenuPP_CPR As SUControls.SUMenu
+    Public WithEvents MenuPR_Responsavel As SUControls.SUMenu
+    Public WithEvents MenuEspecifico_CPR As SUControls.SUMenu
+    Public WithEvents SmenuEsp11_CPR As SUControls.SUMenu
+    Public WithEvents MenuTM_CPR As SUControls.SUMenu
+    Public WithEvents MenuEspPTDL_SIAP As SUControls.SUMenu
+    Public WithEvents MenuEspPV_SIAP As SUControls.SUMenu
+    Public WithEvents Menu_Afast_Deslig As SUControls.SUMenu
+    Public WithEvents menuSIAPTipoFolha As SUControls.SUMenu
+    Public WithEvents MenuCE_SIAP As SUControls.SUMenu
+    Public WithEvents MenuEspGeraArq_SIAP As SUControls.SUMenu
+    Public WithEvents menuF_SIG As SUControls.SUMenu
+    Public WithEvents menuInstEmp_SIG As SUControls.SUMenu
+    Public WithEvents menuS_SIG As SUControls.SUMenu
+End Class

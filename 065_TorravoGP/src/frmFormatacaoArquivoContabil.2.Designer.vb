@@ -1,0 +1,44 @@
+Partial Class frmFormatacaoArquivoContabil
+    Inherits frmBase
+    Public WithEvents cmdH As SUControls.SUCommandButton
+    Public WithEvents cmdD As SUControls.SUCommandButton
+    Public WithEvents cmdT As SUControls.SUCommandButton
+    Public WithEvents mskcdtipointegracao As SUControls.SUMask
+    Public WithEvents picTabs As SUControls.SUTab
+    Public WithEvents picTabs_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina1 As SUControls.SUPictureBox
+    Public WithEvents picBordaGeralHeader As SUControls.SUPictureBox
+    Public WithEvents hsbHeader As SUControls.SUHScrollBar
+    Public WithEvents picBordaEscalaHeader As SUControls.SUPictureBox
+    Public WithEvents picEscalaHeader As SUControls.SUPictureBox
+    Public WithEvents picBordaHeader As SUControls.SUPictureBox
+    Public WithEvents picHeader As SUControls.SUPictureBox
+    Public WithEvents lbldsCampoHeader_000 As SUControls.SUSSPanel
+    Public WithEvents lblnmCampoHeader As SUControls.SUSSPanel
+    Public WithEvents lblRepeticoesHeader_000 As SUControls.SUSSPanel
+    Public WithEvents picBordaEscalaHeaderV As SUControls.SUPictureBox
+    Public WithEvents picEscalaHeaderV As SUControls.SUPictureBox
+    Public WithEvents vsbScrollHeader As SUControls.SUVScrollBar
+    Public WithEvents picTabs_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina2 As SUControls.SUPictureBox
+    Public WithEvents picBordaGeralDetalhe As SUControls.SUPictureBox
+    Public WithEvents vsbScrollDetalhe As SUControls.SUVScrollBar
+    Public WithEvents picBordaEscalaDetalhe As SUControls.SUPictureBox
+    Public WithEvents picEscalaDetalhe As SUControls.SUPictureBox
+    Public WithEvents picBordaDetalhe As SUControls.SUPictureBox
+    Public WithEvents picDetalhe As SUControls.SUPictureBox
+    Public WithEvents lbldsCampoDetalhe_000 As SUControls.SUSSPanel
+    Public WithEvents lblnmCampoDetalhe As SUControls.SUSSPanel
+    Public WithEvents lblRepeticoesDetalhe_000 As SUControls.SUSSPanel
+    Public WithEvents hsbDetalhe As SUControls.SUHScrollBar
+    Public WithEvents picBordaEscalaDetalheV As SUControls.SUPictureBox
+    Public WithEvents picEscalaDetalheV As SUControls.SUPictureBox
+    Public WithEvents lbldsSubDivida As SUControls.SULabel
+    Public WithEvents picTabs_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina3 As SUControls.SUPictureBox
+    Public WithEvents picBordaGeralTrailer As SUControls.SUPictureBox
+    Public WithEvents vsbScrollTrailer As SUControls.SUVScrollBar
+    Public WithEvents picBordaTrailer As SUControls.SUPictureBox
+    Public WithEvents picTrailer As SUControls.SUPictureBox
+    Public WithEvents lbldsCampoTrailer_000 As SUControls.SUSSPanel
+End Class

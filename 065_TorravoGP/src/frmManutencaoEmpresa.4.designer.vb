@@ -1,0 +1,47 @@
+Partial Class frmManutencaoEmpresa
+	Inherits Torravo.GP.frmBase
+	Public WithEvents OptModulo11 As SUControls.SUOptionButton
+	Public WithEvents OptModulo10 As SUControls.SUOptionButton
+	Public WithEvents Frame3 As SUControls.SUFrame
+	Public WithEvents OptDevolucaoDesconto As SUControls.SUOptionButton
+	Public WithEvents OptPelaDiferenca As SUControls.SUOptionButton
+	Public WithEvents MskcdEventoExame As SUControls.SUMask
+	Public WithEvents chkinAdtoLiquido As SUControls.SUCheckBox
+	Public WithEvents chkProvisao As SUControls.SUCheckBox
+	Public WithEvents mskcdEvento As SUControls.SUMask
+	Public WithEvents cboRegimeIr As SUControls.SUComboBox
+	Public WithEvents mskIndicadorFuncional As SUControls.SUMask
+	Public WithEvents txtCdNaturezaJuridica As SUControls.SUMask
+	Public WithEvents mskCdFilialRecFGTS As SUControls.SUMask
+	Public WithEvents CmdGravaRenumera As SUControls.SUCommandButton
+	Public WithEvents lblContolaVagas As SUControls.SULabel
+	Public WithEvents Label10 As SUControls.SULabel
+	Public WithEvents Label4 As SUControls.SULabel
+	Public WithEvents picTabs_TabPage2 As System.Windows.Forms.TabPage
+	Public WithEvents picLogotipo As SUControls.SUPictureBox
+	Public WithEvents cmdExclui As SUControls.SUCommandButton
+	Public WithEvents CmdConsultaFoto As SUControls.SUFocusButton
+	Public WithEvents Panel3D1 As SUControls.SUPictureBox
+	Public WithEvents imgLogotipo As SUControls.SUImage
+	Public WithEvents lblNmMunicipio As SUControls.SULabel
+	Public WithEvents picTabs_TabPage3 As System.Windows.Forms.TabPage
+	Public WithEvents picInformacoesComplementaresEsocial As SUControls.SUPictureBox
+	Public WithEvents OcxInformacoesEnteFederativo As SUControls.SUFrame
+	Public WithEvents cmbEhEFR As SUControls.SUComboBox
+	Public WithEvents cmbEsocialPoder As SUControls.SUComboBox
+	Public WithEvents mskEsocialSubteto As SUControls.SUMask
+	Public WithEvents mskInscricaoEFR As SUControls.SUMask
+	Public WithEvents lblEhEnte As SUControls.SULabel
+	Public WithEvents Label17 As SUControls.SULabel
+	Public WithEvents Frame5 As SUControls.SUFrame
+	Public WithEvents cmbEsocialClassificacaoTributaria As SUControls.SUComboBox
+	Public WithEvents cmbEsocialCooperativa As SUControls.SUComboBox
+	Public WithEvents cmbEsocialConstrutora As SUControls.SUComboBox
+	Public WithEvents cmbEsocialDesoneracaoFolha As SUControls.SUComboBox
+	Public WithEvents cmbEsocialRegistroEletronico As SUControls.SUComboBox
+	Public WithEvents Label7 As SUControls.SULabel
+	Public WithEvents Label8 As SUControls.SULabel
+	Public WithEvents Label9 As SUControls.SULabel
+	Public WithEvents Label11 As SUControls.SULabel
+	Public WithEvents Label13 As SUControls.SULabel
+End Class

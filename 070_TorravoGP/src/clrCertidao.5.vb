@@ -1,0 +1,4 @@
+Partial Public Class clrCertidao
+    Inherits SULibrary.SUControlador
+
+End Class

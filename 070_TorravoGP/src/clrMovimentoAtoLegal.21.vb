@@ -1,0 +1,7 @@
+Imports SULibrary
+Imports SUControls
+
+Partial Public Class clrMovimentoAtoLegal
+    Inherits SUControlador
+
+End Class

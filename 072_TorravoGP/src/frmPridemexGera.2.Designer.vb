@@ -1,0 +1,4 @@
+Partial Class frmPridemexGera
+    Inherits Torravo.GP.frmBase
+
+End Class

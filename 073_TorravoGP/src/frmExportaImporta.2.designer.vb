@@ -1,0 +1,4 @@
+Partial Class frmExportaImporta
+    Inherits Torravo.GP.frmBase
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class clrVagasCargo
+    Inherits SULibrary.SUControlador
+
+End Class

@@ -1,0 +1,7 @@
+Imports SUControls
+Imports SULibrary
+
+Partial Public Class clrPessoa
+    Inherits SUControlador
+
+End Class

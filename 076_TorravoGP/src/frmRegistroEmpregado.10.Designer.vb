@@ -1,0 +1,57 @@
+Partial Class frmRegistroEmpregado
+    Inherits frmBase
+
+    Public WithEvents mskInicioHistoricoNivel As SUControls.SUMask
+    Public WithEvents mskInicioHistoricoCargo As SUControls.SUMask
+    Public WithEvents mskCdFaixaSal As SUControls.SUMask
+    Public WithEvents mskCdFaixaSalLimite As SUControls.SUMask
+    Public WithEvents mskdsSalarioVariavel As SUControls.SUMask
+    Public WithEvents cmdExameTox As SUControls.SUFocuslessButton
+    Public WithEvents Label15 As SUControls.SULabel
+    Public WithEvents Label14 As SUControls.SULabel
+    Public WithEvents lblSiglaFaixaSalarial As SUControls.SULabel
+    Public WithEvents lblSiglaFaixaSalarialLimite As SUControls.SULabel
+    Public WithEvents Label8 As SUControls.SULabel
+    Public WithEvents lbldsFuncao As SUControls.SULabel
+    Public WithEvents lbldsFuncaoCargoMov As SUControls.SULabel
+    Public WithEvents Label1_031 As SUControls.SULabel
+    Public WithEvents lblCdCBO As SUControls.SULabel
+    Public WithEvents Label1_040 As SUControls.SULabel
+    Public WithEvents lblDsCBOCargo As SUControls.SULabel
+    Public WithEvents lblCdGrupoCBO As SUControls.SULabel
+    Public WithEvents lblVlrFaixaSalarial As SUControls.SULabel
+    Public WithEvents SSTab1_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents Frame5 As SUControls.SUFrameNoBorder
+    Public WithEvents lstLotacao As SUControls.SUListBox
+    Public WithEvents mskCdLocal As SUControls.SUMask
+    Public WithEvents mskCdFilial As SUControls.SUMask
+    Public WithEvents mskCdEscalaTrabalho As SUControls.SUMask
+    Public WithEvents MskCdEscalaRepouso As SUControls.SUMask
+    Public WithEvents mskDataFimCedido As SUControls.SUMask
+    Public WithEvents mskDataInicioCedido As SUControls.SUMask
+    Public WithEvents TxtDsDescansoRemunerado As SUControls.SUMask
+    Public WithEvents mskcdHorario As SUControls.SUMask
+    Public WithEvents mskcdTurno As SUControls.SUMask
+    Public WithEvents mskcdLocalCCheque As SUControls.SUMask
+    Public WithEvents lblnrHorasNoturnasMesRep As SUControls.SULabel
+    Public WithEvents lblnrHorasExcedeMesRep As SUControls.SULabel
+    Public WithEvents lblnrHorasExcNoturnasMesRep As SUControls.SULabel
+    Public WithEvents Label1_065 As SUControls.SULabel
+    Public WithEvents Label1_064 As SUControls.SULabel
+    Public WithEvents lblnrHorasExcNoturnasMesTrab As SUControls.SULabel
+    Public WithEvents lblnrHorasExcedeMesTrab As SUControls.SULabel
+    Public WithEvents lblnrHorasNoturnasMesTrab As SUControls.SULabel
+    Public WithEvents Label1_028 As SUControls.SULabel
+    Public WithEvents lbldsCedencia As SUControls.SULabel
+    Public WithEvents lblCCusto As SUControls.SULabel
+    Public WithEvents Label1_007 As SUControls.SULabel
+    Public WithEvents lbldsLocalContabil As SUControls.SULabel
+    Public WithEvents Label1_010 As SUControls.SULabel
+    Public WithEvents Label1_015 As SUControls.SULabel
+    Public WithEvents Label1_018 As SUControls.SULabel
+    Public WithEvents Label1_027 As SUControls.SULabel
+    Public WithEvents lblHorasMensalTrabalho As SUControls.SULabel
+    Public WithEvents lblHorasMensalRepouso As SUControls.SULabel
+    Public WithEvents SSTab1_TabPage5 As System.Windows.Forms.TabPage
+    Public WithEvents Frame6 As SUControls.SUFrameNoBorder
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmRegistroEmpregado
+    Inherits Torravo.GP.frmBase
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmCalcSalRetroativo
+    Inherits Torravo.GP.frmBase
+
+    Public WithEvents gridFaixas As SUControls.SUGrid
+    Public WithEvents txtNmFuncionario As SUControls.SUMask
+    Public WithEvents txtCdMatricula As SUControls.SUMask
+    Public WithEvents mskSqContrato As SUControls.SUMask
+    Friend WithEvents GroupBoxFiltrosFuncionario As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxDadosFuncionario As System.Windows.Forms.GroupBox
+    Public WithEvents lblTituloCargo As SUControls.SULabel
+    Public WithEvents lblTituloDataAdmissao As SUControls.SULabel
+    Public WithEvents lblTituloInicio As SUControls.SULabel
+    Public WithEvents lblTituloValor As SUControls.SULabel
+    Public WithEvents lblTituloFaixa As SUControls.SULabel
+    Public WithEvents lblTituloGrupo As SUControls.SULabel
+    Public WithEvents lblTituloEstrutura As SUControls.SULabel
+    Public WithEvents lblInicio As SUControls.SULabel
+    Public WithEvents lblValor As SUControls.SULabel
+    Public WithEvents lblFaixa As SUControls.SULabel
+    Public WithEvents lblGrupo As SUControls.SULabel
+    Public WithEvents lblEstrutura As SUControls.SULabel
+    Public WithEvents lblDataAdmissao As SUControls.SULabel
+    Public WithEvents lblCargo As SUControls.SULabel
+    Friend WithEvents GroupBoxFaixasSalariais As System.Windows.Forms.GroupBox
+    Friend WithEvents BtnConfirmacaoFaixas As SUControls.SUCommandButton
+    Friend WithEvents GroupVerbas As System.Windows.Forms.GroupBox
+    Public WithEvents gridVerbas As SUControls.SUGrid
+    Friend WithEvents btnHabilitarCalculoRetroativo As SUControls.SUCommandButton
+    Public WithEvents mskNrInscricao As SUControls.SUMask
+    Public WithEvents mskDtRegistro As SUControls.SUMask
+    Public WithEvents mskTpRegistro As SUControls.SUMask
+    Public WithEvents mskTpIncricao As SUControls.SUMask
+    Friend WithEvents suTabCalcSalRetroativo As SUControls.SUSSTab
+    Friend WithEvents tabProgressaoFaixaSalarial As System.Windows.Forms.TabPage
+    Friend WithEvents tabFaixasBeneficiosTempoServico As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBoxDifSalRetroativo As System.Windows.Forms.GroupBox
+    Public WithEvents gridDifSalRetroativo As SUControls.SUGrid
+    Friend WithEvents TabPagtoParcelamento As System.Windows.Forms.TabPage
+    Friend WithEvents gbFormaPagto As System.Windows.Forms.GroupBox
+    Public WithEvents mskVerbaTotalizadoraExercicioAnterior As SUControls.SUMask
+    Public WithEvents optSintetico As SUControls.SUOptionButton
+    Public WithEvents optAnalitico As SUControls.SUOptionButton
+    Public WithEvents mskNumeroParcelas As SUControls.SUMask
+    Public WithEvents mskVerbaTotalizadoraExercicioAtual As SUControls.SUMask
+    Friend WithEvents btnDescartarValoresCalculados As SUControls.SUCommandButton
+    Friend WithEvents btnConfirmarValoresCalculados As SUControls.SUCommandButton
+    Public WithEvents grdParcelas As SUControls.SUGrid
+    Friend WithEvents SuLine1 As SUControls.SULine
+    Friend WithEvents lblTabValCalcTotalCalculado As SUControls.SULabel
+    Friend WithEvents lblTabPagtoParcTotalCalculado As SUControls.SULabel
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents mskValorParcela As SUControls.SUMask
+    Friend WithEvents GroupBoxParcela As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmDemonstrativoFolhaAnual
+    Inherits Torravo.GP.frmBase
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmGeradorCampo
+    Inherits Global.Torravo.GP.frmBase
+
+    Public WithEvents picTabs As SUControls.SUTab
+    Public WithEvents picTabs_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents pic1 As SUControls.SUPictureBox
+    Public WithEvents ocxTabAssist1 As SUControls.SUTabAssist
+    Public WithEvents cboRepeteRegistro As SUControls.SUComboBox
+    Public WithEvents cboCampoAcumulador As SUControls.SUComboBox
+    Public WithEvents mskNrTamanhoCampo As SUControls.SUMask
+    Public WithEvents txtdsConteudoInformado As SUControls.SUMask
+    Public WithEvents mskNumeroRepeticoes As SUControls.SUMask
+    Public WithEvents mskColunaInicial As SUControls.SUMask
+    Public WithEvents mskColunaFinal As SUControls.SUMask
+    Public WithEvents lblRepeteRegistro As SUControls.SULabel
+    Public WithEvents lblPosicao As SUControls.SULabel
+    Public WithEvents lblCampoAcumulador_001 As SUControls.SULabel
+    Public WithEvents lblComum_001 As SUControls.SULabel
+    Public WithEvents lblComum_002 As SUControls.SULabel
+    Public WithEvents Label2_000 As SUControls.SULabel
+    Public WithEvents picTabs_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents pic2 As SUControls.SUPictureBox
+    Public WithEvents ocxTabAssist2 As SUControls.SUTabAssist
+    Public WithEvents txtVlConteudo As SUControls.SUMask
+    Public WithEvents cboAlinhamento As SUControls.SUComboBox
+    Public WithEvents cboMascaraCampo As SUControls.SUComboBox
+    Public WithEvents txtExemplo As SUControls.SUMask
+    Public WithEvents txtMascaraCampo As SUControls.SUMask
+    Public WithEvents lblComum_009 As SUControls.SULabel
+    Public WithEvents lblComum_007 As SUControls.SULabel
+    Public WithEvents lblComum_003 As SUControls.SULabel
+    Public WithEvents lblComum_005 As SUControls.SULabel
+    Public WithEvents lblComum_004 As SUControls.SULabel
+    Public WithEvents picTabs_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents pic3 As SUControls.SUPictureBox
+    Public WithEvents ocxTabAssist3 As SUControls.SUTabAssist
+    Public WithEvents cboNumeroClassificacao As SUControls.SUComboBox
+    Public WithEvents cboTipoClassificacao As SUControls.SUComboBox
+    Public WithEvents lblComum_006 As SUControls.SULabel
+    Public WithEvents lblComum_008 As SUControls.SULabel
+    Public WithEvents picTabs_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents Pic4 As SUControls.SUPictureBox
+    Public WithEvents ocxTabAssist4 As SUControls.SUTabAssist
+    Public WithEvents mskIndicadorFuncional As SUControls.SUMask
+    Public WithEvents trgFormula As SUControls.SUGrid
+    Public WithEvents txtValorComplemento As SUControls.SUMask
+    Public WithEvents cboOperacao As SUControls.SUComboBox
+    Public WithEvents mskMes As SUControls.SUMask
+    Public WithEvents cboMes As SUControls.SUComboBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmContasIntegracaoLotacao
+	Inherits SULibrary.frmMasterIntegrador
+
+End Class

@@ -1,0 +1,65 @@
+Partial Public Class clrGeraCNAB
+    Inherits SULibrary.SUControlador
+
+    Public WithEvents PicGeral As SUControls.ISUPictureBox
+    Public WithEvents btnSelecaoTipoConta_003 As SUControls.ISUCommandButton
+    Public WithEvents mskcdTipoContaCorrente_003 As SUControls.ISUMask
+    Public WithEvents mskcdTipoContaCorrente_004 As SUControls.ISUMask
+    Public WithEvents btnSelecaoTipoConta_004 As SUControls.ISUCommandButton
+    Public WithEvents chkParcela As SUControls.ISUCheckBox
+    Public WithEvents mskDataPagamentoDe As SUControls.ISUMask
+    Public WithEvents mskDataPagamentoAte As SUControls.ISUMask
+    Public WithEvents cboEmissao As SUControls.ISUComboBox
+    Public WithEvents cboEmissaoBloq As SUControls.ISUComboBox
+    Public WithEvents msknrDiasDisponibilizacao As SUControls.ISUMask
+    Public WithEvents sbbButtonBar As SUControls.ISUButtonBar
+    Public WithEvents pnlProcesso As SUControls.SUSSPanel
+    Public WithEvents pnlProgresso As SUControls.SUSSPanel
+    Public WithEvents cmdCancela As SUControls.ISUCommandButton
+    Public WithEvents txtIndFuncional As SUControls.ISUMask
+    Public WithEvents chkSegBparaCC As SUControls.ISUCheckBox
+    Public WithEvents chkGeraFuncionarioSemCC As SUControls.ISUCheckBox
+    Public WithEvents chkAtualizaBloq As SUControls.ISUCheckBox
+    Public WithEvents cboTpCalculo As SUControls.ISUComboBox
+    Public WithEvents fraCreditoBloqueado As SUControls.ISUFrame
+    Public WithEvents lblSelecao As SUControls.ISULabel
+    Public WithEvents fraOutrosBancos As SUControls.ISUFrame
+    Public WithEvents fraBEMGE As SUControls.ISUFrame
+    Public WithEvents chkMatricula As SUControls.ISUCheckBox
+    Public WithEvents chkContrato As SUControls.ISUCheckBox
+    Public WithEvents txtDigitoAgenciaContaREAL As SUControls.ISUMask
+    Public WithEvents txtCdOperacao_004 As SUControls.ISUMask
+    Public WithEvents txtCdOperacao_000 As SUControls.ISUMask
+    Public WithEvents txtCdOperacao_001 As SUControls.ISUMask
+    Public WithEvents txtCdOperacao_002 As SUControls.ISUMask
+    Public WithEvents txtCdOperacao_003 As SUControls.ISUMask
+    Public WithEvents txtNrContaSegB As SUControls.ISUMask
+    Public WithEvents lblBanco_002 As SUControls.ISULabel
+    Public WithEvents txtCdCompensacao As SUControls.ISUMask
+    Public WithEvents mskcdMensagemGeral As SUControls.ISUMask
+    Public WithEvents mskcdMensagemAniversario As SUControls.ISUMask
+    Public WithEvents lblMensagem As SUControls.ISULabel
+    Public WithEvents lstMensagem As SUControls.ISUListBox
+    Public WithEvents lblSeqPrioridade As SUControls.ISULabel
+    Public WithEvents lstPrioridade As SUControls.ISUListBox
+    Public WithEvents chkBBParticularidades As SUControls.ISUCheckBox
+    Public WithEvents fraBB As SUControls.ISUFrame
+    Public WithEvents txtTpCompromisso As SUControls.ISUMask
+    Public WithEvents txtCdTpCompromisso As SUControls.ISUMask
+    Public WithEvents txtParTransmissao As SUControls.ISUMask
+    Public WithEvents txtTpOperacaoConta As SUControls.ISUMask
+    Public WithEvents txtAmbienteCliente As SUControls.ISUMask
+    Public WithEvents chkGeraApenasBancoSantander As SUControls.ISUCheckBox
+    Public WithEvents chkVerificaCPF As SUControls.ISUCheckBox
+    Public WithEvents lblIndicador As SUControls.ISULabel
+    Public WithEvents txtDigitoConta As SUControls.ISUMask
+    Public WithEvents txtDigitoAgencia As SUControls.ISUMask
+    Public WithEvents cmdConsultaEspecBloq As SUControls.ISUCommandButton
+    Public WithEvents cmdDataLiquidoAte As SUControls.ISUCommandButton
+    Public WithEvents picForma As SUControls.ISUPictureBox
+    Public WithEvents mskVerbaSaldoMargemConsig As SUControls.ISUMask
+    Public WithEvents cmdAchaArquivo As SUControls.SUCommonDialog
+    Public WithEvents cmdDataLiquidoDe As SUControls.ISUCommandButton
+    Public WithEvents chkComplJuntoDsVerba As SUControls.ISUCheckBox
+
+End Class

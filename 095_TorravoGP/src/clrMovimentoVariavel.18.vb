@@ -1,0 +1,7 @@
+Imports VB = Microsoft.VisualBasic
+Imports System.Data.Common
+
+Partial Public Class clrMovimentoVariavel
+    Inherits SULibrary.SUControlador
+
+End Class

@@ -1,0 +1,793 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmImportacaoMvContrato
+#Region "Windows Form Designer generated code "
+    <System.Diagnostics.DebuggerNonUserCode()> Protected Overrides Sub InitializeComponents()
+        ObjectIsInitializing = True
+        InitializeComponent()
+        ObjectIsInitializing = False
+    End Sub
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing Then
+                If Not components Is Nothing Then
+                    components.Dispose()
+                End If
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmImportacaoMvContrato))
+        Dim SuGridLayout11 As SUControls.SUGridLayout = New SUControls.SUGridLayout()
+        Dim SuGridColumn4 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridColumn5 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridLayout8 As SUControls.SUGridLayout = New SUControls.SUGridLayout()
+        Dim SuGridColumn7 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridColumn8 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridVListItem1 As SUControls.SUGridVListItem = New SUControls.SUGridVListItem()
+        Dim SuGridVListItem2 As SUControls.SUGridVListItem = New SUControls.SUGridVListItem()
+        Dim SuGridColumn11 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridColumn12 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridColumn14 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Dim SuGridVListItem4 As SUControls.SUGridVListItem = New SUControls.SUGridVListItem()
+        Dim SuButtonBarButton1 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SuButtonBarButton2 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SuButtonBarButton3 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SuButtonBarButton4 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SuButtonBarButton5 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SuButtonBarButton6 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Me.txtdsFormatacao = New SUControls.SUMask()
+        Me.mskcdFormatacao = New SUControls.SUMask()
+        Me.cmdPrimeiraFormatacao = New SUControls.SUFocusButton()
+        Me.cmdProximaFormatacao = New SUControls.SUFocusButton()
+        Me.cmdFormatacaoAnterior = New SUControls.SUFocusButton()
+        Me.cmdUltimaFormatacao = New SUControls.SUFocusButton()
+        Me.picPrincipal = New SUControls.SUTab()
+        Me.picPrincipal_TabPage0 = New System.Windows.Forms.TabPage()
+        Me.Pagina1 = New SUControls.SUPictureBox()
+        Me.fraDestino = New SUControls.SUFrame()
+        Me.chkConsideraZero = New SUControls.SUCheckBox()
+        Me.cboTabela = New SUControls.SUComboBox()
+        Me.lblComum5 = New SUControls.SULabel()
+        Me.fraOrigem = New SUControls.SUFrame()
+        Me.txtSeparadorCampo = New SUControls.SUMask()
+        Me.cboTipoFormatacao = New SUControls.SUComboBox()
+        Me.txtNMArquivoIntegracao = New SUControls.SUMask()
+        Me.chkNmCamposPrimeiraLinha = New SUControls.SUCheckBox()
+        Me.fraDatas = New SUControls.SUFrame()
+        Me.txtinDelimitadorData = New SUControls.SUMask()
+        Me.chkAno4Digitos = New SUControls.SUCheckBox()
+        Me.cboFormatoDataO = New SUControls.SUComboBox()
+        Me.lblComum4 = New SUControls.SULabel()
+        Me.lblComum3 = New SUControls.SULabel()
+        Me.lblComum2 = New SUControls.SULabel()
+        Me.lblComum1 = New SUControls.SULabel()
+        Me.lblComum0 = New SUControls.SULabel()
+        Me.picPrincipal_TabPage1 = New System.Windows.Forms.TabPage()
+        Me.Pagina2 = New SUControls.SUPictureBox()
+        Me.tgrArquivoIntegracao = New SUControls.SUGrid()
+        Me.tgrTabelaDB = New SUControls.SUGrid()
+        Me.lblComum6 = New SUControls.SULabel()
+        Me.lblComum7 = New SUControls.SULabel()
+        Me.sbbButtonBar = New SUControls.SUButtonBar()
+        Me.cmd = New SUControls.SUCommonDialog()
+        Me.Label2i0 = New SUControls.SULabel()
+        CType(Me.txtdsFormatacao, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.mskcdFormatacao, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picPrincipal, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.picPrincipal.SuspendLayout()
+        Me.picPrincipal_TabPage0.SuspendLayout()
+        CType(Me.Pagina1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Pagina1.SuspendLayout()
+        Me.fraDestino.SuspendLayout()
+        Me.fraOrigem.SuspendLayout()
+        CType(Me.txtSeparadorCampo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNMArquivoIntegracao, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.fraDatas.SuspendLayout()
+        CType(Me.txtinDelimitadorData, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.picPrincipal_TabPage1.SuspendLayout()
+        CType(Me.Pagina2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Pagina2.SuspendLayout()
+        CType(Me.tgrArquivoIntegracao, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.tgrTabelaDB, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'txtdsFormatacao
+        '
+        Me.txtdsFormatacao.ConsiderNullAsZero = False
+        Me.txtdsFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtdsFormatacao.HelpContextID = 181002
+        Me.txtdsFormatacao.KeyPreview = True
+        Me.txtdsFormatacao.Location = New System.Drawing.Point(240, 39)
+        Me.txtdsFormatacao.MaxLength = 20
+        Me.txtdsFormatacao.Name = "txtdsFormatacao"
+        Me.txtdsFormatacao.Size = New System.Drawing.Size(343, 20)
+        Me.txtdsFormatacao.TabIndex = 1
+        '
+        'mskcdFormatacao
+        '
+        Me.mskcdFormatacao.Caption = "Código:"
+        Me.mskcdFormatacao.ConsiderNullAsZero = False
+        Me.mskcdFormatacao.DataType = SUControls.SUMaskDataType.Inteiro
+        Me.mskcdFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mskcdFormatacao.HelpButton = True
+        Me.mskcdFormatacao.HelpContextID = 181001
+        Me.mskcdFormatacao.KeyPreview = True
+        Me.mskcdFormatacao.Location = New System.Drawing.Point(8, 39)
+        Me.mskcdFormatacao.Mask = "####"
+        Me.mskcdFormatacao.Name = "mskcdFormatacao"
+        Me.mskcdFormatacao.Scrollbars = SUControls.SUMaskScrollbars.Direita
+        Me.mskcdFormatacao.Size = New System.Drawing.Size(102, 20)
+        Me.mskcdFormatacao.TabIndex = 0
+        '
+        'cmdPrimeiraFormatacao
+        '
+        Me.cmdPrimeiraFormatacao.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdPrimeiraFormatacao.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdPrimeiraFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdPrimeiraFormatacao.HelpContextID = 99333
+        Me.cmdPrimeiraFormatacao.Image = CType(resources.GetObject("cmdPrimeiraFormatacao.Image"), System.Drawing.Image)
+        Me.cmdPrimeiraFormatacao.Location = New System.Drawing.Point(110, 39)
+        Me.cmdPrimeiraFormatacao.Name = "cmdPrimeiraFormatacao"
+        Me.cmdPrimeiraFormatacao.Picture = CType(resources.GetObject("cmdPrimeiraFormatacao.Picture"), System.Drawing.Image)
+        Me.cmdPrimeiraFormatacao.Size = New System.Drawing.Size(17, 19)
+        Me.cmdPrimeiraFormatacao.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdPrimeiraFormatacao.TabIndex = 15
+        Me.cmdPrimeiraFormatacao.TabStop = False
+        Me.cmdPrimeiraFormatacao.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdPrimeiraFormatacao.UseVisualStyleBackColor = False
+        '
+        'cmdProximaFormatacao
+        '
+        Me.cmdProximaFormatacao.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdProximaFormatacao.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdProximaFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdProximaFormatacao.HelpContextID = 99332
+        Me.cmdProximaFormatacao.Image = CType(resources.GetObject("cmdProximaFormatacao.Image"), System.Drawing.Image)
+        Me.cmdProximaFormatacao.Location = New System.Drawing.Point(144, 39)
+        Me.cmdProximaFormatacao.Name = "cmdProximaFormatacao"
+        Me.cmdProximaFormatacao.Picture = CType(resources.GetObject("cmdProximaFormatacao.Picture"), System.Drawing.Image)
+        Me.cmdProximaFormatacao.Size = New System.Drawing.Size(17, 19)
+        Me.cmdProximaFormatacao.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdProximaFormatacao.TabIndex = 16
+        Me.cmdProximaFormatacao.TabStop = False
+        Me.cmdProximaFormatacao.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdProximaFormatacao.UseVisualStyleBackColor = False
+        '
+        'cmdFormatacaoAnterior
+        '
+        Me.cmdFormatacaoAnterior.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdFormatacaoAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdFormatacaoAnterior.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdFormatacaoAnterior.HelpContextID = 99331
+        Me.cmdFormatacaoAnterior.Image = CType(resources.GetObject("cmdFormatacaoAnterior.Image"), System.Drawing.Image)
+        Me.cmdFormatacaoAnterior.Location = New System.Drawing.Point(127, 39)
+        Me.cmdFormatacaoAnterior.Name = "cmdFormatacaoAnterior"
+        Me.cmdFormatacaoAnterior.Picture = CType(resources.GetObject("cmdFormatacaoAnterior.Picture"), System.Drawing.Image)
+        Me.cmdFormatacaoAnterior.Size = New System.Drawing.Size(17, 19)
+        Me.cmdFormatacaoAnterior.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdFormatacaoAnterior.TabIndex = 17
+        Me.cmdFormatacaoAnterior.TabStop = False
+        Me.cmdFormatacaoAnterior.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdFormatacaoAnterior.UseVisualStyleBackColor = False
+        '
+        'cmdUltimaFormatacao
+        '
+        Me.cmdUltimaFormatacao.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdUltimaFormatacao.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdUltimaFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdUltimaFormatacao.HelpContextID = 99330
+        Me.cmdUltimaFormatacao.Image = CType(resources.GetObject("cmdUltimaFormatacao.Image"), System.Drawing.Image)
+        Me.cmdUltimaFormatacao.Location = New System.Drawing.Point(161, 39)
+        Me.cmdUltimaFormatacao.Name = "cmdUltimaFormatacao"
+        Me.cmdUltimaFormatacao.Picture = CType(resources.GetObject("cmdUltimaFormatacao.Picture"), System.Drawing.Image)
+        Me.cmdUltimaFormatacao.Size = New System.Drawing.Size(17, 19)
+        Me.cmdUltimaFormatacao.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdUltimaFormatacao.TabIndex = 18
+        Me.cmdUltimaFormatacao.TabStop = False
+        Me.cmdUltimaFormatacao.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdUltimaFormatacao.UseVisualStyleBackColor = False
+        '
+        'picPrincipal
+        '
+        Me.picPrincipal.Controls.Add(Me.picPrincipal_TabPage0)
+        Me.picPrincipal.Controls.Add(Me.picPrincipal_TabPage1)
+        Me.picPrincipal.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.picPrincipal.ItemSize = New System.Drawing.Size(62, 20)
+        Me.picPrincipal.Location = New System.Drawing.Point(2, 63)
+        Me.picPrincipal.Multiline = True
+        Me.picPrincipal.Name = "picPrincipal"
+        Me.picPrincipal.SelectedIndex = 0
+        Me.picPrincipal.ShowToolTips = True
+        Me.picPrincipal.Size = New System.Drawing.Size(647, 287)
+        Me.picPrincipal.SizeMode = System.Windows.Forms.TabSizeMode.FillToRight
+        Me.picPrincipal.Tab = 0
+        Me.picPrincipal.TabCaptionAlignment = System.Drawing.StringAlignment.Center
+        Me.picPrincipal.TabIndex = 27
+        Me.picPrincipal.TabMaxWidth = 0.0!
+        Me.picPrincipal.TabStop = False
+        '
+        'picPrincipal_TabPage0
+        '
+        Me.picPrincipal_TabPage0.BackColor = System.Drawing.SystemColors.Control
+        Me.picPrincipal_TabPage0.Controls.Add(Me.Pagina1)
+        Me.picPrincipal_TabPage0.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.picPrincipal_TabPage0.Location = New System.Drawing.Point(4, 24)
+        Me.picPrincipal_TabPage0.Name = "picPrincipal_TabPage0"
+        Me.picPrincipal_TabPage0.Size = New System.Drawing.Size(639, 259)
+        Me.picPrincipal_TabPage0.TabIndex = 0
+        Me.picPrincipal_TabPage0.Text = "Origem/Destino"
+        '
+        'Pagina1
+        '
+        Me.Pagina1.AutoRedraw = True
+        Me.Pagina1.BackColor = System.Drawing.SystemColors.Control
+        Me.Pagina1.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.Pagina1.Controls.Add(Me.fraDestino)
+        Me.Pagina1.Controls.Add(Me.fraOrigem)
+        Me.Pagina1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Pagina1.ForeColor = System.Drawing.SystemColors.Control
+        Me.Pagina1.Location = New System.Drawing.Point(4, 4)
+        Me.Pagina1.Name = "Pagina1"
+        Me.Pagina1.Size = New System.Drawing.Size(585, 209)
+        Me.Pagina1.TabIndex = 22
+        Me.Pagina1.TabStop = False
+        '
+        'fraDestino
+        '
+        Me.fraDestino.BackColor = System.Drawing.SystemColors.Control
+        Me.fraDestino.Controls.Add(Me.chkConsideraZero)
+        Me.fraDestino.Controls.Add(Me.cboTabela)
+        Me.fraDestino.Controls.Add(Me.lblComum5)
+        Me.fraDestino.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraDestino.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraDestino.Location = New System.Drawing.Point(346, 4)
+        Me.fraDestino.Name = "fraDestino"
+        Me.fraDestino.Size = New System.Drawing.Size(229, 197)
+        Me.fraDestino.TabIndex = 10
+        Me.fraDestino.TabStop = False
+        Me.fraDestino.Text = "Destino das informações"
+        '
+        'chkConsideraZero
+        '
+        Me.chkConsideraZero.BackColor = System.Drawing.SystemColors.Control
+        Me.chkConsideraZero.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.chkConsideraZero.Checked = True
+        Me.chkConsideraZero.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkConsideraZero.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkConsideraZero.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.chkConsideraZero.Location = New System.Drawing.Point(10, 60)
+        Me.chkConsideraZero.Name = "chkConsideraZero"
+        Me.chkConsideraZero.Size = New System.Drawing.Size(139, 21)
+        Me.chkConsideraZero.TabIndex = 11
+        Me.chkConsideraZero.Text = "Considera Valor &Zero:"
+        Me.chkConsideraZero.UseVisualStyleBackColor = False
+        '
+        'cboTabela
+        '
+        Me.cboTabela.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTabela.Enabled = False
+        Me.cboTabela.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboTabela.Location = New System.Drawing.Point(12, 32)
+        Me.cboTabela.Name = "cboTabela"
+        Me.cboTabela.Size = New System.Drawing.Size(197, 21)
+        Me.cboTabela.Style = VBLibrary.VBRUN.ComboBoxConstants.vbComboDropdownList
+        Me.cboTabela.TabIndex = 10
+        '
+        'lblComum5
+        '
+        Me.lblComum5.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum5.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum5.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum5.Location = New System.Drawing.Point(8, 20)
+        Me.lblComum5.Name = "lblComum5"
+        Me.lblComum5.Size = New System.Drawing.Size(92, 17)
+        Me.lblComum5.TabIndex = 23
+        Me.lblComum5.Text = "Nome da Tabela:"
+        Me.lblComum5.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'fraOrigem
+        '
+        Me.fraOrigem.BackColor = System.Drawing.SystemColors.Control
+        Me.fraOrigem.Controls.Add(Me.txtSeparadorCampo)
+        Me.fraOrigem.Controls.Add(Me.cboTipoFormatacao)
+        Me.fraOrigem.Controls.Add(Me.txtNMArquivoIntegracao)
+        Me.fraOrigem.Controls.Add(Me.chkNmCamposPrimeiraLinha)
+        Me.fraOrigem.Controls.Add(Me.fraDatas)
+        Me.fraOrigem.Controls.Add(Me.lblComum2)
+        Me.fraOrigem.Controls.Add(Me.lblComum1)
+        Me.fraOrigem.Controls.Add(Me.lblComum0)
+        Me.fraOrigem.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraOrigem.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraOrigem.Location = New System.Drawing.Point(3, 4)
+        Me.fraOrigem.Name = "fraOrigem"
+        Me.fraOrigem.Size = New System.Drawing.Size(342, 197)
+        Me.fraOrigem.TabIndex = 3
+        Me.fraOrigem.TabStop = False
+        Me.fraOrigem.Text = "Origem das informações"
+        '
+        'txtSeparadorCampo
+        '
+        Me.txtSeparadorCampo.ConsiderNullAsZero = False
+        Me.txtSeparadorCampo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtSeparadorCampo.KeyPreview = True
+        Me.txtSeparadorCampo.Location = New System.Drawing.Point(112, 72)
+        Me.txtSeparadorCampo.MaxLength = 3
+        Me.txtSeparadorCampo.Name = "txtSeparadorCampo"
+        Me.txtSeparadorCampo.Size = New System.Drawing.Size(56, 20)
+        Me.txtSeparadorCampo.TabIndex = 5
+        '
+        'cboTipoFormatacao
+        '
+        Me.cboTipoFormatacao.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTipoFormatacao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboTipoFormatacao.Location = New System.Drawing.Point(112, 44)
+        Me.cboTipoFormatacao.Name = "cboTipoFormatacao"
+        Me.cboTipoFormatacao.Size = New System.Drawing.Size(201, 21)
+        Me.cboTipoFormatacao.Style = VBLibrary.VBRUN.ComboBoxConstants.vbComboDropdownList
+        Me.cboTipoFormatacao.TabIndex = 4
+        '
+        'txtNMArquivoIntegracao
+        '
+        Me.txtNMArquivoIntegracao.Caption = "Nome do Arquivo:"
+        Me.txtNMArquivoIntegracao.ConsiderNullAsZero = False
+        Me.txtNMArquivoIntegracao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtNMArquivoIntegracao.HelpButton = True
+        Me.txtNMArquivoIntegracao.KeyPreview = True
+        Me.txtNMArquivoIntegracao.Location = New System.Drawing.Point(16, 20)
+        Me.txtNMArquivoIntegracao.MaxLength = 32767
+        Me.txtNMArquivoIntegracao.Name = "txtNMArquivoIntegracao"
+        Me.txtNMArquivoIntegracao.Size = New System.Drawing.Size(300, 20)
+        Me.txtNMArquivoIntegracao.TabIndex = 3
+        '
+        'chkNmCamposPrimeiraLinha
+        '
+        Me.chkNmCamposPrimeiraLinha.BackColor = System.Drawing.SystemColors.Control
+        Me.chkNmCamposPrimeiraLinha.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.chkNmCamposPrimeiraLinha.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkNmCamposPrimeiraLinha.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.chkNmCamposPrimeiraLinha.Location = New System.Drawing.Point(8, 176)
+        Me.chkNmCamposPrimeiraLinha.Name = "chkNmCamposPrimeiraLinha"
+        Me.chkNmCamposPrimeiraLinha.Size = New System.Drawing.Size(243, 18)
+        Me.chkNmCamposPrimeiraLinha.TabIndex = 9
+        Me.chkNmCamposPrimeiraLinha.Text = "&Primeira linha contém os nomes dos campos"
+        Me.chkNmCamposPrimeiraLinha.UseVisualStyleBackColor = False
+        '
+        'fraDatas
+        '
+        Me.fraDatas.BackColor = System.Drawing.SystemColors.Control
+        Me.fraDatas.Controls.Add(Me.txtinDelimitadorData)
+        Me.fraDatas.Controls.Add(Me.chkAno4Digitos)
+        Me.fraDatas.Controls.Add(Me.cboFormatoDataO)
+        Me.fraDatas.Controls.Add(Me.lblComum4)
+        Me.fraDatas.Controls.Add(Me.lblComum3)
+        Me.fraDatas.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.fraDatas.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.fraDatas.Location = New System.Drawing.Point(8, 96)
+        Me.fraDatas.Name = "fraDatas"
+        Me.fraDatas.Size = New System.Drawing.Size(309, 69)
+        Me.fraDatas.TabIndex = 6
+        Me.fraDatas.TabStop = False
+        Me.fraDatas.Text = "Datas"
+        '
+        'txtinDelimitadorData
+        '
+        Me.txtinDelimitadorData.ConsiderNullAsZero = False
+        Me.txtinDelimitadorData.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtinDelimitadorData.KeyPreview = True
+        Me.txtinDelimitadorData.Location = New System.Drawing.Point(108, 43)
+        Me.txtinDelimitadorData.MaxLength = 1
+        Me.txtinDelimitadorData.Name = "txtinDelimitadorData"
+        Me.txtinDelimitadorData.Size = New System.Drawing.Size(21, 20)
+        Me.txtinDelimitadorData.TabIndex = 8
+        '
+        'chkAno4Digitos
+        '
+        Me.chkAno4Digitos.BackColor = System.Drawing.SystemColors.Control
+        Me.chkAno4Digitos.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.chkAno4Digitos.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkAno4Digitos.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.chkAno4Digitos.Location = New System.Drawing.Point(162, 16)
+        Me.chkAno4Digitos.Name = "chkAno4Digitos"
+        Me.chkAno4Digitos.Size = New System.Drawing.Size(143, 21)
+        Me.chkAno4Digitos.TabIndex = 7
+        Me.chkAno4Digitos.Text = "An&o com quatro dígitos:"
+        Me.chkAno4Digitos.UseVisualStyleBackColor = False
+        '
+        'cboFormatoDataO
+        '
+        Me.cboFormatoDataO.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboFormatoDataO.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboFormatoDataO.Location = New System.Drawing.Point(108, 16)
+        Me.cboFormatoDataO.Name = "cboFormatoDataO"
+        Me.cboFormatoDataO.Size = New System.Drawing.Size(52, 21)
+        Me.cboFormatoDataO.Style = VBLibrary.VBRUN.ComboBoxConstants.vbComboDropdownList
+        Me.cboFormatoDataO.TabIndex = 6
+        '
+        'lblComum4
+        '
+        Me.lblComum4.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum4.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum4.Location = New System.Drawing.Point(-2, 50)
+        Me.lblComum4.Name = "lblComum4"
+        Me.lblComum4.Size = New System.Drawing.Size(111, 13)
+        Me.lblComum4.TabIndex = 26
+        Me.lblComum4.Text = "Separador de data:"
+        Me.lblComum4.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblComum3
+        '
+        Me.lblComum3.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum3.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum3.Location = New System.Drawing.Point(10, 20)
+        Me.lblComum3.Name = "lblComum3"
+        Me.lblComum3.Size = New System.Drawing.Size(99, 17)
+        Me.lblComum3.TabIndex = 29
+        Me.lblComum3.Text = "Formato de data:"
+        Me.lblComum3.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblComum2
+        '
+        Me.lblComum2.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum2.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum2.Location = New System.Drawing.Point(-3, 76)
+        Me.lblComum2.Name = "lblComum2"
+        Me.lblComum2.Size = New System.Drawing.Size(117, 13)
+        Me.lblComum2.TabIndex = 30
+        Me.lblComum2.Text = "Delimitador de campo:"
+        Me.lblComum2.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblComum1
+        '
+        Me.lblComum1.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum1.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum1.Location = New System.Drawing.Point(5, 48)
+        Me.lblComum1.Name = "lblComum1"
+        Me.lblComum1.Size = New System.Drawing.Size(109, 17)
+        Me.lblComum1.TabIndex = 31
+        Me.lblComum1.Text = "Tipo de formatação:"
+        Me.lblComum1.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lblComum0
+        '
+        Me.lblComum0.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum0.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum0.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum0.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum0.Location = New System.Drawing.Point(0, 24)
+        Me.lblComum0.Name = "lblComum0"
+        Me.lblComum0.Size = New System.Drawing.Size(109, 17)
+        Me.lblComum0.TabIndex = 32
+        Me.lblComum0.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'picPrincipal_TabPage1
+        '
+        Me.picPrincipal_TabPage1.BackColor = System.Drawing.SystemColors.Control
+        Me.picPrincipal_TabPage1.Controls.Add(Me.Pagina2)
+        Me.picPrincipal_TabPage1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.picPrincipal_TabPage1.Location = New System.Drawing.Point(4, 24)
+        Me.picPrincipal_TabPage1.Name = "picPrincipal_TabPage1"
+        Me.picPrincipal_TabPage1.Size = New System.Drawing.Size(639, 259)
+        Me.picPrincipal_TabPage1.TabIndex = 1
+        Me.picPrincipal_TabPage1.Text = "Campos da Tabela"
+        '
+        'Pagina2
+        '
+        Me.Pagina2.AutoRedraw = True
+        Me.Pagina2.BackColor = System.Drawing.SystemColors.Control
+        Me.Pagina2.BorderStyle = VBLibrary.VB6BorderStyleConstants.vbFixedSingle
+        Me.Pagina2.Controls.Add(Me.tgrArquivoIntegracao)
+        Me.Pagina2.Controls.Add(Me.tgrTabelaDB)
+        Me.Pagina2.Controls.Add(Me.lblComum6)
+        Me.Pagina2.Controls.Add(Me.lblComum7)
+        Me.Pagina2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Pagina2.ForeColor = System.Drawing.SystemColors.Control
+        Me.Pagina2.Location = New System.Drawing.Point(4, 4)
+        Me.Pagina2.Name = "Pagina2"
+        Me.Pagina2.Size = New System.Drawing.Size(593, 209)
+        Me.Pagina2.TabIndex = 12
+        Me.Pagina2.TabStop = False
+        '
+        'tgrArquivoIntegracao
+        '
+        Me.tgrArquivoIntegracao.AutoRedraw = True
+        Me.tgrArquivoIntegracao.DragIcon = CType(resources.GetObject("tgrArquivoIntegracao.DragIcon"), System.Drawing.Bitmap)
+        Me.tgrArquivoIntegracao.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
+        Me.tgrArquivoIntegracao.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tgrArquivoIntegracao.KeyPreview = True
+        SuGridColumn4.Alignment = SUControls.SUGridAlignment.Esquerda
+        SuGridColumn4.Header = "Nome do campo"
+        SuGridColumn4.Length = 0
+        SuGridColumn4.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridColumn4.VListStyle = 0
+        SuGridColumn4.Width = 25
+        SuGridColumn4.ZeroIsValid = False
+        SuGridColumn5.Header = "Parte"
+        SuGridColumn5.Length = 3
+        SuGridColumn5.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridColumn5.VListStyle = 0
+        SuGridColumn5.Width = 5
+        SuGridColumn5.ZeroIsValid = False
+        SuGridLayout11.Columns.Add(SuGridColumn4)
+        SuGridLayout11.Columns.Add(SuGridColumn5)
+        Me.tgrArquivoIntegracao.Layouts.Add(SuGridLayout11)
+        Me.tgrArquivoIntegracao.LineInsertType = SUControls.SUGridLineInsertType.Fim
+        Me.tgrArquivoIntegracao.Location = New System.Drawing.Point(16, 22)
+        Me.tgrArquivoIntegracao.Name = "tgrArquivoIntegracao"
+        Me.tgrArquivoIntegracao.RemoveEmptyRowOnExit = True
+        Me.tgrArquivoIntegracao.Size = New System.Drawing.Size(205, 178)
+        Me.tgrArquivoIntegracao.TabIndex = 12
+        '
+        'tgrTabelaDB
+        '
+        Me.tgrTabelaDB.AutoRedraw = True
+        Me.tgrTabelaDB.Editable = True
+        Me.tgrTabelaDB.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
+        Me.tgrTabelaDB.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.tgrTabelaDB.KeyPreview = True
+        SuGridColumn7.Alignment = SUControls.SUGridAlignment.Esquerda
+        SuGridColumn7.Header = "Nome do campo"
+        SuGridColumn7.Length = 0
+        SuGridColumn7.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridColumn7.VListStyle = 0
+        SuGridColumn7.Width = 28
+        SuGridColumn7.ZeroIsValid = False
+        SuGridColumn8.DataType = SUControls.SUGridColumnDataType.Inteiro
+        SuGridColumn8.Editable = True
+        SuGridColumn8.Header = "Parte"
+        SuGridColumn8.Length = 3
+        SuGridColumn8.Mask = "###"
+        SuGridColumn8.Required = True
+        SuGridColumn8.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridVListItem1.Data = "N"
+        SuGridVListItem1.Text = "N"
+        SuGridVListItem2.Data = "O"
+        SuGridVListItem2.Text = "O"
+        SuGridColumn8.VList.Add(SuGridVListItem1)
+        SuGridColumn8.VList.Add(SuGridVListItem2)
+        SuGridColumn8.VListDefault = 1
+        SuGridColumn8.VListStyle = 0
+        SuGridColumn8.Width = 5
+        SuGridColumn8.ZeroIsValid = False
+        SuGridColumn11.DataType = SUControls.SUGridColumnDataType.Inteiro
+        SuGridColumn11.Editable = True
+        SuGridColumn11.Header = "Início"
+        SuGridColumn11.Length = 3
+        SuGridColumn11.Mask = "###0"
+        SuGridColumn11.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridColumn11.VListStyle = 0
+        SuGridColumn11.Width = 6
+        SuGridColumn11.ZeroIsValid = True
+        SuGridColumn12.Alignment = SUControls.SUGridAlignment.Centro
+        SuGridColumn12.DataType = SUControls.SUGridColumnDataType.Inteiro
+        SuGridColumn12.Editable = True
+        SuGridColumn12.Header = "Tamanho"
+        SuGridColumn12.LeaveIfEmpty = True
+        SuGridColumn12.LeaveIfZero = True
+        SuGridColumn12.Length = 3
+        SuGridColumn12.Mask = "###0"
+        SuGridColumn12.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridColumn12.VListStyle = 0
+        SuGridColumn12.Width = 11
+        SuGridColumn12.ZeroIsValid = True
+        SuGridColumn14.Alignment = SUControls.SUGridAlignment.Centro
+        SuGridColumn14.Editable = True
+        SuGridColumn14.Header = "Conteúdo Informado"
+        SuGridColumn14.HeaderAlign = SUControls.SUGridAlignment.Centro
+        SuGridColumn14.Length = 30
+        SuGridColumn14.Scrollbar = SUControls.SUGridScrollBar.Leitura
+        SuGridVListItem4.Data = "A"
+        SuGridVListItem4.Text = "T"
+        SuGridColumn14.VList.Add(SuGridVListItem4)
+        SuGridColumn14.VListDefault = 1
+        SuGridColumn14.VListStyle = 0
+        SuGridColumn14.Width = 20
+        SuGridColumn14.ZeroIsValid = False
+        SuGridLayout8.Columns.Add(SuGridColumn7)
+        SuGridLayout8.Columns.Add(SuGridColumn8)
+        SuGridLayout8.Columns.Add(SuGridColumn11)
+        SuGridLayout8.Columns.Add(SuGridColumn12)
+        SuGridLayout8.Columns.Add(SuGridColumn14)
+        Me.tgrTabelaDB.Layouts.Add(SuGridLayout8)
+        Me.tgrTabelaDB.LineInsertType = SUControls.SUGridLineInsertType.Fim
+        Me.tgrTabelaDB.Location = New System.Drawing.Point(223, 22)
+        Me.tgrTabelaDB.Name = "tgrTabelaDB"
+        Me.tgrTabelaDB.RemoveEmptyRowOnExit = True
+        Me.tgrTabelaDB.Size = New System.Drawing.Size(353, 178)
+        Me.tgrTabelaDB.TabIndex = 13
+        '
+        'lblComum6
+        '
+        Me.lblComum6.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum6.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum6.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum6.Location = New System.Drawing.Point(20, 4)
+        Me.lblComum6.Name = "lblComum6"
+        Me.lblComum6.Size = New System.Drawing.Size(129, 17)
+        Me.lblComum6.TabIndex = 33
+        Me.lblComum6.Text = "Origem:"
+        '
+        'lblComum7
+        '
+        Me.lblComum7.BackColor = System.Drawing.SystemColors.Control
+        Me.lblComum7.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lblComum7.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblComum7.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblComum7.Location = New System.Drawing.Point(224, 4)
+        Me.lblComum7.Name = "lblComum7"
+        Me.lblComum7.Size = New System.Drawing.Size(169, 17)
+        Me.lblComum7.TabIndex = 34
+        Me.lblComum7.Text = "Destino:"
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SuButtonBarButton1.AccessKey = "G"
+        SuButtonBarButton1.Default = True
+        SuButtonBarButton1.Enabled = False
+        SuButtonBarButton1.Text = "Grava"
+        SuButtonBarButton2.AccessKey = "E"
+        SuButtonBarButton2.CausesValidation = False
+        SuButtonBarButton2.Default = True
+        SuButtonBarButton2.Enabled = False
+        SuButtonBarButton2.Text = "Exclui"
+        SuButtonBarButton3.AccessKey = "M"
+        SuButtonBarButton3.CausesValidation = False
+        SuButtonBarButton3.Enabled = False
+        SuButtonBarButton3.Picture = CType(resources.GetObject("SuButtonBarButton9.Picture"), System.Drawing.Image)
+        SuButtonBarButton3.Text = "Importa"
+        SuButtonBarButton4.AccessKey = "C"
+        SuButtonBarButton4.CausesValidation = False
+        SuButtonBarButton4.Picture = CType(resources.GetObject("SuButtonBarButton10.Picture"), System.Drawing.Image)
+        SuButtonBarButton4.Text = "Campos"
+        SuButtonBarButton5.AccessKey = "I"
+        SuButtonBarButton5.CausesValidation = False
+        SuButtonBarButton5.Default = True
+        SuButtonBarButton5.Text = "Imprime"
+        SuButtonBarButton6.AccessKey = "L"
+        SuButtonBarButton6.CausesValidation = False
+        SuButtonBarButton6.Default = True
+        SuButtonBarButton6.Text = "Limpa"
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton1)
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton2)
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton3)
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton4)
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton5)
+        Me.sbbButtonBar.Buttons.Add(SuButtonBarButton6)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 0)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(655, 39)
+        Me.sbbButtonBar.TabIndex = 20
+        '
+        'cmd
+        '
+        Me.cmd.ColorDialog = Nothing
+        Me.cmd.FontDialog = Nothing
+        Me.cmd.FontSize = 8.0!
+        Me.cmd.Name = "cmd"
+        Me.cmd.Name6 = "cmd"
+        Me.cmd.OpenFileDialog = Nothing
+        Me.cmd.ParentForm = Me
+        Me.cmd.PrintDialog = Nothing
+        Me.cmd.SaveFileDialog = Nothing
+        '
+        'Label2i0
+        '
+        Me.Label2i0.AutoSize = True
+        Me.Label2i0.BackColor = System.Drawing.SystemColors.Control
+        Me.Label2i0.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.Label2i0.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label2i0.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Label2i0.Location = New System.Drawing.Point(184, 43)
+        Me.Label2i0.Name = "Label2i0"
+        Me.Label2i0.Size = New System.Drawing.Size(58, 13)
+        Me.Label2i0.TabIndex = 21
+        Me.Label2i0.Text = "Descrição:"
+        Me.Label2i0.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'frmImportacaoMvContrato
+        '
+        Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.vbFixedSingle
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(655, 353)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.txtdsFormatacao)
+        Me.Controls.Add(Me.mskcdFormatacao)
+        Me.Controls.Add(Me.cmdPrimeiraFormatacao)
+        Me.Controls.Add(Me.cmdProximaFormatacao)
+        Me.Controls.Add(Me.cmdFormatacaoAnterior)
+        Me.Controls.Add(Me.cmdUltimaFormatacao)
+        Me.Controls.Add(Me.picPrincipal)
+        Me.Controls.Add(Me.Label2i0)
+        Me.HelpContextID = 465000
+        Me.KeyPreview = True
+        Me.Location = New System.Drawing.Point(90, 99)
+        Me.MaxButton = False
+        Me.MDIChild = True
+        Me.Name = "frmImportacaoMvContrato"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Importação Movimento Contrato"
+        CType(Me.txtdsFormatacao, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.mskcdFormatacao, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picPrincipal, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.picPrincipal.ResumeLayout(False)
+        Me.picPrincipal_TabPage0.ResumeLayout(False)
+        CType(Me.Pagina1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Pagina1.ResumeLayout(False)
+        Me.fraDestino.ResumeLayout(False)
+        Me.fraOrigem.ResumeLayout(False)
+        CType(Me.txtSeparadorCampo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNMArquivoIntegracao, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.fraDatas.ResumeLayout(False)
+        CType(Me.txtinDelimitadorData, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.picPrincipal_TabPage1.ResumeLayout(False)
+        CType(Me.Pagina2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Pagina2.ResumeLayout(False)
+        CType(Me.tgrArquivoIntegracao, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.tgrTabelaDB, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Public WithEvents txtdsFormatacao As SUControls.SUMask
+    Public WithEvents mskcdFormatacao As SUControls.SUMask
+    Public WithEvents cmdPrimeiraFormatacao As SUControls.SUFocusButton
+    Public WithEvents cmdProximaFormatacao As SUControls.SUFocusButton
+    Public WithEvents cmdFormatacaoAnterior As SUControls.SUFocusButton
+    Public WithEvents cmdUltimaFormatacao As SUControls.SUFocusButton
+    Public WithEvents picPrincipal As SUControls.SUTab
+    Public WithEvents picPrincipal_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents Pagina1 As SUControls.SUPictureBox
+    Public WithEvents fraDestino As SUControls.SUFrame
+    Public WithEvents chkConsideraZero As SUControls.SUCheckBox
+    Public WithEvents cboTabela As SUControls.SUComboBox
+    Public WithEvents lblComum5 As SUControls.SULabel
+    Public WithEvents fraOrigem As SUControls.SUFrame
+    Public WithEvents txtSeparadorCampo As SUControls.SUMask
+    Public WithEvents cboTipoFormatacao As SUControls.SUComboBox
+    Public WithEvents txtNMArquivoIntegracao As SUControls.SUMask
+    Public WithEvents chkNmCamposPrimeiraLinha As SUControls.SUCheckBox
+    Public WithEvents fraDatas As SUControls.SUFrame
+    Public WithEvents txtinDelimitadorData As SUControls.SUMask
+    Public WithEvents chkAno4Digitos As SUControls.SUCheckBox
+    Public WithEvents cboFormatoDataO As SUControls.SUComboBox
+    Public WithEvents lblComum4 As SUControls.SULabel
+    Public WithEvents lblComum3 As SUControls.SULabel
+    Public WithEvents lblComum2 As SUControls.SULabel
+    Public WithEvents lblComum1 As SUControls.SULabel
+    Public WithEvents lblComum0 As SUControls.SULabel
+    Public WithEvents picPrincipal_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents Pagina2 As SUControls.SUPictureBox
+    Public WithEvents tgrArquivoIntegracao As SUControls.SUGrid
+    Public WithEvents tgrTabelaDB As SUControls.SUGrid
+    Public WithEvents lblComum6 As SUControls.SULabel
+    Public WithEvents lblComum7 As SUControls.SULabel
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents cmd As SUControls.SUCommonDialog
+    Public WithEvents Label2i0 As SUControls.SULabel
+#End Region
+End Class

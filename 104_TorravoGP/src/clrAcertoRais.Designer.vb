@@ -1,0 +1,49 @@
+Partial Class clrAcertoRais
+	Inherits SULibrary.SUControlador
+
+	Public WithEvents mskDtFim3 As SUControls.ISUMask
+	Public WithEvents mskqtDias As SUControls.ISUMask
+	Public WithEvents lblnrdias1 As SUControls.ISULabel
+	Public WithEvents lblnrdias2 As SUControls.ISULabel
+	Public WithEvents lblnrdias3 As SUControls.ISULabel
+	Public WithEvents mskNrPis As SUControls.ISUMask
+	Public WithEvents mskDtNascimento As SUControls.ISUMask
+	Public WithEvents mskDtAnoChegada As SUControls.ISUMask
+	Public WithEvents mskcdInstrucao As SUControls.ISUMask
+	Public WithEvents mskNrCpf As SUControls.ISUMask
+	Public WithEvents mskNrCarteiraprof As SUControls.ISUMask
+	Public WithEvents mskNrSerieCarteiraProf As SUControls.ISUMask
+	Public WithEvents mskdtAdmissao As SUControls.ISUMask
+	Public WithEvents cboTpPagamento As SUControls.ISUComboBox
+	Public WithEvents cboRacaCor As SUControls.ISUComboBox
+	Public WithEvents cboDeficiente As SUControls.ISUComboBox
+	Public WithEvents chkinAlvara As SUControls.ISUCheckBox
+	Public WithEvents cboSexo As SUControls.ISUComboBox
+	Public WithEvents txtVlFaixaSal As SUControls.ISUMask
+	Public WithEvents mskFeriasIndenizadas As SUControls.ISUMask
+	Public WithEvents mskBancoHoras As SUControls.ISUMask
+	Public WithEvents mskDissidio As SUControls.ISUMask
+	Public WithEvents mskGratificacoes As SUControls.ISUMask
+	Public WithEvents mskMultaRescisao As SUControls.ISUMask
+	Public WithEvents txtVlIndenizado As SUControls.ISUMask
+	Public WithEvents mskqtBancoHoras As SUControls.ISUMask
+	Public WithEvents mskqtDissidio As SUControls.ISUMask
+	Public WithEvents mskqtGratificacoes As SUControls.ISUMask
+	Public WithEvents mskSindical As SUControls.ISUMask
+	Public WithEvents mskAssistencial As SUControls.ISUMask
+	Public WithEvents mskConfederativa As SUControls.ISUMask
+	Public WithEvents cmdIdentificacao As SUControls.ISUCommandButton
+	Public WithEvents cboClassImp As SUControls.ISUComboBox
+	Public WithEvents panPagina1 As SUControls.ISUPictureBox
+	Public WithEvents CmdBotaoConsultaEspecifica As SUControls.ISUCommandButton
+	Public WithEvents cmdOK As SUControls.ISUCommandButton
+	Public WithEvents chkSoAcerto As SUControls.ISUCheckBox
+	Public WithEvents cmdValores As SUControls.ISUCommandButton
+	Public WithEvents cmdVoltaIdentificacao As SUControls.ISUCommandButton
+	Public WithEvents cmdGuiaValores2 As SUControls.ISUCommandButton
+	Public WithEvents cmdVoltaGuiaValores As SUControls.ISUCommandButton
+	Public WithEvents cmdGuiaIdentificacao As SUControls.ISUCommandButton
+	Public WithEvents cmdGuiaValores As SUControls.ISUCommandButton
+	Public WithEvents panPagina3 As SUControls.ISUPictureBox
+	Public WithEvents mskdtSaida As SUControls.ISUMask
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmAcertoRais
+    Inherits frmBase
+
+    Public WithEvents cboRacaCor As SUControls.SUComboBox
+    Public WithEvents mskcdVinculoRais As SUControls.SUMask
+    Public WithEvents mskcdCboCargo As SUControls.SUMask
+    Public WithEvents msktpAdmissao As SUControls.SUMask
+    Public WithEvents mskNrCarteiraprof As SUControls.SUMask
+    Public WithEvents mskNrSerieCarteiraProf As SUControls.SUMask
+    Public WithEvents mskdtAdmissao As SUControls.SUMask
+    Public WithEvents mskcdInstrucao As SUControls.SUMask
+    Public WithEvents mskDtNascimento As SUControls.SUMask
+    Public WithEvents mskcdNacionalidade As SUControls.SUMask
+    Public WithEvents mskDtAnoChegada As SUControls.SUMask
+    Public WithEvents txtnmEmpregado As SUControls.SUMask
+    Public WithEvents mskNrCpf As SUControls.SUMask
+    Public WithEvents mskNrPis As SUControls.SUMask
+    Public WithEvents lblNascionalidade1 As SUControls.SULabel
+    Public WithEvents Label9 As SUControls.SULabel
+    Public WithEvents lblNascionalidade0 As SUControls.SULabel
+    Public WithEvents lblVinculoi2 As SUControls.SULabel
+    Public WithEvents Label1i1 As SUControls.SULabel
+    Public WithEvents lbldtAdmissaoi1 As SUControls.SULabel
+    Public WithEvents lblinstrucaoi1 As SUControls.SULabel
+    Public WithEvents lbldtNasctoi36 As SUControls.SULabel
+    Public WithEvents Label1i69 As SUControls.SULabel
+    Public WithEvents lblNascionalidadei39 As SUControls.SULabel
+    Public WithEvents Label1i43 As SUControls.SULabel
+    Public WithEvents picPrincipal_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina2 As SUControls.SUPictureBox
+    Public WithEvents cmdGuiaValores2 As SUControls.SUCommandButton
+    Public WithEvents cmdVoltaIdentificacao As SUControls.SUCommandButton
+    Public WithEvents Frame2 As SUControls.SUFrame
+    Public WithEvents mskDtFim3 As SUControls.SUMask
+    Public WithEvents mskDtInicio3 As SUControls.SUMask
+    Public WithEvents mskcdMotivo3 As SUControls.SUMask
+    Public WithEvents mskdtFim2 As SUControls.SUMask
+    Public WithEvents mskdtInicio2 As SUControls.SUMask
+    Public WithEvents mskcdMotivo2 As SUControls.SUMask
+    Public WithEvents mskDtFim1 As SUControls.SUMask
+    Public WithEvents mskDtInicio1 As SUControls.SUMask
+    Public WithEvents mskcdMotivo1 As SUControls.SUMask
+    Public WithEvents mskqtDias As SUControls.SUMask
+    Public WithEvents lblnrdias3 As SUControls.SULabel
+    Public WithEvents lblnrdias2 As SUControls.SULabel
+    Public WithEvents lblnrdias1 As SUControls.SULabel
+    Public WithEvents Label7 As SUControls.SULabel
+    Public WithEvents Label5 As SUControls.SULabel
+    Public WithEvents lbldtDemissao1 As SUControls.SULabel
+    Public WithEvents Label6 As SUControls.SULabel
+    Public WithEvents cboTpPagamento As SUControls.SUComboBox
+    Public WithEvents frm13Salario As SUControls.SUFrame
+    Public WithEvents mskdtMesFinal As SUControls.SUMask
+End Class

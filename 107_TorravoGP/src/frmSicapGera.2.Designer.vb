@@ -1,0 +1,4 @@
+Partial Class frmSicapGera
+    Inherits Global.Torravo.GP.frmBase
+
+End Class

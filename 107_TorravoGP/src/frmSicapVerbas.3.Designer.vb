@@ -1,0 +1,6 @@
+Partial Class frmSicapVerbas
+    Inherits frmBase
+
+    Public WithEvents trgDifContrib As SUControls.SUGrid
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+End Class

@@ -1,0 +1,49 @@
+Partial Class frmParametroContracheque
+    Inherits Torravo.GP.frmBase
+
+    Public WithEvents cmdAchaArquivo As SUControls.SUCommonDialog
+    Public WithEvents mskcdMensagemAni As SUControls.SUMask
+    Public WithEvents mskcdMensagemGeral As SUControls.SUMask
+    Public WithEvents txtnmRelatorio As SUControls.SUMask
+    Public WithEvents picPrincipal As SUControls.SUTab
+    Public WithEvents picPrincipal_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina1 As SUControls.SUPictureBox
+    Public WithEvents chkInverteVerso As SUControls.SUCheckBox
+    Public WithEvents cboTipoContracheque As SUControls.SUComboBox
+    Public WithEvents optViaAbaixo As SUControls.SUOptionButton
+    Public WithEvents optViaLado As SUControls.SUOptionButton
+    Public WithEvents cboTipoImpressao As SUControls.SUComboBox
+    Public WithEvents msknrLinhaCcheque As SUControls.SUMask
+    Public WithEvents msknrColunaCcheque As SUControls.SUMask
+    Public WithEvents msknrOcorrContracheque As SUControls.SUMask
+    Public WithEvents mskNrContrachequePagina As SUControls.SUMask
+    Public WithEvents msknrColunaEntreCcheque As SUControls.SUMask
+    Public WithEvents mskNumeroVias As SUControls.SUMask
+    Public WithEvents txtFigura As SUControls.SUMask
+    Public WithEvents msknrLinhaEntreCCheque As SUControls.SUMask
+    Public WithEvents mskLinhasInicioFrente As SUControls.SUMask
+    Public WithEvents mskLinhasInicioVerso As SUControls.SUMask
+    Public WithEvents msknrLinhaEntreCChequeVerso As SUControls.SUMask
+    Public WithEvents Label5 As SUControls.SULabel
+    Public WithEvents lblTipoImpressao As SUControls.SULabel
+    Public WithEvents ocxTabAssist1 As SUControls.SUTabAssist
+    Public WithEvents picPrincipal_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina2 As SUControls.SUPictureBox
+    Public WithEvents picBordaGeral As SUControls.SUPictureBox
+    Public WithEvents picBordaContracheque As SUControls.SUPictureBox
+    Public WithEvents picContracheque As SUControls.SUPictureBox
+    Public WithEvents lbldsCampo_000 As SUControls.SUSSPanel
+    Public WithEvents lblnmCampo As SUControls.SUSSPanel
+    Public WithEvents lblRepeticoes_000 As SUControls.SUSSPanel
+    Public WithEvents picBordaEscalaH As SUControls.SUPictureBox
+    Public WithEvents picEscalaH As SUControls.SUPictureBox
+    Public WithEvents picBordaEscalaV As SUControls.SUPictureBox
+    Public WithEvents picEscalaV As SUControls.SUPictureBox
+    Public WithEvents lbldsSubDivida As SUControls.SULabel
+    Public WithEvents picPrincipal_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents panPagina3 As SUControls.SUPictureBox
+    Public WithEvents picBordaGeralVerso As SUControls.SUPictureBox
+    Public WithEvents picBordaEscalaVVerso As SUControls.SUPictureBox
+    Public WithEvents picEscalaVVerso As SUControls.SUPictureBox
+    Public WithEvents picBordaEscalaHVerso As SUControls.SUPictureBox
+End Class

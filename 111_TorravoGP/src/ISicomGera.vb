@@ -1,0 +1,13 @@
+Imports VBLibrary
+
+<VB6AnnotationAttribute(UseClassSuffix:=True)>
+Interface ISicomGera
+
+    Function CopiaDadosCompetenciaAnterior() As Boolean
+
+    ''' <summary>
+    ''' parFrm is ByRef and late-bound, so Gera may replace the caller's form reference.
+    ''' </summary>
+    Sub Gera(ByRef parFrm As Object, dadosSelecaoFuncionario As Seleciona)
+
+End Interface

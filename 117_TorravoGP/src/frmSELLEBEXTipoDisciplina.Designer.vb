@@ -1,0 +1,278 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmSELLEBEXTipoDisciplina
+    Inherits frmBase
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Public Sub New()
+        InitializeComponents()
+    End Sub
+
+    'Descartar substituições de formulário para limpar a lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Exigido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Public lbldsTopico As VB6ControlArray(Of SUControls.SULabel)
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub InitializeComponents()
+        ObjectIsInitializing = True
+        InitializeComponent()
+        lbldsTopico = New VB6ControlArray(Of SUControls.SULabel) _
+            (lbldsTopico_039, lbldsTopico_000)
+        ObjectIsInitializing = False
+    End Sub
+
+    'OBSERVAÇÃO: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSELLEBEXTipoDisciplina))
+        Dim SUButtonBarButton1 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton
+        Dim SUButtonBarButton2 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton
+        Dim SUButtonBarButton3 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton
+        Me.mskCdAreaEnsino = New SUControls.SUMask
+        Me.cmdUltimo = New SUControls.SUFocusButton
+        Me.cmdPrimeiro = New SUControls.SUFocusButton
+        Me.cmdAnterior = New SUControls.SUFocusButton
+        Me.cmdProximo = New SUControls.SUFocusButton
+        Me.mskcd = New SUControls.SUMask
+        Me.txtDs = New SUControls.SUMask
+        Me.sbbButtonBar = New SUControls.SUButtonBar
+        Me.lbldsAreaEnsino = New SUControls.SULabel
+        Me.lbldsTopico_039 = New SUControls.SULabel
+        Me.lbldsTopico_000 = New SUControls.SULabel
+        CType(Me.mskCdAreaEnsino, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.mskcd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDs, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'mskCdAreaEnsino
+        '
+        Me.mskCdAreaEnsino.ConsiderNullAsZero = False
+        Me.mskCdAreaEnsino.DataType = SUControls.SUMaskDataType.Integer
+        Me.mskCdAreaEnsino.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mskCdAreaEnsino.HelpButton = True
+        Me.mskCdAreaEnsino.HelpContextID = 315010
+        Me.mskCdAreaEnsino.KeyPreview = True
+        Me.mskCdAreaEnsino.Location = New System.Drawing.Point(92, 102)
+        Me.mskCdAreaEnsino.Mask = "###"
+        Me.mskCdAreaEnsino.Name = "mskCdAreaEnsino"
+        Me.mskCdAreaEnsino.Scrollbars = SUControls.SUMaskScrollbars.Horizontal
+        Me.mskCdAreaEnsino.Size = New System.Drawing.Size(49, 20)
+        Me.mskCdAreaEnsino.TabIndex = 2
+        '
+        'cmdUltimo
+        '
+        Me.cmdUltimo.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdUltimo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdUltimo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdUltimo.Image = CType(resources.GetObject("cmdUltimo.Image"), System.Drawing.Image)
+        Me.cmdUltimo.Location = New System.Drawing.Point(196, 56)
+        Me.cmdUltimo.Name = "cmdUltimo"
+        Me.cmdUltimo.Picture = CType(resources.GetObject("cmdUltimo.Picture"), System.Drawing.Image)
+        Me.cmdUltimo.Size = New System.Drawing.Size(17, 19)
+        Me.cmdUltimo.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdUltimo.TabIndex = 3
+        Me.cmdUltimo.TabStop = False
+        Me.cmdUltimo.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdUltimo.UseVisualStyleBackColor = False
+        '
+        'cmdPrimeiro
+        '
+        Me.cmdPrimeiro.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdPrimeiro.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdPrimeiro.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdPrimeiro.Image = CType(resources.GetObject("cmdPrimeiro.Image"), System.Drawing.Image)
+        Me.cmdPrimeiro.Location = New System.Drawing.Point(148, 56)
+        Me.cmdPrimeiro.Name = "cmdPrimeiro"
+        Me.cmdPrimeiro.Picture = CType(resources.GetObject("cmdPrimeiro.Picture"), System.Drawing.Image)
+        Me.cmdPrimeiro.Size = New System.Drawing.Size(17, 19)
+        Me.cmdPrimeiro.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdPrimeiro.TabIndex = 4
+        Me.cmdPrimeiro.TabStop = False
+        Me.cmdPrimeiro.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdPrimeiro.UseVisualStyleBackColor = False
+        '
+        'cmdAnterior
+        '
+        Me.cmdAnterior.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdAnterior.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdAnterior.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdAnterior.Image = CType(resources.GetObject("cmdAnterior.Image"), System.Drawing.Image)
+        Me.cmdAnterior.Location = New System.Drawing.Point(164, 56)
+        Me.cmdAnterior.Name = "cmdAnterior"
+        Me.cmdAnterior.Picture = CType(resources.GetObject("cmdAnterior.Picture"), System.Drawing.Image)
+        Me.cmdAnterior.Size = New System.Drawing.Size(17, 19)
+        Me.cmdAnterior.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdAnterior.TabIndex = 5
+        Me.cmdAnterior.TabStop = False
+        Me.cmdAnterior.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdAnterior.UseVisualStyleBackColor = False
+        '
+        'cmdProximo
+        '
+        Me.cmdProximo.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.cmdProximo.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.cmdProximo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdProximo.Image = CType(resources.GetObject("cmdProximo.Image"), System.Drawing.Image)
+        Me.cmdProximo.Location = New System.Drawing.Point(180, 56)
+        Me.cmdProximo.Name = "cmdProximo"
+        Me.cmdProximo.Picture = CType(resources.GetObject("cmdProximo.Picture"), System.Drawing.Image)
+        Me.cmdProximo.Size = New System.Drawing.Size(17, 19)
+        Me.cmdProximo.Style = VBLibrary.VBRUN.ButtonConstants.vbButtonGraphical
+        Me.cmdProximo.TabIndex = 6
+        Me.cmdProximo.TabStop = False
+        Me.cmdProximo.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdProximo.UseVisualStyleBackColor = False
+        '
+        'mskcd
+        '
+        Me.mskcd.ConsiderNullAsZero = False
+        Me.mskcd.DataType = SUControls.SUMaskDataType.Integer
+        Me.mskcd.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.mskcd.HelpButton = True
+        Me.mskcd.HelpContextID = 315010
+        Me.mskcd.KeyPreview = True
+        Me.mskcd.Location = New System.Drawing.Point(92, 56)
+        Me.mskcd.Mask = "####"
+        Me.mskcd.Name = "mskcd"
+        Me.mskcd.Scrollbars = SUControls.SUMaskScrollbars.Horizontal
+        Me.mskcd.Size = New System.Drawing.Size(57, 20)
+        Me.mskcd.TabIndex = 0
+        '
+        'txtDs
+        '
+        Me.txtDs.ConsiderNullAsZero = False
+        Me.txtDs.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtDs.HelpContextID = 313020
+        Me.txtDs.KeyPreview = True
+        Me.txtDs.Location = New System.Drawing.Point(92, 79)
+        Me.txtDs.MaxLength = 50
+        Me.txtDs.Name = "txtDs"
+        Me.txtDs.Size = New System.Drawing.Size(353, 20)
+        Me.txtDs.TabIndex = 1
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SUButtonBarButton1.AccessKey = "G"
+        SUButtonBarButton1.Default = True
+        SUButtonBarButton1.Text = "Grava"
+        SUButtonBarButton2.AccessKey = "E"
+        SUButtonBarButton2.CausesValidation = False
+        SUButtonBarButton2.Default = True
+        SUButtonBarButton2.Text = "Exclui"
+        SUButtonBarButton3.AccessKey = "L"
+        SUButtonBarButton3.CausesValidation = False
+        SUButtonBarButton3.Default = True
+        SUButtonBarButton3.Text = "Limpa"
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton1)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton2)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton3)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 0)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(470, 39)
+        Me.sbbButtonBar.TabIndex = 7
+        '
+        'lbldsAreaEnsino
+        '
+        Me.lbldsAreaEnsino.BackColor = System.Drawing.SystemColors.Control
+        Me.lbldsAreaEnsino.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lbldsAreaEnsino.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lbldsAreaEnsino.Location = New System.Drawing.Point(144, 102)
+        Me.lbldsAreaEnsino.Name = "lbldsAreaEnsino"
+        Me.lbldsAreaEnsino.Size = New System.Drawing.Size(305, 17)
+        Me.lbldsAreaEnsino.TabIndex = 8
+        '
+        'lbldsTopico_039
+        '
+        Me.lbldsTopico_039.AutoSize = True
+        Me.lbldsTopico_039.BackColor = System.Drawing.SystemColors.Control
+        Me.lbldsTopico_039.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lbldsTopico_039.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lbldsTopico_039.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lbldsTopico_039.Location = New System.Drawing.Point(43, 60)
+        Me.lbldsTopico_039.Name = "lbldsTopico_039"
+        Me.lbldsTopico_039.Size = New System.Drawing.Size(43, 13)
+        Me.lbldsTopico_039.TabIndex = 9
+        Me.lbldsTopico_039.Text = "Código:"
+        Me.lbldsTopico_039.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'lbldsTopico_000
+        '
+        Me.lbldsTopico_000.AutoSize = True
+        Me.lbldsTopico_000.BackColor = System.Drawing.SystemColors.Control
+        Me.lbldsTopico_000.BackStyle = VBLibrary.VB6BackStyleConstants.vbTransparent
+        Me.lbldsTopico_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lbldsTopico_000.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lbldsTopico_000.Location = New System.Drawing.Point(27, 82)
+        Me.lbldsTopico_000.Name = "lbldsTopico_000"
+        Me.lbldsTopico_000.Size = New System.Drawing.Size(58, 13)
+        Me.lbldsTopico_000.TabIndex = 10
+        Me.lbldsTopico_000.Text = "Descrição:"
+        Me.lbldsTopico_000.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'frmtcrsTipoDisciplina
+        '
+        Me.AutoRedraw = True
+        Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.vbFixedSingle
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(470, 131)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.mskCdAreaEnsino)
+        Me.Controls.Add(Me.cmdUltimo)
+        Me.Controls.Add(Me.cmdPrimeiro)
+        Me.Controls.Add(Me.cmdAnterior)
+        Me.Controls.Add(Me.cmdProximo)
+        Me.Controls.Add(Me.mskcd)
+        Me.Controls.Add(Me.txtDs)
+        Me.Controls.Add(Me.lbldsAreaEnsino)
+        Me.Controls.Add(Me.lbldsTopico_039)
+        Me.Controls.Add(Me.lbldsTopico_000)
+        Me.HelpContextID = 315000
+        Me.KeyPreview = True
+        Me.Location = New System.Drawing.Point(-28, 65)
+        Me.MaxButton = False
+        Me.MDIChild = True
+        Me.Name = "frmtcrsTipoDisciplina"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Tipo de Disciplina"
+        CType(Me.mskCdAreaEnsino, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.mskcd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDs, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Public WithEvents mskCdAreaEnsino As SUControls.SUMask
+    Public WithEvents cmdUltimo As SUControls.SUFocusButton
+    Public WithEvents cmdPrimeiro As SUControls.SUFocusButton
+    Public WithEvents cmdAnterior As SUControls.SUFocusButton
+    Public WithEvents cmdProximo As SUControls.SUFocusButton
+    Public WithEvents mskcd As SUControls.SUMask
+    Public WithEvents txtDs As SUControls.SUMask
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents lbldsAreaEnsino As SUControls.SULabel
+    Public WithEvents lbldsTopico_039 As SUControls.SULabel
+    Public WithEvents lbldsTopico_000 As SUControls.SULabel
+End Class

@@ -1,0 +1,110 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmSiapcCargoSalarioInicial
+    Inherits Torravo.GP.frmBase
+    Implements SULibrary.ISUFormControlado(Of clrSiapcCargoSalarioInicial)
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim SUButtonBarButton1 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SUButtonBarButton2 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SUButtonBarButton3 As SUControls.SUButtonBarButton = New SUControls.SUButtonBarButton()
+        Dim SUGridLayout1 As SUControls.SUGridLayout = New SUControls.SUGridLayout()
+        Dim SUGridColumn1 As SUControls.SUGridColumn = New SUControls.SUGridColumn()
+        Me.sbbButtonBar = New SUControls.SUButtonBar()
+        Me.trgGrade = New SUControls.SUGrid()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.trgGrade, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = VBLibrary.VBRUN.AlignConstants.vbAlignTop
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SUButtonBarButton1.AccessKey = "G"
+        SUButtonBarButton1.Default = True
+        SUButtonBarButton1.Enabled = False
+        SUButtonBarButton1.Text = "Grava"
+        SUButtonBarButton2.AccessKey = "E"
+        SUButtonBarButton2.CausesValidation = False
+        SUButtonBarButton2.Default = True
+        SUButtonBarButton2.Enabled = False
+        SUButtonBarButton2.Text = "Exclui"
+        SUButtonBarButton3.AccessKey = "L"
+        SUButtonBarButton3.CausesValidation = False
+        SUButtonBarButton3.Default = True
+        SUButtonBarButton3.Text = "Limpa"
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton1)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton2)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton3)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 0)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(1036, 39)
+        Me.sbbButtonBar.TabIndex = 1
+        '
+        'trgGrade
+        '
+        Me.trgGrade.AutoRedraw = True
+        Me.trgGrade.Editable = True
+        Me.trgGrade.FillStyle = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
+        Me.trgGrade.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.trgGrade.KeyPreview = True
+        SUGridColumn1.Editable = True
+        SUGridColumn1.Length = 0
+        SUGridColumn1.Scrollbar = SUControls.SUGridScrollBar.sgsNone
+        SUGridColumn1.VListStyle = 0
+        SUGridColumn1.ZeroIsValid = False
+        SUGridLayout1.Columns.Add(SUGridColumn1)
+        Me.trgGrade.Layouts.Add(SUGridLayout1)
+        Me.trgGrade.LineInsertType = SUControls.SUGridLineInsertType.sgpAfter
+        Me.trgGrade.Location = New System.Drawing.Point(4, 40)
+        Me.trgGrade.Name = "trgGrade"
+        Me.trgGrade.RemoveEmptyRowOnExit = True
+        Me.trgGrade.Size = New System.Drawing.Size(1027, 430)
+        Me.trgGrade.TabIndex = 0
+        '
+        'frmSiapcCargoSalarioInicial
+        '
+        Me.BorderStyle = VBLibrary.VBRUN.FormBorderStyleConstants.vbFixedSingle
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(1036, 474)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.trgGrade)
+        Me.HelpContextID = 966000
+        Me.KeyPreview = True
+        Me.Location = New System.Drawing.Point(167, 174)
+        Me.MaxButton = False
+        Me.MDIChild = True
+        Me.Name = "frmSiapcCargoSalarioInicial"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Cargo - Salário Inicial"
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.trgGrade, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents trgGrade As SUControls.SUGrid
+End Class

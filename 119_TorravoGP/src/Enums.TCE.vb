@@ -1,0 +1,23 @@
+Imports System.ComponentModel
+Public Module Enums
+    ''' <summary>
+    ''' Zero is QuantidadeCaracteresEmpresa, so an unset value selects it.
+    ''' </summary>
+    Public Enum TipoSeparadorEmpresaCodigoCsvTce
+        <Description("Quantidade de caracteres da empresa")> QuantidadeCaracteresEmpresa = 0
+        <Description("Quantidade de caracteres do código")> QuantidadeCaracteresCodigo = 1
+        <Description("Espaço em branco")> EspacoEmBranco = 2
+        ''' <summary>
+        ''' For the character options, the Description is the literal separator text.
+        ''' </summary>
+        <Description(".")> Ponto = 3
+        <Description("/")> Barra = 4
+        <Description("-")> Traco = 5
+    End Enum
+
+    Public Enum TipoVinculoVerbaTCE
+        HoraExtra = 107
+        FeriasIndenizadas = 123
+        LicencaPremioIndenizada = 124
+    End Enum
+End Module

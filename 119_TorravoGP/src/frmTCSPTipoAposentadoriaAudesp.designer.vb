@@ -1,0 +1,112 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmTCSPTipoAposentadoriaAudesp
+    Inherits Torravo.GP.frmBase
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub InitializeComponents()
+        MyBase.ObjectIsInitializing = True
+        Me.InitializeComponent()
+        MyBase.ObjectIsInitializing = False
+    End Sub
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Exigido pelo Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'OBSERVAÇÃO: o procedimento a seguir é exigido pelo Windows Form Designer
+    'Pode ser modificado usando o Windows Form Designer.  
+    'Não o modifique usando o editor de códigos.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim SUButtonBarButton1 As New SUControls.SUButtonBarButton()
+        Dim SUButtonBarButton2 As New SUControls.SUButtonBarButton()
+        Dim SUButtonBarButton3 As New SUControls.SUButtonBarButton()
+        Dim SUGridLayout1 As New SUControls.SUGridLayout()
+        Dim SUGridColumn1 As New SUControls.SUGridColumn()
+        Me.sbbButtonBar = New SUControls.SUButtonBar()
+        Me.trgMensagens = New SUControls.SUGrid()
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.trgMensagens, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'sbbButtonBar
+        '
+        Me.sbbButtonBar.Align = CType(1, VBLibrary.VBRUN.AlignConstants)
+        Me.sbbButtonBar.BackColor = System.Drawing.SystemColors.Control
+        SUButtonBarButton1.AccessKey = "G"
+        SUButtonBarButton1.Default = True
+        SUButtonBarButton1.Text = "Grava"
+        SUButtonBarButton2.AccessKey = "E"
+        SUButtonBarButton2.CausesValidation = False
+        SUButtonBarButton2.Default = True
+        SUButtonBarButton2.Enabled = False
+        SUButtonBarButton2.Text = "Exclui"
+        SUButtonBarButton3.AccessKey = "L"
+        SUButtonBarButton3.CausesValidation = False
+        SUButtonBarButton3.Default = True
+        SUButtonBarButton3.Text = "Limpa"
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton1)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton2)
+        Me.sbbButtonBar.Buttons.Add(SUButtonBarButton3)
+        Me.sbbButtonBar.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.sbbButtonBar.Dock = System.Windows.Forms.DockStyle.Top
+        Me.sbbButtonBar.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.sbbButtonBar.KeyPreview = True
+        Me.sbbButtonBar.Location = New System.Drawing.Point(0, 0)
+        Me.sbbButtonBar.Name = "sbbButtonBar"
+        Me.sbbButtonBar.Size = New System.Drawing.Size(535, 39)
+        Me.sbbButtonBar.TabIndex = 1
+        '
+        'trgMensagens
+        '
+        Me.trgMensagens.AutoRedraw = True
+        Me.trgMensagens.FillStyle = CType(0, VBLibrary.VBRUN.FillStyleConstants)
+        Me.trgMensagens.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.trgMensagens.KeyPreview = True
+        SUGridColumn1.Editable = True
+        SUGridColumn1.Mask = "&&&&&"
+        SUGridColumn1.Scrollbar = CType(0, SUControls.SUGridScrollBar)
+        SUGridColumn1.VListStyle = 0
+        SUGridColumn1.ZeroIsValid = False
+        SUGridLayout1.Columns.Add(SUGridColumn1)
+        Me.trgMensagens.Layouts.Add(SUGridLayout1)
+        Me.trgMensagens.Location = New System.Drawing.Point(9, 48)
+        Me.trgMensagens.MarqueeStyle = CType(5, SUControls.SUGridMarqueeStyle)
+        Me.trgMensagens.Name = "trgMensagens"
+        Me.trgMensagens.Size = New System.Drawing.Size(513, 196)
+        Me.trgMensagens.TabIndex = 0
+        Me.trgMensagens.UserLayout = False
+        '
+        'frmTCSPTipoAposentadoriaAudesp
+        '
+        Me.BorderStyle = CType(1, VBLibrary.VBRUN.FormBorderStyleConstants)
+        Me.CancelButton = Me.sbbButtonBar
+        Me.ClientSize = New System.Drawing.Size(535, 250)
+        Me.Controls.Add(Me.sbbButtonBar)
+        Me.Controls.Add(Me.trgMensagens)
+        Me.HelpContextID = 531000
+        Me.KeyPreview = True
+        Me.Location = New System.Drawing.Point(362, 210)
+        Me.MaxButton = False
+        Me.MDIChild = True
+        Me.Name = "frmTCSPTipoAposentadoriaAudesp"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Text = "Tipo de Aposentadoria"
+        CType(Me.sbbButtonBar, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.trgMensagens, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents trgMensagens As SUControls.SUGrid
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmVerba
+    Inherits Torravo.GP.frmBase
+
+    Public WithEvents fraImpressao As SUControls.SUFrame
+    Public WithEvents Frame3D2 As SUControls.SUFrame
+    Public WithEvents chkListaIncidencia As SUControls.SUCheckBox
+    Public WithEvents optIncidenciaNumerica As SUControls.SUOptionButton
+    Public WithEvents optIncidenciaalfabetica As SUControls.SUOptionButton
+    Public WithEvents cmdCancela As SUControls.SUCommandButton
+    Public WithEvents cmdOk As SUControls.SUCommandButton
+    Public WithEvents Frame3D1 As SUControls.SUFrame
+    Public WithEvents optAlfabetica As SUControls.SUOptionButton
+    Public WithEvents optSequencia As SUControls.SUOptionButton
+    Public WithEvents optNumerica As SUControls.SUOptionButton
+    Public WithEvents chkListaVerba As SUControls.SUCheckBox
+    Public WithEvents optCategoriaNum As SUControls.SUOptionButton
+    Public WithEvents optCategoriaAlfa As SUControls.SUOptionButton
+    Public WithEvents Frame3D3 As SUControls.SUFrame
+    Public WithEvents chkListaTipoCalculo As SUControls.SUCheckBox
+    Public WithEvents cmbTipoCalculo As SUControls.SUComboBox
+    Public WithEvents optTipoAlfabetico As SUControls.SUOptionButton
+    Public WithEvents optTipoNumerico As SUControls.SUOptionButton
+    Public WithEvents Frame3D4 As SUControls.SUFrame
+    Public WithEvents optTipoProcessoAlfa As SUControls.SUOptionButton
+    Public WithEvents optTipoProcessoNum As SUControls.SUOptionButton
+    Public WithEvents cmbTipoProcesso As SUControls.SUComboBox
+    Public WithEvents chkTipoProcesso As SUControls.SUCheckBox
+    Public WithEvents pnlAviso As SUControls.SUSSPanel
+    Public WithEvents picTabs As SUControls.SUTab
+    Public WithEvents picTabs_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents picDefinicao As SUControls.SUPictureBox
+    Public WithEvents txtTraduz As SUControls.SUMask
+    Public WithEvents cmdTraduz As SUControls.SUFocusButton
+    Public WithEvents cboTipo As SUControls.SUComboBox
+    Public WithEvents cboCategoria As SUControls.SUComboBox
+    Public WithEvents cboReferencia As SUControls.SUComboBox
+    Public WithEvents mskFormula As SUControls.SUMask
+    Public WithEvents Label4 As SUControls.SULabel
+    Public WithEvents Label5 As SUControls.SULabel
+    Public WithEvents Label6 As SUControls.SULabel
+    Public WithEvents lblFormula As SUControls.SULabel
+    Public WithEvents picTabs_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents picProcesso As SUControls.SUPictureBox
+    Public WithEvents lstTipoProcesso As SUControls.SUListBox
+    Public WithEvents lstProcesso As SUControls.SUListBox
+    Public WithEvents Label14 As SUControls.SULabel
+    Public WithEvents Label13 As SUControls.SULabel
+    Public WithEvents picTabs_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents picIncidencia As SUControls.SUPictureBox
+    Public WithEvents lstVerbaIncidenciaNegativo As SUControls.SUListBox
+End Class

@@ -1,0 +1,17 @@
+''' <summary>
+''' Both overrides are empty, so this step changes no database.
+''' </summary>
+Public Class EmptyUpdate3
+    Inherits clsVersaoBase
+
+
+    Sub New()
+    End Sub
+
+    Public Overrides Sub AtualizarGPG()
+    End Sub
+
+    Public Overrides Sub AtualizarBaseEmpresa()
+    End Sub
+
+End Class

@@ -1,0 +1,19 @@
+''' <summary>
+''' Both overrides are empty, so this step changes no database.
+''' </summary>
+Public Class EmptyUpdate4
+    Inherits clsVersaoBase
+
+    Public Sub New()
+    End Sub
+
+    Public Overrides Sub AtualizarGPG()
+
+    End Sub
+
+    Public Overrides Sub AtualizarBaseEmpresa()
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,14 @@
+Option Explicit On
+
+''' <summary>
+''' This version needs no schema change, so both steps are empty.
+''' </summary>
+Public Class EmptyVersionUpdate5220100011
+    Inherits clsVersaoBase
+
+    Public Overrides Sub AtualizarGPG()
+    End Sub
+
+    Public Overrides Sub AtualizarBaseEmpresa()
+    End Sub
+End Class

@@ -1,0 +1,13 @@
+''' <summary>
+''' Both overrides do nothing, so this step leaves every database unchanged.
+''' </summary>
+Public Class Upgrade5200107000
+    Inherits clsVersaoBase
+
+    Public Overrides Sub AtualizarGPG()
+    End Sub
+
+    Public Overrides Sub AtualizarBaseEmpresa()
+    End Sub
+
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class clrFuncionarioLinha
+    Inherits SULibrary.SUControlador
+
+
+End Class

@@ -1,0 +1,54 @@
+''' <summary>
+''' Moves the UG from frmTransmitir._UnidadeGestora.UGEnvio to another competence through
+''' mudarCompetenciaWS.
+''' </summary>
+Public Class clsBO_WS_MudarCompetencia
+    Private _Status As String
+    Private _Mensagem As String
+
+    Public Property Status() As String
+        Get
+            Return _Status
+        End Get
+        Set(value As String)
+            _Status = value
+        End Set
+    End Property
+
+    Public Property Mensagem() As String
+        Get
+            Return _Mensagem
+        End Get
+        Set(value As String)
+            _Mensagem = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' competenciaDestino is written as plain decimal text. No token is sent.
+    ''' </summary>
+    Public Sub mudarCompetencia(ByVal competenciaDestino As Integer)
+        Dim WS As New clsHelper_WebServicesRun
+
+        Dim XmlBody As String = "<com:mudarCompetencia>" & vbCrLf & _
+                                    "   <codigoUg>" & frmTransmitir._UnidadeGestora.UGEnvio & "</codigoUg>" & vbCrLf & _
+                                    "   <competenciaDestino>" & competenciaDestino & "</competenciaDestino>" & vbCrLf & _
+                                    "</com:mudarCompetencia>"
+
+        Status = ""
+        Mensagem = ""
+
+        WS.EndPoint = frmTransmitir._Dados.dsEnderecoWS & "mudarCompetenciaWS"
+        WS.Method = "mudarCompetencia"
+        WS.Body = XmlBody
+        WS.Xmlns = "com"
+        WS.XmlnsURL = "http://mudarcompetencia.ws.tce.sc.gov.br/"
+        WS.WSRequest(String.Empty, String.Empty, False, "")
+        Me.Status = WS.Status
+        Me.Mensagem = WS.Mensagem
+
+        If Status = "OK" Then
+        End If
+    End Sub
+
+End Class

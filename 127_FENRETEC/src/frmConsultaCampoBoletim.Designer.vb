@@ -1,0 +1,136 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmConsultaCampoBoletim
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmConsultaCampoBoletim))
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.txtPesquisa = New System.Windows.Forms.TextBox()
+        Me.LabelProcurar = New System.Windows.Forms.Label()
+        Me.dgvConsulta = New System.Windows.Forms.DataGridView()
+        Me.Codigo = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Descricao = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Tabela = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Panel1.SuspendLayout()
+        CType(Me.dgvConsulta, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.txtPesquisa)
+        Me.Panel1.Controls.Add(Me.LabelProcurar)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(555, 42)
+        Me.Panel1.TabIndex = 8
+        '
+        'txtPesquisa
+        '
+        Me.txtPesquisa.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtPesquisa.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.txtPesquisa.Location = New System.Drawing.Point(120, 10)
+        Me.txtPesquisa.Name = "txtPesquisa"
+        Me.txtPesquisa.Size = New System.Drawing.Size(421, 20)
+        Me.txtPesquisa.TabIndex = 7
+        '
+        'LabelProcurar
+        '
+        Me.LabelProcurar.AutoSize = True
+        Me.LabelProcurar.Location = New System.Drawing.Point(7, 13)
+        Me.LabelProcurar.Name = "LabelProcurar"
+        Me.LabelProcurar.Size = New System.Drawing.Size(107, 13)
+        Me.LabelProcurar.TabIndex = 6
+        Me.LabelProcurar.Text = "Procurar (Descrição):"
+        '
+        'dgvConsulta
+        '
+        Me.dgvConsulta.AllowUserToAddRows = False
+        Me.dgvConsulta.AllowUserToDeleteRows = False
+        Me.dgvConsulta.AllowUserToResizeRows = False
+        Me.dgvConsulta.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.dgvConsulta.BackgroundColor = System.Drawing.SystemColors.Control
+        Me.dgvConsulta.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.dgvConsulta.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Codigo, Me.Descricao, Me.Tabela})
+        Me.dgvConsulta.Location = New System.Drawing.Point(12, 48)
+        Me.dgvConsulta.Name = "dgvConsulta"
+        Me.dgvConsulta.ReadOnly = True
+        Me.dgvConsulta.RowHeadersVisible = False
+        Me.dgvConsulta.Size = New System.Drawing.Size(531, 275)
+        Me.dgvConsulta.TabIndex = 7
+        '
+        'Codigo
+        '
+        Me.Codigo.DataPropertyName = "Codigo"
+        Me.Codigo.HeaderText = "Código"
+        Me.Codigo.Name = "Codigo"
+        Me.Codigo.ReadOnly = True
+        Me.Codigo.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Codigo.Width = 60
+        '
+        'Descricao
+        '
+        Me.Descricao.DataPropertyName = "Descricao"
+        Me.Descricao.HeaderText = "Descrição"
+        Me.Descricao.Name = "Descricao"
+        Me.Descricao.ReadOnly = True
+        Me.Descricao.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Descricao.Width = 250
+        '
+        'Tabela
+        '
+        Me.Tabela.DataPropertyName = "Tabela"
+        Me.Tabela.HeaderText = "Tabela"
+        Me.Tabela.Name = "Tabela"
+        Me.Tabela.ReadOnly = True
+        Me.Tabela.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        '
+        'frmConsultaCampoBoletim
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(555, 335)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.dgvConsulta)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.Name = "frmConsultaCampoBoletim"
+        Me.Text = "Consulta Campo Boletim"
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        CType(Me.dgvConsulta, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents txtPesquisa As System.Windows.Forms.TextBox
+    Friend WithEvents LabelProcurar As System.Windows.Forms.Label
+    Friend WithEvents dgvConsulta As System.Windows.Forms.DataGridView
+    Friend WithEvents Codigo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Descricao As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Tabela As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,13 @@
+using JALTENOR.AR.Dominio;
+using JALTENOR.AR.Dominio.Contratos;
+using JALTENOR.AR.Dominio.Contratos.Repositorio;
+
+namespace JALTENOR.AR.Repositorio
+{
+    /// <summary>
+    /// Uses only the base repository operations.
+    /// </summary>
+    public class TipoContribuinteRepositorio : RepositorioBase<TipoContribuinte>, ITipoContribuinteRepositorio
+    {
+    }
+}

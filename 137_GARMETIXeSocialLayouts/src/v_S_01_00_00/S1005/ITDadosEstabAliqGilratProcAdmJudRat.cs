@@ -1,0 +1,12 @@
+namespace GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005
+{
+    /// <summary>
+    /// Case that suspends the RAT rate.
+    /// </summary>
+    public interface ITDadosEstabAliqGilratProcAdmJudRat
+    {
+        string codSusp { get; set; }
+        string nrProc { get; set; }
+        int tpProc { get; set; }
+    }
+}

@@ -1,0 +1,25 @@
+''' <summary>
+''' Nenhum = 0 is the default; later members count up, e.g. Finalizado = 4.
+''' </summary>
+Public Enum EnumStatusDocumentoDigital
+
+    Nenhum = 0
+    Processando
+    AguardandoSignatarios
+    AguardandoAssinaturas
+    Finalizado
+    Arquivado
+    Cancelado
+
+End Enum
+
+''' <summary>
+''' Nenhum = 0 is the default, meaning no provider is chosen.
+''' </summary>
+Public Enum EnumProvedorDocumentoDigital
+
+    Nenhum = 0
+    D4Sign
+    OneDoc
+
+End Enum

@@ -1,0 +1,177 @@
+''' <summary>
+''' Obsolete with no message only raises a compiler warning at each use; it does not block the
+''' build.
+''' </summary>
+<Obsolete>
+Public Class IProcessoClass
+    Implements IProcesso
+
+    ''' <summary>
+    ''' Reference-typed properties here return Nothing, so chained access such as
+    ''' ProcessoDespesas.Member throws.
+    ''' </summary>
+    Public ReadOnly Property ProcessoDespesas As IProcessoDespesas
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property ProcessoItens As IProcessoItens
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property Orgao As IOrgao
+        Get
+
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Numeric and Boolean properties return 0 or False.
+    ''' </summary>
+    Public ReadOnly Property dtAnoProcesso As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property cdTipoProcesso As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property nrProcesso As Integer
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property cdTipoModalidade As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property EhRegistroPreco As Boolean
+        Get
+
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' An empty enum getter returns the zero value of the enum, whether or not the enum names a
+    ''' member for 0.
+    ''' </summary>
+    Public ReadOnly Property TipoCredenciamento As [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property ProcessoAdjudicado As Boolean
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property tpCompra As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property cdRegimeContratacao As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property TipoIProcesso As enuTipoIProcesso Implements IProcesso.TipoIProcesso
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property EhConcessao As Boolean
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property idForma As Short
+        Get
+
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' An empty String getter returns Nothing, not "", so .Trim or .Length on this result
+    ''' throws NullReferenceException; the same holds for the other String properties below.
+    ''' </summary>
+    Public ReadOnly Property dsPrazoExecucao As String
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property FKCARACTERISTICAOBJETO As Integer Implements IProcesso.FKCARACTERISTICAOBJETO
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property inLC12306 As String Implements IProcesso.inLC12306
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property PERMITECOTA As String Implements IProcesso.PERMITECOTA
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property cdUnidadeGestora As String
+        Get
+
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' An empty Date getter returns Date.MinValue (1/1/0001 00:00), so callers must treat that
+    ''' value as "no date".
+    ''' </summary>
+    Public ReadOnly Property dtExpedicao As Date
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property PKID As Integer
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property PossuiProposta As Boolean
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property EhPregaoEletronico As Short
+        Get
+
+        End Get
+    End Property
+
+    Public ReadOnly Property inEletronica As Short
+        Get
+
+        End Get
+    End Property
+End Class

@@ -1,0 +1,56 @@
+Imports [AS].Comum
+
+Namespace Repositorios.View
+
+    Public Class clsView_VW_FENRETEC_REGESFINGE_OCORRE
+
+        Inherits clsViewBase
+
+        Protected Overrides Sub AdicionaSQL(query As clsQuery)
+
+            ' One row per occurrence of every record, including occurrences still awaiting
+            ' transmission. ID_FENRETEC_REGISTRO_ESFINGE_CANCELA carries RE.ID, the same value as
+            ' ID_FENRETEC_REGISTRO_ESFINGE. Records lacking a subject, occurrence, operation type or
+            ' transmission situation are dropped by the inner joins.
+            query.Append("			SELECT   RE.ID AS ID_FENRETEC_REGISTRO_ESFINGE
+										,RE.ID AS ID_FENRETEC_REGISTRO_ESFINGE_CANCELA
+										,RE.ID_FENRETEC_ASSUNTO
+										,REO.CODIGO_CONTROLE_RETORNO
+										,REO.CODIGO_REGISTRO_INFO
+										,RE.ID_PROCESSOLICITATORIO
+										,RE.ID_CONTRATO
+										,RE.ID_TERMOADITIVO
+										,REO.ID AS ID_FENRETEC_REGISTRO_ESFINGE_OCORRE
+										,REO.ID_FENRETEC_SITUACAO_TRANSMISSAO
+										,REO.ID_FENRETEC_TIPO_OPERACAO
+										,REO.JSON_ENVIO
+                                        ,REO.CODIGO_STATUS_RETORNO
+										,REO.JSON_RETORNO
+										,REO.CODIGO_USUARIO
+										,REO.FL_AGUARDANDO_TRANSMISSAO
+										,REO.DATA_HORA_GERACAO
+										,REO.DATA_HORA_TRANSMISSAO
+										,REO.JUSTIFICATIVA_ALT_EXC
+										,E.CODIGO AS CODIGO_ASSUNTO
+										,E.DESCRICAO_ASSUNTO AS DESCRICAO_ASSUNTO
+										,TPO.CODIGO AS CODIGO_TIPO_OPERACAO
+										,TPO.DESCRICAO AS DESCRICAO_TIPO_OPERACAO
+										,ST.CODIGO AS CODIGO_SITUACAO_TRANSMISSAO
+										,ST.DESCRICAO AS DESCRICAO_SITUACAO_TRANSMISSAO
+										,RE.ID_PUBLICACAO
+										,RE.ID_PUBLICACAO_ORGAO
+										,RE.ID_SUSPENSAO_PROCESSO
+										,RE.DATA_SITUACAO_MANUTENCAO_CONTRATO
+										,RE.ID_MEDICAO_MANUTENCAO_CONTRATO
+                                        ,RE.CODIGO_UNIDADE_GESTORA
+									FROM FENRETEC_REGISTRO_ESFINGE RE
+									INNER JOIN FENRETEC_ASSUNTO E ON E.ID = RE.ID_FENRETEC_ASSUNTO
+									INNER JOIN FENRETEC_REGISTRO_ESFINGE_OCORRE REO ON REO.ID_FENRETEC_REGISTRO_ESFINGE = RE.ID
+									INNER JOIN FENRETEC_TIPO_OPERACAO TPO ON TPO.ID = REO.ID_FENRETEC_TIPO_OPERACAO
+									INNER JOIN FENRETEC_SITUACAO_TRANSMISSAO ST ON ST.ID = REO.ID_FENRETEC_SITUACAO_TRANSMISSAO")
+
+        End Sub
+
+    End Class
+
+End Namespace

@@ -1,0 +1,5 @@
+''' <summary>
+''' Declares no members.
+''' </summary>
+Public Class clsLinhaTempoRepository
+End Class

@@ -1,0 +1,92 @@
+Public Class clsSrv_Arquivo_RALIC
+    Inherits clsSrv_Arquivo(Of clsObj_Sicom_Modulo_Edital)
+
+    Public Overrides Sub GerarArquivo(ByVal pOpcoesFiltro As clsObj_Sicom_Opcoes_Filtro, _
+                                      ByVal pListaRemessa As List(Of clsObj_Sicom_Modulo_Edital), _
+                                      ByVal pListaTipoDocumentoAnexoTce As List(Of clsObj_Tipo_Documento_Anexo_Tce))
+        Dim objArquivo As New clsObj_Arquivo_RALIC
+
+        ' Shared occurrence list, reset so Ocorre_RALIC.txt holds only this file's entries.
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
+
+        'Apresenta somente contratos das finalidade de cadastro -> 4 - Licitação
+        pListaRemessa = pListaRemessa.Where(Function(x) x.CodigoTipoProcesso = 4).ToList
+
+        ' Reassigning the ByVal parameter only replaces the local reference; the caller's list
+        ' still holds every process.
+        For Each mdl As clsObj_Sicom_Modulo_Edital In pListaRemessa
+
+            'Detalhamento 10
+            Dim objRep_Arquivo_RALIC As New clsRep_Arquivo_RALIC.Detalhamento10
+            Dim objDetalhe10 As clsObj_Arquivo_RALIC.Detalhamento_10 = objRep_Arquivo_RALIC.GerarDetalhamento(pOpcoesFiltro, mdl)
+
+            'Verifica ocorrência
+            If Not clsPC_BaseArquivo.GerouOcorrencias(objDetalhe10, pOpcoesFiltro) Then
+
+                objArquivo.glfListaRegistros.Add(objDetalhe10)
+
+            End If
+
+            ' Attachments are generated from the record 10 fields even when that record was
+            ' rejected for occurrences.
+            Dim objRep_Anexo_Processo As New clsRep_Anexo_Processo
+            objRep_Anexo_Processo.GerarAnexo(pOpcoesFiltro, mdl, pListaTipoDocumentoAnexoTce, pOpcoesFiltro.CodigoMunicipioTce.ToString(), objDetalhe10.codOrgaoResp, objDetalhe10.codUnidadeSubResp, objDetalhe10.exercicioLicitacao, objDetalhe10.nroProcessoLicitatorio, objDetalhe10.tipoCadastradoLicitacao)
+
+            'Apresenta somente contratos das finalidades de registro:   1 - Registro Inicial
+            If mdl.CodigoFinalidadeTce = 1 Then
+
+                'Detalhamento 11
+                Dim objRep_Arquivo_RALIC_11 As New clsRep_Arquivo_RALIC.Detalhamento11
+                ' Records 11 and 12 are still built from a rejected record 10 and can be written
+                ' without it.
+                Dim lstDetalhamento11 As List(Of clsObj_Arquivo_RALIC.Detalhamento_11) = objRep_Arquivo_RALIC_11.GerarDetalhamento(mdl, objDetalhe10)
+
+                For Each objDetalhamento11 As clsObj_Arquivo_RALIC.Detalhamento_11 In lstDetalhamento11
+
+                    'Verifica ocorrência
+                    If Not clsPC_BaseArquivo.GerouOcorrencias(objDetalhamento11, pOpcoesFiltro) Then
+
+                        objArquivo.glfListaRegistros.Add(objDetalhamento11)
+
+                        'Detalhamento 12
+                        Dim objRep_Arquivo_RALIC_12 As New clsRep_Arquivo_RALIC.Detalhamento12
+                        ' Records 12 are built only under an accepted record 11, so a rejected
+                        ' record 11 drops all its records 12.
+                        Dim lstDetalhamento12 As List(Of clsObj_Arquivo_RALIC.Detalhamento_12) = objRep_Arquivo_RALIC_12.GerarDetalhamento(mdl, objDetalhe10, objDetalhamento11)
+
+                        For Each objDetalhamento12 As clsObj_Arquivo_RALIC.Detalhamento_12 In lstDetalhamento12
+
+                            'Verifica ocorrência
+                            If Not clsPC_BaseArquivo.GerouOcorrencias(objDetalhamento12, pOpcoesFiltro) Then
+
+                                objArquivo.glfListaRegistros.Add(objDetalhamento12)
+
+                            End If
+
+                        Next
+
+                    End If
+
+                Next
+
+            End If
+
+        Next
+
+        'Verifica se não foi gerado nenhum detalhamento e nenhuma ocorrencia
+        If objArquivo.glfListaRegistros.Count = 0 Then
+
+            ' Record 99 is written when no record was accepted, whether nothing qualified or
+            ' everything raised occurrences.
+            Dim objRep_Arquivo_RALIC_99 As New clsRep_Arquivo_RALIC.Detalhamento99
+            objArquivo.glfListaRegistros.Add(objRep_Arquivo_RALIC_99.GerarDetalhamento)
+
+        End If
+
+        ' Written before the CSV, from the occurrences collected above.
+        objArquivo.GerarOcorrencia(pOpcoesFiltro.DiretorioPastaPadrao, "\Ocorre_RALIC.txt")
+        objArquivo.GerarArquivo(pOpcoesFiltro, "RALIC.csv")
+
+    End Sub
+
+End Class

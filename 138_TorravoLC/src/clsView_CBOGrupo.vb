@@ -1,0 +1,20 @@
+Imports [AS].Comum
+
+''' <summary>
+''' Read-only view over CBOGrupo in the integration database named by IntegracaoCM.NomeBase.
+''' </summary>
+Public Class clsView_CBOGrupo
+    Inherits clsViewBase
+
+    Private _Tipo As TTipoView = TTipoView.Integracao
+    Public Overrides ReadOnly Property Tipo() As [AS].Comum.TTipoView
+        Get
+            Return _Tipo
+        End Get
+    End Property
+
+    Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+        query.Append("SELECT * FROM {0}.dbo.CBOGrupo", glbSistema.IntegracaoCM.NomeBase)
+    End Sub
+
+End Class

@@ -1,0 +1,32 @@
+#Region " Imports "
+
+Imports [AS].Comum
+
+#End Region
+
+''' <summary>
+''' Tipo is SomenteLeitura. The query reads FornecedorAlteracaoRazaoSocial from the database named
+''' by IntegracaoCM.NomeBase.
+''' </summary>
+Public Class clsView_FornecedorAlteracaoRazaoSocial
+    Inherits clsViewBase
+
+#Region " Tipo "
+
+    Private _Tipo As TTipoView = TTipoView.SomenteLeitura
+
+    Public Overrides ReadOnly Property Tipo() As TTipoView
+        Get
+            Return _Tipo
+        End Get
+    End Property
+
+#End Region
+
+    Protected Overrides Sub AdicionaSQL(query As clsQuery)
+
+        query.Append("SELECT * FROM {0}.dbo.FornecedorAlteracaoRazaoSocial", glbSistema.IntegracaoCM.NomeBase)
+
+    End Sub
+
+End Class

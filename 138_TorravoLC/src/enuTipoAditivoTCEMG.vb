@@ -1,0 +1,19 @@
+Public Enum enuTipoAditivoTCEMG
+    ''' <summary>
+    ''' Codes 1 to 14 are explicit; combined kinds such as 13 and 14 are separate members.
+    ''' </summary>
+    PRORROGACAO_DE_PRAZO = 1
+    ACRESCIMO_DE_VALOR = 2
+    DECRESCIMO_DE_VALOR = 3
+    REAJUSTE = 4
+    RECOMPOSICAO = 5
+    OUTROS = 6
+    ALTERACAO_DE_PRAZO_DE_VIGENCIA = 7
+    ALTERACAO_DE_PRAZO_DE_EXECUCAO = 8
+    ACRESCIMO_DE_ITEM = 9
+    DECRESCIMO_DE_ITEM = 10
+    ACRESCIMO_E_DECRESCIMO_DE_ITEM = 11
+    ALTERACAO_DE_PROJETO = 12
+    ALTERACAO_DE_PRAZO_DE_VIGENCIA_E_PRAZO_DE_EXECUCAO = 13
+    ACRESCIMO_E_DECRESCIMO_DE_ITEM_CONJUGADO = 14
+End Enum

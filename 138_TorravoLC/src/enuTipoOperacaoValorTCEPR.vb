@@ -1,0 +1,17 @@
+''' <summary>
+''' 5, 6, 9 and 10 are absent here, and enuTipoOperacaoPrazo and
+''' enuTipoOperacaoInexecucao_RescisaoTCEPR use those numbers.
+''' </summary>
+Public Enum enuTipoOperacaoValorTCEPR
+    RECOMPOSICAO = 1
+    REAJUSTE_VALORES = 2
+    ATUALIZACAO_MONETARIA = 3
+    REDIMENSIONAMENTO_OBJETO = 4
+    SUPRESSAO = 11
+    COMPENSACAO_FINANCEIRA = 12
+    PENALIZACAO_FINANCEIRA = 13
+    EMPENHO_DOTACAO_ORCAMENTARIA_SUPLEMENTAR = 14
+    ALTERACAO_DOTACAO_ORCAMENTARIA = 15
+    OUTRAS_ALTERACOES_NAO_AFETA_CONTRATO = 98
+    OUTRAS_OPERACOES = 99
+End Enum

@@ -1,0 +1,11 @@
+Public Enum enuTipoPublicacao
+    Todos = 0
+    Processo = 1
+    Contrato = 2
+    CartaContrato = 3
+    TermoAditivo = 4
+    Ata = 5
+    TermoAditivoAta = 6
+    RESCISAO = 7
+    Homologacao = 8
+End Enum

@@ -1,0 +1,54 @@
+Partial Class frmProcessoAudesp
+    Inherits SUControls.SUForm
+
+    Public WithEvents txtDescricaoInciso As SUControls.SUMask
+    Public WithEvents cboContratacaoDireta As SUControls.SUComboBox
+    Public WithEvents cboComprovacaoEmergencia As SUControls.SUComboBox
+    Public WithEvents cboCodigoFundamentacao As SUControls.SUComboBox
+    Public WithEvents tab2_TabPage9 As System.Windows.Forms.TabPage
+    Public WithEvents fraAutorizacaoSecretaria As SUControls.SUFrame
+    Public WithEvents cboAutorizacao As SUControls.SUComboBox
+    Public WithEvents lblAutorizacao As SUControls.SULabel
+    Public WithEvents fraDeclaracaoDocumentos As SUControls.SUFrame
+    Public WithEvents cboDeclaracaoTermosArt3 As SUControls.SUComboBox
+    Public WithEvents lblDeclaracaoTermosArt3 As SUControls.SULabel
+    Public WithEvents tab2_TabPage10 As System.Windows.Forms.TabPage
+    Public WithEvents mskCNPJ_ORGAO_GERENCIADOR As SUControls.SUMask
+    Public WithEvents fraAtaRegistroPrecos As SUControls.SUFrame
+    Public WithEvents mskDT_ATA_RP_ORIGINAL As SUControls.SUMask
+    Public WithEvents mskNR_ATA_RP_ORIGINAL As SUControls.SUMask
+    Public WithEvents mskValidadeAta As SUControls.SUMask
+    Public WithEvents fraLicitacaoOriginal As SUControls.SUFrame
+    Public WithEvents cboTipoLicitacaoOriginal As SUControls.SUComboBox
+    Public WithEvents mskDT_ANO_LICITACAO_ORIGINAL As SUControls.SUMask
+    Public WithEvents mskNR_LICITACAO_ORIGINAL As SUControls.SUMask
+    Public WithEvents lblTipoLicitacaoOriginal As SUControls.SULabel
+    Public WithEvents fraAdesao As SUControls.SUFrame
+    Public WithEvents mskDT_ADESAO As SUControls.SUMask
+    Public WithEvents mskNR_ADESAO As SUControls.SUMask
+    Friend WithEvents SuTabAssist1 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist2 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist3 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist4 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist5 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist6 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist7 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist8 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist9 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist10 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist11 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist12 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist13 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist14 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist15 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist16 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist17 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist18 As SUControls.SUTabAssist
+    Friend WithEvents SuTabAssist19 As SUControls.SUTabAssist
+    Friend WithEvents spCorRecurso As System.Windows.Forms.Panel
+    Friend WithEvents sspIndiceEconomico As System.Windows.Forms.Panel
+    Public WithEvents lblTP_ATUACAO As SUControls.SULabel
+    Public WithEvents cboTP_ATUACAO As SUControls.SUComboBox
+    Public WithEvents mskVALOR_LICITACAO_ORIGINAL As SUControls.SUMask
+    Friend WithEvents ucFinalidadeObjPadrao As Torravo.LC.ucFinalidadeObjPadrao
+End Class

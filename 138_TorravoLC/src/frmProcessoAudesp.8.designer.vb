@@ -1,0 +1,50 @@
+Partial Class frmProcessoAudesp
+    Inherits SUControls.SUForm
+
+    Public WithEvents asPainelProcesso As Torravo.[AS].asPainelProcesso
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents tabPrincipal As SUControls.SUTab
+    Public WithEvents tabPrincipal_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents tab1 As SUControls.SUTab
+    Public WithEvents tab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents mskJustificativaContratacao As SUControls.SUMask
+    Public WithEvents fraProcesso As SUControls.SUFrame
+    Public WithEvents fbnCodigoLicitacao As SUControls.SUFocuslessButton
+    Public WithEvents cboFL_EXISTE_OUTROORGAO As SUControls.SUComboBox
+    Public WithEvents cboTemCredenciamento As SUControls.SUComboBox
+    Public WithEvents cboEnviarProcessoAudesp As SUControls.SUComboBox
+    Public WithEvents cboTipoAjusteAudesp As SUControls.SUComboBox
+    Public WithEvents cboPermiteSubContratacao As SUControls.SUComboBox
+    Public WithEvents mskcdRegimeContratacao As SUControls.SUMask
+    Public WithEvents mskCodigoLicitacao As SUControls.SUMask
+    Public WithEvents lblFL_EXISTE_OUTROORGAO As SUControls.SULabel
+    Public WithEvents lblTemCredenciamento As SUControls.SULabel
+    Public WithEvents lblEnviarProcessoAudesp As SUControls.SULabel
+    Public WithEvents lblTipoAjusteAudesp As SUControls.SULabel
+    Public WithEvents lblPermiteSubContratacao As SUControls.SULabel
+    Public WithEvents draObjeto As SUControls.SUFrame
+    Public WithEvents cboObjetoLicitacao As SUControls.SUComboBox
+    Public WithEvents cboCD_CARACTERISTICA_OBJETO As SUControls.SUComboBox
+    Public WithEvents mskvlCotacao As SUControls.SUMask
+    Public WithEvents lblObjetoLicitacao As SUControls.SULabel
+    Public WithEvents lblCaracteristicaObjeto As SUControls.SULabel
+    Public WithEvents fraLC12306 As SUControls.SUFrame
+    Public WithEvents cboinLC12306 As SUControls.SUComboBox
+    Public WithEvents lblLC12306 As SUControls.SULabel
+    Public WithEvents tab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents lblFinalidadeEquipamento As SUControls.SULabel
+    Public WithEvents lblCompatibilidadeCompSis As SUControls.SULabel
+    Public WithEvents lblPedidoSubstituicaoEquipamentos As SUControls.SULabel
+    Public WithEvents lblPedidoNomesMarcas As SUControls.SULabel
+    Public WithEvents lblDescricaoTecnica As SUControls.SULabel
+    Public WithEvents lblSoftwarePropietario As SUControls.SULabel
+    Public WithEvents lblManuaisPortugues As SUControls.SULabel
+    Public WithEvents lblCertificadoAnatel As SUControls.SULabel
+    Public WithEvents cboFinalidadeEquipamento As SUControls.SUComboBox
+    Public WithEvents cboCompatibilidadeCompSis As SUControls.SUComboBox
+    Public WithEvents cboPedidoSubstituicaoEquipamentos As SUControls.SUComboBox
+    Public WithEvents cboPedidoNomesMarcas As SUControls.SUComboBox
+    Public WithEvents cboDescricaoTecnica As SUControls.SUComboBox
+    Public WithEvents cboSoftwarePropietario As SUControls.SUComboBox
+    Public WithEvents cboManuaisPortugues As SUControls.SUComboBox
+End Class

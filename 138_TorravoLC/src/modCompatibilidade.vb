@@ -1,0 +1,8 @@
+Public Module modCompatibilidade
+
+    Public Function ProcuraPrefeitura() As String
+        ' Nothing is cached here; each call reads the current shared value.
+        Return [AS].Comum.modXLIB.glbPrefeitura.nmMunicipio
+    End Function
+
+End Module

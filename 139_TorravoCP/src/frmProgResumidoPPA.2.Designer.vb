@@ -1,0 +1,53 @@
+Partial Class frmProgResumidoPPA
+    Inherits SUControls.SUForm
+
+    Public WithEvents fraUnidadeGestora As SUControls.SUFrame
+    Public WithEvents mskcdGrupoUG As SUControls.SUMask
+    Public WithEvents SSTab1 As SUControls.SUSSTab
+    Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents fraConsiderarDados As SUControls.SUFrame
+    Public WithEvents optConsiderarDados_000 As SUControls.SUOptionButton
+    Public WithEvents optConsiderarDados_001 As SUControls.SUOptionButton
+    Public WithEvents fraPosicaoDados As SUControls.SUFrame
+    Public WithEvents optPosicaoInicialEspecificaAtual_001 As SUControls.SUOptionButton
+    Public WithEvents fraDadosVersao As SUControls.SUFrame
+    Public WithEvents chkListarDadosAcumulados As SUControls.SUCheckBox
+    Public WithEvents mskNrVersao As SUControls.SUMask
+    Public WithEvents optPosicaoInicialEspecificaAtual_002 As SUControls.SUOptionButton
+    Public WithEvents optPosicaoInicialEspecificaAtual_000 As SUControls.SUOptionButton
+    Public WithEvents fraDadosReferencia As SUControls.SUFrame
+    Public WithEvents mskDtReferenciaAtualizada As SUControls.SUMask
+    Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents Frame4 As SUControls.SUFrame
+    Public WithEvents FraAgrupamento As SUControls.SUFrame
+    Public WithEvents ComboAgrup_000 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_001 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_002 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_003 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_004 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_005 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_008 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_007 As SUControls.SUComboBox
+    Public WithEvents ComboAgrup_006 As SUControls.SUComboBox
+    Public WithEvents chkImprimirOrigemRecursos As SUControls.SUCheckBox
+    Public WithEvents chkImprimeLDO As SUControls.SUCheckBox
+    Public WithEvents FraListarCatEcon As SUControls.SUFrame
+    Public WithEvents spnnrNivel As VBLibrary.VB6UpDown
+    Public WithEvents msknrNivel As SUControls.SUMask
+    Public WithEvents Label1 As SUControls.SULabel
+    Public WithEvents Label2 As SUControls.SULabel
+    Public WithEvents Label3 As SUControls.SULabel
+    Public WithEvents Label4 As SUControls.SULabel
+    Public WithEvents Label5 As SUControls.SULabel
+    Public WithEvents Label6 As SUControls.SULabel
+    Public WithEvents Label7 As SUControls.SULabel
+    Public WithEvents Label8 As SUControls.SULabel
+    Public WithEvents Label9 As SUControls.SULabel
+    Public WithEvents trgSelecao As SUControls.SUGrid
+    Public WithEvents fraLDO As SUControls.SUFrame
+    Public WithEvents mskDtReferencia As SUControls.SUMask
+    Public WithEvents fraPPA As SUControls.SUFrame
+    Public WithEvents ocxcdChavePrimaria As SUControls.SUMask
+    Public WithEvents sbbButtonBar As SUControls.SUButtonBar
+    Public WithEvents chkImprimirDetalhamentoAcao As SUControls.SUCheckBox
+End Class

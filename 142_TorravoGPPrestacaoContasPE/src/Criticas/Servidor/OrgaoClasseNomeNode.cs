@@ -1,0 +1,25 @@
+using Torravo.GP.PrestacaoContas.PE.Dominio;
+using Torravo.GP.PrestacaoContas.Utils.Critica;
+using System.Collections.Generic;
+
+namespace Torravo.GP.PrestacaoContas.PE.Criticas.Servidor
+{
+    /// <summary>
+    /// Pass-through link for the professional-body name; any value, including blank, passes.
+    /// </summary>
+    public class OrgaoClasseNomeNode : CriticaNode<ServidorDominio>
+    {
+        public OrgaoClasseNomeNode(IList<CamposCritica> criticas)
+            : base("Servidor", criticas)
+        {
+        }
+
+        /// <summary>
+        /// Only forwards the record.
+        /// </summary>
+        public override void Processar(ServidorDominio item, int linha)
+        {
+            base.Processar(item, linha);
+        }
+    }
+}
