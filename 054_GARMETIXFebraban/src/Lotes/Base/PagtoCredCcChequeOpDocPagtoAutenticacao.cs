@@ -1,7 +1,6 @@
 using GARMETIX.Febraban.AtributosCustomizados;
 using GARMETIX.Febraban.Classes;
 using GARMETIX.Febraban.Enums;
-using GARMETIX.Febraban.Exceptions;
 using System.Collections.Generic;
 
 namespace GARMETIX.Febraban.Lotes.Base 
