@@ -36,7 +36,7 @@ namespace GeradorStimulsoft
         #region CONSTRUTOR
         public Construtor(Orientacao parOrientacao, string parNomeRelatorio, string parDescricaoRelatorio, int parLargura, string parUsuario, bool parPreencheCabecalhoSomentePrimeiraPagina, string parRodape)
         {
-            _relatorioMestre = new cStiRelatorioMaster(parOrientacao, parNomeRelatorio, parDescricaoRelatorio, parLargura, parUsuario, parPreencheCabecalhoSomentePrimeiraPagina, parRodape);
+            _relatorioMestre = new cStiRelatorioMaster((StiPageOrientation)parOrientacao, parNomeRelatorio, parDescricaoRelatorio, parLargura, parUsuario, parPreencheCabecalhoSomentePrimeiraPagina, parRodape);
 
             _relatorio = new cStiRelatorio();
             _relatorio.mSetRelatorioMaster(_relatorioMestre);
@@ -163,12 +163,12 @@ namespace GeradorStimulsoft
 
         public StiText CriarColunaDeDados(StiPanel parLinha, AlinhamentoHorizontal parAlinhamento, int parLargura, DataColumn parColuna, string parMascara = "")
         {
-            return _relatorio.mAddColuna(parLinha, parLargura, parColuna, parAlinhamento, parMascara, cStiRelatorioMaster.enuStiStyles.Standart);
+            return _relatorio.mAddColuna(parLinha, parLargura, parColuna, (StiTextHorAlignment)parAlinhamento, parMascara, cStiRelatorioMaster.enuStiStyles.Standart);
         }
 
         public StiText CriarColunaDeDados(StiPanel parLinha, AlinhamentoHorizontal parAlinhamento, int parLargura, DataColumn parColuna, string parCondicao, string parMascara = "")
         {
-            return _relatorio.mAddColuna(parLinha, parLargura, parColuna, parAlinhamento, parMascara, cStiRelatorioMaster.enuStiStyles.Standart);
+            return _relatorio.mAddColuna(parLinha, parLargura, parColuna, (StiTextHorAlignment)parAlinhamento, parMascara, cStiRelatorioMaster.enuStiStyles.Standart);
         }
 
         public StiPanel CriarLinha(StiContainer parContainer)

@@ -13,6 +13,10 @@ Friend Class RepositoryPPACC_TCE_Elementos : Inherits PPARepository(Of POCOEntit
         Return _PPAContext.PPACC_TCE_Elementos.GetAll()
     End Function
 
+    Public Function GetPorExercicio(ByVal dtReferencia As Date) As IEnumerable(Of POCOEntities.PPACC_TCE_Elementos) Implements Interfaces.IRepositoryPPACC_TCE_Elementos.GetPorExercicio
+        Return _PPAContext.PPACC_TCE_Elementos.GetPorExercicio(dtReferencia)
+    End Function
+
     'INFO:ModelGeratorAddMethod
 
 End Class

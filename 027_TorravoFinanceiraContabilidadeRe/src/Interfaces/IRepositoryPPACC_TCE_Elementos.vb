@@ -8,5 +8,11 @@ Namespace Interfaces
         ''' </summary>
         Function GetAll() As IEnumerable(Of PPACC_TCE_Elementos)
 
+        ''' <summary>
+        ''' Returns, for each current account, the elements of its latest version not after
+        ''' dtReferencia.
+        ''' </summary>
+        Function GetPorExercicio(dtReferencia As Date) As IEnumerable(Of PPACC_TCE_Elementos)
+
     End Interface
 End Namespace

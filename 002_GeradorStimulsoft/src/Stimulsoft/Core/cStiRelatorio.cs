@@ -1,5 +1,6 @@
 namespace GeradorStimulsoft.Stimulsoft.Core
 {
+    using System;
     using System.Data;
     using System.Drawing;
 
