@@ -58,7 +58,7 @@ Public Class ContabilizacaoEvento
 
     Private Sub ValidarDataInclusao()
         ' Nothing for a Date is its default value, so a date that was never set fails.
-        RuleFor(Function(x) x.DataInclusao).NotEqual(Nothing).WithMessage("A data de inclusão deve ser informada.")
+        RuleFor(Function(x) x.DataInclusao).NotEqual(Date.MinValue).WithMessage("A data de inclusão deve ser informada.")
     End Sub
 
     Private Sub ValidarMensagem()

@@ -185,10 +185,10 @@ Public Class ContabilizacaoFila
     Private Sub ValidarDataInclusao()
         ' In VB, Nothing for a Date is Date.MinValue, so this rejects a date that was never
         ' assigned.
-        RuleFor(Function(x) x.DataInclusao).NotEqual(Nothing).WithMessage("A data de inclusão deve ser informada.")
+        RuleFor(Function(x) x.DataInclusao).NotEqual(Date.MinValue).WithMessage("A data de inclusão deve ser informada.")
     End Sub
     Private Sub ValidarDataMovimento()
-        RuleFor(Function(x) x.DataMovimento).NotEqual(Nothing).WithMessage("A data do movimento deve ser informada.")
+        RuleFor(Function(x) x.DataMovimento).NotEqual(Date.MinValue).WithMessage("A data do movimento deve ser informada.")
     End Sub
     Public Sub ValidarExercicio()
         ' The limit is computed each time Validar runs. In year Y, exercicio Y-1 and later

@@ -143,7 +143,7 @@ Public Class Empenho
     Private Sub ValidarEmissao()
         ' For a Date, Nothing is its default value, 01/01/0001. A date that was never assigned
         ' therefore fails this rule.
-        RuleFor(Function(x) x.dtEmissaoEmpenho).NotEqual(Nothing).WithMessage("A data de emissão é obrigatória.")
+        RuleFor(Function(x) x.dtEmissaoEmpenho).NotEqual(Date.MinValue).WithMessage("A data de emissão é obrigatória.")
     End Sub
 
     Private Sub ValidarTipoEmpenho()

@@ -292,7 +292,7 @@ Public Class Movimento
 
     Private Sub ValidarDtMovimento()
         ' Nothing for a Date is 01/01/0001, so this rejects a date that was never set.
-        RuleFor(Function(x) x.DtMovimento).NotEqual(Nothing).WithMessage("O campo dtMovimento é obrigatório (Movimento)!")
+        RuleFor(Function(x) x.DtMovimento).NotEqual(Date.MinValue).WithMessage("O campo dtMovimento é obrigatório (Movimento)!")
     End Sub
 
     Private Sub ValidarNrEmpenho()

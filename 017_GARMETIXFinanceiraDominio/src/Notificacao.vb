@@ -136,7 +136,7 @@ Public Class Notificacao
     Private Sub ValidadtCadastroData()
         ' For a Date, Nothing is the default value, so both rules reject a date that was never
         ' set and each adds its own message.
-        RuleFor(Function(x) x.dtCadastroData).NotEqual(Nothing).WithMessage("A data de cadastro deve ser informada.")
+        RuleFor(Function(x) x.dtCadastroData).NotEqual(Date.MinValue).WithMessage("A data de cadastro deve ser informada.")
         RuleFor(Function(x) x.dtCadastroData).NotEmpty().WithMessage("A data de cadastro deve ser informada.")
     End Sub
 
