@@ -69,8 +69,8 @@ namespace GARMETIX.GP.AcessoDados
                 using (IDbConnection conn = Banco.Connection)
                 {
                     conn.Open();
-                    whereClausula.Replace("where", " ");
-                    whereClausula.Replace("WHERE", " ");
+                    whereClausula = whereClausula.Replace("where", " ");
+                    whereClausula = whereClausula.Replace("WHERE", " ");
                     result = conn.Query<T>($"SELECT * FROM {TableName} WHERE {whereClausula}", param);
                 }
             }

@@ -18,8 +18,8 @@ namespace GARMETIX.GP.Utils
         [Description("Empregado - Aprendiz")]
         EmpregadoAprendiz = 103,
 
-        /// Descrição: Empregado - Aprendiz
-        [Description("Empregado - Aprendiz")]
+        /// Descrição: Empregado - Doméstico
+        [Description("Empregado - Doméstico")]
         EmpregadoDomestico = 104,
 
         /// Descrição: Empregado - contrato a termo firmado nos termos da Lei 9601/98

@@ -62,7 +62,7 @@ namespace GARMETIX.GP.Utils
     }
 
     /// <summary>
-    /// Leave reasons keyed by their official codes. The numbering has gaps (2, 4, 9, 11 and 32 are
+    /// Leave reasons keyed by their official codes. The numbering has gaps (2, 4, 9 and 32 are
     /// absent), so the values are not positions and must not be renumbered. Stored or reported
     /// numbers map straight onto these members.
     /// </summary>
@@ -90,7 +90,7 @@ namespace GARMETIX.GP.Utils
         AfastamentoLincencaRegimeProprioComRemuneracao = 10,
 
         [Description("Carcere")]
-        Carcere = 10,
+        Carcere = 11,
 
         [Description("Cargo Eletivo - Candidato a cargo eletivo - Lei 7.664/1988. art. 25°, parágrafo único - Celetistas em geral")]
         CargoEletivoCandidatoCargoEletivo = 12,

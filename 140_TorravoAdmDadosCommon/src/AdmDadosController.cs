@@ -334,16 +334,31 @@ namespace Torravo.AdmDados.Common
             // GetValue returns null when the key is missing and "" when the key exists without a
             // Server value. The lookup tries machine DSNs, then user DSNs, and finally uses the
             // DSN text itself as the server.
-            object server = Registry.GetValue(@"HKEY_LOCAL_MACHINE\" + registryPath + "\\" + dsn, "Server", "");
+            object server = RegistryGetValue(@"HKEY_LOCAL_MACHINE\" + registryPath + "\\" + dsn, "Server", "");
             if (server == null)
             {
-                server = Registry.GetValue(@"HKEY_CURRENT_USER\" + registryPath + "\\" + dsn, "Server", "");
+                server = RegistryGetValue(@"HKEY_CURRENT_USER\" + registryPath + "\\" + dsn, "Server", "");
                 if (server == null)
                 {
                     server = dsn;
                 }
             }
             return server.ToString();
+        }
+
+        /// <summary>
+        /// Registry.GetValue as the .NET Framework has it: null when the key is missing, and a
+        /// doubled backslash read as one (Mono's gives the default value then and keeps the empty
+        /// name, so the user DSN and the DSN text were never tried).
+        /// </summary>
+        private static object RegistryGetValue(string keyName, string valueName, object defaultValue)
+        {
+            RegistryKey root = keyName.StartsWith("HKEY_LOCAL_MACHINE\\") ? Registry.LocalMachine : Registry.CurrentUser;
+            string subKey = System.Text.RegularExpressions.Regex.Replace(keyName.Substring(keyName.IndexOf('\\') + 1), @"\\+", "\\");
+            using (RegistryKey key = root.OpenSubKey(subKey))
+            {
+                return key == null ? null : key.GetValue(valueName, defaultValue);
+            }
         }
 
         private static string QuoteLiteral(string value)

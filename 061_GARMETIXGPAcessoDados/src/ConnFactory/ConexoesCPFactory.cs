@@ -1,5 +1,4 @@
 using GARMETIX.GP.AcessoDados.Bancos;
-using GARMETIX.GP.Utils.IO;
 using System;
 using System.IO;
 using System.Linq;

@@ -7,7 +7,6 @@ using Dapper;
 using GARMETIX.GP.AcessoDados.Bancos;
 using GARMETIX.GP.AcessoDados.DatabaseUtils;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.IO;
 using Torravo.AdmDados.Common.Domain;
 
 namespace GARMETIX.GP.AcessoDados.ConnFactory
@@ -58,7 +57,7 @@ namespace GARMETIX.GP.AcessoDados.ConnFactory
                 {
                     // Each ROLEMPRESAS row must supply nmFisicoDB and CdEmpresa; they are read
                     // dynamically, so a missing column fails only at runtime.
-                    IEnumerable<dynamic> listNomeDeTodosOsBancosDoGPG = DBUtils.ExecutarSQL.Query<dynamic>(sql: $"SELECT * from ROLEMPRESAS", conexaoGP: conexoes_CACHE.ConexaoGPG);
+                    IEnumerable<dynamic> listNomeDeTodosOsBancosDoGPG = DBUtils.ExecutarSQL.Query<dynamic>(sql: $"SELECT * from ROLEMPRESAS", banco: conexoes_CACHE.ConexaoGPG);
                     foreach (var itemRoleEmpresa in listNomeDeTodosOsBancosDoGPG)
                     {
                         string nmBancoDeEmpresa = DBUtils.MontarConnectionString(servidorEInstanciaGPG, itemRoleEmpresa.nmFisicoDB, usuario, senha, true);

@@ -13,7 +13,7 @@ namespace Torravo.AdmDados.Common.Domain
 
         public void IniWriteValue(string section, string key, string value)
         {
-            NativeMethods.WritePrivateProfileString(section, key, value, _path);
+            ProfileFile.WritePrivateProfileString(section, key, value, _path);
         }
 
         public string IniReadValue(string section, string key)
@@ -21,7 +21,7 @@ namespace Torravo.AdmDados.Common.Domain
             // Values longer than 254 characters are truncated. A missing key returns an empty
             // string.
             StringBuilder szValue = new StringBuilder(255);
-            NativeMethods.GetPrivateProfileString(section, key, "", szValue, 255, _path);
+            ProfileFile.GetPrivateProfileString(section, key, "", szValue, 255, _path);
             return szValue.ToString();
         }
     }

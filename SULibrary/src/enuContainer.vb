@@ -1,0 +1,99 @@
+''' <summary>Type of a container field. The framework's callers name the same types under several
+''' spellings (older and newer APIs); each spelling is an alias of one value.</summary>
+Public Enum enuContainerDataType
+    dt_NONE = 0
+    ctnString = 1
+    ctnInteger = 2
+    ctnCurrency = 3
+    ctnDate = 4
+    ctnBoolean = 5
+    ctnYesNo = 6
+    ctnMemo = 7
+    ctnObject = 8
+    dtEnumerado = 9
+    Numeric = 10
+    Array = 11
+    dt_EXCEL = 12
+
+    xString = ctnString
+    dtString = ctnString
+    cftString = ctnString
+    cntSTRING = ctnString
+    enuCNTDataTypeString = ctnString
+    enuContainerDataTypeChar = ctnString
+    enuEContainerTypeVChar = ctnString
+    ftContainerString = ctnString
+    dt_VARCHAR = ctnString
+    [String] = ctnString
+
+    xInteger = ctnInteger
+    dtInteger = ctnInteger
+    dtLong = ctnInteger
+    cntLONG = ctnInteger
+    enuContainerDataTypeInteger = ctnInteger
+    ftContainerInt = ctnInteger
+    dt_INTEGER = ctnInteger
+    dt_BYTE = ctnInteger
+    [Integer] = ctnInteger
+
+    dtCurrency = ctnCurrency
+    cntCURRENCY = ctnCurrency
+    enuCNTDataTypeCurrency = ctnCurrency
+    enuContainerDataTypeCurrency = ctnCurrency
+    dt_DECIMAL = ctnCurrency
+    [Decimal] = ctnCurrency
+
+    dtDate = ctnDate
+    cntDATE = ctnDate
+    enuContainerDataTypeDate = ctnDate
+    dt_DATE = ctnDate
+    [Date] = ctnDate
+
+    Logical = ctnBoolean
+
+    enuCNTDataTypeObject = ctnObject
+    ftContainerObject = ctnObject
+    [Object] = ctnObject
+End Enum
+
+''' <summary>How a container filter compares a field with a value.</summary>
+Public Enum enuContainerComparisonOperator
+    ctnEqual = 0
+    ctnNotEqual = 1
+    ctnGreaterThan = 2
+    ctnGreaterEqual = 3
+    ctnLessThan = 4
+    ctnLessEqual = 5
+    ''' <summary>Contains the value anywhere.</summary>
+    ctnLike = 6
+    ctnStartsLike = 7
+    ctnEndsLike = 8
+    ''' <summary>The value is one of a ";"-separated list.</summary>
+    ctnListHas = 9
+    ctnListHasNot = 10
+
+    cntEQUAL = ctnEqual
+    Equal = ctnEqual
+    NotEqual = ctnNotEqual
+    GreaterThan = ctnGreaterThan
+    GreaterEqualThan = ctnGreaterEqual
+    LessThan = ctnLessThan
+    LessEqualThan = ctnLessEqual
+    Contains = ctnLike
+    ContainsLeft = ctnStartsLike
+    ContainsRight = ctnEndsLike
+    ContainsList = ctnListHas
+    NotContainsList = ctnListHasNot
+End Enum
+
+''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>
+Public Enum enuBrowse
+    Nenhum = 0
+End Enum
+
+''' <summary>How supCreateRecordset opens a recordset.</summary>
+Public Enum TipoRecordset
+    SomenteLeitura = 4
+    dbOpenSnapshot = 4
+    dbOpenDynaset = 2
+End Enum

@@ -1,0 +1,36 @@
+Public Module modSUCRYPTO
+
+    '-----------------------------------------------------------------------------------------------------------------------------------------------------
+    'Descriptografa a senha.
+    'A string criptografada traz cada caractere como um número de 3 dígitos, resultado do XOR do
+    'código do caractere com o XOR de todos os caracteres da chave (em geral o usuário).
+    'Chave ou string vazias, ou string de tamanho que não é múltiplo de 3, dão "".
+    '-----------------------------------------------------------------------------------------------------------------------------------------------------
+    Public Function supDescriptografaXOR(ByVal parStringCrypto As String, ByVal parChaveCrypto As String) As String
+
+        Dim lngSomaChaveCrypto As Long
+        Dim i As Integer, strStringNaoCrypto As String
+
+        If Len(parChaveCrypto) = 0 Or Len(parStringCrypto) = 0 Then
+            Return ""
+        End If
+
+        If Len(parStringCrypto) Mod 3 <> 0 Then
+            Return ""
+        End If
+
+        lngSomaChaveCrypto = Asc(Left(parChaveCrypto, 1))
+        For i = 2 To Len(parChaveCrypto)
+            lngSomaChaveCrypto = lngSomaChaveCrypto Xor Asc(Mid(parChaveCrypto, i, 1))
+        Next
+
+        strStringNaoCrypto = ""
+        For i = 1 To Len(parStringCrypto) Step 3
+            strStringNaoCrypto = strStringNaoCrypto & Chr(lngSomaChaveCrypto Xor CInt(Val(Mid(parStringCrypto, i, 3))))
+        Next
+
+        Return strStringNaoCrypto
+
+    End Function
+
+End Module

@@ -1,0 +1,133 @@
+Imports System.Data.Common
+Imports System.Data.Odbc
+Imports System.IO
+
+''' <summary>The framework's database routines: the program's ODBC database (opened from the
+''' settings in its INI file), statements, single values and transactions.</summary>
+Public Module modSUSQL
+
+    ''' <summary>The program's database.</summary>
+    Public glbDataBaseODBC As VBLibrary.DAODatabase
+    ''' <summary>An outer transaction handed over by a calling program.</summary>
+    Public glbWorkSpaceTransacao As VBLibrary.DAOWorkspace
+    ''' <summary>True while supBeginTrans's transaction is open.</summary>
+    Public glbInTransacao As Boolean
+    ''' <summary>Database platform (2 = SQL Server).</summary>
+    Public glbPlataforma As Integer = 2
+
+    Friend Function BancoOuPadrao(ByVal parBanco As VBLibrary.DAODatabase) As VBLibrary.DAODatabase
+        Dim banco = If(parBanco, glbDataBaseODBC)
+        If banco Is Nothing Then Err.Raise(3420, "modSUSQL", "O banco de dados não está aberto.")
+        Return banco
+    End Function
+
+    Friend Function supLeTabela(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase) As DataTable
+        Dim tabela As New DataTable
+        Using cmd = BancoOuPadrao(parBanco).CreateCommand(parSQL)
+            Using leitor = cmd.ExecuteReader()
+                tabela.Load(leitor)
+            End Using
+        End Using
+        Return tabela
+    End Function
+
+    ''' <summary>Opens the ODBC database named by a section of the INI file: a DSN, or a Driver
+    ''' with Server and Database, with UID and PWD. True when it opened.</summary>
+    Public Function supAbreBancoDadosODBC(ByVal parArquivoINI As String, ByVal parSecao As String, ByRef parBanco As VBLibrary.DAODatabase) As Boolean
+        Dim conexao = supMontaConexaoODBC(parArquivoINI, parSecao)
+        If conexao = "" Then Return False
+        parBanco = New VBLibrary.DAODatabase(New OdbcConnection(conexao))
+        Return True
+    End Function
+
+    ''' <summary>The ODBC connection string from an INI section; "" when the section is empty.</summary>
+    Public Function supMontaConexaoODBC(ByVal parArquivoINI As String, ByVal parSecao As String) As String
+        Dim valores = supLeSecaoINI(parArquivoINI, parSecao)
+        If valores.Count = 0 Then Return ""
+        Dim partes As New List(Of String)
+        For Each chave In New String() {"DSN", "Driver", "Server", "Database", "UID", "PWD"}
+            If valores.ContainsKey(chave) AndAlso valores(chave) <> "" Then
+                partes.Add(chave & "=" & If(chave = "Driver" AndAlso Not valores(chave).StartsWith("{"), "{" & valores(chave) & "}", valores(chave)))
+            End If
+        Next
+        For Each par In valores
+            If Not {"DSN", "DRIVER", "SERVER", "DATABASE", "UID", "PWD"}.Contains(par.Key.ToUpperInvariant()) Then partes.Add(par.Key & "=" & par.Value)
+        Next
+        Return String.Join(";", partes)
+    End Function
+
+    ''' <summary>The key=value pairs of one [section] of an INI file.</summary>
+    Public Function supLeSecaoINI(ByVal parArquivoINI As String, ByVal parSecao As String) As Dictionary(Of String, String)
+        Dim valores As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        If Not File.Exists(parArquivoINI) Then Return valores
+        Dim naSecao = False
+        For Each linha In File.ReadAllLines(parArquivoINI)
+            Dim l = linha.Trim()
+            If l = "" OrElse l.StartsWith(";") Then Continue For
+            If l.StartsWith("[") AndAlso l.EndsWith("]") Then
+                naSecao = String.Equals(l.Substring(1, l.Length - 2).Trim(), parSecao, StringComparison.OrdinalIgnoreCase)
+            ElseIf naSecao AndAlso l.Contains("=") Then
+                Dim p = l.IndexOf("="c)
+                valores(l.Substring(0, p).Trim()) = l.Substring(p + 1).Trim()
+            End If
+        Next
+        Return valores
+    End Function
+
+    ''' <summary>Runs a statement; False (with the error shown) when it fails.</summary>
+    Public Function supExecutaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
+        Try
+            BancoOuPadrao(parBanco).Execute(parSQL, parOpcoes)
+            Return True
+        Catch ex As Exception
+            supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>One value of the query's first row (by field name); the default when there is
+    ''' no row or the value is null.</summary>
+    Public Function supValorSQL(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBanco As VBLibrary.DAODatabase, ByVal parCampo As String, Optional ByVal parPadrao As Object = Nothing) As Object
+        Dim tabela = supLeTabela(parSQL, parBanco)
+        If tabela.Rows.Count = 0 Then Return parPadrao
+        Dim valor = tabela.Rows(0)(parCampo)
+        Return If(IsDBNull(valor), parPadrao, valor)
+    End Function
+
+    Public Function supIsNull(ByVal parValor As Object) As Boolean
+        Return parValor Is Nothing OrElse IsDBNull(parValor)
+    End Function
+
+    ''' <summary>Opens a recordset over a table name or a query; 0 when it opened, else the error number.</summary>
+    Public Function supCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As VBLibrary.DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByRef parRecordset As VBLibrary.DAORecordset) As Integer
+        Try
+            parRecordset = BancoOuPadrao(parBanco).OpenRecordset(parSQL, parTipo, parOpcoes)
+            Return 0
+        Catch ex As Exception
+            Return If(Err.Number <> 0, Err.Number, 3146)
+        End Try
+    End Function
+
+    ''' <summary>Opens the program's transaction, unless one is open already.</summary>
+    Public Sub supBeginTrans()
+        If glbInTransacao Then Exit Sub
+        If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.BeginTrans() Else BancoOuPadrao(Nothing).BeginTrans()
+        glbInTransacao = True
+    End Sub
+
+    Public Sub supCommitTrans()
+        If Not glbInTransacao Then Exit Sub
+        If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.CommitTrans() Else BancoOuPadrao(Nothing).CommitTrans()
+        glbInTransacao = False
+    End Sub
+
+    Public Sub supRollback()
+        If Not glbInTransacao Then Exit Sub
+        Try
+            If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.Rollback() Else BancoOuPadrao(Nothing).Rollback()
+        Finally
+            glbInTransacao = False
+        End Try
+    End Sub
+
+End Module

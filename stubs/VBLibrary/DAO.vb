@@ -1,0 +1,198 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.Data.Common
+
+''' <summary>DAO-style database over an ADO.NET connection (ODBC in the programs).</summary>
+Public Class DAODatabase
+    Private ReadOnly _conexao As DbConnection
+    Private _transacao As DbTransaction
+
+    Public Sub New(ByVal conexao As DbConnection)
+        _conexao = conexao
+        If _conexao.State <> ConnectionState.Open Then _conexao.Open()
+    End Sub
+
+    Public ReadOnly Property Connection As DbConnection
+        Get
+            Return _conexao
+        End Get
+    End Property
+
+    Public ReadOnly Property Connect As String
+        Get
+            Return _conexao.ConnectionString
+        End Get
+    End Property
+
+    Public Property QueryTimeout As Integer = 60
+
+    ''' <summary>Rows touched by the last Execute.</summary>
+    Public Property RecordsAffected As Integer
+
+    Public ReadOnly Property InTransaction As Boolean
+        Get
+            Return _transacao IsNot Nothing
+        End Get
+    End Property
+
+    Public Function CreateCommand(ByVal sql As String) As DbCommand
+        Dim cmd = _conexao.CreateCommand()
+        cmd.CommandText = sql
+        cmd.CommandTimeout = QueryTimeout
+        cmd.Transaction = _transacao
+        Return cmd
+    End Function
+
+    Public Sub Execute(ByVal Query As String, Optional ByVal Options As Integer = 0)
+        Using cmd = CreateCommand(Query)
+            RecordsAffected = cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function OpenRecordset(ByVal Source As String, Optional ByVal Type As Integer = 0, Optional ByVal Options As Integer = 0, Optional ByVal LockEdit As Integer = 0) As DAORecordset
+        Dim sql = Source
+        If Not sql.TrimStart().Contains(" ") Then sql = "SELECT * FROM " & sql
+        Dim tabela As New DataTable
+        Using cmd = CreateCommand(sql)
+            Using leitor = cmd.ExecuteReader()
+                tabela.Load(leitor)
+            End Using
+        End Using
+        Return New DAORecordset(tabela)
+    End Function
+
+    Public Sub BeginTrans()
+        If _transacao Is Nothing Then _transacao = _conexao.BeginTransaction()
+    End Sub
+
+    Public Sub CommitTrans()
+        If _transacao IsNot Nothing Then
+            _transacao.Commit()
+            _transacao.Dispose()
+            _transacao = Nothing
+        End If
+    End Sub
+
+    Public Sub Rollback()
+        If _transacao IsNot Nothing Then
+            _transacao.Rollback()
+            _transacao.Dispose()
+            _transacao = Nothing
+        End If
+    End Sub
+
+    Public Sub Close()
+        Rollback()
+        _conexao.Close()
+    End Sub
+End Class
+
+''' <summary>DAO-style workspace: the transaction of a set of databases.</summary>
+Public Class DAOWorkspace
+    Private ReadOnly _bancos As New List(Of DAODatabase)
+
+    Public Sub New(ParamArray bancos As DAODatabase())
+        _bancos.AddRange(bancos)
+    End Sub
+
+    Public ReadOnly Property Databases As List(Of DAODatabase)
+        Get
+            Return _bancos
+        End Get
+    End Property
+
+    Public Sub BeginTrans()
+        For Each b In _bancos : b.BeginTrans() : Next
+    End Sub
+
+    Public Sub CommitTrans()
+        For Each b In _bancos : b.CommitTrans() : Next
+    End Sub
+
+    Public Sub Rollback()
+        For Each b In _bancos : b.Rollback() : Next
+    End Sub
+End Class
+
+''' <summary>DAO-style snapshot recordset: a cursor over the rows read.</summary>
+Public Class DAORecordset
+    Private ReadOnly _tabela As DataTable
+    Private _posicao As Integer
+
+    Public Sub New(ByVal tabela As DataTable)
+        _tabela = tabela
+        _posicao = 0
+    End Sub
+
+    Public ReadOnly Property Table As DataTable
+        Get
+            Return _tabela
+        End Get
+    End Property
+
+    Public ReadOnly Property EOF As Boolean
+        Get
+            Return _posicao >= _tabela.Rows.Count
+        End Get
+    End Property
+
+    Public ReadOnly Property BOF As Boolean
+        Get
+            Return _posicao < 0 OrElse _tabela.Rows.Count = 0
+        End Get
+    End Property
+
+    Public ReadOnly Property RecordCount As Integer
+        Get
+            Return _tabela.Rows.Count
+        End Get
+    End Property
+
+    Public Sub MoveFirst()
+        _posicao = 0
+    End Sub
+
+    Public Sub MoveNext()
+        If _posicao < _tabela.Rows.Count Then _posicao += 1
+    End Sub
+
+    Public Sub MovePrevious()
+        If _posicao >= 0 Then _posicao -= 1
+    End Sub
+
+    Public Sub MoveLast()
+        _posicao = _tabela.Rows.Count - 1
+    End Sub
+
+    Default Public ReadOnly Property Fields(ByVal Name As String) As DAOField
+        Get
+            If EOF OrElse BOF Then Throw New InvalidOperationException("Nenhum registro corrente.")
+            If Not _tabela.Columns.Contains(Name) Then Throw New ArgumentException("Item não encontrado nesta coleção: " & Name)
+            Return New DAOField(_tabela.Rows(_posicao), _tabela.Columns(Name))
+        End Get
+    End Property
+
+    Public Sub Close()
+    End Sub
+End Class
+
+Public Class DAOField
+    Private ReadOnly _linha As DataRow
+    Private ReadOnly _coluna As DataColumn
+
+    Friend Sub New(ByVal linha As DataRow, ByVal coluna As DataColumn)
+        _linha = linha
+        _coluna = coluna
+    End Sub
+
+    Public ReadOnly Property Name As String
+        Get
+            Return _coluna.ColumnName
+        End Get
+    End Property
+
+    Public ReadOnly Property Value As Object
+        Get
+            Return _linha(_coluna)
+        End Get
+    End Property
+End Class

@@ -1,0 +1,451 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Windows.Forms
+
+''' <summary>Twips helpers: VB6 code places controls in twips; Windows Forms in pixels.</summary>
+Friend Module modTwips
+    Friend Function LeftTw(ByVal c As Control) As Single
+        Return VB6Support.PixelsToTwipsX(c.Left)
+    End Function
+    Friend Function TopTw(ByVal c As Control) As Single
+        Return VB6Support.PixelsToTwipsY(c.Top)
+    End Function
+    Friend Function WidthTw(ByVal c As Control) As Single
+        Return VB6Support.PixelsToTwipsX(c.Width)
+    End Function
+    Friend Function HeightTw(ByVal c As Control) As Single
+        Return VB6Support.PixelsToTwipsY(c.Height)
+    End Function
+End Module
+
+''' <summary>VB6 Label: Caption, transparent back style, positions in twips.</summary>
+Public Class VB6Label
+    Inherits Label
+
+    Private _backStyle As VB6BackStyleConstants = VB6BackStyleConstants.vb6bsOpaque
+    Private _opaqueBackColor As Color = SystemColors.Control
+
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Public Property BackStyle As VB6BackStyleConstants
+        Get
+            Return _backStyle
+        End Get
+        Set(value As VB6BackStyleConstants)
+            _backStyle = value
+            If value = VB6BackStyleConstants.vb6bsTransparent Then
+                If MyBase.BackColor <> Color.Transparent Then _opaqueBackColor = MyBase.BackColor
+                MyBase.BackColor = Color.Transparent
+            Else
+                MyBase.BackColor = _opaqueBackColor
+            End If
+        End Set
+    End Property
+
+    Public Overrides Property BackColor As Color
+        Get
+            Return MyBase.BackColor
+        End Get
+        Set(value As Color)
+            _opaqueBackColor = value
+            If _backStyle <> VB6BackStyleConstants.vb6bsTransparent Then MyBase.BackColor = value
+        End Set
+    End Property
+
+    Public Shadows Property BorderStyle As VB6BorderStyleConstants
+        Get
+            Return If(MyBase.BorderStyle = System.Windows.Forms.BorderStyle.None, VB6BorderStyleConstants.VB6None, VB6BorderStyleConstants.VB6FixedSingle)
+        End Get
+        Set(value As VB6BorderStyleConstants)
+            MyBase.BorderStyle = If(value = VB6BorderStyleConstants.VB6None, System.Windows.Forms.BorderStyle.None, System.Windows.Forms.BorderStyle.FixedSingle)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return LeftTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return TopTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return WidthTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return HeightTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>VB6 CheckBox: Value 0 unchecked, 1 checked, 2 grayed. Setting Value from code
+''' does not raise Click; a user's click toggles Value, then raises Click.</summary>
+Public Class VB6CheckBox
+    Inherits CheckBox
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Value As Integer
+        Get
+            Select Case CheckState
+                Case CheckState.Checked : Return 1
+                Case CheckState.Indeterminate : Return 2
+                Case Else : Return 0
+            End Select
+        End Get
+        Set(value As Integer)
+            Select Case value
+                Case 0 : CheckState = CheckState.Unchecked
+                Case 1 : CheckState = CheckState.Checked
+                Case 2 : CheckState = CheckState.Indeterminate
+                Case Else : Throw New ArgumentException("Valor inválido para a propriedade Value.")
+            End Select
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return LeftTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return TopTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>A frame without border (a plain container); positions in twips.</summary>
+Public Class VB6FrameNoBorder
+    Inherits Panel
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
+    ''' <summary>The frame's caption; a borderless frame does not draw it.</summary>
+    <Browsable(True), EditorBrowsable(EditorBrowsableState.Always), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
+    Public Overrides Property Text As String
+        Get
+            Return MyBase.Text
+        End Get
+        Set(value As String)
+            MyBase.Text = value
+        End Set
+    End Property
+
+    Public Property Appearance As VB6AppearanceConstants = VB6AppearanceConstants.VB6Flat
+
+    Public Sub ZOrder(Optional ByVal Position As Integer = 0)
+        If Position = 0 Then BringToFront() Else SendToBack()
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return LeftTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return TopTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return WidthTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return HeightTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>VB6 Image: a picture that can be clicked; positions in twips.</summary>
+Public Class VB6Image
+    Inherits PictureBox
+
+    Public Property Picture As Image
+        Get
+            Return Image
+        End Get
+        Set(value As Image)
+            Image = value
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return LeftTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return TopTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return WidthTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return HeightTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>Base of the windowless VB6 graphics (Line, Shape): a component that paints on its
+''' Container's surface, in twips.</summary>
+Public MustInherit Class VB6GraphicControl
+    Inherits Component
+    Implements ISupportInitialize
+
+    Private _container As Control
+    Private _visible As Boolean = True
+    Private _initializing As Boolean
+
+    Public Property Name As String
+    Public Property Name6 As String
+    Public Property ParentForm As Control
+    Public Property BorderColor As Color = SystemColors.WindowText
+    Public Property BorderWidth As Integer = 1
+
+    <Browsable(False)>
+    Public Shadows Property Container As Control
+        Get
+            Return _container
+        End Get
+        Set(value As Control)
+            If _container IsNot Nothing Then RemoveHandler _container.Paint, AddressOf PintaContainer
+            _container = value
+            If _container IsNot Nothing Then AddHandler _container.Paint, AddressOf PintaContainer
+            Redesenha()
+        End Set
+    End Property
+
+    Public Property Visible As Boolean
+        Get
+            Return _visible
+        End Get
+        Set(value As Boolean)
+            _visible = value
+            Redesenha()
+        End Set
+    End Property
+
+    Protected Sub Redesenha()
+        If Not _initializing AndAlso _container IsNot Nothing Then _container.Invalidate()
+    End Sub
+
+    Private Sub PintaContainer(ByVal sender As Object, ByVal e As PaintEventArgs)
+        If _visible Then Desenha(e.Graphics)
+    End Sub
+
+    Protected MustOverride Sub Desenha(ByVal g As Graphics)
+
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        _initializing = True
+    End Sub
+
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+        _initializing = False
+        Redesenha()
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso _container IsNot Nothing Then RemoveHandler _container.Paint, AddressOf PintaContainer
+        MyBase.Dispose(disposing)
+    End Sub
+End Class
+
+''' <summary>VB6 Line from (X1, Y1) to (X2, Y2), in twips of its container.</summary>
+Public Class VB6Line
+    Inherits VB6GraphicControl
+
+    Private _x1, _x2, _y1, _y2 As Single
+
+    Public Property X1 As Single
+        Get
+            Return _x1
+        End Get
+        Set(value As Single)
+            _x1 = value : Redesenha()
+        End Set
+    End Property
+    Public Property X2 As Single
+        Get
+            Return _x2
+        End Get
+        Set(value As Single)
+            _x2 = value : Redesenha()
+        End Set
+    End Property
+    Public Property Y1 As Single
+        Get
+            Return _y1
+        End Get
+        Set(value As Single)
+            _y1 = value : Redesenha()
+        End Set
+    End Property
+    Public Property Y2 As Single
+        Get
+            Return _y2
+        End Get
+        Set(value As Single)
+            _y2 = value : Redesenha()
+        End Set
+    End Property
+
+    Protected Overrides Sub Desenha(g As Graphics)
+        Using p As New Pen(BorderColor, BorderWidth)
+            g.DrawLine(p, VB6Support.TwipsToPixelsX(_x1), VB6Support.TwipsToPixelsY(_y1), VB6Support.TwipsToPixelsX(_x2), VB6Support.TwipsToPixelsY(_y2))
+        End Using
+    End Sub
+End Class
+
+''' <summary>VB6 Shape (a rectangle outline, optionally filled), in twips of its container.</summary>
+Public Class VB6Shape
+    Inherits VB6GraphicControl
+
+    Private _left, _top, _width, _height As Single
+
+    Public Property FillColor As Color = Color.Black
+    Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
+    Public Property BackColor As Color = SystemColors.Window
+    Public Property BackStyle As VB6BackStyleConstants = VB6BackStyleConstants.vb6bsTransparent
+
+    Public Property Left As Single
+        Get
+            Return _left
+        End Get
+        Set(value As Single)
+            _left = value : Redesenha()
+        End Set
+    End Property
+    Public Property Top As Single
+        Get
+            Return _top
+        End Get
+        Set(value As Single)
+            _top = value : Redesenha()
+        End Set
+    End Property
+    Public Property Width As Single
+        Get
+            Return _width
+        End Get
+        Set(value As Single)
+            _width = value : Redesenha()
+        End Set
+    End Property
+    Public Property Height As Single
+        Get
+            Return _height
+        End Get
+        Set(value As Single)
+            _height = value : Redesenha()
+        End Set
+    End Property
+
+    Protected Overrides Sub Desenha(g As Graphics)
+        Dim r As New Rectangle(VB6Support.TwipsToPixelsX(_left), VB6Support.TwipsToPixelsY(_top), Math.Max(0, VB6Support.TwipsToPixelsX(_width) - 1), Math.Max(0, VB6Support.TwipsToPixelsY(_height) - 1))
+        If BackStyle = VB6BackStyleConstants.vb6bsOpaque Then
+            Using b As New SolidBrush(BackColor)
+                g.FillRectangle(b, r)
+            End Using
+        End If
+        If FillStyle = VBRUN.FillStyleConstants.vbFSSolid Then
+            Using b As New SolidBrush(FillColor)
+                g.FillRectangle(b, r)
+            End Using
+        End If
+        Using p As New Pen(BorderColor, BorderWidth)
+            g.DrawRectangle(p, r)
+        End Using
+    End Sub
+End Class

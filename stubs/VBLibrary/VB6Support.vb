@@ -1,0 +1,82 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.Drawing
+
+''' <summary>Conversions between VB6's and .NET's notions of dates, colours and units.</summary>
+Public NotInheritable Class VB6Support
+    Private Sub New()
+    End Sub
+
+    Private Shared _dpiX As Single = 0
+    Private Shared _dpiY As Single = 0
+
+    Private Shared Sub LeDpi()
+        If _dpiX = 0 Then
+            Try
+                Using g = Graphics.FromHwnd(IntPtr.Zero)
+                    _dpiX = g.DpiX : _dpiY = g.DpiY
+                End Using
+            Catch
+                _dpiX = 96 : _dpiY = 96
+            End Try
+            If _dpiX <= 0 Then _dpiX = 96
+            If _dpiY <= 0 Then _dpiY = 96
+        End If
+    End Sub
+
+    Public Shared ReadOnly Property TwipsPerPixelX As Single
+        Get
+            LeDpi()
+            Return 1440.0F / _dpiX
+        End Get
+    End Property
+
+    Public Shared ReadOnly Property TwipsPerPixelY As Single
+        Get
+            LeDpi()
+            Return 1440.0F / _dpiY
+        End Get
+    End Property
+
+    Public Shared Function PixelsToTwipsX(ByVal pixels As Double) As Single
+        Return CSng(pixels * TwipsPerPixelX)
+    End Function
+
+    Public Shared Function PixelsToTwipsY(ByVal pixels As Double) As Single
+        Return CSng(pixels * TwipsPerPixelY)
+    End Function
+
+    Public Shared Function TwipsToPixelsX(ByVal twips As Double) As Integer
+        Return CInt(Math.Round(twips / TwipsPerPixelX))
+    End Function
+
+    Public Shared Function TwipsToPixelsY(ByVal twips As Double) As Integer
+        Return CInt(Math.Round(twips / TwipsPerPixelY))
+    End Function
+
+    ''' <summary>VB6 dates are days since 30/12/1899 (OLE automation dates).</summary>
+    Public Shared Function DateToDouble6(ByVal value As Date) As Double
+        Return value.ToOADate()
+    End Function
+
+    Public Shared Function DoubleToDate6(ByVal value As Double) As Date
+        Return Date.FromOADate(value)
+    End Function
+
+    Public Shared Function Weekday6(ByVal value As Date, Optional ByVal FirstDayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday) As Integer
+        Return Microsoft.VisualBasic.DateAndTime.Weekday(value, FirstDayOfWeek)
+    End Function
+
+    ''' <summary>OLE colours are &amp;HBBGGRR; system colours have the top bit set.</summary>
+    Public Shared Function FromOleColor6(ByVal oleColor As Integer) As Color
+        Return ColorTranslator.FromOle(oleColor)
+    End Function
+
+    Public Shared Function ToOleColor6(ByVal value As Color) As Integer
+        Return ColorTranslator.ToOle(value)
+    End Function
+
+    Public Shared Function CloneArray6(Of T)(ByVal source As T(), Optional ByVal deep As Boolean = False) As T()
+        If source Is Nothing Then Return Nothing
+        Return CType(source.Clone(), T())
+    End Function
+End Class

@@ -1,0 +1,377 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Windows.Forms
+
+''' <summary>VB6 UserControl: Initialize/Show/Terminate, Ambient.UserMode, the Extender (the
+''' control as its container sees it, in twips), sizes in twips and text measures in twips.</summary>
+Public Class VB6UserControl
+    Inherits UserControl
+    Implements ISupportInitialize
+
+    Private _shown As Boolean
+    Private _ambient As VB6AmbientProperties
+    Private _extender As VB6Extender
+    Private _initialized As Boolean
+
+    ''' <summary>Raised once, the first time the control becomes visible on a shown parent.</summary>
+    Public Shadows Event Show As EventHandler
+
+    Public Sub New()
+        MyBase.New()
+        _ambient = New VB6AmbientProperties(Me)
+        _extender = New VB6Extender(Me)
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ObjectIsInitializing As Boolean
+
+    ''' <summary>Builds the children (InitializeComponent) and then runs Initialize.</summary>
+    Protected Overridable Sub InitializeComponents()
+    End Sub
+
+    ''' <summary>VB6's UserControl_Initialize.</summary>
+    Protected Overridable Sub UserControl_Initialize_VB6()
+    End Sub
+
+    ''' <summary>VB6's UserControl_Terminate.</summary>
+    Protected Overridable Sub UserControl_Terminate_VB6()
+    End Sub
+
+    Private Sub RunInitialize()
+        If Not _initialized Then
+            _initialized = True
+            UserControl_Initialize_VB6()
+        End If
+    End Sub
+
+    Protected Overrides Sub OnCreateControl()
+        RunInitialize()
+        MyBase.OnCreateControl()
+    End Sub
+
+    Protected Overrides Sub OnParentChanged(e As EventArgs)
+        MyBase.OnParentChanged(e)
+        RunInitialize()
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+        MyBase.OnVisibleChanged(e)
+        If Not _shown AndAlso Visible AndAlso Parent IsNot Nothing AndAlso IsHandleCreated Then
+            _shown = True
+            RaiseEvent Show(Me, EventArgs.Empty)
+        End If
+    End Sub
+
+    Protected Overrides Sub OnHandleCreated(e As EventArgs)
+        MyBase.OnHandleCreated(e)
+        If Not _shown AndAlso Visible AndAlso Parent IsNot Nothing Then
+            _shown = True
+            RaiseEvent Show(Me, EventArgs.Empty)
+        End If
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso _initialized Then
+            _initialized = False
+            UserControl_Terminate_VB6()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property Ambient As VB6AmbientProperties
+        Get
+            Return _ambient
+        End Get
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property Extender As VB6Extender
+        Get
+            Return _extender
+        End Get
+    End Property
+
+    ''' <summary>The container, late-bound as VB6 code reads it.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows ReadOnly Property Parent As Object
+        Get
+            Return MyBase.Parent
+        End Get
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property HeightTwips As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property WidthTwips As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    Public Property AutoRedraw As Boolean
+    Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
+
+    ''' <summary>Height of the text in the control's font, in twips.</summary>
+    Public Function TextHeight(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsY(TextRenderer.MeasureText(If(Str, ""), Font).Height)
+    End Function
+
+    ''' <summary>Width of the text in the control's font, in twips.</summary>
+    Public Function TextWidth(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
+    End Function
+
+    Public Overridable Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Public Overridable Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
+End Class
+
+''' <summary>VB6 Ambient: UserMode is False while a designer hosts the control.</summary>
+Public Class VB6AmbientProperties
+    Private ReadOnly _owner As Control
+
+    Friend Sub New(ByVal owner As Control)
+        _owner = owner
+    End Sub
+
+    Public ReadOnly Property UserMode As Boolean
+        Get
+            Dim c As Control = _owner
+            While c IsNot Nothing
+                If c.Site IsNot Nothing AndAlso c.Site.DesignMode Then Return False
+                c = c.Parent
+            End While
+            Return True
+        End Get
+    End Property
+End Class
+
+''' <summary>VB6 Extender: the control's place in its container, in twips.</summary>
+Public Class VB6Extender
+    Private ReadOnly _owner As Control
+
+    Friend Sub New(ByVal owner As Control)
+        _owner = owner
+    End Sub
+
+    Public Property Left As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(_owner.Left)
+        End Get
+        Set(value As Single)
+            _owner.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    Public Property Top As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(_owner.Top)
+        End Get
+        Set(value As Single)
+            _owner.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    Public Property Width As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(_owner.Width)
+        End Get
+        Set(value As Single)
+            _owner.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    Public Property Height As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(_owner.Height)
+        End Get
+        Set(value As Single)
+            _owner.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    Public Property Visible As Boolean
+        Get
+            Return _owner.Visible
+        End Get
+        Set(value As Boolean)
+            _owner.Visible = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Name As String
+        Get
+            Return _owner.Name
+        End Get
+    End Property
+End Class
+
+''' <summary>VB6 Form: a Windows Forms form with VB6's hWnd and twips sizes.</summary>
+Public Class VB6Form
+    Inherits Form
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
+    ''' <summary>VB6 BorderStyle of a form.</summary>
+    Public Shadows Property BorderStyle As VBRUN.FormBorderStyleConstants
+        Get
+            Select Case FormBorderStyle
+                Case FormBorderStyle.None : Return VBRUN.FormBorderStyleConstants.None
+                Case FormBorderStyle.FixedSingle : Return VBRUN.FormBorderStyleConstants.FixedSingle
+                Case FormBorderStyle.FixedDialog : Return VBRUN.FormBorderStyleConstants.FixedDialog
+                Case FormBorderStyle.FixedToolWindow : Return VBRUN.FormBorderStyleConstants.FixedToolWindow
+                Case FormBorderStyle.SizableToolWindow : Return VBRUN.FormBorderStyleConstants.SizableToolWindow
+                Case Else : Return VBRUN.FormBorderStyleConstants.Sizable
+            End Select
+        End Get
+        Set(value As VBRUN.FormBorderStyleConstants)
+            Select Case value
+                Case VBRUN.FormBorderStyleConstants.None : FormBorderStyle = FormBorderStyle.None
+                Case VBRUN.FormBorderStyleConstants.FixedSingle : FormBorderStyle = FormBorderStyle.FixedSingle
+                Case VBRUN.FormBorderStyleConstants.FixedDialog : FormBorderStyle = FormBorderStyle.FixedDialog
+                Case VBRUN.FormBorderStyleConstants.FixedToolWindow : FormBorderStyle = FormBorderStyle.FixedToolWindow
+                Case VBRUN.FormBorderStyleConstants.SizableToolWindow : FormBorderStyle = FormBorderStyle.SizableToolWindow
+                Case Else : FormBorderStyle = FormBorderStyle.Sizable
+            End Select
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>VB6 control array: element 0 comes from the designer; Load(i) creates element i as
+''' a copy of element 0 in the same container (hidden, as VB6 does).</summary>
+Public Class VB6ControlArray(Of T As Control)
+    Implements IEnumerable(Of T)
+
+    Private ReadOnly _items As New SortedDictionary(Of Integer, T)
+
+    Public Sub New(ByVal controls As T())
+        For i = 0 To controls.Length - 1
+            If controls(i) IsNot Nothing Then _items(i) = controls(i)
+        Next
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As T
+        Get
+            Dim c As T = Nothing
+            If Not _items.TryGetValue(Index, c) Then Throw New IndexOutOfRangeException("Control array element '" & Index & "' doesn't exist")
+            Return c
+        End Get
+    End Property
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return _items.Count
+        End Get
+    End Property
+
+    Public Function UBound() As Integer
+        Return If(_items.Count = 0, -1, _items.Keys.Max())
+    End Function
+
+    Public Function LBound() As Integer
+        Return If(_items.Count = 0, 0, _items.Keys.Min())
+    End Function
+
+    Public Function Exists(ByVal Index As Integer) As Boolean
+        Return _items.ContainsKey(Index)
+    End Function
+
+    Public Sub Load(ByVal Index As Integer)
+        If _items.ContainsKey(Index) Then Throw New InvalidOperationException("Object already loaded")
+        Dim modelo As T = _items(_items.Keys.Min())
+        Dim novo As T = CType(Activator.CreateInstance(modelo.GetType()), T)
+        novo.Name = modelo.Name.Split("_"c)(0) & "_" & Index.ToString("000")
+        novo.Size = modelo.Size
+        novo.Location = modelo.Location
+        novo.Font = modelo.Font
+        novo.BackColor = modelo.BackColor
+        novo.ForeColor = modelo.ForeColor
+        novo.Visible = False
+        If modelo.Parent IsNot Nothing Then modelo.Parent.Controls.Add(novo)
+        _items(Index) = novo
+    End Sub
+
+    Public Sub Unload(ByVal Index As Integer)
+        Dim c As T = Nothing
+        If _items.TryGetValue(Index, c) Then
+            _items.Remove(Index)
+            If c.Parent IsNot Nothing Then c.Parent.Controls.Remove(c)
+            c.Dispose()
+        End If
+    End Sub
+
+    Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+        Return _items.Values.GetEnumerator()
+    End Function
+
+    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return GetEnumerator()
+    End Function
+End Class

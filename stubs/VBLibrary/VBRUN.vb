@@ -1,0 +1,123 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+
+''' <summary>Back style of a label: transparent lets the container show through.</summary>
+Public Enum VB6BackStyleConstants
+    vb6bsTransparent = 0
+    vb6bsOpaque = 1
+    VB6Transparent = 0
+    VB6Opaque = 1
+End Enum
+
+Public Enum VB6BorderStyleConstants
+    VB6None = 0
+    VB6FixedSingle = 1
+    vbBSNone = 0
+End Enum
+
+Public Enum VB6AppearanceConstants
+    VB6Flat = 0
+    VB63D = 1
+End Enum
+
+Namespace VBRUN
+
+    Public Enum ButtonConstants
+        vbButtonStandard = 0
+        vbButtonGraphical = 1
+    End Enum
+
+    Public Enum FillStyleConstants
+        vbFSSolid = 0
+        vbFSTransparent = 1
+    End Enum
+
+    Public Enum ComboBoxConstants
+        vbComboDropdown = 0
+        vbComboSimple = 1
+        vbComboDropdownList = 2
+    End Enum
+
+    Public Enum AlignConstants
+        vbAlignNone = 0
+        vbAlignTop = 1
+        vbAlignBottom = 2
+        vbAlignLeft = 3
+        vbAlignRight = 4
+    End Enum
+
+    Public Enum DrawModeConstants
+        VbXorPen = 7
+        VbCopyPen = 13
+    End Enum
+
+    Public Enum FormBorderStyleConstants
+        None = 0
+        FixedSingle = 1
+        Sizable = 2
+        FixedDialog = 3
+        FixedToolWindow = 4
+        SizableToolWindow = 5
+    End Enum
+
+    ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
+    Public Enum GraphicsOptions
+        None = 0
+        Box = 1
+        BoxFilled = 2
+    End Enum
+
+    Public Enum MousePointerConstants
+        vbDefault = 0
+        vbHourglass = 11
+    End Enum
+
+    Public Enum ScaleModeConstants
+        VbUser = 0
+        vbTwips = 1
+        vbPixels = 3
+    End Enum
+
+    ''' <summary>Key codes: the Windows virtual-key codes.</summary>
+    Public Enum KeyCodeConstants
+        vbKeyBack = 8
+        vbKeyTab = 9
+        vbKeyReturn = 13
+        vbKeyShift = 16
+        vbKeyControl = 17
+        vbKeyEscape = 27
+        vbKeySpace = 32
+        vbKeyPageUp = 33
+        vbKeyPageDown = 34
+        vbKeyEnd = 35
+        vbKeyHome = 36
+        vbKeyLeft = 37
+        vbKeyUp = 38
+        vbKeyRight = 39
+        vbKeyDown = 40
+        vbKeyDelete = 46
+        vbKeyA = 65
+        vbKeyC = 67
+        vbKeyE = 69
+        vbKeyN = 78
+        vbKeyO = 79
+        vbKeyR = 82
+        vbKeyT = 84
+        vbKeyF1 = 112
+        vbKeyF2 = 113
+        vbKeyF3 = 114
+    End Enum
+
+    ''' <summary>Shift-state bits of VB6 key and mouse events.</summary>
+    Public Enum ShiftConstants
+        vbShiftMask = 1
+        vbCtrlMask = 2
+        vbAltMask = 4
+    End Enum
+
+    Public Enum MouseButtonConstants
+        vbLeftButton = 1
+        vbRightButton = 2
+        vbMiddleButton = 4
+    End Enum
+
+End Namespace
