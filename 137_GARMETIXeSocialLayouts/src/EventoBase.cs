@@ -18,9 +18,9 @@ namespace GARMETIX.eSocial.Layouts
             {
                 // Checked by type name before the digit parse, since this name holds no event
                 // number for the regex to find.
-                if (this.GetType().Name.ToUpper() == typeof(Layouts.ver02_05_00.SRemoverEmpregador.SRemoverEmpregador).Name.ToUpper())
+                if (this.GetType().Name.ToUpper() == typeof(ver02_05_00.SRemoverEmpregador.SRemoverEmpregador).Name.ToUpper())
                     return EnumEvento.SRemoverEmpregador;
-                if (this.GetType().Name.ToUpper() == typeof(Layouts.v_S_01_00_00.SRemoverEmpregador.SRemoverEmpregador).Name.ToUpper())
+                if (this.GetType().Name.ToUpper() == typeof(v_S_01_00_00.SRemoverEmpregador.SRemoverEmpregador).Name.ToUpper())
                     return EnumEvento.SRemoverEmpregador;
                 // Takes the first run of digits in the upper-cased type name, so
                 // "S1000_ver_S_01_00_00" yields "1000" and must map to enum value 1000.

@@ -50,10 +50,10 @@ namespace GARMETIX.eSocial.Layouts.ver02_05_00.S3000
         string Id { get; set; }
 
         /// <summary>
-        /// The employer is named through the partial path Layouts.Comuns, which resolves from
+        /// The employer is named through the partial path Comuns, which resolves from
         /// within the enclosing namespace.
         /// </summary>
-        Layouts.Comuns.TEmpregador ideEmpregador { get; set; }
+        Comuns.TEmpregador ideEmpregador { get; set; }
 
         /// <summary>
         /// This uses its own header type instead of TIdeEveTrab: emission process, environment and
