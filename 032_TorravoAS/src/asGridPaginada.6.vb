@@ -517,7 +517,7 @@ Partial Public Class asGridPaginada
    objColuna = glfColunas.ColunaPeloNome(glfColunasOrdenadas.Field(shtContador).Name)
 
    ' Seta o alinhamento da coluna
-   If objColuna.Alinhamento <> enuAlinhamentoGridPaginada.Padrao Then
+   If objColuna.Alinhamento <> enuAlinhamentoGridPaginada.Nenhum Then
     Select Case objColuna.Alinhamento
      Case enuAlinhamentoGridPaginada.Direita
       trgDados.ColumnHeaderAlign(shtContador) = SUGridAlignment.sugAlignRight

@@ -242,7 +242,7 @@ Public Class clsContainer
     ''' <summary>Reads a query into the container: the fields come from the query's columns
     ''' where the container has none; rows replace those held unless parAcrescentar. The database
     ''' defaults to the program's (glbDataBaseODBC).</summary>
-    Public Function LoadFromSQL(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parAcrescentar As Boolean = False) As Boolean
+    Public Function LoadFromSQL(ByVal parSQL As String, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parAcrescentar As Boolean = False) As Boolean
         Dim tabela = modSUSQL.supLeTabela(parSQL, parBanco)
         If _tabela.Columns.Count = 0 Then CriaCampos(tabela)
         If Not parAcrescentar Then DeleteAll()
@@ -257,7 +257,7 @@ Public Class clsContainer
     End Function
 
     ''' <summary>Takes only the query's columns as fields (no rows).</summary>
-    Public Function LoadFieldsFromSQL(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, Optional ByVal parOpcoes As Integer = 0) As Boolean
+    Public Function LoadFieldsFromSQL(ByVal parSQL As String, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing, Optional ByVal parOpcoes As Integer = 0) As Boolean
         Dim tabela = modSUSQL.supLeTabela(parSQL, parBanco)
         CriaCampos(tabela)
         Return True
@@ -432,6 +432,26 @@ Public Class clsContainerField
         Set(value As Boolean)
             Me.Value = value
         End Set
+    End Property
+
+    ''' <summary>The value as a SQL text literal ('...' with the quotes doubled).</summary>
+    Public ReadOnly Property SQLString As String
+        Get
+            Return "'" & AsString.Replace("'", "''") & "'"
+        End Get
+    End Property
+
+    Public ReadOnly Property SQLInteger As String
+        Get
+            Return AsInteger.ToString(Globalization.CultureInfo.InvariantCulture)
+        End Get
+    End Property
+
+    ''' <summary>The value as a SQL number (point as decimal separator).</summary>
+    Public ReadOnly Property SQLCurrency As String
+        Get
+            Return AsCurrency.ToString(Globalization.CultureInfo.InvariantCulture)
+        End Get
     End Property
 
     Public Overrides Function ToString() As String

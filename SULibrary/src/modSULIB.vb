@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>The framework's general routines and the program-wide state they share.</summary>
-Public Module modSULIB
+Partial Public Module modSULIB
 
     ''' <summary>Code of the user signed in.</summary>
     Public glbCdUsuario As Integer
@@ -84,6 +84,14 @@ Public Module modSULIB
     Public Sub supVoltaCampo(ByVal parCampo As Object)
         Dim c = TryCast(parCampo, Control)
         If c IsNot Nothing AndAlso c.CanFocus Then c.Focus()
+    End Sub
+
+    ''' <summary>Puts the value chosen in a look-up (glbItemSelect) in the grid's current cell
+    ''' and clears it.</summary>
+    Public Sub supTGItemSelect(ByVal parGrid As Object)
+        If glbItemSelect = "" Then Exit Sub
+        parGrid.Text = glbItemSelect
+        glbItemSelect = ""
     End Sub
 
     ''' <summary>Version of the database: the highest nrVersao in the Versao table.</summary>

@@ -16,6 +16,13 @@ Public Class VB6UserControl
 
     ''' <summary>Raised once, the first time the control becomes visible on a shown parent.</summary>
     Public Shadows Event Show As EventHandler
+    ' VB6's Resize: raised, without arguments, whenever the size changes.
+    Public Shadows Event Resize()
+
+    Protected Overrides Sub OnResize(e As EventArgs)
+        MyBase.OnResize(e)
+        RaiseEvent Resize()
+    End Sub
 
     Public Sub New()
         MyBase.New()
@@ -130,6 +137,50 @@ Public Class VB6UserControl
 
     Public Property AutoRedraw As Boolean
     Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
+
+    Private _toolTip1 As ToolTip
+
+    ''' <summary>The tooltip that shows the children's VB6 ToolTipText.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ToolTip1 As ToolTip
+        Get
+            If _toolTip1 Is Nothing Then _toolTip1 = New ToolTip()
+            Return _toolTip1
+        End Get
+    End Property
+
+    ''' <summary>With KeyPreview the control sees the keys (KeyDown) before the child that has the focus.</summary>
+    Public Property KeyPreview As Boolean
+
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        Const WM_KEYDOWN As Integer = &H100
+        If KeyPreview AndAlso msg.Msg = WM_KEYDOWN AndAlso ContainsFocus AndAlso Not Focused Then
+            Dim e As New KeyEventArgs(keyData)
+            OnKeyDown(e)
+            If e.Handled Then Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>VB6 MousePointer (vbHourglass shows the wait cursor).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property MousePointer As Integer
+        Get
+            Return If(Cursor Is Cursors.WaitCursor, VBRUN.MousePointerConstants.vbHourglass, VBRUN.MousePointerConstants.vbDefault)
+        End Get
+        Set(value As Integer)
+            Cursor = If(value = VBRUN.MousePointerConstants.vbHourglass, Cursors.WaitCursor, Cursors.Default)
+        End Set
+    End Property
+
+    ''' <summary>Raised by PropertyChanged: a persisted property of the control changed.</summary>
+    Public Event PropertyValueChanged(ByVal PropertyName As String)
+
+    ''' <summary>VB6 PropertyChanged: tells the host that a property changed (and repaints).</summary>
+    Public Sub PropertyChanged(Optional ByVal PropertyName As String = "")
+        RaiseEvent PropertyValueChanged(PropertyName)
+        Invalidate()
+    End Sub
 
     ''' <summary>Height of the text in the control's font, in twips.</summary>
     Public Function TextHeight(ByVal Str As String) As Single

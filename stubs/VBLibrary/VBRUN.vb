@@ -17,6 +17,8 @@ End Enum
 Public Enum VB6AppearanceConstants
     VB6Flat = 0
     VB63D = 1
+    vb2D = 0
+    vb3D = 1
 End Enum
 
 Namespace VBRUN

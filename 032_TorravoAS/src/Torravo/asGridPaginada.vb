@@ -39,8 +39,6 @@ Namespace [AS]
 	Private Const CONST_TWIPS_POR_PIXEL As Short = 15
 	
 	' Objetos
-	Private glfDados As SULibrary.clsContainer ' Coleção de dados do GRID
-	Private glfDadosFiltrados As SULibrary.clsContainer ' Coleção de dados do GRID filtrados
 	Private glfDadosAtuais As SULibrary.clsContainer ' Coleção de dados do GRID atuais
 	Private glfColunasOrdenadas As SULibrary.clsContainer ' Objeto contendo as informações das ordernações atuais
 	
@@ -80,7 +78,6 @@ Namespace [AS]
 	Private glfColunas As clsAS_Colunas
 	
 	' Objetos de objeto
-	Public ofbCadastraNovo As VBLibrary.VB6ControlArray(Of SUControls.SUFocusButton)
 	
 	Private glfAvancandoPagina As Boolean ' Indica se está sendo usado o método AvancaPágina
 	Private glfIntervaloPaginacao As Short ' Indica as intervalo de troca de página do NAVEGADOR
@@ -116,7 +113,6 @@ Namespace [AS]
 	'------------------------------
 	' Controles
 	'------------------------------
-	Private components As System.ComponentModel.IContainer
 	Friend WithEvents imlEstilo1 As SUControls.SUImageList
 	Friend WithEvents imlEstilo2 As SUControls.SUImageList
 	Friend WithEvents imlImagensColuna As SUControls.SUImageList
@@ -157,41 +153,6 @@ Namespace [AS]
 	Private trgDados_L01 As SUControls.SUGridLayout
 	Private trgDados_L01C01 As SUControls.SUGridColumn
 	Private trgDados_L01C02 As SUControls.SUGridColumn
-	Friend WithEvents fraNavegacao As SUControls.SUFrameNoBorder
-	Friend WithEvents fraBotoes As SUControls.SUFrameNoBorder
-	Friend WithEvents mskPagina As SUControls.SUMask
-	Friend WithEvents ofbPrimeiro As SUControls.SUFocusButton
-	Friend WithEvents ofbAnterior As SUControls.SUFocusButton
-	Friend WithEvents ofbProximo As SUControls.SUFocusButton
-	Friend WithEvents ofbUltimo As SUControls.SUFocusButton
-	Friend WithEvents lblNumeroPaginas As SUControls.SULabel
-	Friend WithEvents lblDe As SUControls.SULabel
-	Friend WithEvents fraTotalItens As SUControls.SUFrameNoBorder
-	Friend WithEvents lblValorTotal As SUControls.SULabel
-	Friend WithEvents lblTotal As SUControls.SULabel
-	Friend WithEvents shaNavegacao As SUControls.SUShape
-	Friend WithEvents lblTotalRegistros As SUControls.SULabel
-	Friend WithEvents fraFiltro As SUControls.SUFrameNoBorder
-	Friend WithEvents picTipoCampo As SUControls.SUPictureBox
-	Friend WithEvents cboOperador As SUControls.SUComboBox
-	Friend WithEvents cboCampos As SUControls.SUComboBox
-	Friend WithEvents ofbLimpaFiltro As SUControls.SUFocusButton
-	Friend WithEvents mskFiltro As SUControls.SUMask
-	Friend WithEvents ofbOcultaFiltro As SUControls.SUFocusButton
-	Friend WithEvents fraBotoesPersonalizados As SUControls.SUFrameNoBorder
-	Friend WithEvents ofbConsultaEstendida As SUControls.SUFocusButton
-	Friend WithEvents ofbCadastraNovo_000 As SUControls.SUFocusButton
-	Friend WithEvents linSeparadorFiltro As SUControls.SULine
-	Friend WithEvents shaPrincipal As SUControls.SUShape
-	Friend WithEvents imlEstilo6_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlEstilo5_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlPrincipal_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlEstilo4_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlEstilo3_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlImagensColuna_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlEstilo2_Control As System.Windows.Forms.ImageList
-	Friend WithEvents imlEstilo1_Control As System.Windows.Forms.ImageList
-	Friend WithEvents pbMensagem As SUControls.SUProgressBar
 End Class
 
 End Namespace

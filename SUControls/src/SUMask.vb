@@ -1,0 +1,281 @@
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Globalization
+Imports System.Windows.Forms
+Imports VBLibrary
+
+''' <summary>What an SUMask accepts.</summary>
+Public Enum SUMaskDataType
+    uscAlphanumeric = 0
+    uscNumeric = 1
+    uscDate = 2
+    suString = uscAlphanumeric
+    Numeric = uscNumeric
+End Enum
+
+''' <summary>Settings that masks consult; a program may replace them (SUMask.Settings).</summary>
+Public Class SUMaskSettings
+    ''' <summary>The date a partly typed date is completed from (day only: its month and year;
+    ''' day and month: its year). Today by default.</summary>
+    Public Overridable Function AutoCompleteDate() As Date
+        Return Today
+    End Function
+End Class
+
+Public Interface ISUMask
+    Property Text As String
+    Property Mask As String
+    Property DataType As SUMaskDataType
+End Interface
+
+''' <summary>
+''' A text box that masks what is typed: a Mask of placeholders (# 9 0 digit, A a letter or
+''' digit, ? letter, &amp; C any character; anything else is a literal put in by itself), or
+''' a numeric (digits, one decimal comma, leading minus) or date (dd/mm/yyyy, completed on
+''' leaving from SUMask.Settings) data type. KeyDown is raised VB6-style before the key acts.
+''' </summary>
+Public Class SUMask
+    Inherits UserControl
+    Implements ISUMask
+
+    Private WithEvents _caixa As TextBox
+    Private _mask As String = ""
+    Private _dataType As SUMaskDataType = SUMaskDataType.uscAlphanumeric
+
+    Public Shared Property Settings As SUMaskSettings = New SUMaskSettings()
+
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event KeyPress(ByRef KeyAscii As Short)
+    Public Shadows Event Change As EventHandler
+
+    Public Sub New()
+        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = BorderStyle.Fixed3D}
+        Controls.Add(_caixa)
+        Height = _caixa.PreferredHeight
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property TextBox As TextBox
+        Get
+            Return _caixa
+        End Get
+    End Property
+
+    <Browsable(True), EditorBrowsable(EditorBrowsableState.Always), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
+    Public Overrides Property Text As String Implements ISUMask.Text
+        Get
+            Return _caixa.Text
+        End Get
+        Set(value As String)
+            _caixa.Text = If(value, "")
+        End Set
+    End Property
+
+    Public Property Mask As String Implements ISUMask.Mask
+        Get
+            Return _mask
+        End Get
+        Set(value As String)
+            _mask = If(value, "")
+            If _mask <> "" AndAlso _dataType = SUMaskDataType.uscAlphanumeric Then _caixa.MaxLength = _mask.Length
+        End Set
+    End Property
+
+    Public Property DataType As SUMaskDataType Implements ISUMask.DataType
+        Get
+            Return _dataType
+        End Get
+        Set(value As SUMaskDataType)
+            _dataType = value
+            If value = SUMaskDataType.uscDate Then _caixa.MaxLength = 10
+            _caixa.TextAlign = If(value = SUMaskDataType.uscNumeric, HorizontalAlignment.Right, HorizontalAlignment.Left)
+        End Set
+    End Property
+
+    Public Property ConsiderNullAsZero As Boolean
+    Public Property KeyPreview As Boolean
+    Public Property Align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignNone
+
+    Public Property MaxLength As Integer
+        Get
+            Return _caixa.MaxLength
+        End Get
+        Set(value As Integer)
+            _caixa.MaxLength = value
+        End Set
+    End Property
+
+    Public Property MultiLine As Boolean
+        Get
+            Return _caixa.Multiline
+        End Get
+        Set(value As Boolean)
+            _caixa.Multiline = value
+            If value Then _caixa.ScrollBars = ScrollBars.Vertical
+        End Set
+    End Property
+
+    Public Property Locked6 As Boolean
+        Get
+            Return _caixa.ReadOnly
+        End Get
+        Set(value As Boolean)
+            _caixa.ReadOnly = value
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return _caixa.Handle.ToInt32()
+        End Get
+    End Property
+
+    Public Sub Clear()
+        _caixa.Clear()
+    End Sub
+
+    Protected Overrides Sub OnGotFocus(e As EventArgs)
+        MyBase.OnGotFocus(e)
+        _caixa.Focus()
+    End Sub
+
+    Private Sub _caixa_KeyDown(sender As Object, e As KeyEventArgs) Handles _caixa.KeyDown
+        Dim codigo As Short = CShort(e.KeyCode)
+        Dim shift As Short = SUCommandButton.Shift6()
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+    End Sub
+
+    Private Sub _caixa_TextChanged(sender As Object, e As EventArgs) Handles _caixa.TextChanged
+        OnTextChanged(e)
+        RaiseEvent Change(Me, EventArgs.Empty)
+    End Sub
+
+    Private Sub _caixa_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _caixa.KeyPress
+        Dim ascii As Short = CShort(AscW(e.KeyChar))
+        RaiseEvent KeyPress(ascii)
+        If ascii = 0 Then e.Handled = True : Exit Sub
+        If Char.IsControl(e.KeyChar) OrElse _caixa.ReadOnly Then Exit Sub
+        e.Handled = Not AceitaCaractere(e.KeyChar)
+    End Sub
+
+    ''' <summary>Puts a typed character in, with the mask's literals before it; False when the
+    ''' mask refuses it (the text is left as it was).</summary>
+    Private Function AceitaCaractere(ByVal c As Char) As Boolean
+        Select Case _dataType
+            Case SUMaskDataType.uscNumeric
+                If Char.IsDigit(c) Then Return True
+                If (c = ","c OrElse c = "."c) AndAlso Not _caixa.Text.Contains(",") Then
+                    InsereTexto(",")
+                    Return False
+                End If
+                Return c = "-"c AndAlso _caixa.SelectionStart = 0 AndAlso Not _caixa.Text.Contains("-")
+            Case SUMaskDataType.uscDate
+                If Not Char.IsDigit(c) Then Return False
+                Dim semBarras = _caixa.Text.Replace("/", "")
+                If semBarras.Length >= 8 AndAlso _caixa.SelectionLength = 0 Then Return False
+                If _caixa.SelectionStart = _caixa.TextLength AndAlso (_caixa.TextLength = 2 OrElse _caixa.TextLength = 5) Then _caixa.AppendText("/")
+                Return True
+            Case Else
+                If _mask = "" Then Return True
+                Dim pos = _caixa.SelectionStart
+                While pos < _mask.Length AndAlso Not EhMarcador(_mask(pos))
+                    If _caixa.SelectionStart = _caixa.TextLength Then _caixa.AppendText(_mask(pos).ToString()) Else Exit While
+                    pos += 1
+                End While
+                If pos >= _mask.Length Then Return False
+                Return CaracterePermitido(_mask(pos), c)
+        End Select
+    End Function
+
+    Private Sub InsereTexto(ByVal s As String)
+        Dim pos = _caixa.SelectionStart
+        _caixa.Text = _caixa.Text.Remove(pos, _caixa.SelectionLength).Insert(pos, s)
+        _caixa.SelectionStart = pos + s.Length
+    End Sub
+
+    Private Shared Function EhMarcador(ByVal m As Char) As Boolean
+        Return "#90Aa?&C".IndexOf(m) >= 0
+    End Function
+
+    Private Shared Function CaracterePermitido(ByVal m As Char, ByVal c As Char) As Boolean
+        Select Case m
+            Case "#"c, "9"c, "0"c : Return Char.IsDigit(c)
+            Case "A"c, "a"c : Return Char.IsLetterOrDigit(c)
+            Case "?"c : Return Char.IsLetter(c)
+            Case Else : Return True
+        End Select
+    End Function
+
+    ''' <summary>On leaving, a date is completed (day, or day and month) and a numeric value
+    ''' is written with the mask.</summary>
+    Protected Overrides Sub OnLeave(e As EventArgs)
+        Completa()
+        MyBase.OnLeave(e)
+    End Sub
+
+    Private Sub Completa()
+        Dim t = _caixa.Text.Trim()
+        Select Case _dataType
+            Case SUMaskDataType.uscDate
+                If t = "" Then Exit Sub
+                Dim partes = t.Split(New Char() {"/"c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim baseData = Settings.AutoCompleteDate()
+                Dim dia, mes, ano As Integer
+                If Not Integer.TryParse(partes(0), dia) Then Exit Sub
+                mes = If(partes.Length > 1, CInt(Val(partes(1))), baseData.Month)
+                ano = If(partes.Length > 2, CInt(Val(partes(2))), baseData.Year)
+                If ano < 100 Then ano += If(ano < 50, 2000, 1900)
+                If mes >= 1 AndAlso mes <= 12 AndAlso dia >= 1 AndAlso dia <= Date.DaysInMonth(ano, mes) Then
+                    _caixa.Text = New Date(ano, mes, dia).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                End If
+            Case SUMaskDataType.uscNumeric
+                If t = "" Then
+                    If ConsiderNullAsZero Then _caixa.Text = If(_mask <> "", VB6Methods.Format6(0D, _mask), "0")
+                ElseIf _mask <> "" AndAlso IsNumeric(t) Then
+                    _caixa.Text = VB6Methods.Format6(CDec(t), _mask)
+                End If
+        End Select
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class

@@ -1,0 +1,128 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.Drawing
+
+''' <summary>VB6's global key-code constants.</summary>
+Public Module VB6Constants
+    Public Const vbKeyBack As Short = 8
+    Public Const vbKeyTab As Short = 9
+    Public Const vbKeyReturn As Short = 13
+    Public Const vbKeyEscape As Short = 27
+    Public Const vbKeyPageUp As Short = 33
+    Public Const vbKeyPageDown As Short = 34
+    Public Const vbKeyEnd As Short = 35
+    Public Const vbKeyHome As Short = 36
+    Public Const vbKeyLeft As Short = 37
+    Public Const vbKeyUp As Short = 38
+    Public Const vbKeyRight As Short = 39
+    Public Const vbKeyDown As Short = 40
+    Public Const vbKeyDelete As Short = 46
+    Public Const vbShiftMask As Short = 1
+    Public Const vbCtrlMask As Short = 2
+    Public Const vbAltMask As Short = 4
+End Module
+
+''' <summary>VBA's functions under their VB6 names.</summary>
+Public NotInheritable Class VBA
+    Private Sub New()
+    End Sub
+
+    Public Shared Function Format6(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
+        Return VB6Methods.Format6(Expression, Style, FirstDayOfWeek, FirstWeekOfYear)
+    End Function
+
+    Public Shared Function Len6(ByVal Expression As Object) As Integer
+        Return VB6Methods.Len6(Expression)
+    End Function
+
+    ''' <summary>VB6 CDate: text as a date in the current culture (dd/mm/yyyy here).</summary>
+    Public Shared Function CDate6(ByVal Expression As Object) As Date
+        Return CDate(Expression)
+    End Function
+End Class
+
+Public NotInheritable Class VB6VariantMethods
+    Private Sub New()
+    End Sub
+
+    ''' <summary>VB6 IsEmpty: an uninitialised value (Nothing here).</summary>
+    Public Shared Function IsEmpty6(ByVal Expression As Object) As Boolean
+        Return Expression Is Nothing
+    End Function
+End Class
+
+''' <summary>An image of a VB6 ImageList.</summary>
+Public Class VB6ListImage
+    Public Sub New(ByVal picture As Image, Optional ByVal key As String = "", Optional ByVal index As Integer = 0)
+        Me.Picture = picture
+        Me.Key = key
+        Me.Index = index
+    End Sub
+
+    Public Property Picture As Image
+    Public Property Key As String
+    Public Property Index As Integer
+
+    ''' <summary>The image as an icon-sized picture (16x16 unless it is smaller).</summary>
+    Public Function ExtractIcon() As Image
+        If Picture Is Nothing Then Return Nothing
+        Dim larg = Math.Min(16, Picture.Width), alt = Math.Min(16, Picture.Height)
+        Return New Bitmap(Picture, larg, alt)
+    End Function
+End Class
+
+Namespace Events.Enums
+    ''' <summary>Result of StrComp.</summary>
+    Public Enum CompareResult
+        Less = -1
+        Equal = 0
+        Greater = 1
+        LessThan = Less
+        GreaterThan = Greater
+    End Enum
+
+    ''' <summary>VB6 key codes, by their VB6 names.</summary>
+    Public Enum Keys
+        vbKeyBack = 8
+        vbKeyTab = 9
+        vbKeyReturn = 13
+        vbKeyEscape = 27
+        vbKeyPageUp = 33
+        vbKeyPageDown = 34
+        vbKeyEnd = 35
+        vbKeyHome = 36
+        vbKeyLeft = 37
+        vbKeyUp = 38
+        vbKeyRight = 39
+        vbKeyDown = 40
+        vbKeyDelete = 46
+        vbKeyA = 65
+        vbKeyC = 67
+        vbKeyE = 69
+        vbKeyG = 71
+        vbKeyN = 78
+        vbKeyO = 79
+        vbKeyR = 82
+        vbKeyT = 84
+    End Enum
+
+    Public NotInheritable Class Constants
+        Private Sub New()
+        End Sub
+
+        Public Enum Keys
+            vbKeyBack = 8
+            vbKeyTab = 9
+            vbKeyReturn = 13
+            vbKeyEscape = 27
+            vbKeyPageUp = 33
+            vbKeyPageDown = 34
+            vbKeyEnd = 35
+            vbKeyHome = 36
+            vbKeyLeft = 37
+            vbKeyUp = 38
+            vbKeyRight = 39
+            vbKeyDown = 40
+            vbKeyDelete = 46
+        End Enum
+    End Class
+End Namespace
