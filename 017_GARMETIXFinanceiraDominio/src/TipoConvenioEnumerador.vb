@@ -19,4 +19,7 @@ Public Enum TipoConvenioEnumerador
 
     ConvenioConcessao = 15
     ConvenioRecebido = 16
+
+    ' The type not chosen yet: the default of an unfilled field.
+    Selecione = 0
 End Enum

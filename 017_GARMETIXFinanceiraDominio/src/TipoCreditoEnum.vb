@@ -37,4 +37,34 @@ Public Enum TipoCreditoEnum
     EstornoDotacaoProvisoria = 14
     <Description("20 - Estorno Redução Crédito")>
     EstornoReducaoCredito = 20
+    ''' <summary>
+    ''' Orcamentaria is the supplementary credit of the budget dotação, so it shares 1 with
+    ''' Suplementar. Codes 21 to 31 follow on from 20.
+    ''' </summary>
+    <Description("1 - Suplementar")>
+    Orcamentaria = Suplementar
+    <Description("21 - Remanejamento - Redistribuição Interna")>
+    Remanejamento_Redistribuicao_Interno = 21
+    <Description("22 - Remanejamento - Redistribuição Externa")>
+    Remanejamento_Redistribuicao_Externo = 22
+    <Description("23 - Remanejamento - Redistribuição Não Compensada na Esfera")>
+    Remanejamento_Redistribuicao_Nao_Compensado_Esfera = 23
+    <Description("24 - Remanejamento - Fontes de Recursos")>
+    Remanejamento_FontesRecursos = 24
+    <Description("25 - Remanejamento - Cancelamento de Investimentos (Calamidade)")>
+    Remanejamento_Cancelamento_Investimentos_Calamidade = 25
+    <Description("26 - Suplementação por Superávit")>
+    Suplementacao_por_Superavit = 26
+    <Description("27 - Suplementação por Excesso de Arrecadação")>
+    Suplementacao_por_Excesso_de_Arrecadacao = 27
+    <Description("28 - Suplementação por Anulação/Cancelamento de Dotações")>
+    Suplementacao_Anulacao_Cancelamento_Dotacoes = 28
+    <Description("29 - Suplementação por Anulação de Dotação (Recursos)")>
+    Suplementacao_Anulacao_Dotacao_Recursos = 29
+    <Description("30 - Suplementação por Reserva de Contingência")>
+    Suplementacao_Reserva_Contingencia = 30
+    <Description("31 - Suplementação - Outros")>
+    Suplementacao_Outros = 31
+    <Description("99 - Outros")>
+    Outros = 99
 End Enum

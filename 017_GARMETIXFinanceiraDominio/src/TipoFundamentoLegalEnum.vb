@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Public Enum TipoFundamentoLegalEnum
     ''' <summary>
     ''' The number at the start of each description equals the member value, so the two must change
-    ''' together. Codes 4, 6 to 10 and 20 to 98 are unused, and none is 0.
+    ''' together. Codes 4, 6 to 10 and 22 to 98 are unused, and none is 0.
     ''' </summary>
     <Description("1 - Decreto")>
     Decreto = 1
@@ -33,4 +33,8 @@ Public Enum TipoFundamentoLegalEnum
     AtoAdministrativo = 19
     <Description("99 - Outros")>
     Outros = 99
+    <Description("20 - Decreto Orçamentário")>
+    DecretoOrçamentario = 20
+    <Description("21 - Lei Autorizativa")>
+    LeiAutorizativa = 21
 End Enum

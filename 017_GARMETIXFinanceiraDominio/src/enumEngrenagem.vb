@@ -199,4 +199,21 @@ Public Enum enumEngrenagem
     ''' </summary>
     RescisaoContrato
     EstornoRescisaoContrato
+    ' Names used by PL and by the contracts. Those with their own event above point at it; the
+    ' variants with no event of their own continue the numbering from 182.
+    Empenho_Ordinario = enuEmissaoEmpenho
+    Liquidacao_Ordinario = enuLiquidacaoEmpenho
+    Pagamento_Ordinario = enuPagamentoEmpenho
+    Anulacao_Ordinario = enuAnulacaoEmpenho
+    Reestimativa_Aumento = enuReestimativaReceita
+    ASSINATURA_CONTRATO = enuAssinaturaContrato
+    RESCISAO_CONTRATO = RescisaoContrato
+    ESTORNO_RESCISAO_CONTRATO = EstornoRescisaoContrato
+    Empenho_Estimativa = 182
+    Liquidacao_Estimativa = 183
+    Pagamento_Estimativa = 184
+    Anulacao_Estimativa = 185
+    Reestimativa_Reducao = 186
+    DotacaoProvisoria_Inclusao = 187
+    DotacaoProvisoria_Alteracao = 188
 End Enum

@@ -250,4 +250,24 @@ Public Enum enumHistoricoPadrao
     ''' </summary>
     RescisaoContrato
     EstornoRescisaoContrato
+    ' Names used by PL and by the contracts. Each points at the history of the same fact above;
+    ' the provisional dotação ones, with no history of their own, continue from 887.
+    EMPENHO_ORDINARIO_401_460 = enuHistoricoPadrao_EmpenhoOrdinario
+    LIQUIDACAO_ORDINARIO_401_460 = enuHistoricoPadrao_LiquidacaoEmpenho
+    PAGAMENTO_ORDINARIO_401_460 = enuHistoricoPadrao_PagamentoEmpenho
+    ANULACAO_ORDINARIO = enuHistoricoPadrao_AnulacaoEmpenho
+    ESTORNO_ANULACAO_ORDINARIO = enuHistoricoPadrao_EstornoAnulacaoEmpenho
+    ESTORNO_EMPENHO_ORDINARIO_NAO_PROCESSADO_311A320 = enuHistoricoPadrao_AnulacaoEmpenho
+    ESTORNO_LIQUIDACAO_ORDINARIO_NAO_PROCESSADO_321A381 = enuHistoricoPadrao_EstornoLiquidacaoEmpenho
+    ESTORNO_PAGAMENTO_ORDINARIO_NAO_PROCESSADO_441A460 = enuHistoricoPadrao_EstornoPagamentoEmpenho
+    AUMENTO_REESTIMATICA_808_899 = enuHistoricoPadrao_ReestimativaReceitaAumentativa
+    ESTORNO_AUMENTO_REESTIMATICA_809_810 = enuHistoricoPadrao_EstornoReestimativaReceitaAumentativa
+    REDUCAO_REESTIMATICA_810_900 = enuHistoricoPadrao_ReestimativaReceitaDiminutiva
+    ESTORNO_REDUCAO_REESTIMATICA_811_900 = enuHistoricoPadrao_EstornoReestimativaReceitaDiminutiva
+    INCLUSAO = enuHistoricoPadrao_EmissaoContrato
+    ALTERACAO_VALOR = enuHistoricoPadrao_AlteracaoContrato
+    RESCISAO_CONTRATO = RescisaoContrato
+    ESTORNO_RESCISAO_CONTRATO = EstornoRescisaoContrato
+    INCLUSAO_EXCLUSAO_ALTERACAO_DOTACAO_PROVISORIA = 887
+    ESTORNO_UTILIZACAO_DOTACAO_PROVISORIA = 888
 End Enum

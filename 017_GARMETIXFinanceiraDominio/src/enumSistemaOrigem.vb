@@ -13,4 +13,11 @@ Public Enum enumSistemaOrigem As Integer
     <Description("GARMETIX LC")> enuSistemaLC = 6
     <Description("GARMETIX AD")> enuSistemaAD = 7
     <Description("Terceiro")> enuSistemaTerceiro = 99
+    ' Contract and movement origins. The Financeira itself (SIAFI, FINANCEIRO, US) writes
+    ' idSistema 1 like enuSistemaCP; the outside integration (STAFE) writes the third-party 99.
+    <Description("GARMETIX CP")> SIAFI = enuSistemaCP
+    <Description("GARMETIX CP")> FINANCEIRO = enuSistemaCP
+    <Description("GARMETIX CP")> US = enuSistemaCP
+    <Description("GARMETIX CP")> UsarSistemaEntrada = enuSistemaCP
+    <Description("Terceiro")> STAFE = enuSistemaTerceiro
 End Enum

@@ -87,7 +87,7 @@ Public Class MovimentoIntegracaoGP
 
 	Private Sub ValidarDataMovimento()
 		' Nothing converts to DateTime.MinValue, so an unset movement date fails.
-		RuleFor(Function(p) p.DataMovimento).GreaterThan(Nothing).WithMessage("A data de movimento é obrigatória.")
+		RuleFor(Function(p) p.DataMovimento).GreaterThan(Date.MinValue).WithMessage("A data de movimento é obrigatória.")
 	End Sub
 
 	Private Sub ValidarValorMovimento()

@@ -66,7 +66,7 @@ Public Class TipoConvenio
        Private Sub ValidarVigencia()
            ' Nothing for a Date is DateTime.MinValue, so this rejects a vigência left at its
            ' default.
-           RuleFor(Function(x) x.DataVigencia).GreaterThan(Nothing).WithMessage("Não foi informada a vigência.")
+           RuleFor(Function(x) x.DataVigencia).GreaterThan(Date.MinValue).WithMessage("Não foi informada a vigência.")
        End Sub
 
 #End Region
