@@ -139,7 +139,7 @@ Public Class Ementa
     Private Sub ValidarDtInicioVigencia()
         ' In Visual Basic, Nothing for a Date is its default value, 01/01/0001 00:00. So this
         ' rejects an unset date, and any other date passes.
-        RuleFor(Function(x) x.DtInicioVigencia).NotEqual(Nothing).WithMessage("A data de início da vigência deve ser informada.")
+        RuleFor(Function(x) x.DtInicioVigencia).NotEqual(Date.MinValue).WithMessage("A data de início da vigência deve ser informada.")
     End Sub
 
     ''' <summary>
@@ -149,7 +149,7 @@ Public Class Ementa
     Private Sub ValidarDtFinalVigencia()
         ' No rule compares the two dates, so a final date earlier than the start date still
         ' passes.
-        RuleFor(Function(x) x.DtFinalVigencia).NotEqual(Nothing).WithMessage("A data final de vigência deve ser informada.")
+        RuleFor(Function(x) x.DtFinalVigencia).NotEqual(Date.MinValue).WithMessage("A data final de vigência deve ser informada.")
     End Sub
 
     ''' <summary>

@@ -63,7 +63,7 @@ Public Class TextoJuridicoPublicidade
     Private Sub ValidarDataPublicacao()
         ' Nothing here is the default Date, 01/01/0001, so an unset publication date is
         ' rejected.
-        RuleFor(Function(x) x.DataPublicacao).NotEqual(Nothing).WithMessage("A data de publicação é obrigatória.")
+        RuleFor(Function(x) x.DataPublicacao).NotEqual(Date.MinValue).WithMessage("A data de publicação é obrigatória.")
     End Sub
 
     ''' <summary>
