@@ -11,6 +11,7 @@ using System.Linq;
 using System.Security.Cryptography;
 using System.Text;
 using System.Xml.Linq;
+using JSONHelper = GARMETIX.eSocial.Layouts.Chaves.ChaveEventoExtensions;
 
 namespace GARMETIX.eSocial.Utils
 {
@@ -142,7 +143,7 @@ namespace GARMETIX.eSocial.Utils
 				case EnumEvento.S3000:
 					return JSONHelper.Deserialize<ChaveS3000>(chaveSerializada);
 
-				case EnumEvento.S9999:
+				case EnumEvento.SRemoverEmpregador:
 					// S9999 is read with the S1000 key type.
 					return JSONHelper.Deserialize<ChaveS1000>(chaveSerializada);
 
@@ -174,35 +175,35 @@ namespace GARMETIX.eSocial.Utils
 			switch (tipoEvento)
 			{
 				case EnumEvento.S1000:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S1000.S1000>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S1000.S1000>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S1005:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S1005.S1005>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005.S1005>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S1010:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S1010.S1010>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S1010.S1010>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S1020:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S1020.S1020>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S1020.S1020>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S1070:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S1070.S1070>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S1070.S1070>(xml);
@@ -231,7 +232,7 @@ namespace GARMETIX.eSocial.Utils
 				case EnumEvento.S1300:
 					throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2200:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2200.S2200>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200.S2200>(xml);
@@ -239,14 +240,14 @@ namespace GARMETIX.eSocial.Utils
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2205:
 
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2205.S2205>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2205.S2205>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2206:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2206.S2206>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206.S2206>(xml);
@@ -258,7 +259,7 @@ namespace GARMETIX.eSocial.Utils
 					throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2230:
 
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2230.S2230>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230.S2230>(xml);
@@ -282,28 +283,28 @@ namespace GARMETIX.eSocial.Utils
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 
 				case EnumEvento.S2299:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2299.S2299>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.S2299>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2300:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2300.S2300>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300.S2300>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2306:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2306.S2306>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306.S2306>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S2399:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S2399.S2399>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
@@ -318,14 +319,14 @@ namespace GARMETIX.eSocial.Utils
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
 				case EnumEvento.S3000:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.S3000.S3000>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.S3000.S3000>(xml);
 					else
 						throw new NotImplementedException("Não foi implementado o método que obtem o evento do tipo" + tipoEvento.ToString());
-				case EnumEvento.S9999:
-					if (versao == EnumVersaoLayout.versao02_05_00)
+				case EnumEvento.SRemoverEmpregador:
+					if (versao == EnumVersaoLayout.ver02_05_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.ver02_05_00.SRemoverEmpregador.SRemoverEmpregador>(xml);
 					else if (versao == EnumVersaoLayout.v_S_01_00_00)
 						return XMLHelper.Deserialize<GARMETIX.eSocial.Layouts.v_S_01_00_00.SRemoverEmpregador.SRemoverEmpregador>(xml);
@@ -353,11 +354,11 @@ namespace GARMETIX.eSocial.Utils
 		}
 		public static TipoGeracaoAfastTemporario BuscarTipoAfastamentoTemporario(int codigoMotAfastamento)
 		{
-			// Only motive code 15 gives Suspensao; every other code gives Afastamento.
+			// Only motive code 15 gives Ferias; every other code gives Afastamento.
 			int inicioSuspencao = 15;
 
 			if (codigoMotAfastamento == inicioSuspencao)
-				return TipoGeracaoAfastTemporario.Suspensao;
+				return TipoGeracaoAfastTemporario.Ferias;
 
 			return TipoGeracaoAfastTemporario.Afastamento;
 		}

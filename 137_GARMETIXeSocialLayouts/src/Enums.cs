@@ -190,6 +190,49 @@ namespace GARMETIX.eSocial.Layouts
     }
 
     /// <summary>
+    /// Representa o enum de todos os eventos periódicos (S-1200 a S-1300 do eSocial)
+    /// </summary>
+    public enum EnumEventosPeriodicos
+    {
+        /// <summary>
+        /// Each member's name and value are those of the same event in EnumEvento, since callers
+        /// match the two enums by member name.
+        /// </summary>
+        [Description("Remuneração de trabalhador vinculado ao Regime Geral de Previd Social")]
+        S1200 = 1200,
+
+        [Description("Remuneração de servidor vinculado a Regime Próprio de Previd Social")]
+        S1202 = 1202,
+
+        [Description("Benefícios previdenciários - RPPS")]
+        S1207 = 1207,
+
+        [Description("Pagamentos de Rendimentos do Trabalho")]
+        S1210 = 1210,
+
+        [Description("Aquisição de Produção Rural")]
+        S1250 = 1250,
+
+        [Description("Comercialização da Produção Rural Pessoa Física")]
+        S1260 = 1260,
+
+        [Description("Contratação de Trabalhadores Avulsos Não Portuários")]
+        S1270 = 1270,
+
+        [Description("Informações Complementares aos Eventos Periódicos")]
+        S1280 = 1280,
+
+        [Description("Reabertura dos Eventos Periódicos")]
+        S1298 = 1298,
+
+        [Description("Fechamento dos Eventos Periódicos")]
+        S1299 = 1299,
+
+        [Description("Contribuição Sindical Patronal")]
+        S1300 = 1300
+    }
+
+    /// <summary>
     /// Representa o Enum de todos os eventos tabelas
     /// </summary>
     public enum EnumEventosTabelas
