@@ -131,7 +131,7 @@ namespace GARMETIX.eSocial.APIComunicacaoEletronica
             try
             {
                 return
-                (string)RepositorioGenerico<object>.Query(@"  SELECT Valor FROM eSocial_Parametros_Extrator 
+                (string)RepositorioGenerico<dynamic>.Query(@"  SELECT Valor FROM eSocial_Parametros_Extrator 
                                                       WHERE Chave = 'AmbienteComunicador'", ConnectionFactory.ConexoesExtrator.BancoExtrator)
                 .FirstOrDefault().Valor == "0" ? true : false;
             }

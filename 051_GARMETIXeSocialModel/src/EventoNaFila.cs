@@ -153,7 +153,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Pendente;
+                return this.Status == StatusEventoFilaESocial.ProcessamentoPendente;
             }
         }
 
@@ -180,7 +180,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Processado;
+                return this.Status == StatusEventoFilaESocial.EnvioConcluido;
             }
         }
 
@@ -192,7 +192,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Excluido || this.Status == StatusEventoFilaESocial.Obsoleto;
+                return this.Status == StatusEventoFilaESocial.ExclusaoEfetivada || this.Status == StatusEventoFilaESocial.Obsoleto;
             }
         }
 
@@ -201,7 +201,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Excluido;
+                return this.Status == StatusEventoFilaESocial.ExclusaoEfetivada;
             }
         }
 
@@ -210,7 +210,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Regerado;
+                return this.Status == StatusEventoFilaESocial.EventoRegerado;
             }
         }
 
@@ -219,7 +219,7 @@ namespace GARMETIX.eSocial.Model
         {
             get
             {
-                return this.Status == StatusEventoFilaESocial.Agendado;
+                return this.Status == StatusEventoFilaESocial.EventoAgendado;
             }
         }
 
