@@ -114,7 +114,7 @@ namespace GARMETIX.Extrator.DAL
                     }
 
                     break;
-                case EnumAmbienteESocial.ProducaoRegular:
+                case EnumAmbienteESocial.Producao:
                     {
                         DateTime.TryParse(this.ObterValorPorChave("DataInicioTabelas_Producao"), out dataRetorno);
                     }
@@ -143,7 +143,7 @@ namespace GARMETIX.Extrator.DAL
                     }
 
                     break;
-                case EnumAmbienteESocial.ProducaoRegular:
+                case EnumAmbienteESocial.Producao:
                     {
                         DateTime.TryParse(this.ObterValorPorChave("DataInicioNaoPeriodicos_Producao"), out dataRetorno);
                     }
@@ -172,7 +172,7 @@ namespace GARMETIX.Extrator.DAL
                     }
 
                     break;
-                case EnumAmbienteESocial.ProducaoRegular:
+                case EnumAmbienteESocial.Producao:
                     {
                         DateTime.TryParse(this.ObterValorPorChave("DataInicioPeriodicos_Producao"), out dataRetorno);
                     }

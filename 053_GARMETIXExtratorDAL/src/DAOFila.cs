@@ -67,7 +67,7 @@ namespace GARMETIX.Extrator.DAL
 
                             // The status is set in memory first because Dapper runs the UPDATE
                             // once per list element, binding each element's Status and Id.
-                            listaEventosMarcados.ForEach(elem => elem.Status = StatusEventoFilaESocial.PROCESSANDO);
+                            listaEventosMarcados.ForEach(elem => elem.Status = StatusEventoFilaESocial.Processando);
                             
                             string updateEvento = "UPDATE " + TableName + " set Status = @Status where Id = @Id";
                             // An empty list runs no UPDATE, and the transaction commits with
@@ -143,7 +143,7 @@ namespace GARMETIX.Extrator.DAL
                             lstFilaModel = conexaoExtrator.Query<EventoNaFila>(strSelectEvento,
                                                                                new
                                                                                {
-                                                                                   Status = StatusEventoFilaESocial.AGENDADO_PROCESSAMENTO,
+                                                                                   Status = StatusEventoFilaESocial.EventoAgendado,
                                                                                    DataHoje = DateTime.Now.Date
                                                                                },
                                                                                transaction: tran,
@@ -192,7 +192,7 @@ namespace GARMETIX.Extrator.DAL
         /// </summary>
         private void AlteraStatusEventoAgendadoParaProcessamentoPendente(List<EventoNaFila> lstFilaModel, IDbTransaction tran, IDbConnection conn)
         {
-            lstFilaModel.ForEach(elem => elem.Status = StatusEventoFilaESocial.PROCESSAMENTO_PENDENTE);
+            lstFilaModel.ForEach(elem => elem.Status = StatusEventoFilaESocial.ProcessamentoPendente);
             
             string updateEvento = "UPDATE " + TableName + " set Status = @Status " + 
                                   " where Id = @Id";
@@ -579,16 +579,15 @@ namespace GARMETIX.Extrator.DAL
         }
 
         /// <summary>
-        /// Matches events against the key by casting each event's Chave to the key type of the
-        /// event kind. Every event in the input must carry a key of that type, or the cast throws
-        /// InvalidCastException.
+        /// Keeps the events of the key's type, then matches them against the key by casting each
+        /// event's Chave to the key type of the event kind.
         /// </summary>
         public IEnumerable<EventoNaFila> FiltrarPorChave(IEnumerable<EventoNaFila> lstEventosFiltrar, ChaveEventoBase chaveParaFiltragem)
         {
             // Filtrando pelo tipo do evento
-            lstEventosFiltrar.ToList().RemoveAll(ev => ev.TipoEvento != chaveParaFiltragem.EnumEvento);
+            lstEventosFiltrar = lstEventosFiltrar.Where(ev => ev.TipoEvento == chaveParaFiltragem.EnumEvento).ToList();
             // Filtrando pelo Tipo Inscrição e pelo Número da Inscrição
-            lstEventosFiltrar.ToList().RemoveAll(ev => ev.Tp_Inscricao != chaveParaFiltragem.TpInsc && ev.Nr_Inscricao != chaveParaFiltragem.NrInsc);
+            lstEventosFiltrar = lstEventosFiltrar.Where(ev => ev.Tp_Inscricao == chaveParaFiltragem.TpInsc || ev.Nr_Inscricao == chaveParaFiltragem.NrInsc).ToList();
 
             IEnumerable<EventoNaFila> lstEventosParaRetorno;
             // Each case compares the fields that identify one record of that event kind. CdEmpresa
