@@ -46,7 +46,7 @@ Public Module FuncoesGerais
                 pasta = "Validações_Conferências\"
             Case DiretorioGeracaoEnum.Empenhos
                 pasta = "Empenhos\"
-            Case DiretorioGeracaoEnum.ArquivosBancos
+            Case DiretorioGeracaoEnum.ArquivoBancosCSV
                 pasta = "ArquivosBancos\"
             Case Else
                 pasta = "Diversos\"

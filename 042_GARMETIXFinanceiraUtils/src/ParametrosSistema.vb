@@ -127,9 +127,9 @@ Public Class ParametrosSistema
     ''' </summary>
     Public Shared ReadOnly Property DescricaoCodigoAplicacao As String
         Get
-            If glfidUtilizaAplicacao = enuidAplicacao.NaoUtiliza Then
+            If glfidUtilizaAplicacao = enuidAplicacao.enuNaoUtiliza Then
                 Return ""
-            ElseIf glfidUtilizaAplicacao = enuidAplicacao.CodigoDeAplicacao Then
+            ElseIf glfidUtilizaAplicacao = enuidAplicacao.enuUtilizaCodigoAplicacao Then
                 Return "Código de Aplicação"
             Else
                 Return "Detalhamento da Fonte"

@@ -44,6 +44,11 @@ Public Class SUMask
 
     Public Shared Property Settings As SUMaskSettings = New SUMaskSettings()
 
+    ''' <summary>Puts the program's settings in force for every mask.</summary>
+    Public Shared Sub ApplyGlobalSettings(ByVal parSettings As SUMaskSettings)
+        Settings = If(parSettings, New SUMaskSettings())
+    End Sub
+
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event KeyPress(ByRef KeyAscii As Short)
     Public Shadows Event Change As EventHandler

@@ -99,6 +99,23 @@ Public Class SUPictureBox
         End Set
     End Property
 
+    ''' <summary>Like VB6's PictureBox, it takes the focus (click or Tab) and so its keys.</summary>
+    Public Sub New()
+        MyBase.New()
+        SetStyle(ControlStyles.Selectable, True)
+        TabStop = True
+    End Sub
+
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        If CanFocus AndAlso Not ContainsFocus Then Focus()
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    ''' <summary>Scale with the corners as one array: {x1, y1, x2, y2}.</summary>
+    Public Sub Scale(ByVal Coordenadas As Single())
+        Scale(Coordenadas(0), Coordenadas(1), Coordenadas(2), Coordenadas(3))
+    End Sub
+
     ''' <summary>Sets a user scale: (x1, y1) is the top-left corner, (x2, y2) the bottom-right.</summary>
     Public Sub Scale(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
         _scaleMode = VBRUN.ScaleModeConstants.VbUser

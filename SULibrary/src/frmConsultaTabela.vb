@@ -1,19 +1,30 @@
 Imports System.Windows.Forms
 
 ''' <summary>The framework's query window (supConsultaTabela2): the rows of a query in a list,
-''' titled glbTituloConsulta; the user picks one with a double click or Enter, and the value of
-''' its glbCampo column (the first column when none is named) goes to glbItemSelect.</summary>
+''' titled glbTituloConsulta, with glbNomeColunas' headers ("[Código] [Nome]") and
+''' glbTamanhoColunas' widths (in characters); the user picks one with a double click or Enter,
+''' and the values of its glbRetorno columns, joined by "@", go to glbItemSelect (the glbCampo
+''' column's, or the first column's, when glbRetorno names none).</summary>
 Friend Class frmConsultaTabela
     Inherits Form
 
     Private ReadOnly _lista As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False}
 
-    Friend Sub New(ByVal tabela As DataTable)
+    Friend Sub New(ByVal tabela As DataTable, Optional ByVal largura As Single = 0)
         Text = If(glbTituloConsulta <> "", glbTituloConsulta, "Consulta")
         StartPosition = FormStartPosition.CenterParent
-        Width = 640 : Height = 420
+        Width = If(largura > 0, VBLibrary.VB6Support.TwipsToPixelsX(largura), 640) : Height = 420
         _lista.DataSource = tabela
         Controls.Add(_lista)
+        Dim cabecalhos = System.Text.RegularExpressions.Regex.Matches(If(glbNomeColunas, ""), "\[([^\]]*)\]").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value.Trim()).ToList()
+        Dim larguras = If(glbTamanhoColunas, "").Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+        AddHandler _lista.DataBindingComplete, Sub()
+                                                   For i = 0 To _lista.Columns.Count - 1
+                                                       If i < cabecalhos.Count Then _lista.Columns(i).HeaderText = cabecalhos(i)
+                                                       Dim caracteres As Integer
+                                                       If i < larguras.Length AndAlso Integer.TryParse(larguras(i), caracteres) AndAlso caracteres > 0 Then _lista.Columns(i).Width = caracteres * TextRenderer.MeasureText("0", _lista.Font).Width
+                                                   Next
+                                               End Sub
         If glbMensagemConsulta <> "" Then Controls.Add(New Label With {.Text = glbMensagemConsulta, .Dock = DockStyle.Top})
         AddHandler _lista.CellDoubleClick, Sub() Escolhe()
         AddHandler _lista.KeyDown, Sub(s, e)
@@ -31,24 +42,25 @@ Friend Class frmConsultaTabela
     Friend Sub Escolhe()
         If _lista.CurrentRow Is Nothing Then Exit Sub
         Dim tabela = CType(_lista.DataSource, DataTable)
-        Dim coluna = If(glbCampo <> "" AndAlso tabela.Columns.Contains(glbCampo), glbCampo, tabela.Columns(0).ColumnName)
-        Dim valor = CType(_lista.CurrentRow.DataBoundItem, DataRowView)(coluna)
-        glbItemSelect = If(IsDBNull(valor), "", CStr(valor))
-        glbRetorno = glbItemSelect
+        Dim colunas = If(glbRetorno, "").Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Where(Function(c) tabela.Columns.Contains(c)).ToList()
+        If colunas.Count = 0 Then colunas.Add(If(glbCampo <> "" AndAlso tabela.Columns.Contains(glbCampo), glbCampo, tabela.Columns(0).ColumnName))
+        Dim linha = CType(_lista.CurrentRow.DataBoundItem, DataRowView)
+        glbItemSelect = String.Join("@", colunas.Select(Function(c) If(IsDBNull(linha(c)), "", CStr(linha(c)))))
         DialogResult = DialogResult.OK
         Close()
     End Sub
 End Class
 
 Partial Public Module modSULIB
-    ''' <summary>Opens the query window over a query (or table name) of the database (the
-    ''' program's by default); True when the user picked a row (its value in glbItemSelect).</summary>
-    Public Function supConsultaTabela2(ByVal parNome As String, ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBanco As VBLibrary.DAODatabase) As Boolean
+    ''' <summary>Opens the query window, parLargura twips wide (0: the default width), over a
+    ''' query (or table name) of the database (the program's by default); True when the user
+    ''' picked a row (its values in glbItemSelect).</summary>
+    Public Function supConsultaTabela2(ByVal parNome As String, ByVal parSQL As String, ByVal parLargura As Single, ByVal parBanco As VBLibrary.DAODatabase) As Boolean
         glbItemSelect = ""
         Dim sql = parSQL
         If String.IsNullOrEmpty(sql) Then sql = "SELECT * FROM " & glbNomeTabela
         Dim tabela = modSUSQL.supLeTabela(sql, parBanco)
-        Using frm As New frmConsultaTabela(tabela)
+        Using frm As New frmConsultaTabela(tabela, parLargura)
             Return frm.ShowDialog() = DialogResult.OK
         End Using
     End Function

@@ -55,6 +55,107 @@ Partial Public Module modSULIB
         Return False
     End Function
 
+    ''' <summary>Shows a question or notice in a VB6 MsgBox style; parBotaoPadrao names the
+    ''' button (vbYes, vbNo...) that Enter answers, 0 to keep the style's own default.</summary>
+    Public Function supFMsgBox(ByVal parMensagem As String, ByVal parEstilo As Integer, Optional ByVal parBotaoPadrao As Integer = 0) As MsgBoxResult
+        If parBotaoPadrao <> 0 Then
+            Dim botoes As MsgBoxResult()
+            Select Case parEstilo And &HF
+                Case MsgBoxStyle.OkCancel : botoes = {MsgBoxResult.Ok, MsgBoxResult.Cancel}
+                Case MsgBoxStyle.AbortRetryIgnore : botoes = {MsgBoxResult.Abort, MsgBoxResult.Retry, MsgBoxResult.Ignore}
+                Case MsgBoxStyle.YesNoCancel : botoes = {MsgBoxResult.Yes, MsgBoxResult.No, MsgBoxResult.Cancel}
+                Case MsgBoxStyle.YesNo : botoes = {MsgBoxResult.Yes, MsgBoxResult.No}
+                Case MsgBoxStyle.RetryCancel : botoes = {MsgBoxResult.Retry, MsgBoxResult.Cancel}
+                Case Else : botoes = {MsgBoxResult.Ok}
+            End Select
+            Dim posicao = Array.IndexOf(botoes, CType(parBotaoPadrao, MsgBoxResult))
+            If posicao >= 0 Then parEstilo = (parEstilo And Not &HF00) Or (posicao * &H100)
+        End If
+        Return supSMsgBox(parMensagem, parEstilo)
+    End Function
+
+    ''' <summary>True when the program runs in development: under a debugger, as VB6 code ran in
+    ''' the IDE.</summary>
+    Public Function supModoDesenvolvimento() As Boolean
+        Return Debugger.IsAttached
+    End Function
+
+    ''' <summary>A new GUID as VB6 printed it: upper case, in braces unless parSemChaves.</summary>
+    Public Function supRetornaGUID(ByVal parSemChaves As Boolean) As String
+        Return Guid.NewGuid().ToString(If(parSemChaves, "D", "B")).ToUpperInvariant()
+    End Function
+
+    ''' <summary>True for an e-mail address: one @ with a name before it and a dotted domain
+    ''' after it, no spaces.</summary>
+    Public Function supValidaEmail(ByVal parEmail As String) As Boolean
+        Return Text.RegularExpressions.Regex.IsMatch(If(parEmail, "").Trim(), "^[^@\s]+@[^@\s.]+(\.[^@\s.]+)+$")
+    End Function
+
+    ''' <summary>True when the CPF's two check digits (weights 10..2 and 11..2, modulo 11) are
+    ''' right. Digits only, completed with zeros on the left up to 11 (a number read from the
+    ''' database loses them); with parRejeitaRepetidos a CPF of one repeated digit is invalid.</summary>
+    Public Function supValidaCPFString(ByVal parCPF As Object, Optional ByVal parRejeitaRepetidos As Boolean = False) As Boolean
+        Dim cpf = If(supIsNull(parCPF), "", CStr(parCPF).Trim())
+        If cpf = "" OrElse cpf.Length > 11 OrElse Not cpf.All(AddressOf Char.IsDigit) Then Return False
+        cpf = cpf.PadLeft(11, "0"c)
+        If parRejeitaRepetidos AndAlso cpf.Distinct().Count() = 1 Then Return False
+        For digito = 9 To 10
+            Dim soma = 0
+            For i = 0 To digito - 1
+                soma += (AscW(cpf(i)) - 48) * (digito + 1 - i)
+            Next
+            Dim resto = soma Mod 11
+            If AscW(cpf(digito)) - 48 <> If(resto < 2, 0, 11 - resto) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>A web client that goes out through the machine's proxy with the user's
+    ''' credentials.</summary>
+    Public Function supCriaWebClient() As Net.WebClient
+        Dim cliente As New Net.WebClient()
+        cliente.Proxy = Net.WebRequest.GetSystemWebProxy()
+        cliente.Proxy.Credentials = Net.CredentialCache.DefaultCredentials
+        Return cliente
+    End Function
+
+    ''' <summary>Actions (by the Tag of the control that starts them) that the permissions read
+    ''' for the function being opened deny to the user.</summary>
+    Friend ReadOnly glfAcoesNegadas As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>Applies the permissions of the function to the form: each control whose Tag
+    ''' names a denied action is disabled.</summary>
+    Public Sub supAtribuiPermissaoBotoes(ByVal parForm As Object)
+        Dim raiz = TryCast(parForm, Control)
+        If raiz Is Nothing OrElse glfAcoesNegadas.Count = 0 Then Exit Sub
+        Dim pendentes As New Stack(Of Control)(raiz.Controls.Cast(Of Control)())
+        While pendentes.Count > 0
+            Dim c = pendentes.Pop()
+            If TypeOf c.Tag Is String AndAlso glfAcoesNegadas.Contains(CStr(c.Tag)) Then c.Enabled = False
+            For Each filho As Control In c.Controls
+                pendentes.Push(filho)
+            Next
+        End While
+    End Sub
+
+    ''' <summary>Takes the first of the "@"-separated values in glbItemSelect (what a look-up
+    ''' returned, in glbRetorno's order) and leaves the rest there.</summary>
+    Public Function supRetiraRetorno() As String
+        Dim itens = If(glbItemSelect, "")
+        Dim p = itens.IndexOf("@"c)
+        If p < 0 Then
+            glbItemSelect = ""
+            Return itens
+        End If
+        glbItemSelect = itens.Substring(p + 1)
+        Return itens.Substring(0, p)
+    End Function
+
+    ''' <summary>Doubles the apostrophes so the text fits in a '...' SQL literal.</summary>
+    Public Function supDuplicaApostrofo(ByVal parTexto As String) As String
+        Return If(parTexto, "").Replace("'", "''")
+    End Function
+
     ''' <summary>Doubles the double quotes so the text fits in a "..." SQL literal.</summary>
     Public Function supDuplicaAspas(ByVal parTexto As String) As String
         Return If(parTexto, "").Replace("""", """""")

@@ -14,6 +14,10 @@ Public Module modSUSQL
     Public glbInTransacao As Boolean
     ''' <summary>Database platform (2 = SQL Server).</summary>
     Public glbPlataforma As Integer = 2
+    ''' <summary>The platform of a database reached through ODBC (SQL Server).</summary>
+    Public Const plODBC As Integer = 2
+    ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
+    Public glbMensagemErroODBC As String = ""
 
     Friend Function BancoOuPadrao(ByVal parBanco As VBLibrary.DAODatabase) As VBLibrary.DAODatabase
         Dim banco = If(parBanco, glbDataBaseODBC)
@@ -80,6 +84,7 @@ Public Module modSUSQL
             BancoOuPadrao(parBanco).Execute(parSQL, parOpcoes)
             Return True
         Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
             supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try
@@ -104,6 +109,7 @@ Public Module modSUSQL
             parRecordset = BancoOuPadrao(parBanco).OpenRecordset(parSQL, parTipo, parOpcoes)
             Return 0
         Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
             Return If(Err.Number <> 0, Err.Number, 3146)
         End Try
     End Function

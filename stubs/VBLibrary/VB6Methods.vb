@@ -74,6 +74,12 @@ Public NotInheritable Class VB6Methods
         Return VB.Strings.Split(Expression, Delimiter, Limit, Compare)
     End Function
 
+    ''' <summary>VB6 String: the first character of Character repeated Number times.</summary>
+    Public Shared Function String6(ByVal Number As Integer, ByVal Character As Object) As String
+        Dim c As Char = If(TypeOf Character Is String, CStr(Character)(0), ChrW(CInt(Character)))
+        Return New String(c, Number)
+    End Function
+
     Public Shared Function Str6(ByVal Number As Object) As String
         Return VB.Conversion.Str(Number)
     End Function

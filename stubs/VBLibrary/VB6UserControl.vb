@@ -279,9 +279,104 @@ Public Class VB6Extender
     End Property
 End Class
 
-''' <summary>VB6 Form: a Windows Forms form with VB6's hWnd and twips sizes.</summary>
+''' <summary>VB6 Form: a Windows Forms form with VB6's hWnd and twips sizes. It builds its
+''' controls (InitializeComponents) when created, runs Form_Load when it loads, wires its control
+''' arrays' Name_Event(Index, ...) procedures, and Show(1) shows it modal.</summary>
 Public Class VB6Form
     Inherits Form
+
+    Private _inicializando As Boolean
+    Private _montaMatrizes As Boolean
+    Private ReadOnly _matrizesLigadas As New HashSet(Of Object)
+
+    ''' <summary>Builds the controls unless the form's own New does: when it calls
+    ''' InitializeComponents, that builds them all; when it calls only InitializeComponent (the
+    ''' compiler's New of a designer form), the control arrays are made from the controls
+    ''' named Name_NNN as those controls come in.</summary>
+    Public Sub New()
+        MyBase.New()
+        Select Case VB6EventWiring.ConstrucaoPropria(Me.GetType())
+            Case "InitializeComponents"
+            Case "InitializeComponent"
+                _montaMatrizes = True
+            Case Else
+                InitializeComponents()
+                VB6EventWiring.LigaMatrizes(Me, _matrizesLigadas)
+        End Select
+    End Sub
+
+    ''' <summary>Builds the form's controls (the designer's InitializeComponent) and its control
+    ''' arrays.</summary>
+    Protected Overridable Sub InitializeComponents()
+    End Sub
+
+    ''' <summary>True while InitializeComponents builds the controls; when it ends, the control
+    ''' arrays' event procedures are wired.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ObjectIsInitializing As Boolean
+        Get
+            Return _inicializando
+        End Get
+        Set(value As Boolean)
+            If Not value AndAlso _inicializando Then VB6EventWiring.LigaMatrizes(Me, _matrizesLigadas)
+            _inicializando = value
+        End Set
+    End Property
+
+    Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+        If _montaMatrizes Then
+            _montaMatrizes = False
+            VB6EventWiring.MontaMatrizes(Me)
+            VB6EventWiring.LigaMatrizes(Me, _matrizesLigadas)
+        End If
+        MyBase.OnControlAdded(e)
+    End Sub
+
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        MyBase.OnLoad(e)
+        VB6EventWiring.ChamaProcedimento(Me, "Form_Load", If(ChaveEventoLoad Is Nothing, Nothing, Events(ChaveEventoLoad)))
+    End Sub
+
+    ''' <summary>The key under which Form keeps its Load handlers (named per runtime).</summary>
+    Private Shared ReadOnly ChaveEventoLoad As Object =
+        (From nome In {"EVENT_LOAD", "LoadEvent"}
+         Let campo = GetType(Form).GetField(nome, Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+         Where campo IsNot Nothing
+         Select campo.GetValue(Nothing)).FirstOrDefault()
+
+    ''' <summary>VB6 Show: Modal 1 (vbModal) waits until the form is closed.</summary>
+    Public Overloads Sub Show(ByVal Modal As Integer, Optional ByVal OwnerForm As Object = Nothing)
+        If Modal = 1 Then
+            ShowDialog(TryCast(OwnerForm, IWin32Window))
+        Else
+            Show(TryCast(OwnerForm, IWin32Window))
+        End If
+    End Sub
+
+    ''' <summary>VB6 AutoRedraw: what is drawn on the form persists (Windows Forms repaints).</summary>
+    Public Property AutoRedraw As Boolean
+
+    ''' <summary>VB6 DDE settings of a form (no DDE conversation is held here).</summary>
+    Public Property LinkMode As Short
+    Public Property LinkTopic As String = ""
+
+    Public Property MaxButton As Boolean
+        Get
+            Return MaximizeBox
+        End Get
+        Set(value As Boolean)
+            MaximizeBox = value
+        End Set
+    End Property
+
+    Public Property MinButton As Boolean
+        Get
+            Return MinimizeBox
+        End Get
+        Set(value As Boolean)
+            MinimizeBox = value
+        End Set
+    End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public ReadOnly Property hWnd As Integer
@@ -358,9 +453,18 @@ End Class
 ''' <summary>VB6 control array: element 0 comes from the designer; Load(i) creates element i as
 ''' a copy of element 0 in the same container (hidden, as VB6 does).</summary>
 Public Class VB6ControlArray(Of T As Control)
-    Implements IEnumerable(Of T)
+    Implements IEnumerable(Of T), IVB6ControlArray
 
     Private ReadOnly _items As New SortedDictionary(Of Integer, T)
+    Private ReadOnly _aoCarregar As New List(Of Action(Of Integer, Control))
+
+    ''' <summary>Runs the action on each element now and on each one that Load adds later.</summary>
+    Private Sub AoCarregar(ByVal acao As Action(Of Integer, Control)) Implements IVB6ControlArray.AoCarregar
+        _aoCarregar.Add(acao)
+        For Each par In _items.ToList()
+            acao(par.Key, par.Value)
+        Next
+    End Sub
 
     Public Sub New(ByVal controls As T())
         For i = 0 To controls.Length - 1
@@ -407,6 +511,9 @@ Public Class VB6ControlArray(Of T As Control)
         novo.Visible = False
         If modelo.Parent IsNot Nothing Then modelo.Parent.Controls.Add(novo)
         _items(Index) = novo
+        For Each acao In _aoCarregar
+            acao(Index, novo)
+        Next
     End Sub
 
     Public Sub Unload(ByVal Index As Integer)
