@@ -56,7 +56,7 @@ namespace JALTENOR.AR.Dominio
 
         private short ValidarBimestre(short bimestre)
         {
-            if (bimestre <= 0 && bimestre > 6)
+            if (bimestre <= 0 || bimestre > 6)
             {
                 throw new NegocioException("Bimestre fora do intervalo permitido (1 a 6).");
             }

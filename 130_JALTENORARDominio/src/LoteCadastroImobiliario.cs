@@ -54,7 +54,7 @@ namespace JALTENOR.AR.Dominio
 
         private short ValidarBimestre(short bimestre)
         {
-            if (bimestre <= 0 && bimestre > 6)
+            if (bimestre <= 0 || bimestre > 6)
             {
                 throw new Exception("Bimestre fora do intervalo permitido (1 a 6).");
             }
