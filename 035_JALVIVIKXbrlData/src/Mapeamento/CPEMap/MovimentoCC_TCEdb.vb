@@ -278,7 +278,7 @@ Namespace Mapeamento.CPEMap
 
             ' Accounts in this group are excluded in the WHERE clause through "Q.cdContaContabil
             ' IS NULL". The left join only serves to test for membership.
-            _sql.AppendLine(fugMontaSqlGrupoConta(GARMETIX.Financeira.Dominio.enuCodigoGruposAssuntoPlano.Encerramento86SaldoConta, _ultimoDiaExercicio))
+            _sql.AppendLine(fugMontaSqlGrupoConta(GARMETIX.Financeira.Dominio.enuCodigoGruposAssuntoPlano.enuCGA_MSC_ContasDesconsideradas, _ultimoDiaExercicio))
 
             _sql.AppendLine("          ) q                                                                                   ")
             _sql.AppendLine("       on                                                                                       ")
@@ -286,7 +286,7 @@ Namespace Mapeamento.CPEMap
 
             _sql.AppendLine("     left join                                                                                  ")
             _sql.AppendLine("          (                                                                                     ")
-            _sql.AppendLine(fugMontaSqlGrupoConta(GARMETIX.Financeira.Dominio.enuCodigoGruposAssuntoPlano.Encerramento91Transferencia, _ultimoDiaExercicio))
+            _sql.AppendLine(fugMontaSqlGrupoConta(GARMETIX.Financeira.Dominio.enuCodigoGruposAssuntoPlano.enuCGA_DetalhamentoContaObrigatoriaMes12, _ultimoDiaExercicio))
             _sql.AppendLine("          ) q2                                                                                  ")
             _sql.AppendLine("       on                                                                                       ")
             _sql.AppendLine("          Q2.cdContaContabil = M.cdContaContabil                                                ")
@@ -486,7 +486,7 @@ Namespace Mapeamento.CPEMap
                                                               ByVal parTipoMovimento As Comum.enuTipoMovimento, ByVal parSomenteContaComMovimento As Boolean, _
                                                               parCdContaCorrenteTCE As Integer, _
                                                             ByVal parUGsComPermissaoImportacao As List(Of Short), parCdUG As Short) _
-           As IEnumerable(Of Torravo.Financeira.Contabilidade.Repositorios.CPE.POCOEntities.MovimentoCC_TCE) Implements IRepositoryMovimentoCC_TCE.GetAllMovimento
+           As IEnumerable(Of Torravo.Financeira.Contabilidade.Repositorios.CPE.POCOEntities.MovimentoCC_TCE) Implements IRepositoryMovimentoCC_TCE.GetAllByDtMesTipoMovimentoMovimento
 
             Dim _sql As String = GetSqlAllByDtMesTipoMovimentoCC(parDtMesMovimento, parTipoMovimento, parCdContaCorrenteTCE, parSomenteContaComMovimento, parExercicio, parUGsComPermissaoImportacao, parCdUG)
 

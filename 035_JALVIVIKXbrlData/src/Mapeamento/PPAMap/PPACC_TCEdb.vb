@@ -31,7 +31,7 @@ Namespace Mapeamento.PPAMap
 			Return GetAllByDataReferencia(DateTime.MaxValue)
 		End Function
 
-		Public Function GetAllByDataReferencia(ByVal dtReferencia As DateTime) As IEnumerable(Of PPACC_TCE)
+		Public Function GetAllByDataReferencia(ByVal dtReferencia As DateTime) As IEnumerable(Of PPACC_TCE) Implements IRepositoryPPACC_TCE.GetAllByDataReferencia
 			Dim sql As String = GetSqlByDataReferencia(dtReferencia)
 
 			' Keyed by account code. ToDictionary throws if the query returns two rows with the
