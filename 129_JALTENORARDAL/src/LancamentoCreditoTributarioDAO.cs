@@ -1,4 +1,4 @@
-using JALTENOR.AR.DTO;
+using JALTENOR.AR.DAL.DTOs;
 using Torravo.AdmDados.Common;
 using System;
 using System.Collections.Generic;
