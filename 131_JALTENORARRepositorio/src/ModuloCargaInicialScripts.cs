@@ -1,4 +1,3 @@
-using JALTENOR.AR.Dominio.Mapeamento;
 using Torravo.AdmDados.Common.Domain;
 using System;
 using System.Data.SqlClient;

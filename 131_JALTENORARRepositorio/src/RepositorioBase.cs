@@ -13,7 +13,7 @@ namespace JALTENOR.AR.Repositorio
     /// Generic repository over one NHibernate session, which it opens itself or receives from the
     /// caller.
     /// </summary>
-    public class RepositorioBase<T> : IRepositorio<T>, IDisposable where T : class
+    public class RepositorioBase<T> : IRepositorio<T>, IARRepositorio<T>, IDisposable where T : class
     {
         protected ISession sessao;
         protected ITransaction transacao;

@@ -1,0 +1,8 @@
+using JALTENOR.AR.Dominio.Contratos.Repositorio;
+
+namespace JALTENOR.AR.Dominio.Contratos
+{
+    public interface IMensagemRetornoPropriedadeImobiliariaRepositorio : IRepositorio<MensagemRetornoPropriedadeImobiliaria>
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace JALTENOR.AR.Dominio.Contratos.Repositorio
+{
+    public interface IPropriedadeImobiliariaRepositorio : IRepositorio<PropriedadeImobiliaria>
+    {
+    }
+}
