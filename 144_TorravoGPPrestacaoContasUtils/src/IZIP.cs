@@ -8,7 +8,7 @@ namespace Torravo.GP.PrestacaoContas.Utils
         void Compress(string diretorio, string extensao);
         void CreateZipFile(string pathWithName);
         void CreateZipFile(string pathWithName, string[] filePathAndNames);
-        void AddFiles(string zipPathAndName, string[] filePathAndNames);
+        void AddFiles(string zipPathAndName, params string[] filePathAndNames);
         void AddFile(string zipPathAndName, string filePathAndName);        
         /// <summary>
         /// Adds an entry built from text content rather than from a file on disk.
