@@ -7,6 +7,7 @@ using JALTENOR.AR.Transmissao.DiarioArrecadacaoWS;
 using JALTENOR.AR.Transmissao.EstornoDiarioArrecadacaoWS;
 using JALTENOR.AR.Transmissao.LancamentoCreditoTributarioWS;
 using JALTENOR.AR.Transmissao.RevisaoLancamentoCreditoTributarioWS;
+using JALTENOR.AR.Transmissao.Entidades;
 
 namespace JALTENOR.AR.Transmissao
 {
@@ -19,10 +20,9 @@ namespace JALTENOR.AR.Transmissao
     class DTOParaLeiauteTCE : Profile
     {
         /// <summary>
-        /// The maps go through the static Mapper, not the profile's own CreateMap. They therefore
-        /// land in the global configuration as soon as this constructor runs, whether or not the
-        /// profile is later added to a configuration. The calls are independent, so their order
-        /// does not matter.
+        /// The maps are the profile's own CreateMap calls, so they take effect in the configuration
+        /// this profile is added to (the transmitters' mapper). The calls are independent, so
+        /// their order does not matter.
         /// </summary>
         public DTOParaLeiauteTCE()
         {
@@ -43,7 +43,7 @@ namespace JALTENOR.AR.Transmissao
             // XmlSerializer writes idRetorno at all. It is fed from the same Id rather than a
             // constant, so whether the element is sent depends on how AutoMapper converts Id to
             // bool.
-            Mapper.CreateMap<CadastroContribuinteDadosEnvio, cadastroContribuinte>()
+            CreateMap<CadastroContribuinteDadosEnvio, cadastroContribuinte>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.numeroCadastroContribuinte, opts => opts.MapFrom(source => source.NumeroMatricula))
@@ -60,7 +60,7 @@ namespace JALTENOR.AR.Transmissao
         {
             // novoNumeroInscricaoImobiliaria carries a replacement registration number, while
             // numeroInscricaoImobiliaria stays the key of the record being updated.
-            Mapper.CreateMap<CadastroImobiliarioDadosEnvio, cadastroImobiliario>()
+            CreateMap<CadastroImobiliarioDadosEnvio, cadastroImobiliario>()
                .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                .ForMember(dest => dest.numeroInscricaoImobiliaria, opts => opts.MapFrom(source => source.NumeroInscricaoImobiliaria))
@@ -85,7 +85,7 @@ namespace JALTENOR.AR.Transmissao
             // numeroInscricaoImobiliaria and numeroCadastroContribuinte must equal the numbers
             // sent in the property and taxpayer records. Note that the taxpayer number is taken
             // from MatriculaContribuinte here but from NumeroMatricula in the taxpayer map.
-            Mapper.CreateMap<CadastroPropriedadeImobiliariaDadosEnvio, cadastroPropriedadeImobiliaria>()
+            CreateMap<CadastroPropriedadeImobiliariaDadosEnvio, cadastroPropriedadeImobiliaria>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.numeroInscricaoImobiliaria, opts => opts.MapFrom(source => source.NumeroInscricaoImobiliaria))
@@ -100,7 +100,7 @@ namespace JALTENOR.AR.Transmissao
             // identifies an assessment. The revision, write-off and collection maps send the same
             // pair to point back at it, so both fields must come from the same source values in
             // all four maps.
-            Mapper.CreateMap<LancamentoCreditoTributarioDadosEnvio, lancamentoCreditoTributario>()
+            CreateMap<LancamentoCreditoTributarioDadosEnvio, lancamentoCreditoTributario>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.anoLancamentoCreditoTributario, opts => opts.MapFrom(source => source.AnoLancamento))
@@ -119,7 +119,7 @@ namespace JALTENOR.AR.Transmissao
             // codigoSequencialRevisao numbers the revisions within one assessment.
             // indicativoReducaoLancamentoCreditoTributario tells whether the amount in
             // valorRevisaoLancamentoCreditoTributario lowers the assessment.
-            Mapper.CreateMap<RevisaoLancamentoCreditoTributarioEnvio, revisaoLancamentoCreditoTributario>()
+            CreateMap<RevisaoLancamentoCreditoTributarioEnvio, revisaoLancamentoCreditoTributario>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.anoLancamentoCreditoTributario, opts => opts.MapFrom(source => source.AnoLancamento))
@@ -136,7 +136,7 @@ namespace JALTENOR.AR.Transmissao
             // codigoSequencialBaixa numbers the write-offs within one assessment. The amount is
             // taken from ValorOperacaoBaixa. indicativoEstornoBaixaCreditoTributario marks a
             // write-off that reverses an earlier one.
-            Mapper.CreateMap<BaixaCreditosTributariosDadosEnvio, baixaCreditoTributario>()
+            CreateMap<BaixaCreditosTributariosDadosEnvio, baixaCreditoTributario>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.anoLancamentoCreditoTributario, opts => opts.MapFrom(source => source.AnoLancamento))
@@ -154,7 +154,7 @@ namespace JALTENOR.AR.Transmissao
             // A collection entry is keyed by anoOperacaoArrecadacao plus
             // codigoSequencialOperacaoArrecadacao, taken from AnoCodigoSequencial and
             // CodigoSequencial. The amount sent is ValorCreditoTributario.
-            Mapper.CreateMap<DiarioArrecadacaoDadosEnvio, diarioArrecadacao>()
+            CreateMap<DiarioArrecadacaoDadosEnvio, diarioArrecadacao>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.anoOperacaoArrecadacao, opts => opts.MapFrom(source => source.AnoCodigoSequencial))
@@ -173,7 +173,7 @@ namespace JALTENOR.AR.Transmissao
             // and codigoSequencialOperacaoArrecadacao. These must hold the same values that were
             // sent for that entry in the collection map.
             // codigoSequencialEstornoOperacaoArrecadacao then numbers the reversals of that entry.
-            Mapper.CreateMap<EstornoDiarioArrecadacaoDadosEnvio, estornoDiarioArrecadacao>()
+            CreateMap<EstornoDiarioArrecadacaoDadosEnvio, estornoDiarioArrecadacao>()
                 .ForMember(dest => dest.idRetorno, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.idRetornoSpecified, opts => opts.MapFrom(source => source.Id))
                 .ForMember(dest => dest.anoOperacaoArrecadacao, opts => opts.MapFrom(source => source.AnoCodigoSequencialDiarioArrecadacao))
