@@ -90,7 +90,7 @@ namespace Torravo.GP.PrestacaoContas.PE
 
 
             //Gera LayOut
-            container.Register<Utils.GerarLayout.IGeraLayout, GeraXMLPernambuco>();
+            container.Register<Torravo.GP.PrestacaoContas.Utils.GerarLayout.IGeraLayout, GeraXMLPernambuco>();
 
             //Processar Baixa Logica
             container.Register<BaixaLogica.IProcessarBaixaLogicaFacade, BaixaLogica.ProcessarBaixaLogicaFacade>();

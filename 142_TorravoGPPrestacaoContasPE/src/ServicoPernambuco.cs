@@ -1,4 +1,3 @@
-using ExtensionMethod;
 using Torravo.GP.PrestacaoContas.PE.Conversor;
 using Torravo.GP.PrestacaoContas.PE.Criticas;
 using Torravo.GP.PrestacaoContas.PE.Dominio;
@@ -16,10 +15,7 @@ using System.Text;
 using System.Xml.Serialization;
 using System.Xml.Xsl;
 using Torravo.GP.PrestacaoContas.PE.Parametros;
-using Torravo.GP.PrestacaoContas.PE.Dominio.Enums;
 using Torravo.GP.PrestacaoContas.PE.BaixaLogica;
-using Torravo.GP.PrestacaoContas.Utils.Data;
-using Torravo.GP.PrestacaoContas.Utils.CRC;
 using Torravo.GP.PrestacaoContas.Utils;
 
 namespace Torravo.GP.PrestacaoContas.PE

@@ -1,7 +1,7 @@
 using Torravo.GP.PrestacaoContas.PE.Dominio;
 using Torravo.GP.PrestacaoContas.PE.Layout;
 using System.Collections.Generic;
-using Enums = Torravo.GP.PrestacaoContas.PE.Dominio.Enums;
+using Enums = Torravo.GP.PrestacaoContas.PE.Enums;
 
 namespace Torravo.GP.PrestacaoContas.PE.Conversor
 {

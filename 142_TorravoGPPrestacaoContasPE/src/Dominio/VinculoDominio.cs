@@ -1,4 +1,3 @@
-using Torravo.GP.PrestacaoContas.PE.Enums;
 using System;
 using System.Collections.Generic;
 

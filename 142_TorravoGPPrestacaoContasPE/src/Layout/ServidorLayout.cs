@@ -1,5 +1,6 @@
 using System.Xml.Serialization;
 using Torravo.GP.PrestacaoContas.PE.Criticas.CustomValidators;
+using Torravo.GP.PrestacaoContas.Utils.BaixaLogica.CampoAttribute;
 
 namespace Torravo.GP.PrestacaoContas.PE.Layout
 {
@@ -9,6 +10,7 @@ namespace Torravo.GP.PrestacaoContas.PE.Layout
     [XmlRoot("ItemServidor", ElementName = "ItemServidor")]
     public class ServidorLayout : ItemLayout
     {
+        [CampoChave]
         public string CPFServidor { get; set; }
         [CustomStringLength(255, ErrorMessage = "Tamanho máximo para o campo \"Nome completo do servidor ou pensionista\" é de 255 posições. {0}")]
         [CustomRequired(ErrorMessage = "O campo \"Nome completo do servidor ou pensionista\" é obrigatório. {0}")]

@@ -96,7 +96,7 @@ namespace Torravo.GP.PrestacaoContas.PE.Repositorio
             // previous export instead of adding to it.
             using (OdbcConnection conn = new OdbcConnection(_configuracao.ConnectionString))
             {
-                conn.Execute("DELETE FROM TCEPEArquivoVinculo WHERE Idarquivo = " + ((int)Enums.TipoArquivoGerado.Vinculo).ToString());
+                conn.Execute("DELETE FROM TCEPEArquivoVinculo WHERE Idarquivo = " + ((int)Enumeradores.TipoArquivo.Vinculo).ToString());
             }
 
             // Duplicates across the per-company queries are removed with VinculoDominioComparer
@@ -141,7 +141,7 @@ namespace Torravo.GP.PrestacaoContas.PE.Repositorio
                     cmd.Parameters.AddWithValue("@cdCargo", (object)item.cdCargo ?? DBNull.Value);
                     cmd.Parameters.AddWithValue("@cdTipoVinculo", (object)item.cdTipoVinculo ?? DBNull.Value);
                     cmd.Parameters.AddWithValue("@DtAdmissao", item.DataAdmissao.ToString("yyyy-MM-dd"));
-                    cmd.Parameters.AddWithValue("@Idarquivo", (int)Enums.TipoArquivoGerado.Vinculo);
+                    cmd.Parameters.AddWithValue("@Idarquivo", (int)Enumeradores.TipoArquivo.Vinculo);
                     conn.Open();
                     cmd.ExecuteNonQuery();
                 }
@@ -156,7 +156,7 @@ namespace Torravo.GP.PrestacaoContas.PE.Repositorio
 
             using (OdbcConnection conn = new OdbcConnection(_configuracao.ConnectionString))
             {
-                conn.Execute("UPDATE TCEPEArquivoGerado SET dtCompetencia = '" + dataReferencia + "' WHERE Idarquivo = " + ((int)Enums.TipoArquivoGerado.Vinculo).ToString());
+                conn.Execute("UPDATE TCEPEArquivoGerado SET dtCompetencia = '" + dataReferencia + "' WHERE Idarquivo = " + ((int)Enumeradores.TipoArquivo.Vinculo).ToString());
             }
 
 

@@ -8,11 +8,14 @@ using Dapper;
 using Torravo.GP.PrestacaoContas.PE.Layout;
 using Torravo.GP.PrestacaoContas.PE.Parametros;
 using Torravo.GP.PrestacaoContas.Utils.BaixaLogica;
+using Torravo.GP.PrestacaoContas.Utils.BaixaLogica.CampoAttribute;
 using Torravo.GP.PrestacaoContas.Utils.BaixaLogica.Enum;
 using Torravo.GP.PrestacaoContas.Utils.BaixaLogica.Modelo;
 
 namespace Torravo.GP.PrestacaoContas.PE.BaixaLogica.Servidor
 {
+    using Utils = Torravo.GP.PrestacaoContas.Utils;
+
     /// <summary>
     /// Write-off handler for server records. It opens its own ODBC connection on each call, and the
     /// using block disposes it.
@@ -64,6 +67,22 @@ namespace Torravo.GP.PrestacaoContas.PE.BaixaLogica.Servidor
 
                 return register;
             }
+        }
+
+        /// <summary>
+        /// The key that follows the server from one month to the next: the CampoChave fields.
+        /// </summary>
+        public string BuscarChave(ServidorLayout layout)
+        {
+            return CamposBaixaLogica.BuscarChave(layout);
+        }
+
+        /// <summary>
+        /// Every field of the record, so any change shows in the content.
+        /// </summary>
+        public string BuscarConteudo(ServidorLayout layout)
+        {
+            return CamposBaixaLogica.BuscarConteudo(layout);
         }
     }
 }

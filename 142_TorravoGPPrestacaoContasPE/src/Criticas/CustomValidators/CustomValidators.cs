@@ -65,7 +65,7 @@ namespace Torravo.GP.PrestacaoContas.PE.Criticas.CustomValidators
             return Validate(o, nomeArquivo, new object[] { string.Empty });
         }
 
-        public static List<CamposCritica> Validate(object o, string nomeArquivo, object[] paramsStringFormat)
+        public static List<CamposCritica> Validate(object o, string nomeArquivo, params object[] paramsStringFormat)
         {
             // Only public instance properties are read, since GetProperties without flags returns
             // just those.
