@@ -19,7 +19,6 @@ using Torravo.GP.PrestacaoContas.PR.Repositorio.Folha;
 using Torravo.GP.PrestacaoContas.Utils;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using Torravo.GP.PrestacaoContas.Utils.GerarLayout;
-using Torravo.GP.PrestacaoContas.Utils.Serealizer;
 using Servidor = Torravo.GP.PrestacaoContas.PR.Layout.Servidor.Servidor;
 
 namespace Torravo.GP.PrestacaoContas.PR

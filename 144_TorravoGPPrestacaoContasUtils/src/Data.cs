@@ -31,7 +31,7 @@ namespace Torravo.GP.PrestacaoContas.Utils
         /// <summary>
         /// The last day of the date's month, at midnight, e.g. 15/02/2024 gives 29/02/2024.
         /// </summary>
-        public static DateTime BuscarDataUltimoDiaMes(DateTime data)
+        public static DateTime BuscarDataUltimoDiaMes(this DateTime data)
         {
             return new DateTime(data.Year, data.Month, DateTime.DaysInMonth(data.Year, data.Month));
         }

@@ -28,6 +28,23 @@ namespace Torravo.GP.PrestacaoContas.Utils
         /// <summary>
         /// Check digit over the first quantidade digits, weights from quantidade + 1 down to 2.
         /// </summary>
+        /// <summary>
+        /// A CPF kept as a number: the leading zeros it lost are put back before the check, so
+        /// 1234567890 is checked as "01234567890".
+        /// </summary>
+        public static bool IsCpf(decimal cpf)
+        {
+            return IsCpf(cpf.ToString("00000000000"));
+        }
+
+        /// <summary>
+        /// The 11 digits of a CPF kept as a number, e.g. 1234567890 gives "01234567890".
+        /// </summary>
+        public static string FormataCPF(double cpf)
+        {
+            return cpf.ToString("00000000000");
+        }
+
         private static char DigitoVerificador(string cpf, int quantidade)
         {
             int soma = 0;

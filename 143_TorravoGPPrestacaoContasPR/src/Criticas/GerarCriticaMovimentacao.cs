@@ -3,10 +3,8 @@ using Torravo.GP.PrestacaoContas.PR.Conversor.Movimentacao;
 using Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Movimentacao;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Movimentacao;
 using Torravo.GP.PrestacaoContas.PR.Layout.Movimentacao;
-using Torravo.GP.PrestacaoContas.PR.Utils;
 using Torravo.GP.PrestacaoContas.Utils;
 using Torravo.GP.PrestacaoContas.Utils.BaixaLogica;
-using Torravo.GP.PrestacaoContas.Utils.Colecao;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System.Collections.Generic;
 

@@ -2,7 +2,7 @@ using System.Collections.Generic;
 using System.Linq;
 using Torravo.GP.PrestacaoContas.PR.Criticas.Normal;
 using Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Folha.FolhaServidor;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Folha;
 using Torravo.GP.PrestacaoContas.PR.Repositorio.Folha;
 using Torravo.GP.PrestacaoContas.Utils;

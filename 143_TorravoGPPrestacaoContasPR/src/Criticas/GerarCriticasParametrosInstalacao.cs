@@ -1,6 +1,5 @@
 using Torravo.GP.PrestacaoContas.PR.Criticas.Impeditivas;
 using Torravo.GP.PrestacaoContas.PR.Dominio;
-using Torravo.GP.PrestacaoContas.Utils.Colecao;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System;
 using System.Collections.Generic;

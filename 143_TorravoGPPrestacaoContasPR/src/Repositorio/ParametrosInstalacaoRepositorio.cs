@@ -1,6 +1,5 @@
 using System.Data.Odbc;
 using Torravo.GP.PrestacaoContas.PR.Dominio;
-using Torravo.GP.PrestacaoContas.Utils.Helper;
 using System.Collections.Generic;
 using System.Linq;
 using Dapper;

@@ -1,7 +1,6 @@
 using Dapper;
 using Torravo.GP.PrestacaoContas.PR.Dominio;
 using Torravo.GP.PrestacaoContas.PR.Repositorio;
-using Torravo.GP.PrestacaoContas.Utils.Comandos;
 using System.Collections.Generic;
 using System.Data.Odbc;
 using System.Linq;

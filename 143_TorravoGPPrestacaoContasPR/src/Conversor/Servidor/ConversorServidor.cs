@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Servidor;
 using Torravo.GP.PrestacaoContas.PR.Layout.Servidor;
 

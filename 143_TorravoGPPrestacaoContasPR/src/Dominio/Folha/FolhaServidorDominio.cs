@@ -1,4 +1,3 @@
-using Torravo.GP.PrestacaoContas.PR.Utils;
 
 namespace Torravo.GP.PrestacaoContas.PR.Dominio.Folha
 {

@@ -4,7 +4,6 @@ using System.Data.Odbc;
 using System.Linq;
 using Dapper;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Folha;
-using PrestacaoContas.Utils;
 
 namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Folha
 {

@@ -6,7 +6,7 @@ using Dapper;
 using System.Data.Odbc;
 using System;
 using Torravo.GP.PrestacaoContas.PR.Repositorio.Folha;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
 
 namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Inscritos
 {

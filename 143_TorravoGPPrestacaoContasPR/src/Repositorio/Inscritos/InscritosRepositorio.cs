@@ -4,7 +4,6 @@ using System.Linq;
 using Dapper;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Inscritos;
 using Torravo.GP.PrestacaoContas.PR.ParametroJson;
-using Torravo.GP.PrestacaoContas.YamlParse;
 
 namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Inscritos
 {
@@ -43,7 +42,7 @@ namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Inscritos
 	                       ,CASE 
                                    WHEN classificao.cdTipoDeficiencia = 0 or classificao.cdTipoDeficiencia is null THEN 'N'
                                    WHEN classificao.cdTipoDeficiencia <> 0 THEN 'S'       
-	                       END AS PortadorDeficiencia  
+	                       END AS EhPortadorDeficiencia  
 
 					      ,CASE ISNULL(inAfrodescendente,0)
                                    WHEN 0 THEN 'N'

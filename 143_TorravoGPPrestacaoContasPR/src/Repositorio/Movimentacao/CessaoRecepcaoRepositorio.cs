@@ -11,7 +11,7 @@ using System.Data;
 using System.Text;
 using System.Data.Odbc;
 using System.Collections;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 
 namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Movimentacao
 {

@@ -1,5 +1,5 @@
 using Dapper;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Servidor;
 using Torravo.GP.PrestacaoContas.Utils;
 using System;
@@ -152,7 +152,7 @@ namespace Torravo.GP.PrestacaoContas.PR.Repositorio.Servidor
                         CAF.DsFuncao AS NmFuncao,
                         P.NrPis AS NrPISPASEP,
                         TCF.CD_TIPO_FUNDO_SIAP AS IdTipoVinculo,
-                        TFP.CdTipoPlano AS FlComplementar, 
+                        TFP.CdTipoPlano AS CdTipoPlano, 
                         'False' AS FlComplementar,                       
                         P1.nrCpf AS NrCpfServidorOrigemPensao, 
                         -- F.CdMatriculaTitular, 

@@ -1,5 +1,5 @@
 using Torravo.GP.PrestacaoContas.PR.Dominio;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSAdmissao;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSAdmissao;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Inscritos;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System.Collections.Generic;

@@ -3,7 +3,7 @@ using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System;
 using System.Collections.Generic;
 using Torravo.GP.PrestacaoContas.Utils;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Movimentacao
 {

@@ -1,7 +1,7 @@
 using Torravo.GP.PrestacaoContas.PR.Dominio.Movimentacao;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System.Collections.Generic;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Movimentacao
@@ -14,7 +14,7 @@ namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Movimentacao
         {
             // Document type is required only for AlterarCargo_Emprego_FuncaoIndividual; every
             // other type passes with Nenhum.
-            if (item.IdTipoMovimentacaoFuncional == TipoMovimentacao.AlterarCargo_Emprego_FuncaoIndividual && item.IdTipoDocumento == Dominio.ENUMSHistFunc.TipoDocumento.Nenhum)
+            if (item.IdTipoMovimentacaoFuncional == TipoMovimentacao.AlterarCargo_Emprego_FuncaoIndividual && item.IdTipoDocumento == Dominio.ENUMSHistFunc.TipoLegislacao.Nenhum)
             {
                 string nomeCritica = string.Format(
                     "Linha = {0} " +

@@ -1,7 +1,7 @@
 using Torravo.GP.PrestacaoContas.PR.Dominio.Movimentacao;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System.Collections.Generic;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Movimentacao

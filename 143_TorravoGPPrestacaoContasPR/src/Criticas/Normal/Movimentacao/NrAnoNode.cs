@@ -1,4 +1,4 @@
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Movimentacao;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using System.Collections.Generic;

@@ -1,5 +1,5 @@
 using System.Collections.Generic;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Servidor;
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Servidor

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 using Torravo.GP.PrestacaoContas.PR.Dominio;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 using Torravo.GP.PrestacaoContas.PR;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSHistFunc;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Servidor;
 
 

@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Folha;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Folha.FolhaServidor

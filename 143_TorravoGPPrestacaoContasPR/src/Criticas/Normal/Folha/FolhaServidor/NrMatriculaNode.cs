@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
 using Torravo.GP.PrestacaoContas.PR.Dominio.Folha;
-using Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
+using static Torravo.GP.PrestacaoContas.PR.Dominio.ENUMSFolhaPgto;
 using Torravo.GP.PrestacaoContas.Utils.Critica;
 
 namespace Torravo.GP.PrestacaoContas.PR.Criticas.Normal.Folha.FolhaServidor
