@@ -148,8 +148,8 @@ namespace JALTENOR.AR.Aplicacao
         }
 
         /// <summary>
-        /// Writes a text report for the period. ENVIADO lists the rows that were sent, and
-        /// NAO_ENVIADO lists the stored rejection messages. Other statuses write nothing. Any
+        /// Writes a text report for the period. Enviado lists the rows that were sent, and
+        /// Erro lists the stored rejection messages. Other statuses write nothing. Any
         /// failure is rethrown with only the inner message kept.
         /// </summary>
         public void CriarArquivoRetorno(Bimestre bimestre, string diretorioGeracaoArquivoRetornoTCE, SituacaoEnvio situacaoEnvio)
@@ -169,7 +169,7 @@ namespace JALTENOR.AR.Aplicacao
                 if (!Directory.Exists(diretorioBimestre))
                     Directory.CreateDirectory(diretorioBimestre);
 
-                if (situacaoEnvio == SituacaoEnvio.ENVIADO)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The name uses "hh", a 12-hour clock, so runs twelve hours apart within the
                     // same second share a name. StreamWriter overwrites an existing file.
@@ -221,7 +221,7 @@ namespace JALTENOR.AR.Aplicacao
                     sw.Close();
                     sw.Dispose();
                 }
-                else if (situacaoEnvio == SituacaoEnvio.NAO_ENVIADO)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     StreamWriter sw = new StreamWriter(string.Format("{0}\\BaixaCreditoTributarioFalhaEnvio_{1}.txt",
                                                                         diretorioBimestre,
@@ -476,14 +476,14 @@ namespace JALTENOR.AR.Aplicacao
                         // BAIXA_JA_CADASTRADO means the service already holds this write-off, so
                         // it is marked as sent like an OK.
                         if (mensagem.Equals("OK", StringComparison.InvariantCultureIgnoreCase) || codigo == BAIXA_JA_CADASTRADO)// BAIXA_JA_CADASTRADO já está tudo certo enviado
-                            lote.Baixas.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.ENVIADO);
+                            lote.Baixas.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
                         else
                         {
-                            // A rejected row is marked NAO_ENVIADO and gets a message that keeps
+                            // A rejected row is marked Erro and gets a message that keeps
                             // the service's text and numeric code. The code must parse as Int64.
                             BaixaCreditoTributario retornoNaoProcessado = lote.Baixas.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
 
-                            retornoNaoProcessado.AlterarSituacaoEnvio(SituacaoEnvio.NAO_ENVIADO);
+                            retornoNaoProcessado.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
 
                             // Cria mensagem de retorno
 
@@ -535,7 +535,7 @@ namespace JALTENOR.AR.Aplicacao
         }
 
         /// <summary>
-        /// Sends only the rows not yet ENVIADO, in slices of qtdLoteEmEscala, with one web-service
+        /// Sends only the rows not yet Enviado, in slices of qtdLoteEmEscala, with one web-service
         /// call per slice. qtdLoteEmEscala must be positive: with 0 the loop index never advances.
         /// For example, 250 rows with size 100 give three calls, of 100, 100 and 50 rows.
         /// </summary>
@@ -570,14 +570,14 @@ namespace JALTENOR.AR.Aplicacao
         }
 
         /// <summary>
-        /// Builds the payload from rows whose status is not ENVIADO. The result is null, not an
+        /// Builds the payload from rows whose status is not Enviado. The result is null, not an
         /// empty list, when no such row exists, and the caller checks for that.
         /// </summary>
         private IEnumerable<BaixaCreditosTributariosDadosEnvio> ConverterParaDadosEnvio(IEnumerable<BaixaCreditoTributario> baixasCreditosTributarios)
         {
             List<BaixaCreditosTributariosDadosEnvio> dadosEnvios = null;
 
-            baixasCreditosTributarios = baixasCreditosTributarios.Where(w => w.SituacaoEnvio != SituacaoEnvio.ENVIADO);
+            baixasCreditosTributarios = baixasCreditosTributarios.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
 
             if (baixasCreditosTributarios != null && baixasCreditosTributarios.Count() > 0)
                 dadosEnvios = new List<BaixaCreditosTributariosDadosEnvio>();
@@ -670,7 +670,7 @@ namespace JALTENOR.AR.Aplicacao
                                 c.LancamentoCreditoTributario.NrSequencia == lancamentoCreditoTributario.NrSequencia &&
                             c.LancamentoCreditoTributario.NossoNumero == lancamentoCreditoTributario.NossoNumero)).FirstOrDefault();
                         // Rows already sent are left untouched, so a rerun does not resend them.
-                        if (baixaCreditoTributarioExistente != null && baixaCreditoTributarioExistente.SituacaoEnvio == SituacaoEnvio.ENVIADO)
+                        if (baixaCreditoTributarioExistente != null && baixaCreditoTributarioExistente.SituacaoEnvio == SituacaoEnvio.Enviado)
                             continue;
 
                         BaixaCreditoTributario baixa = new BaixaCreditoTributario(lancamentoCreditoTributario,
@@ -693,7 +693,7 @@ namespace JALTENOR.AR.Aplicacao
                         }
                         else
                         {
-                            // The existing entry is taken out, updated, reset to PENDENTE and put
+                            // The existing entry is taken out, updated, reset to NaoEnviado and put
                             // back in, so that it is sent again.
                             lote.RemoverBaixaCreditoTributario(baixaCreditoTributarioExistente);
 
@@ -708,7 +708,7 @@ namespace JALTENOR.AR.Aplicacao
                             baixaCreditoTributarioExistente.TipoHistorico = baixaNaoProcessado.TipoHistorico;
                             baixaCreditoTributarioExistente.NrSequencia = baixaNaoProcessado.NrSequencia;
                             baixaCreditoTributarioExistente.NossoNumero = baixaNaoProcessado.NossoNumero;
-                            baixaCreditoTributarioExistente.AlterarSituacaoEnvio(SituacaoEnvio.PENDENTE);
+                            baixaCreditoTributarioExistente.AlterarSituacaoEnvio(SituacaoEnvio.NaoEnviado);
 
                             lote.AdicionarBaixaCreditoTributario(baixaCreditoTributarioExistente);
                         }

@@ -190,7 +190,7 @@ namespace JALTENOR.AR.Aplicacao
                     Directory.CreateDirectory(diretorioComBimestre);
                 }
 
-                if (situacaoEnvio == SituacaoEnvio.EnvioSucesso)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The timestamp in the file name uses a 12-hour clock with no AM/PM marker, so
                     // runs twelve hours apart on the same day produce the same name.
@@ -240,7 +240,7 @@ namespace JALTENOR.AR.Aplicacao
                     sw.Close();
                     sw.Dispose();
                 }
-                else if (situacaoEnvio == SituacaoEnvio.EnvioFalha)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     StreamWriter sw = new StreamWriter(string.Format(@"{0}\CadastroImobiliarioFalhaEnvio_{1}.txt", diretorioComBimestre, DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")));
 
@@ -367,7 +367,7 @@ namespace JALTENOR.AR.Aplicacao
                     if (cadastroImobiliarios != null)
                     {
                         // Only records that were sent successfully are matched.
-                        cadastro = cadastroImobiliarios.Where(w => w.CodTipoCadastro == codTipoCadastro && w.NrInscricaoImobiliaria == codigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.EnvioSucesso).FirstOrDefault();
+                        cadastro = cadastroImobiliarios.Where(w => w.CodTipoCadastro == codTipoCadastro && w.NrInscricaoImobiliaria == codigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
                     }
                 }
                 catch (Exception ex)
@@ -498,7 +498,7 @@ namespace JALTENOR.AR.Aplicacao
                             var cadastroImobiliario = lote.CadastrosImobiliarios.Where(c => c.CodTipoCadastro == codTipoCadastro && c.NrInscricaoImobiliaria == numeroInscricaoImobiliaria).FirstOrDefault();
 
                             //Caso o cadastro imobiliário já esteja enviado com sucesso não será transmitido novamente.
-                            if (cadastroImobiliario.SituacaoEnvio == SituacaoEnvio.EnvioSucesso)
+                            if (cadastroImobiliario.SituacaoEnvio == SituacaoEnvio.Enviado)
                             {
                                 continue;
                             }
@@ -735,7 +735,7 @@ namespace JALTENOR.AR.Aplicacao
 
             // Records already sent successfully are left out, so a rerun sends only new, failed or
             // changed records.
-            cadastrosImobiliarios = cadastrosImobiliarios.Where(w => !(w.SituacaoEnvio == SituacaoEnvio.EnvioSucesso));
+            cadastrosImobiliarios = cadastrosImobiliarios.Where(w => !(w.SituacaoEnvio == SituacaoEnvio.Enviado));
 
             // When no record is left to send, this returns null rather than an empty list.
             // Transmitir checks for null for this reason.
@@ -794,7 +794,7 @@ namespace JALTENOR.AR.Aplicacao
                             // that ConverterParaDadosEnvio puts in each record it sends.
                             var cadastroImobiliario = lote.CadastrosImobiliarios.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
 
-                            cadastroImobiliario.AlterarSituacaoEnvio(SituacaoEnvio.EnvioSucesso);
+                            cadastroImobiliario.AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
 
                             // Once a record is accepted, any earlier failure messages for it in
                             // this bimester are deleted, so the failure report lists only records
@@ -804,7 +804,7 @@ namespace JALTENOR.AR.Aplicacao
                         else
                         {
                             var cadastroImobiliario = lote.CadastrosImobiliarios.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            cadastroImobiliario.AlterarSituacaoEnvio(SituacaoEnvio.EnvioFalha);
+                            cadastroImobiliario.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
 
                             // The court's code is stored as a number, so a rejected entry needs a
                             // numeric "codigo".

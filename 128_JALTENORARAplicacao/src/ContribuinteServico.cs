@@ -165,7 +165,7 @@ namespace JALTENOR.AR.Aplicacao
                     System.IO.Directory.CreateDirectory(baseFolder);
 
                 #region ARQUIVO CONTRIBUINTE SUCESSO
-                if (situacaoEnvio == SituacaoEnvio.TransmissaoComSucesso)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The file name uses hh, a 12-hour clock. A run at 01:00 and one at 13:00 on
                     // the same day at the same minute and second produce the same name, and the
@@ -216,7 +216,7 @@ namespace JALTENOR.AR.Aplicacao
                 #endregion
 
                 #region ARQUIVO CONTRIBUINTE TRANSMISSAO COM FALHA
-                else if (situacaoEnvio == SituacaoEnvio.FalhaGeracaoOuTransmissao)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     System.IO.StreamWriter arquivoTextoMensagemRetorno = new System.IO.StreamWriter($"{baseFolder}\\CadastroContribuinteFalhaEnvio_{DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")}.txt");
                     var linhaTexto = new System.Text.StringBuilder();
@@ -295,7 +295,7 @@ namespace JALTENOR.AR.Aplicacao
         private IEnumerable<ContribuinteDTO> ObterContribuintesNaoProcessados(Bimestre bimestre, short tipoCadastroRural)
         {
             List<ContribuinteDTO> contribuintesNaoProcessados = new List<ContribuinteDTO>();
-            contribuintesNaoProcessados = contribuinteDAO.ObterContribuintes(bimestre.DataInicial, bimestre.DataFinal, tipoCadastroRural);
+            contribuintesNaoProcessados = contribuinteDAO.ObterContribuintes(bimestre.DataInicial, bimestre.DataFinal, tipoCadastroRural).ToList();
             return contribuintesNaoProcessados;
         }
 
@@ -355,7 +355,7 @@ namespace JALTENOR.AR.Aplicacao
                                 .FirstOrDefault()?.Contribuintes;
                     if (contribuintesLote != null)
                         contribuinte = contribuintesLote.Where(w => w.NrMatriculaContribuinte == codigoContribuinte.ToString()
-                                                                && w.SituacaoEnvio == SituacaoEnvio.TransmissaoComSucesso).FirstOrDefault();
+                                                                && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
 
                 }
                 catch (Exception ex)
@@ -427,7 +427,7 @@ namespace JALTENOR.AR.Aplicacao
                             lote.AdicionarContribuinte(novo);
                             continue;
                         }
-                        else if (existente.SituacaoEnvio == SituacaoEnvio.TransmissaoComSucesso)
+                        else if (existente.SituacaoEnvio == SituacaoEnvio.Enviado)
                             continue;
                         else //Se falhou envio do contribuinte
                         {
@@ -556,7 +556,7 @@ namespace JALTENOR.AR.Aplicacao
         {
             List<CadastroContribuinteDadosEnvio> lista = null;
             // Selecionar os cadastros que ainda não foram enviados com sucesso.
-            cadastrosContribuintes = cadastrosContribuintes.Where(w => w.SituacaoEnvio != SituacaoEnvio.TransmissaoComSucesso);
+            cadastrosContribuintes = cadastrosContribuintes.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
 
             if (cadastrosContribuintes != null && cadastrosContribuintes.Count() > 0)
                 lista = new List<CadastroContribuinteDadosEnvio>();
@@ -643,7 +643,7 @@ namespace JALTENOR.AR.Aplicacao
                             // because each item was sent with its ID as Id. A key that matches no
                             // ID yields null and the next line throws.
                             var itemLote = lote.Contribuintes.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            itemLote.AlterarSituacaoEnvio(SituacaoEnvio.TransmissaoComSucesso);
+                            itemLote.AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
                             //Limpar qualquer mensagem de retorno de falha anterior
                             RemoverMensagemRetornoContribuinte(itemLote.NrMatriculaContribuinte, lote.Bimestre, lote.Ano);
                             continue;
@@ -654,7 +654,7 @@ namespace JALTENOR.AR.Aplicacao
                             // A chunk whose Dados keys no ID in the lot makes itemLote null and
                             // this line throws, failing the remaining chunks. The ID is compared
                             // as its decimal string against the Chave the service returns.
-                            itemLote.AlterarSituacaoEnvio(SituacaoEnvio.FalhaGeracaoOuTransmissao);
+                            itemLote.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
                             mensagensRetornoContribuintes.Add(new MensagemRetornoContribuinte(
                                                                        lote.Ano,
                                                                        lote.Bimestre,

@@ -137,7 +137,7 @@ namespace JALTENOR.AR.Aplicacao
                 if (!System.IO.Directory.Exists(diretorio))
                     System.IO.Directory.CreateDirectory(diretorio);
 
-                if (situacaoEnvio == SituacaoEnvio.Sucesso)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The "hh" pattern is a 12-hour clock, so files from morning and afternoon at
                     // the same hour and minute share a name and the later one overwrites the
@@ -183,7 +183,7 @@ namespace JALTENOR.AR.Aplicacao
                     sw.Close();
                     sw.Dispose();
                 }
-                else if (situacaoEnvio == SituacaoEnvio.Falha)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     System.IO.StreamWriter sw = new System.IO.StreamWriter(string.Format("{0}\\DiarioArrecadacaoFalhaEnvio_{1}.txt", diretorio, DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")));
                     var texto = new StringBuilder();
@@ -267,9 +267,9 @@ namespace JALTENOR.AR.Aplicacao
                     // History type 2 matches on the Estorno...CU fields; other types match on the
                     // plain Estorno fields. Only diaries already accepted are returned.
                     if(tipoHistorico == 2) {
-                        diarioArrecadacao = listaDiarioArrecadacao.Where(w => w.EstornoDataMovimentoCU == dataMovimento && w.EstornoTipoHistoricoCU == tipoHistorico && w.EstornoNrSequenciaCU == nrSequencia && w.EstornoNossoNumeroCU == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Sucesso).FirstOrDefault();
+                        diarioArrecadacao = listaDiarioArrecadacao.Where(w => w.EstornoDataMovimentoCU == dataMovimento && w.EstornoTipoHistoricoCU == tipoHistorico && w.EstornoNrSequenciaCU == nrSequencia && w.EstornoNossoNumeroCU == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
                     } else {
-                        diarioArrecadacao = listaDiarioArrecadacao.Where(w => w.EstornoDataMovimento == dataMovimento && w.EstornoTipoHistorico == tipoHistorico && w.EstornoNrSequencia == nrSequencia && w.EstornoNossoNumero == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Sucesso).FirstOrDefault();
+                        diarioArrecadacao = listaDiarioArrecadacao.Where(w => w.EstornoDataMovimento == dataMovimento && w.EstornoTipoHistorico == tipoHistorico && w.EstornoNrSequencia == nrSequencia && w.EstornoNossoNumero == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
                     }
                 }
 
@@ -503,18 +503,18 @@ namespace JALTENOR.AR.Aplicacao
                         var codigoRetorno = item.Valor?.GetType().GetProperty("codigo").GetValue(item.Valor, null).ToString();
 
                         // A diary counts as accepted when the message is "OK" or the code says it
-                        // is already registered. Anything else becomes Falha and gets a stored
+                        // is already registered. Anything else becomes Erro and gets a stored
                         // message.
                         if (codigoErro.Equals("OK", StringComparison.InvariantCultureIgnoreCase) || codigoRetorno == DIARIO_JA_CADASTRADO)
                         {
                             // Reply keys are matched to the diary ID as text. That ID is the Id
                             // sent in ConverterParaDadosEnvio.
-                            lote.Diarios.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.Sucesso);
+                            lote.Diarios.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
                         }
                         else
                         {
                             var diario = lote.Diarios.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            diario.AlterarSituacaoEnvio(SituacaoEnvio.Falha);
+                            diario.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
                             mensagensRetorno.Add(new MensagemRetornoDiarioArrecadacao(
                                                     lote.Ano,
                                                     lote.Bimestre,
@@ -586,7 +586,7 @@ namespace JALTENOR.AR.Aplicacao
             List<DiarioArrecadacaoDadosEnvio> diariosDadosTransmissao = null;
 
             // Filtra diarios que ja foram tranmitidos com sucesso.
-            diariosArrecadacao = diariosArrecadacao.Where(w => w.SituacaoEnvio != SituacaoEnvio.Sucesso);
+            diariosArrecadacao = diariosArrecadacao.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
             // The list is created only when something is pending. Null tells Transmitir that there
             // is nothing to send.
             if (diariosArrecadacao != null && diariosArrecadacao.Count() > 0 )
@@ -690,7 +690,7 @@ namespace JALTENOR.AR.Aplicacao
 												&& c.EstornoNrSequencia == diarioArrecadacaoNaoProcessado.EstornoNrSequencia);
 
                         // A diary the court has already accepted is never overwritten.
-                        if (diarioArrecadacao?.SituacaoEnvio == SituacaoEnvio.Sucesso)
+                        if (diarioArrecadacao?.SituacaoEnvio == SituacaoEnvio.Enviado)
                         {
 							continue;
 						}

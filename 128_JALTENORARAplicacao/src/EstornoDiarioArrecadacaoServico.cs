@@ -117,7 +117,7 @@ namespace JALTENOR.AR.Aplicacao
                     Directory.CreateDirectory(diretorio);
                 }
 
-                if (situacaoEnvio == SituacaoEnvio.TransmitidoComSucesso)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The file name carries the current time down to the second, so separate runs
                     // write separate files; the "hh" part is a 12-hour clock with no AM/PM mark.
@@ -162,7 +162,7 @@ namespace JALTENOR.AR.Aplicacao
                     stream.Close();
                     stream.Dispose();
                 }
-                else if (situacaoEnvio == SituacaoEnvio.ErroEnvio)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     StreamWriter stream = new StreamWriter($@"{diretorio}\EstornoDiarioArrecadacaoFalhaEnvio_{DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")}.txt");
                     StringBuilder builder = new StringBuilder();
@@ -362,13 +362,13 @@ namespace JALTENOR.AR.Aplicacao
                             // Item.Chave is matched against the reversal ID as text, because the
                             // ID goes out as Id in the send data and comes back as the key of each
                             // reply item.
-                            lote.Estornos.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.TransmitidoComSucesso);
+                            lote.Estornos.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
 
                         }
                         else
                         {
                             var estorno = lote.Estornos.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            estorno.AlterarSituacaoEnvio(SituacaoEnvio.ErroEnvio);
+                            estorno.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
                             // The rejection message keeps the court's code as a number, so the
                             // code must parse as a long or long.Parse throws and the whole return
                             // handling stops.
@@ -446,7 +446,7 @@ namespace JALTENOR.AR.Aplicacao
             List<EstornoDiarioArrecadacaoDadosEnvio> dadosEnvio = null;
             // Reversals already accepted are left out, so a rerun sends only those that are new or
             // were rejected before.
-            estornoDiariosArrecadacao = estornoDiariosArrecadacao.Where(w => w.SituacaoEnvio != SituacaoEnvio.TransmitidoComSucesso);
+            estornoDiariosArrecadacao = estornoDiariosArrecadacao.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
             if (estornoDiariosArrecadacao != null && estornoDiariosArrecadacao.Count() > 0)
             {
                 // The list is created only when something remains to send, so this method returns
@@ -636,7 +636,7 @@ namespace JALTENOR.AR.Aplicacao
                         {
                             // Reversals already accepted by the court are left untouched, even if
                             // the source data now differs.
-                            if (estornoExistente.SituacaoEnvio == SituacaoEnvio.TransmitidoComSucesso)
+                            if (estornoExistente.SituacaoEnvio == SituacaoEnvio.Enviado)
                             {
                                 continue;
                             }                            

@@ -183,7 +183,7 @@ namespace JALTENOR.AR.Aplicacao
                     Directory.CreateDirectory(nomeDiretorio);
                 }
 
-                if (situacaoEnvio == SituacaoEnvio.Transmitido)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // The file name uses a 12-hour clock with no AM/PM marker, so two runs twelve
                     // hours apart in the same day get the same name.
@@ -231,7 +231,7 @@ namespace JALTENOR.AR.Aplicacao
                     sw.Close();
                     sw.Dispose();
                 }
-                else if (situacaoEnvio == SituacaoEnvio.FalhaEnvio)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     StreamWriter sw = new StreamWriter(string.Format("{0}\\LancamentoCreditoTributarioFalhaEnvio_{1}.txt", nomeDiretorio, DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")));
                     StringBuilder sb = new StringBuilder();
@@ -289,10 +289,10 @@ namespace JALTENOR.AR.Aplicacao
 
                 if (listaLancamentoCreditosTributarios != null)
                 {
-                    // Only entries that are already Transmitido are matched, so an entry that has
+                    // Only entries that are already Enviado are matched, so an entry that has
                     // not been sent yet returns null.
                     lancamentoCreditoTributario = listaLancamentoCreditosTributarios.Where(w => w.CodigoTipoCredito == codigoTipoCredito && w.CodigoTipoOperacao == codigoTipoOperacao &&
-                    w.DataMovimento == dataMovimento && w.TipoHistorico == tipoHistorico && w.NrSequencia == nrSequencia && w.NossoNumero == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault();
+                    w.DataMovimento == dataMovimento && w.TipoHistorico == tipoHistorico && w.NrSequencia == nrSequencia && w.NossoNumero == nossoNumero && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
                 }
 
                 return lancamentoCreditoTributario;
@@ -383,16 +383,16 @@ namespace JALTENOR.AR.Aplicacao
                             RemoverMensagemRetornoLancamentoCreditoTributario(lote.Ano, lote.Bimestre, movimentoNaoTransmitido.DataMovimento, movimentoNaoTransmitido.TipoHistorico, movimentoNaoTransmitido.NrSequencia, movimentoNaoTransmitido.NossoNumero);
 
                             // A reply whose code is LANCAMENTO_JA_CADASTRADO is treated as a
-                            // success, so an entry the court already holds is marked Transmitido
+                            // success, so an entry the court already holds is marked Enviado
                             // and is not sent again.
                             if (mensagem.Equals("OK", StringComparison.InvariantCultureIgnoreCase) || codigo == LANCAMENTO_JA_CADASTRADO)
                             {
-                                movimentoNaoTransmitido.AlterarSituacaoEnvio(SituacaoEnvio.Transmitido);
+                                movimentoNaoTransmitido.AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
 
                             }
                             else
                             {
-                                movimentoNaoTransmitido.AlterarSituacaoEnvio(SituacaoEnvio.FalhaEnvio);
+                                movimentoNaoTransmitido.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
                                 mensagensRetorno.Add(new MensagemRetornoLancamentoCreditoTributario(lote.Ano, lote.Bimestre, movimentoNaoTransmitido.AnoLancamento,
                                                                                                     movimentoNaoTransmitido.CodigoLancamento, movimentoNaoTransmitido?.Contribuinte?.NrMatriculaContribuinte, (movimentoNaoTransmitido?.Cadastro?.CodTipoCadastro).GetValueOrDefault(),
                                                                                                     movimentoNaoTransmitido?.Cadastro?.NrInscricaoImobiliaria, movimentoNaoTransmitido.DataMovimento,
@@ -534,24 +534,24 @@ namespace JALTENOR.AR.Aplicacao
                     {
                         // An entry already in the lot is matched by movement date, history type,
                         // sequence, NossoNumero, credit type and operation type. Entries already
-                        // Transmitido are skipped, so they keep their code and value.
+                        // Enviado are skipped, so they keep their code and value.
                         var lancamentoCreditoTributario = lote.LancamentoCreditosTributarios.Where(c => c.DataMovimento == lancamentoCreditoTributarioNaoProcessado.DataMovimento && c.TipoHistorico == lancamentoCreditoTributarioNaoProcessado.TipoHistorico && c.NrSequencia == lancamentoCreditoTributarioNaoProcessado.NrSequencia && c.NossoNumero == lancamentoCreditoTributarioNaoProcessado.NossoNumero && c.CodigoTipoCredito == lancamentoCreditoTributarioNaoProcessado.CodigoTipoCredito && c.CodigoTipoOperacao == lancamentoCreditoTributarioNaoProcessado.CodigoTipoOperacao).FirstOrDefault();
 
                         if (lancamentoCreditoTributario != null)
                         {
-                            if (lancamentoCreditoTributario.SituacaoEnvio == SituacaoEnvio.Transmitido)
+                            if (lancamentoCreditoTributario.SituacaoEnvio == SituacaoEnvio.Enviado)
                             {
                                 continue;
                             }
                         }
 
-                        // Only records already sent as Transmitido are linked. If there is no
+                        // Only records already sent as Enviado are linked. If there is no
                         // match, the entry keeps a null Cadastro or Contribuinte, and the send
                         // data then carries null for that field.
-                        var cadastro = listaCadastro != null ? listaCadastro.Where(w => w.CodTipoCadastro == CodTipoCastro && w.NrInscricaoImobiliaria == NrInscricaoImobiliaria && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault() : null;
+                        var cadastro = listaCadastro != null ? listaCadastro.Where(w => w.CodTipoCadastro == CodTipoCastro && w.NrInscricaoImobiliaria == NrInscricaoImobiliaria && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault() : null;
                         // The matricula is compared as text, because the contributor stores it as
                         // a string.
-                        var contribuinte = listaContribuinte != null ? listaContribuinte.Where(w => w.NrMatriculaContribuinte == NrMatriculaContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault() : null;
+                        var contribuinte = listaContribuinte != null ? listaContribuinte.Where(w => w.NrMatriculaContribuinte == NrMatriculaContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault() : null;
 
                         var novoLancamentoCreditoTributario = PopularLancamentoCreditoTributario(lancamentoCreditoTributarioNaoProcessado, AnoLancamento, CodigoLancamento, cadastro, contribuinte);
 
@@ -562,7 +562,7 @@ namespace JALTENOR.AR.Aplicacao
                         else
                         {
                             // The existing entry is taken out of the lot, updated and added back,
-                            // and it is reset to NaoTransmitido. It keeps its ID, which the reply
+                            // and it is reset to NaoEnviado. It keeps its ID, which the reply
                             // matching at 338 relies on.
                             lote.RemoverLancamentoCreditoTributario(lancamentoCreditoTributario);
                             lancamentoCreditoTributario.AnoLancamento = novoLancamentoCreditoTributario.AnoLancamento;
@@ -574,7 +574,7 @@ namespace JALTENOR.AR.Aplicacao
                             lancamentoCreditoTributario.Contribuinte = novoLancamentoCreditoTributario.Contribuinte;
                             lancamentoCreditoTributario.DataLancamento = novoLancamentoCreditoTributario.DataLancamento;
                             lancamentoCreditoTributario.ValorLancamento = novoLancamentoCreditoTributario.ValorLancamento;
-                            lancamentoCreditoTributario.AlterarSituacaoEnvio(SituacaoEnvio.NaoTransmitido);
+                            lancamentoCreditoTributario.AlterarSituacaoEnvio(SituacaoEnvio.NaoEnviado);
 
                             lote.AdicionarLancamentoCreditoTributario(lancamentoCreditoTributario);
                         }
@@ -620,9 +620,9 @@ namespace JALTENOR.AR.Aplicacao
             {
                 try
                 {
-                    // Returns null when the bimester has no lot or when no Transmitido entry has
+                    // Returns null when the bimester has no lot or when no Enviado entry has
                     // that year and code.
-                    lancamentoCreditoTributario = repositorioLoteLancamentoCreditoTributario.ObterTodos().OfType<LoteLancamentoCreditoTributario>().Where(w => w.Ano == bimestre.DataInicial.Year && w.Bimestre == bimestre.Numero).FirstOrDefault()?.LancamentoCreditosTributarios.Where(w => w.AnoLancamento == anoLancamento && w.CodigoLancamento == codigoLancamento && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault();
+                    lancamentoCreditoTributario = repositorioLoteLancamentoCreditoTributario.ObterTodos().OfType<LoteLancamentoCreditoTributario>().Where(w => w.Ano == bimestre.DataInicial.Year && w.Bimestre == bimestre.Numero).FirstOrDefault()?.LancamentoCreditosTributarios.Where(w => w.AnoLancamento == anoLancamento && w.CodigoLancamento == codigoLancamento && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault();
                 }
                 catch (Exception e)
                 {
@@ -683,8 +683,8 @@ namespace JALTENOR.AR.Aplicacao
 
                     try
                     {
-                        var cadastro = listaCadastro != null ? listaCadastro.Where(w => w.CodTipoCadastro == CodTipoCastro && w.NrInscricaoImobiliaria == NrInscricaoImobiliaria && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault() : null;
-                        var contribuinte = listaContribuinte != null ? listaContribuinte.Where(w => w.NrMatriculaContribuinte == NrMatriCula.ToString() && w.SituacaoEnvio == SituacaoEnvio.Transmitido).FirstOrDefault() : null;
+                        var cadastro = listaCadastro != null ? listaCadastro.Where(w => w.CodTipoCadastro == CodTipoCastro && w.NrInscricaoImobiliaria == NrInscricaoImobiliaria && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault() : null;
+                        var contribuinte = listaContribuinte != null ? listaContribuinte.Where(w => w.NrMatriculaContribuinte == NrMatriCula.ToString() && w.SituacaoEnvio == SituacaoEnvio.Enviado).FirstOrDefault() : null;
 
                         var lancamentoCreditoTributario = PopularLancamentoCreditoTributario(lancamentoCreditoTributarioNaoProcessado, AnoLancamento, CodigoLancamento, cadastro, contribuinte);
 
@@ -774,9 +774,9 @@ namespace JALTENOR.AR.Aplicacao
         private IEnumerable<LancamentoCreditoTributarioDadosEnvio> ConverterParaDadosEnvio(IEnumerable<LancamentoCreditoTributario> listaLancamentosCreditosTributarios)
         {
             List<LancamentoCreditoTributarioDadosEnvio> listaLancamentosCreditoTributario = null;
-            // Only entries not yet Transmitido are sent, which includes entries that failed
+            // Only entries not yet Enviado are sent, which includes entries that failed
             // earlier.
-            listaLancamentosCreditosTributarios = listaLancamentosCreditosTributarios.Where(w => w.SituacaoEnvio != SituacaoEnvio.Transmitido);
+            listaLancamentosCreditosTributarios = listaLancamentosCreditosTributarios.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
 
             if (listaLancamentosCreditosTributarios != null && listaLancamentosCreditosTributarios.Count() > 0)
             {

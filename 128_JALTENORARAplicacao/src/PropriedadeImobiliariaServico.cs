@@ -1,7 +1,6 @@
 using JALTENOR.AR.DAL.DTOs;
 using JALTENOR.AR.Dominio;
 using JALTENOR.AR.Repositorio.PadraoRepositorio;
-using JALTENOR.AR.Dominio.PadraoDominio;
 using JALTENOR.AR.Repositorio;
 using JALTENOR.AR.Transmissao;
 using JALTENOR.AR.Aplicacao.Utilidades;
@@ -137,7 +136,7 @@ namespace JALTENOR.AR.Aplicacao
                     Directory.CreateDirectory(diretorio);
                 }
 
-                if (situacaoEnvio == SituacaoEnvio.Processado)
+                if (situacaoEnvio == SituacaoEnvio.Enviado)
                 {
                     // Sucesso
 
@@ -163,7 +162,7 @@ namespace JALTENOR.AR.Aplicacao
                         // Dados das PropriedadesImobiliarias enviadas com sucesso são recuperadas através do relacionamento
                         // com o Lote do bimestre
                         LoteCadastroPropriedadeImobiliaria lote = ObterCadastroPropriedadeImobiliaria(bimestre);
-                        // Only records whose situation equals the requested one, Processado, are
+                        // Only records whose situation equals the requested one, Enviado, are
                         // listed. A missing batch writes a header-only file.
                         var cadastrosPropriedadesImobiliariasEnviados = lote?.CadastrosPropriedadesImobiliarias.Where(w => w.SituacaoEnvio == situacaoEnvio);
                         if (cadastrosPropriedadesImobiliariasEnviados != null)
@@ -182,7 +181,7 @@ namespace JALTENOR.AR.Aplicacao
                         arquivo.Dispose();
                     }
                 }
-                else if (situacaoEnvio == SituacaoEnvio.NaoProcessado)
+                else if (situacaoEnvio == SituacaoEnvio.Erro)
                 {
                     // Falha no envio
 
@@ -350,7 +349,7 @@ namespace JALTENOR.AR.Aplicacao
             List<CadastroPropriedadeImobiliariaDadosEnvio> list = null;
             // Vai excluir propriedades imobiliarias que já foram enviadas anteriormente e obtiveram sucesso. Isso para reduzir o tráfego de consultas 
             // e enviar somente novos registros ou com falha anteriormente
-            listaPropriedadeImobiliaria = listaPropriedadeImobiliaria.Where(w => w.SituacaoEnvio != SituacaoEnvio.Processado);
+            listaPropriedadeImobiliaria = listaPropriedadeImobiliaria.Where(w => w.SituacaoEnvio != SituacaoEnvio.Enviado);
 
             // list stays null when nothing is left to send. The loop below is then empty, and null
             // is returned. Transmitir checks for null before counting.
@@ -467,10 +466,10 @@ namespace JALTENOR.AR.Aplicacao
                         // Only Cadastro and Contribuinte records already sent successfully can be
                         // linked. Otherwise the reference stays null, which later blocks message
                         // handling.
-                        Cadastro cadastro = lstCadastros != null ? lstCadastros.FirstOrDefault(w => w.CodTipoCadastro == codTipoCadastro && w.NrInscricaoImobiliaria == codigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.Processado) : null;
+                        Cadastro cadastro = lstCadastros != null ? lstCadastros.FirstOrDefault(w => w.CodTipoCadastro == codTipoCadastro && w.NrInscricaoImobiliaria == codigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.Enviado) : null;
                         // codigoContribuinte is a double, so its ToString() must match the stored
                         // enrollment text exactly.
-                        Contribuinte contribuinte = lstContribuintes != null ? lstContribuintes.FirstOrDefault(w => w.NrMatriculaContribuinte == codigoContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Processado) : null;
+                        Contribuinte contribuinte = lstContribuintes != null ? lstContribuintes.FirstOrDefault(w => w.NrMatriculaContribuinte == codigoContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Enviado) : null;
                         PropriedadeImobiliaria propriedadeImobiliaria = new PropriedadeImobiliaria(
                             cadastro,
                             contribuinte,
@@ -492,7 +491,7 @@ namespace JALTENOR.AR.Aplicacao
 
                             // Records that were sent successfully are never overwritten. Only
                             // pending or failed records are refreshed.
-                            if (preprocessado != null && preprocessado.SituacaoEnvio != SituacaoEnvio.Processado)
+                            if (preprocessado != null && preprocessado.SituacaoEnvio != SituacaoEnvio.Enviado)
                             {
                                 // The record is removed and added again so that the batch
                                 // collection sees the change. The situation is reset from the
@@ -598,8 +597,8 @@ namespace JALTENOR.AR.Aplicacao
                         // on these lists here. A null list ends up in the outer catch and aborts
                         // the whole batch.
                         PropriedadeImobiliaria propriedadeImobiliaria = new PropriedadeImobiliaria(
-                            lstCadastros.FirstOrDefault(w => w.CodTipoCadastro == propriedadeImobiliariaNaoProcessado.CodTipoCadastro && w.NrInscricaoImobiliaria == propriedadeImobiliariaNaoProcessado.CodigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.Processado),
-                            lstContribuintes.FirstOrDefault(w => w.NrMatriculaContribuinte == propriedadeImobiliariaNaoProcessado.CodigoContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Processado),
+                            lstCadastros.FirstOrDefault(w => w.CodTipoCadastro == propriedadeImobiliariaNaoProcessado.CodTipoCadastro && w.NrInscricaoImobiliaria == propriedadeImobiliariaNaoProcessado.CodigoChaveInscricao && w.SituacaoEnvio == SituacaoEnvio.Enviado),
+                            lstContribuintes.FirstOrDefault(w => w.NrMatriculaContribuinte == propriedadeImobiliariaNaoProcessado.CodigoContribuinte.ToString() && w.SituacaoEnvio == SituacaoEnvio.Enviado),
                             propriedadeImobiliariaNaoProcessado.DataAlteracao,
                             ConverterCondicaoImovelProprietarioTCE(propriedadeImobiliariaNaoProcessado.TipoCondicaoContribuinte, propriedadeImobiliariaNaoProcessado.CodTipoCadastro));
                         lote.AdicionarCadastroPropriedadeImobiliaria(propriedadeImobiliaria);
@@ -639,7 +638,7 @@ namespace JALTENOR.AR.Aplicacao
                         string codigoRetorno = item.Valor?.GetType().GetProperty("codigo").GetValue(item.Valor, null).ToString();
 
                         // The "already registered" code counts as a success, so a record the court
-                        // already holds is marked Processado and is not sent again on later runs.
+                        // already holds is marked Enviado and is not sent again on later runs.
                         if (mensagem.Equals("OK", StringComparison.InvariantCultureIgnoreCase) || codigoRetorno == PROPRIEDADE_IMOBILIARIO_JA_CADASTRADO)
                         {
                             // Replies are matched to records by comparing the entity ID as text
@@ -647,10 +646,10 @@ namespace JALTENOR.AR.Aplicacao
                             // each record's ID as Id. A reply whose key matches no record leaves
                             // propriedadeImobiliaria null, and the next line then throws.
                             PropriedadeImobiliaria propriedadeImobiliaria = lote.CadastrosPropriedadesImobiliarias.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            propriedadeImobiliaria.AlterarSituacaoEnvio(SituacaoEnvio.Processado);
+                            propriedadeImobiliaria.AlterarSituacaoEnvio(SituacaoEnvio.Enviado);
 
 
-                            // A record built without a matching Processado Cadastro or
+                            // A record built without a matching Enviado Cadastro or
                             // Contribuinte has a null navigation here. For such records no stored
                             // message is removed, and on failure no message is created.
                             if (propriedadeImobiliaria.Cadastro != null && propriedadeImobiliaria.Contribuinte != null)
@@ -661,7 +660,7 @@ namespace JALTENOR.AR.Aplicacao
                         else // Se teve algum retorno com falha
                         {
                             PropriedadeImobiliaria propriedadeImobiliaria = lote.CadastrosPropriedadesImobiliarias.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            propriedadeImobiliaria.AlterarSituacaoEnvio(SituacaoEnvio.NaoProcessado);
+                            propriedadeImobiliaria.AlterarSituacaoEnvio(SituacaoEnvio.Erro);
 
                             if (propriedadeImobiliaria.Cadastro != null && propriedadeImobiliaria.Contribuinte != null)
                             {

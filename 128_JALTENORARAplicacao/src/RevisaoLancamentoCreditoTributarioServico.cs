@@ -57,7 +57,7 @@ namespace JALTENOR.AR.Aplicacao
         /// them, merge them into the bimester's lot, send the pending ones in chunks, then record
         /// each chunk's replies.
         /// </summary>
-        public IList<RetornoTCE> TransmitirRevisaoLancamentoCreditoTributario(Dominio.Bimestre bimestre, int qtdLoteEmEscala)
+        public IList<RetornoTCE> TransmitirRevisaoLancamentoCreditoTributario(Bimestre bimestre, int qtdLoteEmEscala)
         {
             // Old return messages for the bimester are cleared first. The lot-building step below
             // records new messages for revisions whose assessment cannot be found, so this must
@@ -87,7 +87,7 @@ namespace JALTENOR.AR.Aplicacao
             return retornosTCE;
         }
 
-        public void CriarArquivoRetorno(Dominio.Bimestre bimestre, string diretorioGeracaoArquivoRetornoTCE, Dominio.SituacaoEnvio situacaoEnvio)
+        public void CriarArquivoRetorno(Bimestre bimestre, string diretorioGeracaoArquivoRetornoTCE, Dominio.SituacaoEnvio situacaoEnvio)
         {
 
             try
@@ -102,7 +102,7 @@ namespace JALTENOR.AR.Aplicacao
                 if (!Directory.Exists(nomeDiretorio))
                     Directory.CreateDirectory(nomeDiretorio);
 
-                if (situacaoEnvio == Dominio.SituacaoEnvio.Confirmado)
+                if (situacaoEnvio == Dominio.SituacaoEnvio.Enviado)
                 {
                     // "hh" is a 12-hour clock with no AM/PM marker in the file name.
                     StreamWriter linhaString = new StreamWriter(string.Format(@"{0}\RevisaoLancamentoCreditoTributarioSucesso_{1}.txt", nomeDiretorio, DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")));
@@ -155,7 +155,7 @@ namespace JALTENOR.AR.Aplicacao
                     linhaString.Close();
                     linhaString.Dispose();
                 }
-                else if (situacaoEnvio == Dominio.SituacaoEnvio.Falha)
+                else if (situacaoEnvio == Dominio.SituacaoEnvio.Erro)
                 {
                     StreamWriter linhaString = new StreamWriter(string.Format(@"{0}\RevisaoLancamentoCreditoTributarioFalhaEnvio_{1}.txt", nomeDiretorio, DateTime.Now.ToString("dd-MM-yyyy hh-mm-ss")));
                     StringBuilder linha = new StringBuilder();
@@ -223,7 +223,7 @@ namespace JALTENOR.AR.Aplicacao
         }
 
 
-        IList<Dominio.MensagemRetornoRevisaoLancamentoCreditoTributario> ObterMensagemRetornoRevisaoCreditoTributario(Dominio.Bimestre bimestre)
+        IList<Dominio.MensagemRetornoRevisaoLancamentoCreditoTributario> ObterMensagemRetornoRevisaoCreditoTributario(Bimestre bimestre)
         {
 
             IList<Dominio.MensagemRetornoRevisaoLancamentoCreditoTributario> mensagens = new List<Dominio.MensagemRetornoRevisaoLancamentoCreditoTributario>();
@@ -329,7 +329,7 @@ namespace JALTENOR.AR.Aplicacao
             }
         }
 
-        Dominio.LoteRevisaoLancamentoCreditoTributario ObterLoteRevisaoLancamentoCreditoTributario(Dominio.Bimestre bimestre, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> revisoesNaoProcessadas)
+        Dominio.LoteRevisaoLancamentoCreditoTributario ObterLoteRevisaoLancamentoCreditoTributario(Bimestre bimestre, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> revisoesNaoProcessadas)
         {
             Dominio.LoteRevisaoLancamentoCreditoTributario lote = null;
 
@@ -387,7 +387,7 @@ namespace JALTENOR.AR.Aplicacao
         /// <param name="bimestre">Representa o bimestre para gerar a informação.</param>
         /// <param name="lote">Objeto lote de revisão de lançamento de crédito tributário.</param>
         /// <param name="revisoesNaoProcessadas">Representa lista das revisões de lançamento não processados.</param>
-        void AdicionarRevisaoLancamentoCreditoTributarioNaoTransmitidos(Dominio.Bimestre bimestre, Dominio.LoteRevisaoLancamentoCreditoTributario lote, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> revisoesNaoProcessadas)
+        void AdicionarRevisaoLancamentoCreditoTributarioNaoTransmitidos(Bimestre bimestre, Dominio.LoteRevisaoLancamentoCreditoTributario lote, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> revisoesNaoProcessadas)
         {
             try
             {
@@ -403,7 +403,7 @@ namespace JALTENOR.AR.Aplicacao
 
                     // Revisions the court already confirmed are skipped, so a rerun never resends
                     // them.
-                    if(revisaoLote != null && revisaoLote.SituacaoEnvio == Dominio.SituacaoEnvio.Confirmado)
+                    if(revisaoLote != null && revisaoLote.SituacaoEnvio == Dominio.SituacaoEnvio.Enviado)
                         continue;
 
                     Dominio.LancamentoCreditoTributario lancamentoCreditoTributario = ObterLancamentoCreditoTributario(bimestre, revisaoNaoProcessada, lctServico, listaLancamentoCreditosTributarios);
@@ -422,7 +422,7 @@ namespace JALTENOR.AR.Aplicacao
                         {
                             // The revision is taken out of the lot before its fields change and
                             // added back afterwards. This way the lot holds it with the updated
-                            // values, and it goes back to AguardandoRetorno so it is sent again.
+                            // values, and it goes back to NaoEnviado so it is sent again.
                             lote.RemoverRevisaoLancamentoCreditoTributario(revisaoLote);
 
                             revisaoLote.LancamentoCreditoTributario = lancamentoCreditoTributario;
@@ -431,7 +431,7 @@ namespace JALTENOR.AR.Aplicacao
                             revisaoLote.ValorOperacaoRevisao = revisaoNaoProcessada.ValorOperacao;
                             revisaoLote.IndicativoReducaoLancamentoCreditoTributario = revisaoNaoProcessada.IndicativoReducaoLancamentoCredito;
                             revisaoLote.MotivoRevisao = revisaoNaoProcessada.DescricaoMotivoRevisao;
-                            revisaoLote.AlterarSituacaoEnvio(Dominio.SituacaoEnvio.AguardandoRetorno);
+                            revisaoLote.AlterarSituacaoEnvio(Dominio.SituacaoEnvio.NaoEnviado);
 
                             lote.AdicionarRevisaoLancamentoCreditoTributario(revisaoLote);
                         }
@@ -472,7 +472,7 @@ namespace JALTENOR.AR.Aplicacao
             }
         }
 
-        Dominio.LancamentoCreditoTributario ObterLancamentoCreditoTributario(Dominio.Bimestre bimestre, RevisaoLancamentoCreditoTributarioDTO revisaoNaoProcessada, LancamentoCreditoTributarioServico lancamentoCreditoTributarioServico, IList<Dominio.LancamentoCreditoTributario> listaLancamentoCreditosTributarios)
+        Dominio.LancamentoCreditoTributario ObterLancamentoCreditoTributario(Bimestre bimestre, RevisaoLancamentoCreditoTributarioDTO revisaoNaoProcessada, LancamentoCreditoTributarioServico lancamentoCreditoTributarioServico, IList<Dominio.LancamentoCreditoTributario> listaLancamentoCreditosTributarios)
         {
             return lancamentoCreditoTributarioServico.ObterLancamentoCreditoTributarioPeloChave(bimestre,
                 revisaoNaoProcessada.LancCodigoTipoCredito,
@@ -485,7 +485,7 @@ namespace JALTENOR.AR.Aplicacao
         }
         
 
-        Dominio.LoteRevisaoLancamentoCreditoTributario CriarLote(Dominio.Bimestre bimestre, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> listaRevisoesNaoProcessadas)
+        Dominio.LoteRevisaoLancamentoCreditoTributario CriarLote(Bimestre bimestre, IEnumerable<RevisaoLancamentoCreditoTributarioDTO> listaRevisoesNaoProcessadas)
         {
             try
             {
@@ -529,7 +529,7 @@ namespace JALTENOR.AR.Aplicacao
             }
         }
 
-        void RegistrarMensagemRetornoRevisaoLancamentoCreditoTributario(Dominio.Bimestre bimestre, int anoLancamento, long codigoLancamento, long codigoSequencialRevisao, short codTipoCadastro, string nrInscricaoImobiliaria, string nrMatriculaContribuinte, Dominio.NegocioException ne, long codigoRetornoTCE = 0, long nossoNumero = 0)
+        void RegistrarMensagemRetornoRevisaoLancamentoCreditoTributario(Bimestre bimestre, int anoLancamento, long codigoLancamento, long codigoSequencialRevisao, short codTipoCadastro, string nrInscricaoImobiliaria, string nrMatriculaContribuinte, Dominio.NegocioException ne, long codigoRetornoTCE = 0, long nossoNumero = 0)
         {
             using (MensagemRetornoRevisaoLancamentoCreditoTributarioRepositorio rep = new MensagemRetornoRevisaoLancamentoCreditoTributarioRepositorio())
             {
@@ -592,12 +592,12 @@ namespace JALTENOR.AR.Aplicacao
                         {
                             // item.Chave is compared with the revision ID as text. This is the
                             // same ID sent as Id in ConverterParaDadosEnvio.
-                            lote.Revisoes.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(Dominio.SituacaoEnvio.Confirmado);
+                            lote.Revisoes.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault().AlterarSituacaoEnvio(Dominio.SituacaoEnvio.Enviado);
                         }
                         else
                         {
                             var revisao = lote.Revisoes.Where(c => c.ID.ToString().Equals(item.Chave)).FirstOrDefault();
-                            revisao.AlterarSituacaoEnvio(Dominio.SituacaoEnvio.Falha);
+                            revisao.AlterarSituacaoEnvio(Dominio.SituacaoEnvio.Erro);
 
 
                             mensagens.Add(new Dominio.MensagemRetornoRevisaoLancamentoCreditoTributario(lote.Ano
@@ -641,7 +641,7 @@ namespace JALTENOR.AR.Aplicacao
             }
         }
 
-        IEnumerable<RevisaoLancamentoCreditoTributarioARDTO> ObterRevisaoLancamentoCreditoTributarioNaoProcessados(Dominio.Bimestre bimestre)
+        IEnumerable<RevisaoLancamentoCreditoTributarioARDTO> ObterRevisaoLancamentoCreditoTributarioNaoProcessados(Bimestre bimestre)
         {
             return revisaoLancamentoCreditoTributarioDAO.ObterRevisaoLancamentoCreditoTributario(bimestre.DataInicial, bimestre.DataFinal);
         }
@@ -685,7 +685,7 @@ namespace JALTENOR.AR.Aplicacao
 
             // Only revisions not yet confirmed are sent, so pending and failed ones go out again
             // on each run.
-            revisoesLancamentoCreditosTributarios = revisoesLancamentoCreditosTributarios.Where(w => w.SituacaoEnvio != Dominio.SituacaoEnvio.Confirmado);
+            revisoesLancamentoCreditosTributarios = revisoesLancamentoCreditosTributarios.Where(w => w.SituacaoEnvio != Dominio.SituacaoEnvio.Enviado);
 
             // The list stays null when nothing is pending, and the loop below does not run.
             if (revisoesLancamentoCreditosTributarios != null && revisoesLancamentoCreditosTributarios.Count() > 0)
@@ -711,7 +711,7 @@ namespace JALTENOR.AR.Aplicacao
             return listaRevisaoEnvio;
         }
 
-        void LimparMensagemRetornoRevisaoLancamentoCreditoTributario(Dominio.Bimestre bimestre)
+        void LimparMensagemRetornoRevisaoLancamentoCreditoTributario(Bimestre bimestre)
         {
             using (MensagemRetornoRevisaoLancamentoCreditoTributarioRepositorio mensagemRetornoRepositorio = new MensagemRetornoRevisaoLancamentoCreditoTributarioRepositorio())
             {

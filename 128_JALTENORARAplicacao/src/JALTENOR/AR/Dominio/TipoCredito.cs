@@ -12,6 +12,12 @@ namespace JALTENOR.AR.Dominio
 
         const byte TP_CREDITO_TARIFA = 9;
 
+        // Credit types beyond the nine that ObterTipoCredito yields; the competence of their
+        // launches follows its own rule (LancamentoCreditoTributarioServico.ObterAnoMesCompetencia).
+        public const byte ManadosDebitoDividaAtiva = 10;
+        public const byte AcordosDivida = 11;
+        public const byte ManadosLiquidacao = 12;
+
         /// <summary>
         /// Tariff membership wins over the accounting nature: a matching cadastro type and tax code
         /// always yields 9, whatever the nature string is.
