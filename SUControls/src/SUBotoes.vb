@@ -5,7 +5,7 @@ Imports VBLibrary
 
 ''' <summary>A command button with VB6's members: a Picture (and DisabledPicture shown while
 ''' disabled), a tooltip, VB6 mouse events and positions in twips.</summary>
-Public Class SUCommandButton
+Partial Public Class SUCommandButton
     Inherits Button
     Implements ISUCommandButton
 

@@ -11,7 +11,7 @@ Imports VBLibrary
 ''' (or F2) edits the current cell of an editable column, and Enter or leaving the cell
 ''' validates it (CellValidate) and reports CellChange. Positions and sizes are in twips.
 ''' </summary>
-Public Class SUGrid
+Partial Public Class SUGrid
     Inherits VB6UserControl
 
     Private ReadOnly _layouts As New List(Of SUGridLayout)
@@ -30,28 +30,28 @@ Public Class SUGrid
     Private ReadOnly _toolTip As New ToolTip()
     Private _ultimaCelulaDica As Point = New Point(-1, -1)
 
-    Public Event Fetch(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String)
+    Public Event Fetch(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String) Implements ISUGrid.Fetch
     Public Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String)
     Public Event FetchAttributes(ByVal Status As SUGridCellStatusFlags, ByVal Split As Short, ByVal Row As Integer, ByVal Col As Short, ByRef FgColor As Integer, ByRef BgColor As Integer, ByRef FontStyle As SUGridFontStyle)
     Public Event FetchAttributesExt(ByVal Status As SUGridCellStatusFlags, ByVal Conteudo As String, ByVal Row As Integer, ByVal Col As Short, ByRef FgColor As Integer, ByRef BgColor As Integer, ByRef FontStyle As SUGridFontStyle)
     Public Event FetchPicture(ByVal Row As Integer, ByVal Col As Short, ByRef wPicture As Image)
     Public Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String)
     Public Event CellAttributes(ByVal Row As Integer, ByVal Col As Short)
-    Public Event CellChange()
+    Public Event CellChange() Implements ISUGrid.CellChange
     Public Event CellWillChange(ByRef Row As Integer, ByRef Col As Short, ByRef Proxima As Boolean, ByRef Cancel As Boolean)
-    Public Event CellValidate(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String, ByRef Cancel As Boolean)
+    Public Event CellValidate(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String, ByRef Cancel As Boolean) Implements ISUGrid.CellValidate
     Public Event CellDrag(ByVal Row As Integer, ByVal Col As Short)
-    Public Event ButtonClick()
+    Public Event ButtonClick() Implements ISUGrid.ButtonClick
     Public Event ButtonClickExt(ByVal Col As Short)
     Public Event ClickExt(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short)
     Public Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean)
     Public Event DblClick()
     Public Event DblClickExt(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short)
-    Public Event RowChange()
+    Public Event RowChange() Implements ISUGrid.RowChange
     Public Event ColumnChange()
     Public Event TopRowChange()
-    Public Event RowInsert(ByVal Row As Integer)
-    Public Event RowDelete(ByVal Row As Integer)
+    Public Event RowInsert(ByVal Row As Integer) Implements ISUGrid.RowInsert
+    Public Event RowDelete(ByVal Row As Integer) Implements ISUGrid.RowDelete
     Public Event ItemMenuClick(ByVal ItemMenu As Short)
     Public Event LayoutFinished()
     Public Event Leaving(ByVal Motivo As SUGridExitReason, ByRef Cancel As Boolean)
@@ -547,10 +547,12 @@ Public Class SUGrid
                 Dim larg = LarguraColuna(i)
                 If larg = 0 Then Continue For
                 Dim r As New Rectangle(EsquerdaColuna(i), y, larg, Font.Height + 4)
-                g.FillRectangle(SystemBrushes.Control, r)
+                Using fundoTitulo As New SolidBrush(_headerBack)
+                    g.FillRectangle(fundoTitulo, r)
+                End Using
                 g.DrawRectangle(SystemPens.ControlDark, r)
                 Using f = FonteCom(Column(i).HeaderFontStyle)
-                    TextRenderer.DrawText(g, Column(i).Name, f, r, SystemColors.ControlText, Alinhamento(Column(i).HeaderAlign) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+                    TextRenderer.DrawText(g, Column(i).Titulo, f, r, SystemColors.ControlText, Alinhamento(Column(i).HeaderAlign) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
                 End Using
             Next
         End If
@@ -570,8 +572,8 @@ Public Class SUGrid
         If linha = _rowIndex Then status = status Or SUGridCellStatusFlags.CurrentRow
         If linha = _rowIndex AndAlso col = _colIndex Then status = status Or SUGridCellStatusFlags.CurrentCell
         Dim atual = (linha = _rowIndex)
-        Dim frente As Integer = VB6Support.ToOleColor6(If(atual, SystemColors.HighlightText, ForeColor))
-        Dim fundo As Integer = VB6Support.ToOleColor6(If(atual, SystemColors.Highlight, BackColor))
+        Dim frente As Integer = VB6Support.ToOleColor6(If(atual, _selFore, ForeColor))
+        Dim fundo As Integer = VB6Support.ToOleColor6(If(atual, _selBack, BackColor))
         Dim estilo = Column(col).FontStyle
         If Column(col).CellAttrs Then
             RaiseEvent FetchAttributes(status, 0S, linha, CShort(col), frente, fundo, estilo)
@@ -627,6 +629,8 @@ Public Class SUGrid
     ''' <summary>Starts editing the current cell with its text (or with the key typed).</summary>
     Public Sub EditCell(Optional ByVal textoInicial As String = Nothing)
         If Not PodeEditar() Then Exit Sub
+        If (textoInicial Is Nothing OrElse textoInicial.Length = 1) AndAlso AbreLista() Then Exit Sub
+        _editor.MaxLength = Column(_colIndex).Length
         _editor.Bounds = CellBounds(_rowIndex, _colIndex)
         _editor.Font = Font
         _editor.Text = If(textoInicial, CellText(_rowIndex, _colIndex))
@@ -665,7 +669,12 @@ Public Class SUGrid
                 FechaEditor(False)
             Case Keys.Tab, Keys.Up, Keys.Down
                 e.SuppressKeyPress = True
-                If FechaEditor(True) Then Navega(e.KeyCode, e.Shift)
+                _movendo = True
+                Try
+                    If FechaEditor(True) Then Navega(e.KeyCode, e.Shift)
+                Finally
+                    _movendo = False
+                End Try
         End Select
     End Sub
 

@@ -7,6 +7,16 @@ Public Enum SUGridAlignment
     Left = sugAlignLeft
     Right = sugAlignRight
     Center = sugAlignCenter
+    LeftJustify = sugAlignLeft
+    RightJustify = sugAlignRight
+    aLeft = sugAlignLeft
+    aCenter = sugAlignCenter
+    sgaLeft = sugAlignLeft
+    sgaRight = sugAlignRight
+    suAlignCenter = sugAlignCenter
+    suAlignLeftJustify = sugAlignLeft
+    taCenterJustify = sugAlignCenter
+    taLeftJustify = sugAlignLeft
 End Enum
 
 Public Enum SUGridColumnDataType
@@ -20,6 +30,18 @@ Public Enum SUGridColumnDataType
     Numeric = sugNumber
     DateTime = sugDate
     Picture = sugPicture
+    ''' <summary>A check mark column (the cell's text is shown as it is).</summary>
+    sugCheckBox = 6
+    sgctCheckBox = sugCheckBox
+    [Integer] = sugNumber
+    [Single] = sugNumber
+    Float_Type = sugNumber
+    suDataTypeNumeric = sugNumber
+    sutInteger = sugNumber
+    xls_Number = sugNumber
+    [Date] = sugDate
+    Date_Type = sugDate
+    suDataTypeDate = sugDate
 End Enum
 
 Public Enum SUGridToolTipType
@@ -27,6 +49,10 @@ Public Enum SUGridToolTipType
     ''' <summary>The tooltip of a cell comes from FetchToolTip (its text by default).</summary>
     sugToolTipCell = 1
     Text = sugToolTipCell
+    All = sugToolTipCell
+    Column = sugToolTipCell
+    Custom1 = sugToolTipCell
+    suTipValue = sugToolTipCell
 End Enum
 
 Public Enum SUGridScrollBar
@@ -34,6 +60,12 @@ Public Enum SUGridScrollBar
     Horizontal = 1
     Vertical = 2
     Both = 3
+    NoScrollBar = None
+    CallerDetermine = None
+    sbNone = None
+    sgsNone = None
+    ssbNone = None
+    suScrollbarNONE = None
 End Enum
 
 ''' <summary>Where a column's value list comes from: its own VList (internal) or the program.</summary>
@@ -54,6 +86,9 @@ End Enum
 Public Enum SUGridSelectionExitMode
     ExitGrid = 0
     WrapAround = 1
+    ''' <summary>Tab or Enter at the last cell of the row or column leaves the grid.</summary>
+    Linha = ExitGrid
+    ColunaAtual = ExitGrid
 End Enum
 
 <Flags>
@@ -63,6 +98,7 @@ Public Enum SUGridFontStyle
     Italic = 2
     Underline = 4
     Strikeout = 8
+    fssBold = Bold
 End Enum
 
 <Flags>
@@ -81,7 +117,7 @@ Public Class SUGridVListItem
 End Class
 
 ''' <summary>A grid column: title, width in characters, alignment, type and edit rules.</summary>
-Public Class SUGridColumn
+Partial Public Class SUGridColumn
     Public Property Name As String = ""
     ''' <summary>Caption line shown over the column (the grid's Header spans all).</summary>
     Public Property Header As String = ""
@@ -150,6 +186,12 @@ Public Class SUGridLayout
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
     Public ReadOnly Property Columns As New List(Of SUGridColumn)
 End Class
+
+''' <summary>What SUGrid.Refresh(Flags) does: FetchFromBuffer paints again from the program's data.</summary>
+Public Enum GridRefresh
+    FetchFromBuffer = 0
+    HeaderAndLayout = 1
+End Enum
 
 Public Module modSUInformacoes
     ''' <summary>Refresh flags of SUGrid.Refresh: 0 repaints what is shown; this one also

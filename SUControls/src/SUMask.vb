@@ -11,6 +11,20 @@ Public Enum SUMaskDataType
     uscDate = 2
     suString = uscAlphanumeric
     Numeric = uscNumeric
+    cpCharacter = uscAlphanumeric
+    suMaskAlphaNumeric = uscAlphanumeric
+    Number = uscNumeric
+    [Integer] = uscNumeric
+    [Single] = uscNumeric
+    isDecimal = uscNumeric
+    suCodigo = uscNumeric
+    sudtNumeric = uscNumeric
+    sutInteger = uscNumeric
+    [Date] = uscDate
+    DataHora = uscDate
+    cpDate = uscDate
+    isDate = uscDate
+    suData = uscDate
 End Enum
 
 ''' <summary>Settings that masks consult; a program may replace them (SUMask.Settings).</summary>

@@ -9,7 +9,7 @@ Imports VBLibrary
 ''' text measures in scale units, a Picture and a tooltip.
 ''' </summary>
 Public Class SUPictureBox
-    Inherits PictureBox
+    Inherits VB6PictureBox
 
     Private _superficie As Bitmap
     Private _scaleLeft As Single = 0, _scaleTop As Single = 0

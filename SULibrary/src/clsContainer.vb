@@ -6,7 +6,7 @@ Imports System.Globalization
 ''' through FieldByName on the current row. Rows and fields are 1-based; Index 0 is before the
 ''' first row and Count + 1 is EOF.
 ''' </summary>
-Public Class clsContainer
+Partial Public Class clsContainer
 
     Private ReadOnly _tabela As New DataTable("clsContainer")
     Private ReadOnly _tipos As New List(Of enuContainerDataType)
@@ -74,7 +74,11 @@ Public Class clsContainer
 
     Friend Sub GravaValor(ByVal ordinal As Integer, ByVal valor As Object)
         If _indice < 1 OrElse _indice > _tabela.Rows.Count Then Err.Raise(3021, "clsContainer", "Não há registro corrente.")
-        _tabela.Rows(_indice - 1)(ordinal) = Converte(valor, _tipos(ordinal))
+        If AllowNullField AndAlso EhNulo(valor) Then
+            _tabela.Rows(_indice - 1)(ordinal) = DBNull.Value
+        Else
+            _tabela.Rows(_indice - 1)(ordinal) = Converte(valor, _tipos(ordinal))
+        End If
     End Sub
 #End Region
 
@@ -266,6 +270,7 @@ Public Class clsContainer
     Private Sub CriaCampos(ByVal tabela As DataTable)
         For Each coluna As DataColumn In tabela.Columns
             If Not FieldExists(coluna.ColumnName) Then AddField(coluna.ColumnName, TipoContainer(coluna.DataType))
+            _camposDoBanco.Add(coluna.ColumnName)
         Next
     End Sub
 #End Region
@@ -305,7 +310,7 @@ Public Class clsContainer
     End Function
 
     Friend Shared Function Converte(ByVal valor As Object, ByVal tipo As enuContainerDataType) As Object
-        If valor Is Nothing OrElse IsDBNull(valor) Then Return ValorPadrao(tipo)
+        If EhNulo(valor) Then Return ValorPadrao(tipo)
         Select Case TipoNet(tipo)
             Case GetType(String) : Return CStr(valor)
             Case GetType(Integer) : Return If(TypeOf valor Is String AndAlso CStr(valor).Trim() = "", 0, CInt(valor))
@@ -320,7 +325,7 @@ Public Class clsContainer
 End Class
 
 ''' <summary>One field of a container, read and written on the container's current row.</summary>
-Public Class clsContainerField
+Partial Public Class clsContainerField
     Private ReadOnly _container As clsContainer
     Private ReadOnly _ordinal As Integer
 

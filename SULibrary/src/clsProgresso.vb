@@ -4,6 +4,11 @@ Imports System.Windows.Forms
 ''' <summary>The picture a progress window shows beside its messages.</summary>
 Public Enum enuImagemProgresso
     enuAguarde = 0
+    enuAmpulheta = enuAguarde
+    ''' <summary>A process running (with its bar).</summary>
+    Progresso = 1
+    ExpressoMP = 2
+    AS_img_preto_branco = 3
 End Enum
 
 ''' <summary>

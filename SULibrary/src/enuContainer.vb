@@ -54,6 +54,47 @@ Public Enum enuContainerDataType
     enuCNTDataTypeObject = ctnObject
     ftContainerObject = ctnObject
     [Object] = ctnObject
+    ConsultaCaracter = ctnString
+    AS_campo_string = ctnString
+    CTSTRING = ctnString
+    ContainerDataString = ctnString
+    DataTypeText = ctnString
+    clcTypeString = ctnString
+    cmString = ctnString
+    dctString = ctnString
+    ftString = ctnString
+    stringType = ctnString
+    enuLongtext = ctnMemo
+    ConsultaNumerica = ctnInteger
+    AsInteger = ctnInteger
+    ContainerDataInteger = ctnInteger
+    ContainerDataLong = ctnInteger
+    cdtInteger = ctnInteger
+    cdtLong = ctnInteger
+    clcTypeLong = ctnInteger
+    cmInteger = ctnInteger
+    dctInteger = ctnInteger
+    dtaInteger = ctnInteger
+    enuInteger = ctnInteger
+    ftInteger = ctnInteger
+    integerType = ctnInteger
+    DataTypeNumeric = ctnCurrency
+    ContainerDataDouble = ctnCurrency
+    cmDouble = ctnCurrency
+    dtDecimal = ctnCurrency
+    enuCurrency = ctnCurrency
+    ContainerDataDate = ctnDate
+    cmTimeStamp = ctnDate
+    dctDate = ctnDate
+    enuDate = ctnDate
+    ftDate = ctnDate
+    tpData = ctnDate
+    ContainerDataBoolean = ctnBoolean
+    booleanType = ctnBoolean
+    CTOBJECT = ctnObject
+    cdtObject = ctnObject
+    ContainerDataNone = dt_NONE
+    cmUndefined = dt_NONE
 End Enum
 
 ''' <summary>How a container filter compares a field with a value.</summary>
@@ -96,4 +137,40 @@ Public Enum TipoRecordset
     SomenteLeitura = 4
     dbOpenSnapshot = 4
     dbOpenDynaset = 2
+    ''' <summary>The whole table (the source is a table name).</summary>
+    RS_ABRIR_TABELA = 1
+    Dynaset = dbOpenDynaset
+    Dinaset = dbOpenDynaset
+    enuDynaset = dbOpenDynaset
+    snpDynaset = dbOpenDynaset
+    LeituraCriacaoEdicao = dbOpenDynaset
+    MANIPULACAO = dbOpenDynaset
+    SQLRowsetUpdatable = dbOpenDynaset
+    RcAutomatico = dbOpenDynaset
+    telaRow = dbOpenDynaset
+    Snapshot = dbOpenSnapshot
+    SOMENTE_LEITURA = dbOpenSnapshot
+    eSnapShot = dbOpenSnapshot
+    enuSnapshot = dbOpenSnapshot
+    nuSnapshot = dbOpenSnapshot
+    snpShortSnapshot = dbOpenSnapshot
+    snpSnapshot = dbOpenSnapshot
+    telaSnapshot = dbOpenSnapshot
+    clcTipoRecordsetSomenteLeitura = dbOpenSnapshot
+    sngChefeSemBlqLeitura = dbOpenSnapshot
+    dbI2_Select = dbOpenSnapshot
+    dbCriteriaApenasRegistrosAtivos = dbOpenSnapshot
+    dbCriteriaSemCriterio = dbOpenSnapshot
+    ''' <summary>Rows read once, forwards.</summary>
+    ForwardOnly = 8
+    CursorTypeForwardOnly = ForwardOnly
+    SQLRowset = ForwardOnly
+    ''' <summary>A statement that returns no rows (INSERT, UPDATE, DELETE...).</summary>
+    ActionQuery = 64
+    Execucao = ActionQuery
+    nuExecSQL = ActionQuery
+    snpExecute = ActionQuery
+    adCmdText = ActionQuery
+    dbI2_Delete = ActionQuery
+    Contador = ActionQuery
 End Enum

@@ -5,15 +5,24 @@ Imports System.Windows.Forms
 ''' glbTamanhoColunas' widths (in characters); the user picks one with a double click or Enter,
 ''' and the values of its glbRetorno columns, joined by "@", go to glbItemSelect (the glbCampo
 ''' column's, or the first column's, when glbRetorno names none).</summary>
-Friend Class frmConsultaTabela
-    Inherits Form
+Namespace Formularios
+
+Public Class frmConsultaTabela
+    Inherits VBLibrary.VB6Form
 
     Private ReadOnly _lista As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False}
 
-    Friend Sub New(ByVal tabela As DataTable, Optional ByVal largura As Single = 0)
+    ''' <summary>A query window whose width (twips) the program may set before it opens.</summary>
+    Public Sub New()
+        MyBase.New()
+        MyBase.Width = 9600 : MyBase.Height = 6300
+    End Sub
+
+    ''' <summary>Fills the window with the query's rows; a width (twips) over 0 replaces the one set.</summary>
+    Friend Sub Carrega(ByVal tabela As DataTable, Optional ByVal largura As Single = 0)
         Text = If(glbTituloConsulta <> "", glbTituloConsulta, "Consulta")
         StartPosition = FormStartPosition.CenterParent
-        Width = If(largura > 0, VBLibrary.VB6Support.TwipsToPixelsX(largura), 640) : Height = 420
+        If largura > 0 Then Width = largura
         _lista.DataSource = tabela
         Controls.Add(_lista)
         Dim cabecalhos = System.Text.RegularExpressions.Regex.Matches(If(glbNomeColunas, ""), "\[([^\]]*)\]").Cast(Of System.Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value.Trim()).ToList()
@@ -51,16 +60,19 @@ Friend Class frmConsultaTabela
     End Sub
 End Class
 
+End Namespace
+
 Partial Public Module modSULIB
     ''' <summary>Opens the query window, parLargura twips wide (0: the default width), over a
     ''' query (or table name) of the database (the program's by default); True when the user
     ''' picked a row (its values in glbItemSelect).</summary>
-    Public Function supConsultaTabela2(ByVal parNome As String, ByVal parSQL As String, ByVal parLargura As Single, ByVal parBanco As VBLibrary.DAODatabase) As Boolean
+    Public Function supConsultaTabela2(ByVal parNome As String, ByVal parSQL As String, Optional ByVal parLargura As Single = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
         glbItemSelect = ""
         Dim sql = parSQL
         If String.IsNullOrEmpty(sql) Then sql = "SELECT * FROM " & glbNomeTabela
         Dim tabela = modSUSQL.supLeTabela(sql, parBanco)
-        Using frm As New frmConsultaTabela(tabela, parLargura)
+        Using frm = modSUFORMS.frmConsultaTabela
+            frm.Carrega(tabela, parLargura)
             Return frm.ShowDialog() = DialogResult.OK
         End Using
     End Function

@@ -1,4 +1,4 @@
-Public Module modSUCRYPTO
+Partial Public Module modSUCRYPTO
 
     '-----------------------------------------------------------------------------------------------------------------------------------------------------
     'Descriptografa a senha.

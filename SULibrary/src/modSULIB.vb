@@ -3,6 +3,8 @@ Imports System.Windows.Forms
 ''' <summary>The framework's general routines and the program-wide state they share.</summary>
 Partial Public Module modSULIB
 
+    ''' <summary>The program's DAO database (the same connection as glbDataBaseODBC here).</summary>
+    Public glbDatabase As VBLibrary.DAODatabase
     ''' <summary>Code of the user signed in.</summary>
     Public glbCdUsuario As Integer
     ''' <summary>SQL text shared by the routines that build a statement in steps.</summary>
@@ -19,7 +21,6 @@ Partial Public Module modSULIB
     Public glbNomeColunas As String = ""
     Public glbRetorno As String = ""
     Public glbMensagemConsulta As String = ""
-    Public glbConnect As String = ""
     ''' <summary>The value chosen in the last look-up, waiting to be put in a grid cell.</summary>
     Public glbItemSelect As String = ""
 
@@ -50,8 +51,9 @@ Partial Public Module modSULIB
 
     ''' <summary>Reports an error to the user; True when the caller should stop to debug (never
     ''' in a program run).</summary>
-    Public Function supTrataErro(ByVal parErro As ErrObject, Optional ByVal parRotina As String = Nothing) As Boolean
-        supSMsgBox(supRetornaErroTraduzido(parErro, True) & If(String.IsNullOrEmpty(parRotina), "", vbCrLf & "Rotina: " & parRotina), MsgBoxStyle.Critical)
+    Public Function supTrataErro(ByVal parErro As ErrObject, Optional ByVal parRotina As Object = Nothing) As Boolean
+        Dim rotina = If(parRotina Is Nothing, "", If(TypeOf parRotina Is String, CStr(parRotina), parRotina.GetType().Name))
+        supSMsgBox(supRetornaErroTraduzido(parErro, True) & If(rotina = "", "", vbCrLf & "Rotina: " & rotina), MsgBoxStyle.Critical)
         Return False
     End Function
 
@@ -166,10 +168,16 @@ Partial Public Module modSULIB
         Return Convert.ToDecimal(If(parValor, 0)).ToString(Globalization.CultureInfo.InvariantCulture)
     End Function
 
-    ''' <summary>Turns a special mode of the program on or off (by name).</summary>
-    Public Sub supModoEspecial(ByVal parModo As String, ByVal parValor As String)
+    ''' <summary>Turns a special mode of the program on or off (by name). Without a value it
+    ''' asks whether the mode may run: False only when it was turned off ("False" or "0").</summary>
+    Public Function supModoEspecial(ByVal parModo As String, ByVal parValor As String) As Boolean
+        If String.IsNullOrEmpty(parValor) Then
+            Dim atual = supRetornaModoEspecial(parModo)
+            Return Not (String.Equals(atual, "False", StringComparison.OrdinalIgnoreCase) OrElse atual = "0")
+        End If
         _modosEspeciais(parModo) = parValor
-    End Sub
+        Return True
+    End Function
 
     Public Function supRetornaModoEspecial(ByVal parModo As String) As String
         Dim valor As String = Nothing

@@ -4,7 +4,7 @@ Imports System.IO
 
 ''' <summary>The framework's database routines: the program's ODBC database (opened from the
 ''' settings in its INI file), statements, single values and transactions.</summary>
-Public Module modSUSQL
+Partial Public Module modSUSQL
 
     ''' <summary>The program's database.</summary>
     Public glbDataBaseODBC As VBLibrary.DAODatabase
@@ -101,17 +101,6 @@ Public Module modSUSQL
 
     Public Function supIsNull(ByVal parValor As Object) As Boolean
         Return parValor Is Nothing OrElse IsDBNull(parValor)
-    End Function
-
-    ''' <summary>Opens a recordset over a table name or a query; 0 when it opened, else the error number.</summary>
-    Public Function supCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As VBLibrary.DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByRef parRecordset As VBLibrary.DAORecordset) As Integer
-        Try
-            parRecordset = BancoOuPadrao(parBanco).OpenRecordset(parSQL, parTipo, parOpcoes)
-            Return 0
-        Catch ex As Exception
-            glbMensagemErroODBC = ex.Message
-            Return If(Err.Number <> 0, Err.Number, 3146)
-        End Try
     End Function
 
     ''' <summary>Opens the program's transaction, unless one is open already.</summary>

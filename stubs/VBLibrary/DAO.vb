@@ -2,7 +2,7 @@
 Imports System.Data.Common
 
 ''' <summary>DAO-style database over an ADO.NET connection (ODBC in the programs).</summary>
-Public Class DAODatabase
+Partial Public Class DAODatabase
     Private ReadOnly _conexao As DbConnection
     Private _transacao As DbTransaction
 
@@ -87,12 +87,21 @@ Public Class DAODatabase
 End Class
 
 ''' <summary>DAO-style workspace: the transaction of a set of databases.</summary>
-Public Class DAOWorkspace
+Partial Public Class DAOWorkspace
     Private ReadOnly _bancos As New List(Of DAODatabase)
 
     Public Sub New(ParamArray bancos As DAODatabase())
         _bancos.AddRange(bancos)
     End Sub
+
+    ''' <summary>Opens another database by its ODBC connection string.</summary>
+    Public Function OpenDatabase(ByVal Name As String, Optional ByVal Options As Object = Nothing, Optional ByVal [ReadOnly] As Boolean = False, Optional ByVal Connect As String = "") As DAODatabase
+        Dim conexao = If(Connect <> "", Connect, Name)
+        If conexao.StartsWith("ODBC;", StringComparison.OrdinalIgnoreCase) Then conexao = conexao.Substring(5)
+        Dim banco As New DAODatabase(New Odbc.OdbcConnection(conexao))
+        _bancos.Add(banco)
+        Return banco
+    End Function
 
     Public ReadOnly Property Databases As List(Of DAODatabase)
         Get
@@ -114,7 +123,7 @@ Public Class DAOWorkspace
 End Class
 
 ''' <summary>DAO-style snapshot recordset: a cursor over the rows read.</summary>
-Public Class DAORecordset
+Partial Public Class DAORecordset
     Private ReadOnly _tabela As DataTable
     Private _posicao As Integer
 
@@ -163,8 +172,10 @@ Public Class DAORecordset
         _posicao = _tabela.Rows.Count - 1
     End Sub
 
-    Default Public ReadOnly Property Fields(ByVal Name As String) As DAOField
+    ''' <summary>The field of that name (or 0-based position) on the current row.</summary>
+    Default Public ReadOnly Property Item(ByVal Name As Object) As DAOField
         Get
+            If Not TypeOf Name Is String Then Name = _tabela.Columns(CInt(Name)).ColumnName
             If EOF OrElse BOF Then Throw New InvalidOperationException("Nenhum registro corrente.")
             If Not _tabela.Columns.Contains(Name) Then Throw New ArgumentException("Item não encontrado nesta coleção: " & Name)
             Return New DAOField(_tabela.Rows(_posicao), _tabela.Columns(Name))
@@ -175,7 +186,7 @@ Public Class DAORecordset
     End Sub
 End Class
 
-Public Class DAOField
+Partial Public Class DAOField
     Private ReadOnly _linha As DataRow
     Private ReadOnly _coluna As DataColumn
 
@@ -190,9 +201,11 @@ Public Class DAOField
         End Get
     End Property
 
+    ''' <summary>The value on the current row; a database null is DAONull.Value.</summary>
     Public ReadOnly Property Value As Object
         Get
-            Return _linha(_coluna)
+            Dim v = _linha(_coluna)
+            Return If(TypeOf v Is DBNull, DAONull.Value, v)
         End Get
     End Property
 End Class

@@ -40,7 +40,7 @@ Public NotInheritable Class VBA
     End Function
 End Class
 
-Public NotInheritable Class VB6VariantMethods
+Partial Public NotInheritable Class VB6VariantMethods
     Private Sub New()
     End Sub
 

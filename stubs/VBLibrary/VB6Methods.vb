@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports VB = Microsoft.VisualBasic
 
 ''' <summary>VB6's run-time functions with VB6's semantics.</summary>
-Public NotInheritable Class VB6Methods
+Partial Public NotInheritable Class VB6Methods
 
     Private Sub New()
     End Sub
@@ -192,6 +192,12 @@ Public NotInheritable Class VB6ArrayMethods
     Public Shared Function LBound6(ByVal Arr As Array, Optional ByVal Dimension As Integer = 1) As Integer
         Return Arr.GetLowerBound(Dimension - 1)
     End Function
+
+    ''' <summary>VB6 Erase: a dynamic array is released (Nothing); the other arrays that the
+    ''' statement named come after it (passed by value, they are left to the caller).</summary>
+    Public Shared Sub Erase6(Of T)(ByRef Arr As T(), ParamArray Outros As Object())
+        Arr = Nothing
+    End Sub
 End Class
 
 Public NotInheritable Class VB6SpecialMethods

@@ -282,7 +282,7 @@ End Class
 ''' <summary>VB6 Form: a Windows Forms form with VB6's hWnd and twips sizes. It builds its
 ''' controls (InitializeComponents) when created, runs Form_Load when it loads, wires its control
 ''' arrays' Name_Event(Index, ...) procedures, and Show(1) shows it modal.</summary>
-Public Class VB6Form
+Partial Public Class VB6Form
     Inherits Form
 
     Private _inicializando As Boolean
@@ -303,6 +303,7 @@ Public Class VB6Form
                 InitializeComponents()
                 VB6EventWiring.LigaMatrizes(Me, _matrizesLigadas)
         End Select
+        Form_Initialize_VB6()
     End Sub
 
     ''' <summary>Builds the form's controls (the designer's InitializeComponent) and its control

@@ -6,12 +6,19 @@ Public Enum VB6BackStyleConstants
     vb6bsOpaque = 1
     VB6Transparent = 0
     VB6Opaque = 1
+    Transparent = 0
+    Opaque = 1
+    vbTransparent = 0
+    vbOpaque = 1
 End Enum
 
 Public Enum VB6BorderStyleConstants
     VB6None = 0
     VB6FixedSingle = 1
     vbBSNone = 0
+    None = 0
+    vbBorderStyleNone = 0
+    vbFixedSingle = 1
 End Enum
 
 Public Enum VB6AppearanceConstants
@@ -19,6 +26,8 @@ Public Enum VB6AppearanceConstants
     VB63D = 1
     vb2D = 0
     vb3D = 1
+    vbFlat = 0
+    ccFlat = 0
 End Enum
 
 Namespace VBRUN
@@ -59,7 +68,23 @@ Namespace VBRUN
         FixedDialog = 3
         FixedToolWindow = 4
         SizableToolWindow = 5
-    End Enum
+        vbBSNone = None
+        vbFixedSingle = FixedSingle
+        vbSizable = Sizable
+        vbFixedDouble = FixedDialog
+        vbFixedToolWindow = FixedToolWindow
+        vbSizableToolWindow = SizableToolWindow
+            vbFixedDialog = FixedDialog
+End Enum
+
+    ''' <summary>Where a VB6 form first appears.</summary>
+    Public Enum StartUpPositionConstants
+        vbStartUpManual = 0
+        vbStartUpOwner = 1
+        vbStartUpScreen = 2
+        vbStartUpWindowsDefault = 3
+            Manual = vbStartUpManual
+End Enum
 
     ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
     Public Enum GraphicsOptions
@@ -114,6 +139,32 @@ Namespace VBRUN
         vbShiftMask = 1
         vbCtrlMask = 2
         vbAltMask = 4
+    End Enum
+
+    ''' <summary>Alignment of a label's text.</summary>
+    Public Enum AlignmentConstants
+        vbLeftJustify = 0
+        vbRightJustify = 1
+        vbCenter = 2
+    End Enum
+
+    Public Enum CheckBoxConstants
+        vbUnchecked = 0
+        vbChecked = 1
+        vbGrayed = 2
+    End Enum
+
+    Public Enum ScrollBarConstants
+        vbSBNone = 0
+        vbHorizontal = 1
+        vbVertical = 2
+        vbBoth = 3
+    End Enum
+
+    ''' <summary>A form's DDE link mode (none kept here).</summary>
+    Public Enum LinkModeConstants
+        vbLinkNone = 0
+        vbLinkSource = 1
     End Enum
 
     Public Enum MouseButtonConstants

@@ -1,6 +1,6 @@
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' One retroactive severance amount, keyed by VerbaTotalizadoraExercicioAtual.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports SU
 Imports VBLibrary
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 Public NotInheritable Class DominioUtil
 
 

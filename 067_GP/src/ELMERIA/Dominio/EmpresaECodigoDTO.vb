@@ -1,6 +1,6 @@
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Pairs a company number with a code; both default to zero.
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Extends FuncionarioModel with a Sexo value of type MotivoAfastamentoSexo.
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 Public Class HistFuncLocalAdicionalDTO
 
     Public Property Tipo As Int32

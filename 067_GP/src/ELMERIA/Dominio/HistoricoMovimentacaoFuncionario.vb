@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 Public Class HistoricoMovimentacaoFuncionario
 
     Public Property Matricula As Integer

@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 Public Class HistoricoMovimentoAfastamentoImpressaoViewModel
 
     Public Property Nmfuncionario As String

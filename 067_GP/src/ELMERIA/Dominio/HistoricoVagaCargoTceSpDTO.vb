@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Flat holder for one history row with no logic of its own, so each field is only as valid as the
 ''' code that fills it.

@@ -1,6 +1,6 @@
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 
     Public Class TceBaixaLogica
         <PrimaryKey()>

@@ -2,7 +2,7 @@ Imports ELMERIA.Dominio
 Imports vb = Microsoft.VisualBasic
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 
     Public Class TceBaixaLogicaDados
         <PrimaryKey()>

@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Plain pair of Codigo and NomeFisicoDb; NomeFisicoDb stays Nothing until assigned.
 ''' </summary>

@@ -4,7 +4,7 @@ Imports ELMERIA.Dominio
 Imports vb = Microsoft.VisualBasic
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
     Public Class TceSpImportacaoCsvDocumentoLegal
 
         <PrimaryKey()>

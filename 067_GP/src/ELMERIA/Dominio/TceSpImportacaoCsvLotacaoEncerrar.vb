@@ -1,7 +1,7 @@
 Imports System.Web
 Imports SU
 
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 Public Class TceSpImportacaoCsvLotacaoEncerrar
 
         <PrimaryKey()>

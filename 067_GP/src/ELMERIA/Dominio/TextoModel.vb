@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Plain lookup record; NmTexto and DsTexto stay Nothing until assigned.
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Each state row also carries CdPais; unset integer codes read as 0.
 ''' </summary>

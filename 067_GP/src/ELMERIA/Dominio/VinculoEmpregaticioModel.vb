@@ -1,4 +1,4 @@
-Namespace ELMERIA.Dominio
+Namespace GP.Dominio
 ''' <summary>
 ''' Employment-bond settings; the integer InFGTS and the string TpFGTS are separate fields.
 ''' </summary>

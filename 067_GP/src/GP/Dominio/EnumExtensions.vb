@@ -7,6 +7,7 @@ Namespace GP.Dominio
         ''' IConvertible allows ToInt32 for the comparison. Non-enum arguments, undefined values and
         ''' members without a Description all return String.Empty.
         ''' </summary>
+        <Runtime.CompilerServices.Extension>
         Public Function GetDescription(Of T As IConvertible)(ByVal e As T) As String
             If e.GetType().IsEnum Then
                 Dim enumType = e.GetType()

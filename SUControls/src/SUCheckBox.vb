@@ -1,0 +1,141 @@
+Imports System.ComponentModel
+Imports System.Drawing
+Imports System.Windows.Forms
+Imports VBLibrary
+
+''' <summary>The framework's check box: VB6 Value (0 unchecked, 1 checked, 2 grayed) and a Click
+''' raised whenever the value changes, by the user or by code, as VB6 does.</summary>
+Partial Public Class SUCheckBox
+    Inherits CheckBox
+    Implements ISUCheckBox, ISUControl
+
+    Public Shadows Event Click() Implements ISUCheckBox.Click
+
+    Public Property HelpContextID As Integer
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Value As Short Implements ISUCheckBox.Value
+        Get
+            Select Case CheckState
+                Case CheckState.Checked : Return 1
+                Case CheckState.Indeterminate : Return 2
+                Case Else : Return 0
+            End Select
+        End Get
+        Set(value As Short)
+            Select Case value
+                Case 0 : CheckState = CheckState.Unchecked
+                Case 1 : CheckState = CheckState.Checked
+                Case 2 : CheckState = CheckState.Indeterminate
+                Case Else : Throw New ArgumentException("Valor inválido para a propriedade Value.")
+            End Select
+        End Set
+    End Property
+
+    Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
+        MyBase.OnCheckStateChanged(e)
+        RaiseEvent Click()
+    End Sub
+
+    Private Property ISU_Enabled As Boolean Implements ISUCheckBox.Enabled, ISUControl.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISU_Visible As Boolean Implements ISUCheckBox.Visible, ISUControl.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Property ISU_Text As String Implements ISUCheckBox.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Private Property ISU_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+End Class
+
+''' <summary>The framework's plain text box, with VB6's Change event.</summary>
+Public Class SUTextBox
+    Inherits TextBox
+    Implements ISUTextBox, ISUControl
+
+    Public Event Change() Implements ISUTextBox.Change
+
+    Public Property HelpContextID As Integer
+
+    Public Property Appearance As VB6AppearanceConstants
+
+    Protected Overrides Sub OnTextChanged(e As EventArgs)
+        MyBase.OnTextChanged(e)
+        RaiseEvent Change()
+    End Sub
+
+    Private Property ISU_Text As String Implements ISUTextBox.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Private Property ISU_Enabled As Boolean Implements ISUTextBox.Enabled, ISUControl.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISU_Visible As Boolean Implements ISUTextBox.Visible, ISUControl.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Property ISU_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+End Class
+
+''' <summary>The framework's panel (a plain container).</summary>
+Public Class SUPanel
+    Inherits Panel
+End Class

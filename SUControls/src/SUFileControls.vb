@@ -1,0 +1,225 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports System.Windows.Forms
+Imports VBLibrary
+
+''' <summary>VB6 DriveListBox: lists the machine's drives (roots); Drive is the chosen one and
+''' Change is raised when it changes. Setting a drive that isn't there raises VB error 68.</summary>
+Public Class SUDriveListBox
+    Inherits ComboBox
+    Implements ISupportInitialize
+
+    Public Event Change()
+    Public Property HelpContextID As Integer
+
+    Public Sub New()
+        MyBase.New()
+        DropDownStyle = ComboBoxStyle.DropDownList
+        For Each d In DriveInfo.GetDrives()
+            Items.Add(d.Name)
+        Next
+        If Items.Count > 0 Then SelectedIndex = 0
+    End Sub
+
+    ''' <summary>The chosen drive; set it to a drive or any path on it.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Drive As String
+        Get
+            Return If(SelectedItem Is Nothing, "", CStr(SelectedItem))
+        End Get
+        Set(value As String)
+            Dim raiz = Path.GetPathRoot(If(value, ""))
+            If String.IsNullOrEmpty(raiz) Then Err.Raise(68, , "Device unavailable")
+            For i = 0 To Items.Count - 1
+                If String.Equals(CStr(Items(i)), raiz, StringComparison.OrdinalIgnoreCase) Then
+                    SelectedIndex = i
+                    Exit Property
+                End If
+            Next
+            Err.Raise(68, , "Device unavailable")
+        End Set
+    End Property
+
+    Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+        MyBase.OnSelectedIndexChanged(e)
+        RaiseEvent Change()
+    End Sub
+
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
+End Class
+
+''' <summary>VB6 DirListBox: the folders of Path, one per line; double-clicking one opens it
+''' (Path changes and Change is raised).</summary>
+Public Class SUDirListBox
+    Inherits ListBox
+    Implements ISupportInitialize
+
+    Private _path As String = ""
+
+    Public Event Change()
+    Public Property HelpContextID As Integer
+
+    Public Sub New()
+        MyBase.New()
+        _path = Directory.GetCurrentDirectory()
+        Lista()
+    End Sub
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Path As String
+        Get
+            Return _path
+        End Get
+        Set(value As String)
+            If Not Directory.Exists(value) Then Err.Raise(76, , "Path not found")
+            If String.Equals(_path, value, StringComparison.Ordinal) Then Exit Property
+            _path = value
+            Lista()
+            RaiseEvent Change()
+        End Set
+    End Property
+
+    Private Sub Lista()
+        BeginUpdate()
+        Items.Clear()
+        Items.Add(_path)
+        Try
+            For Each d In Directory.GetDirectories(_path).OrderBy(Function(x) x, StringComparer.OrdinalIgnoreCase)
+                Items.Add(d)
+            Next
+        Catch ex As UnauthorizedAccessException
+        End Try
+        EndUpdate()
+    End Sub
+
+    Protected Overrides Sub OnDoubleClick(e As EventArgs)
+        MyBase.OnDoubleClick(e)
+        If SelectedItem IsNot Nothing Then Path = CStr(SelectedItem)
+    End Sub
+
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
+End Class
+
+''' <summary>VB6 CommonDialog over the Windows Forms dialogs: ShowOpen/ShowSave fill FileName;
+''' with CancelError a cancelled dialog raises VB error 32755.</summary>
+Public Class SUCommonDialog
+    Inherits Component
+
+    Public Property Name As String = ""
+    Public Property Name6 As String = ""
+    Public Property ParentForm As Control
+    Public Property FileName As String = ""
+    Public Property Filter As String = ""
+    Public Property InitDir As String = ""
+    Public Property DialogTitle As String = ""
+    Public Property DefaultExt As String = ""
+    Public Property CancelError As Boolean
+    ''' <summary>VB6 cdl flags; &amp;H2 (cdlOFNOverwritePrompt) asks before overwriting.</summary>
+    Public Property Flags As Integer
+    Public Property FontSize As Single = 8
+    Public Property OpenFileDialog As OpenFileDialog
+    Public Property SaveFileDialog As SaveFileDialog
+    Public Property ColorDialog As ColorDialog
+    Public Property FontDialog As FontDialog
+    Public Property PrintDialog As PrintDialog
+
+    Public Sub ShowOpen()
+        Using d As New OpenFileDialog()
+            Mostra(d)
+        End Using
+    End Sub
+
+    Public Sub ShowSave()
+        Using d As New SaveFileDialog()
+            d.OverwritePrompt = (Flags And &H2) <> 0
+            Mostra(d)
+        End Using
+    End Sub
+
+    Private Sub Mostra(ByVal d As FileDialog)
+        d.FileName = FileName
+        d.Filter = Filter
+        If InitDir <> "" Then d.InitialDirectory = InitDir
+        If DialogTitle <> "" Then d.Title = DialogTitle
+        If DefaultExt <> "" Then d.DefaultExt = DefaultExt
+        If d.ShowDialog(TryCast(ParentForm, IWin32Window)) = DialogResult.OK Then
+            FileName = d.FileName
+        ElseIf CancelError Then
+            Err.Raise(32755, , "Cancel was selected.")
+        End If
+    End Sub
+End Class
+
+''' <summary>A menu entry of the framework's main windows; HelpContextID names its help page.</summary>
+Public Class SUMenu
+    Inherits ToolStripMenuItem
+
+    Public Property HelpContextID As Integer
+End Class
+
+''' <summary>VB6 FileListBox: the files of Path that match Pattern ("*.pdf", several separated
+''' by ";"); FileName is the chosen one ("" for none).</summary>
+Public Class SUFileListBox
+    Inherits ListBox
+
+    Private _path As String = Directory.GetCurrentDirectory()
+    Private _pattern As String = "*.*"
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Path As String
+        Get
+            Return _path
+        End Get
+        Set(value As String)
+            If Not Directory.Exists(value) Then Err.Raise(76, , "Path not found")
+            _path = value
+            Lista()
+        End Set
+    End Property
+
+    Public Property Pattern As String
+        Get
+            Return _pattern
+        End Get
+        Set(value As String)
+            _pattern = If(String.IsNullOrEmpty(value), "*.*", value)
+            Lista()
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FileName As String
+        Get
+            Return If(SelectedItem Is Nothing, "", CStr(SelectedItem))
+        End Get
+        Set(value As String)
+            SelectedIndex = Items.IndexOf(IO.Path.GetFileName(If(value, "")))
+        End Set
+    End Property
+
+    Private Sub Lista()
+        BeginUpdate()
+        Items.Clear()
+        Try
+            Dim nomes As New SortedSet(Of String)(StringComparer.OrdinalIgnoreCase)
+            For Each padrao In _pattern.Split(";"c)
+                For Each f In Directory.GetFiles(_path, padrao.Trim())
+                    nomes.Add(IO.Path.GetFileName(f))
+                Next
+            Next
+            For Each n In nomes
+                Items.Add(n)
+            Next
+        Catch ex As UnauthorizedAccessException
+        End Try
+        EndUpdate()
+    End Sub
+End Class

@@ -1,0 +1,36 @@
+Imports System.IO
+Imports System.IO.Compression
+
+''' <summary>How clsZIP opens a zip file: to read it, or to change it (created when missing).</summary>
+Public Enum enuModoAberturaZip
+    enuLeitura = 0
+    enuAlterar = 1
+End Enum
+
+''' <summary>The framework's zip file: open it, list its entries, extract one into a folder, close.</summary>
+Public Class clsZIP
+    Private _zip As ZipArchive
+
+    Public Sub Abre(ByVal parArquivo As String, Optional ByVal parModo As enuModoAberturaZip = enuModoAberturaZip.enuLeitura)
+        Fecha()
+        _zip = ZipFile.Open(parArquivo, If(parModo = enuModoAberturaZip.enuAlterar, ZipArchiveMode.Update, ZipArchiveMode.Read))
+    End Sub
+
+    ''' <summary>The names of the files in the zip (folders left out).</summary>
+    Public Function Lista() As String()
+        Return _zip.Entries.Where(Function(e) e.Name <> "").Select(Function(e) e.FullName).ToArray()
+    End Function
+
+    ''' <summary>Extracts the entry into the folder (replacing a file of the same name).</summary>
+    Public Sub Extrai(ByVal parArquivo As String, ByVal parDestino As String)
+        Dim entrada = _zip.GetEntry(CStr(parArquivo))
+        If entrada Is Nothing Then Err.Raise(53, "clsZIP", "Arquivo não encontrado no zip: " & CStr(parArquivo))
+        Directory.CreateDirectory(parDestino)
+        entrada.ExtractToFile(Path.Combine(parDestino, entrada.Name), True)
+    End Sub
+
+    Public Sub Fecha()
+        If _zip IsNot Nothing Then _zip.Dispose()
+        _zip = Nothing
+    End Sub
+End Class

@@ -1,0 +1,39 @@
+''' <summary>The names the programs give to the framework's return values and to the options
+''' and kinds of recordset of supCreateRecordset.</summary>
+Public Module modSUConstantes
+    ' Return values.
+    Public Const SUPRetornoOK As Boolean = True
+    Public Const FAILURE As Boolean = False
+    ' Options (none).
+    Public Const RS0 As Integer = 0
+    Public Const SUPDAOTodosRegistros As Integer = 0
+    Public Const CURSOR_PADRAO As Integer = 0
+    Public Const enuEndCursor As Integer = 0
+    Public Const enuDynaset As Integer = 0
+    ' Kinds of recordset.
+    Public Const TS1 As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const T_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpRecordSetSnapShot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpSMSSULib As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const XSQLOLEDB As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const enuAbreRecordSet As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const CursorPadraoTipoRecordset As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpRecordSetForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const tpTipoRst_Dynaset As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const enuOptimistic As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const CursorAtualizavelTipoRecordset As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const TS4 As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const enuDirectSQL As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const tpExecutaSULib As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const XACCESS As TipoRecordset = TipoRecordset.ActionQuery
+    ' Message box style of the framework's error messages.
+    Public Const SUPSMsgCritic As Integer = MsgBoxStyle.Critical
+End Module
+
+''' <summary>The database platform of glbPlataforma.</summary>
+Public Enum enuPlataforma
+    Access = 1
+    SQLServer = 2
+    SQLServer2005 = SQLServer
+    Oracle = 3
+End Enum

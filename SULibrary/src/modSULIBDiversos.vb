@@ -1,0 +1,201 @@
+Imports System.IO
+Imports System.Security.Cryptography
+Imports System.Text
+Imports System.Windows.Forms
+
+''' <summary>The framework's routines for starting a program (its INI, its database, its release),
+''' look-ups over the shared query or over a container, and the messages of the framework's errors.</summary>
+Partial Public Module modSULIB
+
+    ''' <summary>The program's full release ("5.22.01.00"), set when it starts.</summary>
+    Public glbVersaoRelease As String = ""
+
+    ''' <summary>The error of a text (VB's description) as the user reads it.</summary>
+    Public Function supRetornaErroTraduzido(ByVal parDescricao As String, Optional ByVal parDetalhado As Boolean = False) As String
+        Return If(parDescricao, "")
+    End Function
+
+    ''' <summary>Finds the program's INI file: parArquivoINI as given, or the file of that name in
+    ''' the program's folder; parArquivoINI then holds the full path. False (and the user told,
+    ''' unless parMensagem is False) when there is none.</summary>
+    Public Function supLePathSistema(ByVal parBanco As String, ByRef parArquivoINI As String, Optional ByVal parMensagem As Boolean = True) As Boolean
+        Dim candidatos = {parArquivoINI, Path.Combine(supCaminhoAplicacao(), Path.GetFileName(If(parArquivoINI, "")))}
+        For Each c In candidatos
+            If Not String.IsNullOrEmpty(c) AndAlso File.Exists(c) Then
+                parArquivoINI = Path.GetFullPath(c)
+                Return True
+            End If
+        Next
+        If parMensagem Then supSMsgBox("Arquivo de configuração não encontrado: " & parArquivoINI, MsgBoxStyle.Exclamation)
+        Return False
+    End Function
+
+    ''' <summary>Opens the look-up window over the shared query (glbSQL, or glbNomeTabela's rows);
+    ''' True when the user picked a row (its values in glbItemSelect).</summary>
+    Public Function supConsultaTabela(Optional ByVal parNome As Object = Nothing, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
+        Return supConsultaTabela2(If(parNome Is Nothing, "", CStr(parNome)), glbSQL, 0, parBanco)
+    End Function
+
+    ''' <summary>Opens the look-up window over a container's rows (parLargura twips wide, 0 for the
+    ''' window's width); True when the user picked a row (its glbRetorno values in glbItemSelect).</summary>
+    Public Function supConsultaTabelaContainer(ByVal parContainer As clsContainer, Optional ByVal parLargura As Single = 0) As Boolean
+        glbItemSelect = ""
+        Using frm = modSUFORMS.frmConsultaTabela
+            frm.Carrega(parContainer.ComoTabela(), parLargura)
+            Return frm.ShowDialog() = DialogResult.OK
+        End Using
+    End Function
+End Module
+
+Partial Public Module modSUSQL
+
+    ''' <summary>Opens the program's database (glbDataBaseODBC, also glbDatabase) from the [ODBC32]
+    ''' section of its INI file; True when it opened.</summary>
+    Public Function supAbreBancoDadosODBC(ByVal parArquivoINI As String) As Boolean
+        Dim banco As VBLibrary.DAODatabase = Nothing
+        Try
+            If Not supAbreBancoDadosODBC(parArquivoINI, "ODBC32", banco) Then Return False
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            supSMsgBox("Não foi possível abrir o banco de dados: " & ex.Message, MsgBoxStyle.Critical)
+            Return False
+        End Try
+        glbDataBaseODBC = banco
+        glbDatabase = banco
+        Return True
+    End Function
+End Module
+
+Partial Public Module modSUCRYPTO
+
+    ''' <summary>Encrypts a text the way supDescriptografaXOR reads it: each character becomes the
+    ''' 3-digit code of its XOR with the XOR of the key's characters.</summary>
+    Public Function supCriptografaXOR(ByVal parTexto As String, ByVal parChaveCrypto As String) As String
+        If String.IsNullOrEmpty(parChaveCrypto) OrElse String.IsNullOrEmpty(parTexto) Then Return ""
+        Dim chave = 0
+        For Each c In parChaveCrypto
+            chave = chave Xor Asc(c)
+        Next
+        Dim sb As New StringBuilder()
+        For Each c In parTexto
+            sb.Append((Asc(c) Xor chave).ToString("000"))
+        Next
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>The keyed MD5 signature (HMAC-MD5 with parChave) of a text, in hexadecimal.</summary>
+    Public Function supCriptografaMD5(ByVal parTexto As String, ByVal parChave As String) As String
+        Using hmac As New HMACMD5(Encoding.UTF8.GetBytes(If(parChave, "")))
+            Return String.Concat(hmac.ComputeHash(Encoding.UTF8.GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
+        End Using
+    End Function
+End Module
+
+''' <summary>The framework's signatures of texts and files.</summary>
+Public Class clsSeguranca
+
+    ''' <summary>The MD5 of a text, in hexadecimal.</summary>
+    Public Function AssinaturaMD5EmString(ByVal parTexto As String) As String
+        Using md5 = System.Security.Cryptography.MD5.Create()
+            Return String.Concat(md5.ComputeHash(Encoding.UTF8.GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
+        End Using
+    End Function
+End Class
+
+''' <summary>The program's "about" window and its release notes.</summary>
+Public Class clsSobre
+
+    ''' <summary>Shows the release notes file (in the program's folder unless a path is given); a
+    ''' missing file is reported.</summary>
+    Public Sub MostraJanelaNovidades(ByVal parNomeArquivo As String, Optional ByVal parContextID As Integer = 0, Optional ByVal parExercicio As Integer = 0,
+                                     Optional ByVal parUF As String = Nothing, Optional ByVal parExibeTodas As Boolean = False)
+        Dim arquivo = If(Path.IsPathRooted(If(parNomeArquivo, "")), parNomeArquivo, Path.Combine(supCaminhoAplicacao(), If(parNomeArquivo, "")))
+        If Not File.Exists(arquivo) Then
+            supSMsgBox("Notas de distribuição não encontradas: " & arquivo, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
+        Dim impressao As New clsImpressao With {.NomeArquivo = arquivo}
+        impressao.ApresentaVisualizacaoRelatorio()
+    End Sub
+End Class
+
+Partial Public Module modSULIB
+
+    ''' <summary>Shows a message (as supSMsgBox).</summary>
+    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "") As MsgBoxResult
+        Return supSMsgBox(parMensagem, parEstilo, parTitulo)
+    End Function
+
+    Private _progresso As clsProgresso
+
+    ''' <summary>Shows the framework's "please wait" window with a message (one at a time).</summary>
+    Public Sub supMostraProgresso(ByVal parMensagem As String, Optional ByVal parTitulo As String = "")
+        If _progresso Is Nothing Then _progresso = New clsProgresso With {.BarraProgressoVisivel = False}
+        _progresso.Titulo = parTitulo
+        _progresso.Mensagem(1) = parMensagem
+        _progresso.MostraJanela()
+    End Sub
+
+    ''' <summary>Closes the "please wait" window.</summary>
+    Public Sub supEscondeProgresso()
+        If _progresso IsNot Nothing Then _progresso.EscondeJanela()
+        _progresso = Nothing
+    End Sub
+
+    ''' <summary>The keys a numeric field treats specially: the keypad's decimal point and the
+    ''' full stop type the decimal comma (once); the key is then consumed (KeyCode 0).</summary>
+    Public Sub supVerificaTeclasEspeciais(ByVal parCampo As Object, ByRef KeyCode As Short)
+        If KeyCode <> Keys.Decimal AndAlso KeyCode <> Keys.OemPeriod Then Exit Sub
+        Dim caixa As TextBox = If(TypeOf parCampo Is SUControls.SUMask, CType(parCampo, SUControls.SUMask).TextBox, TryCast(parCampo, TextBox))
+        KeyCode = 0
+        If caixa Is Nothing OrElse caixa.ReadOnly OrElse caixa.Text.Contains(",") Then Exit Sub
+        Dim pos = caixa.SelectionStart
+        caixa.Text = caixa.Text.Remove(pos, caixa.SelectionLength).Insert(pos, ",")
+        caixa.SelectionStart = pos + 1
+    End Sub
+
+    ''' <summary>
+    ''' The licence check: the licence's expiry date is PARAMETROSGERAIS' dtValidadeLicenca. An
+    ''' expired licence is reported (unless parSilencioso) and gives False when parBloqueiaVencida;
+    ''' one that ends within 15 days is warned of. With no date kept the licence has no end.
+    ''' </summary>
+    Public Function supVerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
+        If modSUSQL.glbDataBaseODBC Is Nothing Then Return True
+        Dim valor = modSUSQL.supValorSQL("SELECT dsValor FROM PARAMETROSGERAIS WHERE dsChave = 'dtValidadeLicenca'", 0, Nothing, "dsValor", "")
+        Dim validade As Date
+        If Not Date.TryParse(CStr(valor), Globalization.CultureInfo.GetCultureInfo("pt-BR"), Globalization.DateTimeStyles.None, validade) Then Return True
+        If validade.Date < Today Then
+            If Not parSilencioso Then supSMsgBox("A licença de uso do sistema venceu em " & validade.ToString("dd/MM/yyyy") & ".", MsgBoxStyle.Critical)
+            Return Not parBloqueiaVencida
+        End If
+        If Not parSilencioso AndAlso (validade.Date - Today).TotalDays <= 15 Then
+            supSMsgBox("A licença de uso do sistema vence em " & validade.ToString("dd/MM/yyyy") & ".", MsgBoxStyle.Exclamation)
+        End If
+        Return True
+    End Function
+
+    ''' <summary>Records, for sending to the maker, what the program reports under parOpcao: the
+    ''' container's rows (as JSON) go to LogRemoto with the user and the time. False when the row
+    ''' could not be written.</summary>
+    Public Function supLogRemoto(ByVal parOpcao As String, ByVal parContainer As clsContainer) As Boolean
+        If modSUSQL.glbDataBaseODBC Is Nothing OrElse parContainer Is Nothing Then Return False
+        Dim linhas As New List(Of String)
+        For Each linha As DataRow In parContainer.ComoTabela().Rows
+            linhas.Add("{" & String.Join(",", linha.Table.Columns.Cast(Of DataColumn)().Select(Function(c) """" & c.ColumnName & """:""" & Convert.ToString(linha(c), Globalization.CultureInfo.InvariantCulture).Replace("\", "\\").Replace("""", "\""") & """")) & "}")
+        Next
+        Try
+            Using cmd = modSUSQL.BancoOuPadrao(Nothing).CreateCommand("INSERT INTO LogRemoto (dsOpcao, cdUsuario, dtOcorrencia, dsConteudo) VALUES (?, ?, ?, ?)")
+                For Each v In New Object() {If(parOpcao, ""), glbCdUsuario, Now, "[" & String.Join(",", linhas) & "]"}
+                    Dim p = cmd.CreateParameter()
+                    p.Value = v
+                    cmd.Parameters.Add(p)
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            modSUSQL.glbMensagemErroODBC = ex.Message
+            Return False
+        End Try
+    End Function
+End Module

@@ -1,0 +1,167 @@
+Imports System.Data.Common
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports VBLibrary
+
+''' <summary>
+''' The framework's queries as the programs call them: recordsets opened into a variable or into
+''' the shared glbSnapShot, numbered snapshots (glbMatrizSnapShot), queries read into objects,
+''' values of the INI files and of a connection string, dates written for SQL, and the lock a
+''' program takes on a shared resource within its transaction.
+''' </summary>
+Partial Public Module modSUSQL
+
+    ''' <summary>The connection string of the database a look-up reads (the program's by default).</summary>
+    Public glbConnect As String = ""
+    ''' <summary>The recordset of the last supCreateRecordset called without a recordset.</summary>
+    Public glbSnapShot As DAORecordset
+    ''' <summary>The workspace that opens other databases by connection string.</summary>
+    Public glbWorkSpace As New DAOWorkspace()
+    ''' <summary>Numbered snapshots kept open by supCreateRecordsetMatrizSnapshot.</summary>
+    Public glbMatrizSnapShot As DAORecordset() = New DAORecordset(0) {}
+
+    ''' <summary>The highest number of glbMatrizSnapShot in use.</summary>
+    Public ReadOnly Property UBoundGlbMatrizSnapShot As Integer
+        Get
+            Return glbMatrizSnapShot.Length - 1
+        End Get
+    End Property
+
+    ''' <summary>A statement that returns no rows: it is executed, not opened.</summary>
+    Friend Function EhComandoSQL(ByVal parSQL As String) As Boolean
+        Return Regex.IsMatch(If(parSQL, ""), "^\s*(INSERT|UPDATE|DELETE|CREATE|DROP|ALTER|TRUNCATE|EXEC|EXECUTE|GRANT|REVOKE|SET|DECLARE|IF|BEGIN|MERGE)\b", RegexOptions.IgnoreCase)
+    End Function
+
+    ''' <summary>Opens a recordset over a table name or a query into parRecordset, or runs a
+    ''' statement (or a batch, one statement a line) that returns no rows; an empty parSQL runs the
+    ''' shared glbSQL. True when it worked; on failure the error is kept in glbMensagemErroODBC and
+    ''' shown unless parOpcoes has 128 (the caller reports it).</summary>
+    Public Function supCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByRef parRecordset As DAORecordset) As Boolean
+        If String.IsNullOrEmpty(parSQL) Then parSQL = modSULIB.glbSQL
+        Try
+            Dim banco = BancoOuPadrao(If(parBanco, TryCast(parBancoDAO, DAODatabase)))
+            If parTipo = TipoRecordset.ActionQuery OrElse EhComandoSQL(parSQL) Then
+                banco.Execute(parSQL, parOpcoes)
+                parRecordset = Nothing
+            Else
+                parRecordset = banco.OpenRecordset(parSQL, parTipo, parOpcoes)
+            End If
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            If (parOpcoes And 128) = 0 Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The same, with the recordset left in glbSnapShot.</summary>
+    Public Function supCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer) As Boolean
+        Dim rs As DAORecordset = Nothing
+        Dim ok = supCreateRecordset(parSQL, parOpcoes, parBancoDAO, parBanco, parTipo, parPlataforma, rs)
+        If ok AndAlso rs IsNot Nothing Then glbSnapShot = rs
+        Return ok
+    End Function
+
+    ''' <summary>Opens a query (read-only) into parRecordset; False when it fails.</summary>
+    Public Function supConsultaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing, Optional ByRef parRecordset As DAORecordset = Nothing) As Boolean
+        Return supCreateRecordset(parSQL, parOpcoes, Nothing, parBanco, TipoRecordset.dbOpenSnapshot, glbPlataforma, parRecordset)
+    End Function
+
+    ''' <summary>Opens a query as snapshot number parIndice of glbMatrizSnapShot (closing the one
+    ''' held there); -1 (True) when it opened, 0 when it failed.</summary>
+    Public Function supCreateRecordsetMatrizSnapshot(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByVal parIndice As Integer) As Integer
+        Dim rs As DAORecordset = Nothing
+        If Not supCreateRecordset(parSQL, parOpcoes, parBancoDAO, parBanco, parTipo, parPlataforma, rs) Then Return 0
+        If parIndice > UBoundGlbMatrizSnapShot Then ReDim Preserve glbMatrizSnapShot(parIndice)
+        If glbMatrizSnapShot(parIndice) IsNot Nothing Then glbMatrizSnapShot(parIndice).Close()
+        glbMatrizSnapShot(parIndice) = rs
+        Return -1
+    End Function
+
+    ''' <summary>The rows of a query as objects of T: each column fills the property (or field)
+    ''' of the same name, case ignored; a column without one is skipped.</summary>
+    Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBanco As DAODatabase) As IEnumerable(Of T)
+        Dim tabela = supLeTabela(parSQL, parBanco)
+        Dim lista As New List(Of T)
+        Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
+        For Each linha As DataRow In tabela.Rows
+            Dim item As New T()
+            For Each coluna As DataColumn In tabela.Columns
+                Dim valor = If(IsDBNull(linha(coluna)), Nothing, linha(coluna))
+                Dim prop = GetType(T).GetProperty(coluna.ColumnName, membros)
+                If prop IsNot Nothing AndAlso prop.CanWrite Then
+                    prop.SetValue(item, ConverteValor(valor, prop.PropertyType))
+                    Continue For
+                End If
+                Dim campo = GetType(T).GetField(coluna.ColumnName, membros)
+                If campo IsNot Nothing Then campo.SetValue(item, ConverteValor(valor, campo.FieldType))
+            Next
+            lista.Add(item)
+        Next
+        Return lista
+    End Function
+
+    Private Function ConverteValor(ByVal valor As Object, ByVal tipo As Type) As Object
+        Dim alvo = If(Nullable.GetUnderlyingType(tipo), tipo)
+        If valor Is Nothing Then Return If(tipo.IsValueType AndAlso Nullable.GetUnderlyingType(tipo) Is Nothing, Activator.CreateInstance(tipo), Nothing)
+        If alvo.IsEnum Then Return [Enum].ToObject(alvo, valor)
+        Return Convert.ChangeType(valor, alvo, CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>The value of an entry of an INI file section ("" when it is not there).</summary>
+    Public Function supRetornaValorEntradaINI(ByVal parArquivoINI As String, ByVal parSecao As String, ByVal parEntrada As String) As String
+        Dim valor As String = Nothing
+        Return If(supLeSecaoINI(parArquivoINI, parSecao).TryGetValue(parEntrada, valor), valor, "")
+    End Function
+
+    ''' <summary>The value of a key of a connection string ("DATABASE" of "DSN=x;DATABASE=y" is
+    ''' y); parPadrao when the key is not there.</summary>
+    Public Function supRetornaParametro(ByVal parConexao As String, ByVal parChave As String, Optional ByVal parPadrao As String = "") As String
+        For Each parte In If(parConexao, "").Split(";"c)
+            Dim p = parte.IndexOf("="c)
+            If p > 0 AndAlso String.Equals(parte.Substring(0, p).Trim(), parChave, StringComparison.OrdinalIgnoreCase) Then Return parte.Substring(p + 1).Trim()
+        Next
+        Return parPadrao
+    End Function
+
+    ''' <summary>A date as a SQL literal: 'yyyy-mm-dd' (with the time when it has one).</summary>
+    Public Function supRetornaDataSQL(ByVal parData As Object) As String
+        If supIsNull(parData) OrElse CStr(parData).Trim() = "" Then Return "NULL"
+        Dim d = CDate(parData)
+        Return "'" & d.ToString(If(d.TimeOfDay = TimeSpan.Zero, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss"), CultureInfo.InvariantCulture) & "'"
+    End Function
+
+    ''' <summary>Writes a statement of the programs' Access dialect for the platform: # dates
+    ''' become quoted ISO dates, True/False become -1/0, double-quoted text becomes single-quoted
+    ''' and * in LIKE patterns becomes %.</summary>
+    Public Function supConverteSQL(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parPlataforma As Integer) As String
+        Dim sql = If(parSQL, "")
+        sql = Regex.Replace(sql, "#(\d{1,2})/(\d{1,2})/(\d{4})#", Function(m) String.Format("'{0}-{1:00}-{2:00}'", m.Groups(3).Value, CInt(m.Groups(1).Value), CInt(m.Groups(2).Value)))
+        sql = Regex.Replace(sql, "\bTRUE\b", "-1", RegexOptions.IgnoreCase)
+        sql = Regex.Replace(sql, "\bFALSE\b", "0", RegexOptions.IgnoreCase)
+        sql = Regex.Replace(sql, """((?:[^""]|"""")*)""", Function(m) "'" & m.Groups(1).Value.Replace("""""", """").Replace("'", "''") & "'")
+        sql = Regex.Replace(sql, "(LIKE\s+'[^']*)'", Function(m) m.Groups(1).Value.Replace("*", "%") & "'", RegexOptions.IgnoreCase)
+        Return sql
+    End Function
+
+    ''' <summary>Takes, within the open transaction, the exclusive lock named parRecurso (one
+    ''' program at a time works on it until the transaction ends); False when another holds it
+    ''' past the wait.</summary>
+    Public Function supBloqueiaTabela(ByVal parBanco As DAODatabase, ByVal parRecurso As String, ByVal parPlataforma As Integer) As Boolean
+        Try
+            Using cmd = BancoOuPadrao(parBanco).CreateCommand("DECLARE @r INT; EXEC @r = sp_getapplock @Resource = ?, @LockMode = 'Exclusive', @LockOwner = 'Transaction', @LockTimeout = 30000; SELECT @r")
+                Dim p = cmd.CreateParameter()
+                p.Value = parRecurso
+                cmd.Parameters.Add(p)
+                Return CInt(cmd.ExecuteScalar()) >= 0
+            End Using
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            supSMsgBox("Não foi possível bloquear " & parRecurso & ": " & ex.Message, MsgBoxStyle.Exclamation)
+            Return False
+        End Try
+    End Function
+
+End Module

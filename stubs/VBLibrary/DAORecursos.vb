@@ -1,0 +1,290 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.Data.Common
+Imports System.Reflection
+
+''' <summary>DAO's Null: what a field holds when the database has no value. It converts and
+''' concatenates as VB's DBNull does ("" in text joined with &amp;).</summary>
+Public NotInheritable Class DAONull
+    Implements IConvertible
+
+    Public Shared ReadOnly Value As New DAONull()
+
+    Private Sub New()
+    End Sub
+
+    Public Overrides Function ToString() As String
+        Return ""
+    End Function
+
+    Public Function GetTypeCode() As TypeCode Implements IConvertible.GetTypeCode
+        Return TypeCode.DBNull
+    End Function
+
+    Private Function Invalido() As InvalidCastException
+        Return New InvalidCastException("Uso inválido de Null.")
+    End Function
+
+    Public Function ToBoolean(provider As IFormatProvider) As Boolean Implements IConvertible.ToBoolean
+        Throw Invalido()
+    End Function
+    Public Function ToChar(provider As IFormatProvider) As Char Implements IConvertible.ToChar
+        Throw Invalido()
+    End Function
+    Public Function ToSByte(provider As IFormatProvider) As SByte Implements IConvertible.ToSByte
+        Throw Invalido()
+    End Function
+    Public Function ToByte(provider As IFormatProvider) As Byte Implements IConvertible.ToByte
+        Throw Invalido()
+    End Function
+    Public Function ToInt16(provider As IFormatProvider) As Short Implements IConvertible.ToInt16
+        Throw Invalido()
+    End Function
+    Public Function ToUInt16(provider As IFormatProvider) As UShort Implements IConvertible.ToUInt16
+        Throw Invalido()
+    End Function
+    Public Function ToInt32(provider As IFormatProvider) As Integer Implements IConvertible.ToInt32
+        Throw Invalido()
+    End Function
+    Public Function ToUInt32(provider As IFormatProvider) As UInteger Implements IConvertible.ToUInt32
+        Throw Invalido()
+    End Function
+    Public Function ToInt64(provider As IFormatProvider) As Long Implements IConvertible.ToInt64
+        Throw Invalido()
+    End Function
+    Public Function ToUInt64(provider As IFormatProvider) As ULong Implements IConvertible.ToUInt64
+        Throw Invalido()
+    End Function
+    Public Function ToSingle(provider As IFormatProvider) As Single Implements IConvertible.ToSingle
+        Throw Invalido()
+    End Function
+    Public Function ToDouble(provider As IFormatProvider) As Double Implements IConvertible.ToDouble
+        Throw Invalido()
+    End Function
+    Public Function ToDecimal(provider As IFormatProvider) As Decimal Implements IConvertible.ToDecimal
+        Throw Invalido()
+    End Function
+    Public Function ToDateTime(provider As IFormatProvider) As Date Implements IConvertible.ToDateTime
+        Throw Invalido()
+    End Function
+    Public Function ToString1(provider As IFormatProvider) As String Implements IConvertible.ToString
+        Return ""
+    End Function
+    Public Function ToType(conversionType As Type, provider As IFormatProvider) As Object Implements IConvertible.ToType
+        If conversionType Is GetType(Object) OrElse conversionType Is GetType(DAONull) Then Return Me
+        If conversionType Is GetType(String) Then Return ""
+        Throw Invalido()
+    End Function
+End Class
+
+Partial Public Class DAORecordset
+
+    ''' <summary>The field of that name (or 0-based position) on the current row.</summary>
+    Public Function Field(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    ''' <summary>The fields of the recordset (by name or 0-based position), on the current row.</summary>
+    Public ReadOnly Property Fields As DAOFields
+        Get
+            Return New DAOFields(Me)
+        End Get
+    End Property
+
+    ''' <summary>VB6 MoveLast (the options are DAO's and change nothing here).</summary>
+    Public Sub MoveLast(ByVal Options As Integer)
+        MoveLast()
+    End Sub
+
+    ''' <summary>A second recordset over the same rows, with its own current row (the first).</summary>
+    Public Function Clone() As DAORecordset
+        Return New DAORecordset(_tabela)
+    End Function
+
+    ''' <summary>The rows from the current one on, each as a T whose properties (or fields) take
+    ''' the columns of the same name, case ignored.</summary>
+    Public Iterator Function AsEnumerable(Of T As New)() As IEnumerable(Of T)
+        Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
+        Dim i = Math.Max(0, _posicao)
+        While i < _tabela.Rows.Count
+            Dim item As New T()
+            For Each coluna As DataColumn In _tabela.Columns
+                Dim v = _tabela.Rows(i)(coluna)
+                If IsDBNull(v) Then Continue For
+                Dim p = GetType(T).GetProperty(coluna.ColumnName, membros)
+                If p IsNot Nothing AndAlso p.CanWrite Then
+                    p.SetValue(item, Convert.ChangeType(v, If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType), Globalization.CultureInfo.InvariantCulture))
+                    Continue For
+                End If
+                Dim f = GetType(T).GetField(coluna.ColumnName, membros)
+                If f IsNot Nothing Then f.SetValue(item, Convert.ChangeType(v, If(Nullable.GetUnderlyingType(f.FieldType), f.FieldType), Globalization.CultureInfo.InvariantCulture))
+            Next
+            Yield item
+            i += 1
+        End While
+    End Function
+End Class
+
+''' <summary>The fields of a recordset, by name or by 0-based position.</summary>
+Public Class DAOFields
+    Implements IEnumerable(Of DAOField)
+
+    Private ReadOnly _rs As DAORecordset
+
+    Friend Sub New(ByVal rs As DAORecordset)
+        _rs = rs
+    End Sub
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return _rs.Table.Columns.Count
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Index As Object) As DAOField
+        Get
+            Return _rs.Item(Index)
+        End Get
+    End Property
+
+    Public Function GetEnumerator() As IEnumerator(Of DAOField) Implements IEnumerable(Of DAOField).GetEnumerator
+        Return Enumerable.Range(0, Count).Select(Function(i) _rs.Item(i)).GetEnumerator()
+    End Function
+
+    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return GetEnumerator()
+    End Function
+End Class
+
+Partial Public Class DAOField
+
+    ''' <summary>Bytes (binary) or characters (text) of the value; 0 for Null.</summary>
+    Public ReadOnly Property FieldSize As Integer
+        Get
+            Dim v = _linha(_coluna)
+            If IsDBNull(v) Then Return 0
+            If TypeOf v Is Byte() Then Return CType(v, Byte()).Length
+            Return CStr(v).Length
+        End Get
+    End Property
+
+    ''' <summary>A piece of a binary value: parBytes bytes from parOffset (fewer at the end).</summary>
+    Public Function GetChunk(ByVal Offset As Integer, ByVal Bytes As Integer) As Byte()
+        Dim v = _linha(_coluna)
+        If IsDBNull(v) Then Return New Byte() {}
+        Dim dados = If(TypeOf v Is Byte(), CType(v, Byte()), Text.Encoding.Default.GetBytes(CStr(v)))
+        Dim n = Math.Max(0, Math.Min(Bytes, dados.Length - Offset))
+        Dim pedaco(n - 1) As Byte
+        Array.Copy(dados, Offset, pedaco, 0, n)
+        Return pedaco
+    End Function
+End Class
+
+Partial Public Class DAODatabase
+
+    ''' <summary>The tables of the database, by name, with their indexes.</summary>
+    Public ReadOnly Property TableDefs As DAOTableDefs
+        Get
+            Return New DAOTableDefs(Me)
+        End Get
+    End Property
+End Class
+
+Public Class DAOTableDefs
+    Private ReadOnly _banco As DAODatabase
+
+    Friend Sub New(ByVal banco As DAODatabase)
+        _banco = banco
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal Name As String) As DAOTableDef
+        Get
+            Return New DAOTableDef(_banco, Name)
+        End Get
+    End Property
+
+    ''' <summary>DAO Refresh: the tables are read from the database each time they are asked for,
+    ''' so they always show its present state.</summary>
+    Public Sub Refresh()
+    End Sub
+End Class
+
+''' <summary>A table of the database and its indexes.</summary>
+Public Class DAOTableDef
+    Private ReadOnly _banco As DAODatabase
+
+    Friend Sub New(ByVal banco As DAODatabase, ByVal nome As String)
+        _banco = banco
+        Name = nome
+    End Sub
+
+    Public ReadOnly Property Name As String
+
+    Public ReadOnly Property Indexes As DAOIndexes
+        Get
+            Return New DAOIndexes(_banco, Name)
+        End Get
+    End Property
+End Class
+
+''' <summary>The indexes of a table, read from the connection's schema; Delete drops one.</summary>
+Public Class DAOIndexes
+    Private ReadOnly _banco As DAODatabase
+    Private ReadOnly _tabela As String
+    Private ReadOnly _lista As New List(Of DAOIndex)
+
+    Friend Sub New(ByVal banco As DAODatabase, ByVal tabela As String)
+        _banco = banco
+        _tabela = tabela
+        Dim esquema = banco.Connection.GetSchema("Indexes")
+        Dim porNome As New Dictionary(Of String, DAOIndex)(StringComparer.OrdinalIgnoreCase)
+        For Each linha As DataRow In esquema.Rows
+            If Not String.Equals(Convert.ToString(Valor(linha, "TABLE_NAME")), tabela, StringComparison.OrdinalIgnoreCase) Then Continue For
+            Dim nome = Convert.ToString(Valor(linha, "INDEX_NAME"))
+            If nome = "" Then Continue For
+            Dim indice As DAOIndex = Nothing
+            If Not porNome.TryGetValue(nome, indice) Then
+                indice = New DAOIndex With {.Name = nome, .Unique = Convert.ToString(Valor(linha, "NON_UNIQUE")) = "0",
+                                            .Primary = nome.StartsWith("PK", StringComparison.OrdinalIgnoreCase)}
+                porNome(nome) = indice
+                _lista.Add(indice)
+            End If
+            Dim coluna = Convert.ToString(Valor(linha, "COLUMN_NAME"))
+            If coluna <> "" Then indice.Fields = If(indice.Fields = "", "", indice.Fields & ";") & coluna
+        Next
+    End Sub
+
+    Private Shared Function Valor(ByVal linha As DataRow, ByVal coluna As String) As Object
+        Return If(linha.Table.Columns.Contains(coluna), linha(coluna), Nothing)
+    End Function
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return _lista.Count
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As DAOIndex
+        Get
+            Return _lista(Index)
+        End Get
+    End Property
+
+    ''' <summary>Creates the index in the database (unique when asked).</summary>
+    Public Sub Append(ByVal Index As DAOIndex)
+        _banco.Execute("CREATE " & If(Index.Unique OrElse Index.Primary, "UNIQUE ", "") & "INDEX " & Index.Name & " ON " & _tabela & " (" & Index.Fields.Replace(";", ", ").Replace("+", "") & ")")
+        _lista.Add(Index)
+    End Sub
+
+    Public Sub Delete(ByVal Name As String)
+        _banco.Execute("DROP INDEX " & Name & " ON " & _tabela)
+        _lista.RemoveAll(Function(i) String.Equals(i.Name, Name, StringComparison.OrdinalIgnoreCase))
+    End Sub
+End Class
+
+''' <summary>An index of a table: its name, its fields (separated by ";"), unique, primary key.</summary>
+Public Class DAOIndex
+    Public Property Name As String = ""
+    Public Property Fields As String = ""
+    Public Property Unique As Boolean
+    Public Property Primary As Boolean
+End Class

@@ -1,0 +1,115 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.ComponentModel
+Imports System.Windows.Forms
+
+''' <summary>VB6 ComboBox: AddItem with an ItemData number per item (an Index below 0 or past
+''' the end appends), ListIndex (-1 for none), List, ListCount, NewIndex, Clear and RemoveItem;
+''' Click is raised whenever the selection changes.</summary>
+Public Class VB6ComboBox
+    Inherits ComboBox
+
+    Private ReadOnly _itemData As New List(Of Integer)
+    Private _newIndex As Integer = -1
+
+    Public Shadows Event Click As EventHandler
+    ''' <summary>VB6 Validate: raised before the focus leaves; Cancel keeps it here.</summary>
+    Public Shadows Event Validate(ByRef Cancel As Boolean)
+
+    Protected Overrides Sub OnValidating(e As CancelEventArgs)
+        Dim cancela = e.Cancel
+        RaiseEvent Validate(cancela)
+        e.Cancel = cancela
+        MyBase.OnValidating(e)
+    End Sub
+
+    Public Sub AddItem(ByVal Item As String, Optional ByVal Index As Object = Nothing)
+        Dim i = If(Index Is Nothing, -1, CInt(Index))
+        If i < 0 OrElse i >= Items.Count Then
+            _newIndex = Items.Add(If(Item, ""))
+            _itemData.Add(0)
+        Else
+            _newIndex = i
+            Items.Insert(i, If(Item, ""))
+            _itemData.Insert(i, 0)
+        End If
+    End Sub
+
+    Public Sub RemoveItem(ByVal Index As Integer)
+        Items.RemoveAt(Index)
+        _itemData.RemoveAt(Index)
+    End Sub
+
+    Public Shadows Sub Clear()
+        Items.Clear()
+        _itemData.Clear()
+        _newIndex = -1
+    End Sub
+
+    ''' <summary>The number kept with an item (VB6 ItemData), handed out as an Object so that it
+    ''' converts to the caller's enum or number type.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ItemData(ByVal Index As Integer) As Object
+        Get
+            Return _itemData(Index)
+        End Get
+        Set(value As Object)
+            _itemData(Index) = CInt(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property List(ByVal Index As Integer) As String
+        Get
+            Return If(Index >= 0 AndAlso Index < Items.Count, CStr(Items(Index)), "")
+        End Get
+        Set(value As String)
+            Items(Index) = value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property ListCount As Integer
+        Get
+            Return Items.Count
+        End Get
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ListIndex As Integer
+        Get
+            Return SelectedIndex
+        End Get
+        Set(value As Integer)
+            SelectedIndex = value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property NewIndex As Integer
+        Get
+            Return _newIndex
+        End Get
+    End Property
+
+    Public Property Style As VBRUN.ComboBoxConstants
+        Get
+            Select Case DropDownStyle
+                Case ComboBoxStyle.DropDownList : Return VBRUN.ComboBoxConstants.vbComboDropdownList
+                Case ComboBoxStyle.Simple : Return VBRUN.ComboBoxConstants.vbComboSimple
+                Case Else : Return VBRUN.ComboBoxConstants.vbComboDropdown
+            End Select
+        End Get
+        Set(value As VBRUN.ComboBoxConstants)
+            Select Case value
+                Case VBRUN.ComboBoxConstants.vbComboDropdownList : DropDownStyle = ComboBoxStyle.DropDownList
+                Case VBRUN.ComboBoxConstants.vbComboSimple : DropDownStyle = ComboBoxStyle.Simple
+                Case Else : DropDownStyle = ComboBoxStyle.DropDown
+            End Select
+        End Set
+    End Property
+
+    Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+        MyBase.OnSelectedIndexChanged(e)
+        RaiseEvent Click(Me, EventArgs.Empty)
+    End Sub
+End Class

@@ -1,0 +1,152 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.ComponentModel
+Imports System.Windows.Forms
+
+''' <summary>VB6 form life and keys: Form_Initialize when created, Unload(Cancel) when closing
+''' (a non-zero Cancel keeps it open), Form_Terminate when disposed, KeyDown(KeyCode, Shift)
+''' VB6-style (KeyCode set to 0 swallows the key), and an MDIChild form opening inside the
+''' program's MDI window.</summary>
+Partial Public Class VB6Form
+
+    Private _terminado As Boolean
+
+    Public Event Unload(ByRef Cancel As Short)
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event KeyPress(ByRef KeyAscii As Short)
+
+    ''' <summary>VB6's Form_Initialize: runs once, when the form is created.</summary>
+    Protected Overridable Sub Form_Initialize_VB6()
+    End Sub
+
+    ''' <summary>VB6's Form_Terminate: runs once, when the form is discarded.</summary>
+    Protected Overridable Sub Form_Terminate_VB6()
+    End Sub
+
+    ''' <summary>The form opens inside the program's MDI window (when there is one).</summary>
+    Public Property MDIChild As Boolean
+    ''' <summary>The help topic F1 opens for the form.</summary>
+    Public Property HelpContextID As Integer
+
+    Public Property StartUpPosition As VBRUN.StartUpPositionConstants
+        Get
+            Select Case StartPosition
+                Case FormStartPosition.CenterParent : Return VBRUN.StartUpPositionConstants.vbStartUpOwner
+                Case FormStartPosition.CenterScreen : Return VBRUN.StartUpPositionConstants.vbStartUpScreen
+                Case FormStartPosition.Manual : Return VBRUN.StartUpPositionConstants.vbStartUpManual
+                Case Else : Return VBRUN.StartUpPositionConstants.vbStartUpWindowsDefault
+            End Select
+        End Get
+        Set(value As VBRUN.StartUpPositionConstants)
+            Select Case value
+                Case VBRUN.StartUpPositionConstants.vbStartUpOwner : StartPosition = FormStartPosition.CenterParent
+                Case VBRUN.StartUpPositionConstants.vbStartUpScreen : StartPosition = FormStartPosition.CenterScreen
+                Case VBRUN.StartUpPositionConstants.vbStartUpManual : StartPosition = FormStartPosition.Manual
+                Case Else : StartPosition = FormStartPosition.WindowsDefaultLocation
+            End Select
+        End Set
+    End Property
+
+    Protected Overrides Sub SetVisibleCore(value As Boolean)
+        If value AndAlso MDIChild AndAlso MdiParent Is Nothing AndAlso Not Modal AndAlso Not IsHandleCreated Then
+            Dim mdi = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.IsMdiContainer AndAlso f IsNot Me)
+            If mdi IsNot Nothing Then MdiParent = mdi
+        End If
+        MyBase.SetVisibleCore(value)
+    End Sub
+
+    Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
+        Dim cancela As Short = If(e.Cancel, -1S, 0S)
+        RaiseEvent Unload(cancela)
+        e.Cancel = (cancela <> 0)
+        MyBase.OnFormClosing(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        Dim codigo As Short = CShort(e.KeyCode)
+        Dim shift As Short = CShort(If(e.Shift, VBRUN.ShiftConstants.vbShiftMask, 0) Or If(e.Control, VBRUN.ShiftConstants.vbCtrlMask, 0) Or If(e.Alt, VBRUN.ShiftConstants.vbAltMask, 0))
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then
+            e.Handled = True
+            e.SuppressKeyPress = True
+        End If
+        MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+        Dim ascii As Short = CShort(AscW(e.KeyChar))
+        RaiseEvent KeyPress(ascii)
+        If ascii = 0 Then
+            e.Handled = True
+        ElseIf ascii <> AscW(e.KeyChar) Then
+            e.KeyChar = ChrW(ascii)
+        End If
+        MyBase.OnKeyPress(e)
+    End Sub
+
+    ''' <summary>VB6 Caption: the form's title.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    ''' <summary>VB6 ActiveControl: the control that has the focus (a framework control as a whole).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ActiveControl6 As Control
+        Get
+            Return ActiveControl
+        End Get
+    End Property
+
+    ''' <summary>Width of the form's inner area, in twips.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property ScaleWidth As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(ClientSize.Width)
+        End Get
+    End Property
+
+    ''' <summary>Height of the form's inner area, in twips.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property ScaleHeight As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(ClientSize.Height)
+        End Get
+    End Property
+
+    ''' <summary>Width of the text in the form's font, in twips.</summary>
+    Public Function TextWidth(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Drawing.Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
+    End Function
+
+    ''' <summary>VB6 ZOrder: 0 brings the form to the front, 1 sends it back.</summary>
+    Public Sub ZOrder(Optional ByVal Position As Integer = 0)
+        If Position = 0 Then BringToFront() Else SendToBack()
+    End Sub
+
+    Private _toolTip1 As ToolTip
+
+    ''' <summary>The tooltip that shows the controls' VB6 ToolTipText.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ToolTip1 As ToolTip
+        Get
+            If _toolTip1 Is Nothing Then _toolTip1 = New ToolTip()
+            Return _toolTip1
+        End Get
+    End Property
+
+    Private Sub Termina()
+        If _terminado Then Exit Sub
+        _terminado = True
+        Form_Terminate_VB6()
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing Then Termina()
+        MyBase.Dispose(disposing)
+    End Sub
+End Class

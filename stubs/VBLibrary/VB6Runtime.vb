@@ -1,0 +1,168 @@
+' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
+Imports System.Globalization
+Imports System.IO
+Imports System.Windows.Forms
+Imports VB = Microsoft.VisualBasic
+
+Partial Public NotInheritable Class VB6Methods
+
+    ''' <summary>VB6 Dir: the first file (or folder, with vbDirectory) that matches the path's
+    ''' pattern, "" when none.</summary>
+    Public Shared Function Dir6(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
+        Dim caminho = If(PathName, "")
+        If (Attributes And FileAttribute.Directory) = FileAttribute.Directory AndAlso Directory.Exists(caminho) Then
+            Return Path.GetFileName(caminho.TrimEnd("\"c, "/"c))
+        End If
+        Dim pasta = Path.GetDirectoryName(caminho)
+        If String.IsNullOrEmpty(pasta) Then pasta = Directory.GetCurrentDirectory()
+        Dim padrao = Path.GetFileName(caminho)
+        If padrao = "" OrElse Not Directory.Exists(pasta) Then Return ""
+        Dim achado = Directory.GetFiles(pasta, padrao).OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).FirstOrDefault()
+        Return If(achado Is Nothing, "", Path.GetFileName(achado))
+    End Function
+
+    ''' <summary>VB6 Load: creates the form's window (and runs its Load) without showing it.</summary>
+    Public Shared Sub Load6(ByVal Obj As Object)
+        Dim frm = TryCast(Obj, Form)
+        If frm IsNot Nothing AndAlso Not frm.IsHandleCreated Then
+            Dim h = frm.Handle
+        End If
+    End Sub
+
+    ''' <summary>VB6 IsNumeric: a number in the current culture (an empty text is not).</summary>
+    Public Shared Function IsNumeric6(ByVal Expression As Object) As Boolean
+        Return VB.Information.IsNumeric(Expression)
+    End Function
+
+    ''' <summary>VB6 CDate: a date or a text read as a date (dd/mm/yyyy here).</summary>
+    Public Shared Function CDate6(ByVal Expression As Object) As Date
+        Return CDate(Expression)
+    End Function
+End Class
+
+Partial Public NotInheritable Class VB6VariantMethods
+
+    ''' <summary>VB6 Null.</summary>
+    Public Shared ReadOnly Property Null6 As Object
+        Get
+            Return DBNull.Value
+        End Get
+    End Property
+
+    ''' <summary>VB6 Empty.</summary>
+    Public Shared ReadOnly Property Empty6 As Object
+        Get
+            Return Nothing
+        End Get
+    End Property
+
+    Public Shared Function IsNull6(ByVal Expression As Object) As Boolean
+        Return TypeOf Expression Is DBNull
+    End Function
+
+    Public Shared Function IsObject6(ByVal Expression As Object) As Boolean
+        Return Expression IsNot Nothing AndAlso Not TypeOf Expression Is ValueType AndAlso Not TypeOf Expression Is String AndAlso Not TypeOf Expression Is DBNull
+    End Function
+
+    ''' <summary>VB6 DateAdd: "yyyy", "q", "m", "y", "d", "w", "ww", "h", "n", "s".</summary>
+    Public Shared Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
+        Return VB.DateAndTime.DateAdd(Interval.ToLowerInvariant(), Number, CDate(DateValue))
+    End Function
+
+    ''' <summary>VB6 DateDiff: the intervals crossed from Date1 to Date2 (negative when Date2 is earlier).</summary>
+    Public Shared Function DateDiff6(ByVal Interval As String, ByVal Date1 As Object, ByVal Date2 As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Long
+        Return VB.DateAndTime.DateDiff(Interval.ToLowerInvariant(), CDate(Date1), CDate(Date2), DayOfWeek, WeekOfYear)
+    End Function
+End Class
+
+''' <summary>VB6's file statements over numbered files (Open, Print #, Put #, Close, FreeFile).</summary>
+Public NotInheritable Class VB6FileMethods
+    Private Sub New()
+    End Sub
+
+    Public Shared Function FreeFile6(Optional ByVal RangeNumber As Integer = 0) As Integer
+        Return VB.FileSystem.FreeFile()
+    End Function
+
+    Public Shared Sub FileOpen6(ByVal FileNumber As Integer, ByVal FileName As String, ByVal Mode As OpenMode, Optional ByVal Access As OpenAccess = OpenAccess.Default, Optional ByVal Share As OpenShare = OpenShare.Default, Optional ByVal RecordLength As Integer = -1)
+        VB.FileSystem.FileOpen(FileNumber, FileName, Mode, Access, Share, RecordLength)
+    End Sub
+
+    Public Shared Sub FileClose6(ParamArray FileNumbers As Integer())
+        VB.FileSystem.FileClose(FileNumbers)
+    End Sub
+
+    ''' <summary>VB6 Print #: the values on one line.</summary>
+    Public Shared Sub FilePrintLine6(ByVal FileNumber As Integer, ParamArray Output As Object())
+        VB.FileSystem.PrintLine(FileNumber, Output)
+    End Sub
+
+    ''' <summary>VB6 Put #: the value written in binary (a byte array as its bytes).</summary>
+    Public Shared Sub FilePut6(ByVal FileNumber As Integer, ByVal Value As Object, Optional ByVal RecordNumber As Long = -1, Optional ByVal ArrayIsDynamic As Boolean = False, Optional ByVal StringIsFixedLength As Boolean = False)
+        If TypeOf Value Is Byte() Then
+            VB.FileSystem.FilePut(FileNumber, CType(Value, Byte()), RecordNumber, ArrayIsDynamic, StringIsFixedLength)
+        Else
+            VB.FileSystem.FilePutObject(FileNumber, Value, RecordNumber)
+        End If
+    End Sub
+End Class
+
+''' <summary>VB6's string functions that have no .NET twin of the same name.</summary>
+Public Module VB6Strings
+    ''' <summary>VB6 String$: the first character of the text repeated.</summary>
+    Public Function VB6StrDup(ByVal Number As Integer, ByVal Character As String) As String
+        Return New String(If(String.IsNullOrEmpty(Character), " "c, Character(0)), Math.Max(0, Number))
+    End Function
+End Module
+
+''' <summary>The Scripting FileSystemObject's file members.</summary>
+Public Class VB6FileSystemObject
+    Public Function FileExists(ByVal FileSpec As String) As Boolean
+        Return File.Exists(FileSpec)
+    End Function
+
+    Public Function FolderExists(ByVal FolderSpec As String) As Boolean
+        Return Directory.Exists(FolderSpec)
+    End Function
+
+    ''' <summary>The folder part of a path ("C:\a\b.txt" gives "C:\a").</summary>
+    Public Function GetParentFolderName(ByVal Path As String) As String
+        Dim p = If(Path, "").TrimEnd("\"c, "/"c)
+        Dim i = p.LastIndexOfAny({"\"c, "/"c})
+        Return If(i < 0, "", p.Substring(0, i))
+    End Function
+
+    ''' <summary>The file's version ("" when it has none).</summary>
+    Public Function GetFileVersion(ByVal FileName As String) As String
+        If Not File.Exists(FileName) Then Return ""
+        Return If(FileVersionInfo.GetVersionInfo(FileName).FileVersion, "")
+    End Function
+End Class
+
+''' <summary>DAO's and ADO's constants for opening recordsets and databases.</summary>
+Public Module DAOConstantes
+    Public Const dbOpenTable As Integer = 1
+    Public Const dbOpenDynaset As Integer = 2
+    Public Const dbOpenSnapshot As Integer = 4
+    Public Const dbOpenForwardOnly As Integer = 8
+    Public Const dbSQLPassThrough As Integer = 64
+    Public Const dbExecuteSQL As Integer = 64
+    Public Const dbDriverNoPrompt As Integer = 1
+    Public Const adOpenDynamic As Integer = 2
+    Public Const vbChecked As Integer = 1
+    Public Const vbUnchecked As Integer = 0
+    Public Const vbGrayed As Integer = 2
+    Public Const vbDefault As Integer = 0
+    Public Const vbKeyA As Short = 65
+    Public Const vbKeyC As Short = 67
+End Module
+
+Namespace DAO
+    ''' <summary>Flags of a DAO query.</summary>
+    <Flags>
+    Public Enum DAODatabaseFlags
+        None = 0
+        ''' <summary>The statement is not written to the database's log.</summary>
+        cdbQFO_NoLog = 1
+    End Enum
+End Namespace
