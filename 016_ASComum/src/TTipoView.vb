@@ -9,5 +9,7 @@ Public Enum TTipoView
     IntegracaoCP
     IntegracaoLC
     IntegracaoPP
+    ''' <summary>No kind chosen: RecriaViews then takes every view.</summary>
+    NaoDefinido = Todas
 
 End Enum

@@ -104,7 +104,7 @@ TrataErro:
 
             glbMensagemConsulta = "Não há Unidades da Federação cadastradas para este País!"
 
-            Call funConsultaTabela(Tabela.UnidadeFederacao, "", False)
+            Call funConsultaTabela(HLP_ESTADO, "", False)
 
             ' An empty selection means the lookup was closed without a choice. The two calls below
             ' are order-dependent: the first result fills the country and the second the state.

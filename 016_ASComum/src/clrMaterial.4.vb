@@ -145,7 +145,7 @@ Partial Public Class clrMaterial
                     End If
 
                     If Not rs_Mat.EOF Then
-                        glbSQL = String.Format("Já existe material cadastrado no {0} com este código e contendo a seguinte descrição:", glbSistema.IntegracaoAF.Descricao) & vbCr
+                        glbSQL = String.Format("Já existe material cadastrado no {0} com este código e contendo a seguinte descrição:", clsSistema.SistemaAF.Nome) & vbCr
                         glbSQL = glbSQL & rs_Mat!dsMaterial.Value & vbCr & Chr(13)
                         glbSQL = glbSQL & "Deseja substituir?"
                         If supFMsgBox(glbSQL, vbQuestion + vbYesNo, 0) = vbNo Then

@@ -394,7 +394,7 @@ Public Class clrMunicipio
 
         ' Country, state and town are compared in turn against the stored dsValor. The delete is
         ' refused only when all three match.
-        If glbSistema.Sistema = enuSistema.MELRONEX Then
+        If glbSistema.Sistema = enuSistemas.MELVIREN Then
             glbSQL = "Select * FROM ParametrosGerais where dsChave = 'cdPais'"
             If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, dbOpenForwardOnly, glbPlataforma, snpPais) Then
                 supRollback()

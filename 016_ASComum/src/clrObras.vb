@@ -11,7 +11,7 @@ Imports VBLibrary.VBRUN.MousePointerConstants
 Imports VisualBasic6_Support
 Imports System.Collections.Generic
 
-Public Class clrObras
+Partial Public Class clrObras
     Inherits SULibrary.SUControlador
 
 #Region "Variaveis"

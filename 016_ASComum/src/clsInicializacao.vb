@@ -1,7 +1,7 @@
 Imports VB = Microsoft.VisualBasic
 Imports SULIB = SULibrary.modSULIB
 Imports SUSQL = SULibrary.modSUSQL
-Imports XLIB = SULibrary.modXLIB
+Imports XLIB = [AS].Comum.modXLIB
 Imports WLIB = SULibrary.modWLIB
 Imports System.Threading
 

@@ -1,34 +1,6 @@
 Imports SULibrary
 
-Public Class clsMaterialService
-
-    ''' <summary>
-    ''' Opens a paged lookup grid and returns cdMaterial.
-    ''' </summary>
-    Public Shared Sub ConsultaF2(Optional parCdFinalidade As Short = Nothing, Optional parInProdutoFinalidade As Boolean = False)
-
-        Dim consultaF2 As New clsConsultaF2
-
-        With consultaF2
-
-            ' Sets the title and the return column before the grid fields are added.
-            Call MontaConsultaF2(consulta:=consultaF2)
-
-
-            .AdicionaCampoLista("cdMaterial", "Código", 8)
-            .AdicionaCampoLista("daMaterial", "Descrição", 70, True)
-            .AdicionaCampoLista("sgUnidadeMedida", "UN", 5)
-            .AdicionaCampoLista("dsClassificacao", "Classificação", 40)
-
-            .SQL = clsMaterialRepository.MontaSqlConsultaF2
-
-            .Largura = 12000
-            .ExecutaConsulta(clsConsultaF2.enuTipoConsultaF2.GridPaginada)
-
-
-        End With
-
-    End Sub
+Partial Public Class clsMaterialService
 
     Private Shared Sub MontaConsultaF2(consulta As clsConsultaF2)
 

@@ -204,7 +204,7 @@ Public Class clsMovimento
             ' The new requested quantity is the supplied total plus the qtdeFornecida
             ' property. Example: 3 already supplied and qtdeFornecida 2 store 5. The audit
             ' line below formats the same sum the same way, so keep both expressions in step.
-            strSQL = strSQL & " qtdeRequisitada = " & supConverteNumeroFormatoAmericano(Format6(lRequisitada + glfqtdeFornecida, glbMascaraQtdeMaterial.Item(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
+            strSQL = strSQL & " qtdeRequisitada = " & supConverteNumeroFormatoAmericano(Format6(lRequisitada + glfqtdeFornecida, glbMascaraQtdeMaterial.Mascara(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
             strSQL = strSQL & " WHERE cdAlmoxarifado = " & fugAjustaCampoSQL(CInt(glfcdAlmoxarifado), enuContainerDataType.DataTypeNumeric)
             strSQL = strSQL & "   AND cdMaterial = " & fugAjustaCampoSQL(CInt(glfcdMaterial), enuContainerDataType.DataTypeNumeric)
             strSQL = strSQL & "   AND cdOperacao IN(1, 2) "
@@ -223,8 +223,8 @@ Public Class clsMovimento
             strAuditoria = strAuditoria & ";Requisição: " & fugAjustaCampoSQL(glfnrRequisicao, enuContainerDataType.DataTypeText)
             strAuditoria = strAuditoria & ";cdMaterial: " & fugAjustaCampoSQL(CStr(glfcdMaterial), enuContainerDataType.DataTypeNumeric)
             ' Records the quantity the caller loaded before the change alongside the new one.
-            strAuditoria = strAuditoria & ";qtdeRequisitadaAnterior: " & supConverteNumeroFormatoAmericano(Format6(glfqtdeRequisitada, glbMascaraQtdeMaterial.Item(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
-            strAuditoria = strAuditoria & ";qtdeRequisitada: " & supConverteNumeroFormatoAmericano(Format6(lRequisitada + glfqtdeFornecida, glbMascaraQtdeMaterial.Item(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
+            strAuditoria = strAuditoria & ";qtdeRequisitadaAnterior: " & supConverteNumeroFormatoAmericano(Format6(glfqtdeRequisitada, glbMascaraQtdeMaterial.Mascara(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
+            strAuditoria = strAuditoria & ";qtdeRequisitada: " & supConverteNumeroFormatoAmericano(Format6(lRequisitada + glfqtdeFornecida, glbMascaraQtdeMaterial.Mascara(enuTipoMascara.VisualizacaoSemPonto), 0, 0))
             strAuditoria = strAuditoria & ";nrVersao: " & clsVersaoSistema.CompletaFormatada
             ' The audit is written only after the UPDATE succeeds. True is returned only when
             ' both succeed, and a failed audit does not undo the UPDATE here.

@@ -5,7 +5,7 @@ Imports VBLibrary
 ''' Wraps one row of UNIDADEMEDIDA held in a clsContainerDB. Every property reads or writes a field
 ''' of the loaded row, so InicializaContainer has to run before any of them is used.
 ''' </summary>
-Public Class clsUnidadeMedida
+Partial Public Class clsUnidadeMedida
     Implements IDisposable
 
     Private cInfo As New clsContainerDB

@@ -33,12 +33,12 @@ Public Class clsViewUtils
 				If Not tiposView Is Nothing AndAlso Not tiposView.Contains(view.Tipo) Then Continue For
 				' Integration views are kept when the running system is that module itself or the
 				' integration is flagged as integrated.
-				If view.Tipo = TTipoView.IntegracaoAF AndAlso glbSistema.Sistema <> enuSistemas.NI AndAlso Not glbSistema.IntegracaoAF.Integrado Then Continue For
+				If view.Tipo = TTipoView.IntegracaoAF AndAlso glbSistema.Sistema <> enuSistemas.AF AndAlso Not glbSistema.IntegracaoAF.Integrado Then Continue For
 				If view.Tipo = TTipoView.IntegracaoCM AndAlso glbSistema.Sistema <> enuSistemas.CM AndAlso Not glbSistema.IntegracaoCM.Integrado Then Continue For
 				If view.Tipo = TTipoView.IntegracaoLC AndAlso glbSistema.Sistema <> enuSistemas.LC AndAlso Not glbSistema.IntegracaoLC.Integrado Then Continue For
 				' CP integration is checked per fiscal year, so the result depends on
 				' anoExercicio.
-				If view.Tipo = TTipoView.IntegracaoCP AndAlso glbSistema.ExercicioCP(anoExercicio).Integrado = False Then Continue For
+				If view.Tipo = TTipoView.IntegracaoCP AndAlso glbSistema.IntegracaoCP(anoExercicio).Integrado = False Then Continue For
 				If view.VersaoSistemaMinima > versao Then Continue For
 				viewsFiltradas.Add(view)
 			End If

@@ -116,6 +116,11 @@ Public Enum enuTpMaterial
     enuBemPatrimonial = 2
     enuServico = 3
     enuNaoInformado = 4
+    ' The names the asset and works forms use for the same kinds.
+    enuBens = enuBemPatrimonial
+    Patrimonial = enuBemPatrimonial
+    enuObrasServicos = enuServico
+    Obra = enuServico
 End Enum
 
 Public Enum enuBotaoFocoAlertaGrid

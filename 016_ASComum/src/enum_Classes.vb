@@ -56,17 +56,3 @@ Public Enum enuTipoOcorrenciaINSCON
     Reserva = 5
     EstornoReserva = 6
 End Enum
-
-Public Enum enuSistemas
-    ''' <summary>
-    ''' Nenhum is -1, so AF gets 0. An unset variable therefore reads as AF, not Nenhum.
-    ''' </summary>
-    Nenhum = -1
-    AF
-    CM
-    LC
-    PP
-    SP
-    MELVIREN
-    CP
-End Enum

@@ -18,7 +18,7 @@ Partial Public Class frmBens
     ''' Every handler below goes through this property rather than the field, so none of them meets
     ''' an uncreated controller.
     ''' </summary>
-    Public ReadOnly Property Controlador() As clrBens
+    Public ReadOnly Property Controlador() As clrBens Implements SULibrary.ISUFormControlado(Of clrBens).Controlador
         Get
             ' The controller is built on first access and then kept. It must not be touched before
             ' InitializeComponent has assigned the control fields, or the controller keeps Nothing

@@ -153,7 +153,7 @@ Public Class frmLogradouro
         Controlador.msknmLogradouro_Leave()
     End Sub
 
-    Public Function CriaAssociaControlador() As clrLogradouro
+    Public Function CriaAssociaControlador() As clrLogradouro Implements SULibrary.ISUFormControlado(Of clrLogradouro).CriaAssociaControlador
         ' Any new control the controller must drive has to be added to this initializer. Me is
         ' passed as well so the controller can reach the form itself.
         Return New clrLogradouro(Me) With {.msknaLogradouro = msknaLogradouro, .msknmLogradouro = msknmLogradouro, .mskcdMunicipio = mskcdMunicipio, .mskcdLogradouro = mskcdLogradouro, .sbbButtonBar = sbbButtonBar, .trgPosicaoLogradouro = trgPosicaoLogradouro, .mskcdPais = mskcdPais, .mskcdUF = mskcdUF}

@@ -409,7 +409,7 @@ Partial Public Class frmMaterial
     ''' the one cached in _controlador. Any control the controller uses must be assigned in this
     ''' list. Label1_000 and the tab assists are not passed.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMaterial
+    Public Function CriaAssociaControlador() As clrMaterial Implements SULibrary.ISUFormControlado(Of clrMaterial).CriaAssociaControlador
         Return New clrMaterial(Me) With {.SSTab = Me.SSTab _
                                                         , .cboTipoMaterialTCEPR = Me.cboTipoMaterialTCEPR _
                                                         , .chkinIncideIPI = Me.chkinIncideIPI _

@@ -37,7 +37,7 @@ Partial Public Class frmMaterialVencimento
     End Property
     '-------------------------------------------------------------
     '-------------------------------------------------------------
-    Public Function CriaAssociaControlador() As clrMaterialVencimento Implements SULibrary.ISUFormControlado(Of clrMaterialVencimento).AssociaControles
+    Public Function CriaAssociaControlador() As clrMaterialVencimento Implements SULibrary.ISUFormControlado(Of clrMaterialVencimento).CriaAssociaControlador
         '-------------------------------------------------------------
         ' Cria Instancia de Controlador e associa objetos de tela
         Return New clrMaterialVencimento(Me) With {

@@ -78,7 +78,7 @@ Partial Public Class frmUnidadeMedida
         ' The controller loads first, then the help context and layout are adjusted for the system
         ' and state.
         Controlador.Form_Load()
-        If [glbSistema].Sistema = enuSistemas.Compras Then
+        If [glbSistema].Sistema = enuSistemas.AF Then
             HelpContextID = 2
         ElseIf glbSistema.Sistema = enuSistemas.CM Then
             HelpContextID = 105000000

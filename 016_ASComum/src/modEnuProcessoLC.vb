@@ -99,6 +99,11 @@ Public Module modEnuProcessoLC
     TODOS = 999
     <EnumValue("Nenhum")>
     NENHUM = 0
+    ' The names the process-type services use for the two kinds of waiver.
+    <EnumValue("Dispensa por Limite")>
+    DispensaPorLimite = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    DispensaPorJustificativa = DISPENSA_POR_JUSTIFICATIVA
   End Enum
 
   ''' <summary>
@@ -252,6 +257,18 @@ Public Module modEnuProcessoLC
     ''' 999 lies outside the 0–8 range of the other members.
     ''' </summary>
     TODOS = 999
+    ' The names the process-type services use for the same modalities.
+    Nenhum = NENHUMA
+    <EnumValue("Chamamento Público/Credenciamento")>
+    ChamamentoPublico = CHAMAMENTO_CREDENCIAMENTO
+    <EnumValue("Tomada de Preço")>
+    TomadaPreco = TOMADA_PRECO
+    <EnumValue("Concorrência - Alienação de Bens")>
+    AlienacaoBemConcorrencia = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    AlienacaoBemTomadaPreco = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Pregão")>
+    PregaoEletronico = PREGAO
   End Enum
 
   ''' <summary>

@@ -360,7 +360,7 @@ Public Module modRotinas
     ''' Returns the library's answer; when it is True, execution also stops at Debugger.Break
     ''' before returning.
     ''' </summary>
-    Public Function supTrataErro(parErr As ErrObject, Optional parRotina As String = Nothing) As Boolean
+    Public Function supTrataErro(parErr As ErrObject, Optional parRotina As Object = Nothing) As Boolean
         If SULibrary.modSULIB.supTrataErro(parErr, parRotina) Then
             Debugger.Break()
             Return True
