@@ -292,7 +292,7 @@ Public Class asPainelProcesso
         If Ambient.UserMode Then
             ' Gives the frame back to this control when it is hidden. Both calls run only at run
             ' time, never in the designer.
-            SetParent(fraMenu.hWnd, Me.hWnd)
+            Controls.Add(fraMenu)
         End If
     End Sub
 
@@ -391,7 +391,7 @@ Public Class asPainelProcesso
             ' The frame is moved into the parent form's window so it can show outside this
             ' control, whose height is fixed at 350 twips. Top and Left are computed first, in the
             ' parent's coordinates, so the frame appears in place when it is made visible.
-            SetParent(fraMenu.hWnd, Parent.hWnd)
+            Parent.Controls.Add(fraMenu) : fraMenu.BringToFront()
         End If
 
         fraMenu.Visible = True
@@ -400,7 +400,7 @@ Public Class asPainelProcesso
 
     Private Sub zzzPosicionaMenu()
         ' Keeps the menu button 30 units from the right edge.
-        btnMenu.Left = Me.Width - btnMenu.Width - 30
+        btnMenu.Left = Me.WidthTwips - btnMenu.Width - 30
     End Sub
 
     Private Function zzzRetornaNomeObjeto() As String

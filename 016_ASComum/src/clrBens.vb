@@ -58,7 +58,7 @@ Public Class clrBens
     Public WithEvents mskSubFamiliaTCE As SUControls.ISUMask
     Public WithEvents mskFamiliaTCE As SUControls.ISUMask
     Public WithEvents txtdsCaracteristica As SUControls.ISUTextBox
-    Public WithEvents TabPrincipal_TabPage3 As SUControls.ISUControl
+    Public WithEvents TabPrincipal_TabPage3 As System.Windows.Forms.Control
 #Region " Abas do Form "
     Friend Enum enuTabs
         Dados

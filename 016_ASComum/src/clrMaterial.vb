@@ -65,13 +65,13 @@ Partial Public Class clrMaterial
     Public WithEvents txtdsCaracteristica As ISUTextBox
 
 
-    Public WithEvents SSTab_TabPage0 As ISUControl
-    Public WithEvents SSTab_TabPage1 As ISUControl
-    Public WithEvents SSTab_TabPage2 As ISUControl
-    Public WithEvents SSTab_TabPage3 As ISUControl
-    Public WithEvents SSTab_TabPage4 As ISUControl
-    Public WithEvents SSTab_TabPage5 As ISUControl
-    Public WithEvents SSTab_TabPage6 As ISUControl
+    Public WithEvents SSTab_TabPage0 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage1 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage2 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage3 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage4 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage5 As System.Windows.Forms.Control
+    Public WithEvents SSTab_TabPage6 As System.Windows.Forms.Control
     Public WithEvents trgParametrosConsumoMensal As ISUGrid
 
 #End Region

@@ -13,6 +13,11 @@ Partial Public Class clrMsgBoxGrid
         txtDescricao.Text = If(Descricao, "")
         glfMensagem = If(DadosGrid, New clsContainer)
 
+        ' The form's own pictures are not in the tree: the system's icons of the three kinds stand
+        ' in when a picture is missing.
+        IconePadrao(ImageQuestionamento, SystemIcons.Question)
+        IconePadrao(ImagemInformacao, SystemIcons.Information)
+        IconePadrao(ImageAdvertencia, SystemIcons.Warning)
         ImageQuestionamento.Visible = Questionamento
         ImagemInformacao.Visible = Not Questionamento AndAlso Informacao
         ImageAdvertencia.Visible = Not Questionamento AndAlso Not Informacao
@@ -46,6 +51,11 @@ Partial Public Class clrMsgBoxGrid
         trgAprovacao.Refresh()
 
         If CentralizaForm Then supCentralizaForm(Form)
+    End Sub
+
+    Private Shared Sub IconePadrao(ByVal parImagem As ISUControl, ByVal parIcone As Icon)
+        Dim figura = TryCast(parImagem, PictureBox)
+        If figura IsNot Nothing AndAlso figura.Image Is Nothing Then figura.Image = parIcone.ToBitmap()
     End Sub
 
 End Class

@@ -38,7 +38,7 @@ Partial Public Class clrObras
     Public WithEvents chkInBloqueado As SUControls.ISUCheckBox
     Public WithEvents txtdsCaracteristica As SUControls.ISUTextBox
     Public WithEvents lbldsClassificacao As SUControls.ISULabel
-    Public WithEvents tabPrincipal_TabPage3 As SUControls.ISUControl
+    Public WithEvents tabPrincipal_TabPage3 As System.Windows.Forms.Control
 
     Private locProdutoLocal() As typMaterialLocal
     Private snpProduto As VBLibrary.DAORecordset
@@ -123,7 +123,7 @@ Partial Public Class clrObras
                 " from TipoArquivo" & _
                 " where dsExtensao like '" & Replace(Trim(locTpFormato), "'", "''") & "'"
 
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SOMENTE_LEITURA, glbPlataforma, snpTipoArquivo) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SOMENTE_LEITURA, glbPlataforma, snpTipoArquivo) Then
                 Exit Sub
             End If
 
@@ -934,7 +934,7 @@ sbbButtonBar_Exclui_TrataErro:
             trgLocalizacao.Column(1).HelpButton = True
 
             glbSQL = "Select * from TipoArquivo"
-            If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SOMENTE_LEITURA, glbPlataforma,
+            If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.SOMENTE_LEITURA, glbPlataforma,
                 snpTipoArquivo) Then
                 Exit Sub
             End If

@@ -362,7 +362,7 @@ Partial Public Class asGridPaginada
 
         glfTeclasAtalho = New clsContainer
         glfTeclasAtalho.AddField("TeclaAtalho", enuContainerDataType.enuContainerDataTypeInteger)
-        glfTeclasAtalho.AddField("dsBotao", enuContainerDataType.enuContainerDataTypeInteger)
+        glfTeclasAtalho.AddField("dsBotao", enuContainerDataType.enuContainerDataTypeChar)
 
         glfColunasOrdenadas = New clsContainer
 

@@ -42,7 +42,7 @@ WHERE D.dtAnoDocumentoLegal = {1}
   AND D.DtPublicacao = '{3}'
 ", nomeFisicoDb, ano, If(numero, String.Empty).Replace("'", "''"), dataPublicacao.ToString("yyyy-MM-dd"))
 
-            If Not supConsultaSQLEx(sql, 512, conexao, rst) Then
+            If Not funConsultaSQLEx(sql, 512, conexao, rst) Then
                 Throw New System.Exception(glbMensagemErroODBC)
             End If
 
@@ -62,7 +62,7 @@ WHERE D.dtAnoDocumentoLegal = {1}
             Dim rst As DAORecordset
 
             ' True as soon as the table holds any row. Its content is not checked.
-            If Not supConsultaSQLEx("SELECT TOP 1 1 FROM TCSPTipoDocumentoAUDESP", 512, conexao, rst) Then
+            If Not funConsultaSQLEx("SELECT TOP 1 1 FROM TCSPTipoDocumentoAUDESP", 512, conexao, rst) Then
                 Throw New System.Exception(glbMensagemErroODBC)
             End If
 

@@ -31,7 +31,7 @@ FROM EMPRESA E
   INNER JOIN MUNICIPIO M ON M.cdPais = F.cdPais AND M.cdUF = F.cdUF AND M.cdMunicipio = F.cdMunicipio
 "
 
-            If Not supConsultaSQLEx(sql, 512, Conexao, rst) Then
+            If Not funConsultaSQLEx(sql, 512, Conexao, rst) Then
                 Throw New System.Exception(glbMensagemErroODBC)
             End If
 
@@ -126,7 +126,7 @@ WHERE cdEmpresa = {empresa}", 512, conexao).FirstOrDefault()
             Dim sql As String = "SELECT CdNaturezaJuridica FROM EMPRESA"
             Dim rst As DAORecordset
 
-            If Not supConsultaSQLEx(sql, 512, conexao, rst) Then
+            If Not funConsultaSQLEx(sql, 512, conexao, rst) Then
                 Throw New System.Exception(glbMensagemErroODBC)
             End If
 

@@ -49,7 +49,7 @@ Public Class FuncLocalAdicionalDAO
         ' No row found by Id means insert, and the log entry holds only the new value.
         If funcExistente Is Nothing Then
             MyBase.Incluir(Of FuncLocalAdicionalModel)(funcLocAdicinal, nmTabela)
-            objLog.Opercao = TipoOperacaoBD.Inclusao
+            objLog.Opercao = TipoOperacaoBD.Inserir
             objLog.Novo = funcLocAdicinal
             listObterDadosLog.Add(objLog)
         Else
@@ -57,7 +57,7 @@ Public Class FuncLocalAdicionalDAO
             ' The row is always updated, but a log entry is added only when the location code
             ' changes.
             If funcLocAdicinal.CdLocal <> funcExistente.CdLocal Then
-                objLog.Opercao = TipoOperacaoBD.Alterar
+                objLog.Opercao = TipoOperacaoBD.Atualizar
                 objLog.Novo = funcLocAdicinal
                 objLog.Antigo = funcExistente
                 listObterDadosLog.Add(objLog)

@@ -49,6 +49,6 @@ WHERE CdMatricula = {0}
   AND SqContrato = {1}
   AND nrPeriodo = '{2}'
 ", matricula, contrato, nrPeriodo)
-        Me.Excluir(sql)
+        MyBase.Excluir(sql)
     End Sub
 End Class

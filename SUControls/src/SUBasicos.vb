@@ -12,7 +12,7 @@ Partial Public Class SULabel
     Inherits VB6Label
 End Class
 
-Public Class SUFrameNoBorder
+Partial Public Class SUFrameNoBorder
     Inherits VB6FrameNoBorder
 End Class
 
@@ -24,12 +24,12 @@ Public Class SULine
     Inherits VB6Line
 End Class
 
-Public Class SUImage
+Partial Public Class SUImage
     Inherits VB6Image
 End Class
 
 ''' <summary>A framed container with its caption drawn in the border.</summary>
-Public Class SUFrame
+Partial Public Class SUFrame
     Inherits GroupBox
 
     Public Sub ZOrder(Optional ByVal Position As Integer = 0)

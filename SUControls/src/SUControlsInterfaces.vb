@@ -316,3 +316,127 @@ Partial Public Class SUGrid
         Loop
     End Function
 End Class
+
+''' <summary>The frames (ISUFrame) and the picture (ISUControl) as the controllers hold them.</summary>
+Partial Public Class SUFrame
+    Implements ISUControl, ISUFrame
+
+    Private Property ISUC_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUC_Enabled As Boolean Implements ISUControl.Enabled, ISUFrame.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUC_Visible As Boolean Implements ISUControl.Visible, ISUFrame.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+
+    Private Property ISUF_Text As String Implements ISUFrame.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+End Class
+
+Partial Public Class SUFrameNoBorder
+    Implements ISUControl, ISUFrame
+
+    Private Property ISUC_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUC_Enabled As Boolean Implements ISUControl.Enabled, ISUFrame.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUC_Visible As Boolean Implements ISUControl.Visible, ISUFrame.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+
+    Private Property ISUF_Text As String Implements ISUFrame.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+End Class
+
+Partial Public Class SUImage
+    Implements ISUControl
+
+    Private Property ISUC_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUC_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUC_Visible As Boolean Implements ISUControl.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+End Class

@@ -792,8 +792,21 @@ Partial Public Class SUGrid
         RaiseEvent DblClickExt(linha, CShort(col), SUCommandButton.Botao6(e.Button))
     End Sub
 
+    ''' <summary>The surface of the cells as the VB6 grid had it, the size of the grid: the grid
+    ''' draws itself and reports the mouse moving over it through this picture box's MouseMove
+    ''' (x, y in twips from the grid's corner).</summary>
+    Private ReadOnly Property picGrid As SUPictureBox
+        Get
+            If _picGrid Is Nothing Then _picGrid = New SUPictureBox()
+            _picGrid.Size = ClientSize
+            Return _picGrid
+        End Get
+    End Property
+    Private _picGrid As SUPictureBox
+
     Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
         MyBase.OnMouseMove(e)
+        If _picGrid IsNot Nothing Then picGrid.MoveMouse(e)
         Dim linha = LinhaNoPonto(e.Y), col = ColunaNoPonto(e.X)
         Dim celula As New Point(col, linha)
         If celula = _ultimaCelulaDica Then Exit Sub

@@ -83,9 +83,12 @@ Public Class SUMask
     <Browsable(True), EditorBrowsable(EditorBrowsableState.Always), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
     Public Overrides Property Text As String Implements ISUMask.Text
         Get
+            ' The base constructor reads Text before the box exists.
+            If _caixa Is Nothing Then Return ""
             Return _caixa.Text
         End Get
         Set(value As String)
+            If _caixa Is Nothing Then Exit Property
             _caixa.Text = If(value, "")
         End Set
     End Property

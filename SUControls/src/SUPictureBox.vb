@@ -27,6 +27,11 @@ Public Class SUPictureBox
         RaiseEvent MouseMove(b, s, x, y)
     End Sub
 
+    ''' <summary>A mouse move that the control holding this picture box saw over it.</summary>
+    Friend Sub MoveMouse(ByVal e As MouseEventArgs)
+        OnMouseMove(e)
+    End Sub
+
     Public Property AutoRedraw As Boolean = True
     Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen
     Public Property CurrentX As Single

@@ -11,7 +11,7 @@ Imports VBLibrary
 ''' </summary>
 Public Class SUTab
     Inherits VB6SSTab
-    Implements ISUSSTab, ISUControl
+    Implements ISUSSTab, ISUControl, ISupportInitialize
 
     Private ReadOnly _paginas As New List(Of TabPage)
     Private ReadOnly _ocultas As New HashSet(Of TabPage)
@@ -24,6 +24,23 @@ Public Class SUTab
     Public Property TabCaptionAlignment As StringAlignment = StringAlignment.Center
     Public Property TabMaxWidth As Single
     Public Property HelpContextID As Integer
+
+    Private _iniciando As Boolean
+    Private _tabInicial As Short = -1
+
+    ''' <summary>The designer sets the properties before the pages come in: the current page
+    ''' named then is chosen when the set-up ends.</summary>
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        _iniciando = True
+        SuspendLayout()
+    End Sub
+
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+        _iniciando = False
+        ResumeLayout()
+        If _tabInicial >= 0 AndAlso _tabInicial < _paginas.Count Then Tab = _tabInicial
+        _tabInicial = -1
+    End Sub
 
     Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
         MyBase.OnControlAdded(e)
@@ -44,6 +61,7 @@ Public Class SUTab
             Return CShort(_paginas.IndexOf(SelectedTab))
         End Get
         Set(value As Short)
+            If _iniciando Then _tabInicial = value : Exit Property
             If _paginas.Count = 0 Then Exit Property
             Dim p = Pagina(value)
             If _ocultas.Contains(p) Then Exit Property

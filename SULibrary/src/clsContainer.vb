@@ -14,8 +14,11 @@ Partial Public Class clsContainer
     Private ReadOnly _indicesSalvos As New Stack(Of Integer)
 
 #Region "Fields"
+    ''' <summary>Adds a field (empty on the rows already there). A field of that name already
+    ''' there is kept as it is: the programs add the fields of their global containers on every
+    ''' load of the form that uses them.</summary>
     Public Sub AddField(ByVal parNome As String, ByVal parTipo As enuContainerDataType)
-        If _tabela.Columns.Contains(parNome) Then Err.Raise(65501, "clsContainer.AddField", "O campo " & parNome & " já existe no container.")
+        If _tabela.Columns.Contains(parNome) Then Exit Sub
         Dim coluna = _tabela.Columns.Add(parNome, TipoNet(parTipo))
         _tipos.Add(parTipo)
         For Each linha As DataRow In _tabela.Rows
@@ -225,8 +228,10 @@ Partial Public Class clsContainer
     End Sub
 
     ''' <summary>Copies the other container's current row into this container's current row,
-    ''' field by field where the names match.</summary>
+    ''' field by field where the names match; a container with no fields yet takes the other's
+    ''' first (as LoadFromSQL takes a query's columns).</summary>
     Public Sub LoadRecordFromContainer(ByVal parOrigem As clsContainer)
+        If _tabela.Columns.Count = 0 Then LoadFieldsFromContainer(parOrigem)
         For i = 0 To parOrigem._tabela.Columns.Count - 1
             Dim nome = parOrigem.NomeCampo(i)
             If FieldExists(nome) Then GravaValor(_tabela.Columns(nome).Ordinal, parOrigem.LeValor(i))

@@ -97,21 +97,22 @@ Public Enum enuContainerDataType
     cmUndefined = dt_NONE
 End Enum
 
-''' <summary>How a container filter compares a field with a value.</summary>
+''' <summary>How a container filter compares a field with a value. The codes are those that the
+''' filter combos keep in ItemData (1 "=" ... 7 "abc*", 8 "*abc*", 9 "*abc").</summary>
 Public Enum enuContainerComparisonOperator
-    ctnEqual = 0
-    ctnNotEqual = 1
-    ctnGreaterThan = 2
-    ctnGreaterEqual = 3
+    ctnEqual = 1
+    ctnNotEqual = 2
+    ctnGreaterThan = 3
     ctnLessThan = 4
-    ctnLessEqual = 5
-    ''' <summary>Contains the value anywhere.</summary>
-    ctnLike = 6
+    ctnGreaterEqual = 5
+    ctnLessEqual = 6
     ctnStartsLike = 7
-    ctnEndsLike = 8
+    ''' <summary>Contains the value anywhere.</summary>
+    ctnLike = 8
+    ctnEndsLike = 9
     ''' <summary>The value is one of a ";"-separated list.</summary>
-    ctnListHas = 9
-    ctnListHasNot = 10
+    ctnListHas = 10
+    ctnListHasNot = 11
 
     cntEQUAL = ctnEqual
     Equal = ctnEqual
@@ -130,6 +131,19 @@ End Enum
 ''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>
 Public Enum enuBrowse
     Nenhum = 0
+End Enum
+
+''' <summary>Options (parOpcoes) that the GP DAOs give a query by its weight: MAXIMA the
+''' standard 512 that they pass elsewhere, MINIMA none.</summary>
+Public Enum Import
+    MINIMA = 0
+    MAXIMA = 512
+End Enum
+
+''' <summary>Options (parOpcoes) of a query whose rows the DAO keeps while it works on them: the
+''' standard 512.</summary>
+Public Enum tpMemoCache
+    tpCache = 512
 End Enum
 
 ''' <summary>How supCreateRecordset opens a recordset.</summary>

@@ -14,9 +14,11 @@ Partial Public Module modSULIB
     ''' <summary>Set by a program that runs without windows (batch, service).</summary>
     Public glbModoConsole As Boolean
 
-    ''' <summary>True when the program runs with windows for a user.</summary>
+    ''' <summary>True when the program runs with windows for a user: an interactive session
+    ''' (Windows) or an X display (Mono, which reports no session as interactive).</summary>
     Public Function supAmbienteDesktop() As Boolean
-        Return Not glbModoConsole AndAlso Environment.UserInteractive
+        If glbModoConsole Then Return False
+        Return Environment.UserInteractive OrElse Not String.IsNullOrEmpty(Environment.GetEnvironmentVariable("DISPLAY"))
     End Function
 
     ''' <summary>True when the program runs without windows.</summary>
@@ -213,6 +215,22 @@ Partial Public Module modSULIB
         Next
         If i < codigo.Length Then sb.Append(codigo.Substring(i))
         Return sb.ToString()
+    End Function
+
+    ''' <summary>The first parNiveis levels of a mask or of a code written in it, the levels being
+    ''' split by the mask's separators (what is not a letter, a digit or #): "01.02.003" or
+    ''' "99.99.999" with 2 gives "01.02" or "99.99"; all of it when it has no more levels.</summary>
+    Public Function supRetornaNNiveisMascara(ByVal parTexto As String, ByVal parNiveis As Integer) As String
+        Dim t = If(parTexto, "")
+        If parNiveis <= 0 Then Return ""
+        Dim nivel = 1
+        For i = 0 To t.Length - 1
+            If Not Char.IsLetterOrDigit(t(i)) AndAlso t(i) <> "#"c Then
+                If nivel = parNiveis Then Return t.Substring(0, i)
+                nivel += 1
+            End If
+        Next
+        Return t
     End Function
 
     ''' <summary>The text without the mask's characters (only letters and digits kept);

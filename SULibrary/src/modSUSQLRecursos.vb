@@ -64,6 +64,19 @@ Partial Public Module modSUSQL
         Return ok
     End Function
 
+    ''' <summary>True when the query gives at least one row; False when it gives none, or when it
+    ''' fails (then with the error in glbMensagemErroODBC, which is otherwise left empty).</summary>
+    Public Function supExisteSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing) As Boolean
+        Dim rs As DAORecordset = Nothing
+        glbMensagemErroODBC = ""
+        If Not supConsultaSQL(parSQL, parOpcoes, parBanco, rs) OrElse rs Is Nothing Then Return False
+        Try
+            Return Not rs.EOF
+        Finally
+            rs.Close()
+        End Try
+    End Function
+
     ''' <summary>Opens a query (read-only) into parRecordset; False when it fails.</summary>
     Public Function supConsultaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing, Optional ByRef parRecordset As DAORecordset = Nothing) As Boolean
         Return supCreateRecordset(parSQL, parOpcoes, Nothing, parBanco, TipoRecordset.dbOpenSnapshot, glbPlataforma, parRecordset)

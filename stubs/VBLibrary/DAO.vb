@@ -132,6 +132,11 @@ Partial Public Class DAORecordset
         _posicao = 0
     End Sub
 
+    ''' <summary>A recordset with no rows (EOF) until one is opened into its variable.</summary>
+    Public Sub New()
+        Me.New(New DataTable())
+    End Sub
+
     Public ReadOnly Property Table As DataTable
         Get
             Return _tabela
@@ -176,9 +181,16 @@ Partial Public Class DAORecordset
     Default Public ReadOnly Property Item(ByVal Name As Object) As DAOField
         Get
             If Not TypeOf Name Is String Then Name = _tabela.Columns(CInt(Name)).ColumnName
-            If EOF OrElse BOF Then Throw New InvalidOperationException("Nenhum registro corrente.")
             If Not _tabela.Columns.Contains(Name) Then Throw New ArgumentException("Item não encontrado nesta coleção: " & Name)
-            Return New DAOField(_tabela.Rows(_posicao), _tabela.Columns(Name))
+            Return New DAOField(Me, _tabela.Columns(Name))
+        End Get
+    End Property
+
+    ''' <summary>The row the cursor is on (an error when there is none, as DAO's 3021).</summary>
+    Friend ReadOnly Property LinhaCorrente As DataRow
+        Get
+            If EOF OrElse BOF Then Throw New InvalidOperationException("Nenhum registro corrente.")
+            Return _tabela.Rows(_posicao)
         End Get
     End Property
 
@@ -186,14 +198,22 @@ Partial Public Class DAORecordset
     End Sub
 End Class
 
+''' <summary>A column of a recordset: its value is the one on the recordset's current row, as in
+''' DAO (a field kept while the cursor moves reads each row in turn).</summary>
 Partial Public Class DAOField
-    Private ReadOnly _linha As DataRow
+    Private ReadOnly _rs As DAORecordset
     Private ReadOnly _coluna As DataColumn
 
-    Friend Sub New(ByVal linha As DataRow, ByVal coluna As DataColumn)
-        _linha = linha
+    Friend Sub New(ByVal rs As DAORecordset, ByVal coluna As DataColumn)
+        _rs = rs
         _coluna = coluna
     End Sub
+
+    Private ReadOnly Property Linha As DataRow
+        Get
+            Return _rs.LinhaCorrente
+        End Get
+    End Property
 
     Public ReadOnly Property Name As String
         Get
@@ -204,7 +224,7 @@ Partial Public Class DAOField
     ''' <summary>The value on the current row; a database null is DAONull.Value.</summary>
     Public ReadOnly Property Value As Object
         Get
-            Dim v = _linha(_coluna)
+            Dim v = Linha(_coluna)
             Return If(TypeOf v Is DBNull, DAONull.Value, v)
         End Get
     End Property

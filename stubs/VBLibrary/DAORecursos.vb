@@ -160,7 +160,7 @@ Partial Public Class DAOField
     ''' <summary>Bytes (binary) or characters (text) of the value; 0 for Null.</summary>
     Public ReadOnly Property FieldSize As Integer
         Get
-            Dim v = _linha(_coluna)
+            Dim v = Linha(_coluna)
             If IsDBNull(v) Then Return 0
             If TypeOf v Is Byte() Then Return CType(v, Byte()).Length
             Return CStr(v).Length
@@ -169,7 +169,7 @@ Partial Public Class DAOField
 
     ''' <summary>A piece of a binary value: parBytes bytes from parOffset (fewer at the end).</summary>
     Public Function GetChunk(ByVal Offset As Integer, ByVal Bytes As Integer) As Byte()
-        Dim v = _linha(_coluna)
+        Dim v = Linha(_coluna)
         If IsDBNull(v) Then Return New Byte() {}
         Dim dados = If(TypeOf v Is Byte(), CType(v, Byte()), Text.Encoding.Default.GetBytes(CStr(v)))
         Dim n = Math.Max(0, Math.Min(Bytes, dados.Length - Offset))

@@ -149,4 +149,53 @@ Partial Public Class VB6Form
         If disposing Then Termina()
         MyBase.Dispose(disposing)
     End Sub
+
+    ''' <summary>VB6's Controls: every control on the form, those inside containers too, in the
+    ''' order they were added (by 0-based position or by name).</summary>
+    Public ReadOnly Property Controls6 As VB6FormControls
+        Get
+            Return New VB6FormControls(Me)
+        End Get
+    End Property
+End Class
+
+''' <summary>The controls of a form as VB6's Controls collection lists them.</summary>
+Public Class VB6FormControls
+    Implements IEnumerable
+
+    Private ReadOnly _lista As New List(Of Control)
+
+    Public Sub New(ByVal form As Control)
+        Junta(form)
+    End Sub
+
+    Private Sub Junta(ByVal pai As Control)
+        For Each c As Control In pai.Controls
+            _lista.Add(c)
+            ' A user control's own parts are not the form's controls.
+            If Not TypeOf c Is UserControl Then Junta(c)
+        Next
+    End Sub
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return _lista.Count
+        End Get
+    End Property
+
+    ''' <summary>The control at a 0-based position, or the one of the name given (case ignored).</summary>
+    Default Public ReadOnly Property Item(ByVal Index As Object) As Object
+        Get
+            If TypeOf Index Is String Then
+                Dim achado = _lista.FirstOrDefault(Function(c) String.Equals(c.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                If achado Is Nothing Then Throw New ArgumentException("Controle não encontrado: " & CStr(Index))
+                Return achado
+            End If
+            Return _lista(CInt(Index))
+        End Get
+    End Property
+
+    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return _lista.GetEnumerator()
+    End Function
 End Class

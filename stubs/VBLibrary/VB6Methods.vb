@@ -65,6 +65,11 @@ Partial Public NotInheritable Class VB6Methods
         Return VB.Information.TypeName(VarName)
     End Function
 
+    ''' <summary>VB6 Timer: the seconds since midnight, with their fraction.</summary>
+    Public Shared Function Timer6() As Single
+        Return CSng(VB.DateAndTime.Timer)
+    End Function
+
     Public Shared Function Len6(ByVal Expression As Object) As Integer
         If Expression Is Nothing OrElse TypeOf Expression Is DBNull Then Return 0
         Return CStr(Expression).Length

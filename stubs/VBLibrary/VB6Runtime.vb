@@ -157,6 +157,13 @@ Public Module DAOConstantes
     Public Const vbKeyC As Short = 67
 End Module
 
+Namespace Enumeradores
+    ''' <summary>Options (parOpcoes) of a query: emSQLPadrao, the standard 512.</summary>
+    Public Enum emConsulta
+        emSQLPadrao = 512
+    End Enum
+End Namespace
+
 Namespace DAO
     ''' <summary>Flags of a DAO query.</summary>
     <Flags>

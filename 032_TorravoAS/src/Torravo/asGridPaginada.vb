@@ -18,7 +18,9 @@ Namespace [AS]
 	''' about 24.8 days of uptime. Elapsed times should be taken as the difference of two readings
 	''' so that they survive that wrap.
 	''' </summary>
-	Private Declare Ansi Function GetTickCount Lib "kernel32" () As Integer
+	Private Shared Function GetTickCount() As Integer
+		Return Environment.TickCount
+	End Function
 	
 	'------------------------------
 	' Constantes
