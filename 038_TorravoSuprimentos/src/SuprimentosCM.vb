@@ -29,6 +29,7 @@ Imports SULibrary.JalbeniaInfra
 			clsASComponenteService.VerificaDLL(cliente, retorno)
 
 			Select Case cliente.FieldByName("Comando").AsString
+#If COMANDOS_LC_PP Then
 				Case "PP_DemonstrativoPatrimonial"
 					clsPP_DemonstrativoPatrimonialService.Executa(cliente, retorno)
 				Case "LC_ExclusaoIntegracaoEmpenho"
@@ -43,6 +44,7 @@ Imports SULibrary.JalbeniaInfra
 					Return clsLC_RetornaNumeroEditalEsfinge.Executa(cliente, retorno)
 				Case "LCRetornaNumeroContratoEsfinge"
 					Return clsLC_RetornaNumeroContratoEsfinge.Executa(cliente, retorno)
+#End If
 				Case Else
 					retorno.Fields("Retorno").AsString = String.Format("Comando {0} não encontrado.", cliente.FieldByName("Comando").AsString)
 					Return False

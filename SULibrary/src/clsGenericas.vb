@@ -33,6 +33,9 @@ Public Class clsGenericas
     End Property
 
     Public Property VersaoSistema As Integer
+    ''' <summary>Whether the program runs with its windows (True), as the integration services set
+    ''' it when they start inside another module's program.</summary>
+    Public Property ModoGrafico As Boolean
     ''' <summary>The code of the user signed in (the framework's glbCdUsuario).</summary>
     Public Property CodigoUsuario As Integer
         Get
