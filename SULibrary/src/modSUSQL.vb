@@ -90,12 +90,13 @@ Partial Public Module modSUSQL
         End Try
     End Function
 
-    ''' <summary>One value of the query's first row (by field name); the default when there is
+    ''' <summary>One value of the query's first row (by field name, else the first column); the default when there is
     ''' no row or the value is null.</summary>
-    Public Function supValorSQL(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBanco As VBLibrary.DAODatabase, ByVal parCampo As String, Optional ByVal parPadrao As Object = Nothing) As Object
+    Public Function supValorSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing, Optional ByVal parCampo As String = Nothing, Optional ByVal parPadrao As Object = Nothing) As Object
         Dim tabela = supLeTabela(parSQL, parBanco)
         If tabela.Rows.Count = 0 Then Return parPadrao
-        Dim valor = tabela.Rows(0)(parCampo)
+        ' Without a field name the first column answers.
+        Dim valor = If(String.IsNullOrEmpty(parCampo), tabela.Rows(0)(0), tabela.Rows(0)(parCampo))
         Return If(IsDBNull(valor), parPadrao, valor)
     End Function
 

@@ -94,8 +94,9 @@ Partial Public Module modSUSQL
     End Function
 
     ''' <summary>The rows of a query as objects of T: each column fills the property (or field)
-    ''' of the same name, case ignored; a column without one is skipped.</summary>
-    Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBanco As DAODatabase) As IEnumerable(Of T)
+    ''' of the same name, case ignored (or the property whose DataMember bears that name); a column
+    ''' without one is skipped.</summary>
+    Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing) As IEnumerable(Of T)
         Dim tabela = supLeTabela(parSQL, parBanco)
         Dim lista As New List(Of T)
         Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
@@ -103,7 +104,7 @@ Partial Public Module modSUSQL
             Dim item As New T()
             For Each coluna As DataColumn In tabela.Columns
                 Dim valor = If(IsDBNull(linha(coluna)), Nothing, linha(coluna))
-                Dim prop = GetType(T).GetProperty(coluna.ColumnName, membros)
+                Dim prop = If(GetType(T).GetProperty(coluna.ColumnName, membros), PropriedadeDoDataMember(GetType(T), coluna.ColumnName))
                 If prop IsNot Nothing AndAlso prop.CanWrite Then
                     prop.SetValue(item, ConverteValor(valor, prop.PropertyType))
                     Continue For
@@ -114,6 +115,18 @@ Partial Public Module modSUSQL
             lista.Add(item)
         Next
         Return lista
+    End Function
+
+    ''' <summary>The property that a [DataMember(Name:=...)] ties to the column, when none bears its
+    ''' name (the entity's contract names its columns).</summary>
+    Friend Function PropriedadeDoDataMember(ByVal tipo As Type, ByVal coluna As String) As PropertyInfo
+        For Each p In tipo.GetProperties(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            For Each a In p.GetCustomAttributesData()
+                If a.AttributeType.Name <> "DataMemberAttribute" Then Continue For
+                If a.NamedArguments.Any(Function(n) n.MemberName = "Name" AndAlso String.Equals(CStr(n.TypedValue.Value), coluna, StringComparison.OrdinalIgnoreCase)) Then Return p
+            Next
+        Next
+        Return Nothing
     End Function
 
     Private Function ConverteValor(ByVal valor As Object, ByVal tipo As Type) As Object

@@ -101,7 +101,7 @@ Partial Public Class DAORecordset
     End Function
 
     ''' <summary>The rows from the current one on, each as a T whose properties (or fields) take
-    ''' the columns of the same name, case ignored.</summary>
+    ''' the columns of the same name, case ignored (or that a DataMember names).</summary>
     Public Iterator Function AsEnumerable(Of T As New)() As IEnumerable(Of T)
         Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
         Dim i = Math.Max(0, _posicao)
@@ -110,7 +110,7 @@ Partial Public Class DAORecordset
             For Each coluna As DataColumn In _tabela.Columns
                 Dim v = _tabela.Rows(i)(coluna)
                 If IsDBNull(v) Then Continue For
-                Dim p = GetType(T).GetProperty(coluna.ColumnName, membros)
+                Dim p = If(GetType(T).GetProperty(coluna.ColumnName, membros), PropriedadeDoDataMember(GetType(T), coluna.ColumnName))
                 If p IsNot Nothing AndAlso p.CanWrite Then
                     p.SetValue(item, Convert.ChangeType(v, If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType), Globalization.CultureInfo.InvariantCulture))
                     Continue For
@@ -121,6 +121,18 @@ Partial Public Class DAORecordset
             Yield item
             i += 1
         End While
+    End Function
+
+    ''' <summary>The property that a [DataMember(Name:=...)] ties to the column, when none bears its
+    ''' name (the entity's contract names its columns).</summary>
+    Private Shared Function PropriedadeDoDataMember(ByVal tipo As Type, ByVal coluna As String) As PropertyInfo
+        For Each p In tipo.GetProperties(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+            For Each a In p.GetCustomAttributesData()
+                If a.AttributeType.Name <> "DataMemberAttribute" Then Continue For
+                If a.NamedArguments.Any(Function(n) n.MemberName = "Name" AndAlso String.Equals(CStr(n.TypedValue.Value), coluna, StringComparison.OrdinalIgnoreCase)) Then Return p
+            Next
+        Next
+        Return Nothing
     End Function
 End Class
 
