@@ -184,12 +184,8 @@ Partial Public Module modSULIB
             linhas.Add("{" & String.Join(",", linha.Table.Columns.Cast(Of DataColumn)().Select(Function(c) """" & c.ColumnName & """:""" & Convert.ToString(linha(c), Globalization.CultureInfo.InvariantCulture).Replace("\", "\\").Replace("""", "\""") & """")) & "}")
         Next
         Try
-            Using cmd = modSUSQL.BancoOuPadrao(Nothing).CreateCommand("INSERT INTO LogRemoto (dsOpcao, cdUsuario, dtOcorrencia, dsConteudo) VALUES (?, ?, ?, ?)")
-                For Each v In New Object() {If(parOpcao, ""), glbCdUsuario, Now, "[" & String.Join(",", linhas) & "]"}
-                    Dim p = cmd.CreateParameter()
-                    p.Value = v
-                    cmd.Parameters.Add(p)
-                Next
+            Using cmd = modSUSQL.ComandoComParametros(Nothing, "INSERT INTO LogRemoto (dsOpcao, cdUsuario, dtOcorrencia, dsConteudo) VALUES (?, ?, ?, ?)",
+                                                       If(parOpcao, ""), glbCdUsuario, Now, "[" & String.Join(",", linhas) & "]")
                 cmd.ExecuteNonQuery()
             End Using
             Return True

@@ -27,12 +27,7 @@ Partial Public Module modSULIB
 
     Private Function Consulta(ByVal parSQL As String, ParamArray parValores As Object()) As DataTable
         Dim tabela As New DataTable
-        Using cmd = modSUSQL.BancoOuPadrao(Nothing).CreateCommand(parSQL)
-            For Each v In parValores
-                Dim p = cmd.CreateParameter()
-                p.Value = v
-                cmd.Parameters.Add(p)
-            Next
+        Using cmd = modSUSQL.ComandoComParametros(Nothing, parSQL, parValores)
             Using leitor = cmd.ExecuteReader()
                 tabela.Load(leitor)
             End Using
@@ -81,12 +76,8 @@ Partial Public Module modSULIB
     Private Function Registra(ByVal parTipo As String, ByVal parMenu As Object, ByVal parTexto As String) As Boolean
         If modSUSQL.glbDataBaseODBC Is Nothing Then Return True
         Try
-            Using cmd = modSUSQL.BancoOuPadrao(Nothing).CreateCommand("INSERT INTO LogAtualizacao (cdUsuario, nmUsuario, dtOcorrencia, tpOcorrencia, chOpcao, dsOcorrencia) VALUES (?, ?, ?, ?, ?, ?)")
-                For Each v In New Object() {glbCdUsuario, glbnmUsuario, Now, parTipo, ChaveOpcao(parMenu), If(parTexto, "")}
-                    Dim p = cmd.CreateParameter()
-                    p.Value = v
-                    cmd.Parameters.Add(p)
-                Next
+            Using cmd = modSUSQL.ComandoComParametros(Nothing, "INSERT INTO LogAtualizacao (cdUsuario, nmUsuario, dtOcorrencia, tpOcorrencia, chOpcao, dsOcorrencia) VALUES (?, ?, ?, ?, ?, ?)",
+                                                       glbCdUsuario, glbnmUsuario, Now, parTipo, ChaveOpcao(parMenu), If(parTexto, ""))
                 cmd.ExecuteNonQuery()
             End Using
             Return True

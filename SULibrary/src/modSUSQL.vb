@@ -25,6 +25,18 @@ Partial Public Module modSUSQL
         Return banco
     End Function
 
+    ''' <summary>A command on the database (or the open one) with the values bound, in order, to its
+    ''' ? placeholders.</summary>
+    Friend Function ComandoComParametros(ByVal parBanco As VBLibrary.DAODatabase, ByVal parSQL As String, ParamArray parValores As Object()) As System.Data.Common.DbCommand
+        Dim cmd = BancoOuPadrao(parBanco).CreateCommand(parSQL)
+        For Each v In parValores
+            Dim p = cmd.CreateParameter()
+            p.Value = v
+            cmd.Parameters.Add(p)
+        Next
+        Return cmd
+    End Function
+
     Friend Function supLeTabela(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase) As DataTable
         Dim tabela As New DataTable
         Using cmd = BancoOuPadrao(parBanco).CreateCommand(parSQL)

@@ -177,10 +177,7 @@ Partial Public Module modSUSQL
     ''' past the wait.</summary>
     Public Function supBloqueiaTabela(ByVal parBanco As DAODatabase, ByVal parRecurso As String, ByVal parPlataforma As Integer) As Boolean
         Try
-            Using cmd = BancoOuPadrao(parBanco).CreateCommand("DECLARE @r INT; EXEC @r = sp_getapplock @Resource = ?, @LockMode = 'Exclusive', @LockOwner = 'Transaction', @LockTimeout = 30000; SELECT @r")
-                Dim p = cmd.CreateParameter()
-                p.Value = parRecurso
-                cmd.Parameters.Add(p)
+            Using cmd = ComandoComParametros(parBanco, "DECLARE @r INT; EXEC @r = sp_getapplock @Resource = ?, @LockMode = 'Exclusive', @LockOwner = 'Transaction', @LockTimeout = 30000; SELECT @r", parRecurso)
                 Return CInt(cmd.ExecuteScalar()) >= 0
             End Using
         Catch ex As Exception
