@@ -154,24 +154,10 @@ Partial Public Module modSULIB
         caixa.SelectionStart = pos + 1
     End Sub
 
-    ''' <summary>
-    ''' The licence check: the licence's expiry date is PARAMETROSGERAIS' dtValidadeLicenca. An
-    ''' expired licence is reported (unless parSilencioso) and gives False when parBloqueiaVencida;
-    ''' one that ends within 15 days is warned of. With no date kept the licence has no end.
-    ''' </summary>
+    ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
     Public Function supVerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
-        If modSUSQL.glbDataBaseODBC Is Nothing Then Return True
-        Dim valor = modSUSQL.supValorSQL("SELECT dsValor FROM PARAMETROSGERAIS WHERE dsChave = 'dtValidadeLicenca'", 0, Nothing, "dsValor", "")
-        Dim validade As Date
-        If Not Date.TryParse(CStr(valor), Globalization.CultureInfo.GetCultureInfo("pt-BR"), Globalization.DateTimeStyles.None, validade) Then Return True
-        If validade.Date < Today Then
-            If Not parSilencioso Then supSMsgBox("A licença de uso do sistema venceu em " & validade.ToString("dd/MM/yyyy") & ".", MsgBoxStyle.Critical)
-            Return Not parBloqueiaVencida
-        End If
-        If Not parSilencioso AndAlso (validade.Date - Today).TotalDays <= 15 Then
-            supSMsgBox("A licença de uso do sistema vence em " & validade.ToString("dd/MM/yyyy") & ".", MsgBoxStyle.Exclamation)
-        End If
-        Return True
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
     End Function
 
     ''' <summary>Records, for sending to the maker, what the program reports under parOpcao: the
