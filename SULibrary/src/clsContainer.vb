@@ -198,8 +198,11 @@ Partial Public Class clsContainer
 
     ''' <summary>Reorders the rows by a SQL ORDER BY list ("a DESC, b"); the cursor goes to the first row.</summary>
     Public Sub OrderBy(ByVal parOrdem As String)
-        Dim visao As New DataView(_tabela) With {.Sort = parOrdem}
-        Dim ordenada = visao.ToTable()
+        ' The view is disposed, so its sort index leaves the table (a live one breaks the next load).
+        Dim ordenada As DataTable
+        Using visao As New DataView(_tabela) With {.Sort = parOrdem}
+            ordenada = visao.ToTable()
+        End Using
         _tabela.Rows.Clear()
         For Each linha As DataRow In ordenada.Rows
             _tabela.ImportRow(linha)

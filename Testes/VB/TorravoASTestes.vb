@@ -248,6 +248,21 @@ Namespace Testes.[AS]
             ' Text order: "Item 10" comes before "Item 2".
             Assert.Equal("Item 1,Item 10,Item 11", String.Join(",", Coluna(_trg, 2).Split(","c).Take(3)))
         End Sub
+
+        <Fact>
+        Public Sub OrdenaOFiltradoELimpaOFiltro()
+            Clica(_grid, "ofbExibeFiltro")
+            Escolhe(_grid, "cboCampos", "Código")
+            Escolhe(_grid, "cboOperador", ">")
+            Digita(_grid, "mskFiltro", "22")
+            Dispara(_trg, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, _trg.CellBounds(0, 1).X + 5, 3, 0))
+            Controle(Of Button)(_grid, "ofbClassificacaoDecrescente").PerformClick()
+            Assert.Equal("25,24,23", Coluna(_trg, 1))
+
+            Controle(Of Button)(_grid, "ofbLimpaFiltro").PerformClick()
+            Assert.Equal("25 Registros", Texto(_grid, "lblTotalRegistros"))
+            Assert.Equal("1,2,3", String.Join(",", Coluna(_trg, 1).Split(","c).Take(3)))
+        End Sub
     End Class
 
     Public Class GridTestes
