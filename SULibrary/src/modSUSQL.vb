@@ -31,15 +31,16 @@ Partial Public Module modSUSQL
         Dim cmd = BancoOuPadrao(parBanco).CreateCommand(parSQL)
         For Each v In parValores
             Dim p = cmd.CreateParameter()
-            p.Value = v
+            p.Value = If(v, DBNull.Value)
             cmd.Parameters.Add(p)
         Next
         Return cmd
     End Function
 
-    Friend Function supLeTabela(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase) As DataTable
+    ''' <summary>The query's rows (its ? placeholders bound to the values, in order).</summary>
+    Friend Function supLeTabela(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, ParamArray parValores As Object()) As DataTable
         Dim tabela As New DataTable
-        Using cmd = BancoOuPadrao(parBanco).CreateCommand(parSQL)
+        Using cmd = ComandoComParametros(parBanco, parSQL, parValores)
             Using leitor = cmd.ExecuteReader()
                 tabela.Load(leitor)
             End Using
@@ -102,6 +103,21 @@ Partial Public Module modSUSQL
         End Try
     End Function
 
+    ''' <summary>Runs a statement with its ? placeholders bound to the values, in order (Nothing
+    ''' as null); False (with the error shown) when it fails.</summary>
+    Public Function supExecutaSQLParametros(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, ParamArray parValores As Object()) As Boolean
+        Try
+            Using cmd = ComandoComParametros(parBanco, parSQL, parValores)
+                cmd.ExecuteNonQuery()
+            End Using
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
     ''' <summary>One value of the query's first row (by field name, else the first column); the default when there is
     ''' no row or the value is null.</summary>
     Public Function supValorSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing, Optional ByVal parCampo As String = Nothing, Optional ByVal parPadrao As Object = Nothing) As Object
@@ -110,6 +126,15 @@ Partial Public Module modSUSQL
         ' Without a field name the first column answers.
         Dim valor = If(String.IsNullOrEmpty(parCampo), tabela.Rows(0)(0), tabela.Rows(0)(parCampo))
         Return If(IsDBNull(valor), parPadrao, valor)
+    End Function
+
+    ''' <summary>The first column of the first row of a query whose ? placeholders are bound to the
+    ''' values, in order; Nothing when there is no row or the value is null.</summary>
+    Public Function supValorSQLParametros(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, ParamArray parValores As Object()) As Object
+        Using cmd = ComandoComParametros(parBanco, parSQL, parValores)
+            Dim valor = cmd.ExecuteScalar()
+            Return If(IsDBNull(valor), Nothing, valor)
+        End Using
     End Function
 
     Public Function supIsNull(ByVal parValor As Object) As Boolean

@@ -97,7 +97,15 @@ Partial Public Module modSUSQL
     ''' of the same name, case ignored (or the property whose DataMember bears that name); a column
     ''' without one is skipped.</summary>
     Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing) As IEnumerable(Of T)
-        Dim tabela = supLeTabela(parSQL, parBanco)
+        Return ComoObjetos(Of T)(supLeTabela(parSQL, parBanco))
+    End Function
+
+    ''' <summary>The same, for a query whose ? placeholders are bound to the values, in order.</summary>
+    Public Function supEnumeraSQLParametros(Of T As New)(ByVal parSQL As String, ByVal parBanco As DAODatabase, ParamArray parValores As Object()) As IEnumerable(Of T)
+        Return ComoObjetos(Of T)(supLeTabela(parSQL, parBanco, parValores))
+    End Function
+
+    Private Function ComoObjetos(Of T As New)(ByVal tabela As DataTable) As IEnumerable(Of T)
         Dim lista As New List(Of T)
         Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
         For Each linha As DataRow In tabela.Rows
