@@ -10,6 +10,8 @@ Public Module modSUConstantes
     Public Const CURSOR_PADRAO As Integer = 0
     Public Const enuEndCursor As Integer = 0
     Public Const enuDynaset As Integer = 0
+    ' A quick timeout asked of a query: the queries here run with the database's QueryTimeout.
+    Public Const cteTimeOutRÁPIDO As Integer = 0
     ' Kinds of recordset.
     Public Const TS1 As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const T_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
@@ -29,6 +31,14 @@ Public Module modSUConstantes
     ' Message box style of the framework's error messages.
     Public Const SUPSMsgCritic As Integer = MsgBoxStyle.Critical
 End Module
+
+Namespace Aplicacao
+    ''' <summary>The origin (architecture) of the data a query reads, given as the option of the
+    ''' sup* queries; the database is the one passed with it.</summary>
+    Public Enum tpOrigemArquitetura
+        PPA
+    End Enum
+End Namespace
 
 ''' <summary>The database platform of glbPlataforma.</summary>
 Public Enum enuPlataforma

@@ -92,9 +92,9 @@ Partial Public Module modSUSQL
     End Function
 
     ''' <summary>Runs a statement; False (with the error shown) when it fails.</summary>
-    Public Function supExecutaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
+    Public Function supExecutaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As VBLibrary.DAODatabase = Nothing) As Boolean
         Try
-            BancoOuPadrao(parBanco).Execute(parSQL, parOpcoes)
+            BancoOuPadrao(parDataBasePPA).Execute(parSQL, parOpcoes)
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
@@ -120,8 +120,8 @@ Partial Public Module modSUSQL
 
     ''' <summary>One value of the query's first row (by field name, else the first column); the default when there is
     ''' no row or the value is null.</summary>
-    Public Function supValorSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing, Optional ByVal parCampo As String = Nothing, Optional ByVal parPadrao As Object = Nothing) As Object
-        Dim tabela = supLeTabela(parSQL, parBanco)
+    Public Function supValorSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As VBLibrary.DAODatabase = Nothing, Optional ByVal parCampo As String = Nothing, Optional ByVal parPadrao As Object = Nothing) As Object
+        Dim tabela = supLeTabela(parSQL, parDataBasePPA)
         If tabela.Rows.Count = 0 Then Return parPadrao
         ' Without a field name the first column answers.
         Dim valor = If(String.IsNullOrEmpty(parCampo), tabela.Rows(0)(0), tabela.Rows(0)(parCampo))

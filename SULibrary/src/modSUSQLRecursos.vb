@@ -96,8 +96,8 @@ Partial Public Module modSUSQL
     ''' <summary>The rows of a query as objects of T: each column fills the property (or field)
     ''' of the same name, case ignored (or the property whose DataMember bears that name); a column
     ''' without one is skipped.</summary>
-    Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing) As IEnumerable(Of T)
-        Return ComoObjetos(Of T)(supLeTabela(parSQL, parBanco))
+    Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As DAODatabase = Nothing) As IEnumerable(Of T)
+        Return ComoObjetos(Of T)(supLeTabela(parSQL, parDataBasePPA))
     End Function
 
     ''' <summary>The same, for a query whose ? placeholders are bound to the values, in order.</summary>
@@ -195,4 +195,14 @@ Partial Public Module modSUSQL
         End Try
     End Function
 
+End Module
+
+''' <summary>What the framework adds to a recordset.</summary>
+Public Module extDAORecordset
+
+    ''' <summary>The recordset's rows (from the current one on) as objects of T, as DAORecordset.AsEnumerable.</summary>
+    <Runtime.CompilerServices.Extension>
+    Public Function AsEnumerable(Of T As New)(ByVal parRecordset As DAORecordset) As IEnumerable(Of T)
+        Return parRecordset.AsEnumerable(Of T)()
+    End Function
 End Module

@@ -199,7 +199,22 @@ Partial Public Class DAODatabase
             Return New DAOTableDefs(Me)
         End Get
     End Property
+
+    ''' <summary>How the framework's queries read rows into objects (an option of supEnumeraSQL,
+    ''' supExisteSQL, supExecutaSQL): every mode reads all the rows, read-only.</summary>
+    Public Enum ModoEnumeracao
+        moeVBFW5 = 0
+        moeCreateReadOnly = 4
+    End Enum
 End Class
+
+''' <summary>Options of the framework's reads (combined with Or): a compact, forward-only read.
+''' The rows are read whole into memory here, so they change nothing in what a query gives.</summary>
+<Flags>
+Public Enum dbAppLibrary
+    dblCompact = 1
+    dblForwardOnly = 8
+End Enum
 
 Public Class DAOTableDefs
     Private ReadOnly _banco As DAODatabase

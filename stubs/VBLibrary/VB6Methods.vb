@@ -75,6 +75,16 @@ Partial Public NotInheritable Class VB6Methods
         Return CStr(Expression).Length
     End Function
 
+    ''' <summary>VB6 Left$: the first Length characters ("" for Nothing).</summary>
+    Public Shared Function Left6(ByVal Str As String, ByVal Length As Integer) As String
+        Return VB.Strings.Left(Str, Length)
+    End Function
+
+    ''' <summary>VB6 Right$: the last Length characters ("" for Nothing).</summary>
+    Public Shared Function Right6(ByVal Str As String, ByVal Length As Integer) As String
+        Return VB.Strings.Right(Str, Length)
+    End Function
+
     Public Shared Function Split6(ByVal Expression As String, Optional ByVal Delimiter As String = " ", Optional ByVal Limit As Integer = -1, Optional ByVal Compare As CompareMethod = CompareMethod.Binary) As String()
         Return VB.Strings.Split(Expression, Delimiter, Limit, Compare)
     End Function
