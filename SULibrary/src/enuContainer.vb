@@ -175,6 +175,7 @@ Public Enum TipoRecordset
     dbI2_Select = dbOpenSnapshot
     dbCriteriaApenasRegistrosAtivos = dbOpenSnapshot
     dbCriteriaSemCriterio = dbOpenSnapshot
+    lngRsDBMS = dbOpenSnapshot
     ''' <summary>Rows read once, forwards.</summary>
     ForwardOnly = 8
     CursorTypeForwardOnly = ForwardOnly

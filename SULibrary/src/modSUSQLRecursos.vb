@@ -51,7 +51,7 @@ Partial Public Module modSUSQL
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
-            If (parOpcoes And 128) = 0 Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            If parOpcoes = VBLibrary.DAO.dbUseDefaultCursor OrElse (parOpcoes And 128) = 0 Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try
     End Function
@@ -82,6 +82,19 @@ Partial Public Module modSUSQL
         Return supCreateRecordset(parSQL, parOpcoes, Nothing, parBanco, TipoRecordset.dbOpenSnapshot, glbPlataforma, parRecordset)
     End Function
 
+    ''' <summary>The same, for a query whose ? placeholders are bound to the values, in order; on
+    ''' failure the error is kept in glbMensagemErroODBC and shown.</summary>
+    Public Function supConsultaSQLParametros(ByVal parSQL As String, ByVal parBanco As DAODatabase, ByRef parRecordset As DAORecordset, ParamArray parValores As Object()) As Boolean
+        Try
+            parRecordset = New DAORecordset(supLeTabela(parSQL, parBanco, parValores))
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
     ''' <summary>Opens a query as snapshot number parIndice of glbMatrizSnapShot (closing the one
     ''' held there); -1 (True) when it opened, 0 when it failed.</summary>
     Public Function supCreateRecordsetMatrizSnapshot(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByVal parIndice As Integer) As Integer
@@ -93,9 +106,15 @@ Partial Public Module modSUSQL
         Return -1
     End Function
 
+    ''' <summary>Options of a query that asks for no cache (the standard 512).</summary>
+    Public Enum DOMCONST_SUDataCache
+        SUDataCacheSemCache = 512
+    End Enum
+
     ''' <summary>The rows of a query as objects of T: each column fills the property (or field)
     ''' of the same name, case ignored (or the property whose DataMember bears that name); a column
     ''' without one is skipped.</summary>
+    <Runtime.CompilerServices.Extension>
     Public Function supEnumeraSQL(Of T As New)(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As DAODatabase = Nothing) As IEnumerable(Of T)
         Return ComoObjetos(Of T)(supLeTabela(parSQL, parDataBasePPA))
     End Function

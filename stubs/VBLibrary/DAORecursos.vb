@@ -90,6 +90,16 @@ Partial Public Class DAORecordset
         End Get
     End Property
 
+    ''' <summary>The 0-based position of the current row (-1 when there is none); set, it moves there.</summary>
+    Public Property AbsolutePosition As Integer
+        Get
+            Return If(EOF OrElse BOF, -1, _posicao)
+        End Get
+        Set(value As Integer)
+            _posicao = value
+        End Set
+    End Property
+
     ''' <summary>VB6 MoveLast (the options are DAO's and change nothing here).</summary>
     Public Sub MoveLast(ByVal Options As Integer)
         MoveLast()

@@ -172,4 +172,9 @@ Namespace DAO
         ''' <summary>The statement is not written to the database's log.</summary>
         cdbQFO_NoLog = 1
     End Enum
+
+    Public Module DAOConstantes
+        ''' <summary>DAO's default cursor driver, given as a query's options: nothing asked.</summary>
+        Public Const dbUseDefaultCursor As Integer = -1
+    End Module
 End Namespace
