@@ -82,6 +82,40 @@ Partial Public Class clsContainer
         _indice = If(_tabela.Rows.Count > 0, 1, 0)
     End Sub
 
+    ''' <summary>The fields (name, type) and rows as XML text (a null kept as null); set, the
+    ''' container becomes the fields and rows of the text, on its first row.</summary>
+    Public Property XML As String
+        Get
+            Dim raiz As New XElement("Container")
+            For i = 0 To _tabela.Columns.Count - 1
+                raiz.Add(New XElement("Campo", New XAttribute("Nome", NomeCampo(i)), New XAttribute("Tipo", CInt(_tipos(i)))))
+            Next
+            For Each linha As DataRow In _tabela.Rows
+                raiz.Add(New XElement("Registro", linha.ItemArray.Select(Function(v) If(IsDBNull(v), New XElement("Valor", New XAttribute("Nulo", "1")),
+                    New XElement("Valor", If(TypeOf v Is Date, CDate(v).ToString("o"), Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)))))))
+            Next
+            Return raiz.ToString(SaveOptions.DisableFormatting)
+        End Get
+        Set(value As String)
+            DeleteFields()
+            Dim raiz = XElement.Parse(value)
+            For Each campo In raiz.Elements("Campo")
+                AddField(campo.Attribute("Nome").Value, CType(CInt(campo.Attribute("Tipo").Value), enuContainerDataType))
+            Next
+            For Each registro In raiz.Elements("Registro")
+                Dim linha = _tabela.NewRow()
+                Dim i = 0
+                For Each v In registro.Elements("Valor")
+                    Dim tipo = TipoNet(_tipos(i))
+                    linha(i) = If(v.Attribute("Nulo") IsNot Nothing, DBNull.Value, If(tipo Is GetType(Object), v.Value, Convert.ChangeType(v.Value, tipo, Globalization.CultureInfo.InvariantCulture)))
+                    i += 1
+                Next
+                _tabela.Rows.Add(linha)
+            Next
+            _indice = If(_tabela.Rows.Count > 0, 1, 0)
+        End Set
+    End Property
+
     ''' <summary>Writes the rows as a data set (XML).</summary>
     Public Sub SaveDataSetXML(ByVal parArquivo As String)
         Using ds = ComoDataSet()

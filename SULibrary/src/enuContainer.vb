@@ -1,12 +1,13 @@
 ''' <summary>Type of a container field. The framework's callers name the same types under several
-''' spellings (older and newer APIs); each spelling is an alias of one value.</summary>
+''' spellings (older and newer APIs); each spelling is an alias of one value. The numbers are those
+''' that callers pass to AddField (1 Boolean, 2 Currency, 3 Date, 4 Integer, 5 String).</summary>
 Public Enum enuContainerDataType
     dt_NONE = 0
-    ctnString = 1
-    ctnInteger = 2
-    ctnCurrency = 3
-    ctnDate = 4
-    ctnBoolean = 5
+    ctnBoolean = 1
+    ctnCurrency = 2
+    ctnDate = 3
+    ctnInteger = 4
+    ctnString = 5
     ctnYesNo = 6
     ctnMemo = 7
     ctnObject = 8

@@ -33,4 +33,12 @@ Partial Public Module modSUCRYPTO
 
     End Function
 
+    ''' <summary>The SHA-1 of the text's bytes in code page 1252 (as SQL Server hashes a VARCHAR), as
+    ''' 40 upper-case hexadecimal digits (CONVERT(VARCHAR(40), HASHBYTES('SHA1', ...), 2)).</summary>
+    Public Function supComputaSHA1Hex(ByVal parTexto As String) As String
+        Using sha = System.Security.Cryptography.SHA1.Create()
+            Return String.Concat(sha.ComputeHash(System.Text.Encoding.GetEncoding(1252).GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
+        End Using
+    End Function
+
 End Module

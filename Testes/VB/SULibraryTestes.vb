@@ -24,4 +24,19 @@ Namespace Testes.SULib
             End Try
         End Sub
     End Class
+
+    Public Class ContainerTestes
+
+        ''' <summary>Callers add fields by the type's number (5 text, 4 integer, 2 currency, 3 date, 1 Boolean).</summary>
+        <Fact>
+        Public Sub AddFieldPeloNumeroDoTipo()
+            Dim c As New clsContainer
+            c.AddField("NOME_BOTAO", 5) : c.AddField("ID", 4) : c.AddField("vlTermo", 2) : c.AddField("DT_DE", 3) : c.AddField("inDescontou", 1)
+            c.Insert()
+            c.FieldByName("NOME_BOTAO").AsString = "Salvar"
+            Assert.Equal("Salvar", c.FieldByName("NOME_BOTAO").AsString)
+            Assert.Equal(New enuContainerDataType() {enuContainerDataType.ctnInteger, enuContainerDataType.ctnCurrency, enuContainerDataType.ctnDate, enuContainerDataType.ctnBoolean},
+                         {"ID", "vlTermo", "DT_DE", "inDescontou"}.Select(Function(n) c.FieldByName(n).DataType).ToArray())
+        End Sub
+    End Class
 End Namespace

@@ -60,6 +60,11 @@ Partial Public NotInheritable Class VB6VariantMethods
         Return TypeOf Expression Is DBNull
     End Function
 
+    ''' <summary>VB6 Val: the number at the start of the value's text (0 when none).</summary>
+    Public Shared Function Val6(ByVal Expression As Object) As Double
+        Return VB.Conversion.Val(Expression)
+    End Function
+
     Public Shared Function IsObject6(ByVal Expression As Object) As Boolean
         Return Expression IsNot Nothing AndAlso Not TypeOf Expression Is ValueType AndAlso Not TypeOf Expression Is String AndAlso Not TypeOf Expression Is DBNull
     End Function
