@@ -79,4 +79,14 @@ Public NotInheritable Class VB6Support
         If source Is Nothing Then Return Nothing
         Return CType(source.Clone(), T())
     End Function
+
+    ''' <summary>VB6 Drag: vbBeginDrag (1) drags the control (the drop reads it as the data of
+    ''' format Control) until it is dropped or let go; vbCancel (0) and vbEndDrag (2) have nothing
+    ''' left to end, as the drag is over when Drag 1 returns.</summary>
+    Public Shared Sub Drag6(ByVal Control As System.Windows.Forms.Control, Optional ByVal Action As Integer = VBRUN.DragConstants.vbBeginDrag)
+        If Action <> VBRUN.DragConstants.vbBeginDrag OrElse Control Is Nothing Then Exit Sub
+        Dim dados As New System.Windows.Forms.DataObject()
+        dados.SetData(GetType(System.Windows.Forms.Control), Control)
+        Control.DoDragDrop(dados, System.Windows.Forms.DragDropEffects.Move Or System.Windows.Forms.DragDropEffects.Copy)
+    End Sub
 End Class

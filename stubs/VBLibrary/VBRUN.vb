@@ -173,4 +173,54 @@ End Enum
         vbMiddleButton = 4
     End Enum
 
+    ''' <summary>How many items of a list box can be chosen: one, several by click, several with Shift/Ctrl.</summary>
+    Public Enum MultiSelectConstants
+        vbMultiSelectNone = 0
+        vbMultiSelectSimple = 1
+        vbMultiSelectExtended = 2
+        Extended = vbMultiSelectExtended
+    End Enum
+
+    ''' <summary>Whether a control starts a drag by itself (automatic) or by the code's Drag (manual).</summary>
+    Public Enum DragModeConstants
+        vbManual = 0
+        vbAutomatic = 1
+    End Enum
+
+    ''' <summary>The action of a VB6 Drag.</summary>
+    Public Enum DragConstants
+        vbCancel = 0
+        vbBeginDrag = 1
+        vbEndDrag = 2
+    End Enum
+
+    ''' <summary>The cursor driver of a data control (the database's own by default).</summary>
+    Public Enum DefaultCursorTypeConstants
+        vbUseDefaultCursor = -1
+    End Enum
+
+End Namespace
+
+''' <summary>The constants of the VB6 common controls (tree view).</summary>
+Namespace MSComctlLib
+
+    ''' <summary>Whether a node's text is edited by a click (automatic) or only by the code (manual).</summary>
+    Public Enum LabelEditConstants
+        tvwAutomatic = 0
+        tvwManual = 1
+        vbLabelEditManual = tvwManual
+    End Enum
+
+    ''' <summary>Lines between sibling nodes only, or from the root too.</summary>
+    Public Enum TreeLineStyleConstants
+        tvwTreeLines = 0
+        tvwRootLines = 1
+    End Enum
+
+    ''' <summary>What a tree draws on each node: lines, plus/minus buttons, pictures, text.</summary>
+    Public Enum TreeStyleConstants
+        tvwTextOnly = 0
+        tvwTreelinesPlusMinusText = 6
+        tvwTreelinesPlusMinusPictureText = 7
+    End Enum
 End Namespace
