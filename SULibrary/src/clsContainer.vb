@@ -287,7 +287,7 @@ Partial Public Class clsContainer
     Friend Shared Function TipoNet(ByVal tipo As enuContainerDataType) As Type
         Select Case tipo
             Case enuContainerDataType.ctnString, enuContainerDataType.ctnMemo : Return GetType(String)
-            Case enuContainerDataType.ctnInteger, enuContainerDataType.dtEnumerado : Return GetType(Integer)
+            Case enuContainerDataType.ctnInteger, enuContainerDataType.dtEnumerado : Return GetType(Long)
             Case enuContainerDataType.ctnCurrency, enuContainerDataType.Numeric : Return GetType(Decimal)
             Case enuContainerDataType.ctnDate : Return GetType(Date)
             Case enuContainerDataType.ctnBoolean, enuContainerDataType.ctnYesNo : Return GetType(Boolean)
@@ -309,7 +309,7 @@ Partial Public Class clsContainer
     Friend Shared Function ValorPadrao(ByVal tipo As enuContainerDataType) As Object
         Select Case TipoNet(tipo)
             Case GetType(String) : Return ""
-            Case GetType(Integer) : Return 0
+            Case GetType(Long) : Return 0L
             Case GetType(Decimal) : Return 0D
             Case GetType(Date) : Return Date.MinValue
             Case GetType(Boolean) : Return False
@@ -321,7 +321,7 @@ Partial Public Class clsContainer
         If EhNulo(valor) Then Return ValorPadrao(tipo)
         Select Case TipoNet(tipo)
             Case GetType(String) : Return CStr(valor)
-            Case GetType(Integer) : Return If(TypeOf valor Is String AndAlso CStr(valor).Trim() = "", 0, CInt(valor))
+            Case GetType(Long) : Return If(TypeOf valor Is String AndAlso CStr(valor).Trim() = "", 0L, CLng(valor))
             Case GetType(Decimal) : Return If(TypeOf valor Is String AndAlso CStr(valor).Trim() = "", 0D, CDec(valor))
             Case GetType(Date) : Return If(TypeOf valor Is String AndAlso CStr(valor).Trim() = "", Date.MinValue, CDate(valor))
             Case GetType(Boolean) : Return CBool(valor)
@@ -422,6 +422,17 @@ Partial Public Class clsContainerField
         End Get
         Set(value As Decimal)
             AsCurrency = value
+        End Set
+    End Property
+
+    Public Property AsDouble As Double
+        Get
+            Dim v = Value
+            If v Is Nothing OrElse (TypeOf v Is String AndAlso CStr(v).Trim() = "") Then Return 0
+            Return CDbl(v)
+        End Get
+        Set(value As Double)
+            Me.Value = value
         End Set
     End Property
 

@@ -36,6 +36,8 @@ Public Enum enuContainerDataType
     dt_INTEGER = ctnInteger
     dt_BYTE = ctnInteger
     [Integer] = ctnInteger
+    ctInteger = ctnInteger
+    Int = ctnInteger
 
     dtCurrency = ctnCurrency
     cntCURRENCY = ctnCurrency

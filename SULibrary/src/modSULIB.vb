@@ -5,6 +5,9 @@ Partial Public Module modSULIB
 
     ''' <summary>The program's DAO database (the same connection as glbDataBaseODBC here).</summary>
     Public glbDatabase As VBLibrary.DAODatabase
+    ''' <summary>The date the licence ends. No licence is had here: it stays at its least value,
+    ''' already past.</summary>
+    Public glbDtExpiracao As Date
     ''' <summary>Code of the user signed in.</summary>
     Public glbCdUsuario As Integer
     ''' <summary>SQL text shared by the routines that build a statement in steps.</summary>

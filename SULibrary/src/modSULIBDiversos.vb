@@ -83,10 +83,27 @@ Partial Public Module modSUCRYPTO
         Return sb.ToString()
     End Function
 
-    ''' <summary>The keyed MD5 signature (HMAC-MD5 with parChave) of a text, in hexadecimal.</summary>
+    ''' <summary>Encrypts a text with a key (TripleDES whose key is the key's MD5), as Base64: the same
+    ''' text and key give the same result, and supDescriptografaMD5 reads it back.</summary>
     Public Function supCriptografaMD5(ByVal parTexto As String, ByVal parChave As String) As String
-        Using hmac As New HMACMD5(Encoding.UTF8.GetBytes(If(parChave, "")))
-            Return String.Concat(hmac.ComputeHash(Encoding.UTF8.GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
+        Using cifra = TripleDESDaChave(parChave), transformacao = cifra.CreateEncryptor()
+            Dim bytes = Encoding.UTF8.GetBytes(If(parTexto, ""))
+            Return Convert.ToBase64String(transformacao.TransformFinalBlock(bytes, 0, bytes.Length))
+        End Using
+    End Function
+
+    ''' <summary>The text that supCriptografaMD5 encrypted with the same key ("" for an empty text).</summary>
+    Public Function supDescriptografaMD5(ByVal parTexto As String, ByVal parChave As String) As String
+        If String.IsNullOrEmpty(parTexto) Then Return ""
+        Using cifra = TripleDESDaChave(parChave), transformacao = cifra.CreateDecryptor()
+            Dim bytes = Convert.FromBase64String(parTexto)
+            Return Encoding.UTF8.GetString(transformacao.TransformFinalBlock(bytes, 0, bytes.Length))
+        End Using
+    End Function
+
+    Private Function TripleDESDaChave(ByVal parChave As String) As TripleDESCryptoServiceProvider
+        Using md5 = System.Security.Cryptography.MD5.Create()
+            Return New TripleDESCryptoServiceProvider With {.Key = md5.ComputeHash(Encoding.UTF8.GetBytes(If(parChave, ""))), .Mode = CipherMode.ECB, .Padding = PaddingMode.PKCS7}
         End Using
     End Function
 End Module

@@ -35,6 +35,8 @@ Namespace Testes.SULib
             c.Insert()
             c.FieldByName("NOME_BOTAO").AsString = "Salvar"
             Assert.Equal("Salvar", c.FieldByName("NOME_BOTAO").AsString)
+            c.FieldByName("ID").Value = 12345678000195D ' a CNPJ: integer fields are 64-bit
+            Assert.Equal("12345678000195", c.FieldByName("ID").AsString)
             Assert.Equal(New enuContainerDataType() {enuContainerDataType.ctnInteger, enuContainerDataType.ctnCurrency, enuContainerDataType.ctnDate, enuContainerDataType.ctnBoolean},
                          {"ID", "vlTermo", "DT_DE", "inDescontou"}.Select(Function(n) c.FieldByName(n).DataType).ToArray())
         End Sub

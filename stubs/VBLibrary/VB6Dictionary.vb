@@ -4,6 +4,7 @@ Imports System.Collections.Specialized
 ''' <summary>VB6's Scripting.Dictionary: items by key (keys compared as they are, text case
 ''' counting), kept in the order added. Reading or setting a missing key adds it; For Each gives
 ''' the keys.</summary>
+<VB6Object("Scripting.Dictionary")>
 Public Class VB6Dictionary
     Implements IEnumerable
 

@@ -61,6 +61,24 @@ Partial Public NotInheritable Class VB6Methods
         Return sb.ToString()
     End Function
 
+    Private Shared _app As VB6App
+
+    ''' <summary>VB6's App object of the program.</summary>
+    Public Shared ReadOnly Property App6 As VB6App
+        Get
+            If _app Is Nothing Then _app = New VB6App()
+            Return _app
+        End Get
+    End Property
+
+    ''' <summary>VB6 CreateObject: an object of the class that carries the ProgID (VB6Object
+    ''' attribute) among the loaded assemblies; else COM's CreateObject (an error where there is no COM).</summary>
+    Public Shared Function CreateObject6(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
+        Dim tipo = VB6ObjectAttribute.FindType([Class])
+        If tipo IsNot Nothing Then Return Activator.CreateInstance(tipo)
+        Return VB.Interaction.CreateObject([Class], ServerName)
+    End Function
+
     Public Shared Function TypeName6(ByVal VarName As Object) As String
         Return VB.Information.TypeName(VarName)
     End Function
