@@ -124,43 +124,9 @@ Partial Public Module modSUSQL
         Return ComoObjetos(Of T)(supLeTabela(parSQL, parBanco, parValores))
     End Function
 
+    ''' <summary>The table's rows as objects of T, as a recordset reads them (DAORecordset.AsEnumerable).</summary>
     Private Function ComoObjetos(Of T As New)(ByVal tabela As DataTable) As IEnumerable(Of T)
-        Dim lista As New List(Of T)
-        Const membros As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
-        For Each linha As DataRow In tabela.Rows
-            Dim item As New T()
-            For Each coluna As DataColumn In tabela.Columns
-                Dim valor = If(IsDBNull(linha(coluna)), Nothing, linha(coluna))
-                Dim prop = If(GetType(T).GetProperty(coluna.ColumnName, membros), PropriedadeDoDataMember(GetType(T), coluna.ColumnName))
-                If prop IsNot Nothing AndAlso prop.CanWrite Then
-                    prop.SetValue(item, ConverteValor(valor, prop.PropertyType))
-                    Continue For
-                End If
-                Dim campo = GetType(T).GetField(coluna.ColumnName, membros)
-                If campo IsNot Nothing Then campo.SetValue(item, ConverteValor(valor, campo.FieldType))
-            Next
-            lista.Add(item)
-        Next
-        Return lista
-    End Function
-
-    ''' <summary>The property that a [DataMember(Name:=...)] ties to the column, when none bears its
-    ''' name (the entity's contract names its columns).</summary>
-    Friend Function PropriedadeDoDataMember(ByVal tipo As Type, ByVal coluna As String) As PropertyInfo
-        For Each p In tipo.GetProperties(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
-            For Each a In p.GetCustomAttributesData()
-                If a.AttributeType.Name <> "DataMemberAttribute" Then Continue For
-                If a.NamedArguments.Any(Function(n) n.MemberName = "Name" AndAlso String.Equals(CStr(n.TypedValue.Value), coluna, StringComparison.OrdinalIgnoreCase)) Then Return p
-            Next
-        Next
-        Return Nothing
-    End Function
-
-    Private Function ConverteValor(ByVal valor As Object, ByVal tipo As Type) As Object
-        Dim alvo = If(Nullable.GetUnderlyingType(tipo), tipo)
-        If valor Is Nothing Then Return If(tipo.IsValueType AndAlso Nullable.GetUnderlyingType(tipo) Is Nothing, Activator.CreateInstance(tipo), Nothing)
-        If alvo.IsEnum Then Return [Enum].ToObject(alvo, valor)
-        Return Convert.ChangeType(valor, alvo, CultureInfo.InvariantCulture)
+        Return New DAORecordset(tabela).AsEnumerable(Of T)().ToList()
     End Function
 
     ''' <summary>The value of an entry of an INI file section ("" when it is not there).</summary>

@@ -122,15 +122,22 @@ Partial Public Class DAORecordset
                 If IsDBNull(v) Then Continue For
                 Dim p = If(GetType(T).GetProperty(coluna.ColumnName, membros), PropriedadeDoDataMember(GetType(T), coluna.ColumnName))
                 If p IsNot Nothing AndAlso p.CanWrite Then
-                    p.SetValue(item, Convert.ChangeType(v, If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType), Globalization.CultureInfo.InvariantCulture))
+                    p.SetValue(item, ConverteValor(v, p.PropertyType))
                     Continue For
                 End If
                 Dim f = GetType(T).GetField(coluna.ColumnName, membros)
-                If f IsNot Nothing Then f.SetValue(item, Convert.ChangeType(v, If(Nullable.GetUnderlyingType(f.FieldType), f.FieldType), Globalization.CultureInfo.InvariantCulture))
+                If f IsNot Nothing Then f.SetValue(item, ConverteValor(v, f.FieldType))
             Next
             Yield item
             i += 1
         End While
+    End Function
+
+    ''' <summary>A column's value as the member's type (an enum from its number, Nullable as its type).</summary>
+    Private Shared Function ConverteValor(ByVal valor As Object, ByVal tipo As Type) As Object
+        Dim alvo = If(Nullable.GetUnderlyingType(tipo), tipo)
+        If alvo.IsEnum Then Return [Enum].ToObject(alvo, Convert.ChangeType(valor, [Enum].GetUnderlyingType(alvo), Globalization.CultureInfo.InvariantCulture))
+        Return Convert.ChangeType(valor, alvo, Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>The property that a [DataMember(Name:=...)] ties to the column, when none bears its
