@@ -136,6 +136,6 @@ Public Class SUTextBox
 End Class
 
 ''' <summary>The framework's panel (a plain container).</summary>
-Public Class SUPanel
+Partial Public Class SUPanel
     Inherits Panel
 End Class

@@ -13,6 +13,23 @@ Public Class SUComboBox
     Inherits VB6ComboBox
     Implements ISUComboBox
 
+    Private _itemDataValues As String = ""
+
+    ''' <summary>The entries the designer gives: text and ItemData in turn (see SUListas.LeItemDataValues).</summary>
+    Public Property ItemDataValues As String
+        Get
+            Return _itemDataValues
+        End Get
+        Set(value As String)
+            _itemDataValues = If(value, "")
+            Clear()
+            For Each e In SUListas.LeItemDataValues(_itemDataValues)
+                AddItem(e.Key)
+                ItemData(NewIndex) = e.Value
+            Next
+        End Set
+    End Property
+
     Private Property ISU_ListIndex As Integer Implements ISUComboBox.ListIndex
         Get
             Return ListIndex

@@ -407,7 +407,69 @@ Partial Public Class SUFrameNoBorder
 End Class
 
 Partial Public Class SUImage
-    Implements ISUControl
+    Implements ISUControl, ISUImage
+
+    Private Property ISUI_Picture As Drawing.Image Implements ISUImage.Picture
+        Get
+            Return Picture
+        End Get
+        Set(value As Drawing.Image)
+            Picture = value
+        End Set
+    End Property
+
+    Private Property ISUI_Width As Single Implements ISUImage.Width
+        Get
+            Return Width
+        End Get
+        Set(value As Single)
+            Width = value
+        End Set
+    End Property
+
+    Private Property ISUI_Height As Single Implements ISUImage.Height
+        Get
+            Return Height
+        End Get
+        Set(value As Single)
+            Height = value
+        End Set
+    End Property
+
+    Private Property ISUC_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUC_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUC_Visible As Boolean Implements ISUControl.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
+End Class
+
+Partial Public Class SUPanel
+    Implements ISUPanel
 
     Private Property ISUC_Name As String Implements ISUControl.Name
         Get

@@ -94,3 +94,21 @@ Partial Public Interface ISUGrid
     Property DataMode As Integer
     Property Recordset As Object
 End Interface
+
+Public Interface ISUImage
+    Property Picture As Image
+    Property Width As Single
+    Property Height As Single
+End Interface
+
+''' <summary>The view of a panel that a controller holds.</summary>
+Public Interface ISUPanel
+    Inherits ISUControl
+End Interface
+
+''' <summary>Marks a controller's member that stands for a control of its form (the form hands
+''' the control over when it creates the controller).</summary>
+<AttributeUsage(AttributeTargets.Field Or AttributeTargets.Property, AllowMultiple:=False)>
+Public NotInheritable Class SUControlAttribute
+    Inherits Attribute
+End Class

@@ -159,6 +159,51 @@ Public Class SUTab
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>The tabbed panel under the name the CP forms give it (SSTab): the same control.</summary>
+Public Class SUSSTab
+    Inherits SUTab
 End Class
 
 ''' <summary>
