@@ -228,3 +228,23 @@ Public Class SUListImages
         _lista.Images.Clear()
     End Sub
 End Class
+
+''' <summary>The receiving side of a VB6 drag: the dragged control travels in the drag data as a
+''' Control; a control that raises VB6 DragDrop accepts it.</summary>
+Friend Module SUArrasto
+    ''' <summary>The control being dragged (Nothing when the drag carries none).</summary>
+    Friend Function Origem(ByVal e As DragEventArgs) As Control
+        Return TryCast(e.Data.GetData(GetType(Control)), Control)
+    End Function
+
+    ''' <summary>Lets a dragged control be dropped here (as VB6 lets it on any control).</summary>
+    Friend Sub Aceita(ByVal e As DragEventArgs)
+        e.Effect = If(Origem(e) IsNot Nothing, DragDropEffects.Move, DragDropEffects.None)
+    End Sub
+
+    ''' <summary>Where the drop happened, in twips from the corner of the control.</summary>
+    Friend Function PontoTwips(ByVal c As Control, ByVal e As DragEventArgs) As PointF
+        Dim p = c.PointToClient(New Point(e.X, e.Y))
+        Return New PointF(VB6Support.PixelsToTwipsX(p.X), VB6Support.PixelsToTwipsY(p.Y))
+    End Function
+End Module

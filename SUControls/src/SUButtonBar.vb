@@ -27,6 +27,55 @@ Public Class SUButtonBar
     Public Event Consulta()
     Public Event OutrosEventos(ByVal parEvento As String) Implements ISUButtonBar.OutrosEventos
 
+    ''' <summary>Grava, Exclui, Limpa and Imprime under the names some forms handle them by.</summary>
+    Public Custom Event GravaClick As ISUButtonBar.GravaEventHandler
+        AddHandler(value As ISUButtonBar.GravaEventHandler)
+            AddHandler Grava, value
+        End AddHandler
+        RemoveHandler(value As ISUButtonBar.GravaEventHandler)
+            RemoveHandler Grava, value
+        End RemoveHandler
+        RaiseEvent()
+            RaiseEvent Grava()
+        End RaiseEvent
+    End Event
+
+    Public Custom Event ExcluiClick As ISUButtonBar.ExcluiEventHandler
+        AddHandler(value As ISUButtonBar.ExcluiEventHandler)
+            AddHandler Exclui, value
+        End AddHandler
+        RemoveHandler(value As ISUButtonBar.ExcluiEventHandler)
+            RemoveHandler Exclui, value
+        End RemoveHandler
+        RaiseEvent()
+            RaiseEvent Exclui()
+        End RaiseEvent
+    End Event
+
+    Public Custom Event LimpaClick As ISUButtonBar.LimpaEventHandler
+        AddHandler(value As ISUButtonBar.LimpaEventHandler)
+            AddHandler Limpa, value
+        End AddHandler
+        RemoveHandler(value As ISUButtonBar.LimpaEventHandler)
+            RemoveHandler Limpa, value
+        End RemoveHandler
+        RaiseEvent()
+            RaiseEvent Limpa()
+        End RaiseEvent
+    End Event
+
+    Public Custom Event ImprimeClick As ISUButtonBar.ImprimeEventHandler
+        AddHandler(value As ISUButtonBar.ImprimeEventHandler)
+            AddHandler Imprime, value
+        End AddHandler
+        RemoveHandler(value As ISUButtonBar.ImprimeEventHandler)
+            RemoveHandler Imprime, value
+        End RemoveHandler
+        RaiseEvent()
+            RaiseEvent Imprime()
+        End RaiseEvent
+    End Event
+
     Public Sub New()
         MyBase.New()
         _buttons = New SUButtonBarButtons(Me)

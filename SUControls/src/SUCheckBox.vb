@@ -10,6 +10,8 @@ Partial Public Class SUCheckBox
     Implements ISUCheckBox, ISUControl
 
     Public Shadows Event Click() Implements ISUCheckBox.Click
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
 
     Public Property HelpContextID As Integer
 
@@ -35,6 +37,19 @@ Partial Public Class SUCheckBox
     Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
         MyBase.OnCheckStateChanged(e)
         RaiseEvent Click()
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        Dim codigo As Short = CShort(e.KeyCode), shift = SUCommandButton.Shift6()
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+        MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6(), x = VB6Support.PixelsToTwipsX(e.X), y = VB6Support.PixelsToTwipsY(e.Y)
+        RaiseEvent MouseUp(b, s, x, y)
     End Sub
 
     Private Property ISU_Enabled As Boolean Implements ISUCheckBox.Enabled, ISUControl.Enabled

@@ -173,6 +173,13 @@ Public Class SUFileListBox
     Private _path As String = Directory.GetCurrentDirectory()
     Private _pattern As String = "*.*"
 
+    Public Event DblClick()
+
+    Protected Overrides Sub OnDoubleClick(e As EventArgs)
+        MyBase.OnDoubleClick(e)
+        RaiseEvent DblClick()
+    End Sub
+
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Path As String
         Get

@@ -31,11 +31,11 @@ Partial Public Class SUGrid
     Private _ultimaCelulaDica As Point = New Point(-1, -1)
 
     Public Event Fetch(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String) Implements ISUGrid.Fetch
-    Public Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String)
+    Public Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String) Implements ISUGrid.FetchUnBound
     Public Event FetchAttributes(ByVal Status As SUGridCellStatusFlags, ByVal Split As Short, ByVal Row As Integer, ByVal Col As Short, ByRef FgColor As Integer, ByRef BgColor As Integer, ByRef FontStyle As SUGridFontStyle)
     Public Event FetchAttributesExt(ByVal Status As SUGridCellStatusFlags, ByVal Conteudo As String, ByVal Row As Integer, ByVal Col As Short, ByRef FgColor As Integer, ByRef BgColor As Integer, ByRef FontStyle As SUGridFontStyle)
     Public Event FetchPicture(ByVal Row As Integer, ByVal Col As Short, ByRef wPicture As Image)
-    Public Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String)
+    Public Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String) Implements ISUGrid.FetchToolTip
     Public Event CellAttributes(ByVal Row As Integer, ByVal Col As Short)
     Public Event CellChange() Implements ISUGrid.CellChange
     Public Event CellWillChange(ByRef Row As Integer, ByRef Col As Short, ByRef Proxima As Boolean, ByRef Cancel As Boolean)
@@ -44,7 +44,7 @@ Partial Public Class SUGrid
     Public Event ButtonClick() Implements ISUGrid.ButtonClick
     Public Event ButtonClickExt(ByVal Col As Short)
     Public Event ClickExt(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short)
-    Public Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean)
+    Public Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean) Implements ISUGrid.ClickOnPoint
     Public Event DblClick()
     Public Event DblClickExt(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short)
     Public Event RowChange() Implements ISUGrid.RowChange
@@ -59,6 +59,8 @@ Partial Public Class SUGrid
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event KeyPress(ByRef KeyAscii As Short)
     Public Shadows Event KeyUp(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
+    Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     Public Shadows Event DragDrop(ByRef Source As Control, ByRef X As Single, ByRef Y As Single)
     Public Shadows Event DragOver(ByRef Source As Control, ByRef X As Single, ByRef Y As Single, ByRef State As Short)
 
@@ -66,6 +68,7 @@ Partial Public Class SUGrid
         MyBase.New()
         SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint Or ControlStyles.Selectable, True)
         BackColor = SystemColors.Window
+        AllowDrop = True
         _barra = New VScrollBar With {.Dock = DockStyle.Right, .Minimum = 1, .Maximum = 1, .Visible = False}
         Controls.Add(_barra)
         _editor = New TextBox With {.Visible = False, .BorderStyle = BorderStyle.None}
@@ -785,6 +788,12 @@ Partial Public Class SUGrid
         RaiseEvent ClickExt(linha, CShort(col), botao)
     End Sub
 
+    Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6(), x = VB6Support.PixelsToTwipsX(e.X), y = VB6Support.PixelsToTwipsY(e.Y)
+        RaiseEvent MouseUp(b, s, x, y)
+    End Sub
+
     Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
         MyBase.OnMouseDoubleClick(e)
         Dim linha = LinhaNoPonto(e.Y), col = ColunaNoPonto(e.X)
@@ -806,6 +815,8 @@ Partial Public Class SUGrid
 
     Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
         MyBase.OnMouseMove(e)
+        Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6(), x = VB6Support.PixelsToTwipsX(e.X), y = VB6Support.PixelsToTwipsY(e.Y)
+        RaiseEvent MouseMove(b, s, x, y)
         If _picGrid IsNot Nothing Then picGrid.MoveMouse(e)
         Dim linha = LinhaNoPonto(e.Y), col = ColunaNoPonto(e.X)
         Dim celula As New Point(col, linha)
@@ -836,17 +847,16 @@ Partial Public Class SUGrid
 
     Protected Overrides Sub OnDragDrop(drgevent As DragEventArgs)
         MyBase.OnDragDrop(drgevent)
-        Dim origem = TryCast(drgevent.Data.GetData(GetType(Control)), Control)
-        Dim p = PointToClient(New Point(drgevent.X, drgevent.Y))
-        Dim x = VB6Support.PixelsToTwipsX(p.X), y = VB6Support.PixelsToTwipsY(p.Y)
+        Dim origem = SUArrasto.Origem(drgevent)
+        Dim p = SUArrasto.PontoTwips(Me, drgevent), x = p.X, y = p.Y
         RaiseEvent DragDrop(origem, x, y)
     End Sub
 
     Protected Overrides Sub OnDragOver(drgevent As DragEventArgs)
         MyBase.OnDragOver(drgevent)
-        Dim origem = TryCast(drgevent.Data.GetData(GetType(Control)), Control)
-        Dim p = PointToClient(New Point(drgevent.X, drgevent.Y))
-        Dim x = VB6Support.PixelsToTwipsX(p.X), y = VB6Support.PixelsToTwipsY(p.Y)
+        SUArrasto.Aceita(drgevent)
+        Dim origem = SUArrasto.Origem(drgevent)
+        Dim p = SUArrasto.PontoTwips(Me, drgevent), x = p.X, y = p.Y
         Dim estado As Short = 2
         RaiseEvent DragOver(origem, x, y, estado)
     End Sub

@@ -59,6 +59,9 @@ Public Interface ISUGrid
     Event RowDelete(ByVal Row As Integer)
     Event ButtonClick()
     Event RowChange()
+    Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String)
+    Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean)
+    Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String)
 End Interface
 
 Partial Public Class SUGridColumn

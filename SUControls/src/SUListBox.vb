@@ -109,6 +109,13 @@ Public Class SUListBox
     Public Shadows Event MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     Public Shadows Event MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
+    ''' <summary>VB6 DragDrop: a dragged control was dropped here (x, y in twips).</summary>
+    Public Shadows Event DragDrop(ByRef Source As Control, ByRef x As Single, ByRef y As Single)
+
+    Public Sub New()
+        MyBase.New()
+        AllowDrop = True
+    End Sub
 
     Public Property HelpContextID As Integer
     Public Property Appearance As VB6AppearanceConstants = VB6AppearanceConstants.vb3D
@@ -243,6 +250,18 @@ Public Class SUListBox
         MyBase.OnMouseUp(e)
         Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6(), x = VB6Support.PixelsToTwipsX(e.X), y = VB6Support.PixelsToTwipsY(e.Y)
         RaiseEvent MouseUp(b, s, x, y)
+    End Sub
+
+    Protected Overrides Sub OnDragOver(drgevent As DragEventArgs)
+        MyBase.OnDragOver(drgevent)
+        SUArrasto.Aceita(drgevent)
+    End Sub
+
+    Protected Overrides Sub OnDragDrop(drgevent As DragEventArgs)
+        MyBase.OnDragDrop(drgevent)
+        Dim origem = SUArrasto.Origem(drgevent)
+        Dim p = SUArrasto.PontoTwips(Me, drgevent), x = p.X, y = p.Y
+        RaiseEvent DragDrop(origem, x, y)
     End Sub
 
     Private Property ISU_Text As String Implements ISUListBox.Text

@@ -65,6 +65,10 @@ Public Class SUMask
 
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event KeyPress(ByRef KeyAscii As Short)
+    Public Shadows Event KeyUp(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
+    ''' <summary>VB6 Validate: raised before the focus leaves the mask; Cancel keeps it here.</summary>
+    Public Shadows Event Validate(ByRef Cancel As Boolean)
     Public Shadows Event Change As EventHandler
 
     Public Sub New()
@@ -167,6 +171,26 @@ Public Class SUMask
         Dim shift As Short = SUCommandButton.Shift6()
         RaiseEvent KeyDown(codigo, shift)
         If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+    End Sub
+
+    Private Sub _caixa_KeyUp(sender As Object, e As KeyEventArgs) Handles _caixa.KeyUp
+        Dim codigo As Short = CShort(e.KeyCode), shift = SUCommandButton.Shift6()
+        RaiseEvent KeyUp(codigo, shift)
+        If codigo = 0 Then e.Handled = True
+    End Sub
+
+    ''' <summary>MouseUp over the box, x and y in twips from the mask's corner.</summary>
+    Private Sub _caixa_MouseUp(sender As Object, e As MouseEventArgs) Handles _caixa.MouseUp
+        Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6()
+        Dim x = VB6Support.PixelsToTwipsX(e.X + _caixa.Left), y = VB6Support.PixelsToTwipsY(e.Y + _caixa.Top)
+        RaiseEvent MouseUp(b, s, x, y)
+    End Sub
+
+    Protected Overrides Sub OnValidating(e As CancelEventArgs)
+        Dim cancela = e.Cancel
+        RaiseEvent Validate(cancela)
+        e.Cancel = cancela
+        MyBase.OnValidating(e)
     End Sub
 
     Private Sub _caixa_TextChanged(sender As Object, e As EventArgs) Handles _caixa.TextChanged

@@ -109,6 +109,7 @@ Public Class SUPictureBox
         MyBase.New()
         SetStyle(ControlStyles.Selectable, True)
         TabStop = True
+        AllowDrop = True
     End Sub
 
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)

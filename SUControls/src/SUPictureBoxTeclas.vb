@@ -8,6 +8,9 @@ Partial Public Class SUPictureBox
 
     Public Event DblClick()
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event KeyUp(ByRef KeyCode As Short, ByRef Shift As Short)
+    ''' <summary>VB6 DragDrop: a dragged control was dropped here (x, y in twips).</summary>
+    Public Shadows Event DragDrop(ByRef Source As Control, ByRef x As Single, ByRef y As Single)
 
     Protected Overrides Sub OnDoubleClick(e As EventArgs)
         MyBase.OnDoubleClick(e)
@@ -19,6 +22,25 @@ Partial Public Class SUPictureBox
         RaiseEvent KeyDown(codigo, shift)
         If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
         MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
+        Dim codigo As Short = CShort(e.KeyCode), shift As Short = SUCommandButton.Shift6()
+        RaiseEvent KeyUp(codigo, shift)
+        If codigo = 0 Then e.Handled = True
+        MyBase.OnKeyUp(e)
+    End Sub
+
+    Protected Overrides Sub OnDragOver(drgevent As DragEventArgs)
+        MyBase.OnDragOver(drgevent)
+        SUArrasto.Aceita(drgevent)
+    End Sub
+
+    Protected Overrides Sub OnDragDrop(drgevent As DragEventArgs)
+        MyBase.OnDragDrop(drgevent)
+        Dim origem = SUArrasto.Origem(drgevent)
+        Dim p = SUArrasto.PontoTwips(Me, drgevent), x = p.X, y = p.Y
+        RaiseEvent DragDrop(origem, x, y)
     End Sub
 
     Protected Overrides Function IsInputKey(keyData As Keys) As Boolean

@@ -20,6 +20,9 @@ Public Class SUTab
     Private _mudando As Boolean
 
     Public Shadows Event Click(ByRef PreviousTab As Short) Implements ISUSSTab.Click
+    ''' <summary>Raised before another page is shown (by the user or by code): Cancel keeps the
+    ''' current one.</summary>
+    Public Event Changing(ByRef NextTab As Short, ByRef Cancel As Boolean)
 
     Public Property TabCaptionAlignment As StringAlignment = StringAlignment.Center
     Public Property TabMaxWidth As Single
@@ -118,6 +121,11 @@ Public Class SUTab
 
     Protected Overrides Sub OnSelecting(e As TabControlCancelEventArgs)
         If Not _mudando AndAlso e.TabPage IsNot Nothing AndAlso _desabilitadas.Contains(e.TabPage) Then e.Cancel = True
+        If Not _mudando AndAlso Not _iniciando AndAlso Not e.Cancel AndAlso e.TabPage IsNot Nothing AndAlso SelectedTab IsNot Nothing AndAlso e.TabPage IsNot SelectedTab Then
+            Dim proxima = CShort(_paginas.IndexOf(e.TabPage)), cancela = False
+            RaiseEvent Changing(proxima, cancela)
+            e.Cancel = cancela
+        End If
         MyBase.OnSelecting(e)
     End Sub
 
