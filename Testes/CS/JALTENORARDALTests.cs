@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.IO;
 using System.Reflection;
+using Dapper;
 using JALTENOR.AR;
 using JALTENOR.AR.DAL;
 using JALTENOR.AR.DAL.DTOs;
@@ -11,8 +12,9 @@ using Xunit;
 
 namespace Testes.ARDAL
 {
-    // The DAL's jobs that run without a database server: the two-month periods, the SQL built
-    // from the bulletin fields and the system parameters, and the connections read from the INI.
+    // The DAL's jobs: the two-month periods, the SQL built from the bulletin fields and the
+    // system parameters, the connections read from the INI, and the period-closure check on the
+    // SQL Server stand-in (stubs/SqlServer).
     public class JALTENORARDALTests
     {
         [Theory]
@@ -98,6 +100,27 @@ namespace Testes.ARDAL
                 "[ODBC32]\r\nSERVER=servidor-ar\r\nDatabase=" + banco + "\r\nUID=sa\r\nPWD=" + Cifrar("abc", "sa") + "\r\n" +
                 "[ITBIONLINE]\r\nSERVER=servidor-itbi\r\nDatabase=" + bancoITBI + "\r\nUID=itbi\r\nPWD=" + Cifrar("s3nha", "itbi") + "\r\n");
             return caminho;
+        }
+
+        // The check reads the month of the closing date against the period's number, as written.
+        [Fact]
+        public void ValidaBimestreEncerradoAR_AchaOEncerramentoNoBanco()
+        {
+            typeof(Database).GetField("instance", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, null);
+            var ini = Path.GetTempFileName();
+            File.WriteAllText(ini, "[ODBC32]\r\nSERVER=127.0.0.1\r\nDatabase=ARDAL\r\nUID=sa\r\nPWD=" + Cifrar("abc", "sa") + "\r\n");
+            Database.Instancia().Conectar(ini);
+            File.Delete(ini);
+            var conexao = Database.Instancia().Conexao;
+            var validacao = new ValidacaoAR();
+            conexao.Execute("DROP TABLE IF EXISTS EncerramentoPeriodo");
+            Assert.Equal(208, Assert.Throws<SqlException>(() => validacao.ValidaBimestreEncerradoAR(2024, 3)).Number);
+
+            conexao.Execute("CREATE TABLE EncerramentoPeriodo (cdTipoEncerramento INT, stMovimento BIT, dtContabil DATETIME);"
+                + " INSERT INTO EncerramentoPeriodo VALUES (11, 0, '2024-03-31'), (3, 1, '2024-05-31'), (5, 0, '2024-07-31')");
+            Assert.Equal("bimestreEncerrado", validacao.ValidaBimestreEncerradoAR(2024, 3));
+            Assert.Null(validacao.ValidaBimestreEncerradoAR(2024, 5));
+            Assert.Null(validacao.ValidaBimestreEncerradoAR(2024, 7));
         }
 
         [Fact]

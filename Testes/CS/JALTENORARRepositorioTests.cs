@@ -1,6 +1,5 @@
 using System;
 using System.Configuration;
-using System.IO;
 using System.Linq;
 using System.Reflection;
 using FluentNHibernate.Cfg;
@@ -13,39 +12,23 @@ using Xunit;
 
 namespace Testes.ARRepositorio
 {
-    // NHibernate driver for Mono's own SQLite provider (Mono.Data.Sqlite, in Mono's GAC), loaded
-    // by name as NHibernate loads its other drivers.
-    public class MonoSqliteDriver : NHibernate.Driver.ReflectionBasedDriver
-    {
-        public MonoSqliteDriver() : base("Mono.Data.Sqlite",
-            "Mono.Data.Sqlite, Version=4.0.0.0, Culture=neutral, PublicKeyToken=0738eb9f132ed756",
-            "Mono.Data.Sqlite.SqliteConnection", "Mono.Data.Sqlite.SqliteCommand") { }
-        public override bool UseNamedPrefixInSql => true;
-        public override bool UseNamedPrefixInParameter => true;
-        public override string NamedPrefix => "@";
-        public override bool SupportsMultipleOpenReaders => false;
-    }
-
     // The repositories open their sessions from SessionFactory, which is built for SQL Server.
-    // Here its factory is one built from the part's own fluent maps on a new SQLite file, with
-    // the schema created from those maps, so every repository runs as the program calls it.
+    // Here its factory is one built from the part's own fluent maps on the SQL Server stand-in
+    // (stubs/SqlServer), with the schema made anew from those maps, so every repository runs as
+    // the program calls it.
     // The classes that touch SessionFactory or the configuration run one at a time.
     [Collection("JALTENOR.AR.SessionFactory")]
     public class RepositoriosARTests : IDisposable
     {
         static readonly DateTime Data = new DateTime(2024, 3, 10);
-        readonly string arquivo = Path.Combine(Path.GetTempPath(), "ar-repositorio-" + Guid.NewGuid().ToString("N") + ".db");
         readonly NHibernate.ISessionFactory fabrica;
 
         public RepositoriosARTests()
         {
             var cfg = Fluently.Configure()
-                .Database(SQLiteConfiguration.Standard.Driver<MonoSqliteDriver>().ConnectionString("Data Source=" + arquivo))
+                .Database(MsSqlConfiguration.MsSql2012.ConnectionString("Server=127.0.0.1;Database=ARREPOSITORIO;User Id=sa;Password=abc"))
                 .Mappings(m => m.FluentMappings.AddFromAssemblyOf<ParametroSistemaMap>())
                 .BuildConfiguration();
-            // SQLite has no varchar(max).
-            foreach (var coluna in cfg.ClassMappings.SelectMany(c => c.Table.ColumnIterator).Where(c => c.SqlType != null && c.SqlType.EndsWith("(max)")))
-                coluna.SqlType = "text";
             new SchemaExport(cfg).Create(false, true);
             fabrica = cfg.BuildSessionFactory();
             typeof(SessionFactory).GetField("sessao", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, fabrica);
@@ -54,7 +37,6 @@ namespace Testes.ARRepositorio
         public void Dispose()
         {
             fabrica.Dispose();
-            File.Delete(arquivo);
         }
 
         [Fact]

@@ -308,25 +308,34 @@ class Sessao(socketserver.BaseRequestHandler):
                 tipo, dados = self.receber()
                 if tipo is None:
                     return
-                if tipo == 0x12:
-                    self.enviar(self.prelogin())
-                elif tipo == 0x10:
-                    self.enviar(self.login(dados))
-                elif tipo == 0x01:
-                    ler = Leitor(dados)
-                    ler.cabecalhos()
-                    self.enviar(self.lote(ler.d[ler.p:].decode('utf-16-le')))
-                elif tipo == 0x03:
-                    self.enviar(self.rpc(dados))
-                elif tipo == 0x0E:
-                    self.enviar(self.gerente_transacao(dados))
-                elif tipo == 0x06:
-                    self.enviar(token_done(DONE, DONE_ATTN, comando=0))
+                try:
+                    resposta = self.pedido(tipo, dados)
+                except (ConnectionError, OSError):
+                    raise
+                except Exception as e:  # a fault of the stand-in reaches the client as an error
+                    resposta = token_erro(50000, '%s: %s' % (type(e).__name__, e)) + token_done(DONE, DONE_ERROR, comando=0)
+                self.enviar(resposta)
         except (ConnectionError, OSError):
             pass
         finally:
             if self.pg is not None:
                 self.pg.close()
+
+    def pedido(self, tipo, dados):
+        """The answer to one client message."""
+        if tipo == 0x12:
+            return self.prelogin()
+        if tipo == 0x10:
+            return self.login(dados)
+        if tipo == 0x01:
+            ler = Leitor(dados)
+            ler.cabecalhos()
+            return self.lote(ler.d[ler.p:].decode('utf-16-le'))
+        if tipo == 0x03:
+            return self.rpc(dados)
+        if tipo == 0x0E:
+            return self.gerente_transacao(dados)
+        return token_done(DONE, DONE_ATTN, comando=0)  # attention
 
     def prelogin(self):
         opcoes = [(0, bytes(VERSAO_SERVIDOR[:2]) + struct.pack('>HH', VERSAO_SERVIDOR[2], 0)),
@@ -371,12 +380,14 @@ class Sessao(socketserver.BaseRequestHandler):
         try:
             comandos = traducao.traduzir(sql, parametros or {})
         except traducao.ErroSQL as e:
+            print('DEBUG', repr(sql), file=sys.stderr, flush=True)
             return token_erro(e.numero, str(e)) + token_done(fim, DONE_ERROR, comando=0)
         for i, comando in enumerate(comandos):
             mais = DONE_MORE if i < len(comandos) - 1 else 0
             try:
                 tokens, contagem, verbo = self.executar(comando)
             except psycopg.Error as e:
+                print('DEBUG', repr(sql), repr(comando.sql), e, file=sys.stderr, flush=True)
                 numero, mensagem = traducao.erro_sqlserver(e, sql)
                 saida.append(token_erro(numero, mensagem))
                 saida.append(token_done(fim, DONE_ERROR | self.inxact(), comando=0))

@@ -19,3 +19,10 @@ DO $$BEGIN
     CREATE OPERATOR tsql.<> (LEFTARG = boolean, RIGHTARG = integer, FUNCTION = tsql.bit_diferente);
   END IF;
 END$$;
+-- The catalog views that SqlClient's GetSchema("DataTypes") reads (CLR and table types: none here).
+CREATE SCHEMA IF NOT EXISTS sys;
+CREATE TABLE IF NOT EXISTS sys.assemblies (name text, assembly_id int);
+CREATE TABLE IF NOT EXISTS sys.assembly_types (assembly_id int, assembly_class text, is_nullable boolean,
+  is_fixed_length boolean, max_length smallint);
+CREATE TABLE IF NOT EXISTS sys.types (name text, is_nullable boolean, max_length smallint, is_table_type boolean);
+CREATE OR REPLACE FUNCTION tsql.assemblyproperty(text, text) RETURNS text LANGUAGE sql AS 'SELECT NULL::text';
