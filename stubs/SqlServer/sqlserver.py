@@ -266,6 +266,7 @@ class Sessao(socketserver.BaseRequestHandler):
         self.banco = 'master'
         self.pg = None
         self.em_transacao = False
+        self.nivel = 0  # @@TRANCOUNT
         self.descritor = 0
         self.preparados = {}
 
@@ -380,15 +381,15 @@ class Sessao(socketserver.BaseRequestHandler):
         try:
             comandos = traducao.traduzir(sql, parametros or {})
         except traducao.ErroSQL as e:
-            print('DEBUG', repr(sql), file=sys.stderr, flush=True)
+            print('error %d: %s\n  %s' % (e.numero, e, sql), file=sys.stderr, flush=True)
             return token_erro(e.numero, str(e)) + token_done(fim, DONE_ERROR, comando=0)
         for i, comando in enumerate(comandos):
             mais = DONE_MORE if i < len(comandos) - 1 else 0
             try:
                 tokens, contagem, verbo = self.executar(comando)
             except psycopg.Error as e:
-                print('DEBUG', repr(sql), repr(comando.sql), e, file=sys.stderr, flush=True)
                 numero, mensagem = traducao.erro_sqlserver(e, sql)
+                print('error %d: %s\n  %s\n  %s' % (numero, mensagem, sql, comando.sql), file=sys.stderr, flush=True)
                 saida.append(token_erro(numero, mensagem))
                 saida.append(token_done(fim, DONE_ERROR | self.inxact(), comando=0))
                 break
@@ -455,6 +456,7 @@ class Sessao(socketserver.BaseRequestHandler):
         return nome
 
     def iniciar(self):
+        self.nivel += 1
         if self.em_transacao:
             return b''
         self.pg.execute('BEGIN')
@@ -464,11 +466,11 @@ class Sessao(socketserver.BaseRequestHandler):
 
     def terminar(self, como):
         if not self.em_transacao:
-            if como == 'rollback':
-                raise psycopg.errors.InvalidTransactionTermination(
-                    'The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.')
             raise psycopg.errors.InvalidTransactionTermination(
-                'The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.')
+                'The %s TRANSACTION request has no corresponding BEGIN TRANSACTION.' % como.upper())
+        self.nivel = self.nivel - 1 if como == 'commit' else 0
+        if self.nivel > 0:  # an inner COMMIT only counts down
+            return b''
         self.pg.execute('COMMIT' if como == 'commit' else 'ROLLBACK')
         self.em_transacao = False
         return token_envchange(9 if como == 'commit' else 10, b'\x00', b'\x08' + struct.pack('<Q', self.descritor))
@@ -525,7 +527,7 @@ class Sessao(socketserver.BaseRequestHandler):
         elif proc == 'sp_unprepare':
             self.preparados.pop(params[0][1], None)
         else:
-            saida = self.lote('EXEC %s' % proc, None, True)
+            saida = token_erro(2812, "Could not find stored procedure '%s'." % proc) + token_done(DONEINPROC, DONE_ERROR, comando=0)
         return saida + struct.pack('<Bi', RETURNSTATUS, retorno) + token_done(DONEPROC, 0, comando=0xE0)
 
     @staticmethod

@@ -1,0 +1,38 @@
+Imports SULibrary
+Imports Xunit
+
+Namespace Testes.SUSQL
+
+    ''' <summary>modSUSQL on the program's database opened from its INI through the DSN GP (the
+    ''' SQL Server stand-in, stubs/SqlServer).</summary>
+    <Collection("SULibrary.glbDataBaseODBC")>
+    Public Class ModSUSQLTestes
+
+        <Fact>
+        Public Sub ConsultaEAtualizacao_PeloDSN_DesfeitaOuConfirmada()
+            Dim ini = IO.Path.GetTempFileName()
+            IO.File.WriteAllText(ini, "[ODBC]" & vbCrLf & "DSN=GP" & vbCrLf & "Database=SULIBRARY" & vbCrLf & "UID=sa")
+            Assert.True(supAbreBancoDadosODBC(ini, "ODBC", glbDataBaseODBC))
+            IO.File.Delete(ini)
+            Try
+                Assert.True(supExecutaSQL("DROP TABLE IF EXISTS Parametro; CREATE TABLE Parametro (nmChave VARCHAR(30), vlParametro INT, dtAlteracao DATETIME)"))
+                Assert.True(supExecutaSQL("INSERT INTO Parametro VALUES ('Versao', 1, GETDATE())"))
+
+                supBeginTrans()
+                Assert.True(supExecutaSQL("UPDATE Parametro SET vlParametro = 5"))
+                supRollback()
+                Assert.Equal(1, CInt(supValorSQL("SELECT vlParametro FROM Parametro WHERE nmChave = 'Versao'")))
+
+                supBeginTrans()
+                supExecutaSQL("UPDATE [dbo].[Parametro] SET vlParametro = vlParametro + 1")
+                supCommitTrans()
+                Assert.Equal(2, CInt(supValorSQL("SELECT TOP 1 vlParametro FROM SULIBRARY.DBO.PARAMETRO")))
+            Finally
+                glbDataBaseODBC.Close()
+                glbDataBaseODBC = Nothing
+            End Try
+        End Sub
+
+    End Class
+
+End Namespace
