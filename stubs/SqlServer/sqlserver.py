@@ -15,7 +15,6 @@ import decimal
 import socketserver
 import struct
 import sys
-import threading
 import uuid
 
 import psycopg
@@ -27,7 +26,7 @@ COLACAO = bytes([0x09, 0x04, 0xD0, 0x00, 0x34])  # SQL_Latin1_General_CP1_CI_AS
 DIA_ZERO = datetime.datetime(1900, 1, 1)
 
 # Tokens
-COLMETADATA, ROW, ERROR, INFO, LOGINACK, ENVCHANGE = 0x81, 0xD1, 0xAA, 0xAB, 0xAD, 0xE3
+COLMETADATA, ROW, ERROR, LOGINACK, ENVCHANGE, RETURNVALUE = 0x81, 0xD1, 0xAA, 0xAD, 0xE3, 0xAC
 RETURNSTATUS, DONE, DONEPROC, DONEINPROC = 0x79, 0xFD, 0xFE, 0xFF
 DONE_MORE, DONE_ERROR, DONE_INXACT, DONE_COUNT, DONE_ATTN = 0x01, 0x02, 0x04, 0x10, 0x20
 
@@ -36,7 +35,7 @@ COMANDOS = {'SELECT': 0xC1, 'INSERT': 0xC3, 'DELETE': 0xC4, 'UPDATE': 0xC5}
 
 # Column types sent, by PostgreSQL type oid
 INT_OIDS = {20: 8, 21: 2, 23: 4, 26: 4}
-TEXTO_OIDS = {25, 1043, 1042, 18, 19}
+NVARCHAR_MAX = 4000  # longer text goes as NVARCHAR(MAX)
 
 
 def ucs2(texto):
@@ -60,10 +59,10 @@ def token_envchange(tipo, novo, antigo):
     return struct.pack('<BH', ENVCHANGE, len(corpo)) + corpo
 
 
-def token_erro(numero, mensagem, classe=16, estado=1, token=ERROR):
+def token_erro(numero, mensagem, classe=16, estado=1):
     corpo = (struct.pack('<iBB', numero, estado, classe) + us_varchar(mensagem)
              + b_varchar('SQLSTANDIN') + b_varchar('') + struct.pack('<i', 1))
-    return struct.pack('<BH', token, len(corpo)) + corpo
+    return struct.pack('<BH', ERROR, len(corpo)) + corpo
 
 
 class Leitor:
@@ -113,7 +112,7 @@ class Leitor:
         """TYPE_INFO: (type, length, precision, scale)."""
         t = self.u8()
         tam = prec = esc = 0
-        if t in (0x26, 0x68, 0x6D, 0x6E, 0x6F, 0x24, 0x7A):  # INTN BITN FLTN MONEYN DATETIMN GUID
+        if t in (0x26, 0x68, 0x6D, 0x6E, 0x6F, 0x24):  # INTN BITN FLTN MONEYN DATETIMN GUID
             tam = self.u8()
         elif t in (0x6A, 0x6C, 0x37, 0x3F):  # DECIMALN NUMERICN
             tam, prec, esc = self.u8(), self.u8(), self.u8()
@@ -201,7 +200,7 @@ def texto_ou_bytes(t, dados):
 class Coluna:
     """How one result column goes out: its TYPE_INFO and the encoding of its values."""
 
-    def __init__(self, nome, oid, valores, tamanho_texto):
+    def __init__(self, nome, oid, valores):
         self.nome = nome
         if oid == 16:
             self.tipo, self.enc = bytes([0x68, 1]), lambda v: bytes([1, 1 if v else 0])
@@ -224,11 +223,11 @@ class Coluna:
             self.tipo = b'\xA5\xFF\xFF'
             self.enc = plp
         else:
-            longo = any(v is not None and len(str(v)) > tamanho_texto for v in valores)
+            longo = any(v is not None and len(str(v)) > NVARCHAR_MAX for v in valores)
             if longo:
                 self.tipo, self.enc = b'\xE7\xFF\xFF' + COLACAO, lambda v: plp(ucs2(str(v)))
             else:
-                self.tipo = b'\xE7' + struct.pack('<H', tamanho_texto * 2) + COLACAO
+                self.tipo = b'\xE7' + struct.pack('<H', NVARCHAR_MAX * 2) + COLACAO
                 self.enc = lambda v: struct.pack('<H', len(ucs2(str(v)))) + ucs2(str(v))
         self.plp = self.tipo[1:3] == b'\xFF\xFF'
 
@@ -253,7 +252,7 @@ def data_hora(v):
 
 
 def plp(dados):
-    return struct.pack('<QI', len(dados), len(dados)) + dados + b'\x00\x00\x00\x00' if dados else b'\x00' * 8
+    return (struct.pack('<QI', len(dados), len(dados)) + dados if dados else b'\x00' * 8) + b'\x00' * 4
 
 
 class Sessao(socketserver.BaseRequestHandler):
@@ -279,6 +278,8 @@ class Sessao(socketserver.BaseRequestHandler):
                 return None, None
             tipo, status, tam = struct.unpack('>BBH', cab[:4])
             partes.append(self.ler(tam - 8))
+            if partes[-1] is None:
+                return None, None
             if status & 0x01:
                 return tipo, b''.join(partes)
 
@@ -376,22 +377,23 @@ class Sessao(socketserver.BaseRequestHandler):
 
     # --- requests
     def lote(self, sql, parametros=None, rpc=False):
-        """Runs a batch; the tokens of its results. In an RPC the statements end in DONEINPROC."""
-        saida, fim = [], DONEINPROC if rpc else DONE
+        """Runs a batch; the tokens of its results. In an RPC each statement ends in DONEINPROC,
+        with more (the DONEPROC) to follow."""
+        saida, fim, seguir = [], DONEINPROC if rpc else DONE, DONE_MORE if rpc else 0
         try:
             comandos = traducao.traduzir(sql, parametros or {})
         except traducao.ErroSQL as e:
             print('error %d: %s\n  %s' % (e.numero, e, sql), file=sys.stderr, flush=True)
-            return token_erro(e.numero, str(e)) + token_done(fim, DONE_ERROR, comando=0)
+            return token_erro(e.numero, str(e)) + token_done(fim, seguir | DONE_ERROR, comando=0)
         for i, comando in enumerate(comandos):
-            mais = DONE_MORE if i < len(comandos) - 1 else 0
+            mais = DONE_MORE if i < len(comandos) - 1 else seguir
             try:
                 tokens, contagem, verbo = self.executar(comando)
             except psycopg.Error as e:
                 numero, mensagem = traducao.erro_sqlserver(e, sql)
                 print('error %d: %s\n  %s\n  %s' % (numero, mensagem, sql, comando.sql), file=sys.stderr, flush=True)
                 saida.append(token_erro(numero, mensagem))
-                saida.append(token_done(fim, DONE_ERROR | self.inxact(), comando=0))
+                saida.append(token_done(fim, seguir | DONE_ERROR | self.inxact(), comando=0))
                 break
             saida.append(tokens)
             if contagem is not None:
@@ -399,7 +401,7 @@ class Sessao(socketserver.BaseRequestHandler):
             else:
                 saida.append(token_done(fim, mais | self.inxact(), comando=0))
         if not saida:
-            saida.append(token_done(fim, 0, comando=0))
+            saida.append(token_done(fim, seguir, comando=0))
         return b''.join(saida)
 
     def inxact(self):
@@ -439,7 +441,7 @@ class Sessao(socketserver.BaseRequestHandler):
             nome = nomes[i] if nomes else self.nome_original(cur.pgresult.ftable(i), cur.pgresult.ftablecol(i), d.name)
             if nome == '?column?':
                 nome = ''
-            colunas.append(Coluna(nome, d.type_code, [l[i] for l in linhas], 4000))
+            colunas.append(Coluna(nome, d.type_code, [l[i] for l in linhas]))
         saida = [struct.pack('<BH', COLMETADATA, len(colunas))] + [c.metadados() for c in colunas]
         for linha in linhas:
             saida.append(bytes([ROW]))
@@ -512,7 +514,7 @@ class Sessao(socketserver.BaseRequestHandler):
             params.append((nome, ler.valor(ler.tipo())))
         nomes = {10: 'sp_executesql', 11: 'sp_prepare', 12: 'sp_execute', 13: 'sp_prepexec', 15: 'sp_unprepare'}
         proc = nomes.get(proc, proc)
-        saida, retorno = b'', 0
+        saida = b''
         if proc == 'sp_executesql':
             saida = self.lote(params[0][1], self.valores(params[1] if len(params) > 1 else None, params[2:]), True)
         elif proc in ('sp_prepare', 'sp_prepexec'):
@@ -527,8 +529,8 @@ class Sessao(socketserver.BaseRequestHandler):
         elif proc == 'sp_unprepare':
             self.preparados.pop(params[0][1], None)
         else:
-            saida = token_erro(2812, "Could not find stored procedure '%s'." % proc) + token_done(DONEINPROC, DONE_ERROR, comando=0)
-        return saida + struct.pack('<Bi', RETURNSTATUS, retorno) + token_done(DONEPROC, 0, comando=0xE0)
+            saida = token_erro(2812, "Could not find stored procedure '%s'." % proc) + token_done(DONEINPROC, DONE_MORE | DONE_ERROR, comando=0)
+        return saida + struct.pack('<Bi', RETURNSTATUS, 0) + token_done(DONEPROC, 0, comando=0xE0)
 
     @staticmethod
     def valores(declaracao, params):
@@ -538,8 +540,9 @@ class Sessao(socketserver.BaseRequestHandler):
 
     @staticmethod
     def retorno_param(nome, valor):
-        corpo = struct.pack('<H', 0) + b_varchar(nome) + b'\x01' + struct.pack('<IH', 0, 0) + b'\x26\x04\x04' + struct.pack('<i', valor)
-        return b'\xAC' + corpo
+        """The int OUTPUT parameter (a prepared statement's handle)."""
+        return (bytes([RETURNVALUE]) + struct.pack('<H', 0) + b_varchar(nome) + b'\x01' + struct.pack('<IH', 0, 0)
+                + b'\x26\x04\x04' + struct.pack('<i', valor))
 
 
 def main():
