@@ -83,23 +83,17 @@ Namespace Testes.XbrlImportador
             Return primeiraLinha & vbCrLf & cCabecalho & vbCrLf & String.Join(vbCrLf, linhas) & vbCrLf
         End Function
 
-        ''' <summary>Runs the caller's sequence (read, validate, convert, check balances) in pt-BR.</summary>
+        ''' <summary>Runs the caller's sequence (read, validate, convert, check balances) in the culture the run was started in (pt-BR, as .ci/run sets LANG).</summary>
         Private Function Importar(arquivo As String, movimentos As ListaMovimentosCCMSCDTO, mensagens As StringBuilder, Optional exercicio As Short = 2023) As Boolean
-            Dim culturaAnterior = Thread.CurrentThread.CurrentCulture
-            Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
-            Try
-                Dim servico As New ImportadorService()
-                servico.Inicializar(movimentos)
-                Return servico.LerArquivoMSC(arquivo, mensagens) AndAlso
-                    servico.ValidarDados(exercicio, "1234", New Dictionary(Of String, NATUREZA), New Dictionary(Of String, FONTEDESTINACAO), _planoConta,
-                                         New Dictionary(Of Integer, FUNCAO_DESPESA), New Dictionary(Of Integer, SUBFUNCAO_DESPESA), _conjuntos, _poderes,
-                                         New Dictionary(Of String, COMPLEMENTOFONTE), mensagens) AndAlso
-                    servico.ConverterParaMovimentosMSC(New Dictionary(Of String, NATUREZA), New Dictionary(Of String, FONTEDESTINACAO), _planoConta, _conjuntos, _poderes,
-                                                       New Dictionary(Of String, COMPLEMENTOFONTE)) AndAlso
-                    servico.ValidarSaldos(mensagens)
-            Finally
-                Thread.CurrentThread.CurrentCulture = culturaAnterior
-            End Try
+            Dim servico As New ImportadorService()
+            servico.Inicializar(movimentos)
+            Return servico.LerArquivoMSC(arquivo, mensagens) AndAlso
+                servico.ValidarDados(exercicio, "1234", New Dictionary(Of String, NATUREZA), New Dictionary(Of String, FONTEDESTINACAO), _planoConta,
+                                     New Dictionary(Of Integer, FUNCAO_DESPESA), New Dictionary(Of Integer, SUBFUNCAO_DESPESA), _conjuntos, _poderes,
+                                     New Dictionary(Of String, COMPLEMENTOFONTE), mensagens) AndAlso
+                servico.ConverterParaMovimentosMSC(New Dictionary(Of String, NATUREZA), New Dictionary(Of String, FONTEDESTINACAO), _planoConta, _conjuntos, _poderes,
+                                                   New Dictionary(Of String, COMPLEMENTOFONTE)) AndAlso
+                servico.ValidarSaldos(mensagens)
         End Function
 
         <Fact>
@@ -127,6 +121,20 @@ Namespace Testes.XbrlImportador
             Assert.Equal(300D, m.TotalDebitos)
             Assert.Equal(500D, m.TotalCreditos)
             Assert.Equal(800D, m.SaldoFinalDeb)
+        End Sub
+
+        <Fact>
+        Public Sub ImportaXbrl_AceitaXbrlIncludeEmLinhaIndentada()
+            Dim ics = New String()() {New String() {"PO", "10131"}, New String() {"FP", "1"}}
+            Dim texto = Xbrl("1234EX", "2023-01", New Object() {"111110100", ics, "200.00", "D", "beginning_balance"},
+                             New Object() {"111110100", ics, "200.00", "D", "ending_balance"}) _
+                .Replace("<gl-cor:xbrlInfo><gl-cor:xbrlInclude", "<gl-cor:xbrlInfo>" & vbLf & "          <gl-cor:xbrlInclude") _
+                .Replace("</gl-cor:xbrlInclude></gl-cor:xbrlInfo>", "</gl-cor:xbrlInclude>" & vbLf & "        </gl-cor:xbrlInfo>")
+            Dim movimentos As New ListaMovimentosCCMSCDTO
+            Dim mensagens As New StringBuilder
+
+            Assert.True(Importar(Arquivo("indentado.xbrl", texto), movimentos, mensagens), mensagens.ToString())
+            Assert.Equal("F"c, Assert.Single(movimentos.ListaMovimentos).AtributoFP)
         End Sub
 
         <Fact>

@@ -5,7 +5,7 @@ Namespace Global.JALVIVIK.Xbrl.XmlProxy
     ''' <summary>
     ''' Forward-only reader of an XBRL instance document. Inicializar opens the file and positions
     ''' Reader before the first node; the caller walks the nodes through Reader and calls
-    ''' Finalizar to release the file. Whitespace nodes are kept, as the XML defines them.
+    ''' Finalizar to release the file. Insignificant whitespace (indentation) is not handed on.
     ''' </summary>
     Public Class LeitorXML
 
@@ -25,6 +25,7 @@ Namespace Global.JALVIVIK.Xbrl.XmlProxy
             Finalizar()
             Dim locSettings As New XmlReaderSettings With {
                 .DtdProcessing = DtdProcessing.Prohibit,
+                .IgnoreWhitespace = True,
                 .XmlResolver = Nothing,
                 .CloseInput = True
             }
