@@ -1,7 +1,29 @@
+Imports Mono.Data.Sqlite
 Imports SULibrary
+Imports VBLibrary
 Imports Xunit
 
-Namespace Testes.SUSQL
+Namespace Testes.SULib
+
+    <Collection("SULibrary.glbDataBaseODBC")>
+    Public Class LicencaTestes
+
+        ''' <summary>The licence check refuses whatever the database holds (here a licence date far ahead).</summary>
+        <Fact>
+        Public Sub VerificaLicencaUsoSempreRecusa()
+            Dim banco As New DAODatabase(New SqliteConnection("Data Source=:memory:"))
+            banco.Execute("CREATE TABLE PARAMETROSGERAIS (dsChave VARCHAR(30), dsValor VARCHAR(60))")
+            banco.Execute("INSERT INTO PARAMETROSGERAIS VALUES ('dtValidadeLicenca', '31/12/2099')")
+            modSUSQL.glbDataBaseODBC = banco
+            Try
+                Assert.False(supVerificaLicencaUso(True, True))
+                Assert.False(supVerificaLicencaUso(True, False))
+            Finally
+                modSUSQL.glbDataBaseODBC = Nothing
+                banco.Close()
+            End Try
+        End Sub
+    End Class
 
     ''' <summary>modSUSQL on the program's database opened from its INI through the DSN GP (the
     ''' SQL Server stand-in, stubs/SqlServer).</summary>
@@ -34,5 +56,4 @@ Namespace Testes.SUSQL
         End Sub
 
     End Class
-
 End Namespace
