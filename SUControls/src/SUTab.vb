@@ -20,6 +20,9 @@ Public Class SUTab
     Private _mudando As Boolean
 
     Public Shadows Event Click(ByRef PreviousTab As Short) Implements ISUSSTab.Click
+    ''' <summary>Raised before another page is shown (by the user or by code): Cancel keeps the
+    ''' current one.</summary>
+    Public Event Changing(ByRef NextTab As Short, ByRef Cancel As Boolean)
 
     Public Property TabCaptionAlignment As StringAlignment = StringAlignment.Center
     Public Property TabMaxWidth As Single
@@ -118,6 +121,11 @@ Public Class SUTab
 
     Protected Overrides Sub OnSelecting(e As TabControlCancelEventArgs)
         If Not _mudando AndAlso e.TabPage IsNot Nothing AndAlso _desabilitadas.Contains(e.TabPage) Then e.Cancel = True
+        If Not _mudando AndAlso Not _iniciando AndAlso Not e.Cancel AndAlso e.TabPage IsNot Nothing AndAlso SelectedTab IsNot Nothing AndAlso e.TabPage IsNot SelectedTab Then
+            Dim proxima = CShort(_paginas.IndexOf(e.TabPage)), cancela = False
+            RaiseEvent Changing(proxima, cancela)
+            e.Cancel = cancela
+        End If
         MyBase.OnSelecting(e)
     End Sub
 
@@ -159,6 +167,51 @@ Public Class SUTab
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
+''' <summary>The tabbed panel under the name the CP forms give it (SSTab): the same control.</summary>
+Public Class SUSSTab
+    Inherits SUTab
 End Class
 
 ''' <summary>
