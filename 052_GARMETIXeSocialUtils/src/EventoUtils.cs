@@ -19,7 +19,7 @@ namespace GARMETIX.eSocial.Utils
 	{
 		private static Logger logger = LogManager.GetCurrentClassLogger();
 
-		public static T ObterChavePorEvento<T>(string chaveSerializada) where T : ChaveEventoBase
+		public static T ObterChavePorEvento<T>(this string chaveSerializada) where T : ChaveEventoBase
 		{
 			return JSONHelper.Deserialize<T>(chaveSerializada);
 		}
@@ -418,7 +418,7 @@ namespace GARMETIX.eSocial.Utils
 
 			return nomeNovo;
 		}
-		public static string FormatarNomeEventoEsocial(EnumEvento enumEvento)
+		public static string FormatarNomeEventoEsocial(this EnumEvento enumEvento)
 		{
 			return FormatarNomeEventoEsocial(enumEvento.ToString());
 		}

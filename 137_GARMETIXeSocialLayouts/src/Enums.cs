@@ -444,6 +444,16 @@ namespace GARMETIX.eSocial.Layouts
     }
 
     /// <summary>
+    /// Kind of a temporary absence period read from GP: an ordinary absence or a concession
+    /// period.
+    /// </summary>
+    public enum TipoAfastamento
+    {
+        Normal = 1,
+        Maternidade = 2
+    }
+
+    /// <summary>
     /// Representa o tipo de geração que será processado os eventos;
     /// </summary>
     public enum TipoGeracao

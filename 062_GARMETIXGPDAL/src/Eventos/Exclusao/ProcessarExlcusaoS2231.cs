@@ -30,7 +30,7 @@ namespace GARMETIX.GP.DAL.Eventos.Exclusao
             // Filters by inscription type and number so events for the same worker under another
             // establishment are left alone.
             lstExcluir = lstExcluir.Where(e => e.Tp_Inscricao == chave.TpInsc && e.Nr_Inscricao == chave.NrInsc);
-            lstExcluir = lstExcluir.Where(e => e.Status == StatusEventoFilaESocial.Processado && !e.EhEventoRegerado);
+            lstExcluir = lstExcluir.Where(e => e.Status == StatusEventoFilaESocial.EnvioConcluido && !e.EhEventoRegerado);
             // Ordering by descending ID puts the most recent event first in the cancellation list.
             lstExcluir = ProcessarEventos(lstExcluir).ListaOrdenadaEventosExcluir.OrderByDescending(p => p.ID).AsEnumerable();
 

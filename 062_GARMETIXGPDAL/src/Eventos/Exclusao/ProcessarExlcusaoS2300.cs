@@ -62,7 +62,7 @@ namespace GARMETIX.GP.DAL.Eventos.Exclusao
             IEnumerable<EventoNaFila> eventosASerExcluido = DAO_Fila.ObterEventoAExcluir(chave);
             foreach (var evento in ProcessarEventos(eventosASerExcluido).ListaOrdenadaEventosExcluir.OrderByDescending(p => p.ID))
             {
-                if (evento.Status == StatusEventoFilaESocial.Fila)
+                if (evento.Status == StatusEventoFilaESocial.ProcessamentoPendente)
                 {
                     lstExcluir.Add(evento);
                     // A queued event has not been sent, so it is taken alone without looking for

@@ -217,7 +217,7 @@ namespace GARMETIX.GP.DAL.Eventos.Exclusao
             var lstEventosEnviarExcluir = new List<EventoNaFila>();
             var eventosSucesso = DAO_Fila.ObterEventoPorChave(chave)
 				.Where(e => e.Tp_Inscricao == chave.TpInsc && e.Nr_Inscricao == chave.NrInsc)
-				.Where(e => e.Status == StatusEventoFilaESocial.Sucesso && ! e.EhEventoRegerado);
+				.Where(e => e.Status == StatusEventoFilaESocial.EnvioConcluido && ! e.EhEventoRegerado);
             var eventosOrdenados = base.ProcessarEventos(eventosSucesso).ListaOrdenadaEventosExcluir.OrderByDescending(p => p.ID);
             foreach (EventoNaFila evento in eventosOrdenados)
             {

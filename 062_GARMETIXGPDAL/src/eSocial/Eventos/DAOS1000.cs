@@ -4,13 +4,11 @@ using GARMETIX.eSocial.DAL;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.Eventos;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using System.Linq;
 using Dapper;
 using System.Text;
-using GARMETIX.GP.AcessoDados.Extensions;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos

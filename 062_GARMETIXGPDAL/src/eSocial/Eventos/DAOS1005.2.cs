@@ -1,13 +1,7 @@
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.ESocial.GP.Model.LayoutsESocial;
-using GARMETIX.GP.AcessoDados.Bancos.eSocial;
-using GARMETIX.GP.Model.Enums;
-using GARMETIX.GP.Model.ESocial.GP;
 using GARMETIX.GP.Utils;
-using GARMETIX.Infra;
-using LayoutsESocial;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;

@@ -1,11 +1,8 @@
 using System.Collections.Generic;
 using System.Data;
 using System.Linq;
-using GARMETIX.eSocial.CalculoCusto.DAL;
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.GP.Model;
 using GARMETIX.eSocial.Utils;
-using LayoutsESocial;
 using NLog;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos

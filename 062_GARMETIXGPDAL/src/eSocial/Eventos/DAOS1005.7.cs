@@ -6,11 +6,8 @@ using System.Text;
 using Dapper;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.eSocial.Model.eSocial.Eventos.Tabelas;
-using GARMETIX.eSocial.Utils.Extension;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.eSocial.Model.eSocial.Eventos;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

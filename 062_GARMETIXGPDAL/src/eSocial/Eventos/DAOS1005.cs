@@ -3,9 +3,6 @@ using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.DAL.BO;
-using GARMETIX.GP.DAL.Extrator;
-using GARMETIX.GP.DAL.Utils;
 using GARMETIX.GP.Utils;
 using System;
 using System.Collections.Generic;
@@ -27,7 +24,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
             if (operacao == EnumOperacaoEvento.Inclusao || operacao == EnumOperacaoEvento.Alteracao)
             {
                 var dadosBrutos = ObterDadosestabelecimento(chave);
-                foreach (var dado in dadosBrutos)
+                foreach (dynamic dado in dadosBrutos)
                 {
                     dynamic obj = new ExpandoCustom();
                     obj.Id = ObterIdEvento(chave.CdEmpresa);

@@ -28,7 +28,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
 
             switch (operacao)
             {
-                case EnumOperacaoEvento.Criacao:
+                case EnumOperacaoEvento.Inclusao:
                 case EnumOperacaoEvento.Alteracao:
                     // One record per row, including the derived 13773 copy when item 1377 is in
                     // the result; an empty result gives an empty list.

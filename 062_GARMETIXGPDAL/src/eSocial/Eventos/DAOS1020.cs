@@ -132,7 +132,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
 
             // Each generation type picks its own data source. Deletion ignores the data source and
             // builds a single record from the key alone.
-            if (_chave.tpGeracao == TipoGeracao.EmpregadorPatronal)
+            if (_chave.tpGeracao == TipoGeracao.Empresa)
             {
                 var tagEmpresa = ObterDadosEmpresa();
                 var lstDados = new List<dynamic>();

@@ -10,7 +10,6 @@ using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Layouts;
 using System.Text;
-using GARMETIX.eSocial.GP.Model;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

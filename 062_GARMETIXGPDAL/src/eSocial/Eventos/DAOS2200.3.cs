@@ -26,9 +26,9 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
 
             sb.AppendLine("SELECT ");
 
-            // Only the Aplicacao environment caps the result at 1000 rows; any other environment
+            // Only the restricted-production environment caps the result at 1000 rows; any other environment
             // returns every matching contract.
-            if (inAmbiente == EnumAmbienteESocial.Aplicacao)
+            if (inAmbiente == EnumAmbienteESocial.ProducaoRestrita)
             {
                 sb.AppendLine("TOP(1000) ");
             }

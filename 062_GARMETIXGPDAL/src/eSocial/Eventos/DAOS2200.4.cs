@@ -1,6 +1,5 @@
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.GP.Layout.AD.S2200;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;

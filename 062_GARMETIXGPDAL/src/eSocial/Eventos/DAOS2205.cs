@@ -1,10 +1,8 @@
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Model.ESocial;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.Utils;
 using System.Collections.Generic;
-using GARMETIX.eSocial.Model.eSocial;
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
     /// <summary>

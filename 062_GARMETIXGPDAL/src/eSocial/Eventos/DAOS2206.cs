@@ -1,10 +1,6 @@
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.GP.DAL.Tabelas;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.S2206.GP;
-using GARMETIX.eSocial.Model.ESocial;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.AcessoDados.Dao.eSocial;
 using GARMETIX.GP.Utils;
 using System.Collections.Generic;
 

@@ -33,7 +33,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
                 // is a rectification.
                 evento.ideEvento.indRetif = (int)_indRetif;
                 /*Em retificação, o número do recibo é enviado zerado*/
-                if (_indRetif == IndicacaoRetificacao.Retificacao || _indRetif == IndicacaoRetificacao.ExclusaoRetificacao)
+                if (_indRetif == IndicacaoRetificacao.Retificacao || _indRetif == IndicacaoRetificacao.RetificaRetorno)
                     evento.nrRecibo = "00000000000000000000";
 
                 evento.ideEmpregador = ObterIdeEmpregador(chave.CdEmpresa);

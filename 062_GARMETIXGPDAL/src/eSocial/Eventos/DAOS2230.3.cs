@@ -1,11 +1,7 @@
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.Dominio;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.AcessoDados.Dominio;
-using GARMETIX.GP.AcessoDados.GP;
-using GARMETIX.GP.Comum;
 using GARMETIX.GP.Utils; using GARMETIX.eSocial.Layouts.Comuns; 
 using System;
 using System.Collections.Generic;

@@ -1,7 +1,6 @@
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Model.Extensions;
 using GARMETIX.GP.AcessoDados.Bancos;
 using System;
 using System.Collections.Generic;

@@ -8,13 +8,8 @@ using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.CommonLib;
-using GARMETIX.eSocial.CommonLib.Log;
 using System.Linq;
 using System.Text;
-using GARMETIX.eSocial.Layouts.Classes.GP.Info;
-using GARMETIX.eSocial.Layouts.Classes.GP.Div;
-using GARMETIX.eSocial.Model.GP.Model;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos

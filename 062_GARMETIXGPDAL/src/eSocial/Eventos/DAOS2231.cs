@@ -3,7 +3,6 @@ using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.GP.Eventos;
 using GARMETIX.eSocial.Model;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.Utils;
@@ -12,7 +11,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Linq;
 using System.Text;
-using GARMETIX.eSocial.Layouts.GP.Tabelas.NaoPersistidas;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
@@ -68,7 +66,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
                 dynCedencia.HeCargaInicial = heCargaInicial;
                 dynCedencia.CdEmpresa = chave.CdEmpresa;
                 dynCedencia.dtFolha = empresa.DtFolha;
-                if (indRetif == IndicacaoRetificacao.Retificar)
+                if (indRetif == IndicacaoRetificacao.Retificacao)
                 {
                     // On a rectification the receipt number is set to a fixed run of twenty zeros;
                     // the original event's receipt is not looked up here.

@@ -4,14 +4,9 @@ using System.Text;
 using System.Data;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using Dapper;
-using GARMETIX.eSocial.Layouts.LayoutEvento.GP;
 using GARMETIX.eSocial.Layouts.Comuns;
 using System.Linq;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.eSocial.AcessoDados;
-using GARMETIX.eSocial.Layouts.Registros.GP;
-using GARMETIX.eSocial.Layouts.Conversor.Ambientes;
-using GARMETIX.Extrator.DAL.Vo;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos

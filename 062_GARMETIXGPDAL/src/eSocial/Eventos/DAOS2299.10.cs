@@ -5,26 +5,17 @@ using System.Text;
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Model.S2299;
-using GARMETIX.eSocial.Model.S2399;
-using GARMETIX.eSocial.Model.Interfaces.GP;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.GP.TO.Eventos;
-using GARMETIX.GP.Utils.API;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.eSocial.Layouts.Enumerados;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.AcessoDados.Bancos;
-using GARMETIX.eSocial.Layouts.DAL;
-using GARMETIX.eSocial.GP.TO.Eventos.Rubricas;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
     public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
-        protected int _tpCalculo;
 
         /// <summary>
         /// This builds one operator entry from item, which must expose nrCNPJ, NRANS, vlmensal and

@@ -1,6 +1,5 @@
 using System;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.S2299;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.AcessoDados;

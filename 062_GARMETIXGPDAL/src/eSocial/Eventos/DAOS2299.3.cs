@@ -2,8 +2,6 @@ using Dapper;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.GP.AcessoDados.Bancos;
-using GARMETIX.GP.DAL.eSocial.Servicos;
-using GARMETIX.GP.DAL.eSocial.Utils;
 using System.Text;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos

@@ -15,7 +15,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
     /// Assembles the S-2299 termination event from the termination payroll month and the dismissal
     /// records of one employee key.
     /// </summary>
-    public class DAOS2299 : DAOEventosNaoPeriodicosGP
+    public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
         /// <summary>
         /// S-2299

@@ -17,12 +17,9 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
     /// Reads one employee's termination rows for the government termination event and, where
     /// needed, redirects the payroll reference date to the termination payroll.
     /// </summary>
-    public class DAOS2299 : DAOEventosNaoPeriodicosGP
+    public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
         
-        protected int _tpCalculo;
-        private readonly DAOESocialParametrosExtrator daoESocialParametrosExtrator;
-        private readonly DAOFichaFinanceira daoFichaFinanceira;
 
         /// <summary>
         /// Returns the given dtRefFolha unchanged when the employee has no termination date or the

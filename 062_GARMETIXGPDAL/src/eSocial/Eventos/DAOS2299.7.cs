@@ -11,9 +11,8 @@ using System.Text;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
-    public class DAOS2299 : DAOEventosNaoPeriodicosGP
+    public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
-        protected int _tpCalculo;
 
         protected object ObterProcessoContribuicaoSocial(ChaveFuncionario chave, DateTime dtRefFolha, DateTime dtCompetenciaRescisaoOrigem)
         {

@@ -10,10 +10,8 @@ using GARMETIX.eSocial.Layouts.Chaves.GP;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
-    public class DAOS2299 : DAOEventosNaoPeriodicosGP
+    public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
-        protected int _tpCalculo;
-        private readonly DAOFichaFinanceira daoFichaFinanceira;
 
         /// <summary>
         /// Returns the list of matching ledger lines, or an empty ExpandoCustom rather than an

@@ -1,7 +1,6 @@
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.DAL.eSocial.Entidades;
 using GARMETIX.GP.Utils;
 using System;
 using System.Collections.Generic;
@@ -9,14 +8,11 @@ using System.Linq;
 using System.Text;
 using Dapper;
 using GARMETIX.GP.AcessoDados.Bancos;
-using GARMETIX.GP.AcessoDados.eSocial.Dapper;
-using GARMETIX.eSocial.GP.Builders;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
     public partial class DAOS2299 : DAOEventosNaoPeriodicosGP
     {
-        protected int _tpCalculo;
         /// <summary>
         /// Copies one pay item into a new object; ideTabRubr holds the company code as text, and
         /// cdEmpresa holds it as a number.

@@ -1,15 +1,10 @@
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.AcessoDados.Exceptions;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.eSocial;
-using GARMETIX.GP.Utils.Logger;
 using GARMETIX.eSocial.DAL;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.Leiautes;
 using GARMETIX.Extrator.DAL;
-using LayoutsESocial.LayoutS2299;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

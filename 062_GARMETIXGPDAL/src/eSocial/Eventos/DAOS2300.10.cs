@@ -1,11 +1,8 @@
 using Dapper;
-using ESOCIAL.Main;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.GP;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Utils;
 using GARMETIX.GP.DAL.eSocial;
 using GARMETIX.GP.Utils;
 using NLog;
@@ -23,7 +20,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
         /// </summary>
         private dynamic ObterInfoMandElet(dynamic dados)
         {
-            GARMETIX.GP.Utils.ExpandoCustom novoMandElet = new GARMETIX.GP.Utils.ExpandoCustom();
+            dynamic novoMandElet = new GARMETIX.GP.Utils.ExpandoCustom();
 
             // Only these three CBO codes carry a paid-office flag; 1 maps to "S", any other value
             // to "N".

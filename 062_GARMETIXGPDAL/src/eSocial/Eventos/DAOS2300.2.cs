@@ -1,8 +1,5 @@
 using GARMETIX.GP.AcessoDados;
-using eSocialGravaLOG = GARMETIX.eSocial.Utils.EsocialUtils;
 
-using eSocial;
-using eSocial.Model;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
@@ -10,8 +7,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Data;
-using GARMETIX.eSocial.Layouts.Web.S2200;
-using GARMETIX.eSocial.Layouts.Web.S2300;
 using GARMETIX.GP.Utils;
 using GARMETIX.Extrator.DAL;
 using System.Data.SqlTypes;

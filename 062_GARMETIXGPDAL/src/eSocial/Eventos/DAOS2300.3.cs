@@ -3,7 +3,6 @@ using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.DAL.Conexoes;
 using System.Text;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
@@ -25,7 +24,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
 
             // In the RestritoProducao environment the result is capped at 1000 rows, so a bulk run
             // there does not return every eligible worker.
-            if (ambienteESocial == EnumAmbienteESocial.RestritoProducao)
+            if (ambienteESocial == EnumAmbienteESocial.ProducaoRestrita)
             {
                 sb.AppendLine("TOP(1000) ");
             }

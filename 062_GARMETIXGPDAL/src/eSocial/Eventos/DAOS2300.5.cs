@@ -1,12 +1,6 @@
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.GP.DAL.Utils;
-using GARMETIX.eSocial.GP.DAL.Utils.Db;
-using GARMETIX.eSocial.GP.Model;
-using GARMETIX.eSocial.GP.Model.TiposComplexos;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Utils.Db;
-using LayoutsESocial.Post.v2_5_00;
 using System.Runtime.CompilerServices;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
@@ -17,7 +11,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
         /// Builds the internship supervisor record from the source row; only the two supervisor
         /// fields are copied, so other members of dados never reach the result.
         /// </summary>
-        private dynamic ObterSupervisorEstagio(dynamic dados)
+        internal static dynamic ObterSupervisorEstagio(dynamic dados)
         {
             dynamic ret = new GP.Utils.ExpandoCustom();
 

@@ -1,8 +1,6 @@
-using GARMETIX.eSocial.Model.S2300;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.Extrator.DAL.Utils;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

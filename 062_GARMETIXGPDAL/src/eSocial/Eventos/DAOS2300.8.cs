@@ -2,14 +2,6 @@ using System.Data.SqlClient;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.GP.DAL;
 using Dapper;
-using GARMETIX.GP.Utils.eSocial;
-using GARMETIX.GP.eSocial.GP.DAL.DAO.GARMETIX.eSocial.GP.Model.Negocio;
-using GARMETIX.Extrator.DAL.DAL.Periodicos;
-using GARMETIX.eSocial.Model.Periodicos.S2200;
-using S2230Periodico = GARMETIX.Extrator.DAL.S2230S2205;
-using GARMETIX.eSocial.Model.Negocio.S2301;
-using GARMETIX.eSocial.Model.Periodicos.S2205;
-using GARMETIX.eSocial.Model.Promaxgp;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

@@ -4,19 +4,11 @@ using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.GP.Tabelas;
-using GARMETIX.eSocial.Layouts.GP.Tipos;
-using GARMETIX.eSocial.Layouts.Tabelas;
-using GARMETIX.eSocial.Layouts.Tipos;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.GP;
 using GARMETIX.GP.AcessoDados.Bancos;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.DAL.Extensions;
 using GARMETIX.GP.Utils;
-using GARMETIX.Extrator.Comuns;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Model;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -56,7 +48,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
             // the given registration and contract are read.
             if (chave.CdMatricula <= 0 && chave.SqContrato <= 0)
             {
-                lstTrabs = ObterDadosTrabalhador(_empresa);
+                lstTrabs = ObterDadosTrabalhador(_empresa, 0, 0);
             }
             else
             {

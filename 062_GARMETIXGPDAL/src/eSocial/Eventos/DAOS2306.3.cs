@@ -1,7 +1,5 @@
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.GP.AcessoDados.Entidades.UADM;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.Enums;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

@@ -1,6 +1,6 @@
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
-    public class DAOS2306 : GARMETIX.eSocial.GP.DAL.DAOEventosNaoPeriodicosGP
+    public partial class DAOS2306 : GARMETIX.eSocial.GP.DAL.DAOEventosNaoPeriodicosGP
     {
         /// <summary>
         /// Builds the teaching-institution block from one record.

@@ -1,6 +1,5 @@
 using Dapper;
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.Model.S2306.TSVinc;
 using System;
 using System.Data;
 using System.Data.SqlClient;

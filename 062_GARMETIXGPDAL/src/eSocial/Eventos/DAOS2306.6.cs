@@ -1,6 +1,4 @@
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.ModelGP;
-using GARMETIX.eSocial.UtilsGP;
 using GARMETIX.GP.Utils;
 using System;
 using System.Data.SqlClient;

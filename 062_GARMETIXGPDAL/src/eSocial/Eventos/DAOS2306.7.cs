@@ -1,9 +1,7 @@
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.Model.ESocial.EventosNaoPeriodicos;
 using GARMETIX.GP.AcessoDados;
 using Dapper;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.GP.Utils.Funcional;
 using NLog;
 using GARMETIX.eSocial.Utils;
 

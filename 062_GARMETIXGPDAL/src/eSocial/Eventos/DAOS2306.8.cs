@@ -3,16 +3,11 @@ using System.Text;
 using Dapper;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Validator;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Metadados;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.GP.AcessoDados.Bancos;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.eSocial.Model.EventosPeriodicosERP;
 using System.Data.SqlClient;
-using GARMETIX.eSocial.DAL.Exceptions;
-using GARMETIX.GP.DAL.eSocial.Eventos.Builder;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {
@@ -56,7 +51,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
 
             // In the restricted environment the result is capped at 1000 rows, so changing this
             // clause changes how many workers that environment reports.
-            if (ambienteESocial == EnumAmbienteESocial.Restrito)
+            if (ambienteESocial == EnumAmbienteESocial.ProducaoRestrita)
             {
                 sql.AppendLine("TOP(1000) ");
             }

@@ -4,7 +4,6 @@ using GARMETIX.eSocial.DAL;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.GP.AcessoDados.Bancos;
-using GARMETIX.GP.AcessoDados.Banco.BaseDB;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.Utils;
 using System;
@@ -16,6 +15,7 @@ using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Utils;
 using System.Data;
+using Model = GARMETIX.eSocial.Model;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
 {

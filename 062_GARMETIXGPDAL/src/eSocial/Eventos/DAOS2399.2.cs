@@ -1,4 +1,3 @@
-using GARMETIX.GP.AcessoDados.eSocial.Eventos;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.GP.Utils;
 using System.Collections.Generic;
@@ -11,7 +10,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
     /// Builds the termination event for a worker without employment bond who moves to another
     /// company. It reuses the lookups inherited from DAOS2299.
     /// </summary>
-    public class DAOS2399 : DAOS2299
+    public partial class DAOS2399 : DAOS2299
     {
         public override object ObterDadosEventoParaTransferencia(ChaveFuncionario chave)
         {

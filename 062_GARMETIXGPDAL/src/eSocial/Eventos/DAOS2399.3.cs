@@ -3,11 +3,7 @@ using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using System.Diagnostics.CodeAnalysis;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.eSocial.Layouts.Commom.GP;
 using GARMETIX.GP.Utils;
-using GARMETIX.AcessoDados.Banco;
-using GARMETIX.GP.Utils.eSocial;
-using GARMETIX.GP.Utils.Extrator.eSocial;
 using GARMETIX.eSocial.Layouts.Comuns;
 
 namespace GARMETIX.GP.DAL.eSocial.Eventos
@@ -16,7 +12,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
     /// Builds the termination event for non-employee workers on top of the DAOS2299 base, reusing
     /// its header, employer and payroll-detail helpers.
     /// </summary>
-    public class DAOS2399 : DAOS2299
+    public partial class DAOS2399 : DAOS2299
     {
         /// <summary>
         /// indRetif 1 yields calculation type 1 and no termination competence; any other value

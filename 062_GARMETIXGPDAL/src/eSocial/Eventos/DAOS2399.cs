@@ -1,5 +1,4 @@
 using GARMETIX.eSocial.DAL;
-using GARMETIX.eSocial.Model.InformacoesRelevantesRPPS;
 using Dapper;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 

@@ -1,6 +1,4 @@
 using Dapper;
-using GARMETIX.eSocial.Configuracoes;
-using GARMETIX.eSocial.DAL.eSocial;
 using GARMETIX.eSocial.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
@@ -8,7 +6,6 @@ using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.Monitor;
 using GARMETIX.GP.Utils;
 using System;
 using System.Collections.Generic;
@@ -145,7 +142,7 @@ namespace GARMETIX.GP.DAL.eSocial.Eventos
             bool buscaTodosVinculos = (cdMatricula <= 0 && sqContrato <= 0);
             // In the restricted production environment the query is capped at 1000 rows; other
             // environments get no TOP clause.
-            string _topWhere = (inAmbiente == EnumAmbienteESocial.PRODUÇÃO_RESTRITA) ? "TOP(1000)" : "";
+            string _topWhere = (inAmbiente == EnumAmbienteESocial.ProducaoRestrita) ? "TOP(1000)" : "";
 
             string _sql = "SELECT " + _topWhere + @"
                     @cdEmpresa                      AS cdEmpresa,

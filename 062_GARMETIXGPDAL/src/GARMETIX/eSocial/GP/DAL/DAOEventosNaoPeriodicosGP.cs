@@ -9,7 +9,7 @@ namespace GARMETIX.eSocial.GP.DAL
     /// Base for non-periodic events, adding a worker-event identification provider alongside the
     /// shared ones.
     /// </summary>
-    public class DAOEventosNaoPeriodicosGP : DAOEventosBaseGP
+    public partial class DAOEventosNaoPeriodicosGP : DAOEventosBaseGP
     {
         public IDAOIdeEventoTrab daoIdeEvento { get; set; }
 

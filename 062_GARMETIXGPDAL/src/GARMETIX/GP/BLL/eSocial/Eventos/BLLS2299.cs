@@ -1,12 +1,7 @@
-using GARMETIX.eSocial.Config;
 using GARMETIX.eSocial.DAL;
-using GARMETIX.eSocial.GP.BLL;
-using GARMETIX.eSocial.Leiautes;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Utils.Paralelo;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.DAL.eSocial.Eventos;
-using LayoutsESocial.LayoutS2299;
 using System;
 using System.Collections.Generic;
 using System.Linq;
