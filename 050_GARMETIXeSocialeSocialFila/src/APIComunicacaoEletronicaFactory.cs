@@ -39,8 +39,8 @@ namespace GARMETIX.eSocial.eSocialFila
                 var usuario = ParametrosESocialExtrator.ObterValorPorChave(ParametrosESocialExtrator.ConstantesChavesParametros.UsuarioComunicador);
                 // The stored password is decrypted with the user name, so both parameters must be
                 // saved together.
-                var senha = GP.Utils.GPUtils.DescriptografarSenhaTorravo(ParametrosESocialExtrator.ObterValorPorChave(ParametrosESocialExtrator.ConstantesChavesParametros.SenhaComunicador), usuario);
-                return new APIComunicadorLocal.APIComunicacaoEletronica.APIComunicadorOnPremise(new APIComunicacaoEletronica.Models.ParametrosComunicador(urlInformada, usuario, senha));
+                var senha = GARMETIX.GP.Utils.GPUtils.DescriptografarSenhaTorravo(ParametrosESocialExtrator.ObterValorPorChave(ParametrosESocialExtrator.ConstantesChavesParametros.SenhaComunicador), usuario);
+                return new APIComunicacaoEletronica.APIComunicadorLocal.APIComunicadorOnPremise(new APIComunicacaoEletronica.Models.ParametrosComunicador(urlInformada, usuario, senha));
             }
         }
 
@@ -65,13 +65,13 @@ namespace GARMETIX.eSocial.eSocialFila
             }
             else
             {
-                GP.DAL.DAOTenant daoTenant = new GP.DAL.DAOTenant(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+                GARMETIX.GP.DAL.DAOTenant daoTenant = new GARMETIX.GP.DAL.DAOTenant(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
 
                 // Uses the first connection that is not the GPG one; First throws when every
                 // connection is GPG or the list is empty.
-                var conexao = GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP.Conexoes.ToList().Where(e => !e.IsGPG).First();
+                var conexao = GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP.Conexoes.ToList().Where(e => !e.IsGPG).First();
 
-                GP.DAL.DAOEmpresaAgrupadora daoEmpresaAgrupadora = new GP.DAL.DAOEmpresaAgrupadora(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+                GARMETIX.GP.DAL.DAOEmpresaAgrupadora daoEmpresaAgrupadora = new GARMETIX.GP.DAL.DAOEmpresaAgrupadora(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
                 Model.EmpresaAgrupadora empresaAgrupadora = daoEmpresaAgrupadora.ObterDadosEmpresaAgrupadoraAtravesEmpresaAtual(conexao.CodigoEmpresa);
 
                 // A grouping company with a positive code takes precedence over the current

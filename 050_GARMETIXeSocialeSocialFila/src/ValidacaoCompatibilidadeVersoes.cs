@@ -25,7 +25,7 @@ namespace GARMETIX.eSocial.eSocialFila
         {
             var dllVersao = new VersaoDLLeSocialFila();
             var versaoStr = dllVersao.ObterVersao(true);
-            versaoStr = GP.Utils.StringExtensions.JustNumbers(versaoStr);
+            versaoStr = GARMETIX.GP.Utils.StringExtensions.JustNumbers(versaoStr);
             if (string.IsNullOrWhiteSpace(versaoStr))
             {
                 return 0;

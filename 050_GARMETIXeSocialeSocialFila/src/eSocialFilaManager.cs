@@ -227,7 +227,7 @@ namespace GARMETIX.eSocial.eSocialFila
             var pathINIGP = appConfigManager.ReadAppSetting(ParametrosESocialExtrator.ConstantesChavesParametros.CaminhoGPCETILINI);
             var pathINICP = appConfigManager.ReadAppSetting(ParametrosESocialExtrator.ConstantesChavesParametros.CaminhoCPCETILINI);
 
-            return new ParametrosDLLeSocial(caminhoInterno1: pathINIGP, caminhoInterno2: pathINICP, servidor: connSB.DataSource, nomeBanco: connSB.InitialCatalog, usuario: connSB.UserID, senha: connSB.Password);
+            return new ParametrosDLLeSocial(caminhoArquivoINIGP: pathINIGP, caminhoArquivoINICP: pathINICP, servidorBancoFila: connSB.DataSource, nomeBancoFila: connSB.InitialCatalog, usuarioBancoFila: connSB.UserID, senhaBancoFila: connSB.Password);
         }
 
         public string ObterNomePadraoBancoExtrator()

@@ -23,17 +23,17 @@ namespace GARMETIX.eSocial.Utils
 		{
 			return JSONHelper.Deserialize<T>(chaveSerializada);
 		}
-		public static bool EhEventoDeTabelas(EnumEvento evento)
+		public static bool EhEventoDeTabelas(this EnumEvento evento)
 		{
 			// Matching is by member name, so the event name must be spelled the same in both
 			// enums.
 			return Enum.IsDefined(typeof(EnumEventosTabelas), evento.ToString());
 		}
-		public static bool EhEventoNaoPeriodico(EnumEvento tipoEvento)
+		public static bool EhEventoNaoPeriodico(this EnumEvento tipoEvento)
 		{
 			return Enum.IsDefined(typeof(EnumEventosNaoPeriodicos), tipoEvento.ToString());
 		}
-		public static bool EhEventoPeriodico(EnumEvento tipoEvento)
+		public static bool EhEventoPeriodico(this EnumEvento tipoEvento)
 		{
 			return Enum.IsDefined(typeof(EnumEventosPeriodicos), tipoEvento.ToString());
 		}

@@ -29,5 +29,33 @@ namespace GARMETIX.GP.Utils
         {
             return membros.Keys;
         }
+
+        /// <summary>
+        /// A copy of the object in which the groups it holds (other ExpandoCustom objects and
+        /// lists) are copied too, so that changing the copy leaves the original as it was.
+        /// </summary>
+        public ExpandoCustom Clonar()
+        {
+            var copia = new ExpandoCustom();
+            foreach (var membro in membros)
+                copia.membros[membro.Key] = ClonarValor(membro.Value);
+            return copia;
+        }
+
+        internal static object ClonarValor(object valor)
+        {
+            var expando = valor as ExpandoCustom;
+            if (expando != null)
+                return expando.Clonar();
+            var lista = valor as System.Collections.IList;
+            if (lista != null && !(valor is System.Array))
+            {
+                var copia = new List<object>();
+                foreach (var item in lista)
+                    copia.Add(ClonarValor(item));
+                return copia;
+            }
+            return valor;
+        }
     }
 }

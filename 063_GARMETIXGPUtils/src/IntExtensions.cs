@@ -10,5 +10,10 @@ namespace GARMETIX.GP.Utils
         {
             return !valor.HasValue || valor.Value == int.MinValue;
         }
+
+        public static bool IsNullOrZero(this int? valor)
+        {
+            return !valor.HasValue || valor.Value == 0;
+        }
     }
 }

@@ -1,3 +1,4 @@
+using System;
 using System.Reflection;
 
 namespace GARMETIX.GP.Utils
@@ -29,6 +30,42 @@ namespace GARMETIX.GP.Utils
             }
 
             return valor;
+        }
+
+        /// <summary>
+        /// Sets the property at the end of the path (e.g. "evtAdmissao.vinculo.desligamento.dtDeslig"),
+        /// creating the groups on the way that are still null; the value is converted to the
+        /// property's type. Returns the object.
+        /// </summary>
+        public static object SetPropertyValue(object obj, string nomePropriedade, object valor)
+        {
+            string[] nomes = nomePropriedade.Split('.');
+            object atual = obj;
+            for (int i = 0; i < nomes.Length; i++)
+            {
+                PropertyInfo propriedade = atual.GetType().GetProperty(nomes[i], BindingFlags.Public | BindingFlags.Instance);
+                if (propriedade == null)
+                    throw new ArgumentException("Propriedade " + nomes[i] + " não encontrada em " + atual.GetType().Name, "nomePropriedade");
+                if (i == nomes.Length - 1)
+                {
+                    Type tipo = Nullable.GetUnderlyingType(propriedade.PropertyType) ?? propriedade.PropertyType;
+                    propriedade.SetValue(atual, valor == null ? null : Convert.ChangeType(valor, tipo), null);
+                    break;
+                }
+                object proximo = propriedade.GetValue(atual, null);
+                if (proximo == null)
+                {
+                    proximo = Activator.CreateInstance(propriedade.PropertyType);
+                    propriedade.SetValue(atual, proximo, null);
+                }
+                atual = proximo;
+            }
+            return obj;
+        }
+
+        public static void SetPropertyValue(ref object obj, string nomePropriedade, object valor)
+        {
+            obj = SetPropertyValue(obj, nomePropriedade, valor);
         }
     }
 }

@@ -30,6 +30,14 @@ namespace GARMETIX.GP.Utils
             }
         }
 
+        /// <summary>
+        /// As Serialize(object): the object's own class is written, whatever T it is held as.
+        /// </summary>
+        public static string Serialize<T>(T obj)
+        {
+            return Serialize((object)obj);
+        }
+
         public static T Deserialize<T>(string xml)
         {
             using (var reader = new StringReader(xml))

@@ -1,13 +1,8 @@
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Entities.GP;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes;
 using GARMETIX.eSocial.Layouts;
 using System;
 using System.Security.Cryptography.X509Certificates;
-using GARMETIX.eSocial.Layouts.S1x00.Comum;
-using GARMETIX.eSocial.Layouts.Controle;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Xml;
 using Dapper;
 using GARMETIX.eSocial.Layouts.Comuns;
 using NLog;
@@ -19,7 +14,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
     /// Base for handlers of non-periodic events; adds the filling of the event identification block
     /// shared by those layouts.
     /// </summary>
-    public abstract class HandlerLayoutNaoPeriodico : HandlerLayoutBase
+    public abstract partial class HandlerLayoutNaoPeriodico : HandlerLayoutBase
     {
         public static Logger logger = LogManager.GetCurrentClassLogger();
 

@@ -1,10 +1,7 @@
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Entities.GP;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes;
 using GARMETIX.eSocial.Layouts;
 using System.Security.Cryptography.X509Certificates;
-using GARMETIX.eSocial.Layouts.S1x00.Comum;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes
 {

@@ -22,7 +22,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
         {
             // The logger is named after the runtime type, so subclasses log under their own name.
             Logger = NLog.LogManager.GetLogger(GetType().FullName);
-            DAOFila = new DAOFila(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator);
+            DAOFila = new DAOFila(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator);
             processador = new Processamento.Processador();
         }
         public APIComunicador API
@@ -46,7 +46,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
         /// </summary>
         public void RegistrarLogParaTorravoAnalytics(Exception ex, string nrSerie)
         {
-            GP.Utils.GPUtils.LogRemoto(ex, nrSerie);
+            GARMETIX.GP.Utils.GPUtils.LogRemoto(ex, nrSerie);
         }
 
         #endregion Log
@@ -55,8 +55,8 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
         {
             // Only events waiting or that failed transmission count as pending; every other status
             // is treated as already handled.
-            return (evento.Status == Layouts.StatusEventoFilaESocial.EmEspera ||
-                    evento.Status == Layouts.StatusEventoFilaESocial.ErroTransmissao);
+            return (evento.Status == Layouts.StatusEventoFilaESocial.ProcessamentoPendente ||
+                    evento.Status == Layouts.StatusEventoFilaESocial.Falha);
         }
     }
 

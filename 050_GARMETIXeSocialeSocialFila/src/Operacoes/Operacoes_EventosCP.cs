@@ -103,7 +103,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
             // Parameters are read from the database on each call to fetch the series number used
             // by the remote log.
             GARMETIX.GP.DAL.DAOParametros dao = new DAOParametros(ConnectionFactory.ConexoesGP); 
-            GP.Utils.GPUtils.LogRemoto(ex, dao.ObterParametros().NrSerie);
+            GARMETIX.GP.Utils.GPUtils.LogRemoto(ex, dao.ObterParametros().NrSerie);
         }
 
         #endregion Log
@@ -115,8 +115,8 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
 
 		public bool EventoPendenteDeProcessamento(EventoNaFila evento)
         {
-            return (evento.Status == Layouts.StatusEventoFilaESocial.EmEspera ||
-                    evento.Status == Layouts.StatusEventoFilaESocial.ErroTransmissao);
+            return (evento.Status == Layouts.StatusEventoFilaESocial.ProcessamentoPendente ||
+                    evento.Status == Layouts.StatusEventoFilaESocial.Falha);
         }
 
         /// <summary>

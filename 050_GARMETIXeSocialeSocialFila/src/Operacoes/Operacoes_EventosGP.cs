@@ -6,6 +6,7 @@ using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
 using System;
+using GARMETIX.eSocial.Layouts;
 using System.Linq;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes
@@ -27,15 +28,15 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
         public Operacoes_EventosGP() : base()
         {
             operacoesFila = new OperacoesFilaGP();
-            DaoFuncionario = new DAOFuncionario(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
-            DAOEmpresaAgrupadora = new DAOEmpresaAgrupadora(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
-            DAOeSocial_EventoCargaInicial = new DAOeSocial_EventoCargaInicial(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
-            DAOEmpresa = new DAOEmpresa(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            DaoFuncionario = new DAOFuncionario(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
+            DAOEmpresaAgrupadora = new DAOEmpresaAgrupadora(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            DAOeSocial_EventoCargaInicial = new DAOeSocial_EventoCargaInicial(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            DAOEmpresa = new DAOEmpresa(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
         }
 
         public virtual void Configurar(string caminhoCETILINI)
         {
-            GP.AcessoDados.ConnFactory.ConnectionFactory.Configure(caminhoCETILINI, false);
+            GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.Configure(caminhoCETILINI, false);
         }
 
         /// <summary>
@@ -55,7 +56,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
         /// </summary>
         public virtual void RegistrarLogParaTorravoAnalytics(Exception ex)
         {
-            var daoParametroEmpregador = new DAOParametros(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            var daoParametroEmpregador = new DAOParametros(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
             var parametrosEmpregador = daoParametroEmpregador.ObterParametros();
             this.RegistrarLogParaTorravoAnalytics(ex, parametrosEmpregador.NrSerie);
         }
@@ -152,7 +153,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
                 {
                     // Only a processed S-2299 or S-2399 in the queue counts. An unprocessed one is
                     // skipped here, so the method returns false.
-                    var eventoS2299Enviado = eventosFuncionario.Where(e => (e.Evento.EnumEvento == Enumeradores.EnumEvento.S2299 || e.Evento.EnumEvento == Enumeradores.EnumEvento.S2399) && e.EhEventoProcessado).FirstOrDefault();
+                    var eventoS2299Enviado = eventosFuncionario.Where(e => (e.Evento.EnumEvento == EnumEvento.S2299 || e.Evento.EnumEvento == EnumEvento.S2399) && e.EhEventoProcessado).FirstOrDefault();
 
                     if (eventoS2299Enviado != null)
                     {
@@ -168,7 +169,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes
                         {
                             // Processed with inconsistencies counts only if a receipt came back.
                             // Processed with no inconsistencies counts either way.
-                            if (statusMsgS2299.Status == StatusEventoComunicador.ProcessadoSemInconsistencia || (statusMsgS2299.Status == StatusEventoComunicador.ProcessadoComInconsistencia && statusMsgS2299.receipt != null))
+                            if (statusMsgS2299.Status == StatusEventoComunicador.CORRETO || (statusMsgS2299.Status == StatusEventoComunicador.INCORRETO && statusMsgS2299.receipt != null))
                                 return true;
                         }
                     }

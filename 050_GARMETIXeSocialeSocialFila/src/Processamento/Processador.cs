@@ -1,4 +1,5 @@
 using System;
+using GARMETIX.GP.Utils.HangfireUtils;
 using System.Reflection;
 using System.Linq;
 using System.Collections.Generic;
@@ -26,7 +27,6 @@ using GARMETIX.GP.AcessoDados.Bancos;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.AcessoDados.DatabaseUtils;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.HangfireUtils;
 using Newtonsoft.Json;
 
 namespace GARMETIX.eSocial.eSocialFila.Processamento
@@ -174,12 +174,12 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento
                     if (eventosComFalha != null) listaEventosNaFila.AddRange(eventosComFalha);
 
                     //Busca Eventos Aguardando para Envio
-                    List<EventoNaFila> eventosAguardandoEnvio = daoFila.ObterEventosParaProcessar(StatusEventoFilaESocial.AguardandoEnvio);
+                    List<EventoNaFila> eventosAguardandoEnvio = daoFila.ObterEventosParaProcessar(StatusEventoFilaESocial.ProcessamentoPendente);
                     logger.Info($"  Encontrados {eventosAguardandoEnvio.Count} eventos para processamento.");
                     if (eventosAguardandoEnvio != null) listaEventosNaFila.AddRange(eventosAguardandoEnvio);
 
                     //Busca Eventos com Retorno do Governo não identificado para reenviar(Pode acontecer em instabilidades do governo)
-                    List<EventoNaFila> eventosSemRetorno = daoFila.ObterEventosParaProcessar(StatusEventoFilaESocial.RetornoNaoIdentificado);
+                    List<EventoNaFila> eventosSemRetorno = daoFila.ObterEventosParaProcessar(StatusEventoFilaESocial.Falha);
                     logger.Info($"  Encontrados {eventosSemRetorno.Count} eventos para processamento.");
 
                     if (eventosSemRetorno.Count > 0)
@@ -244,12 +244,12 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento
         public bool ProcessarExclusaoEmpregador()
         {
             var daoFila = new DAOFila(ConnectionFactory.ConexoesExtrator.BancoExtrator);
-            var eventosSendoExcluidos = daoFila.ObterPorTipoEventos(EnumEvento.ESocial, 0, "");
+            var eventosSendoExcluidos = daoFila.ObterPorTipoEventos(EnumEvento.SRemoverEmpregador, 0, "");
 
             bool resetDadosFeito = false;
             foreach (var eventoNaFila in eventosSendoExcluidos)
             {
-                if (eventoNaFila.Status != StatusEventoFilaESocial.EventoNoGovernoESocial)
+                if (eventoNaFila.Status != StatusEventoFilaESocial.EnvioConcluido)
                     continue;
                
                 var eventoNaFilaComunicador = API.ConsultarStatusEvento(eventoNaFila.Id_xml_evento);
@@ -275,7 +275,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento
                             Operacoes_S1005 operacoesS1005 = new Operacoes_S1005(ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
                             // Subordinate bodies grouped under the main employer are reset as
                             // well, but only after the main reset succeeded.
-                            var empresasFilhas = operacoesS1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.OrgaoSubordinado);
+                            var empresasFilhas = operacoesS1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.ÓrgãoPúblicoPoderExecutivoMunicipal);
                             foreach(EmpresaAgrupada empresa in empresasFilhas)
                             {
                                 operacoesFilaFP.ResetarDadosESocial(Convert.ToInt32(empresa.TpInscricao), empresa.NrInscricao);
@@ -345,10 +345,10 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento
                 foreach (var eventoNaFila in eventosSendoExcluidos)
                 {
                     //se for um retificador id_eve_origem !=0 logo o evento original está para ser excluido
-                    if (eventoNaFila.Status == StatusEventoFilaESocial.EventoNoGovernoESocial)
+                    if (eventoNaFila.Status == StatusEventoFilaESocial.EnvioConcluido)
                     {
                         var response = API.ConsultarStatusEvento(eventoNaFila.Id_xml_evento);
-                        if (response.Status == StatusEventoComunicador.ProcessadoComSucessoNoESocial)
+                        if (response.Status == StatusEventoComunicador.CORRETO)
                         {
                             // An origin ID of zero means the S3000 has no local event to cancel,
                             // so it is left untouched. Otherwise the original and the S3000 are
@@ -356,10 +356,10 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento
                             if (eventoNaFila.ID_Evento_Origem != 0L)
                             {
                                 EventoNaFila eventoParaCancelar = daoFila.Get(eventoNaFila.ID_Evento_Origem);
-                                eventoParaCancelar.Status = StatusEventoFilaESocial.Excluido;
+                                eventoParaCancelar.Status = StatusEventoFilaESocial.ExclusaoEfetivada;
                                 daoFila.Update(eventoParaCancelar);
 
-                                eventoNaFila.Status = StatusEventoFilaESocial.Excluido;
+                                eventoNaFila.Status = StatusEventoFilaESocial.ExclusaoEfetivada;
                                 daoFila.Update(eventoNaFila);
                                 eventosAlterados = true;
                             }

@@ -9,5 +9,16 @@ namespace GARMETIX.GP.Utils.Constantes
         /// Name of the extractor database's connection string in the program's app.config.
         /// </summary>
         public const string ExtratorConnectionString = "ExtratorConnectionString";
+
+        /// <summary>
+        /// Name offered for the extractor's database when it is configured.
+        /// </summary>
+        public const string NomeBancoExtrator = "eSocialExtrator";
+
+        /// <summary>
+        /// Key, in the extractor's parameters, of the comma-separated list of the GP tables
+        /// already moved into the extractor's database.
+        /// </summary>
+        public const string ListaTabelasMigradas = "ListaTabelasMigradas";
     }
 }

@@ -210,6 +210,24 @@ namespace GARMETIX.eSocial.Layouts.Comuns
         public string casadoBr { get; set; }
 
         public string filhosBr { get; set; }
+
+        /// <summary>
+        /// Residence time and entry condition of an immigrant worker, which the queue's S-1.0
+        /// admission handler fills; written only when set.
+        /// </summary>
+        public int tmpResid { get; set; } = int.MinValue;
+
+        public bool ShouldSerializetmpResid()
+        {
+            return this.tmpResid != int.MinValue;
+        }
+
+        public int condIng { get; set; } = int.MinValue;
+
+        public bool ShouldSerializecondIng()
+        {
+            return this.condIng != int.MinValue;
+        }
     }
 
     [System.SerializableAttribute()]

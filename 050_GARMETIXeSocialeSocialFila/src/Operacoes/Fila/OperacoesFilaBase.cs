@@ -76,7 +76,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
 
                     logger.Error(msgErro);
 
-                    item.Status = StatusEventoFilaESocial.ErroTransmissao;
+                    item.Status = StatusEventoFilaESocial.Falha;
 
                     daoLocal.Update(item);
 
@@ -107,7 +107,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
 
                 // The status becomes AguardandoRetornoWS whether or not the response had errors.
                 // Only the logs tell the two cases apart.
-                item.Status = StatusEventoFilaESocial.AguardandoRetornoWS;
+                item.Status = StatusEventoFilaESocial.Processando;
 
                 daoLocal.Update(item);
 
@@ -119,7 +119,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
                 // the caller or job runner still sees the failure.
                 if (daoLocal != null)
                 {
-                    item.Status = StatusEventoFilaESocial.ErroTransmissao;
+                    item.Status = StatusEventoFilaESocial.Falha;
                     daoLocal.Update(item);
                 }
 
@@ -355,11 +355,11 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         {
             var lstEventosFila = daoFila.ObterEventoPorChave(chave);
 
-            var lstEventosAgendados = FiltrarPorStatus(lstEventosFila, StatusEventoFilaESocial.AguardandoProcessamento);
+            var lstEventosAgendados = FiltrarPorStatus(lstEventosFila, StatusEventoFilaESocial.ProcessamentoPendente);
 
             foreach (EventoNaFila evento in lstEventosAgendados)
             {
-                evento.Status = StatusEventoFilaESocial.Excluido;
+                evento.Status = StatusEventoFilaESocial.ExclusaoEfetivada;
 
                 daoFila.Update(evento);
             }
@@ -401,7 +401,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
             if (dataAgendamento != DateTime.MinValue && dataAgendamento != DateTime.MaxValue)
             {
                 evento.Dt_Agendamento = dataAgendamento;
-                evento.Status = StatusEventoFilaESocial.AguardandoProcessamento;
+                evento.Status = StatusEventoFilaESocial.ProcessamentoPendente;
             }
             else
             {

@@ -44,11 +44,11 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         /// The company is looked up by code to get its registration type and number; the entry is
         /// queued as Pendente with no schedule date.
         /// </summary>
-        public virtual bool Inserir(int cdEmpresa, IEnumerable<IEventoEsocial> lstEventos, ChaveEventoBaseGP chave, bool ehCargaInicial, long id_Evento_Origem)
+        public virtual bool Inserir(int cdEmpresa, IEnumerable<IEventoEsocial> lstEventos, ChaveEventoBaseGP chave, bool ehCargaInicial = false, long id_Evento_Origem = 0)
         {
             Empresa empresa = daoEmpresa.ObterDadosEmpresa(cdEmpresa);
 
-            return InserirNaFila(empresa.TpInsc, empresa.NrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.Pendente, DateTime.MinValue);
+            return InserirNaFila(empresa.TpInsc, empresa.NrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.ProcessamentoPendente, DateTime.MinValue);
         }
 
         public bool Inserir(int tpInsc, string nrInsc, IEventoEsocial layoutEvento, ChaveEventoBaseGP chave, bool ehCargaInicial, long id_Evento_Origem)
@@ -56,12 +56,12 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
             var lstEventos = new List<IEventoEsocial>();
             lstEventos.Add(layoutEvento);
 
-            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.Pendente, DateTime.MinValue);
+            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.ProcessamentoPendente, DateTime.MinValue);
         }
 
-        public bool Inserir(int tpInsc, string nrInsc, IEnumerable<IEventoEsocial> lstEventos, ChaveEventoBaseGP chave, bool ehCargaInicial, long id_Evento_Origem)
+        public bool Inserir(int tpInsc, string nrInsc, IEnumerable<IEventoEsocial> lstEventos, ChaveEventoBaseGP chave, bool ehCargaInicial = false, long id_Evento_Origem = 0)
         {
-            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.Pendente, DateTime.MinValue);
+            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.ProcessamentoPendente, DateTime.MinValue);
         }
 
         /// <summary>
@@ -73,7 +73,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
             var lstEventos = new List<IEventoEsocial>();
             lstEventos.Add(evento);
 
-            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.Agendamento, dtAgendamento);
+            return InserirNaFila(tpInsc, nrInsc, lstEventos, chave, ehCargaInicial, id_Evento_Origem, StatusEventoFilaESocial.EventoAgendado, dtAgendamento);
         }
 
         /// <summary>
@@ -354,7 +354,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
                 List<object> eventosRetificados = RepositorioGenerico<object>.Query(
                     $" SELECT ID FROM {daoFila.TableName}" +
                     $" WHERE ID_EVENTO_ORIGEM = {ID.ToString()}" +
-                    $" AND Status <> {((int)StatusEventoFilaESocial.Regerado).ToString()} ", daoFila.Banco).ToList();
+                    $" AND Status <> {((int)StatusEventoFilaESocial.EventoRegerado).ToString()} ", daoFila.Banco).ToList();
 
                 if (eventosRetificados.Count == 0)
                 {
@@ -451,7 +451,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
                 {
                     return false;
                 }
-                if (NomeEvento == EnumEvento.S2250.ToString())
+                if (NomeEvento == "S2250")
                 {
                     return false;
                 }
@@ -463,7 +463,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
                 sql.AppendLine("    FROM eSocial_Fila ");
                 sql.AppendLine("    WHERE CHAVE_EVENTO = " + "@Chave_Evento");
                 sql.AppendLine("        AND NM_EVENTO = @Nm_Evento ");
-                sql.AppendLine("        AND Status IN ( " + (int)StatusEventoFilaESocial.Pendente + "," + (int)StatusEventoFilaESocial.Agendamento + ")");
+                sql.AppendLine("        AND Status IN ( " + (int)StatusEventoFilaESocial.ProcessamentoPendente + "," + (int)StatusEventoFilaESocial.EventoAgendado + ")");
                 sql.AppendLine(" ) ");
 
                 int rowAffected = 0;
@@ -511,7 +511,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         /// </summary>
         public EventoNaFila ObterEventoLimpezaProducaoRestrita(int tpInsc, string nrInsc)
         {
-            IEnumerable<EventoNaFila> ev9999 = daoFila.ObterPorTipoEventos(EnumEvento.S9999, tpInsc, nrInsc);
+            IEnumerable<EventoNaFila> ev9999 = daoFila.ObterPorTipoEventos(EnumEvento.SRemoverEmpregador, tpInsc, nrInsc);
             if (ev9999.Count() > 0)
             {
                 return ev9999.LastOrDefault();
@@ -638,7 +638,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         {
             logger.Info($"Evento {evento.Nm_Evento}, voltou para fila com status Pendente, chave {evento.Chave_Evento}.");
 
-            evento.Status = StatusEventoFilaESocial.Pendente;
+            evento.Status = StatusEventoFilaESocial.ProcessamentoPendente;
 
             daoFila.Update(evento);
         }
@@ -647,7 +647,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         {
             logger.Info($"Evento {evento.Nm_Evento}, voltou para fila com status Erro Certificado, chave {evento.Chave_Evento}.");
 
-            evento.Status = StatusEventoFilaESocial.ErroCertificado;
+            evento.Status = StatusEventoFilaESocial.ErroCerrtificado;
 
             daoFila.Update(evento);
         }
@@ -665,7 +665,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         {
             logger.Info($"Evento {evento.Nm_Evento}, alterou status para Regerado, chave {evento.Chave_Evento}.");
 
-            evento.Status = StatusEventoFilaESocial.Regerado;
+            evento.Status = StatusEventoFilaESocial.EventoRegerado;
 
             daoFila.Update(evento);
         }
@@ -674,7 +674,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.Fila
         {
             logger.Info($"Evento {evento.Nm_Evento}, alterou status para Erro Certificado, chave {evento.Chave_Evento}.");
 
-            evento.Status = StatusEventoFilaESocial.ErroCertificado;
+            evento.Status = StatusEventoFilaESocial.ErroCerrtificado;
 
             daoFila.Update(evento);
         }

@@ -1,9 +1,6 @@
-using GARMETIX.eSocial.Core.Utils;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.ModelCenario;
-using GARMETIX.eSocial.Layouts.S1000;
 using GARMETIX.eSocial.Model;
 using GARMETIX.GP.DAL.eSocial.Eventos;
 using GARMETIX.GP.Utils;
@@ -55,7 +52,7 @@ public class Operacoes_S1000 : Operacoes_EventosGP
 
     public List<GARMETIX.eSocial.Layouts.CamposCritica> CargaInicial(GARMETIX.eSocial.Layouts.Chaves.GP.ChaveS1000 chave)
     {
-        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveEventoBaseGP)chave).IniValid = DataIniValidESocial(chave, true);
+        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveS1000)chave).IniValid = DataIniValidESocial(chave, true);
         Logger.Info("Carga Inicial - Chave: " + JSONHelper.Serialize((object)chave));
         List<GARMETIX.eSocial.Layouts.CamposCritica> val = new List<GARMETIX.eSocial.Layouts.CamposCritica>();
         try
@@ -104,7 +101,7 @@ public class Operacoes_S1000 : Operacoes_EventosGP
             {
                 return val;
             }
-            ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveEventoBaseGP)chave).IniValid = DataIniValidESocial(chave, ehCargaInicial);
+            ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveS1000)chave).IniValid = DataIniValidESocial(chave, ehCargaInicial);
             List<GARMETIX.eSocial.Layouts.IEventoEsocial> val2 = GerarEvento(chave, GARMETIX.eSocial.Layouts.EnumOperacaoEvento.Inclusao);
             // The events are queued under the key's inscription type and number; idEventoOrigem 0
             // is the default when the event has no originating event.
@@ -131,7 +128,7 @@ public class Operacoes_S1000 : Operacoes_EventosGP
         {
             return val;
         }
-        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveEventoBaseGP)chave).IniValid = DataIniValidESocial(chave, false);
+        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveS1000)chave).IniValid = DataIniValidESocial(chave, false);
         Logger.Info("Alteração - Chave: " + JSONHelper.Serialize((object)chave));
         try
         {
@@ -160,7 +157,7 @@ public class Operacoes_S1000 : Operacoes_EventosGP
         {
             return val;
         }
-        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveEventoBaseGP)chave).IniValid = DataIniValidESocial(chave, false);
+        ((GARMETIX.eSocial.Layouts.Chaves.GP.ChaveS1000)chave).IniValid = DataIniValidESocial(chave, false);
         Logger.Info("Exclusão - Chave: " + JSONHelper.Serialize((object)chave));
         try
         {
@@ -224,9 +221,9 @@ public class Operacoes_S1000 : Operacoes_EventosGP
                     // status other than EventoAceito is treated the same way.
                     switch (enumerator2.Current!.Status)
                     {
-                        case APIComunicacaoEletronica.Models.StatusEventoComunicador.IdValido:
+                        case APIComunicacaoEletronica.Models.StatusEventoComunicador.ABERTO:
                             break;
-                        case APIComunicacaoEletronica.Models.StatusEventoComunicador.EventoAceito:
+                        case APIComunicacaoEletronica.Models.StatusEventoComunicador.CORRETO:
                             // An empty string means at least one queued S-1000 was accepted;
                             // callers test for it instead of a flag, and every other outcome
                             // returns a message.

@@ -7,10 +7,7 @@ using System.Resources;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.eSocial.Utils.Atualizador;
-using GARMETIX.Extrator.Utils;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Model.Lote;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {

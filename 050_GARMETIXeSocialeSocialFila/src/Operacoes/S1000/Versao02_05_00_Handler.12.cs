@@ -2,8 +2,6 @@ using Dapper;
 using GARMETIX.GP.AcessoDados;
 using NLog;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.eSocial.Model.Enumeradores;
-using GARMETIX.Extrator.Atualizador;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 

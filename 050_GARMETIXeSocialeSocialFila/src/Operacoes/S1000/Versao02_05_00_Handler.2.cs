@@ -5,7 +5,7 @@ using GARMETIX.eSocial.Layouts.Comuns;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {
-    internal class Versao02_05_00_Handler : HandlerLayoutTabela
+    internal partial class Versao02_05_00_Handler : HandlerLayoutTabela
     {
         /// <summary>
         /// Returns one event per input record, in input order, for inclusion, change or exclusion.

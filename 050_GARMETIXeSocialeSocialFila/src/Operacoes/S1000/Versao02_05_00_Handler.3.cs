@@ -1,12 +1,5 @@
-using GARMETIX.eSocial.eSocialFila.BO;
-using GARMETIX.eSocial.eSocialFila.DAO;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1000;
-using GARMETIX.Extrator.BO;
-using GARMETIX.GP.Utils.Legislacao;
-using GARMETIX.GP.Utils.Log;
-using GARMETIX.GP.Utils.Texto;
 using System.Data.Common;
-using static GARMETIX.GP.Utils.Log.Logger;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {

@@ -1,22 +1,15 @@
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Model.Comum;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1000;
-using GARMETIX.eSocial.Layouts.Comum;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using Newtonsoft.Json;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.AcessoDados;
-using SULibrary.PactoSU.Classes;
 using NLog;
 using AutoMapper;
-using GARMETIX.eSocial.Operacoes.S1000;
-using GARMETIX.eSocial.Operacoes.S5011;
-using GARMETIX.eSocial.eSocialFila.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {

@@ -1,22 +1,8 @@
 using System;
 using AutoMapper;
-using GARMETIX.eSocial.Extractor.DAL.eSocial.eNTAQRepositorio;
-using GARMETIX.eSocial.APIComunicacaoEletronica.APICallBack;
-using GARMETIX.eSocial.BibZeus.RepositorioDados.eSocial.eFilaRepositorio;
-using GARMETIX.eSocial.BibZeus.ServicoAplicacao.eSocial.eLayoutVersao;
-using GARMETIX.eSocial.BibZeus.ServicoAplicacao.eSocial.eSocialFila._Modelo;
-using GARMETIX.eSocial.BibZeus.ServicoAplicacao.eSocial.eSocialFila.Comum;
-using GARMETIX.eSocial.BibZeus.ServicoAplicacao.eSocial.eSocialFila.Notificacoes;
-using GARMETIX.eSocial.BibZeus.ServicoAplicacao.eSocial.eSocialFila.Operacoes.S2200;
-using GARMETIX.GP.Utils.Popula;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.ver02_04_00.S1000;
-using GARMETIX.eSocial.Layouts.ver02_04_00.S2200;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.eNTAQ;
-using SistemaXML = GARMETIX.eSocial.Extractor.DAL.eSocial.eNTAQRepositorio;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.DAL.ExtratorXML;
 using GARMETIX.eSocial.Layouts.ver02_05_00;
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {

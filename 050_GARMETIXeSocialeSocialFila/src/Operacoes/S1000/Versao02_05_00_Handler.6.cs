@@ -1,12 +1,9 @@
 using System;
 using System.Data.SqlClient;
 using tv1000 = GARMETIX.eSocial.Layouts.ver02_05_00.S1000;
-using eSocial.S1000;
 using GARMETIX.GP.Utils;
-using MD = GARMETIX.eSocial.Model.S1000;
 using System.Xml.Serialization;
 using System.Net.NetworkInformation;
-using eSocialService;
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {
     partial class Versao02_05_00_Handler:HandlerLayoutTabela

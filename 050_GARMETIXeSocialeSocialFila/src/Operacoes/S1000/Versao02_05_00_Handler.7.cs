@@ -70,7 +70,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 
                     // Null and int.MinValue both count as unset, so MinValue can never be sent as
                     // a real ceiling.
-                    if (!GP.Utils.IntExtensions.IsNullOrMinValue(eventoProcessar.infoEmpregador?.infoCadastro?.infoOP.infoEnte.subteto))
+                    if (!GARMETIX.GP.Utils.IntExtensions.IsNullOrMinValue(eventoProcessar.infoEmpregador?.infoCadastro?.infoOP.infoEnte.subteto))
                     {
                         retorno.infoEnte.subteto = eventoProcessar.infoEmpregador?.infoCadastro?.infoOP.infoEnte.subteto;
 

@@ -1,17 +1,12 @@
 using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1000;
-using ESocialOperacoes = GARMETIX.eSocial.Model.Operacoes;
 using ESocialUtils = GARMETIX.eSocial.Utils;
-using EST = GARMETIX.eSocial.Model.EventosTabelasDominio;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.eSocial.Model;
-using ESocialEvento = GARMETIX.eSocial.Model.Evento;
-using GARMETIX.eSocial.eSocialFila.LayoutUtils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using Hangfire;
 
 using Dapper;
-using GARMETIX.eSocial.eSocialFila.Operacoes.TabelasBasicas;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
 
@@ -35,7 +30,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
                 s.nmRazao = item.nmRazao;
                 s.nmCont = item.nmCont;
                 // The phone goes out with its mask characters removed.
-                s.telefone = GP.Utils.FormatUtils.RetirarMascaraTelefone(item.telefone);
+                s.telefone = GARMETIX.GP.Utils.FormatUtils.RetirarMascaraTelefone(item.telefone);
                 // A null, empty or blank e-mail leaves the field unset, so an optional value is
                 // never sent empty.
                 if (!string.IsNullOrWhiteSpace(item.email))

@@ -11,7 +11,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
     /// when PodeProcessar accepts the event and layout version, otherwise it defers to the base
     /// handler.
     /// </summary>
-    class VersaoS1_00_00_Handler : HandlerLayoutTabela
+    partial class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
         {

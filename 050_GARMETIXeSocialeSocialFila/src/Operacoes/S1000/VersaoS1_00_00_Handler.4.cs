@@ -1,7 +1,4 @@
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1000;
-using GARMETIX.eSocial.Model.Tabelas;
-using GARMETIX.eSocial.Serializacao.XML;
-using GARMETIX.GP.Acesso.DAL.Models;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000

@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Modelo;
-using GARMETIX.eSocial.eSocialFila.Negocio;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1000;
 using GARMETIX.eSocial.Utils;
 using System;

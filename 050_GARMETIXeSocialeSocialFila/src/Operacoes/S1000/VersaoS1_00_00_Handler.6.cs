@@ -1,28 +1,15 @@
 using System;
-using GARMETIX.eSocial.Model.Geral;
 using System.Xml.Serialization;
-using GARMETIX.eSocial.eSocialFila.Facade;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Layouts.v_S_01_01_00.Tabelas.S1000_InfoEmpregador.id002_Operacao_Inclusao;
-using GARMETIX.Extrator.Modelo;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.eSocial.Facade.Uteis;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.Modelo.eSocial_Certification.Tools;
-using GARMETIX.eSocial.Layouts.v_S_01_01_00.S1000;
 
 using XSDModelos = GARMETIX.eSocial.Layouts.v_S_01_00_00.S1000;
-using LayoutModelos = GARMETIX.eSocial.Layouts.v_S_01_01_00.S1000;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.HttpClient;
-using GARMETIX.eSocial.Facade.eSocial_APIWEB;
-using GARMETIX.eSocial.Facade.eSocial_APIGateway;
-using GARMETIX.eSocial.Facade.eSocial_VisualizarArquivo;
-using System.Web.Services.Protocols;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {
-    internal partial class VersaoS1_00_00_Handler: Handlers.HandlerLayoutTabela
+    internal partial class VersaoS1_00_00_Handler: HandlerLayoutTabela
     {
         /// <summary>
         /// Builds the contact block from a dynamic event; members are resolved at runtime, so a

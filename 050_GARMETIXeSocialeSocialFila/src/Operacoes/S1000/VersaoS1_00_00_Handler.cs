@@ -1,20 +1,11 @@
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.eSocialFila.Entidades;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.GP.Utils.BancoDados;
-using GARMETIX.GP.Utils.FW;
-using GARMETIX.GP.Utils.DTO;
-using GARMETIX.eSocial.Utils.Mapper;
 using System.Resources;
 using GARMETIX.eSocial.Utils;
 using NLog;
-using LayoutsESocial;
-using GARMETIX.GP.Utils.Validador;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.eSocial.Model;
 using Newtonsoft.Json;
-using GARMETIX.Extrator.DB.AcessoDados;
-using GARMETIX.eSocial.Model.Atualizador;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
 {
@@ -35,7 +26,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1000
       // other version of the same event returns false, so the queue must route it to another
       // handler. The enum is cast to int, so the check depends on EnumEvento's underlying value
       // being the event number.
-      return (int)evento == 1000 && versaoLayout == EnumVersaoLayout.S1_00_00;
+      return (int)evento == 1000 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
     }
   }
 }

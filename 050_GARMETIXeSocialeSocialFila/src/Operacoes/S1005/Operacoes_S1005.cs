@@ -55,7 +55,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                   // load.
                   ObtemEmpresaAgrupadasFundoPublicoAdministracaoDiretaMunicipal(chave.NrInsc);
 
-                    List<EmpresaAgrupada> empresasAgrupadorasFiliais = DAOEmpresaAgrupadora.ObterEmpresasAgrupadas(chave.CdEmpresa);
+                    List<EmpresaAgrupada> empresasAgrupadorasFiliais = DAOEmpresaAgrupadora.ObterEmpresasAgrupadas(chave.CdEmpresa).ToList();
 
                     foreach (EmpresaAgrupada e in empresasAgrupadorasFiliais)
                     {
@@ -93,7 +93,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
             List<CamposCritica> retorno = new List<CamposCritica>();
 
             //Se não é carga inicial e a carga inicial não foi enviada nada tem que ser enviado
-            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.Evento_S1005))
+            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1005))
             {
                 return retorno;
             }
@@ -118,7 +118,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                     List<dynamic> parametros = new List<dynamic>();
                     parametros.Add(parametrosECodigo);
 
-                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Inclusao, EnumEvento.Evento_S1005, chave.VersaoLayout);
+                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Inclusao, EnumEvento.S1005, chave.VersaoLayout);
 
                     operacoesFila.Inserir(chave.TpInsc, chave.NrInsc, eventosEsocial, chave, ehCargaInicial, idEventoOrigem);
                 }
@@ -141,7 +141,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
             List<CamposCritica> retorno = new List<CamposCritica>();
 
             //Se a carga inicial não foi enviada não pode ser enviado evento por alteração
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.Evento_S1005))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1005))
             {
                 return retorno;
             }
@@ -160,7 +160,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                     List<dynamic> parametros = new List<dynamic>();
                     parametros.Add(parametrosECodigo);
 
-                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Alteracao, EnumEvento.Evento_S1005, chave.VersaoLayout);
+                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Alteracao, EnumEvento.S1005, chave.VersaoLayout);
 
                     // A change is queued only when the newest published S-1005 cannot be confirmed
                     // as published by the communicator. Any failure in that check yields false, so
@@ -189,7 +189,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
             List<CamposCritica> retorno = new List<CamposCritica>();
 
             //Se a carga inicial não foi enviada não pode ser enviado evento por exclusão
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.Evento_S1005))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1005))
             {
                 return retorno;
             }
@@ -208,7 +208,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                     List<dynamic> parametros = new List<dynamic>();
                     parametros.Add(parametrosECodigo);
 
-                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Exclusao, EnumEvento.Evento_S1005, chave.VersaoLayout);
+                    var eventosEsocial = EventoEsociaHandler.Processar(parametros, EnumOperacaoEvento.Exclusao, EnumEvento.S1005, chave.VersaoLayout);
                     operacoesFila.Inserir(chave.TpInsc, chave.NrInsc, eventosEsocial, chave, false, idEventoOrigem);
                 }
             }
@@ -237,8 +237,8 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                     return false;
 
                 // Primeiro, encontra o evento mais recente com Status Publicado
-                EventoNaFila eventoMaisRecente = DAOFila.ObterPorTipoEventos(EnumEvento.Evento_S1005, chave.TpInsc, chave.NrInsc)
-                    .Where(x => x.Status == StatusEventoFilaESocial.Publicado)
+                EventoNaFila eventoMaisRecente = DAOFila.ObterPorTipoEventos(EnumEvento.S1005, chave.TpInsc, chave.NrInsc)
+                    .Where(x => x.Status == StatusEventoFilaESocial.EnvioConcluido)
                     .OrderByDescending(e => e.ID)
                     .First();
 
@@ -247,7 +247,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                 var status = API.ConsultarStatusEvento(eventoMaisRecente.Id_xml_evento);
 
                 //se for igual a publicado retorna true
-                if (status.Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.Publicado)
+                if (status.Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.CORRETO)
                 {
                     return true;
                 }
@@ -273,7 +273,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 
         public void ObtemEmpresaAgrupadasFundoPublicoAdministracaoDiretaMunicipal(string NrInsc)
         { 
-            List<EmpresaAgrupada> empresaFundoPublicoAdministracaoDiretaMunicipal = ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FundoPublicoAdministracaoDiretaMunicipal);   
+            List<EmpresaAgrupada> empresaFundoPublicoAdministracaoDiretaMunicipal = ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FundoPúblicoDaAdministracaoDiretaMunicipal);   
            
             // Every pass includes the whole list again, whichever branch runs. A list of 3
             // companies queues 3 inclusion passes over the same 3 companies.
@@ -372,7 +372,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
                     // propagates and aborts the remaining companies.
                     chave.TpInsc =  Int32.Parse(e.TpInscricao);
                     chave.NrInsc = e.NrInscricao;
-                    chave.VersaoLayout = EnumVersaoLayout.Minima;
+                    chave.VersaoLayout = EnumVersaoLayout.ver02_05_00;
                     
                     // Passing true as the initial-load flag skips the check that the initial load
                     // was already sent, so these companies are queued even before their first

@@ -1,18 +1,11 @@
-using Extrator.DAL.Infra;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Entities;
-using GARMETIX.eSocial.Extrator_db.Dtos;
-using GARMETIX.eSocial.Extrator_db.Model;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
-using GARMETIX.eSocial.Model.Model;
 using GARMETIX.eSocial.Utils;
 using Newtonsoft.Json;
 using GARMETIX.eSocial.eSocialFila;
 using Dapper;
 using Hangfire.Server;
-using GARMETIX.eSocial.Model.Model.S1200;
-using GARMETIX.GP.AcessoDados.Entidades;
 using GARMETIX.GP.AcessoDados;
 
  

@@ -1,10 +1,7 @@
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1050;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1010;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1020;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1060;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1070;
-using GARMETIX.eSocial.eSocialFila.Utils;
 using GARMETIX.eSocial.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

@@ -1,7 +1,4 @@
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
-using GARMETIX.eSocial.Model.EventosReinf;
-using GARMETIX.eSocialFila.Operacoes.Tipos;
-using GARMETIX.eSocialFila.Utils;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

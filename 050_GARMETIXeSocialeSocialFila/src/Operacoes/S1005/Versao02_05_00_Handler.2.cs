@@ -27,7 +27,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
           _S1005.evtTabEstab.ideEvento = PreencherIdeEvento(item, versaoLayout);
           _S1005.evtTabEstab.ideEmpregador = PreencherIdeEmpregador(item);
           /**Inclusão*/
-          if(operacao == EnumOperacaoEvento.I)
+          if(operacao == EnumOperacaoEvento.Inclusao)
           {
             _S1005.evtTabEstab.infoEstab.inclusao.ideEstab = PreencherIdeEstab(item);
             _S1005.evtTabEstab.infoEstab.inclusao.dadosEstab = PreencherDadosEstab(item);
@@ -47,7 +47,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
             _S1005.evtTabEstab.infoEstab.inclusao.dadosEstab.infoTrab.infoPCD = PreencherDadosInfoPCD(item);
           }
           /**Alteração*/
-          else if(operacao == EnumOperacaoEvento.A)
+          else if(operacao == EnumOperacaoEvento.Alteracao)
           {
             _S1005.evtTabEstab.infoEstab.alteracao.ideEstab = PreencherIdeEstab(item);
             _S1005.evtTabEstab.infoEstab.alteracao.dadosEstab = PreencherDadosEstab(item);
@@ -62,7 +62,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
             _S1005.evtTabEstab.infoEstab.alteracao.dadosEstab.infoTrab.infoPCD = PreencherDadosInfoPCD(item);
           }
           /**Exclusão*/
-          else if(operacao == EnumOperacaoEvento.E)
+          else if(operacao == EnumOperacaoEvento.Exclusao)
           {
             // Deletion fills only the establishment identification; no establishment data is sent.
             _S1005.evtTabEstab.infoEstab.exclusao.ideEstab = PreencherIdeEstab(item);

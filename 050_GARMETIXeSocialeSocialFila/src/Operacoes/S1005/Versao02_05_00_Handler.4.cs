@@ -1,9 +1,5 @@
-using ExtratorAtualizador;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.DAL.v02_05_00.AcessoDados;
-using GARMETIX.Extrator.DAL.v02_05_00.TabelaEnvio;
-using GARMETIX.Extrator.DAL.v02_05_00.TabelasEstaticas;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

@@ -1,11 +1,5 @@
 using Dapper;
-using GARMETIX.eSocial.eSocialFila.Utils;
-using GARMETIX.eSocial.Model.Arquivo;
-using GARMETIX.eSocial.Model.BD.eSocial;
-using GARMETIX.eSocial.Model.BD.PontoElegivel;
-using GARMETIX.eSocial.Model.Repositorio;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.DAL.Adaptadores;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 
-using GARMETIX.eSocial.eSocialFila.Lib;
 
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
 

@@ -1,8 +1,6 @@
-using GARMETIX.eSocial.eSocialFila.Config;
 using System;
 using GARMETIX.eSocial.Model;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.GP.AcessoDados.DAL;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Compactador;
-using GARMETIX.eSocial.eSocialFila.Config;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
 using System;
 using System.Xml.Serialization;

@@ -1,11 +1,5 @@
-using GARMETIX.eSocial.AcessoDados.ARQLayoutsESocialDS;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model.RetornoRepositorio;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
-using GARMETIX.eSocial.Model.Conversoes;
-using GARMETIX.eSocial.Model.Fila.Disponibilizacao;
-using GARMETIX.eSocial.Model.Fila.Monitoramento;
-using GARMETIX.eSocial.Model.LayoutsEventos;
 using GARMETIX.eSocial.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

@@ -4,7 +4,7 @@ using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutTabela
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         private static TDadosEstabAliqGilrat PreencherDadosAliqGilrat(dynamic eventoProcessar)
         {

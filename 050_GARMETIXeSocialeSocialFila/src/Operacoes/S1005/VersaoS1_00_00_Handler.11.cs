@@ -3,10 +3,8 @@ using GARMETIX.GP.Utils;
 using System;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.Extrator;
-using GARMETIX.eSocial.eSocialFila.Model;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Utils.Schemas;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {
@@ -20,7 +18,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
         /// </summary>
         /// <param name="eventoProcessar">O evento a ser processado.</param>
         /// <param name="s1005">O controle do evento S-1005.</param>
-        private void PreencherFAPInclusao(dynamic eventoProcessar, ref S1005 s1005)
+        private void PreencherFAPInclusao(dynamic eventoProcessar, ref GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005.S1005 s1005)
         {
             // The flag is set before the value so the FAP element is written to the XML; without
             // it the serializer leaves fap out even when a value is assigned.
@@ -34,7 +32,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
         /// </summary>
         /// <param name="eventoProcessar">O evento a ser processado.</param>
         /// <param name="s1005">O controle do evento S-1005.</param>
-        private void PreencherFAPAlteracao(dynamic eventoProcessar, ref S1005 s1005)
+        private void PreencherFAPAlteracao(dynamic eventoProcessar, ref GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005.S1005 s1005)
         {
             // Same rule as inclusion, but on the alteracao branch; that branch must already exist,
             // or this line throws on null.

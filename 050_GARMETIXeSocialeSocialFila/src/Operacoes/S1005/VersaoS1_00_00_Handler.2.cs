@@ -8,7 +8,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
     /// Builds establishment-table events for layout version S-1.00.00 and hands any other event or
     /// version to the base handler.
     /// </summary>
-    public class VersaoS1_00_00_Handler : HandlerLayoutTabela
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
         {

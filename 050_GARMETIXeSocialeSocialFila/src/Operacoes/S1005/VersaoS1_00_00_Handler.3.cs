@@ -1,16 +1,10 @@
-using GARMETIX.Extrator.DAL.Tabela;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Generico.Fila;
 using Newtonsoft.Json;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1005.ComparadorCustomizado;
-using SULibrary.Extensions;
-using GARMETIX.Extrator.S1005;
 using GARMETIX.eSocial.eSocialFila;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1005;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Generico.Model.Tabela;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutTabela
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         /// <summary>
         /// Returns true only when tpInsc is 1 or 4, procAdmJudFap has a tpProc, and fap is in

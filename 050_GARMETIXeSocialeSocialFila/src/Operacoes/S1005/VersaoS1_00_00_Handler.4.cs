@@ -1,14 +1,9 @@
-using GARMETIX.eSocial.Model.Eventos;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.GP.AcessoDados.Extensions;
-using GARMETIX.GP.AcessoDados.Repository;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
 using System;
 using System.Xml.Serialization;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Utils;
 using GARMETIX.GP.DAL;
-using GARMETIX.eSocial.eSocialFila.Dapper;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {

@@ -1,7 +1,5 @@
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005.Arquitetura;
-using GARMETIX.eSocial.Layouts.V_S_01_00_00.S1005.CollectionTabelas;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {

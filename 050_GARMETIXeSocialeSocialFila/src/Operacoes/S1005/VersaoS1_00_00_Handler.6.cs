@@ -2,13 +2,9 @@ using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
 
-using GARMETIX.Extrator.AplicacaoGeradora;
-using GARMETIX.GP.S1005_TABS.Model;
-using GARMETIX.GP.S1005_TABS.Model.Filtro;
 
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
 
-using Evento = GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005.TEvtTabEstab;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {

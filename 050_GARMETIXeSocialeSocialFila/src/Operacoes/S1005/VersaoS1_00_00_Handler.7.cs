@@ -7,7 +7,6 @@ using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
 using NLog;
 using AutoMapper;
-using TSituacaoPJ = GARMETIX.eSocial.Layouts.v_S_01_00_00.S1070.TSituacaoPJ;
 using GARMETIX.eSocial.Layouts;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

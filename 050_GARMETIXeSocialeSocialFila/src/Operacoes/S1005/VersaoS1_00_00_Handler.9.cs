@@ -1,8 +1,6 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.Tipos;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Utils.Helpers;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005
 {

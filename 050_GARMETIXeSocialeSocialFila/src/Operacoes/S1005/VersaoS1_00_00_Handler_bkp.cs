@@ -1,6 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.ModelFilaFS;
-using GARMETIX.Extrator.DAL.OperacoesComuns;
-using GARMETIX.eSocial.eSocialFila.ModelFilaFS.S1005;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1005;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1005

@@ -144,7 +144,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
 
             // Ordinary inclusions are silently dropped, returning an empty list, until the initial
             // load for this company has been sent.
-            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1010))
+            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1010))
                 return retornoCritica;
 
             Logger.Info("Inclusão - Chave: " + JSONHelper.Serialize(chave));
@@ -155,7 +155,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
             {
                 List<object> dados = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Inclusao);
 
-                foreach (var evento in EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Inclusao, EnumEvento.S_1010, ((ChaveEventoBase)chave).VersaoLayout))
+                foreach (var evento in EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Inclusao, EnumEvento.S1010, ((ChaveEventoBase)chave).VersaoLayout))
                 {
                     var operacao = ReflectionUtils.GetPropertyValue(evento, "evtTabRubrica.infoRubrica.inclusao.ideRubrica.codRubr");
                     // When the item code contains "13773", the key's CdVerba is overwritten before
@@ -190,7 +190,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
         {
             List<CamposCritica> retornoCritica = new List<CamposCritica>();
 
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1010))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1010))
                 return retornoCritica;
 
             Logger.Info("Alteração - Chave: " + JSONHelper.Serialize(chave));
@@ -199,7 +199,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
             {
                 List<object> dados = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Alteracao);
 
-                foreach (IEventoEsocial evento in EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Alteracao, EnumEvento.S_1010, ((ChaveEventoBase)chave).VersaoLayout))
+                foreach (IEventoEsocial evento in EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Alteracao, EnumEvento.S1010, ((ChaveEventoBase)chave).VersaoLayout))
                 {
                     // Same code check as in Incluir, read from the alteracao branch of the event.
                     var operacao = ReflectionUtils.GetPropertyValue(evento, "evtTabRubrica.infoRubrica.alteracao.ideRubrica.codRubr");
@@ -230,7 +230,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
         {
             List<CamposCritica> retornoCritica = new List<CamposCritica>();
 
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1010))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1010))
                 return retornoCritica;
 
             Logger.Info("Exclusão - Chave: " + JSONHelper.Serialize(chave));
@@ -242,7 +242,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1010
                 List<object> dados = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Exclusao);
 
                 List<IEventoEsocial> xml =
-                    EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Exclusao, EnumEvento.S_1010, ((ChaveEventoBase)chave).VersaoLayout);
+                    EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Exclusao, EnumEvento.S1010, ((ChaveEventoBase)chave).VersaoLayout);
                 // All exclusion events are handed to the queue in one call, not one by one.
                 operacoesFila.Inserir(((ChaveEventoBase)chave).TpInsc, ((ChaveEventoBase)chave).NrInsc, xml, chave, false, idEventoOrigem);
             }

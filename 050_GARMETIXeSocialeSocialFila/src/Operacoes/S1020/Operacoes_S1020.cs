@@ -1,16 +1,6 @@
 using AutoMapper;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.eSocial;
-using GARMETIX.eSocial.Layouts.eSocial.Eventos;
-using GARMETIX.eSocial.Layouts.eSocialERP;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.BasesE;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.BasesR;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.BasesS;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.BasesS.Basess1210;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.BasesS.Basess1299;
-using GARMETIX.eSocial.Layouts.eSocialERP.eSocial.Eventos.Classes_Aux;
-using GARMETIX.eSocial.Layouts.eSocialERP.Fechamento;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.DAL.eSocial.Eventos;
@@ -95,7 +85,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1020
                     if (EmpresaEhAgrupadora(empresaAgrupada.cdEmpresa))
                     {
                         //Inclusão do cadastro de Lotações que possuem vinculos
-                        chave.tpGeracao = TipoGeracao.Conjunto_A;
+                        chave.tpGeracao = TipoGeracao.Empresa;
                         dadosEventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Inclusao);
                         foreach (dynamic item in dadosEventos)
                         {
@@ -118,7 +108,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1020
                         dadosEventos.Clear();
 
                         //Inclusão do cadastro de Lotações que possuem vinculos
-                        chave.tpGeracao = TipoGeracao.Conjunto_B;
+                        chave.tpGeracao = TipoGeracao.EntidadeExterna;
                         dadosEventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Inclusao);
                         foreach (dynamic item in dadosEventos)
                         {
@@ -135,7 +125,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1020
                     }
 
                     //Essa trava é para que as Agrupadoras e Agrupadas evitem gerar this evento novamente.
-                    chave.tpGeracao = TipoGeracao.Conjunto_C;
+                    chave.tpGeracao = TipoGeracao.Filial;
                     //Consulta as lotações que estão sendo utilizadas pelos servidores
                     dadosEventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Inclusao);
                     foreach (dynamic item in dadosEventos)

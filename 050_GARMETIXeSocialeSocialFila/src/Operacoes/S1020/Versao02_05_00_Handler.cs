@@ -14,7 +14,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1020
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return  (int)evento == 1020 && versaoLayout == EnumVersaoLayout.v02_05_00;
+            return  (int)evento == 1020 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
 
         public override List<IEventoEsocial> Processar(List<dynamic> eventoProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)

@@ -8,7 +8,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1020
     internal class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
-            => ((int)evento == 1020 && versaoLayout == EnumVersaoLayout.S_01_00_00) ? true : false;
+            => ((int)evento == 1020 && versaoLayout == EnumVersaoLayout.v_S_01_00_00) ? true : false;
 
         public override List<IEventoEsocial> Processar(List<object> eventoProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
         {

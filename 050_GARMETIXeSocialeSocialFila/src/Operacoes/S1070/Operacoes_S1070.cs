@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Output;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using System;
@@ -21,7 +20,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
 
         public Operacoes_S1070()
         {
-            DAO = new DAOS1070((GP.AcessoDados.ConnFactory.IConexoesGP)GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            DAO = new DAOS1070((GARMETIX.GP.AcessoDados.ConnFactory.IConexoesGP)GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
         }
 
         /// <summary>
@@ -36,7 +35,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         public override void Configurar(string caminhoCETILINI)
         {
             base.Configurar(caminhoCETILINI);
-            DAO = new DAOS1070((GP.AcessoDados.ConnFactory.IConexoesGP)GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
+            DAO = new DAOS1070((GARMETIX.GP.AcessoDados.ConnFactory.IConexoesGP)GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP);
         }
 
         public void Inicializar()
@@ -98,7 +97,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         {
             List<CamposCritica> listaRetorno = new List<CamposCritica>();
 
-            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1070))
+            if (!ehCargaInicial && !CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1070))
                 return listaRetorno;
 
             Logger.Info("Inclusão - Chave: " + JSONHelper.Serialize(chave));
@@ -110,7 +109,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
             try
             {
                 List<dynamic> eventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Inclusao);
-                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Inclusao, EnumEvento.S_1070, chave.VersaoLayout);
+                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Inclusao, EnumEvento.S1070, chave.VersaoLayout);
                 // ehCargaInicial is passed on so the queue can tell initial-load events from
                 // ordinary inclusions.
                 operacoesFila.Inserir(chave.TpInsc, chave.NrInsc, lstEventos, chave, ehCargaInicial, idEventoOrigem);
@@ -131,7 +130,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         {
             List<CamposCritica> listaRetorno = new List<CamposCritica>();
 
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1070))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1070))
                 return listaRetorno;
 
             Logger.Info("Alteração - Chave: " + JSONHelper.Serialize(chave));
@@ -140,7 +139,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
             try
             {
                 List<dynamic> eventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Alteracao);
-                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Alteracao, EnumEvento.S_1070, chave.VersaoLayout);
+                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Alteracao, EnumEvento.S1070, chave.VersaoLayout);
                 operacoesFila.Inserir(chave.TpInsc, chave.NrInsc, lstEventos, chave, false, idEventoOrigem);
             }
             catch (Exception ex)
@@ -157,7 +156,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         public List<CamposCritica> Excluir(ChaveS1070 chave, long idEventoOrigem = 0)
         {
             List<CamposCritica> listaRetorno = new List<CamposCritica>();
-            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_1070))
+            if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S1070))
                 return listaRetorno;
 
             Logger.Info("Exclusão - Chave: " + JSONHelper.Serialize(chave));
@@ -166,7 +165,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
             try
             {
                 List<dynamic> eventos = DAO.ObterDadosEvento(chave, EnumOperacaoEvento.Exclusao);
-                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Exclusao, EnumEvento.S_1070, chave.VersaoLayout);
+                List<IEventoEsocial> lstEventos = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Exclusao, EnumEvento.S1070, chave.VersaoLayout);
                 operacoesFila.Inserir(chave.TpInsc, chave.NrInsc, lstEventos, chave, false, idEventoOrigem);
             }
             catch (Exception ex)

@@ -1,6 +1,4 @@
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1070;
-using GARMETIX.eSocial.OperacoesTabela.TabEventoPeriodico.ProcessarEventoPeriodico;
-using GARMETIX.eSocial.OperacoesTabela.TabEventoPeriodico.UtilizarDadosEvento;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070

@@ -1,5 +1,4 @@
 using GARMETIX.eSocial.Layouts;
-using LayoutsESocial.Versao02_05_00.TabelasProcesso;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
 {
@@ -10,6 +9,6 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         /// here.
         /// </summary>
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
-            => evento == EnumEvento.S1070 && versaoLayout == EnumVersaoLayout.v02_05_00;
+            => evento == EnumEvento.S1070 && versaoLayout == EnumVersaoLayout.ver02_05_00;
     }
 }

@@ -5,7 +5,7 @@ using System.Collections.Generic;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
 {
-    class VersaoS1_00_00_Handler : HandlerLayoutTabela
+    partial class VersaoS1_00_00_Handler : HandlerLayoutTabela
     {
         public override List<IEventoEsocial> Processar(List<object> eventoProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
         {

@@ -1,7 +1,5 @@
 using System;
-using GARMETIX.eSocial.BD.Modelo.tabelas;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1070;
-using GarmeTix.GP.Utils.ws;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
 {

@@ -11,7 +11,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S1070
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
             // The event is compared by its numeric value, so the enum member must equal 1070.
-            if ((int)evento == 1070 && versaoLayout == EnumVersaoLayout.v2)
+            if ((int)evento == 1070 && versaoLayout == EnumVersaoLayout.ver02_05_00)
                 return true;
 
 

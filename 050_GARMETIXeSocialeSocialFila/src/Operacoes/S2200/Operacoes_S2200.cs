@@ -4,21 +4,17 @@ using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.DAL.eSocial.Eventos;
-using GARMETIX.eSocial.Layouts.ESocial.Eventos.Retificacao;
 using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S3000;
-using GARMETIX.eSocial.Layouts.Interfaces;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2230;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2231;
 using System.Linq;
-using GARMETIX.GP.Utils.Encrypt;
 using GARMETIX.GP.DAL;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.eSocial.Layouts.ESocial.Eventos;
 using GARMETIX.eSocial.Layouts.Chaves;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
@@ -307,7 +303,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
             Logger.Info("Retificação - Chave: " + JSONHelper.Serialize(chaveS2200));
             // A correction is a new inclusion marked as rectifying and linked to the original
             // event id; its critiques are not returned.
-            Incluir(chaveS2200, false, idEventoOrigem, IndicacaoRetificacao.Retificadora);
+            Incluir(chaveS2200, false, idEventoOrigem, IndicacaoRetificacao.Retificacao);
         }
 
         public bool PossuiS2200Valido(ChaveS2200 ChaveS2200)
@@ -316,7 +312,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 
             // Only queue entries already waiting to go on are considered; the last of them is
             // taken as the most recent.
-            List<EventoNaFila> eventosNaFila = _DAOFila.ObterEventoPorChave(ChaveS2200).Where(p=>p.Status == StatusEventoFilaESocial.Aguardando_XML_Ir_Pro_Torravo_Analytics).ToList();
+            List<EventoNaFila> eventosNaFila = _DAOFila.ObterEventoPorChave(ChaveS2200).Where(p=>p.Status == StatusEventoFilaESocial.Processando).ToList();
 
 
             // The service is queried only when such an entry exists, so consultaAPI is null
@@ -328,7 +324,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 
             // True only if a waiting entry exists and the service reports its last XML as
             // processed.
-            return eventosNaFila != null && eventosNaFila.Count > 0 && consultaAPI.Status == StatusEventoComunicador.Processado;
+            return eventosNaFila != null && eventosNaFila.Count > 0 && consultaAPI.Status == StatusEventoComunicador.CORRETO;
         }
 
         #endregion

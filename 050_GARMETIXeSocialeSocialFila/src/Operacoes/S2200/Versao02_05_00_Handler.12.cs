@@ -1,7 +1,6 @@
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
 using GARMETIX.eSocial.Layouts.ver02_05_00;
-using GARMETIX.eSocial.Layouts.Base;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 

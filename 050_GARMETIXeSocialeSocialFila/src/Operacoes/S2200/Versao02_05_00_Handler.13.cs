@@ -1,17 +1,10 @@
 using System;
 using System.Xml.Serialization;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
-using GARMETIX.eSocial.Layouts.Utils;
-using GARMETIX.eSocial.Model.Common.WS.Layouts;
 using GARMETIX.GP.DAL;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.DataSource;
-using GARMETIX.eSocial.Utils.Extensions;
-using static GARMETIX.eSocial.Layouts.ver02_05_00.ESocialExtractData;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using ExtratorAtualizador.Processo;
-using ExtratorEntidades = GARMETIX.Extrator.DAL.Entidades;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {

@@ -18,7 +18,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
                 if (eventoProcessar.trabalhador.dtDeslig != DateTime.MinValue)
                 {
                     // Restricted production is used when the event gives no environment.
-                    Layouts.EnumAmbienteESocial tpAmb = Layouts.EnumAmbienteESocial.PRODUCAO_RESTRITA;
+                    Layouts.EnumAmbienteESocial tpAmb = Layouts.EnumAmbienteESocial.ProducaoRestrita;
                     if (eventoProcessar.ideEvento.tpAmb != null)
                         tpAmb = (Layouts.EnumAmbienteESocial)eventoProcessar.ideEvento.tpAmb;
 

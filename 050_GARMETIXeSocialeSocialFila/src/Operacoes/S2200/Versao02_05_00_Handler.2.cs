@@ -7,8 +7,6 @@ using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
 using GARMETIX.eSocial.Layouts.Comuns;
 using NLog;
-using GARMETIX.GP.Dataextrator.WebExtracao.Utils;
-using GARMETIX.GP.Dataextrator.WebExtracao.DA;
 using Dapper;
 
 

@@ -1,14 +1,8 @@
 using System;
-using GARMETIX.eSocial.Model.Contratante;
-using GARMETIX.eSocial.Model.EventosNaoPeriodicos;
-using GARMETIX.eSocial.Model.EventosNaoPeriodicos.S2200;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
-using GARMETIX.eSocial.Layouts.ver02_05_00.TiposComplexos;
-using GARMETIX.eSocial.Model.Apuracao.WSEnvioLoteEventos;
-using GARMETIX.eSocial.Modelos;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 

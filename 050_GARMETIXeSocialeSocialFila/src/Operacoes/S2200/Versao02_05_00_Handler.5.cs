@@ -1,29 +1,15 @@
 using System;
-using eSocial.Operacoes.eSocial.Evento;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001;
-using GARMETIX.eSocial.Model.Tabelas;
-using GARMETIX.eSocial.Model.Transmissao;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.Utils;
 using NLog;
-using eSocial;
-using GARMETIX.eSocial.eSocialFila.Extensions;
 using System.Collections.Concurrent;
 using GARMETIX.Extrator;
-using GARMETIX.eSocial.Model.Transmissao.Eventos;
-using GARMETIX.GP.CrossCutting.Contratos.DTO;
-using GARMETIX.GP.CrossCutting.Contratos;
-using GARMETIX.GP.CrossCutting.Repositorios;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Entidades;
 using AutoMapper;
-using GARMETIX.eSocial.Model.Tabelas.Analista;
-using GARMETIX.eSocial.Model.Transmissao.Lote;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
-using GARMETIX.eSocial.eSocialFila.Model;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {

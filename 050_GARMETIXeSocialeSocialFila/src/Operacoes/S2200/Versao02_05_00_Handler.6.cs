@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.L202503.Evt;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200

@@ -2,8 +2,6 @@ using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
 using NLog;
-using static GARMETIX.eSocial.ESocialClassException;
-using static GARMETIX.eSocial.ESocialEnumTipos;
 
 #pragma warning disable CS1587 // XML comment is not placed on a valid language element
 

@@ -1,16 +1,11 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.BLL;
-using GARMETIX.eSocial.eSocialFila.Repository.EsocialFila;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.EsocialFila;
-using GARMETIX.eSocial.Operacoes.S2200.Versao02_05_00;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 using Hangfire;
 using System;
 using System.Text.RegularExpressions;
 using System.Xml.Serialization;
-using TSVersoes = GARMETIX.eSocial.Operacoes.S2200.Versao02_05_00;
 
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200

@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Exceptions;
-using GARMETIX.eSocial.eSocialFila.Interfaces;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;

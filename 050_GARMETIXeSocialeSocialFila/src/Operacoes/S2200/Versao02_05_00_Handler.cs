@@ -3,7 +3,6 @@ using System;
 using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.GP.DAL.ModelDataExtratorV3;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {
@@ -47,7 +46,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
             // This handler matches only event 2200 in layout version 02.05.00.
-            return evento == EnumEvento.Evento2200 && versaoLayout == EnumVersaoLayout.v_02_05_00;
+            return evento == EnumEvento.S2200 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
 
         /// <summary>
@@ -89,7 +88,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 
                         // Only inclusion and correction carry worker and contract data. Any other
                         // operation sends just the identifiers and the employer.
-                        if (operacao == EnumOperacaoEvento.Incluir || operacao == EnumOperacaoEvento.Retificar)
+                        if (operacao == EnumOperacaoEvento.Inclusao || operacao == EnumOperacaoEvento.Alteracao)
                         {
                             //Preenche dados do trabalhador
                             evento2200.evtAdmissao.trabalhador = PreencherTrabalhador(item);

@@ -1,14 +1,12 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Modelo;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;
-using GARMETIX.eSocial.Model.Contrato;
 using GARMETIX.eSocial.Model;
 using System;
+using GARMETIX.eSocial.Layouts;
 using System.Linq;
-using ExtratorAtualizador;
 using Dapper;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
@@ -38,7 +36,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
             char tpRegTrab = ((string)eventoProcessar.trabalhador.tpRegTrab)[0];
 
             //Clt - Iformações do contrato de trabalho
-            if (EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegime.CLT)
+            if (EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegimeTrabalho.Celetista)
             {
                 // The admission date is left unset when it is null or DateTime.MinValue.
                 if (eventoProcessar.trabalhador.dtAdm != null && eventoProcessar.trabalhador.dtAdm != DateTime.MinValue)
@@ -108,7 +106,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
                 }
             }
             //Estatutario - Iformações do contrato de trabalho
-            else if (EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegime.Estatutario)
+            else if (EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegimeTrabalho.Estatutario)
             {
                 if (tpPlanRPPROVIMENTO > 0)
                 {
@@ -123,10 +121,10 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
                 char tpRegPrev = ((string)eventoProcessar.trabalhador.tpRegPrev)[0];
                 // Pension plan, ceiling and retention-bonus data are filled only for workers
                 // outside the general social security regime.
-                if (EventoUtils.RetornaTipoRegimePrevidenciario(tpRegPrev) == (int)TipoRegimePrevidenciario.Estatutario)
+                if (EventoUtils.RetornaTipoRegimePrevidenciario(tpRegPrev) == (int)TipoRegimePrevidenciario.RegimeProprioPrevidenciaSocial)
                 {
-                    if (EventoUtils.RetornaTipoRegimePrevidenciario(tpRegPrev) == (int)TipoRegimePrevidenciario.Estatutario
-                        && EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegime.Estatutario)
+                    if (EventoUtils.RetornaTipoRegimePrevidenciario(tpRegPrev) == (int)TipoRegimePrevidenciario.RegimeProprioPrevidenciaSocial
+                        && EventoUtils.RetornaTipoRegimeTrabalho(tpRegTrab) == (int)TipoRegimeTrabalho.Estatutario)
                     {
                         returnValue.infoEstatutario.tpPlanRP = eventoProcessar.trabalhador.tpPlanRP;
                     }

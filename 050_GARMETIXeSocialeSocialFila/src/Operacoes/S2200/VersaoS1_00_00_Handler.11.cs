@@ -1,17 +1,9 @@
 using GARMETIX.eSocial.Layouts.Comuns;
 using System;
-using GARMETIX.eSocial.Handlers;
-using GARMETIX.eSocial.FilaIntegracao.Dominio;
-using GARMETIX.eSocial.FilaIntegracao.Dominio.Eventos;
-using GARMETIX.eSocial.VersaoS1_00_00.S2200;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.FilaIntegracao.AtualizadorExtrator;
-using AtualizadorExtrator;
-using SULibrary.Exceptions;
-using GARMETIX.eSocial.Layouts.V_S_01_02_00;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.FilaIntegracao.Dominio.Entidade;
+using GP.Extensoes;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200

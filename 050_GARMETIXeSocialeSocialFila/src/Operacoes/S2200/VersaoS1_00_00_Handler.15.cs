@@ -1,13 +1,12 @@
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;
 using GARMETIX.eSocial.Model;
-using ExtratorDAL;
 using Newtonsoft.Json;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Always returns an object, empty when no date is copied.
@@ -21,8 +20,8 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
             {
                 //Verifica se o evento está no período liberado no banco de dados para a geração de eventos no ambiente do cliente
                 //Não considera os ambientes de treinamento e validação do e-Social, da Receita Federal e de Produção Restrita
-                EnumAmbienteESocial tpAmb = EnumAmbienteESocial.Branco;
-                // With no tpAmb on the event, the start date is looked up for the Branco
+                EnumAmbienteESocial tpAmb = default(EnumAmbienteESocial);
+                // With no tpAmb on the event, the start date is looked up for the blank (0)
                 // environment.
                 if (eventoProcessar.ideEvento.tpAmb != null)
                 {

@@ -1,7 +1,6 @@
 using System;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.Parsers;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.Utils;
 
@@ -51,7 +50,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
             trabalhador.racaCor = GPUtils.RetornaRacaCoreSocial((string)eventoProcessar.trabalhador.racaCor)[0];
 
             // Marital status stays unset when null or int.MinValue, the marker for "not informed".
-            if (!GP.Utils.IntExtensions.IsNullOrMinValue(eventoProcessar.trabalhador.estCiv))
+            if (!GARMETIX.GP.Utils.IntExtensions.IsNullOrMinValue(eventoProcessar.trabalhador.estCiv))
             {
                 trabalhador.estCiv = eventoProcessar.trabalhador.estCiv;
             }

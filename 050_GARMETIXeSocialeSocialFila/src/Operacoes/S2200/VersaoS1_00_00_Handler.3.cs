@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Validadores.S2200;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Tradutores;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.GP.Utils;
 

@@ -1,15 +1,6 @@
-using GARMETIX.eSocial.ComunicacaoEletronica.Comunicacao.Transmissao;
-using GARMETIX.eSocial.ComunicacaoEletronica.Comunicacao.Transmissao.Lote.Solicitacao;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.S2200;
-using GARMETIX.eSocial.Model.Entidades.Geral.Evento;
-using GARMETIX.eSocial.Model.Entidades.Geral.FilaEnvioEvento;
-using GARMETIX.eSocial.Model.Entidades.Geral.Modelo;
-using GARMETIX.eSocial.Model.Entidades.XML;
-using GARMETIX.eSocial.ComunicacaoEletronica.Comunicacao.Transmissao.Anotacoes;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
-using GARMETIX.Extrator.DAL.Classes;
 using System;
 using System.Collections.Generic;
 

@@ -76,7 +76,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 
                 // Only the first element returned for tpRegTrab is checked; infoCota stays unset
                 // for any other regime.
-                if (EventoUtils.RetornaTipoRegimeTrabalho((string)eventoProcessar.trabalhador.tpRegTrab)[0] == 1)
+                if (EventoUtils.RetornaTipoRegimeTrabalho((string)eventoProcessar.trabalhador.tpRegTrab) == 1)
                 {
                     // Defaults to "N" so the flag is present even when the record gives no quota
                     // value.

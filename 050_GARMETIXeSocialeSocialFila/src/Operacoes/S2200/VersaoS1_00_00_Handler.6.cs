@@ -1,13 +1,7 @@
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Layouts.Comuns.v_1_00_00;
 using System;
 using System.Collections.Generic;
-using GARMETIX.eSocial.eSocialFila.ModelEvento;
-using GARMETIX.eSocial.eSocialFila.ModelColecao;
-using GARMETIX.eSocial.Layouts.v_1_00_00.S1200;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.AcessoDados.v_1_00_00.Entidades;
-using GARMETIX.eSocial.APIComunicacaoEletronica.BLL;
 using System.Xml.Serialization;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200

@@ -1,31 +1,9 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Output;
-using GARMETIX.eSocial.Model.BancoDeDados;
-using GARMETIX.eSocial.Model.Envelopes;
-using GARMETIX.eSocial.Model.eSocial;
-using GARMETIX.eSocial.Model.Layout;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.Enums;
-using GARMETIX.eSocial.eSocialFila.Interfaces;
-using GARMETIX.eSocial.eSocialFila.Informacoes;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.S1200;
-using GARMETIX.eSocial.Layouts.S2200;
-using GARMETIX.Extrator.DAL.DAO;
-using GARMETIX.Extrator.DAL.DTO;
-using GARMETIX.Extrator.DAL.ModelAuxiliar;
-using GARMETIX.eSocial.DAL.Fachada;
-using GARMETIX.eSocial.DAL.ModelDTO;
-using GARMETIX.GP.AcessoDados.Models;
-using GARMETIX.GP.DAL.Fachada;
-using GARMETIX.GP.DAL.ModelDTO;
-using GARMETIX.eSocial.eSocialWatchDog;
-using GARMETIX.GP.DAL.S2200;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.FilaEventosLinhaDoTempo;
 using System;
 using System.Text.RegularExpressions;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1200;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {

@@ -1,8 +1,4 @@
-using GARMETIX.DAL;
 using System;
-using Labs.eSocial;
-using GarmeTix.ES.GlobalS1_2_rc7.evtAdmissao;
-using GARMETIX.Extrator.DAL.Models;
 using GARMETIX.eSocial.Utils;
 using NLog;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;

@@ -1,7 +1,5 @@
 using System;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Base.Procedures.Implementations;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;
-using GARMETIX.GP.DAL.Base.Procedures.Implementations;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {

@@ -1,7 +1,6 @@
 #pragma warning disable CS0105, CS0108, CS0114, CS8019, CS1591, CS1573, CS0826, CS8600, CS0236, CS0168, CS0219, CS8321
 using System;
 using GARMETIX.eSocial.eSocialFila;
-using GARMETIX.eSocial.eSocialFila.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
 {

@@ -30,7 +30,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
         {
             // Handles only event 2200 at layout S-1.0; anything else goes to the base handler.
             return (int)evento == 2200
-                && versaoLayout == EnumVersaoLayout.S_01_00_00;
+                && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
         }
 
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
@@ -55,7 +55,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
                         s2200.evtAdmissao.ideEmpregador = PreencherIdeEmpregador(pendencia);
                         // Only new and corrected submissions carry worker and contract details;
                         // other operations send only id, event and employer blocks.
-                        if (operacao == EnumOperacaoEvento.Retificar || operacao == EnumOperacaoEvento.Normal)
+                        if (operacao == EnumOperacaoEvento.Alteracao || operacao == EnumOperacaoEvento.Inclusao)
                         {
                             s2200.evtAdmissao.trabalhador = PreencherTrabalhador(pendencia);
                             s2200.evtAdmissao.vinculo = PreencherVinculo(pendencia);

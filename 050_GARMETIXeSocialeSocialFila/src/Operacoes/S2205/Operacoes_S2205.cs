@@ -17,11 +17,11 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
     public class Operacoes_S2205 : Operacoes_EventosGP
     {
         internal Operacoes_S3000 OperacoesS3000 { get; private set; }
-        private GP.DAL.eSocial.Eventos.DAOS2205 daoS2205 { get; set; }
+        private GARMETIX.GP.DAL.eSocial.Eventos.DAOS2205 daoS2205 { get; set; }
 
         public Operacoes_S2205() : base()
         {
-            daoS2205 = new GP.DAL.eSocial.Eventos.DAOS2205(ConnectionFactory.ConexoesGP, ConnectionFactory.ConexoesExtrator);
+            daoS2205 = new GARMETIX.GP.DAL.eSocial.Eventos.DAOS2205(ConnectionFactory.ConexoesGP, ConnectionFactory.ConexoesExtrator);
             OperacoesS3000 = new Operacoes_S3000();
         }
 
@@ -37,7 +37,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
         public override void Configurar(string caminhoGPCETIL)
         {
             base.Configurar(caminhoGPCETIL);
-            daoS2205 = new GP.DAL.eSocial.Eventos.DAOS2205(ConnectionFactory.ConexoesGP, ConnectionFactory.ConexoesExtrator);
+            daoS2205 = new GARMETIX.GP.DAL.eSocial.Eventos.DAOS2205(ConnectionFactory.ConexoesGP, ConnectionFactory.ConexoesExtrator);
             this.OperacoesS3000 = new Operacoes_S3000(caminhoGPCETIL);
         }
 
@@ -57,7 +57,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
                 // Retificar.
                 var eventos = daoS2205.ObterDadosEvento(chave, IndicacaoRetificacao.Original);
 
-                var eventosProcessados = eventos.Processar(EnumOperacaoEvento.Inclusao, EnumEvento.S2205, chave.VersaoLayout);
+                var eventosProcessados = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Inclusao, EnumEvento.S2205, chave.VersaoLayout);
 
                 this.operacoesFila.Inserir(chave.CdEmpresa, eventosProcessados, chave, false, idEventoOrigem);
             }
@@ -104,7 +104,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
             // blocking criticisms.
             var eventos = daoS2205.ObterDadosEvento(chave, IndicacaoRetificacao.Retificacao);
 
-            var eventosProcessados = eventos.Processar(EnumOperacaoEvento.Inclusao, EnumEvento.S2205, chave.VersaoLayout);
+            var eventosProcessados = EventoEsociaHandler.Processar(eventos, EnumOperacaoEvento.Inclusao, EnumEvento.S2205, chave.VersaoLayout);
 
             this.operacoesFila.Inserir(chave.CdEmpresa, eventosProcessados, chave, false, idEventoOrigem);
         }
@@ -113,19 +113,19 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
         {
             // An event counts as existing only once its XML has been generated. Queued events in
             // any other status are ignored.
-            var eventos = DAOFila.ObterEventoPorChave(ChaveS2205).Where(p => p.Status == StatusEventoFilaESocial.GerouXML);
+            var eventos = DAOFila.ObterEventoPorChave(ChaveS2205).Where(p => p.Status == StatusEventoFilaESocial.ProcessamentoPendente);
             return eventos != null && eventos.Count() > 0;
         }
         public bool PossuiS2205Valido(ChaveS2205 ChaveS2205)
         {
 
-            var eventos = DAOFila.ObterEventoPorChave(ChaveS2205).Where(p => p.Status == StatusEventoFilaESocial.GerouXML);
+            var eventos = DAOFila.ObterEventoPorChave(ChaveS2205).Where(p => p.Status == StatusEventoFilaESocial.ProcessamentoPendente);
             if (eventos != null && eventos.Count() > 0)
             {
                 // Only the last queued event with a generated XML is checked against the
                 // communication API. An earlier accepted event does not count if a later one was
                 // not accepted.
-                if (API.ConsultarStatusEvento(eventos.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.ProcessadoSucesso)
+                if (API.ConsultarStatusEvento(eventos.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.CORRETO)
                 {
                     return true;
                 }

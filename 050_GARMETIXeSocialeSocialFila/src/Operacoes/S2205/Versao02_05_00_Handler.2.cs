@@ -1,12 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Aplicacao;
-using GARMETIX.eSocial.Utils.Entidades;
-using GARMETIX.GP.DAL.Banco;
-using GARMETIX.GP.DAL.Exception;
-using GARMETIX.GP.DAL.Logger;
-using GARMETIX.GP.DAL.Tools;
-using GARMETIX.GP.DAL.Util;
-using GARMETIX.GP.Logger;
-using ObjInfoChave_V02_05_00 = LayoutsESocial.S2205_V02_05_00.ObjInfoChave;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
 {

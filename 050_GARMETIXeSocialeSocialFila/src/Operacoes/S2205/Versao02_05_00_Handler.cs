@@ -1,17 +1,11 @@
 using System.IO.Compression;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.S2205;
-using GARMETIX.eSocial.Layouts.S3000;
-using GARMETIX.eSocial.Layouts.S5002;
-using GARMETIX.eSocial.Layouts.S5012;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Layouts.S2299;
-using GARMETIX.eSocial.Layouts.S2399;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
 {
@@ -25,7 +19,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
         {
             // Both checks are needed; dropping the version test would take S2205 events of every
             // layout.
-            return evento == EnumEvento.S2205 && versaoLayout == EnumVersaoLayout.R_02_05_00;
+            return evento == EnumEvento.S2205 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
     }
 }

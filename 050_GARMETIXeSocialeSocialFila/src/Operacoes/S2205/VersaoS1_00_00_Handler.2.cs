@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.Model.Layout.Operacoes.S2205;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2205
 {

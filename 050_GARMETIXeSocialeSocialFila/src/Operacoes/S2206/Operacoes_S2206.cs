@@ -3,21 +3,15 @@ using System.Collections.Generic;
 using System.Linq;
 
 using GARMETIX.GP.DAL.eSocial.Eventos;
-using GARMETIX.GP.DAL.eSocial.Persistencias;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S3000;
 using LayoutESocial = GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts;
-using GPQueryN = GARMETIX.GP.Query.COMUM.Extrator;
 using GARMETIX.GP.Utils;
 using NLog;
-using GARMETIX.GP.DAL.eSocial.Persistencias.Models;
-using GARMETIX.eSocial.Entidade;
 using GARMETIX.eSocial.Model;
-using GARMETIX.GP.Query.COMUM.Extrator;
 using LayoutsESocial = GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.GP.TELLALOR_ADO.eSocialFila.Home;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {
@@ -115,18 +109,18 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
         {
             // Queued entries in any other status are ignored, so a pending or failed event does
             // not count as existing.
-            List<EventoNaFila> lstListagemIds = DAOFila.ObterEventoPorChave(ChaveS2206).Where(p => p.Status == StatusEventoFilaESocial.ENVIADO_SUCESSO).ToList();
+            List<EventoNaFila> lstListagemIds = DAOFila.ObterEventoPorChave(ChaveS2206).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
             return ((lstListagemIds != null) && (lstListagemIds.Count > 0));
         }
 
         public bool PossuiS2206Valido(ChaveS2206 ChaveS2206)
         {
-            List<EventoNaFila> lstListagemIds = DAOFila.ObterEventoPorChave(ChaveS2206).Where(p => p.Status == StatusEventoFilaESocial.ENVIADO_SUCESSO).ToList();
+            List<EventoNaFila> lstListagemIds = DAOFila.ObterEventoPorChave(ChaveS2206).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
             if ((lstListagemIds != null) && (lstListagemIds.Count > 0))
             {
                 // Only the last successfully sent entry is checked, so an earlier accepted send
                 // does not count if a later send was not consisted by the authority.
-                return (API.ConsultarStatusEvento(lstListagemIds.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.CONSISTIDO);
+                return (API.ConsultarStatusEvento(lstListagemIds.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.CORRETO);
             }
 
             return false;

@@ -13,7 +13,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
             // The enum is cast to Int32 so the check compares the numeric code 2206.
             return
                 (Int32)evento == 2206 &&
-                versaoLayout == EnumVersaoLayout.Versao02_05_00;
+                versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
 
     }

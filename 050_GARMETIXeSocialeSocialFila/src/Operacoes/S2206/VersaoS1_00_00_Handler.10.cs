@@ -1,12 +1,7 @@
 using System;
-using GARMETIX.eSocial.eSocialFila.ESocialV2.Operacoes.S2206.DAL;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1200;
-using GARMETIX.GP.DAL.Consultas;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.eSocialFila.ESocialV2.Config;
 using NLog;
-using GARMETIX.eSocial.eSocialFila.ESocialV2.Resources;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using GARMETIX.eSocial.eSocialFila.Critica;
-using GARMETIX.eSocial.Extrator.DAL;
 using Dapper;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
@@ -12,12 +11,10 @@ using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 using GARMETIX.GP.DAL;
-using ExtratorAtualizador.Article;
-using GARMETIX.Extrator.DAL.BusinessEntity;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {
-    public partial class VersaoS1_00_00_Handler: GARMETIX.eSocial.eSocialFila.Operacoes.S2206.HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler: HandlerLayoutNaoPeriodico
     {   
         /// <summary>
         /// Builds one S-2206 contract-change event per record when this handler accepts the event

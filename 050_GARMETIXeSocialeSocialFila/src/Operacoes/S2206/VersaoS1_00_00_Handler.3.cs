@@ -1,8 +1,6 @@
 using GARMETIX.eSocial.Layouts.Layouts.v_S_01_00_00.S2206;
 using System;
-using GARMETIX.Extrator2Sql_FPW.DAL.BD.PCSiad;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
-using GARMETIX.eSocial.Layouts.Layouts.v_S_01_00_00.S1010;
 using GARMETIX.eSocial.Layouts.Layouts.v_S_01_00_00;
 using GARMETIX.GP.Utils;
 

@@ -1,8 +1,6 @@
 using AutoMapper;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Layouts.S1_00_00.S1299;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.GP.DAL.Entidades.MySQL;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {

@@ -1,6 +1,3 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Validacoes;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Common;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Common.Cabecalhos;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Utils;
 using System;
@@ -16,7 +13,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
         private sbyte PreencherValorTpRegPrev(dynamic eventoProcessar)
         {
             var tpRegPrev = EventoUtils.RetornaTipoRegimePrevidenciario((string)eventoProcessar.trabalhador.tpRegPrev);
-            return (sbyte)tpRegPrev[0];
+            return (sbyte)tpRegPrev;
         }
         #endregion PreencherValoresPrevidenciaria
 
@@ -37,7 +34,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 
             // Only the first character of the returned unit code is kept. This must run before the
             // variable-pay check below, which may overwrite it.
-            remunTrab.undSalFixo = GP.Utils.GPUtils.RetornaUnidadePagamento((string)eventoProcessar.trabalhador.undSalFixo)[0];
+            remunTrab.undSalFixo = GARMETIX.GP.Utils.GPUtils.RetornaUnidadePagamento((string)eventoProcessar.trabalhador.undSalFixo)[0];
             
             if (!string.IsNullOrWhiteSpace(eventoProcessar.trabalhador.dscSalVar))
             {

@@ -2,16 +2,11 @@
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {
-    using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes;
-    using GARMETIX.eSocial.eSocialFila.Arquivos;
     using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
     using GARMETIX.eSocial.Utils;
-    using GARMETIX.GP.DAL.CategoriaProfissionaisDB;
-    using GARMETIX.GP.DAL.Models;
     using GARMETIX.GP.Utils;
     using System;
     using static Layouts.v_S_01_00_00.S2206.eSocialEvtAltContratualAltContratualInfoContratoDuracao;
-    using static Layouts.v_S_01_00_00.S2206.eSocialEvtAltContratualAltContratualInfoContratoTrabEstrang;
 
     /// <summary>
     /// Processa versão S1.00.00 do evento S-2206 Alteração de Contrato de Trabalho

@@ -2,19 +2,10 @@ using GARMETIX.eSocial;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using NLog;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S100;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S200;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1000;
-using GARMETIX.eSocial.eSocialFila.Operacoes.GeracaoLote;
-using GARMETIX.eSocial.Classes.Web.Service;
-using GARMETIX.Extrator.Utils;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Propriedades;
-using GARMETIX.eSocial.eSocialFila.Operacoes.GeracaoEventos;
 using LayoutS2206 = GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using Hangfire.States;
 using Hangfire;
-using GARMETIX.eSocial.WebService.Envio;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S5011;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206

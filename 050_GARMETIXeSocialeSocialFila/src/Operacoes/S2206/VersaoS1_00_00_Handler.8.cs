@@ -1,12 +1,7 @@
-using GARMETIX.eSocial.eSocialFila.Operacoes.S2206.Interfaces;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S2206.Services;
-using GARMETIX.Extrator.Model.FilaEventos;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1010;
 using System;
-using GARMETIX.Extrator.Model.Configuracoes;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S2206.Builders;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2206
 {

@@ -45,7 +45,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             DAO = dao;
         }
 
-        public void Configurar(string caminhoGPCETIL, DAOS2230 dao, Extrator.DAL.DAOFila daoFila, Operacoes_S3000 operacoesS3000)
+        public void Configurar(string caminhoGPCETIL, DAOS2230 dao, GARMETIX.Extrator.DAL.DAOFila daoFila, Operacoes_S3000 operacoesS3000)
         {
             DAO = dao;
             DAOFila = daoFila;
@@ -241,7 +241,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                 var evento = EventoEsociaHandler.Processar(dados, EnumOperacaoEvento.Inclusao, EnumEvento.S2230, chave.VersaoLayout);
                 
                 //Primeiro exclui os agendamentos pendentes, depois cria novamente
-                if(indRetif == IndicacaoRetificacao.Retificar)
+                if(indRetif == IndicacaoRetificacao.Retificacao)
                 {
                     operacoesFila.ExcluiEventosAgendados(chave);
                 }
@@ -323,7 +323,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                         {
                             // An open leave that was already processed is corrected with a
                             // rectification, which also removes its scheduled sends.
-                            camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificar, aceitaFuncionarioDemitido: aceitaFuncionarioDemitido, dataRecisao: dataRecisao));
+                            camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificacao, aceitaFuncionarioDemitido: aceitaFuncionarioDemitido, dataRecisao: dataRecisao));
                             break;
                         }
                     }
@@ -340,7 +340,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             else
             {
                 // With nothing in the queue for the key, the data is sent as a rectification.
-                camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificar));
+                camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificacao));
             }
 
             return camposCriticas;
@@ -390,7 +390,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             }
             else
             {
-                camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificar));
+                camposCriticas.AddRange(Incluir(chave, tpMovimentoAfastTemporario, 0, ehCargaInicial: false, indRetif: IndicacaoRetificacao.Retificacao));
             }
 
             return camposCriticas;
@@ -447,7 +447,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             var eventoNaFila = DAOFila.Get(ID);
             if (eventoNaFila != null)
             {
-                if (eventoNaFila.Status == StatusEventoFilaESocial.Pendente)
+                if (eventoNaFila.Status == StatusEventoFilaESocial.ProcessamentoPendente)
                 {
                     Logger.Debug("Atualizando o status dos agendamentos como obsoleto, do ID: " + ID + " - Chave: " + JSONHelper.Serialize(chaveS2230));
                     operacoesFila.daoFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.Obsoleto);
@@ -471,7 +471,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             var afastamentosColaborador = operacoesFila.ObterAfastamentosColaborador(chaveS2230);
 
             // Já tem evento pendente na fila, então só tem que excluir e recriar
-            var listaEventosSuspensaoSaudePendentes = afastamentosColaborador.Where(p => p.Status == StatusEventoFilaESocial.Pendente
+            var listaEventosSuspensaoSaudePendentes = afastamentosColaborador.Where(p => p.Status == StatusEventoFilaESocial.ProcessamentoPendente
                                                         && ((ChaveS2230)p.Chave).CodigoMotivoAfastamento == chaveS2230.CodigoMotivoAfastamento).ToList();
             if (listaEventosSuspensaoSaudePendentes != null && listaEventosSuspensaoSaudePendentes.Count() > 0)
             {
@@ -489,7 +489,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                 var dtIniFerias = DAO.EmFeriasNaRescisao(chaveS2230, dataDesligamento);
                 if (dtIniFerias != DateTime.MinValue)
                 {
-                    var evtFerias = afastamentosColaborador.Where(p => p.Status == StatusEventoFilaESocial.ReProcessar
+                    var evtFerias = afastamentosColaborador.Where(p => p.Status == StatusEventoFilaESocial.ProcessamentoPendente
                                                     && ((ChaveS2230)p.Chave).CodigoMotivoAfastamento == chaveS2230.CodigoMotivoAfastamento
                                                     && ((ChaveS2230)p.Chave).dtInicioAfastamento == dtIniFerias).FirstOrDefault();
                     if (evtFerias != null)

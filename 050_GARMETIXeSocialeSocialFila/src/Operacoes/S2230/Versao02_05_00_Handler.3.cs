@@ -1,14 +1,10 @@
 using GARMETIX.eSocial.GP.DAL;
-using GARMETIX.eSocial.Model.Grupo1200.S2230.v02_05_00.Evento;
-using GARMETIX.eSocial.Utils.Enums;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using LayoutsESocial.ViewModels.Afastamento.Afastamento;
 using System;
 using System.Collections.Generic;
 using System.Dynamic;
 using System.Linq.Expressions;
 using System.Xml.Serialization;
-using eSocialGerador = GARMETIX.eSocial.Model.Grupo1200.S2230.v02_05_00;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {

@@ -1,26 +1,15 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.eSocialFila.Comuns;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.Consultas;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
-using GARMETIX.eSocial.Model.eSocialComprovante;
-using GARMETIX.eSocial.Model.eSocialSatelite.ModelViews;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.DAL.Entidades;
-using GARMETIX.Extrator.DAL.LoteEventos;
-using GARMETIX.GP.AcessoDados.Configuration;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
-using GARMETIX.NLogUtils;
-using GARMETIX.SS.Utils;
 using Hangfire;
 using Hangfire.Server;
-using LayoutsESocial;
 using Newtonsoft.Json;
 using NLog;
 using System;
-using static GARMETIX.eSocial.APIComunicacaoEletronica.ControleTempestivo;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {

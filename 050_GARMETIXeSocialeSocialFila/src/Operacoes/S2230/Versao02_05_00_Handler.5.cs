@@ -1,15 +1,11 @@
-using GARMETIX.eSocial.Desativar;
-using GARMETIX.eSocial.Exceptions;
-using GARMETIX.eSocial.Extrator.DAL;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
 using GARMETIX.eSocial.Model;
 using GARMETIX.GP.Utils;
-using LayoutsESocial;
 using System;
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {
-    public class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Builds the common event data, then adds the assignment (infoCessao) details and the

@@ -1,12 +1,11 @@
 using System;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Evento;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
 using NLog;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {
-    public class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
     {
         private GARMETIX.eSocial.Layouts.ver02_05_00.S2230.S2230 ObterEventoFerias(dynamic evento, EnumVersaoLayout versaoLayout)
         {

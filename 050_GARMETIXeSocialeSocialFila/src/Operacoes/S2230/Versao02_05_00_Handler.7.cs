@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.eSocialFila.Data;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using Newtonsoft.Json;

@@ -6,9 +6,7 @@ using GARMETIX.eSocial.Layouts;
 using System;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Layouts.Tabelas;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
-using GARMETIX.eSocial.Layouts.ver02_05_00.T1000;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {

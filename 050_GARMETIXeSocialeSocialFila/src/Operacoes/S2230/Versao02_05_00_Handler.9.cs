@@ -1,10 +1,6 @@
-using GARMETIX.eSocial.eSocialFila.ESocialServiceReference;
-using GARMETIX.eSocial.eSocialFila.Services.TabelaProcessoEmitente;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2230_Base;
-using static GARMETIX.eSocial.eSocialFila.ESocialWebService;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {
@@ -31,9 +27,9 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             return false;
         }
 
-        private S2230 ObterEventoMandatoSindical(dynamic evento, EnumVersaoLayout versaoLayout)
+        private GARMETIX.eSocial.Layouts.ver02_05_00.S2230.S2230 ObterEventoMandatoSindical(dynamic evento, EnumVersaoLayout versaoLayout)
         {
-            S2230 xmlS2230 = ObterEventoDadosComuns(evento, versaoLayout);
+            GARMETIX.eSocial.Layouts.ver02_05_00.S2230.S2230 xmlS2230 = ObterEventoDadosComuns(evento, versaoLayout);
 
             // Without union-mandate data the common event is returned unchanged.
             if (evento.iniAfastamento.infoMandSind != null)

@@ -44,12 +44,12 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                     // iniAfastamento.codMotAfast fails at run time.
                     TipoGeracaoAfastTemporario tipoAfast = EventoUtils.BuscarTipoAfastamentoTemporario((int)item.iniAfastamento.codMotAfast);
 
-                    if (tipoAfast == TipoGeracaoAfastTemporario.FERIAS)
+                    if (tipoAfast == TipoGeracaoAfastTemporario.Ferias)
                     {
                         EventoS2230 eSocial = ObterEventoFerias(item, versaoLayout);
                         eventos.Add((IEventoEsocial)eSocial);
                     }
-                    else if (tipoAfast == TipoGeracaoAfastTemporario.AFASTAMENTO)
+                    else if (tipoAfast == TipoGeracaoAfastTemporario.Afastamento)
                     {
                         EventoS2230 eSocial = ObterEventoAfastamento(item, versaoLayout);
                         eventos.Add((IEventoEsocial)eSocial);
@@ -75,7 +75,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 
         /// <summary>
         /// True only for the sixteen category codes listed below, and false for every other code,
-        /// including zero. The codes are compared as long values of EnumCategoriaTrabalhador.
+        /// including zero. The codes are compared as long values of CategoriaTrabalhador.
         /// </summary>
         private static bool EhParaInformaCodigoCategoria(long codCateg)
         {
@@ -96,22 +96,22 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             codMotAfast in (0, 2,5,6,7,8,9,11,12,13,14,23,15)
             Se codMotAfast = 1 E indRetif = 1, a regra não será executada.
             (S2230)*/
-            if (codCateg == (long)EnumCategoriaTrabalhador.EMPREGADO_DOMESTICO_201 ||
-                codCateg == (long)EnumCategoriaTrabalhador.EMPREGADO_DOMESTICO_EXCECAO_202 ||
-                codCateg == (long)EnumCategoriaTrabalhador.TRAB_TEMP_VINC_DIVERSO_PREV_308 ||
-                codCateg == (long)EnumCategoriaTrabalhador.EMPREGADO_APRENDIZ_401 ||
-                codCateg == (long)EnumCategoriaTrabalhador.EMPREGADO_APRENDIZ_EXCECAO_410 ||
-                codCateg == (long)EnumCategoriaTrabalhador.TRAB_AVULSO_NAO_PORTUARIO_721 ||
-                codCateg == (long)EnumCategoriaTrabalhador.TRAB_AVULSO_PORTUARIO_722 ||
-                codCateg == (long)EnumCategoriaTrabalhador.TRAB_AVULSO_NAO_PORTUARIO_AREA_SINDICAL_723 ||
-                codCateg == (long)EnumCategoriaTrabalhador.SERVIDOR_PUBLICO_731 ||
-                codCateg == (long)EnumCategoriaTrabalhador.SERVIDOR_PUBLICO_SEM_VIN_PROPRIO_734 ||
-                codCateg == (long)EnumCategoriaTrabalhador.DIPLOMATA_738 ||
-                codCateg == (long)EnumCategoriaTrabalhador.SERVIDOR_PUBLICO_DO_BRASIL_EXTERIOR_761 ||
-                codCateg == (long)EnumCategoriaTrabalhador.EXERCITO_BRASILEIRO_771 ||
-                codCateg == (long)EnumCategoriaTrabalhador.CLERIGO_901 ||
-                codCateg == (long)EnumCategoriaTrabalhador.OBREIRO_903 ||
-                codCateg == (long)EnumCategoriaTrabalhador.SERVIDOR_PUBLICO_DE_OUTRO_PAIS_902)
+            if (codCateg == (long)CategoriaTrabalhador.TrabalhadorAvulsoPortuario ||
+                codCateg == (long)CategoriaTrabalhador.TrabalhadorAvulsoNaoPortuario ||
+                codCateg == (long)CategoriaTrabalhador.Conscrito ||
+                codCateg == (long)CategoriaTrabalhador.DirigenteSindical ||
+                codCateg == (long)CategoriaTrabalhador.TrabalhadorCedido ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualDiretorNaoEmpregadoComFGTS ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualDiretorNaoEmpregadoSemFGTS ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualEmpresarioSociosConselho ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualCooperadoPrestaServCoopTrab ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualCooperadoCooperadoFiliadoCoopProd ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualCooperadoProducao ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualEleitoDirecaoCooope ||
+                codCateg == (long)CategoriaTrabalhador.ContribuinteIndividualMembroConselhoTutelar ||
+                codCateg == (long)CategoriaTrabalhador.Estagiario ||
+                codCateg == (long)CategoriaTrabalhador.Bolsista ||
+                codCateg == (long)CategoriaTrabalhador.MedicoResidente)
             {
                 return true;
             }

@@ -1,9 +1,7 @@
-using ExtratorTST;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230;
 using GARMETIX.eSocial.Utils;
-using GP500WSeSocial;
 using NLog;
 using System.Xml.Serialization;
 

@@ -1,19 +1,18 @@
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230;
 using GARMETIX.GP.Utils;
-using HandlerLayoutGP.Operacoes;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Fills the mandate block on top of the common event data; when the source has no
         /// infoMandElet, the common object is returned unchanged.
         /// </summary>
-        private S2230 ObterEventoMandatoEleitoral(dynamic evento, EnumVersaoLayout versaoLayout)
+        private GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230.S2230 ObterEventoMandatoEleitoral(dynamic evento, EnumVersaoLayout versaoLayout)
         {
-            S2230 obj = ObterEventoDadosComuns(evento, versaoLayout);
+            GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230.S2230 obj = ObterEventoDadosComuns(evento, versaoLayout);
             if (evento.iniAfastamento.infoMandElet != null)
             {
                 eSocialEvtAfastTempInfoAfastamentoIniAfastamentoInfoMandElet infoMandElet = obj.evtAfastTemp.infoAfastamento.iniAfastamento.infoMandElet;
@@ -26,7 +25,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                     {
                         // Only the two enum values Sim and Nao are copied, so any other value
                         // leaves indRemunCargo unset.
-                        if (evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.Sim || evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.Nao)
+                        if (evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.S || evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.N)
                         {
                             infoMandElet.indRemunCargo = (char)evento.iniAfastamento.infoMandElet.indRemunCargo;
                         }

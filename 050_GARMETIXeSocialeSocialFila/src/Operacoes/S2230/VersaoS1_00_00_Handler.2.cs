@@ -1,5 +1,4 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.Model.S2300;
 using System;
 using System.Collections.Generic;
 
@@ -13,7 +12,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
             var ocorrencias = 0;
             List<object> itensDuplicados = new List<object>();
             // Cloned before item is changed, so the clone keeps the original values.
-            dynamic clone = GP.Utils.GPUtils.Clone(item);
+            dynamic clone = GARMETIX.GP.Utils.GPUtils.Clone(item);
 
             if (item.iniAfastamento.dtTermAfast != null && item.iniAfastamento.dtTermAfast != DateTime.MinValue)
             {

@@ -1,7 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Dominios.Enumerados;
-using GARMETIX.eSocial.eSocialFila.Negocios.Repositorios.Eventos.S2230;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Shared;
-using GARMETIX.GP.Utils.Cryptography;
 using System;
 using System.Xml.Serialization;
 

@@ -1,7 +1,4 @@
 using System;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Controllers;
-using GARMETIX.eSocial.Integracao.Assinatura.Certificado;
-using GARMETIX.eSocial.Integracao.Assinatura.Xml;
 using GARMETIX.eSocial.Layouts;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230

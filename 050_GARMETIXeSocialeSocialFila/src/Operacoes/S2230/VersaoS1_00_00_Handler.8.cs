@@ -117,7 +117,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                         {
                             if (evento?.iniAfastamento?.infoMandElet?.indRemunCargo != null)
                             {
-                                if (evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.Sim || evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.Nao)
+                                if (evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.S || evento?.iniAfastamento?.infoMandElet?.indRemunCargo == EnumInfoAfastIniAfastInfoMandElet.N)
                                 {
                                     retorno.evtAfastTemp.infoAfastamento.iniAfastamento.infoMandElet.indRemunCargo = (char)evento.iniAfastamento.infoMandElet.indRemunCargo;
                                 }

@@ -1,11 +1,8 @@
-using GARMETIX.eSocial.eSocialFila.Base;
 using GARMETIX.eSocial.eSocialFila.Critica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.DAL.ModelTabelas;
-using LayoutsESocial;
 using Newtonsoft.Json;
 using System;
 using System.Collections.Generic;
@@ -29,7 +26,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
             // This handler accepts only the temporary-leave event in this one layout version.
-            return evento == EnumEvento.EventoS2230 && versaoLayout == EnumVersaoLayout.NS2230_S010000;
+            return evento == EnumEvento.S2230 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
         }
 
         public override List<IEventoEsocial> Processar(List<dynamic> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
@@ -52,12 +49,12 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2230
                             // common-data event.
                             var tipoGeracao = EventoUtils.BuscarTipoAfastamentoTemporario((int)item.iniAfastamento.codMotAfast);
 
-                            if (tipoGeracao == GP.Utils.TipoGeracaoAfastTemporario.PeriodoFerias)
+                            if (tipoGeracao == GARMETIX.GP.Utils.TipoGeracaoAfastTemporario.Ferias)
                             {
                                 GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230.S2230 s2230 = ObterEventoFerias(item, versaoLayout);
                                 eventos.Add(s2230);
                             }
-                            else if (tipoGeracao == GP.Utils.TipoGeracaoAfastTemporario.SelecionaEvento)
+                            else if (tipoGeracao == GARMETIX.GP.Utils.TipoGeracaoAfastTemporario.Afastamento)
                             {
                                 GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230.S2230 s2230 = ObterEventoAfastamento(item, versaoLayout);
                                 eventos.Add(s2230);

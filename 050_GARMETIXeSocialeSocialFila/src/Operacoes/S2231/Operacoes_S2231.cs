@@ -1,5 +1,3 @@
-using CamadaDados.Absenteismo;
-using CamadaDados.eSocial.Eventos;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
@@ -203,7 +201,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2231
             // The key carries the start date of this event so the scheduled entry is tied to it.
             chave.DataInicioCedencia = dataDeCessao;
             
-            if (tipoEventoCessao == TipoEventoCessao.Cedencia)
+            if (tipoEventoCessao == TipoEventoCessao.InicioCessao)
             {
                 operacoesFila.AgendarEnvio(chave.TpInsc, chave.NrInsc, evento, chave, true, idEventoOrigem, dataDeCessao);
             }
@@ -222,7 +220,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2231
             var dataDeCessao = evinfoCessao.evtCessao.infoCessao.iniCessao.dtIniCessao;
             var dataFinalCessao = evinfoCessao.evtCessao.infoCessao.fimCessao.dtTermCessao;
 
-            if (evinfoCessao.evtCessao.infoCessao.Tipo == TipoEventoCessao.Cedencia)
+            if (evinfoCessao.evtCessao.infoCessao.Tipo == TipoEventoCessao.InicioCessao)
             {
                 ProcessarEvento(evento, chave, idEventoOrigem, dataDeCessao);
             }

@@ -13,7 +13,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2231
 	{
 		public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
 		{
-			return (int)evento == 2231 && versaoLayout == EnumVersaoLayout.S1;
+			return (int)evento == 2231 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
 		}
 
 		public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
@@ -147,7 +147,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2231
 				// start notice.
 				if (indice == 0 && evento.infoCessao.iniCessao.dtIniCessao <= evento.dtFolha)
                 {
-					evento.Tipo = eSocial.Layouts.TipoEventoCessao.Fim;
+					evento.Tipo = eSocial.Layouts.TipoEventoCessao.TerminoCessao;
 					ret.Add(evento);
 				}
 				else
@@ -182,10 +182,10 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2231
 			var eventoClonado = GPUtils.Clone(evento);
 
 			eventoClonado.Id = this.ObterIdEvento((int)eventoClonado.cdEmpresa);
-			eventoClonado.Tipo = eSocial.Layouts.TipoEventoCessao.Inicio;
+			eventoClonado.Tipo = eSocial.Layouts.TipoEventoCessao.InicioCessao;
 			ret.Add(eventoClonado);
 
-			evento.Tipo = eSocial.Layouts.TipoEventoCessao.Fim;
+			evento.Tipo = eSocial.Layouts.TipoEventoCessao.TerminoCessao;
 			ret.Add(evento);
 			return ret;
 		}

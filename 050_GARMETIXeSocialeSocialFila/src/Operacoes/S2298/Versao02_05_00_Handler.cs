@@ -36,7 +36,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2298
 
                     // Only inclusions carry worker and reinstatement data; other operations emit
                     // just the Id, event and employer blocks.
-                    if (operacao == EnumOperacaoEvento.INCLUSAO)
+                    if (operacao == EnumOperacaoEvento.Inclusao)
                     {
                         if (eventoBanco?.ideVinculo?.cpfTrab != null)
                         {

@@ -11,7 +11,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2298
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return evento == EnumEvento.S2298 && versaoLayout == EnumVersaoLayout.S_01_00_00;
+            return evento == EnumEvento.S2298 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
         }
 
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar,
@@ -34,7 +34,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2298
 
                     // Only normal submissions carry worker and reinstatement data; other
                     // operations emit just the ID, event and employer blocks.
-                    if (operacao == EnumOperacaoEvento.Normal)
+                    if (operacao == EnumOperacaoEvento.Inclusao)
                     {
                         // The tax ID is set only when present, non-blank and valid; otherwise it
                         // stays unset and the event is still produced.

@@ -1,25 +1,18 @@
-using GARMETIX.eSocial.Layouts.Base;
+using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Layouts.Chaves;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_1_0;
-using GARMETIX.eSocial.Layouts.EnviaLoteEventos;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.GP.DAL;
-using GARMETIX.eSocial.Layouts.Responses.ConsultarLoteEventos;
 using NLog;
-using GARMETIX.eSocial.Layouts.Responses.Consultas;
 using GARMETIX.GP.DAL.eSocial.Eventos;
-using GARMETIX.eSocial.Extrator;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.DAL.Entidades;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S3000;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Utils.Attributes;
 using GARMETIX.Extrator.DAL;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
@@ -111,7 +104,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 
             // A zero indicator means an original event; Retificar passes the correction value
             // explicitly.
-            if (indRetif == 0) indRetif = (int)EnumTipoRetificacaoEvento.Original;
+            if (indRetif == 0) indRetif = (int)IndicacaoRetificacao.Original;
 
             try
             {
@@ -121,8 +114,8 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
                 // see it in the list.
                 if (dadosEnvioEvento == null || dadosEnvioEvento.Count == 0)
                 {
-                    Logger.Error(string.Format("Não foi possível gerar a inclusão do evento S-2299 - Chave: {0}", GARMETIX.GP.Utils.JSONHelper.Serialize(chave)));
-                    criticasLista.Add(new GARMETIX.eSocial.Layouts.CamposCritica { Mensagem = string.Format("Não foi possível gerar a inclusão do evento S-2299 - Chave: {0}", GARMETIX.GP.Utils.JSONHelper.Serialize(chave)), EhImpeditiva = true });
+                    Logger.Error(string.Format("Não foi possível gerar a inclusão do evento S-2299 - Chave: {0}", JSONHelper.Serialize(chave)));
+                    criticasLista.Add(new GARMETIX.eSocial.Layouts.CamposCritica { Mensagem = string.Format("Não foi possível gerar a inclusão do evento S-2299 - Chave: {0}", JSONHelper.Serialize(chave)), EhImpeditiva = true });
                     return criticasLista;
                 }
 
@@ -158,11 +151,11 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
                 return criticasLista;
 
 
-            Logger.Info(string.Format("Retificação - Chave: {0}", GARMETIX.GP.Utils.JSONHelper.Serialize(chave)));
+            Logger.Info(string.Format("Retificação - Chave: {0}", JSONHelper.Serialize(chave)));
 
             // Deleted, obsolete and web-service-deleted events are excluded, so a correction never
             // points at a removed event.
-            var eventosLista = DAOFila.ObterEventoPorChave(chave).Where(p => !p.EhEventoExcluidoOuObsoleto && p.Status != StatusEventoFilaESocial.ExcluidoWs).ToList();
+            var eventosLista = DAOFila.ObterEventoPorChave(chave).Where(p => !p.EhEventoExcluidoOuObsoleto && p.Status != StatusEventoFilaESocial.ExclusaoEfetivada).ToList();
 
             if (eventosLista.Count > 0)
             {
@@ -170,7 +163,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
                 // returned for the key.
                 var eventoOrigemLocal = pIDEventoOrigem > 0 ? pIDEventoOrigem : eventosLista.Last().ID;
 
-                criticasLista.AddRange(Incluir(chave, eventoOrigemLocal, (int)EnumTipoRetificacaoEvento.Retificacao, tipoEventoBase));            
+                criticasLista.AddRange(Incluir(chave, eventoOrigemLocal, (int)IndicacaoRetificacao.Retificacao, tipoEventoBase));            
             }
 
             return criticasLista;
@@ -189,7 +182,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 
             try
             {
-                Logger.Info(string.Format("Exclusão - Chave: {0}", GARMETIX.GP.Utils.JSONHelper.Serialize(chave)));
+                Logger.Info(string.Format("Exclusão - Chave: {0}", JSONHelper.Serialize(chave)));
 
                 // Zero is passed as the origin id for the S-3000 deletion.
                 criticasLista.AddRange(OperacoesS3000.Excluir(chave, 0));

@@ -2,7 +2,6 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {
     using System.Collections.Generic;
     using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
-    using GARMETIX.eSocial.Util;
 
     /// <summary>
     /// Implementação da versão de layout S2299 - 02_05_00 do eSocial.

@@ -1,16 +1,12 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.eSocialFila;
-using GARMETIX.eSocial.eSocialFila.Configuracao;
-using GARMETIX.eSocial.eSocialFila.DB;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Utils;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.DAL;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.Utils;
-using LayoutsESocial;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -1,10 +1,7 @@
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
 using System;
 using GARMETIX.eSocial.Layouts;
-using ExtratorAtualizador.DAL.BancoExtrator;
-using LayoutsESocial.Utils;
 using Newtonsoft.Json;
-using ExtratorAtualizador;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

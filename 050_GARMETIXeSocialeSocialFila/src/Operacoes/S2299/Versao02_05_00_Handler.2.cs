@@ -5,7 +5,7 @@ using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {
-    public class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
     {
         private TIdeVinculoNisObrig PreencherIdeVinculo(dynamic eventoProcessar)
         {

@@ -5,173 +5,31 @@ using System.ComponentModel.DataAnnotations;
 using System.Xml.Schema;
 
 
-using TlrembtoSubCnt = GARMETIX.eSocial.Layouts.ver02_05_00.S1200.eSocialEvtRemunPerApurTlrembtoSubCnt;
-using IdeEstab = GARMETIX.eSocial.Layouts.ver02_05_00.S1200.eSocialEvtRemunPerApurRemunOrgIdeEstab;
-using Remuneracoes = GARMETIX.eSocial.Layouts.ver02_05_00.S1200.eSocialEvtRemunPerApurRemunOrgIdeEstabIdeLotacRemuneracoes;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Servidor.DadosTrabalho.Atividades;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Servidor;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Contratante;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.InfoSolicEmpregador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Empregador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.ResponsavelRetFonte;
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2400;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2400.InfoCessao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2400.CedenteRemuneracao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2400.CedenteRetPerRec;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2400.CedenteInfoProcRetPrelim;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1070.InfoProcesso;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1070.InfoProcesso.evtTabProcesso;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1070.InfoProcesso.evtTabProcesso.DadosProcJud;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.Servidor;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.InfoTSVInicio;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.Empregador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.DadosComplementares;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.InfoCeletistaInicio;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.Servidor.Trabalho;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.RegimePrevidenciario;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2300.EnderecoExterior;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoDeslig;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2306.InfoTSVTermino;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2306.InfoTSVTermino.Termino;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2405.Servidor;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2405.Servidor.Dependente;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2405.Servidor.Beneficio.BeneficioPensao;
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Beneficio;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Servidor;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Cat;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Cat.InfoCat;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Emitente;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Trabalhador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.AgNoCID;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Observacao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Atestado;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Atestado.InfoAtestado;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Atestado.InfoAtestado.InfoMV;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2500.ideProcProc;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2500.infoProcesso.dmDev;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2500.evtServTom;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2500.verbasResc;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoDeslig.verbasResc;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2501.Order;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2555.InstFechamento;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1012.InfoProcesso.EvtTabProcesso.DadosProcJud;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1001;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1001.InfoCorrecao;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1005;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2298;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2309;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1202;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1202.IdeEstab;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoUCInicio;
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1200;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2206;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2200;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2500;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1080;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1070;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1000;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1000.InfoEmpregador.InfoCadastro;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1000.InfoEmpregador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2240.FatoGeradorComSO;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2245.FamiliarFalecido;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2245;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1260.IdeEstabAtiv.InfoAtiv;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1260;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1260.IdeEstabAtiv;
-
-using GARMETIX.eSocial.eSocialFila.Utils;
 
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2250;
+
 
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2230;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2220;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1020;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.IdeEstab.IdeLotacao.InfoPagtos;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2298.InfoTerm;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2260;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2260.Trabalhador.Aleitamento;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Atestado.Emitente;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.AgNoCID.AgNoc;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2410.Atestado.Emitente.Entidade;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2210.Aciacidentados;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2210;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2216;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2555.InfoAtualizacao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2555.ResultConsolidado.IdeEstab;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2555.ResultConsolidado.IdeEstab.IdeLotacao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoDeslig.Observacoes;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoDeslig.sucessaoVinc;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Servidor.DadosTrabalho;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Servidor.Redes;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.BasesIR;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.BasesIR.InfoContr;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.AquisProvFer;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.BasesTrab;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoContrib;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS.InfoComplSubstFGTS;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS.InfoComplSubstFGTS.TpAquis;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS.InfoComplSubstFGTS.PostoFiscalAquisic;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS.InfoComplSubstFGTS.InfoSubstFGTS.DevSubstFGTS.InfoCredPosteriorSubst;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001.InfoTrabSubstFGTS.InfoCessao;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002.IdeBenef.InfoFGTS;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002.IdeBenef;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002.IdeTomador.BasesFGTS;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002.IdeTomador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2299.InfoDeslig.evtTabProcesso;
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011.IdePeriodo;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011.BasesTrab;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011.InfoCRDelig;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto.IdeBenef.IdeDmDev;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto.IdeBenef.IdeDmDev.InfoPgto.InfoTributInfoTrabInfoTrabBenefPens;
 
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1050;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.BasesIR.InfoCompl.InfoRRA;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.AquisProvFer.InfoAquis;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5021.BasesIrrf;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5021.InfoCSLRetido;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5021.AquisProvFer;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5021.AquisProvFer.InfoAquis;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1050.InfoEntEduc;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1050.CNPJEntEd;
 
 
 
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.IdeEmpregador;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.IdeEmpregador.IdePeriodo;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.IdeEmpregador.IdePeriodo.Retorno;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.IdeEmpregador.IdePeriodo.Retorno.Cat;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.FechaEvPer;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1299.RetornoProcessamento.FechaEvPer.Dm;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S2399.Servidor.Redes.Social;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5013.InfoBspm;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011.InfoCRContrib;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011.InfoFGTS;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002.IdeTomador.BasesFGTS.BasePerRef;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003.AquisProvFer.InfoAquis.OpPortuario;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto.IdeBenef.IdeDmDev.InfoPgto.InfoTributInfoTrabInfoTrabBenefPens.DetPgtoFl;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5003;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1295;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto.IdeBenef.IdeDmDev.InfoPgto;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5011;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5002;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S5001;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.IdeEstab.IdeLotacao.InfoPagtos.Pagto;
-using GARMETIX.eSocial.Layouts.ver02_05_00.S1210.PagtosBenef.IdePgto.IdeBenef;
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {
     public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico

@@ -1,20 +1,14 @@
 using AutoMapper;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.eSocialFila.Entidades;
-using S2299;
 using System.Xml.Serialization;
-using DAL = GARMETIX.eSocial.eSocialFila.DAL;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Retornos;
 using GARMETIX.eSocial.Utils;
 using NLog;
 using Model = GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.APIComunicacaoEletronica.DTOs;
-using Entidades = GARMETIX.eSocial.eSocialFila.Entidades;
 
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {
-    public class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// With no items every total stays zero, so the result is 3.

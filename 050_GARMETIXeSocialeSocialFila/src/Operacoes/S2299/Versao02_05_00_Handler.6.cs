@@ -1,11 +1,8 @@
 using System.Data.SqlClient;
 using System.Security.Cryptography.X509Certificates;
 using DAL = GARMETIX.GP.DAL;
-using AD = GARMETIX.GP.AcessoDados.IntegradorEmpregador.Phoebe;
 using ESo = GARMETIX.eSocial.Model;
-using DALEsocial = GARMETIX.eSocial.Model.DAL;
 using ESoUtils = GARMETIX.eSocial.Utils;
-using EXT = ExtratorAtualizador;
 using System.Xml.Serialization;
 using System.Xml.Schema;
 using System.Security.Cryptography;

@@ -1,20 +1,9 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronicaEventos.Serv;
-using GARMETIX.eSocial.Common;
-using GARMETIX.eSocial.eSocialFila.Repositorios;
-using GARMETIX.eSocial.Layouts.Utils;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.Agendamento;
-using GARMETIX.eSocial.Model.Agendamento.eSocial;
-using GARMETIX.eSocial.Model.Evento;
-using GARMETIX.eSocial.Model.Evento.Repositorio;
-using GARMETIX.eSocial.Model.Evento.vwRetornoEventos.Repositorio;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Utils.LimpaMensagens;
 using GARMETIX.GP.Utils;
 using System;
-using static eSocialFilaLib.eSocialFila;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,14 +1,8 @@
 using AutoMapper;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.Evento.RETORNOS.Novo.S2299;
-using GARMETIX.eSocial.Layouts.Tipos_Metodos_Expostos;
-using GARMETIX.eSocial.Layouts.WebService;
-using GARMETIX.eSocial.Layouts.WebService_XML.Operacoes;
 using GARMETIX.eSocial.Model;
 using System;
 using System.Collections.Generic;
-using S2299 = GARMETIX.eSocial.Layouts.Evento.Novo.S2299;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.Layouts.ver02_05_00.Comum;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
 using System;
 using System.Collections.Generic;
@@ -10,7 +9,6 @@ using GARMETIX.eSocial.Utils;
 using Newtonsoft.Json;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Model.Acesso;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,14 +1,8 @@
 using Dapper;
-using GARMETIX.eSocial.eSocialFila.Comum;
 using GARMETIX.eSocial.eSocialFila.Critica;
-using GARMETIX.eSocial.eSocialFila.Models;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
-using GARMETIX.eSocial.Utils.StringUtils;
-using GARMETIX.GP.DAL.ClassesGenericas;
-using GARMETIX.GP.DAL.Enumeradores;
-using GARMETIX.GP.Utils.Log;
 using NLog;
 using System;
 using System.Collections.Generic;
@@ -20,7 +14,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return (int)evento == 2299 && versaoLayout == EnumVersaoLayout.v02_05_00;
+            return (int)evento == 2299 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
 
         /// <summary>
@@ -87,7 +81,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
                         evt.evtDeslig.ideEmpregador = this.PreencherIdeEmpregador(item);
                         // Only a submission carries the employment and termination details; any
                         // other operation gets identifier, event and employer data only.
-                        if (operacao == EnumOperacaoEvento.Envia)
+                        if (operacao == EnumOperacaoEvento.Inclusao)
                         {
                             evt.evtDeslig.ideVinculo = this.PreencherIdeVinculo(item);
 

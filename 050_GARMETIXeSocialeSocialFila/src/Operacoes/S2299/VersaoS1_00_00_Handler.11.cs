@@ -1,6 +1,4 @@
 using Dapper;
-using GARMETIX.eSocial.eSocialFila.HandlerBDTabela;
-using GARMETIX.eSocial.APIComunicacaoEletronica.WS;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
 using GARMETIX.eSocial.Utils;
 using System;

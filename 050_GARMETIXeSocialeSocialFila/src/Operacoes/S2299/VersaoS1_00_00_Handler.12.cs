@@ -3,15 +3,8 @@ using System.Linq;
 using System.Data;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
-using LayoutsESocial;
 using NLog;
-using Model;
-using GARMETIX.eSocial.Model.S1200;
-using DAL;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Model.S2299;
-using Model.S2299;
-using eSocial.Helper;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,19 +1,12 @@
-using GARMETIX.eSocial.eSocialFila.Entidades;
-using GARMETIX.eSocial.eSocialFila.eSocialAmbiente;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Lote;
-using GARMETIX.eSocial.eSocialFila.PlainoSaude;
 using NLog;
-using GARMETIX.eSocial.Model.Lotes_EventosPeriodicos.S2299;
-using GARMETIX.eSocial.Model.Servicos_APIs;
 using GARMETIX.Extrator.DAL;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using GARMETIX.eSocial.Mensageria;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Agrupando as verbas com os mesmos códigos 

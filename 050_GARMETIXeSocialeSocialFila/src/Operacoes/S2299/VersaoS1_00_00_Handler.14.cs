@@ -2,17 +2,7 @@ using GARMETIX.eSocial.Layouts;
 using System;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.DAL;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1298;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1299;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1200;
-using GARMETIX.eSocial.Layouts.ComunicacaoEletronica;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Model;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1300;
-using SU;
-using static GARMETIX.eSocial.Layouts.S2299.VersaoS1_00_00;
-using static GARMETIX.eSocial.Layouts.S2299.VersaoS1_00_00.Eventos;
-using GARMETIX.eSocial.Layouts.Modelos.S2299.Versao_S_1_00_00;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

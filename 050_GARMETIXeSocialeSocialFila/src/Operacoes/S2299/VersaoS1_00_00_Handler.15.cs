@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Core;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -6,9 +5,6 @@ using System.Xml.Serialization;
 using System.Dynamic;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.DTO.S2299;
-using GARMETIX.Layout_S_01_00_00.S2299;
-using GARMETIX.eSocial.eSocialFila.Dados.S2299;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299

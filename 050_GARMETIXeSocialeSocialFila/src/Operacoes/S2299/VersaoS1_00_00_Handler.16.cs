@@ -1,6 +1,4 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_1_0;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.EnviaLoteEventos;
 using GARMETIX.GP.AcessoDados;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299

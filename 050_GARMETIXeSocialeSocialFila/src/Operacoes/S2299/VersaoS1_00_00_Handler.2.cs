@@ -1,15 +1,8 @@
 using System;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.EventosTabelas.Classes.S2299;
 using GARMETIX.GP.Utils;
 using GARMETIX.GP.DAL;
-using GARMETIX.eSocial.APIClienteLotes.GARMETIX;
-using GARMETIX.eSocial.Model.GarmeTix;
-using GARMETIX.GP.DAL.DTO;
-using eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Model;
-using NLog.Fluent;
-using GARMETIX.eSocial.Layouts.S2300.v1_00_00;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,7 +1,5 @@
 using GARMETIX.eSocial.eSocialFila;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S9000;
-using GARMETIX.eSocial.Operacoes;
 using System;
 
 /// <summary>

@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.Common;
 using GARMETIX.eSocial.Utils;
 using Newtonsoft.Json;
 

@@ -1,4 +1,3 @@
-using Extrator.Utils;
 using NLog;
 using System.Runtime.Remoting.Messaging;
 

@@ -1,37 +1,9 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Modelo.Eventos;
-using GARMETIX.eSocial.eSocial.APIComunicacaoEletronica.Modelo.Eventos;
-using GARMETIX.eSocial.eSocial.Model.Modelo.Entidades.Eventos;
-using GARMETIX.eSocial.eSocial.Model.Modelo.Entidades.Eventos.NaoPeriodicos.EventosNaopeódicosTabelasdeEmpregador.S2299;
-using GARMETIX.Utils.Repositorio;
-using GARMETIX.eSocial.eSocialFila.Utils;
-using GARMETIX.eSocial.UtilsApiECommerce;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.Utils.SUtils;
-using GARMETIX.eSocial.Utils.Logs;
-using GARMETIX.eSocial.eSocialFila.Validacao;
 using GARMETIX.eSocial;
-using GARMETIX.Utils.Utilitarios;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.Utils.SUtils;
-using GARMETIX.eSocial.Utils.Atributos;
-using GARMETIX.eSocial.eSocialFila.Xml;
 using Dapper;
 using Newtonsoft.Json;
-using GARMETIX.eSocial.Trabalhador.Data;
-using GARMETIX.eSocial.Utils.ModeloCLS;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.Migrador.DAL;
-using GARMETIX.eSocial.Model.Modelo.Entidades;
-using GARMETIX.eSocial.DAL.Modelo.Entidades;
-using GARMETIX.eSocial.ModeloCLS.Requests;
-using GARMETIX.eSocial.eSocialFila.Eventos.Erro;
-using GARMETIX.eSocial.Model.Modelo.Entidades.ESocial;
-using GARMETIX.eSocial.eSocialFila.Eventos.Parcial;
-using GARMETIX.eSocial.Eventos.Hangfire;
-using GARMETIX.eSocial.eSocialFila.Util.EscError.ErroPadrao.dto;
-using GARMETIX.eSocial.Utils.Comum;
-using GARMETIX.eSocial.Model.Modelo.Entidades.Eventos.NaoPeriodicos.EventosNaopeódicosTabelasdeEmpregador.S2299.Repositorio;
-using GARMETIX.eSocial.ModeloCLS;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Enumeradores;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Enum;
 using GARMETIX.eSocial.Utils;
 using Newtonsoft.Json.Linq;
 using System;
@@ -9,7 +7,6 @@ using GARMETIX.eSocial.Model;
 using GARMETIX.GP.Utils;
 using System.Data.SqlTypes;
 using GARMETIX.GP.DAL;
-using GARMETIX.eSocial.Descompacta;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

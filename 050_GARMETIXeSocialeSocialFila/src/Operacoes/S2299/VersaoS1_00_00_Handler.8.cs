@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using eVersaoS1_0_00 = GARMETIX.eSocial.Layouts.S2299.v_S_01_00_00;
-using eCodPostalmenteDecretado = GARMETIX.eSocial.Layouts.S2299Types.Versao_S_01_00_00.eTCodPostal_DM14;
-using eResposta= GARMETIX.eSocial.Layouts.S3000Types.Versao_S_01_00_00.eSituacaoEvento;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

@@ -1,21 +1,7 @@
-using Extrator.DAL.Repositorio;
-using GARMETIX.eSocial.Model.One;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.Extrator.Configuracao;
-using GARMETIX.EXTRATOR.Model;
-using GARMETIX.GP.AcessoDados.Repositorio;
-using GARMETIX.GP.DAL.Identity;
-using GARMETIX.GP.DAL.RepositorioRelatorios;
-using GARMETIX.GP.Model.common;
-using GARMETIX.GP.Model.common.Filtro;
-using GARMETIX.GP.Model.Parametros;
-using GARMETIX.GP.Model.RepositorioRelatorios;
 using GARMETIX.GP.Utils;
-using GARMETIX.Extrator.BLL;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1000;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.Retorno;
-using LayoutsESocial.Parsers;
 using NLog;
 using System.Collections.Generic;
 using Newtonsoft.Json;
@@ -23,7 +9,6 @@ using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using Dapper;
 
-using GARMETIX.eSocial.Utils.HandlerInterface;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
 {

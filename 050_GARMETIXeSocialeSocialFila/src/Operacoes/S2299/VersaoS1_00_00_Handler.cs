@@ -1,14 +1,9 @@
 using System;
 using System.Collections.Generic;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Common;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
-using GARMETIX.eSocial.Model.Rubrica;
-using SU;
 using GARMETIX.Extrator.DAL;
-using ExtratorAtualizador;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.eSocialFila.Critica;
 
@@ -18,7 +13,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return (int)evento == 2299 && versaoLayout == EnumVersaoLayout.S1_00_00;
+            return (int)evento == 2299 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
         }
 
         /// <summary>
@@ -68,7 +63,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2299
                         s2299.evtDeslig.Id = this.PreencherId(evt);
                         s2299.evtDeslig.ideEvento = this.PreencherIdeEvento(evt, versaoLayout);
                         s2299.evtDeslig.ideEmpregador = this.PreencherIdeEmpregador(evt);
-                        if (operacao == EnumOperacaoEvento.Incluir)
+                        if (operacao == EnumOperacaoEvento.Inclusao)
                         {
                             s2299.evtDeslig.ideVinculo = this.PreencherIdeVinculo(evt);
                             s2299.evtDeslig.infoDeslig = this.PreencherInfoDesligamento(evt);

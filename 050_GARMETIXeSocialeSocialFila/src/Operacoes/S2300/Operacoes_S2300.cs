@@ -102,7 +102,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
                 {
                     foreach (var eventoProcessar in EventoEsociaHandler.Processar(
                              eventosProcessar,
-                             EnumOperacaoEvento.Cadastro,
+                             EnumOperacaoEvento.Inclusao,
                              EnumEvento.S2300, 
                              chave.VersaoLayout))
                     {

@@ -1,18 +1,9 @@
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
     using System;
-    using GARMETIX.eSocial.eSocialFila.Interface;
-    using GARMETIX.eSocial.Servicos.Dados.Repositorios.EventoTSVE;
     using NLog;
-    using GARMETIX.eSocial.APIComunicacaoEletronica.Modelo;
-    using GARMETIX.eSocial.APIComunicacaoEletronica.Utils;
-    using GARMETIX.eSocial.APIComunicacaoEletronica.Modelo.ObterEventos;
     using Hangfire;
-    using GARMETIX.eSocial.Servicos.Dados.Repositorios.TEvento;
-    using GARMETIX.eSocial.Servicos.Dados.Repositorios.EventoTSVE.Model;
-    using GARMETIX.eSocial.Servicos.Dados.Repositorios.EventosESocial;
     using GARMETIX.eSocial.Utils;
-    using GARMETIX.Extrator.DAL.Modelo;
     using GARMETIX.GP.AcessoDados;
     using GARMETIX.GP.Utils;
 
@@ -47,7 +38,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
                         // The lending body's tax id arrives as a number and is cast to double
                         // before formatting, so a value that is not numeric fails here at run
                         // time.
-                        result.cnpjCednt = GP.Utils.FormatUtils.FormataCNPJ((double)infoComplementares.infoTrabCedido.cnpjCednt, true);
+                        result.cnpjCednt = GARMETIX.GP.Utils.FormatUtils.FormataCNPJ((double)infoComplementares.infoTrabCedido.cnpjCednt, true);
                     }
 
                     if (infoComplementares?.infoTrabCedido?.matricCed != null)

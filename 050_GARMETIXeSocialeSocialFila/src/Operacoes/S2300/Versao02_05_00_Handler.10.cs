@@ -9,7 +9,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
             Layouts.ver02_05_00.S2300.eSocialEvtTSVInicioInfoTSVInicioAfastamento afastamento = new Layouts.ver02_05_00.S2300.eSocialEvtTSVInicioInfoTSVInicioAfastamento();
 
             // With no valid start date, an empty block is returned.
-            if (eventoProcessar.trabalhador.dtIniAfast != null && GP.Utils.Date.EhDataValida(eventoProcessar.trabalhador.dtIniAfast))
+            if (eventoProcessar.trabalhador.dtIniAfast != null && GARMETIX.GP.Utils.Date.EhDataValida(eventoProcessar.trabalhador.dtIniAfast))
             {
                 // The date is copied when cadIni is "S", or when it is "N" and tpAdmissao is not
                 // 1; any other cadIni value leaves it unset.

@@ -1,7 +1,5 @@
-using GARMETIX.eSocial.Controles;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.GP.ORM.Mensageria;
 using System;
 using System.Security.Cryptography.X509Certificates;
 

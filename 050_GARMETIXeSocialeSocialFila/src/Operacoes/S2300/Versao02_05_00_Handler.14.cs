@@ -6,10 +6,8 @@ using System;
 using NLog;
 
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Base;
 
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.Model;
 using GARMETIX.eSocial.Model;
 using GARMETIX.GP.Utils;
 

@@ -1,11 +1,10 @@
 using System;
-using GARMETIX.eSocial.Adaptadores;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
-    public class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
     {
         private eSocialEvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioInstEnsino PreencherInstEnsino(dynamic instEnsino)
         {

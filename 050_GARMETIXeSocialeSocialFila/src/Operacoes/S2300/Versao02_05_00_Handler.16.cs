@@ -2,12 +2,7 @@
 
 using Dapper;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.GP.AcessoDados.BaseTabela;
-using GARMETIX.GP.DAL.Entidades;
-using GARMETIX.GP.DAL.ESocial;
 using GARMETIX.GP.Utils;
-using LayoutsESocial.Comuns;
-using LayoutsESocial.S2300;
 using System;
 using System.Xml.Serialization;
 

@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.Main;
 using System;
 using System.Xml.Serialization;
 using GARMETIX.eSocial.Utils;

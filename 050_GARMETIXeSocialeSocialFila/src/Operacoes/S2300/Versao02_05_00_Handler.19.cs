@@ -2,17 +2,9 @@ using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
 using Dapper;
 using GARMETIX.eSocial.Model;
 using Newtonsoft.Json;
-using ESOCIAL.Evento.BLL;
-using eSocial.BLL;
 using GARMETIX.eSocial.Utils;
-using ExtratorAtualizador.GeradorEstrutura;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.GP.AcessoDados;
-using ExtratorAtualizador.Dominio.Relatorios;
-using GARMETIX.eSocial.Utils.Facades;
-using GARMETIX.eSocial.APIComunicacaoEletronica.APIProcessamentoEventos;
-using GARMETIX.eSocial.APIComunicacaoEletronica.APIProcessamentoEventos.Utilitario;
-using GARMETIX.GP.Utils.GPUtils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300

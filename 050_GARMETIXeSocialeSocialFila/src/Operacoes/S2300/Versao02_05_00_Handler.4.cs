@@ -1,22 +1,11 @@
 using Dapper;
-using eSocial;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Services;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Utils;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S2190;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2300;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.DAL;
 using GARMETIX.GP.Utils;
-using ImplantadorDePerfilNRSaude.Utils;
-using Layouts.ver02_05_00.S1210;
-using Layouts.ver02_05_00.S2200;
-using Layouts.ver02_05_00.S2200.SubTipo;
-using Layouts.ver02_05_00.S2299;
-using Layouts.ver02_05_00.SCommontypes;
-using Model;
 using Newtonsoft.Json;
 using System;
 

@@ -1,29 +1,16 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.S2300;
-using GARMETIX.eSocial.Model.EF;
 using GARMETIX.eSocial.Utils;
 using NLog;
 using System;
 using System.Collections.Generic;
 
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.PJ;
 
 using GARMETIX.GP.Utils;
 
-using ConfiguracaoEventoESocial = GARMETIX.eSocial.Model.EF.ConfiguracaoEventoMotivo;
 
-using ModelS2240 = GARMETIX.eSocial.Model.EF.ESocialEvento;
-using ModelS2205 = GARMETIX.eSocial.Model.EF.ESocialEvento;
-using ModelS2206 = GARMETIX.eSocial.Model.EF.ESocialEvento;
-using ModelS2230 = GARMETIX.eSocial.Model.EF.ESocialEvento;
-using ModelExtratorS2240 = ExtratorAtualizador.ExtratorS2240;
-using GARMETIX.GP.Utils.Conversores;
-using GARMETIX.eSocial.Model.EF.TabelaAuxiliares;
 
-using GARMETIX.Extrator.Processador;
-using LayoutsS2300 = GARMETIX.eSocial.Layouts.S2300;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

@@ -1,31 +1,12 @@
-using GARMETIX.Extrator.DAL.Operacoes;
-using GARMETIX.Extrator.DAL.Repositorios;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.DAL.Esocial;
-using GARMETIX.GP.DAL.Operacoes;
-using GARMETIX.GP.DAL.Repositorios.TabelasProcedimento;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.Comum;
-using GARMETIX.GP.Utils.ORM.Consultas;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.Comum;
-using GARMETIX.eSocial.eSocialFila.Comum.JSON.Eventos;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.DAL.Dominio;
 
 
-using SULib.Classes;
 using NLog;
-using GARMETIX.GP.Utils.Login;
 using System.Security.Cryptography.X509Certificates;
-using ExtratorAtualizador;
-using GARMETIX.GP.Utils.Configuracoes;
-using GARMETIX.GP.Utils.ORM.ComandoSQL;
-using GARMETIX.GP.Utils.ORM.Dados;
-using GARMETIX.GP.Utils.ORM.Tabelas;
-using GARMETIX.eSocial.eSocialFila.Operacoes.EnviarEvento;
-using GARMETIX.GP.Utils.Dados.ORM.Consultas;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Bson;
 using Newtonsoft.Json.Converters;
@@ -34,9 +15,7 @@ using Newtonsoft.Json.Serialization;
 using AutoMapper;
 using Dapper;
 
-using GARMETIX.GP.Utils.ORM.ComandoSQL.Parametros;
 
-using GARMETIX.eSocial.eSocialFila.Operacoes.Comum;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

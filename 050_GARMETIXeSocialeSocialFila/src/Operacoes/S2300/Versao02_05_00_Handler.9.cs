@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.Utils.Enums;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

@@ -49,7 +49,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
         {
             bool pode = (
                 evento == EnumEvento.S2300 &&
-                versaoLayout == EnumVersaoLayout.S2_05_00
+                versaoLayout == EnumVersaoLayout.ver02_05_00
                 );
             return pode;
         }

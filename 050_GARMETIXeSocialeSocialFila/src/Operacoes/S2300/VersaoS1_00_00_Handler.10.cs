@@ -1,50 +1,18 @@
 using System;
 using System.Data.SqlClient;
 using System.Runtime.CompilerServices;
-using static GARMETIX.eSocial.Utils.MessageBox;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2220;
 using Newtonsoft.Json;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2205.NovoCadastro;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2210;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2230;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2240;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2245;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2250;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.AlteracaoContratual;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300.NovoCadastro;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300._81_00_00;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2205;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200.Admissao.Trabalhador;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200.Admissao;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2260;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.AmbientesTrabalho;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.AmbientesTrabalho.Local;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.AmbientesTrabalho.Mensal.Periodo;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Alteracao;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Aposentadoria;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Obito;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Rescisao;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Rescisao.VerbasRescisórias.OutrasVerbas;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Pessoa.articulacao;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Pessoa.vinculo;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2298;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S3000.Exclusao;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Obito.Cpf;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.AmbientesTrabalho.Mensal;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300.Cpf;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2240.Comum.Consignacao;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200.Admissao.Tsv;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2299.DeslTSVE.Matriz.Rescisao.VerbasRescisórias;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Builds the leave section of the event from the dynamic payload. It always returns a new

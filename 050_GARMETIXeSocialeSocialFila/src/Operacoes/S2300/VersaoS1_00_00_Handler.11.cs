@@ -1,20 +1,12 @@
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.GP.AcessoDados.Entidades;
 using System.Data.SqlClient;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.Model.Extrator;
-using GARMETIX.eSocial.Extrator;
 using NLog;
-using GARMETIX.eSocial.Model.Extrator.Entidades;
-using GARMETIX.eSocial.Extrator.DAL;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Model.Entidades;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Dtos.v_S_01_00_00;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2200;
-using GARMETIX.GP.AcessoDados.Tabelas;
 using Dapper;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300

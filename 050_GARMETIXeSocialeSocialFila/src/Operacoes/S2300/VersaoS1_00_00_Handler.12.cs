@@ -2,7 +2,6 @@ using System;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2200;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
-using GARMETIX.eSocial.Model.Negocio;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

@@ -1,18 +1,7 @@
 using GARMETIX.eSocial.Layouts.Comuns;
 using System;
-using GARMETIX.eSocial.Layouts.S2300;
-using GARMETIX.eSocial.Layouts.Comuns.Model;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.GP.AcessoDados.Servicos;
-using static GARMETIX.eSocial.Configuracao.GP_Configuracao;
-using static GARMETIX.GP.AcessoDados.Constantes;
-using static GARMETIX.GP.Utils.Constantes;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Configuracao;
-using GARMETIX.Extrator.DAL.eSocial;
-using GARMETIX.GP.AcessoDados.Servicos.Carregador;
-using GARMETIX.GP.AcessoDados.Eventos;
-using ExtratorAtualizador;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

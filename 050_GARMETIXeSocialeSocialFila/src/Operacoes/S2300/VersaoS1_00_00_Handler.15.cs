@@ -1,11 +1,6 @@
 using GARMETIX.Extrator.DAL;
-using GARMETIX.GP.DAL.Comunicacoes.Eventos.Instancia;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Classes;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
-using GARMETIX.eSocial.eSocialFila.Servicos;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Layouts.S2300;
-using GARMETIX.eSocial.Layouts.S2300.Filtros;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 using NLog;

@@ -1,15 +1,7 @@
 using System;
 using System.Web;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Entities;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.Model;
-using GARMETIX.eSocial.eSocialFila.Model.Enums;
-using GARMETIX.eSocial.eSocialFila.Model.Helpers;
-using GARMETIX.eSocial.eSocialFila.DAL;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Entities.Enumeradores;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Entities.Exceptions;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Padrao;
 using System.Web.Configuration;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.DAL;

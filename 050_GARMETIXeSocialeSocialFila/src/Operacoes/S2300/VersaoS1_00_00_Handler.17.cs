@@ -2,7 +2,6 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
     using System;
     using System.Xml.Serialization;
-    using global::ExtratorAtualizador.Extrator;
     using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
     using GARMETIX.GP.Utils;
 

@@ -1,28 +1,12 @@
-using GARMETIX.GP.Utils.ExceptionManager;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.Handlers;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Model.S2000;
-using GARMETIX.GP.Utils.DataEHora;
-using GARMETIX.eSocial.Model.S2299;
 using System.Xml.Serialization;
 using XmlSerializer = System.Xml.Serialization.XmlSerializer;
-using GARMETIX.GP.Utils.Crypto;
-using GARMETIX.eSocial.Model.S2300;
-using GARMETIX.eSocial.Model.Excecoes;
 using System.Xml;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.eSocial.Model.S2230;
-using GARMETIX.eSocial.Utils.Modelo.S2200;
-using GARMETIX.eSocial.Model.S1000;
-using GARMETIX.eSocial.Model.S2058;
 using Hangfire;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S2000;
-using GARMETIX.eSocial.Utils.EnvioRetorno;
-using GARMETIX.eSocial.Utils.GerarXML.S2200;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1000;
-using GARMETIX.eSocial.Utils.RepositorioGeral;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2200;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
 

@@ -1,5 +1,3 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.BD.Entities;
-using GARMETIX.eSocial.eSocialFila.Utils;
 using GARMETIX.eSocial.Utils;
 using System;
 using GARMETIX.Extrator.DAL;

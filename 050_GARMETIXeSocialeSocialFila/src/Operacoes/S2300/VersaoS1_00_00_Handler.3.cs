@@ -1,10 +1,7 @@
 using System;
-using GARMETIX.eSocial.eSocialFila.DataAccess;
 using GARMETIX.eSocial.Model;
 using Newtonsoft.Json;
-using GARMETIX.eSocial.eSocialFila.Model;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.E2300V02;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300

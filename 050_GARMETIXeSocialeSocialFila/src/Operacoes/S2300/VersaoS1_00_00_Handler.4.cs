@@ -1,24 +1,11 @@
 using System.Web;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
 using GARMETIX.eSocial.Model;
-using GARMETIX.Extrator.DAL.Classes.Eventos;
 using Hangfire;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.eSocial.eSocialFila.Classes;
-using GARMETIX.eSocial.Utils.LayoutHelper.Imports;
-using GARMETIX.eSocial.Utils.LayoutHelper;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.Utils.LayoutHelper.Mappings;
 using GARMETIX.GP.Utils;
-using GARMETIX.eSocial.eSocialFila.SU;
-using GARMETIX.eSocial.eSocialFila.Classes.Transmissao;
 using SULibrary;
-using GARMETIX.eSocial.eSocialFila.Classes.Helpers;
-using GARMETIX.eSocial.eSocialFila.Classes.Faturamento;
-using GARMETIX.eSocial.APIComunicacaoEletronica.DAL;
-using GARMETIX.eSocial.eSocialFila.Operacoes.DTOs;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Helpers;
-using eSocialProducao.Classes.Faturamento;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

@@ -1,15 +1,13 @@
 using System;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.DAL.Entidades;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00;
-using GARMETIX.eSocial.Model.Entidades;
 using AutoMapper;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
-    public partial class VersaoS1_00_00_Handler : eSocialFila.HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Builds the disability group for a non-employee worker start event. When temDeficiencia

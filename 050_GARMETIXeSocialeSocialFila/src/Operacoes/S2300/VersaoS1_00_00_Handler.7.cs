@@ -4,12 +4,10 @@ using GARMETIX.GP.Utils;
 using System;
 using System.Xml.Serialization;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.CommonTypes;
-using GARMETIX.GP.Utils.ReadOrWriteXML;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         #region Preencher Trabalhador Contato
         private eSocialEvtTSVInicioTrabalhadorContato PreencherTrabalhador_contato(dynamic eventoProcessar)

@@ -2,15 +2,9 @@ using System.Data.SqlClient;
 using AutoMapper;
 using Dapper;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.DAL.DataAccessLayer;
 using GARMETIX.GP.Utils;
 using GARMETIX.eSocial.eSocialFila.Operacoes;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
-using GARMETIX.eSocial.Model.Enum;
-using GARMETIX.eSocial.Model.eSocialModel.eSocial;
-using GARMETIX.eSocial.Model.eSocialModel.eSocialTabelas;
-using GARMETIX.eSocial.Model.eSocialModel.eSocialWebServices;
-using GARMETIX.eSocial.Model.eSocialModel.processo_exportacao;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.Extrator.DAL;
 

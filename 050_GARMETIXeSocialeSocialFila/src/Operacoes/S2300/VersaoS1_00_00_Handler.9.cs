@@ -1,6 +1,5 @@
 using GARMETIX.eSocial.Model;
 
-using GARMETIX.eSocial.APIComunicacaoEletronica.Params;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {

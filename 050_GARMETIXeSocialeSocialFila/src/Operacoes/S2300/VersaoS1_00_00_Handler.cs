@@ -11,7 +11,7 @@ using GARMETIX.eSocial.APIComunicacaoEletronica;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2300
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         protected byte RetornaOpcaoFGTS(char popcFGTS)
         {

@@ -2,7 +2,6 @@ using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S3000;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.CRCE.Eventos.EventosInternos;
 using GARMETIX.eSocial.Model;
 using GARMETIX.GP.AcessoDados.ConnFactory;
 using GARMETIX.GP.DAL.eSocial.Eventos;
@@ -35,7 +34,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
         public override void Configurar(string caminhoGPCETIL)
         {
             base.Configurar(caminhoGPCETIL);
-            DAO = new DAOS2306(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
+            DAO = new DAOS2306(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
             OperacoesS3000 = new Operacoes_S3000(caminhoGPCETIL);
         }
         public void Inicializar()
@@ -53,7 +52,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
             {
                 var DadosEnvio = new List<dynamic>();
 
-                dynamic dadosEvento = DAO.ObterDadosEvento(chave, GP.Utils.IndicacaoRetificacao.Original);
+                dynamic dadosEvento = DAO.ObterDadosEvento(chave, GARMETIX.GP.Utils.IndicacaoRetificacao.Original);
 
 
                 DadosEnvio.Add(dadosEvento);
@@ -103,7 +102,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 
             // Same flow as Alterar, except the data is read as a correction instead of an
             // original.
-            dynamic dadosEvento = DAO.ObterDadosEvento(chave, GP.Utils.IndicacaoRetificacao.Retificacao);
+            dynamic dadosEvento = DAO.ObterDadosEvento(chave, GARMETIX.GP.Utils.IndicacaoRetificacao.Retificacao);
 
 
             DadosEnvio.Add(dadosEvento);
@@ -114,7 +113,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
         }
         public bool ExisteEventoS2306(ChaveS2306 ChaveS2306)
         {
-            List<EventoNaFila> eventos = this.DAOFila.ObterEventoPorChave(ChaveS2306).Where(p => p.Status == StatusEventoFilaESocial.Enviado).ToList();
+            List<EventoNaFila> eventos = this.DAOFila.ObterEventoPorChave(ChaveS2306).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
 
             // ToList never yields null, so the count test alone decides the result; an empty list
             // means no sent event.
@@ -124,7 +123,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
         {
             // Only events already sent are considered; a queued or failed S-2306 never makes this
             // return true.
-            List<EventoNaFila> eventos = this.DAOFila.ObterEventoPorChave(ChaveS2306).Where(p => p.Status == StatusEventoFilaESocial.Enviado).ToList();
+            List<EventoNaFila> eventos = this.DAOFila.ObterEventoPorChave(ChaveS2306).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
 
             if (eventos != null && eventos.Count > 0)
             {
@@ -133,7 +132,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
                 // returns them in.
                 var response = API.ConsultarStatusEvento(eventos.Last().Id_xml_evento);
 
-                return response.Status == StatusEventoComunicador.Processado;
+                return response.Status == StatusEventoComunicador.CORRETO;
             }
             return false;
 

@@ -1,7 +1,5 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.V2_5;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.GP.DAL.ExtratorBanco;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306

@@ -2,7 +2,6 @@ using System;
 using System.Dynamic;
 using System.Security.Cryptography.X509Certificates;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.eSocialFila.Handler;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2306;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306

@@ -1,11 +1,9 @@
 using System;
-using GARMETIX.eSocial.Dados.ESocial;
 using GARMETIX.eSocial.Layouts.ver02_05_00;
 using GARMETIX.eSocial;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2306;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using NLog;
-using GARMETIX.eSocial.Dados.Config;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 {

@@ -1,16 +1,7 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Repository;
-using GARMETIX.eSocial.APIComunicacaoEletronica.ServiceClient.Helper;
-using GARMETIX.eSocial.APIComunicacaoEletronica.ServiceClient.Response;
-using GARMETIX.eSocial.eSocialFila.Enums;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2205;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2206;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2306;
-using GARMETIX.eSocial.Utils.Classes;
-using GARMETIX.eSocial.Utils.Extensoes;
-using GARMETIX.eSocial.Utils.Utils;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.GP.DAL.DAO;
-using GARMETIX.GP.Modelo.TabelasNaoPeriodicas;
 using GARMETIX.GP.Utils;
 using System;
 using System.Data.SqlClient;

@@ -1,27 +1,12 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.Dal;
-using GARMETIX.eSocial.Dal.eSocial;
-using GARMETIX.eSocial.eSocialFila.Converters;
-using GARMETIX.eSocial.EFDReinf.Converters;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1010;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2306;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.Modelos;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.Model;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.ES;
 using GARMETIX.eSocial.Utils;
-using SUL.BI;
-using SUL.BI.OldBIGenerator;
-using SUL.DAL;
-using SUL.DAL1;
-using SUL.DAO;
-using SUL.DAO.Oracle1;
-using SUL.DataBase;
 using System;
-using GARMETIX.eSocial.eSocialFila.Properties;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 {

@@ -1,15 +1,8 @@
-using eSocial.Constants;
-using GARMETIX.eSocial.Layouts.ver_S_01_02_00.Resp;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2306;
-using GARMETIX.eSocial.RegistrosOperacoes.Dados;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 using Hangfire;
 using NLog;
-using SCCMultithread;
-using SCCMultithread.Extensoes;
-using SCCMultithread.Logs;
-using SCCMultithread.Utils;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306

@@ -1,13 +1,8 @@
-using GARMETIX.eSocial.Layouts.S2306_v02_05_00;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Model;
-using GARMETIX.eSocial.Model.Dao;
-using GARMETIX.eSocial.Model.Modelo;
-using GARMETIX.eSocial.Model.Repositorio;
 using GARMETIX.GP.Utils;
 using System;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.DAL.Modelo;
 using GARMETIX.eSocial.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306

@@ -10,7 +10,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return (evento == EnumEvento.S2306 && versaoLayout == EnumVersaoLayout.VER02_05_00);
+            return (evento == EnumEvento.S2306 && versaoLayout == EnumVersaoLayout.ver02_05_00);
         }
 
 

@@ -1,13 +1,7 @@
-using GARMETIX.eSocial.Enumerados;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2300;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
-using GARMETIX.eSocial.Rest.v_S_01_00_00.S2305;
-using GARMETIX.eSocial.Utils.Layouts;
-using GARMETIX.eSocial.Utils.v_S_01_00_00.Tabelas;
-using GARMETIX.Extrator.DAL.v_S_01_00_00.S2306;
-using GP.Eventos.Acumulativo;
 using System;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306

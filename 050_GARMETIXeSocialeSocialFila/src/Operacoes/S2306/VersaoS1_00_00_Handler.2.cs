@@ -1,23 +1,11 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Dados;
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Envio;
-using GARMETIX.eSocial.Layouts.Base.Principal;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
 using System;
 using GARMETIX.GP.Utils;
 using System.Xml.Serialization;
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.ModelJSON.v1_00_00.Importacao;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados;
 using Dapper;
-using GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Retorno;
 using NLog;
-using Enviosocial = GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Envio.Enviosocial;
-using Eventos = GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Envio.Eventos;
-using Evento = GARMETIX.eSocial.APIComunicacaoEletronica.v1_00_00.Lote.ModelXml.v1_00_00.Envio.Evento;
-using GARMETIX.eSocial.Model.Enviosocial.Envio;
-using GARMETIX.eSocial.Model.Autenticacao;
-using GARMETIX.eSocial.Model.TabelasEmpregador;
-using GARMETIX.eSocial.Model.TabelasTrabalhador;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 {

@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Utils;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;

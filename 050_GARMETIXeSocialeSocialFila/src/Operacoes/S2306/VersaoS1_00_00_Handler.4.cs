@@ -7,12 +7,12 @@ using GARMETIX.eSocial.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306;
 
-public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico {
+public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico {
     /// <summary>
     /// Builds the elected-mandate block; fields not matched below are left at their defaults.
     /// </summary>
-    private v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet PreencherInfoMandElet(dynamic infoTSVAlteracao, dynamic eventoProcessar) {
-        v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet infoComplementares = new v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet();
+    private GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet PreencherInfoMandElet(dynamic infoTSVAlteracao, dynamic eventoProcessar) {
+        GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet infoComplementares = new GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306.eSocialEvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet();
 
         // indRemunCargo is copied only when infoMandElet exists and the worker's CBOCargo is one
         // of the three listed codes; otherwise it stays unset.

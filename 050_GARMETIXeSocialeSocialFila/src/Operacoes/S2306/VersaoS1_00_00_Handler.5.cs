@@ -1,11 +1,6 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Middleware;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.Tabelas;
-using GARMETIX.eSocial.Model.Entities.Tabelas;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.Utils.Constantes;
 using GARMETIX.eSocial.Utils.Enumeradores;
-using GARMETIX.Extrator.DAL.Operacoes.S2306;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 {

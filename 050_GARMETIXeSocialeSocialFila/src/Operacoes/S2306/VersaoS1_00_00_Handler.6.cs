@@ -1,6 +1,4 @@
 using System;
-using GARMETIX.eSocial.APIComunicacaoEletronica.DAL;
-using GARMETIX.eSocial.eSocialFila.DAL;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
 using GARMETIX.eSocial.Utils;
 

@@ -1,21 +1,14 @@
 using AutoMapper;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.Extrator.DTO;
-using GARMETIX.eSocial.Extrator.Operacoes;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
-using GARMETIX.GP.Utils.DataHoraUtil;
 using System;
 using System.Xml.Serialization;
-using GARMETIX.eSocial.Layouts.SerializerResources;
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.Serializadores;
-using GARMETIX.eSocial.Layouts.Utils;
 using System.Xml.Schema;
-using NLog.Fluent;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
 {
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         /// <summary>
         /// Builds the internship supervisor block. The CPF is set only when the source value is

@@ -1,6 +1,3 @@
-using GARMETIX.eSocial.eSocialFila.Classes;
-using GARMETIX.eSocial.CommonServices;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1200;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2206;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2306;
 using GARMETIX.GP.Utils;

@@ -1,25 +1,8 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Comuns.S1300;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Comuns.S2200;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Operacoes.Comuns.S2299;
-using GARMETIX.eSocial.Common.Constantes;
-using GARMETIX.eSocial.eSocialFila.Operacoes.S1300;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.Model.Vinculo;
-using GARMETIX.eSocial.Model.VinculoFuturo;
-using GARMETIX.eSocial.Utils.ComumHandler;
-using GARMETIX.Extrator.DAL.VinculoFuturo;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.DAL.Consignatario;
-using GARMETIX.GP.DAL.Dimensoes;
-using GARMETIX.GP.DAL.Vinculo;
-using GARMETIX.GP.DAL.VinculoFuturo;
-using GARMETIX.GP.Mapeamento.Attributos;
 using GARMETIX.GP.Utils;
-using GARMETIX.GPModel;
-using GARMETIX.GPModel.Custom;
 using NLog;
 using System;
 using System.Dynamic;
@@ -27,7 +10,6 @@ using System.Xml.Serialization;
 using Efd = GARMETIX.eSocial.Layouts.Comuns;
 using S2200Model = GARMETIX.eSocial.Model;
 using TmpModel = GARMETIX.eSocial.Model;
-using VirtualData = GARMETIX.GP.AcessoDados.VirtualDataSQL;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306 {
   public partial class VersaoS1_00_00_Handler: HandlerLayoutNaoPeriodico {

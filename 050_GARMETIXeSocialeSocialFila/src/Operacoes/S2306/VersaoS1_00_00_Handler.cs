@@ -11,7 +11,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2306
     /// Builds one contract-change event per queued record for event 2306 in layout S-1.00.00; any
     /// other event or layout goes to the base handler.
     /// </summary>
-    public class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {

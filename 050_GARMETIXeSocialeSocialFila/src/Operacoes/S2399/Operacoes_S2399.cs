@@ -25,7 +25,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
 
         public Operacoes_S2399() : base()
         {
-            DAO = new DAOS2399(AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
+            DAO = new DAOS2399(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
             OperacoesS3000 = new Operacoes_S3000();
         }
 
@@ -40,7 +40,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
         public override void Configurar(string caminhoGPCETIL)
         {
             base.Configurar(caminhoGPCETIL);
-            DAO = new DAOS2399(AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
+            DAO = new DAOS2399(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP, GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator);
             OperacoesS3000 = new Operacoes_S3000(caminhoGPCETIL);
         }
 
@@ -82,7 +82,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
                 dadosEvento.FirstOrDefault();
                 var eventos = EventoEsociaHandler.Processar(dadosEvento, EnumOperacaoEvento.Inclusao, EnumEvento.S2399, chave.VersaoLayout);
 
-                operacoesFila.Inserir(chave.CdEmpresa, eventos, chave as ChaveEventoBaseGP,idEventoOrigem:idEventoOrigem);
+                operacoesFila.Inserir(chave.CdEmpresa, eventos, chave as ChaveEventoBaseGP,id_Evento_Origem:idEventoOrigem);
             }
             catch (Exception e)
             {
@@ -105,7 +105,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
         {
             // Hands the work to the S-2299 operations, sharing this instance's DAO and using
             // S-2300 as the base event.
-            return new Operacoes_S2299(((ConexoesGARMETIX)AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP).CaminhoINI) {
+            return new Operacoes_S2299(((ConexoesGARMETIX)GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP).CaminhoINI) {
                 DAO = DAO
             }.IncluirViaTranferenciaEmpresa(chave, tipoEventoBase);
         }
@@ -114,7 +114,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
         {
           var err = new List<CamposCritica>();
           var eventosNaFila =
-            new DAOFila( AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator ).ObterEventoPorChave( chave ).ToList();
+            new DAOFila( GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator ).ObterEventoPorChave( chave ).ToList();
           // With nothing queued for this key there is nothing to correct, so the call returns with
           // no critiques.
           if( eventosNaFila.Count == 0 )
@@ -128,7 +128,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
           List<EventoNaFila> eventosNaoObsoletos =
                   DAOFila
                   .ObterEventoPorChave( chave )
-                  .Where( p => !p.EhEventoExcluidoOuObsoleto && p.Status != StatusEventoFilaESocial.Enviado ).ToList();
+                  .Where( p => !p.EhEventoExcluidoOuObsoleto && p.Status != StatusEventoFilaESocial.EnvioConcluido ).ToList();
           if( eventosNaoObsoletos.Count != 0 ) {
             // Prefers the caller's origin ID; when it is zero or less, the correction targets the
             // most recently listed pending entry.
@@ -143,7 +143,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
                 public List<CamposCritica> Excluir(ChaveS2399 chave)
             {
                 // Deletion goes through the same S-2299 path, with S-2300 as the base event.
-                return new Operacoes_S2299(((ConexoesGARMETIX)AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP).CaminhoINI) {
+                return new Operacoes_S2299(((ConexoesGARMETIX)GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP).CaminhoINI) {
                     DAO = DAO
                 }.Excluir(chave, tipoEventoBase);
             }

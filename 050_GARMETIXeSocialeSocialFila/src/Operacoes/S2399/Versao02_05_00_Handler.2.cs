@@ -1,11 +1,7 @@
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
 {
     using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-    using GARMETIX.eSocial.APIComunicacaoEletronica.Versao02_05_00;
     using System;
-    using GARMETIX.GP.DAL.Controllers;
-    using GARMETIX.eSocial.eSocialFila.BLL.RegrasTela;
-    using GARMETIX.eSocial.Model.ES04;
     using GARMETIX.eSocial.Utils;
     using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
     using GARMETIX.GP.Utils;

@@ -2,13 +2,8 @@ using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.ver02_05_00;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Lib;
-using GARMETIX.eSocial.Model.ServiceFila;
-using GARMETIX.eSocial.Utils.Util;
 using GARMETIX.eSocial.Utils;
 using System.Collections.Generic;
-using GARMETIX.eSocial.eSocialFila.Daldaren;
-using GARMETIX.eSocial.Dados.DTO;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
 {

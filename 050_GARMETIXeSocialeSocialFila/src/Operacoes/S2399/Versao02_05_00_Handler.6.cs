@@ -3,10 +3,8 @@ using System.Collections.Generic;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.GP.Utils.String;
 using NLog;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Utils.Extensions;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
 {

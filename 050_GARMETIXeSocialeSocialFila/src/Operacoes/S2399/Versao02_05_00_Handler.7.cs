@@ -4,17 +4,14 @@ using System.Xml.Serialization;
  
 using NLog;
 
-using SULibrary.Utils;
 
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using Versao02_08_00_S9000 = GARMETIX.eSocial.Layouts.ver02_08_00.S9000;
 
 using GARMETIX.GP.Utils;
 
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.APIComunicacaoEletronica;
 
-using GARMETIX.eSocial.eSocialFila.Util;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399

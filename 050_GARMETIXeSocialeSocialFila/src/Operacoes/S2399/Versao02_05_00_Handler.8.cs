@@ -1,9 +1,6 @@
-using ExtratorAtualizador;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2200;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
-using GARMETIX.eSocial.eSocialFila.Utils;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Model.Tabelas;
 using GARMETIX.eSocial.Utils;
 using SULibrary;
 using System;

@@ -2,19 +2,10 @@
 
 using AutoMapper;
 using Dapper;
-using GARMETIX.Auditor;
-using GARMETIX.eSocial.AcessoDados.Repositorio.Extrator;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Layouts.Versoes.Collections;
-using GARMETIX.eSocial.Model.Constantes;
-using GARMETIX.eSocial.Model.helper;
-using GARMETIX.eSocial.Utils.ConstantsStrings;
-using GARMETIX.eSocial.Utils.Exceptions;
 using NLog;
-using GARMETIX.eSocial.Layouts.Configuration;
-using GARMETIX.eSocial.Utils.Message;
 
 #endregion
 

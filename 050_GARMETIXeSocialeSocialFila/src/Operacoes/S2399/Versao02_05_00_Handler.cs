@@ -1,23 +1,11 @@
 using AutoMapper;
 using Dapper;
 using GARMETIX.eSocial.eSocialFila.Critica;
-using GARMETIX.eSocial.eSocialFila.Operacoes.AtualizacaoTabelas.AtualizacaoRubricas.Versao02_05_00;
-using GARMETIX.eSocial.eSocialFila.Util;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.APIIntegracao.ver02_05_00.Tabelas.S1010;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S1060;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2299;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S2399;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Tabelas.S1010;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Tabelas.S1200;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Tabelas.S1210;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Tabelas.S1298;
-using GARMETIX.eSocial.Layouts.ver02_05_00.Tabelas.S1299;
-using GARMETIX.eSocial.Modelo.Entities;
-using GARMETIX.eSocial.Modelo.Entities.S2299;
-using GARMETIX.eSocial.Modelo.Persistencia;
-using GARMETIX.eSocial.Modelo.Persistencia.Implementacao.Sistema;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
 using NLog;
@@ -27,14 +15,14 @@ using System.Data.SqlClient;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
 {
-    public class Versao02_05_00_Handler : GARMETIX.eSocial.eSocialFila.Operacoes.S2299.Versao02_05_00_Handler
+    public partial class Versao02_05_00_Handler : GARMETIX.eSocial.eSocialFila.Operacoes.S2299.Versao02_05_00_Handler
     {
         /// <summary>
         /// Only S2399 in layout 02.05.00 is handled here.
         /// </summary>
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return evento == EnumEvento.eSocial2399 && versaoLayout == EnumVersaoLayout.ve02_05_00;
+            return evento == EnumEvento.S2399 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
@@ -69,7 +57,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2399
                         retorno.evtTSVTermino.ideTrabSemVinculo = PreencherIdeTrabSemVinculo(ret);
 
                         //infoTSVTermino
-                        if (operacao == EnumOperacaoEvento.SeguirLayout)
+                        if (operacao == EnumOperacaoEvento.Inclusao)
                         {
                             // Termination details are filled only for SeguirLayout. For other
                             // operations, infoTSVTermino keeps whatever the new S2399 was created

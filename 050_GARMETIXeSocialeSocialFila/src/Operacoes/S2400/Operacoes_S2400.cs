@@ -8,7 +8,6 @@ using GARMETIX.eSocial.eSocialFila.Operacoes.S2230;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2299;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S3000;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.Utils.ScriptSQL;
 using GARMETIX.eSocial.Model;
 using GARMETIX.Extrator.DAL;
 using System;
@@ -99,7 +98,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2400
                     // Outside the initial load, nothing is queued until the company's initial load
                     // for S-2400 has been sent. In that case an empty list comes back, with no
                     // critique.
-                    if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S_2400))
+                    if (!CargaInicialDoEventoJaFoiEnviada(chave.CdEmpresa, EnumEvento.S2400))
                     {
                         return camposCriticados;
                     }
@@ -115,7 +114,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2400
                 // If no data comes back, nothing is queued and no critique is raised.
                 if (eventosProcessar.Count > 0)
                 {
-                    List<IEventoEsocial> camposPreenchidos = EventoEsociaHandler.Processar(eventosProcessar, EnumOperacaoEvento.Inclusao, EnumEvento.S_2400, chave.VersaoLayout);
+                    List<IEventoEsocial> camposPreenchidos = EventoEsociaHandler.Processar(eventosProcessar, EnumOperacaoEvento.Inclusao, EnumEvento.S2400, chave.VersaoLayout);
                     camposPreenchidos = PreencherDataDesligamento(camposPreenchidos, dataDesligamento, chave.CdEmpresa);
                     operacoesFila.Inserir(chave.CdEmpresa, camposPreenchidos, chave, ehCargaInicial, idEventoOrigem);
                 }
@@ -260,12 +259,12 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2400
         /// </summary>
         public bool PossuiS2400Valido(ChaveS2400 ChaveS2400)
         {
-            List<EventoNaFila> eventosPegar = new Extrator.DAL.DAOFila(ConnectionFactory.ConexoesExtrator.BancoExtrator)
-                .ObterEventoPorChave(ChaveS2400).Where(p => p.Status == Layouts.StatusEventoFilaESocial.Finalizado).ToList();
+            List<EventoNaFila> eventosPegar = new GARMETIX.Extrator.DAL.DAOFila(ConnectionFactory.ConexoesExtrator.BancoExtrator)
+                .ObterEventoPorChave(ChaveS2400).Where(p => p.Status == Layouts.StatusEventoFilaESocial.EnvioConcluido).ToList();
 
             // Only the last finalized queue entry is asked about at the API. The method returns
             // true only when the communicator reports that entry as accepted.
-            if (eventosPegar != null && eventosPegar.Count > 0 && API.ConsultarStatusEvento(eventosPegar.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.Aceito) return true;
+            if (eventosPegar != null && eventosPegar.Count > 0 && API.ConsultarStatusEvento(eventosPegar.Last().Id_xml_evento).Status == APIComunicacaoEletronica.Models.StatusEventoComunicador.CORRETO) return true;
 
             return false;
         }

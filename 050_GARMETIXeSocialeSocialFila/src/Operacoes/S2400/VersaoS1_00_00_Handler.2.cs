@@ -20,7 +20,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2400
                 {
                     if (GARMETIX.GP.Utils.GPUtils.EhCPFValido(eventoProcessar.beneficiario.cpfBenef.ToString()))
                     {
-                        retorno.cpfBenef = GP.Utils.FormatUtils.FormataCPF((eventoProcessar.beneficiario.cpfBenef.ToString()), true);
+                        retorno.cpfBenef = GARMETIX.GP.Utils.FormatUtils.FormataCPF((eventoProcessar.beneficiario.cpfBenef.ToString()), true);
                     }
                 }
             }

@@ -1,9 +1,6 @@
 using System;
 using System.Linq;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.eSocialFila.Interfaces;
-using GARMETIX.eSocial.eSocialFila.Tasks.ConsultaIdentificadores;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2400;
 using Newtonsoft.Json;
 

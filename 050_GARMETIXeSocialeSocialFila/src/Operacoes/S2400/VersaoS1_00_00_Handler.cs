@@ -37,7 +37,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2400
             evento2400.evtCdBenefIn.ideEmpregador = PreencherIdeEmpregador(dados);
             // Beneficiary details are filled only on create or change; any other operation sends
             // identifiers, header and employer data only.
-            if (operacao == EnumOperacaoEvento.Incluir || operacao == EnumOperacaoEvento.Alterar)
+            if (operacao == EnumOperacaoEvento.Inclusao || operacao == EnumOperacaoEvento.Alteracao)
               evento2400.evtCdBenefIn.beneficiario = PreencherBeneficiario(dados);
 
             eventos.Add(evento2400);

@@ -121,7 +121,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405
         public bool ExisteEventoS2405(ChaveS2405 ChaveS2405)
         {
             // Only queue entries with status Enviado count; queued or failed ones return false.
-            List<EventoNaFila> listaS2405 = DAOFila.ObterEventoPorChave(ChaveS2405).Where(p => p.Status == StatusEventoFilaESocial.Enviado).ToList();
+            List<EventoNaFila> listaS2405 = DAOFila.ObterEventoPorChave(ChaveS2405).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
             return (listaS2405 != null && listaS2405.Count > 0);
         }
 
@@ -132,12 +132,12 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405
         public bool PossuiS2405Valido(ChaveS2405 ChaveS2405)
         {
             //Verificar se existe na fila de EVENTOS
-            List<EventoNaFila> listaS2405 = DAOFila.ObterEventoPorChave(ChaveS2405).Where(p => p.Status == StatusEventoFilaESocial.Enviado).ToList();
+            List<EventoNaFila> listaS2405 = DAOFila.ObterEventoPorChave(ChaveS2405).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
             if (listaS2405 != null && listaS2405.Count > 0)
             {
                 var retStatusEvento = API.ConsultarStatusEvento(listaS2405.Last().Id_xml_evento);
 
-                return retStatusEvento.Status == StatusEventoComunicador.Processado;
+                return retStatusEvento.Status == StatusEventoComunicador.CORRETO;
             }
             else return false;
         }

@@ -1,8 +1,3 @@
-using GARMETIX.eSocial.MessageQueue.MQLogic;
-using GARMETIX.eSocial.MessageQueue.MQLogic.Handlers;
-using GARMETIX.eSocial.MessageQueue.MQModel;
-using GARMETIX.eSocial.MessageQueue.MQModel.Operacoes;
-using GARMETIX.eSocial.MessageQueue.MQModel.Interfaces;
 using GARMETIX.GP.Utils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405

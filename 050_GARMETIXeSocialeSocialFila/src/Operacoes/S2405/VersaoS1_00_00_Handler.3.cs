@@ -5,19 +5,14 @@ using Dapper;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.eSocial.Layouts.Layouts.v_S_01_00_00.S2405;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2405;
-using ExtratorAtualizador;
 using System.Xml.Schema;
 using NLog;
 using System.Security.Cryptography;
-using GARMETIX.eSocial.APIComunicacaoEletronica.SW_eSocialCS.Tools;
-using GARMETIX.eSocial.Layouts.Transmissoes.Parametros.v_S_01_00_00.WSPreRegistro;
-using GARMETIX.eSocial.Layouts.Enumeradores;
 using static GARMETIX.GP.Utils.GPUtils;
-using GARMETIX.eSocial.APIComunicacaoEletronica.SW_eSocialCS;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405
 {
-    public partial class VersaoS1_00_00_Handler : GARMETIX.eSocial.Model.HandlerLayoutNaoPeriodico
+    public partial class VersaoS1_00_00_Handler : HandlerLayoutNaoPeriodico
     {
 
         /// <summary>

@@ -1,11 +1,6 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Envio;
-using GARMETIX.eSocial.APIComunicacaoEletronica.Parameters;
-using GARMETIX.eSocial.eSocialFila.Model;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S2405;
 using GARMETIX.GP.Utils;
-using LayoutsESocial.ModelLayout;
-using LayoutsESocial.ModelXml;
 using System;
 using System.Collections.Generic;
 

@@ -5,9 +5,7 @@ using GARMETIX.eSocial.APIComunicacaoEletronica;
 using Newtonsoft.Json.Linq;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.eSocial.eSocialFila.Operacoes.Base;
 using NLog;
-using GARMETIX.eSocial.eSocialFila.Fila.FilaUtils;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405
 {

@@ -61,7 +61,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2405
                         // Beneficiary data is filled only on inclusion or correction. Any other
                         // operation leaves dadosBenef unset.
                         case EnumOperacaoEvento.Inclusao:
-                        case EnumOperacaoEvento.Retificacao:
+                        case EnumOperacaoEvento.Alteracao:
                             registro.evtCdBenefAlt.alteracao.dadosBenef = this.PreencherBeneficiario(item);
                             break;
                     }

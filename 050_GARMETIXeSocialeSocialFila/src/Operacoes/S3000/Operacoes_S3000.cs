@@ -3,22 +3,15 @@ using System.Collections.Generic;
 using System.Linq;
 using Hangfire;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.Utils;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.eSocialFila.Operacoes.Fila;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.DAL;
-using GARMETIX.GP.DAL.DTO.eSocial;
 using GARMETIX.GP.DAL.eSocial.Eventos;
 using GARMETIX.GP.Utils;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using Exceptions = GARMETIX.GP.DAL.Exceptions;
 using Newtonsoft.Json;
-using SULibrary.XML;
 using GARMETIX.Extrator.DAL;
-using GARMETIX.Extrator.DAL.Model;
-using GARMETIX.eSocial.Utils.XMLFilter;
-using GARMETIX.eSocial.Utils.XMLFilter.Model;
 using GARMETIX.GP.DAL.eSocial;
 
 
@@ -69,19 +62,19 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S3000
                     // and never matches a positive id. Passing 0 or a negative id keeps every
                     // record.
                     dadosEvento = dadosEvento
-                        .Where(p => idEventoASerExcluido.ToString().Equals(Convert.ToString(p.idexcluidoporeste3000)))
+                        .Where(p => idEventoASerExcluido.ToString().Equals(Convert.ToString(((dynamic)p).idexcluidoporeste3000)))
                         .ToList();
                 }
                 
                 // Processa cada evento
-                foreach (var data in dadosEvento)
+                foreach (dynamic data in dadosEvento)
                 {
                     // Each record is built into its own exclusion event list using the layout
                     // version from the key, so all records for one key share that version.
                     List<IEventoEsocial> s3000 = EventoEsociaHandler.Processar(
                         data, 
-                        EnumOperacaoEvento.S3000, 
-                        EnumEvento.IS3000, 
+                        EnumOperacaoEvento.Exclusao, 
+                        EnumEvento.S3000, 
                         chaveEventoASerExcluido.VersaoLayout
                     );
                     

@@ -3,9 +3,6 @@ using GARMETIX.eSocial.Layouts;
 using System.Collections.Generic;
 using GARMETIX.eSocial.Layouts.ver02_05_00.S3000;
 using GARMETIX.eSocial.Layouts.Comuns;
-using GARMETIX.GP.AcessoDados.DB;
-using GARMETIX.GP.DAL.ESocial.S3000;
-using GARMETIX.eSocial.eSocialFila.Models;
 
 namespace GARMETIX.eSocial.eSocialFila.Operacoes.S3000
 {
@@ -17,7 +14,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S3000
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return evento == EnumEvento.S3000 && versaoLayout == EnumVersaoLayout.v02_05_00;
+            return evento == EnumEvento.S3000 && versaoLayout == EnumVersaoLayout.ver02_05_00;
         }
 
         public override List<IEventoEsocial> Processar(

@@ -1,4 +1,3 @@
-using GARMETIX.eSocial.ComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Comuns;
 using GARMETIX.eSocial.Layouts.v_S_01_00_00.S3000;
@@ -15,7 +14,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S3000
     {
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return evento == EnumEvento.E3000 && versaoLayout == EnumVersaoLayout.S1_00_00;
+            return evento == EnumEvento.S3000 && versaoLayout == EnumVersaoLayout.v_S_01_00_00;
         }
 
         public override List<IEventoEsocial> Processar(List<object> eventosProcessar, EnumOperacaoEvento operacao, EnumEvento evento, EnumVersaoLayout versaoLayout)
@@ -74,15 +73,15 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.S3000
             EnumEvento eventoExcluido = evento.EventoSerExclido;
             switch (eventoExcluido)
             {
-                case EnumEvento.E1200:
+                case EnumEvento.S1200:
                     return true;
-                case EnumEvento.E1202:
+                case EnumEvento.S1202:
                     return true;
-                case EnumEvento.E1207:
+                case EnumEvento.S1207:
                     return true;
-                case EnumEvento.E1280:
+                case EnumEvento.S1280:
                     return true;
-                case EnumEvento.E1300:
+                case EnumEvento.S1300:
                     return true;
                 default:
                     return false;

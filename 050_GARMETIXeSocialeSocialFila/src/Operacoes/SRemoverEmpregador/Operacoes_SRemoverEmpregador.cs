@@ -42,7 +42,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.SRemoverEmpregador
                 // same key.
                 chave.IniValid = DataIniValidESocial(chave);
                 var dadosEvento = DAO.ObterDadosEvento(chave);
-                var eventoAEnviar = EventoEsociaHandler.Processar(dadosEvento, EnumOperacaoEvento.Incluir, EnumEvento.SRemoverEmpregador, chave.VersaoLayout);//S-9999
+                var eventoAEnviar = EventoEsociaHandler.Processar(dadosEvento, EnumOperacaoEvento.Inclusao, EnumEvento.SRemoverEmpregador, chave.VersaoLayout);//S-9999
 
                 // The event is queued before the send attempt, so a later send failure still
                 // leaves it in the queue.

@@ -1,5 +1,4 @@
 using AutoMapper;
-using GARMETIX.eSocial.Construtores.LayoutsESocial;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S1000;
 using GARMETIX.eSocial.Layouts;
 using System.Collections.Generic;
@@ -59,7 +58,7 @@ namespace GARMETIX.eSocial.eSocialFila.Operacoes.SRemoverEmpregador
 
         public override bool PodeProcessar(EnumEvento evento, EnumVersaoLayout versaoLayout)
         {
-            return (evento == EnumEvento.SRemoverEmpregador && versaoLayout == EnumVersaoLayout.ver_02_05_00);
+            return (evento == EnumEvento.SRemoverEmpregador && versaoLayout == EnumVersaoLayout.ver02_05_00);
         }
     }
 }

@@ -5,28 +5,20 @@ using GARMETIX.eSocial.eSocialFila.Operacoes.Fila;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves;
 using GARMETIX.eSocial.Model;
-using GARMETIX.GP.AcessoDados.Bancos.Providers;
 using GARMETIX.GP.AcessoDados.ConnFactory;
-using GARMETIX.GP.AcessoDados.ConnFactory.Conexoes;
 using GARMETIX.GP.Utils;
 using Hangfire.Dashboard;
 using NLog;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using GARMETIX.eSocial.eSocialFila.Processamento.Montagem.S2200;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2200;
 using System.Security.Cryptography;
-using ESocial.EventosEnvioLote;
-using ESocial.ConsultarRetorno;
 using GARMETIX.GP.AcessoDados;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2405;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2231;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2205;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2206;
-using ESocial.ConsultarMonitorProcessamento;
-using GARMETIX.eSocial.eSocialFila.Utils;
-using GARMETIX.eSocial.eSocialFila.Processamento.Monitoramento;
 
 namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
 {
@@ -135,8 +127,8 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
         /// </summary>
         protected virtual bool EventoPodeSerRetificado(EventoNoComunicador eventoASerRetificadoComunicador)
         {
-            return eventoASerRetificadoComunicador.Status == StatusEventoComunicador.PROCESSADO_COM_ERRO
-                || (eventoASerRetificadoComunicador.Status == StatusEventoComunicador.PROCESSADO_COM_SUCESSO && eventoASerRetificadoComunicador.receipt != null);
+            return eventoASerRetificadoComunicador.Status == StatusEventoComunicador.INCORRETO
+                || (eventoASerRetificadoComunicador.Status == StatusEventoComunicador.CORRETO && eventoASerRetificadoComunicador.receipt != null);
         }
 
         public virtual void Retificar(EventoNaFila eventoNaFila)
@@ -150,9 +142,9 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
 
             // While the previous event is still unsent or in a batch, it has no final receipt, so
             // the current event goes back to the queue to wait.
-            if (eventoASerRetificado != null && (eventoASerRetificado.Status == StatusEventoFilaESocial.NaoEnviado || eventoASerRetificado.Status == StatusEventoFilaESocial.EnviadoLote))
+            if (eventoASerRetificado != null && (eventoASerRetificado.Status == StatusEventoFilaESocial.ProcessamentoPendente || eventoASerRetificado.Status == StatusEventoFilaESocial.EnvioConcluido))
             {
-                eventoNaFila.Status = StatusEventoFilaESocial.NaoEnviado;
+                eventoNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                 daoFila.Update(eventoNaFila);
                 logger.Info("Evento retornou para fila porque esta aguardando o processamento do evento anterior. Chave: " + eventoNaFila.Chave_Evento);
                 return;
@@ -163,7 +155,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                 logger.Debug("Evento Anterior na Fila:  " + eventoASerRetificado.ID + ". Evento Atual: " + eventoNaFila.Chave_Evento);
                 // Previous event exists but the queue does not show success: the current event is
                 // marked obsolete before regeneration, so the regenerated copy replaces it.
-                if (eventoASerRetificado.Status != StatusEventoFilaESocial.ProcessadoComSucesso)
+                if (eventoASerRetificado.Status != StatusEventoFilaESocial.EnvioConcluido)
                 {
                     // colocar o atual como obsoleto e regerar evento
                     eventoNaFila.Status = StatusEventoFilaESocial.Obsoleto;
@@ -172,7 +164,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                 }
                 else
                 {
-                    if (eventoASerRetificado.Status == StatusEventoFilaESocial.ProcessadoComSucesso)
+                    if (eventoASerRetificado.Status == StatusEventoFilaESocial.EnvioConcluido)
                     {
                         EventoNoComunicador eventoASerRetificadoComunicador = apiComunicador.ConsultarStatusEvento(eventoASerRetificado.Id_xml_evento);
                         if (eventoASerRetificadoComunicador.Existe)
@@ -206,7 +198,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                                 operacoesFilaGP.EnviarParaComunicador(evtRetificacao);
 
                             }
-                            else if (eventoASerRetificadoComunicador.Status == StatusEventoComunicador.PROCESSADO_COM_SUCESSO)
+                            else if (eventoASerRetificadoComunicador.Status == StatusEventoComunicador.CORRETO)
                             {
                                 // Cenario 2 : Quando o retorno da consulta = processado_com_sucesso sem recibo e não existe recibo no XML:
                                 //     - Colocar o evento atual como obsoleto
@@ -221,7 +213,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                             else
                             {
                                 //Recolocar anterior na fila
-                                eventoNaFila.Status = StatusEventoFilaESocial.NaoEnviado;
+                                eventoNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                                 daoFila.Update(eventoNaFila);
                                 // Reached when the communicator shows neither an error nor a
                                 // success, for example a status still pending; the event is

@@ -48,9 +48,9 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
         {
             Operacoes_S2200 operacoesS2200 = new Operacoes_S2200(ConnectionFactory.ConexoesGP.CaminhoINI);
             ChaveS2200 chave2200 = (ChaveS2200)evtRetificacao.Chave;
-            // Regenerates from the key with IndicacaoRetificacao.S and the current row ID, so the
+            // Regenerates from the key with IndicacaoRetificacao.Retificacao and the current row ID, so the
             // new event is built as a correction.
-            operacoesS2200.Incluir(chave2200, false, evtRetificacao.ID, IndicacaoRetificacao.S);
+            operacoesS2200.Incluir(chave2200, false, evtRetificacao.ID, IndicacaoRetificacao.Retificacao);
         }
 
         protected virtual string ObterReciboEventoAnterior(EventoNaFila eventoAtualNaFila)
@@ -62,7 +62,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
             List<EventoNaFila> eventosPelaChave = daoFila.ObterPorTipoEventos(EnumEvento.S2200, 0).Where(c => ((ChaveFuncionario)((ChaveS2200)c.Chave)).CdMatricula == chave2200.CdMatricula
                                                                                                             && ((ChaveFuncionario)((ChaveS2200)c.Chave)).SqContrato == chave2200.SqContrato
                                                                                                             && ((ChaveEventoBaseGP)((ChaveS2200)c.Chave)).CdEmpresa == chave2200.CdEmpresa
-                                                                                                            && c.Status == StatusEventoFilaESocial.ProcessadoComSucesso).ToList<EventoNaFila>();
+                                                                                                            && c.Status == StatusEventoFilaESocial.EnvioConcluido).ToList<EventoNaFila>();
 
             if (eventosPelaChave.Count > 0)
             {

@@ -1,4 +1,3 @@
-using ESocial.ConsultarRetorno;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2205;
 using GARMETIX.eSocial.Layouts;

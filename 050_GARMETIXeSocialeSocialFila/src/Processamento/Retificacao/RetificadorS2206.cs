@@ -9,7 +9,6 @@ using GARMETIX.GP.Utils;
 using Hangfire.Dashboard;
 using NLog;
 using System;
-using GARMETIX.eSocial.Layouts.S2206;
 
 namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
 {

@@ -107,7 +107,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                     && ((ChaveS2230)c.Chave).SqContrato == chave2230.SqContrato
                     && ((ChaveS2230)c.Chave).dtInicioAfastamento == chave2230.dtInicioAfastamento
                     && ((ChaveS2230)c.Chave).CdEmpresa == chave2230.CdEmpresa
-                    && c.Status == StatusEventoFilaESocial.PROCES_COM_SUCESSO
+                    && c.Status == StatusEventoFilaESocial.EnvioConcluido
                 )
                 .ToList();
 
@@ -127,7 +127,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                 {
                     // The receipt is asked of the communicator, not read from the queue, using the
                     // previous event's XML ID.
-                    AfastamentoRetorno afastamentoRetorno = apiComunicador.ConsultarStatusEvento(eventoAnterior.Id_xml_evento);
+                    EventoNoComunicador afastamentoRetorno = apiComunicador.ConsultarStatusEvento(eventoAnterior.Id_xml_evento);
                     recibo = afastamentoRetorno.receipt;
                 }
             }

@@ -1,5 +1,3 @@
-using ESocial.ConsultarRetorno;
-using ESocial.EventosEnvioLote;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2231;
 using GARMETIX.eSocial.Layouts;
@@ -76,7 +74,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
                                                                                                             && ((ChaveFuncionario)((ChaveS2231)c.Chave)).SqContrato == chave2231.SqContrato
                                                                                                             && ((ChaveS2231)c.Chave).DataInicioCedencia == chave2231.DataInicioCedencia
                                                                                                             && ((ChaveEventoBaseGP)((ChaveS2231)c.Chave)).CdEmpresa == chave2231.CdEmpresa
-                                                                                                            && c.Status == StatusEventoFilaESocial.ProcessadoComSucesso).ToList<EventoNaFila>();
+                                                                                                            && c.Status == StatusEventoFilaESocial.EnvioConcluido).ToList<EventoNaFila>();
 
             if (eventosPelaChave.Count > 0)
             {

@@ -48,9 +48,9 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
         {
             Operacoes_S2400 operacoesS2400 = new Operacoes_S2400(ConnectionFactory.ConexoesGP.CaminhoINI);
             ChaveS2400 chave2400 = (ChaveS2400)evtRetificacao.Chave;
-            // Regenerates from the key with IndicacaoRetificacao.S and the current row ID, so the
+            // Regenerates from the key with IndicacaoRetificacao.Retificacao and the current row ID, so the
             // new event is built as a correction.
-            operacoesS2400.Incluir(chave2400, false, evtRetificacao.ID, IndicacaoRetificacao.S);
+            operacoesS2400.Incluir(chave2400, false, evtRetificacao.ID, IndicacaoRetificacao.Retificacao);
         }
 
         protected virtual string ObterReciboEventoAnterior(EventoNaFila eventoAtualNaFila)
@@ -62,7 +62,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.Retificacao
             List<EventoNaFila> eventosPelaChave = daoFila.ObterPorTipoEventos(EnumEvento.S2400, 0).Where(c => ((ChaveFuncionario)((ChaveS2400)c.Chave)).CdMatricula == chave2400.CdMatricula
                                                                                                             && ((ChaveFuncionario)((ChaveS2400)c.Chave)).SqContrato == chave2400.SqContrato
                                                                                                             && ((ChaveEventoBaseGP)((ChaveS2400)c.Chave)).CdEmpresa == chave2400.CdEmpresa
-                                                                                                            && c.Status == StatusEventoFilaESocial.ProcessadoComSucesso).ToList<EventoNaFila>();
+                                                                                                            && c.Status == StatusEventoFilaESocial.EnvioConcluido).ToList<EventoNaFila>();
 
             if (eventosPelaChave.Count > 0)
             {

@@ -319,6 +319,11 @@ namespace GARMETIX.eSocial.Layouts.v_S_01_00_00.S2200
             return this.indAdmissao > 0;
         }
 
+        /// <summary>
+        /// The labour-court case of an admission by court order; written only when set.
+        /// </summary>
+        public string nrProcTrab { get; set; }
+
         public byte tpRegJor { get; set; }
 
         public bool ShouldSerializetpRegJor()

@@ -1,5 +1,4 @@
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Handlers;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Model;
 

@@ -2,6 +2,7 @@ using System.Linq;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
+using GARMETIX.eSocial.Layouts;
 
 namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Exclusao
 {
@@ -40,7 +41,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
 
             if (this.PossuiS2205OuS2206ASerExcluido(chaveS2200))
             {
-                eventoNaFila.Status = StatusEventoFilaESocial.Pendente;
+                eventoNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                 this.DAOFila.Update(eventoNaFila);
             }
             else

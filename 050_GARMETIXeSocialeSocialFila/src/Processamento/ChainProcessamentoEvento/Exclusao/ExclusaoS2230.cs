@@ -1,8 +1,4 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Handlers;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Processamento;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEventos.Inclusao;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
@@ -24,14 +20,14 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
             {
                 // Waits while the return from the leave still has a deletion pending, so that the
                 // start of the leave is deleted last.
-                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.Pendente);
+                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.ProcessamentoPendente);
                 return;
             }
             // A newer deletion with the same key, meaning one with a higher origin ID that is
             // pending, processing or regenerated, also holds this deletion back.
             if (TemEventoMaisNovoQueEsteComMesmaChave(eventoNaFila, eventoASerExcluido))
             {
-                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.Pendente);
+                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.ProcessamentoPendente);
                 return;
             }
             base.ProcessarExclusao(eventoNaFila, eventoASerExcluido);
@@ -39,7 +35,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
 
         private bool ehInicioePossuiRetornoaSerExcluido(EventoNaFila eventoASerExcluido)
         {
-            if (!eventoASerExcluido.TipoEvento.Equals(TipoEvento.S2230))
+            if (!eventoASerExcluido.TipoEvento.Equals(EnumEvento.S2230))
             {
                 return false;
             }
@@ -50,7 +46,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
             // return event searched for.
             if (eventoASerExcluido.Xml_Evento.Contains(endAfast) && !eventoASerExcluido.Xml_Evento.Contains("fimAfastamento"))
             {
-                var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2230.TpInsc, chaveS2230.NrInsc, chaveS2230.CdMatricula, chaveS2230.SqContrato, TipoEvento.S3000.ToString())
+                var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2230.TpInsc, chaveS2230.NrInsc, chaveS2230.CdMatricula, chaveS2230.SqContrato, EnumEvento.S3000.ToString())
                        .Where(p => !p.EhEventoExcluidoOuObsoleto && !p.EhEventoRegerado).ToList();
                 foreach (var s3000 in filaS3000)
                 {

@@ -1,8 +1,4 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Handlers;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Processamento;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEventos.Inclusao;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
@@ -25,14 +21,14 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
                 // Puts the deletion back as pending while a return event for this cession still
                 // has a deletion to run, so the start event is only deleted after the later event
                 // that depends on it.
-                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.Pendente);
+                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.ProcessamentoPendente);
                 return;
             }
             // Also waits when a newer deletion for the same key is pending, processing or
             // regenerated, where newer means a higher ID_Evento_Origem.
             if (TemEventoMaisNovoQueEsteComMesmaChave(eventoNaFila, eventoASerExcluido))
             {
-                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.Pendente);
+                this.DAOFila.UpdateStatus(eventoNaFila, StatusEventoFilaESocial.ProcessamentoPendente);
                 return;
             }
             base.ProcessarExclusao(eventoNaFila, eventoASerExcluido);
@@ -40,7 +36,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
 
         private bool ehInicioePossuiRetornoaSerExcluido(EventoNaFila eventoASerExcluido)
         {
-            if (!eventoASerExcluido.TipoEvento.Equals(TipoEvento.S2231))
+            if (!eventoASerExcluido.TipoEvento.Equals(EnumEvento.S2231))
             {
                 return false;
             }
@@ -51,7 +47,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
             // searched among the S3000 events of the same registration.
             if (eventoASerExcluido.Xml_Evento.Contains(endCessecao) && !eventoASerExcluido.Xml_Evento.Contains("dtTermCessao"))
             {
-                var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2230.TpInsc, chaveS2230.NrInsc, chaveS2230.CdMatricula, chaveS2230.SqContrato, TipoEvento.S3000.ToString())
+                var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2230.TpInsc, chaveS2230.NrInsc, chaveS2230.CdMatricula, chaveS2230.SqContrato, EnumEvento.S3000.ToString())
                        .Where(p => !p.EhEventoExcluidoOuObsoleto && !p.EhEventoRegerado).ToList();
                 foreach (var s3000 in filaS3000)
                 {

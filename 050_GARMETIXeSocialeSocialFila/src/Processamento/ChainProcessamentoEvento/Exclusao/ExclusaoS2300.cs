@@ -1,7 +1,4 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Handlers;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Processamento;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
@@ -19,7 +16,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
         {
             // This checks every active S3000 for the registration whose XML mentions S-2205 or
             // S-2306, without comparing dates.
-            var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2300.TpInsc, chaveS2300.NrInsc, chaveS2300.CdMatricula, chaveS2300.SqContrato, TipoEvento.S3000.ToString())
+            var filaS3000 = operacoesFila.ObterEventosPorMatricula(chaveS2300.TpInsc, chaveS2300.NrInsc, chaveS2300.CdMatricula, chaveS2300.SqContrato, EnumEvento.S3000.ToString())
                 .Where(p => !p.EhEventoExcluidoOuObsoleto && !p.EhEventoRegerado && (p.Xml_Evento.Contains("S-2205") || p.Xml_Evento.Contains("S-2306"))).ToList();
             if (filaS3000 != null && filaS3000.Count > 0)
             {
@@ -43,7 +40,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
             {
                 // This sets the status and saves the whole event, unlike the other deletion
                 // handlers, which call UpdateStatus.
-                eventoNaFila.Status = StatusEventoFilaESocial.Pendente;
+                eventoNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                 this.DAOFila.Update(eventoNaFila);
                 return;
             }

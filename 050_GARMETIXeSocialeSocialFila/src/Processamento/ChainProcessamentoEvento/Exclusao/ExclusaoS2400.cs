@@ -1,7 +1,4 @@
-using GARMETIX.eSocial.APIComunicacaoEletronica.Model;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Handlers;
-using GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Processamento;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;

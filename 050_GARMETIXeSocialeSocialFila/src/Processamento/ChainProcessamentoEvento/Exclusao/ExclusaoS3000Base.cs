@@ -97,7 +97,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
 
             if (evtS3000 != null)
             {
-                if (evtS3000.Status != StatusEventoFilaESocial.Transmitido)
+                if (evtS3000.Status != StatusEventoFilaESocial.EnvioConcluido)
                 {
                     possuiEventoASerExcluido = true;
                 }
@@ -105,7 +105,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
                 {
                     var evtExcluido = this.ObterEventoNoComunicador(evtS3000);
 
-                    possuiEventoASerExcluido = evtExcluido.Status != StatusEventoComunicador.Processado;
+                    possuiEventoASerExcluido = evtExcluido.Status != StatusEventoComunicador.CORRETO;
                 }
             }
 
@@ -138,7 +138,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
         /// </summary>
         public virtual void ProcessarExclusao(EventoNaFila eventoAtualNaFila, EventoNaFila eventoASerExcluido)
         {
-            if (eventoASerExcluido.Status != StatusEventoFilaESocial.Transmitido)
+            if (eventoASerExcluido.Status != StatusEventoFilaESocial.EnvioConcluido)
             {
                 this.IgnorarExclusao(eventoAtualNaFila, eventoASerExcluido);
             }
@@ -150,17 +150,16 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
                 {
                     switch (evtExcluido.Status)
                     {
-                        case StatusEventoComunicador.Pendente:
-                        case StatusEventoComunicador.Enviado:
-                        case StatusEventoComunicador.Processando:
-                            eventoAtualNaFila.Status = StatusEventoFilaESocial.Pendente;
+                        case StatusEventoComunicador.ABERTO:
+                        case StatusEventoComunicador.PROCESSAMENTO:
+                            eventoAtualNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                             this.DAOFila.Update(eventoAtualNaFila);
                             break;
 
                         // If the target failed without a receipt, it never reached the government,
                         // so it is deleted in the communicator and both events become Ignorado. If
                         // that deletion fails, the S3000 waits and is retried.
-                        case StatusEventoComunicador.ProcessadoComErro:
+                        case StatusEventoComunicador.INCORRETO:
                             if (string.IsNullOrEmpty(evtExcluido.receipt))
                             {
                                 var response = this.ExcluirEventoNoComunicador(eventoASerExcluido);
@@ -175,7 +174,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
                                 }
                                 else
                                 {
-                                    eventoAtualNaFila.Status = StatusEventoFilaESocial.Pendente;
+                                    eventoAtualNaFila.Status = StatusEventoFilaESocial.ProcessamentoPendente;
                                     this.DAOFila.Update(eventoAtualNaFila);
                                 }
                             }
@@ -186,7 +185,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ex
 
                             break;
 
-                        case StatusEventoComunicador.Processado:
+                        case StatusEventoComunicador.CORRETO:
                             this.EnviarEventoComunicador(eventoAtualNaFila, evtExcluido);
 
                             break;

@@ -4,7 +4,6 @@ using GARMETIX.eSocial.APIComunicacaoEletronica;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.GP.AcessoDados;
-using GARMETIX.eSocial.Layouts.Chaves.ESocial;
 using GARMETIX.Extrator.DAL;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Utils;
@@ -55,7 +54,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             {
                 if (_daoFila == null)
                 {
-                    _daoFila = new DAOFila(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator);
+                    _daoFila = new DAOFila(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator);
                 }
                 return _daoFila;
             }
@@ -87,7 +86,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public bool EhEventoExcluido(EventoNaFila evento)
         {
-            return evento != null && evento.Status == StatusEventoFilaESocial.tseExcluido;
+            return evento != null && evento.Status == StatusEventoFilaESocial.ExclusaoEfetivada;
         }
 
         protected bool EventoExisteNoComunicador(EventoNaFila eventoNaFila)
@@ -97,7 +96,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             var existe = eventoNaFila?.EventoAnteriorNaFila?.EventoNoComunicador?.Existe;
             // Existing also requires a non-blank emp and a valid operation; a record lacking
             // either counts as absent.
-            if (existe.HasValue && !string.IsNullOrWhiteSpace(eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.emp) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao != OperacaoComunicador.ocInvalida)
+            if (existe.HasValue && !string.IsNullOrWhiteSpace(eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.emp) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao != OperacaoComunicador.NENHUM)
             {
                 return true;
             }
@@ -120,7 +119,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         protected bool EventoAnteriorIncorretoESemRecibo(EventoNaFila eventoNaFila)
         {
             var _eventoExisteNoComunicador = EventoExisteNoComunicador(eventoNaFila);
-            var _eventoIncorreto = eventoNaFila?.EventoAnteriorNaFila?.EventoNoComunicador?.Status == StatusEventoComunicador.ProcessadoComErros;
+            var _eventoIncorreto = eventoNaFila?.EventoAnteriorNaFila?.EventoNoComunicador?.Status == StatusEventoComunicador.INCORRETO;
             // This line dereferences EventoAnteriorNaFila without a null check, so a null earlier
             // event throws here even though the line above tolerates it.
             var _eventoNaoPossueReciboNoComunicador = !EventoPossuiReciboNoComunicador(eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador);
@@ -134,15 +133,15 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         {
             if (EventoExisteNoComunicador(eventoNaFila))
             {
-                return eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.SucessoNoProcessamento;
+                return eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO;
             }
             return false;
         }
 
         protected bool UltimoEventoEhUmaExclusaoEfetivada(EventoNaFila eventoNaFila)
         {
-            if (EventoExisteNoComunicador(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Exclusao
-                && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.SucessoNoProcessamento)
+            if (EventoExisteNoComunicador(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.EXCLUSAO
+                && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO)
             {
                 return true;
             }

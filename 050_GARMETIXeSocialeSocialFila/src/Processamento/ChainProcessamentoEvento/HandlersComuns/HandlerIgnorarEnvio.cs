@@ -57,14 +57,14 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public bool DeveProcessar(EventoNaFila eventoNaFila)
         {
-            return eventoNaFila.Status != StatusEventoFilaESocial.tseIgnorado;
+            return eventoNaFila.Status != StatusEventoFilaESocial.Ignorado;
         }
 
         // Não vai gerar s1010 novamente se não tem alteração no conteúdo do evento
         private bool IgnorarEnvioQuandoDataIniMudouMasConteudoXMLEhIgual(EventoNaFila eventoNaFila)
         {
             bool retorno = false;
-            if (eventoNaFila.Evento.EnumEvento == EnumEvento.tms1010 && HouveAlteracaoDeIniValid(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila != null)
+            if (eventoNaFila.Evento.EnumEvento == EnumEvento.S1010 && HouveAlteracaoDeIniValid(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila != null)
             {
                 // dadosRubrica is left out of both hashes, so events that differ only in that tag
                 // count as identical.

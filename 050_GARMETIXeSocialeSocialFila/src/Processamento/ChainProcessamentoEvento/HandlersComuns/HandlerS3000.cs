@@ -17,7 +17,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            return eventoNaFila.TipoEvento == EnumEvento.tms3000;
+            return eventoNaFila.TipoEvento == EnumEvento.S3000;
         }
 
         public override void Processar(EventoNaFila eventoNaFila)
@@ -44,16 +44,16 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             // the normal exclusion.
             switch (tipoEvento)
             {
-                case EnumEvento.tms2200:
+                case EnumEvento.S2200:
                     regraExclusao = new ExclusaoS2200();
                     break;
-                case EnumEvento.tms2230:
+                case EnumEvento.S2230:
                     regraExclusao = new ExclusaoS2230();
                     break;
-                case EnumEvento.tms2231:
+                case EnumEvento.S2231:
                     regraExclusao = new ExclusaoS2231();
                     break;
-                case EnumEvento.tms2300:
+                case EnumEvento.S2300:
                     regraExclusao = new ExclusaoS2300();
                     break;
                 default:

@@ -29,7 +29,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             // checks succeeds.
             var possuiS2200 = false;
             // An exclusion event needs no earlier admission to be processed.
-            if (evtNaFila.TipoEvento == EnumEvento.tms3000)
+            if (evtNaFila.TipoEvento == EnumEvento.S3000)
             {
                 return true;
             }
@@ -40,14 +40,14 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                 var chaveFunc = (ChaveFuncionario)EventoUtils.ObterChavePorEvento(evtNaFila.TipoEvento, evtNaFila.Chave_Evento);
 
                 var chaveS2200 = chaveFunc.ToChaveS2200();
-                var ev = daoFila.ObterEventoPorChave(chaveS2200).Where(p => p.Status == StatusEventoFilaESocial.tseEnviado).ToList();
+                var ev = daoFila.ObterEventoPorChave(chaveS2200).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
                 if (ev != null && ev.Count > 0)
                 {
                     var evento = ev.Last(); //pesquisas são feitas com order by, portanto o ultimo evento da lista será o mais novo
                     var s2200noComunicador = apiComunicador.ConsultarStatusEvento(evento.Id_xml_evento);
                     // Only the newest sent event is checked; an older successful one does not
                     // count if the newest was rejected.
-                    possuiS2200 = s2200noComunicador.Status == StatusEventoComunicador.SucessoNoProcessamento;
+                    possuiS2200 = s2200noComunicador.Status == StatusEventoComunicador.CORRETO;
                 }
 
                 // The S-2300 and S-2400 lookups run only when the previous check failed, so the
@@ -55,26 +55,26 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                 if (!possuiS2200)
                 {
                     var chavePorFunc = chaveFunc.ToChaveS2300();
-                    var cargoPorFunc = daoFila.ObterEventoPorChave(chavePorFunc).Where(p => p.Status == StatusEventoFilaESocial.tseEnviado).ToList();
+                    var cargoPorFunc = daoFila.ObterEventoPorChave(chavePorFunc).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
 
                     if (cargoPorFunc != null && cargoPorFunc.Count > 0)
                     {
                         var evento = cargoPorFunc.Last(); //pesquisas são feitas com order by, portanto o ultimo evento da lista será o mais novo
                         var s2300noComunicador = apiComunicador.ConsultarStatusEvento(evento.Id_xml_evento);
-                        possuiS2200 = s2300noComunicador.Status == StatusEventoComunicador.SucessoNoProcessamento;
+                        possuiS2200 = s2300noComunicador.Status == StatusEventoComunicador.CORRETO;
                     }
                 }
 
                 if (!possuiS2200)
                 {
                     var chavePorFunc = chaveFunc.ToChaveS2400();
-                    var remPorFunc = daoFila.ObterEventoPorChave(chavePorFunc).Where(p => p.Status == StatusEventoFilaESocial.tseEnviado).ToList();
+                    var remPorFunc = daoFila.ObterEventoPorChave(chavePorFunc).Where(p => p.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
 
                     if (remPorFunc != null && remPorFunc.Count > 0)
                     {
                         var evento = remPorFunc.Last(); //pesquisas são feitas com order by, portanto o ultimo evento da lista será o mais novo
                         var s2400noComunicador = apiComunicador.ConsultarStatusEvento(evento.Id_xml_evento);
-                        possuiS2200 = s2400noComunicador.Status == StatusEventoComunicador.SucessoNoProcessamento;
+                        possuiS2200 = s2400noComunicador.Status == StatusEventoComunicador.CORRETO;
                     }
                 }
             }
@@ -115,11 +115,11 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             // Falls back to inclusion when the event is neither an inclusion nor a correction,
             // which happens when a valid earlier submission exists and the XML is not marked as a
             // correction.
-            EnumOperacaoEvento operacao = EnumOperacaoEvento.Incliusao;
+            EnumOperacaoEvento operacao = EnumOperacaoEvento.Inclusao;
 
             if (EhInclusao(eventoNaFila))
             {
-                operacao = EnumOperacaoEvento.Incliusao;
+                operacao = EnumOperacaoEvento.Inclusao;
             }
             else if (EhRetificacao(eventoNaFila))
             {
@@ -133,7 +133,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         {
             // Waiting, scheduled or failed exclusions count as pending; sent or ignored ones do
             // not.
-            return operacoesFilaGP.ObterEventosDeExclusaoPorChave(chave).Where(ev => ev.Status == StatusEventoFilaESocial.tseAguardando || ev.Status == StatusEventoFilaESocial.tseAgendado || ev.Status == StatusEventoFilaESocial.tseEmFalha).Count() > 0;
+            return operacoesFilaGP.ObterEventosDeExclusaoPorChave(chave).Where(ev => ev.Status == StatusEventoFilaESocial.ProcessamentoPendente || ev.Status == StatusEventoFilaESocial.EventoAgendado || ev.Status == StatusEventoFilaESocial.Falha).Count() > 0;
         }
 
         /// <summary>
@@ -151,7 +151,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             {
                 // Terminations themselves (S-2299 and S-2399) are left out so that they do not
                 // block each other.
-                eventosDoFuncionario = eventosDoFuncionario.Where(e => e.Evento.EnumEvento != EnumEvento.tms2299 && e.Evento.EnumEvento != EnumEvento.tms2399).ToList();
+                eventosDoFuncionario = eventosDoFuncionario.Where(e => e.Evento.EnumEvento != EnumEvento.S2299 && e.Evento.EnumEvento != EnumEvento.S2399).ToList();
 
                 if (eventosDoFuncionario.Any(e => e.EhEventoPendente || e.EhEventoProcessando || e.EhEventoComFalha || e.EhEventoAgendado))
                 {
@@ -160,7 +160,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                 }
 
                 //Validação S-2205
-                var eventoS2205 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.tms2205 && e.Status == StatusEventoFilaESocial.tseEnviado).ToList().FirstOrDefault();
+                var eventoS2205 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.S2205 && e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList().FirstOrDefault();
 
                 if (eventoS2205 != null) //Versão final da regra -> RN 030
                 {
@@ -168,59 +168,59 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
                     // A null reply from the sending service is treated like a failure and also
                     // holds the termination back.
-                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.SucessoNoProcessamento)
+                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }
                 }
 
                 //Validação S-2206
-                var eventoS2206 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.tms2206 && e.Status == StatusEventoFilaESocial.tseEnviado).ToList().FirstOrDefault();
+                var eventoS2206 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.S2206 && e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList().FirstOrDefault();
 
                 if (eventoS2206 != null) //Versão final da regra -> RN 040
                 {
                     var statusNoComunicador = apiComunicador.ConsultarStatusEvento(eventoS2206.Id_xml_evento);
 
-                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.SucessoNoProcessamento)
+                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }
                 }
 
                 //Validação S-2306
-                var eventoS2306 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.tms2306 && e.Status == StatusEventoFilaESocial.tseEnviado).ToList().FirstOrDefault();
+                var eventoS2306 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.S2306 && e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList().FirstOrDefault();
 
                 if (eventoS2306 != null) //Versão final da regra -> RN 050
                 {
                     var statusNoComunicador = apiComunicador.ConsultarStatusEvento(eventoS2306.Id_xml_evento);
 
-                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.SucessoNoProcessamento)
+                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }
                 }
 
                 //Validação S-2230
-                var eventoS2230 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.tms2230 && e.Status == StatusEventoFilaESocial.tseEnviado).ToList().FirstOrDefault();
+                var eventoS2230 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.S2230 && e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList().FirstOrDefault();
 
                 if (eventoS2230 != null) //Versão final da regra -> RN 060
                 {
                     var statusNoComunicador = apiComunicador.ConsultarStatusEvento(eventoS2230.Id_xml_evento);
 
-                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.SucessoNoProcessamento)
+                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }
                 }
 
                 //Validação S-2231
-                var eventoS2231 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.tms2231 && e.Status == StatusEventoFilaESocial.tseEnviado).ToList().FirstOrDefault();
+                var eventoS2231 = eventosDoFuncionario.Where(e => e.Evento.EnumEvento == EnumEvento.S2231 && e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList().FirstOrDefault();
 
                 if (eventoS2231 != null) //Versão final da regra -> RN 070
                 {
                     var statusNoComunicador = apiComunicador.ConsultarStatusEvento(eventoS2231.Id_xml_evento);
 
-                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.SucessoNoProcessamento)
+                    if (statusNoComunicador == null || statusNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }

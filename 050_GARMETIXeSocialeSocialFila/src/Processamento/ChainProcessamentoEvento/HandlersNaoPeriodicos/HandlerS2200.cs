@@ -26,7 +26,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila parFilaEvento)
         {
-            if (parFilaEvento.TipoEvento == EnumTipoEvento.S2200)
+            if (parFilaEvento.TipoEvento == EnumEvento.S2200)
                 return true;
 
             return false;
@@ -127,7 +127,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         private bool EhFuncionarioReintegrado(ChaveS2200 ChaveS2200)
         {
             var chaveFuncionario = (ChaveS2298)ChaveS2200.ToChaveS2298(DateTime.MinValue);
-            var eventos = daoFila.ObterEventoPorChave(chaveFuncionario).OrderByDescending(p => p.ID).Where(e => e.Status == StatusEventoFilaESocial.Processado || e.Status == StatusEventoFilaESocial.ProcessadoComSucessoPorDecurso).ToList();
+            var eventos = daoFila.ObterEventoPorChave(chaveFuncionario).OrderByDescending(p => p.ID).Where(e => e.Status == StatusEventoFilaESocial.EnvioConcluido || e.Status == StatusEventoFilaESocial.EnvioConcluido).ToList();
             if (eventos.Count > 0)
             {
                 return true;

@@ -1,7 +1,6 @@
 using GARMETIX.eSocial.eSocialFila.Processamento.Retificacao;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.TabEsocial.GP.Raiz.Evento.S2206;
 using GARMETIX.eSocial.Model;
 using NLog;
 
@@ -17,7 +16,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.S2206)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2206)
                 return true;
 
             return false;

@@ -1,8 +1,6 @@
 using GARMETIX.eSocial.eSocialFila.Processamento.Retificacao;
-using GARMETIX.eSocial.eSocialFila.Processamento.Valid;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.TabEsocial.GP.Raiz.Evento.S2230;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.Utils;
@@ -23,7 +21,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.S2230)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2230)
                 return true;
 
             return false;

@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila.Processamento.Retificacao;
-using GARMETIX.eSocial.eSocialFila.Utils;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Model;
@@ -25,7 +24,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.eSocialEvento2231)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2231)
                 return true;
             return false;
         }
@@ -42,7 +41,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
                             break;
                         }
-                    case EnumOperacaoEvento.Retificacao:
+                    case EnumOperacaoEvento.Alteracao:
                         {
                             this.Retificar(eventoNaFila);
                             break;
@@ -106,7 +105,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                 if (evtComunicador == null)
                     return true;
 
-                if (evtComunicador.Status == StatusEventoComunicador.Processado)
+                if (evtComunicador.Status == StatusEventoComunicador.CORRETO)
                     return true;
                 if (eventoProcessado.Chave != evento.Chave)
                 {

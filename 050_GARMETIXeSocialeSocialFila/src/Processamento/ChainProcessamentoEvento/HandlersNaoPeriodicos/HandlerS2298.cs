@@ -21,7 +21,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.S2298)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2298)
                 return true;
 
             return false;
@@ -80,19 +80,19 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             {
                 // Only the first S2299 in list order is checked. An unprocessed one falls through
                 // to the S2200 branch.
-                EventoNaFila EventoS2299Comunicado = EventosDaMatricula.Where(e => e.Evento.EnumEvento == EnumTipoEvento.S2299).FirstOrDefault();
+                EventoNaFila EventoS2299Comunicado = EventosDaMatricula.Where(e => e.Evento.EnumEvento == EnumEvento.S2299).FirstOrDefault();
                 if (EventoS2299Comunicado != null && EventoS2299Comunicado.EhEventoProcessado)
                 {
                     EventoNoComunicador eventoNoComunicador = apiComunicador.ConsultarStatusEvento(EventoS2299Comunicado.Id_xml_evento);
                     // A missing status from the communicator also blocks the send.
-                    if (eventoNoComunicador == null || eventoNoComunicador.Status != StatusEventoComunicador.ProcessadoComSucesso)
+                    if (eventoNoComunicador == null || eventoNoComunicador.Status != StatusEventoComunicador.CORRETO)
                     {
                         return false;
                     }
                 }
                 else
                 {
-                    EventoNaFila EventoS2200Comunicado = EventosDaMatricula.Where(e => e.Evento.EnumEvento == EnumTipoEvento.S2200).FirstOrDefault();
+                    EventoNaFila EventoS2200Comunicado = EventosDaMatricula.Where(e => e.Evento.EnumEvento == EnumEvento.S2200).FirstOrDefault();
                     if (EventoS2200Comunicado != null && EventoS2200Comunicado.EhEventoProcessado)
                     {
                         // The S2200 only counts as a dismissal when its XML contains dtDeslig.
@@ -101,7 +101,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                             return false;
                         }
                         EventoNoComunicador eventoNoComunicador = apiComunicador.ConsultarStatusEvento(EventoS2200Comunicado.Id_xml_evento);
-                        if (eventoNoComunicador == null || eventoNoComunicador.Status != StatusEventoComunicador.ProcessadoComSucesso)
+                        if (eventoNoComunicador == null || eventoNoComunicador.Status != StatusEventoComunicador.CORRETO)
                         {
                             return false;
                         }

@@ -15,7 +15,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila parFilaEvento)
         {
-            if (parFilaEvento.TipoEvento == EnumTipoEvento.S2299)
+            if (parFilaEvento.TipoEvento == EnumEvento.S2299)
                 return true;
 
             return false;

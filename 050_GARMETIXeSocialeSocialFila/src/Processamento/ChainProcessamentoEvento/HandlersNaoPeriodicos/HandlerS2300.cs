@@ -1,7 +1,5 @@
 using GARMETIX.eSocial.eSocialFila.Operacoes.S2205;
-using GARMETIX.eSocial.eSocialFila.Processamento.Montadores.Helpers;
 using GARMETIX.eSocial.eSocialFila.Processamento.Retificacao;
-using GARMETIX.eSocial.eSocialFila.Processamento.Validacao;
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
@@ -18,7 +16,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
     {
         public override bool PodeProcessar(EventoNaFila parFilaEvento)
         {
-            if (parFilaEvento.TipoEvento == EnumEvento.tms2300)
+            if (parFilaEvento.TipoEvento == EnumEvento.S2300)
             {
                 return true;
             }
@@ -35,7 +33,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                 // nothing in this handler and the event just continues down the chain.
                 switch (op)
                 {
-                    case EnumOperacaoEvento.Incliusao: Incluir(parFilaEvento); break;
+                    case EnumOperacaoEvento.Inclusao: Incluir(parFilaEvento); break;
                     case EnumOperacaoEvento.Alteracao: Retificar(parFilaEvento); break;
                 }
             }
@@ -71,7 +69,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         protected void GerarEventoAlteracaoColaboradorS2300(ChaveEventoBase chave, long idEventoOrigem)
         {
-            Operacoes_S2205 op = new Operacoes_S2205(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP.CaminhoINI);
+            Operacoes_S2205 op = new Operacoes_S2205(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesGP.CaminhoINI);
 
             // The cast assumes the key of an S-2300 event is always a ChaveS2300; any other key
             // type throws InvalidCastException.

@@ -18,7 +18,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         /// </summary>
         public override bool PodeProcessar(EventoNaFila parFilaEvento)
         {
-            if (parFilaEvento.TipoEvento == EnumTipoEvento.eSocialEvento2306)
+            if (parFilaEvento.TipoEvento == EnumEvento.S2306)
                 return true;
             return false;
         }
@@ -35,7 +35,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                     // Insertion and rectification are both sent as they are, with no order checks.
                     // Other operations are only passed along the chain.
                     case EnumOperacaoEvento.Inclusao:
-                    case EnumOperacaoEvento.Retificacao:
+                    case EnumOperacaoEvento.Alteracao:
 
                         operacoesFilaGP.EnviarParaComunicador(parFilaEvento);
                         break;

@@ -20,7 +20,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.S2399)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2399)
                 return true;
 
             return false;

@@ -24,7 +24,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         /// </summary>
         public override bool PodeProcessar(EventoNaFila parFilaEvento)
         {
-            if (parFilaEvento.TipoEvento == EnumTipoEvento.eSocialEvento2400)
+            if (parFilaEvento.TipoEvento == EnumEvento.S2400)
                 return true;
             return false;
         }
@@ -45,7 +45,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
                             break;
                         }
-                    case EnumOperacaoEvento.Retificacao:
+                    case EnumOperacaoEvento.Alteracao:
                         {
                             this.Retificar(eventoNaFila);
                             break;
@@ -127,7 +127,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         {
             var chaveS2298 = ChaveS2400.ToChaveS2298(DateTime.MinValue);
             var eventosRecentes = this.daoFila.ObterEventoPorChave(chaveS2298);
-            var DemissoesNaoProcessadas = eventosRecentes.OrderByDescending(eve => eve.ID).Where(eve => eve.Status == StatusEventoFilaESocial.Pendente || eve.Status == StatusEventoFilaESocial.Agendado).ToList();
+            var DemissoesNaoProcessadas = eventosRecentes.OrderByDescending(eve => eve.ID).Where(eve => eve.Status == StatusEventoFilaESocial.ProcessamentoPendente || eve.Status == StatusEventoFilaESocial.EventoAgendado).ToList();
 
             if (DemissoesNaoProcessadas.Count > 0)
             {

@@ -15,7 +15,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
 
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (eventoNaFila.TipoEvento == EnumTipoEvento.S2405)
+            if (eventoNaFila.TipoEvento == EnumEvento.S2405)
                 return true;
 
             return false;

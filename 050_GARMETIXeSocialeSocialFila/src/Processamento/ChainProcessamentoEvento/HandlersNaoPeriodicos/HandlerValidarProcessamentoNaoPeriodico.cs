@@ -34,7 +34,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
                     // Returning here keeps the event from reaching the next handler in the chain.
                     return;
                 }
-                else if (parFilaEvento.TipoEvento != EnumTipoEvento.S2200 && parFilaEvento.TipoEvento != EnumTipoEvento.S2300 && parFilaEvento.TipoEvento != EnumTipoEvento.S3000 && parFilaEvento.TipoEvento != EnumTipoEvento.S2400 && !PossuiS2200ouS2300ouS2400Valido(parFilaEvento))
+                else if (parFilaEvento.TipoEvento != EnumEvento.S2200 && parFilaEvento.TipoEvento != EnumEvento.S2300 && parFilaEvento.TipoEvento != EnumEvento.S3000 && parFilaEvento.TipoEvento != EnumEvento.S2400 && !PossuiS2200ouS2300ouS2400Valido(parFilaEvento))
                 {
                     // S2200, S2300, S2400 and S3000 are the events that create or cancel the base
                     // record, so only the other types need an existing valid one.

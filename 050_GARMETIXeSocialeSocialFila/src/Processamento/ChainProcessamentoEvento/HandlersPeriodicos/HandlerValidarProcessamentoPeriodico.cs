@@ -1,12 +1,9 @@
 using GARMETIX.eSocial.Layouts;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
-using GARMETIX.eSocial.Layouts.v_S_01_00_00.S1200;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Utils;
-using GARMETIX.eSocial.eSocialFila.Utils;
 
 using GARMETIX.GP.Utils;
-using GARMETIX.GP.Utils.Enums;
 using NLog;
 
 namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.HandlersPeriodicos

@@ -19,11 +19,11 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
             // With no previous event, MinValue is used for comparison, so the first event always
             // counts as a change.
             var dataIniValidadeAnterior = DateTime.MinValue;
-            var dataIniValidadeAtual = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFila.Xml_Evento, eventoNaFila.TipoEvento);
+            var dataIniValidadeAtual = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFila.Xml_Evento, (EnumEventosTabelas)eventoNaFila.TipoEvento);
 
             if (eventoNaFila.EventoAnteriorNaFila != null)
             {
-                dataIniValidadeAnterior = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFila.EventoAnteriorNaFila.Xml_Evento, eventoNaFila.TipoEvento);
+                dataIniValidadeAnterior = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFila.EventoAnteriorNaFila.Xml_Evento, (EnumEventosTabelas)eventoNaFila.TipoEvento);
             }
 
             return dataIniValidadeAtual != dataIniValidadeAnterior;
@@ -37,8 +37,8 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ha
         {
             if (EventoExisteNoComunicador(eventoNaFila))
             {
-                if (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Insercao &&
-                        eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.ProcessadoComErro &&
+                if (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO &&
+                        eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.INCORRETO &&
                             eventoNaFila.EventoAnteriorNaFila.In_Carga_Inicial == -1)
                             {
                                 return true;

@@ -28,15 +28,15 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
 
                 // Assumes EventoAnteriorNaFila and its EventoNoComunicador are both non-null, or a
                 // NullReferenceException follows.
-                bool eventoAnteriorFiiCutAltera = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.CUT) ||
-                                                    (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALT);
+                bool eventoAnteriorFiiCutAltera = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO) ||
+                                                    (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALTERACAO);
 
                 bool naoHouveAlteracaoDeValidAte = !HouveAlteracaoDeIniValid(eventoNaFila);
 
                 // Despite the variable's name, this is true only for a success or processing
                 // status.
-                bool eventoNoDoComunicadorComErro = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.success) ||
-                                                    (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.processing);
+                bool eventoNoDoComunicadorComErro = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO) ||
+                                                    (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.PROCESSAMENTO);
                 return existeNoComunicador && operacaoInclusaoOuAlteracao && eventoAnteriorFiiCutAltera && naoHouveAlteracaoDeValidAte && eventoNoDoComunicadorComErro;
             }
 

@@ -1,7 +1,6 @@
 using System;
 using GARMETIX.eSocial.Model;
 using GARMETIX.eSocial.Layouts;
-using GARMETIX.eSocial.Layouts.Classes;
 using GARMETIX.eSocial.Layouts.Chaves.GP;
 using GARMETIX.eSocial.Utils;
 using GARMETIX.GP.AcessoDados.ConnFactory;
@@ -73,7 +72,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
                 // inherited from the base class.
                 DAOFila daoFila = new DAOFila(ConnectionFactory.ConexoesExtrator.BancoExtrator);
 
-                eventoNaFila.Status = StatusEventoFilaESocial.PROCESSANDO;
+                eventoNaFila.Status = StatusEventoFilaESocial.Processando;
                 daoFila.Update(eventoNaFila);
 
                 // Only the listed event names generate an inclusion here. Any other name is only
@@ -144,10 +143,10 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
             }
 
             // Assumes the previous queue entry and its communicator record are non-null.
-            bool eventoAnteriorFiiCutAltera = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.CUT) ||
-                                             (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALT);
+            bool eventoAnteriorFiiCutAltera = (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO) ||
+                                             (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALTERACAO);
 
-            bool eventoAnteriorComSucesso = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.success;
+            bool eventoAnteriorComSucesso = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO;
 
             bool houveAlteracaoDeValidAte = HouveAlteracaoDeIniValid(eventoNaFila);
 
@@ -169,8 +168,8 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
 
             if (eventoNaFila.EventoNoComunicador != null)
             {
-                houveEvtIniValidAlterado = ((eventoNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.EXC) &&
-                                            (eventoNaFila.EventoNoComunicador.Status == StatusEventoComunicador.success));
+                houveEvtIniValidAlterado = ((eventoNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.EXCLUSAO) &&
+                                            (eventoNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO));
             }
 
             return houveEvtIniValidAlterado;
@@ -189,7 +188,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
             // A null previous entry counts as not obsolete.
             if (eventoNaFila.EventoAnteriorNaFila != null)
             {
-                eventoAnteriorObsoleto = eventoNaFila.EventoAnteriorNaFila.Status == StatusEventoFilaESocial.OBSOLETO;
+                eventoAnteriorObsoleto = eventoNaFila.EventoAnteriorNaFila.Status == StatusEventoFilaESocial.Obsoleto;
             }
 
             bool eventoAtualAlteracao = eventoNaFila.Operacao_evento == EnumOperacaoEvento.Alteracao;

@@ -11,7 +11,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
     {
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Excluir)
+            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Exclusao)
             {
                 // The iniValid rewrite runs before the existence check, so the queued XML is
                 // changed and saved even when the deletion is later skipped.
@@ -31,11 +31,11 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
                     return false;
 
                 //Condição para enviar evento de exclusão da tabela normalmente para o comunicador normalmente
-                var eventoAnteriorFoiEnviadoPara_ComunicadorOuPendente = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Inclusao || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Alteracao;
+                var eventoAnteriorFoiEnviadoPara_ComunicadorOuPendente = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALTERACAO;
                 // Only a confirmed inclusion or alteration is sent as a normal deletion; a
                 // pending, failed or already-deleted previous event falls through and returns
                 // false here.
-                var eventoAnteriorJaConfirmado = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.Confirmado;
+                var eventoAnteriorJaConfirmado = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO;
                 if (eventoAnteriorFoiEnviadoPara_ComunicadorOuPendente && eventoAnteriorJaConfirmado)
                     return true;
             }
@@ -70,10 +70,10 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
             // The null check on the event does not guard the next block, which dereferences it
             // anyway.
             if (eventoNaFilaDeExclusao != null)
-                iniValidDoEventoNaFilaDeExclusao = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFilaDeExclusao.Xml_Evento, eventoNaFilaDeExclusao.TipoEvento);
+                iniValidDoEventoNaFilaDeExclusao = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFilaDeExclusao.Xml_Evento, (EnumEventosTabelas)eventoNaFilaDeExclusao.TipoEvento);
 
             if (eventoNaFilaDeExclusao.EventoAnteriorNaFila != null)
-                iniValidDoEventoAnterior = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFilaDeExclusao.EventoAnteriorNaFila.Xml_Evento, eventoNaFilaDeExclusao.TipoEvento);
+                iniValidDoEventoAnterior = EventoUtils.RetornaDataInicioValidadeEvento(eventoNaFilaDeExclusao.EventoAnteriorNaFila.Xml_Evento, (EnumEventosTabelas)eventoNaFilaDeExclusao.TipoEvento);
 
             // DateTime.MinValue marks a date that could not be read; the formatted string then
             // stays empty and no replacement is made.

@@ -16,7 +16,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
         /// </summary>
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Incluir)
+            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Inclusao)
             {
                 //Condição para enviar evento de inclusão normalmente para o comunicador
                 if (!EventoExisteNoComunicador(eventoNaFila))
@@ -59,12 +59,12 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
         {
             var eventoAnteriorExisteComunicador = EventoExisteNoComunicador(eventoNaFila);
 
-            EnumOperacaoEvento[] operacoes_Inclusao_Alteracao = { EnumOperacaoEvento.Incluir, EnumOperacaoEvento.Alterar };
+            EnumOperacaoEvento[] operacoes_Inclusao_Alteracao = { EnumOperacaoEvento.Inclusao, EnumOperacaoEvento.Alteracao };
             // Alterar is accepted here, but callers only reach this method with Incluir.
             var eventoAtualEhDoTipoInclusao = operacoes_Inclusao_Alteracao.Contains(eventoNaFila.Operacao_evento);
 
             //Condição para enviar evento de inclusão normalmente para o comunicador confere se o evento anterior foi enviado para o Comunicador
-            var eventoAnteriorFoiEnviadoPara_Comunicador = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Inclusao || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Alteracao;
+            var eventoAnteriorFoiEnviadoPara_Comunicador = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALTERACAO;
 
             var eventoAtualEhUmaInclusaoDeNovaCompetenciaDeTabela = HouveAlteracaoDeIniValid(eventoNaFila);
             //Condição para enviar evento de inclusão normalmente para o comunicador

@@ -26,14 +26,14 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
         /// </summary>
         public override bool PodeProcessar(EventoNaFila eventoNaFila)
         {
-            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Incluir)
+            if (EventoUtils.EhEventoDeTabelas(eventoNaFila.TipoEvento) && eventoNaFila.Operacao_evento == EnumOperacaoEvento.Inclusao)
             {
                 //Caso o evento anterior não exista no comunicador, não sera possivel processar este evento, logo pula ele
                 if (!EventoExisteNoComunicador(eventoNaFila))
                     return false;
 
-                var eventoAnteriorFoiEnviadoPara_ComunicadorOuPendente = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Inclusao || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Alteracao;
-                var eventoAnteriorJaConfirmado = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.Confirmado;
+                var eventoAnteriorFoiEnviadoPara_ComunicadorOuPendente = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.INCLUSAO || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.ALTERACAO;
+                var eventoAnteriorJaConfirmado = eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO;
                 var eventoAtualNaoMudaIniValidEventoAnterior = !HouveAlteracaoDeIniValid(eventoNaFila);
                 
                 // All three conditions are needed. A change of iniValid is handled by

@@ -53,7 +53,7 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
         {
             // Only the Pendente and Falha states block the event; a rejected or confirmed previous
             // event lets processing continue.
-            if (EventoExisteNoComunicador(eventoNaFila) && (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.Pendente || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.Falha))
+            if (EventoExisteNoComunicador(eventoNaFila) && (eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.ABERTO || eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.INCORRETO))
                 return true;
             return false;
         }
@@ -67,8 +67,8 @@ namespace GARMETIX.eSocial.eSocialFila.Processamento.ChainProcessamentoEvento.Ta
         {
             //Caso evento seja de exclusão, o evento anterior exista no comunicador, o evento anterior seja uma exclusão e a mesma tenha tido status de sucesso, não será enviado para o comunicador haja vista
             //que não existe o tipo de tabela de exclusão no COMUNICADOR.
-            if (eventoNaFila.Operacao_evento == EnumOperacaoEvento.Excluir && EventoExisteNoComunicador(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.Exclusao
-                && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.Confirmado)
+            if (eventoNaFila.Operacao_evento == EnumOperacaoEvento.Exclusao && EventoExisteNoComunicador(eventoNaFila) && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.EnumOperacao == OperacaoComunicador.EXCLUSAO
+                && eventoNaFila.EventoAnteriorNaFila.EventoNoComunicador.Status == StatusEventoComunicador.CORRETO)
             {
                 return true;
             }

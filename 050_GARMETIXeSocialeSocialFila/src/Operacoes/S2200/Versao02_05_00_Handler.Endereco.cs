@@ -1,0 +1,17 @@
+using GARMETIX.eSocial.Layouts.Comuns;
+
+namespace GARMETIX.eSocial.eSocialFila.Operacoes.S2200
+{
+    public partial class Versao02_05_00_Handler : HandlerLayoutNaoPeriodico
+    {
+        private GARMETIX.eSocial.Layouts.ver02_05_00.S2200.eSocialEvtAdmissaoTrabalhadorEndereco PreencherTrabalhador_endereco(dynamic eventoProcessar)
+        {
+            var endereco = new GARMETIX.eSocial.Layouts.ver02_05_00.S2200.eSocialEvtAdmissaoTrabalhadorEndereco();
+            if (ResideNoBrasil(eventoProcessar.trabalhador))
+                endereco.brasil = ObterEnderecoBrasil(eventoProcessar.trabalhador);
+            else
+                endereco.exterior = ObterEnderecoExterior(eventoProcessar.trabalhador);
+            return endereco;
+        }
+    }
+}
