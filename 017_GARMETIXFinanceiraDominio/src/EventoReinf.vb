@@ -17,4 +17,15 @@ Public Enum EventoReinf As Integer
     <Description("R-5011 Informações de bases e tributos consolidadas")> R5011 = 8
     <Description("R-9000 Exclusão de eventos")> R9000 = 9
 
+    ' Names used by the transmission history. Those of an event above point at it; the others
+    ' continue from 10.
+    TabelaContribuinte = R1000
+    TabelaProcessos = R1070
+    FechamentoEventosPeriodicos = R2099
+    ReaberturaEventosPeriodicos = R2098
+    <Description("Retenção - Serviços Tomados, Produção Rural e Associação Desportiva")> Retencao_Serv_Tomados_PF_Rural_Assoc_Desp = 10
+    <Description("Tabela de Fornecedores")> TabelaFornecedor = 11
+    <Description("Tabela de Estabelecimentos")> TabelaEstabelecimentos = 12
+    <Description("Eventos Periódicos - IR e Encargos Sociais")> EventosPeriodicosIREncargosSociais = 13
+    <Description("Eventos Periódicos - Recursos Recebidos do Exterior")> EventosPeriodicosRecursosRecebidosExterior = 14
 End Enum

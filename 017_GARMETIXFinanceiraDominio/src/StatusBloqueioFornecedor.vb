@@ -4,4 +4,8 @@
 Public Enum StatusBloqueioFornecedor
     EmAberto = 1
     Finalizado = 2
+    ' Names used by the data and application layers for the same two states.
+    Aberto = EmAberto
+    Bloqueado = EmAberto
+    Desbloqueado = Finalizado
 End Enum

@@ -12,4 +12,12 @@ Public Enum TipoDocumentoEnumerador
 
     <Description("Restos a Pagar")>
     EmpenhoRestos = 3
+    ' Types of the documents of a liquidation (DOCUMENTO_LIQUIDACAO.tpDocumento), listed by
+    ' TipoDocumentoDao; they continue from 4.
+    <Description("Nota de Empenho")>
+    NotaEmpenho = 4
+    <Description("Nota Fiscal")>
+    NotaFiscal = 5
+    <Description("Fatura PePAC")>
+    FaturaPePAC = 6
 End Enum

@@ -10,4 +10,7 @@ Public Enum TipoEnvio
     Alteracao = 2
     <Description("Exclusão")>
     Exclusao = 3
+    ' Names used by the REINF transmission history.
+    Exclusao_Ultimo = Exclusao
+    Retificacao = Alteracao
 End Enum

@@ -41,4 +41,25 @@ Public Enum TipoIdentificadorPessoaEnum
     ResponsavelPeloReinf = 16
     <Description("Responsável pelo Orçamento Municipal")>
     ResponsavelPeloOrcamentoMunicipal = 17
+    ' Names used by the movement's people (MovimentoPessoa) and the REINF layer for the roles above;
+    ' natural persons, with no role of their own, continue from 18.
+    CTASNBMOrdenadorprincipalLiquidacao = OrdenadorPrincipal
+    CTASNBMOrdenadorSecundarioLiquidante = OrdenadorSecundario
+    CTASNBMResponsavelporLiquidarprincipal = ResponsavelLiquidacaoPrincipal
+    CTASNBMResponsavelporLiquidarSecundario = ResponsavelLiquidacaoSecundario
+    CTASNBMResponsavelporPagarPrincipal = ResponsavelPagamentoPrincipal
+    CTASNBMResponsavelporPagarSecundario = ResponsavelPagamentoSecundario
+    CTASNBMContadorPrincipal = ContadorPrincipal
+    CTASNBMContadorSecundario = ContadorSecundario
+    CTASNBMControleInternoprincipal = ControleInternoPrincipal
+    SIGTBMControleInternoSecundarioPorUG = ControleInternoSecundario
+    CTASNBMorgaoSuperior = Prefeito
+    CTASNBMTesoureiroPortaria = Tesoureiro
+    CTASNBMRespElaboracao = ResponsavelElaboracao
+    CTASNBMRespSetorContabil = ResponsavelSetorContabil
+    CTASNBMEmissor = EmissorDocumento
+    PessoaEmissoraDocumento = EmissorDocumento
+    ResponsavelReinf = ResponsavelPeloReinf
+    <Description("Pessoa Física")>
+    PESSOA_FISICA = 18
 End Enum

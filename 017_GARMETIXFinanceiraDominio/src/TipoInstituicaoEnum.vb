@@ -11,4 +11,6 @@ Public Enum TipoInstituicaoEnum
     Fundo = 7
     OrgaoEstadual = 8
     OrgaoFederal = 9
+    ' The central management unit, asked for by the data layer; it continues from 10.
+    UGCentral = 10
 End Enum

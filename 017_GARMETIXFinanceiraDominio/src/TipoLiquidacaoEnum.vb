@@ -9,4 +9,11 @@ Public Enum TipoLiquidacaoEnum
     enuRestos = 1
     enuExtraOrcamentario = 2
 
+    ' Kinds of liquidation named by the liquidation documents' layers: the ordinary and the restos
+    ' ones point at the types above; subempenho, accountability and advance continue from 3.
+    Liquidacao = enuOrcamentario
+    LiquidacaoRestos = enuRestos
+    LiquidacaoSubempenho = 3
+    PrestacaoContas = 4
+    AdiantamentoPrestar = 5
 End Enum

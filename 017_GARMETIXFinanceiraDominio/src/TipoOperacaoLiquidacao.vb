@@ -7,4 +7,9 @@ Public Enum TipoOperacaoLiquidacao
     enuLiquidacao = 0
     enuEstorno = 1
 
+    ' Names used by the liquidation documents' data and application layers.
+    Liquidacao = enuLiquidacao
+    LiquidaConta = enuLiquidacao
+    Estorno = enuEstorno
+    EstornaConta = enuEstorno
 End Enum

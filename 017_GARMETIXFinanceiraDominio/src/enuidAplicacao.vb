@@ -5,4 +5,6 @@ Public Enum enuidAplicacao
   enuNaoUtiliza = 0
   enuUtilizaCodigoAplicacao = 1
   enuUtilizaDetalhamentoFonteRecursos = 2
+  ' Application codes stored already masked; no setting above selects it.
+  Com_Mascara = 3
 End Enum

@@ -216,4 +216,6 @@ Public Enum enumEngrenagem
     Reestimativa_Reducao = 186
     DotacaoProvisoria_Inclusao = 187
     DotacaoProvisoria_Alteracao = 188
+    ' The budget cash of the funding sources, asked for by the data layer; it continues from 189.
+    CaixaOrcamentarioFR = 189
 End Enum

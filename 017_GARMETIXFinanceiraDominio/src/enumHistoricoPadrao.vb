@@ -270,4 +270,8 @@ Public Enum enumHistoricoPadrao
     ESTORNO_RESCISAO_CONTRATO = EstornoRescisaoContrato
     INCLUSAO_EXCLUSAO_ALTERACAO_DOTACAO_PROVISORIA = 887
     ESTORNO_UTILIZACAO_DOTACAO_PROVISORIA = 888
+    ' Names used by the commitments' data layer: the liquidation in progress is EmLiquidacao; the
+    ' liquidation for lack of funds, with no history above, continues from 889.
+    LiquidacaoEmExecucao = enuHistoricoPadrao_EmLiquidacao
+    LiquidacaoInsuficienciaFinanceira = 889
 End Enum

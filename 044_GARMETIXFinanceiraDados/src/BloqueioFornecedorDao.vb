@@ -30,7 +30,7 @@ Public Class BloqueioFornecedorDao
     ''' </summary>
     Public Function Adicionar(parBloqueio As Dominio.BloqueioFornecedor, parDataBasePA As DAODatabase) As Boolean Implements IBloqueioFornecedorDao.Adicionar
         Return supExecutaSQL(
-                New StringBuilder _
+                New StringBuilder() _
                     .Append(" INSERT INTO BLOQUEIO_FORNECEDOR ") _
                     .Append("(") _
                     .Append("    CD_UNIDADE_GESTORA") _
@@ -64,7 +64,7 @@ Public Class BloqueioFornecedorDao
     ''' </summary>
     Public Function Atualizar(parBloqueio As Dominio.BloqueioFornecedor, parDataBasePA As DAODatabase) As Boolean Implements IBloqueioFornecedorDao.Atualizar
         Return supExecutaSQL(
-                New StringBuilder _
+                New StringBuilder() _
                     .Append("  UPDATE BLOQUEIO_FORNECEDOR") _
                     .AppendFormat("   SET STATUS = {0}", CType(parBloqueio.Status, Int32)) _
                     .AppendFormat("     , CD_USUARIO_DESBLOQUEIO = {0}", parBloqueio.CodigoUsuarioDesbloqueio) _
@@ -78,7 +78,7 @@ Public Class BloqueioFornecedorDao
     ''' Returns every block for the unit and supplier pair, ordered by ID.
     ''' </summary>
     Public Function ObterTodosPorFornecedor(parCodigoUnidadeGestora As Short, parCodigoFornecedor As Integer, parDataBasePA As DAODatabase) As ICollection(Of Dominio.BloqueioFornecedor) Implements IBloqueioFornecedorDao.ObterTodosPorFornecedor
-        Dim strSQL = New StringBuilder _
+        Dim strSQL = New StringBuilder() _
                         .Append(" SELECT *") _
                         .Append("   FROM BLOQUEIO_FORNECEDOR") _
                         .AppendFormat(" WHERE CD_UNIDADE_GESTORA = {0}", parCodigoUnidadeGestora) _

@@ -20,7 +20,7 @@ Public Class FonteDestinacaoDAOMock : Implements IFonteDestinacaoDAO
     ''' Implements the interface's Obter under the name ObterPorID. Only IDs 574 and 341 exist,
     ''' each with only a code set. All others return Nothing.
     ''' </summary>
-    Public Function ObterPorID(parID As Integer, parDataBasePA As DAODatabase) As FonteDestinacao Implements IFonteDestinacaoDAO.Obter
+    Public Function ObterPorID(parID As Integer, parDataBasePA As DAODatabase) As FonteDestinacao Implements IFonteDestinacaoDAO.ObterPorID
 
         If parID = 574 Then
             Return New FonteDestinacao() With {

@@ -31,11 +31,7 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property has no Implements clause, so it is reachable only through a DaoFactory
-        ''' reference and not through IDaoFactory.
-        ''' </summary>
-        Public ReadOnly Property ProximaNumeracaoDao() As IProximaNumeracaoDAO
+        Public ReadOnly Property ProximaNumeracaoDao() As IProximaNumeracaoDAO Implements IDaoFactory.ProximaNumeracaoDao
             Get
                 Return New ProximaNumeracaoDAO()
             End Get
@@ -155,11 +151,7 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property has no Implements clause, so code holding only an IDaoFactory cannot get
-        ''' to it.
-        ''' </summary>
-        Public ReadOnly Property FornecedorDAO() As IFornecedorDAO
+        Public ReadOnly Property FornecedorDAO() As IFornecedorDAO Implements IDaoFactory.FornecedorDAO
             Get
                 Return New FornecedorDAO()
             End Get
@@ -257,11 +249,7 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property has no Implements clause, so it is reachable only through the concrete
-        ''' DaoFactory.
-        ''' </summary>
-        Public ReadOnly Property ValoresEmpenhoDao() As IValoresEmpenhoDAO
+        Public ReadOnly Property ValoresEmpenhoDao() As IValoresEmpenhoDAO Implements IDaoFactory.ValoresEmpenhoDao
             Get
                 Return New ValoresEmpenhoDAO()
             End Get
@@ -385,11 +373,7 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property has no Implements clause, so it is reachable only through the concrete
-        ''' DaoFactory.
-        ''' </summary>
-        Public ReadOnly Property TipoDespesaRPPSDao() As ITipoDespesaRPPSDao
+        Public ReadOnly Property TipoDespesaRPPSDao() As ITipoDespesaRPPSDao Implements IDaoFactory.TipoDespesaRPPSDao
             Get
                 Return New TipoDespesaRPPSDao
             End Get
@@ -493,9 +477,11 @@ Public Class DaoFactories
         Select Case dataProvider.ToLower()
             Case "ado.net"
                 Return New AdoNet.DaoFactory()
+#If DAO_MOCK Then
             Case "mock"
                 ' Only the exact name "mock", in any case, selects Mock.DaoFactory.
                 Return New Mock.DaoFactory()
+#End If
             Case Else
                 ' Any unrecognised name, including an empty string, falls back to the ADO.NET
                 ' factory instead of failing.

@@ -1,0 +1,83 @@
+''' <summary>
+''' Fornece os DAOs da camada comum de dados; implementado por AdoNet.DaoFactory.
+''' </summary>
+Public Interface IDaoFactory
+
+    ReadOnly Property AlteracaoLegalDAO() As IAlteracaoLegalDAO
+    ReadOnly Property MovimentoDAO() As IMovimentoDao
+    ReadOnly Property MovimentoIntegracaoPedidoLCDAO() As IMovimentoIntegracaoPedidoLCDAO
+    ReadOnly Property MovimentoBloqueadoDAO() As IMovimentoBloqueadoDAO
+    ReadOnly Property ProximaNumeracaoDao() As IProximaNumeracaoDAO
+    ReadOnly Property ComplementoHistoricoDao() As IComplementoHistoricoDAO
+    ReadOnly Property LogSistemaDAO() As ILogSistemaDAO
+    ReadOnly Property MovimentoRestosDAO() As IMovimentoRestosDAO
+    ReadOnly Property ParametrosOrcamentoDao() As IParametrosOrcamentoDao
+    ReadOnly Property ParametrosMovimentoDao() As IParametrosMovimentoDao
+    ReadOnly Property ParametrosTesourariaDao() As IParametrosTesourariaDAO
+    ReadOnly Property SaldoDespesaDao() As ISaldoDespesaDAO
+    ReadOnly Property SaldoReceitaDao() As ISaldoReceitaDAO
+    ReadOnly Property RFRestosAPagarSaudeDAO() As IRFRestosAPagarSaudeDAO
+    ReadOnly Property ConfiguracaoServidorSMTPDao() As IConfiguracaoServidorSMTPDAO
+    ReadOnly Property ConfiguracaoFilaContabilizacaoDAO() As IConfiguracaoFilaContabilizacaoDAO
+    ReadOnly Property ContabilizacaoFilaDao() As IContabilizacaoFilaDao
+    ReadOnly Property ContabilizacaoEventoDao() As IContabilizacaoEventoDao
+    ReadOnly Property NotificacaoDAO() As INotificacaoDAO
+    ReadOnly Property RelGastosSaudeFonteDestDAO() As IRelGastosSaudeFonteDestDAO
+    ReadOnly Property UsuarioDAO() As IUsuarioDAO
+    ReadOnly Property FatoContabilDAO() As IFatoContabilDAO
+    ReadOnly Property ComplementoFonteDAO() As IComplementoFonteDAO
+    ReadOnly Property TipoInstituicaoCredoraDAO() As ITipoInstituicaoCredoraDAO
+    ReadOnly Property FornecedorDAO() As IFornecedorDAO
+    ReadOnly Property DatabaseDAO() As IDatabaseDAO
+    ReadOnly Property ContaCorrenteDAO() As IContaCorrenteDAO
+    ReadOnly Property LancamentoPadronizadoDAO() As ILancamentoPadronizadoDAO
+    ReadOnly Property ObjetivoDesenvolvimentoSustentavelDAO() As IObjetivoDesenvolvimentoSustentavelDAO
+    ReadOnly Property MetaDesenvolvimentoSustentavelDAO() As IMetaDesenvolvimentoSustentavelDAO
+    ReadOnly Property PPAProgramaObjetivoMetaDAO() As IPPAProgramaObjetivoMetaDAO
+    ReadOnly Property PessoaDAO() As IPessoaDAO
+    ReadOnly Property DespesaDao() As IDespesaDao
+    ReadOnly Property EmpenhoDAO() As IEmpenhoDAO
+    ReadOnly Property MovimentoPessoaDAO() As IMovimentoPessoaDAO
+    ReadOnly Property IntegracaoGestaoDocumentosDAO() As IIntegracaoGestaoDocumentosDAO
+    ReadOnly Property NotaAImprimirDAO() As INotaAImprimirDAO
+    ReadOnly Property QuerySaldoDespesaDao() As IQuerySaldoDespesaDao
+    ReadOnly Property UnidadeGestoraDao() As IUnidadeGestoraDao
+    ReadOnly Property CodigoAplicacaoDao() As ICodigoAplicacaoDAO
+    ReadOnly Property ValoresEmpenhoDao() As IValoresEmpenhoDAO
+    ReadOnly Property GrupoNaturezaReceitaDao() As IGrupoNaturezaReceitaDao
+    ReadOnly Property FonteRecursoDao() As IFonteRecursoDAO
+    ReadOnly Property FonteDestinacaoDao() As IFonteDestinacaoDAO
+    ReadOnly Property GrupoCodigoAplicacaoDao() As IGrupoCodigoAplicacaoDao
+    ReadOnly Property GrupoFonteRecursoDao() As IGrupoFonteRecursoDao
+    ReadOnly Property TipoLicitacaoDao() As ITipoLicitacaoDao
+    ReadOnly Property TipoDocumentoDao() As ITipoDocumentoDao
+    ReadOnly Property OrgaoUnidadeDao() As IOrgaoUnidadeDao
+    ReadOnly Property NaturezaDespesaDao() As INaturezaDespesaDao
+    ReadOnly Property OpcaoSimNaoDao() As IOpcaoSimNaoDao
+    ReadOnly Property BloqueioFornecedorDao() As IBloqueioFornecedorDao
+    ReadOnly Property ContaContabilDao() As IContaContabilDao
+    ReadOnly Property ContaCorrenteFornecedorDao() As IContaCorrenteFornecedorDao
+    ReadOnly Property TipoContratacaoDao() As ITipoContratacaoDAO
+    ReadOnly Property MunicipioDAO() As IMunicipioDAO
+    ReadOnly Property BancoDAO() As IBancoDAO
+    ReadOnly Property BairroDAO() As IBairroDAO
+    ReadOnly Property AgenciaDAO() As IAgenciaDAO
+    ReadOnly Property ConfiguracaoAssinaturaDao() As IConfiguracaoAssinaturaDao
+    ReadOnly Property AssinanteDao() As IAssinanteDao
+    ReadOnly Property TipoDespesaRPPSDao() As ITipoDespesaRPPSDao
+    ReadOnly Property PostoAtendimentoDao() As IPostoAtendimentoDAO
+    ReadOnly Property AgenciaBacenDao() As IAgenciaBacenDAO
+    ReadOnly Property LocalExtraDAO() As ILocalExtraDAO
+    ReadOnly Property ParametrosIntegracaoLCDao() As IParametrosIntegracaoLCDAO
+    ReadOnly Property ParametrosIntegracaoContratualDAO() As IParametrosIntegracaoContratualDAO
+    ReadOnly Property MoedaDao() As IMoedaDao
+    ReadOnly Property CotacaoMoedaDao() As ICotacaoMoedaDao
+    ReadOnly Property AtividadeFornecedorDAO() As IAtividadeFornecedorDAO
+    ReadOnly Property ElencoPadraoDAO() As IElencoPadraoDAO
+    ReadOnly Property AjusteMetodologicoDAO() As IAjusteMetodologicoDAO
+    ReadOnly Property DocumentoLiquidacaoDAO() As IDocumentoLiquidacaoDAO
+    ReadOnly Property HistoricoTransmissaoEFDReinfDAO() As IHistoricoTransmissaoEFDReinfDAO
+    ReadOnly Property PrestacaoContaAdiantamentoDAO() As IPrestacaoContaAdiantamentoDAO
+    ReadOnly Property ConfiguracaoFormularioDao() As IConfiguracaoFormularioDao
+
+End Interface
