@@ -12,4 +12,8 @@ Public Enum TipoDocumentoEnumerador
 
     <Description("Restos a Pagar")>
     EmpenhoRestos = 3
+
+    ' Names used by the chronological order of payments.
+    Empenho = EmpenhoOrcamentario
+    RestosAPagar = EmpenhoRestos
 End Enum

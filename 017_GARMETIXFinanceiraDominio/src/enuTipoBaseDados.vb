@@ -16,4 +16,8 @@ Public Enum enuTipoBaseDados
     ''' Base Singular
     ''' </summary>
     enuBaseAutonoma = 3
+    ''' <summary>
+    ''' Base centralizada com as unidades gestoras da SEFAZ (nome usado pela ordem cronológica)
+    ''' </summary>
+    MasterSIAF = enuBaseCentralizada
 End Enum

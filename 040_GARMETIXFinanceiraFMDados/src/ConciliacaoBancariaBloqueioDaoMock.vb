@@ -30,4 +30,12 @@ Public Class ConciliacaoBancariaBloqueioDaoMock
         Return listaBloqueio
     End Function
 
+    Public Function Adicionar(parDtBloqueio As Date, parDiaBloqueio As Short, parMesBloqueio As Short, parIdProdutoFinanceiro As Integer, ByVal parDataBaseMvto As DAODatabase) As Boolean Implements IConciliacaoBancariaBloqueioDao.Adicionar
+        Throw New NotImplementedException
+    End Function
+
+    Public Function Remover(parDtBloqueio As Date, parIdProdutoFinanceiro As Integer, ByVal parDataBaseMvto As DAODatabase) As Boolean Implements IConciliacaoBancariaBloqueioDao.Remover
+        Throw New NotImplementedException
+    End Function
+
 End Class

@@ -12,6 +12,7 @@ Public Module FormatacaoStrings
    ''' <param name="parValor">Valor a ser inserido</param>
    ''' <returns>Valor correto para a utilização no comando SQL</returns>
    ''' <remarks></remarks>
+   <System.Runtime.CompilerServices.Extension()>
    Public Function fugAjustaConsultaSQLComString(parValor As String) As String
 
       ' Nothing or empty produces a quoted single space, never NULL or ''.
@@ -32,6 +33,7 @@ Public Module FormatacaoStrings
    ''' <param name="parValor">Valor a ser inserido</param>
    ''' <returns>Valor correto para a utilização no comando SQL</returns>
    ''' <remarks></remarks>
+   <System.Runtime.CompilerServices.Extension()>
    Public Function fugAjustaConsultaSQLComStringApostrofo(parValor As String) As String
 
       If parValor = "" Then
@@ -52,6 +54,7 @@ Public Module FormatacaoStrings
    ''' <param name="parValor">Data a ser formatada</param>
    ''' <returns>Data correta para a utilização no comando SQL</returns>
    ''' <remarks></remarks>
+   <System.Runtime.CompilerServices.Extension()>
    Public Function fugAjustaConsultaSQLComData(parValor As Date) As String
       Dim varValorCorreto As String
 
@@ -73,6 +76,7 @@ Public Module FormatacaoStrings
    ''' <param name="parValor">Número a ser formatado</param>
    ''' <returns>Número correto para a utilização no comando SQL</returns>
    ''' <remarks></remarks>
+   <System.Runtime.CompilerServices.Extension()>
    Public Function fugAjustaConsultaSQLComNumericoDecimal(parValor) As String
       Dim varValorCorreto As String
 

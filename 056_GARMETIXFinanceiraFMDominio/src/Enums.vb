@@ -38,6 +38,12 @@ Public Enum StatusConciliacaoBancaria
     <System.ComponentModel.Description("Não Conciliado")> NaoConciliado = 4
     <System.ComponentModel.Description("Todos")> Todos = 5
     <System.ComponentModel.Description("Pendente")> Pendente = 6
+    ' Names used by the reconciliation service and the availability panel.
+    ConciliadoAutomaticamenteManualmente = Conciliado
+    ConciliadoManualmente = ConciliadoManual
+    ConciliadoAutomaticamente = ConciliadoExtrato
+    <System.ComponentModel.Description("Movimentação Inconsistente")> MovimentacaoIncosistente = 7
+    <System.ComponentModel.Description("Movimentação Consistente")> MovimentacaoConsistente = 8
 End Enum
 
 Public Enum TipoConciliacaoBancaria
@@ -73,9 +79,20 @@ Public Enum StatusOrdemCronologica
     <System.ComponentModel.Description("Em Elaboração")> EmElaboracao = 1
     <System.ComponentModel.Description("Publicada")> Publicada = 2
     <System.ComponentModel.Description("Arquivada")> Arquivada = 3
+    ' Names used by the chronological-order service and its mock.
+    Inserido = EmElaboracao
+    Publicado = Publicada
+    Arquivado = Arquivada
+    Ativo = Publicada
+    Inativo = Arquivada
+    Invalido = EmElaboracao
 End Enum
 
 Public Enum StatusBloqueioPagamento
     <System.ComponentModel.Description("Em Aberto")> EmAberto = 1
     <System.ComponentModel.Description("Finalizado")> Finalizado = 2
+    ' Names used by the payment-block service and its mock: a block stays open until unblocked.
+    Bloqueado = EmAberto
+    AguardandoDesbloqueio = EmAberto
+    Desbloqueado = Finalizado
 End Enum
