@@ -22,9 +22,6 @@ Public Interface ICriptoIntegridade
 	ReadOnly Property TabelaBackup As String
 
 
-	ReadOnly Property TabelaOriginalSQL As String
-
-
 	ReadOnly Property CamposChave As String
 
 

@@ -80,6 +80,18 @@ Public Class Receita
 		End Get
 	End Property
 
+	Private ReadOnly Property ICriptoIntegridade_TabelaBackup As String Implements ICriptoIntegridade.TabelaBackup
+		Get
+			ICriptoIntegridade_TabelaBackup = "ReceitaOrigem"
+		End Get
+	End Property
+
+	Private ReadOnly Property ICriptoIntegridade_CamposChave As String Implements ICriptoIntegridade.CamposChave
+		Get
+			ICriptoIntegridade_CamposChave = "cdUnidadeGestora,cdReceita"
+		End Get
+	End Property
+
 	Private ReadOnly Property ICriptoIntegridade_NomeStoredProcedureIntegridade As String Implements ICriptoIntegridade.NomeStoredProcedureIntegridade
 		Get
 			ICriptoIntegridade_NomeStoredProcedureIntegridade = "FC_IntegridadeReceita"

@@ -110,6 +110,12 @@ Public Class RegrasValidacoes
 		End Get
 	End Property
 
+	Private ReadOnly Property ICriptoIntegridade_CampoChaveObrigatorio As String Implements ICriptoIntegridade.CampoChaveObrigatorio
+		Get
+			ICriptoIntegridade_CampoChaveObrigatorio = "ID"
+		End Get
+	End Property
+
 	Private ReadOnly Property ICriptoIntegridade_CondicaoDaImplementacaoDaCriptografia As String Implements ICriptoIntegridade.CondicaoDaImplementacaoDaCriptografia
 		Get
 			' A single space means no extra condition for this table.

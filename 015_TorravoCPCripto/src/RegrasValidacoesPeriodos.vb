@@ -79,6 +79,12 @@ Public Class RegrasValidacoesPeriodos
 		End Get
 	End Property
 
+	Private ReadOnly Property ICriptoIntegridade_TabelaBackup As String Implements ICriptoIntegridade.TabelaBackup
+		Get
+			ICriptoIntegridade_TabelaBackup = "PPARegrasValidacoesPeriodosOrigem"
+		End Get
+	End Property
+
 	Private ReadOnly Property ICriptoIntegridade_NomeStoredProcedureIntegridade As String Implements ICriptoIntegridade.NomeStoredProcedureIntegridade
 		Get
 			ICriptoIntegridade_NomeStoredProcedureIntegridade = "FC_IntegridadeRegrasValidacoesPeriodos"

@@ -37,4 +37,36 @@ Public Enum TipoFundamentoLegalEnum
     DecretoOrçamentario = 20
     <Description("21 - Lei Autorizativa")>
     LeiAutorizativa = 21
+    ' The types that TipoFundamentoLegalDAO.InsereDadosIniciais seeds, from 22 on.
+    <Description("22 - Boleto Bancário")>
+    BOLETOBANCARIO = 22
+    <Description("23 - FPAS")>
+    FPAS = 23
+    <Description("24 - GPS")>
+    GPS = 24
+    <Description("25 - Contrato")>
+    CONTRATO = 25
+    <Description("26 - Convênio")>
+    CONVENIO = 26
+    <Description("27 - Termo de Execução Descentralizada")>
+    TED = 27
+    <Description("28 - Nota de Dotação")>
+    NOTADOTACAO = 28
+    <Description("29 - Nota de Dotação de Empenho")>
+    NOTADOTACAOEMPENHO = 29
+    <Description("30 - Autorização de Empenho - Reformulação")>
+    AUTORIZACAOEMPENHOREFORMULACAO = 30
+    <Description("31 - Autorização de Empenho - Anulação")>
+    AUTORIZACAOEMPENHOANULACAO = 31
+    <Description("32 - Nota Contratual")>
+    NOURACONTRATUAL = 32
+    <Description("33 - Termo de Água")>
+    TERMODEAGUA = 33
+    <Description("34 - Obras em Andamento")>
+    OBRASANDAMENTO = 34
+    ' Names used by the legal-basis mock: the ordinary law, and decrees and laws without a number.
+    LeiOrdinaria = Lei
+    Decreto_SemNrML = Decreto
+    Lei_SemNrML = Lei
+    DecretoLegislativo_SemNrML = DecretoLegislativo
 End Enum

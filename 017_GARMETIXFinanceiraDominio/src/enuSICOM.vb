@@ -7,4 +7,8 @@ Public Enum enuSICOM
     ''' </summary>
     enuNaoUsaSICOM = 1
     enuUsaSICOM = 2
+    ''' <summary>
+    ''' O SICOM é mensal: nome usado pelas ementas
+    ''' </summary>
+    Mensal = enuUsaSICOM
 End Enum

@@ -20,4 +20,18 @@ Public Enum enuTipoBaseDados
     ''' Base centralizada com as unidades gestoras da SEFAZ (nome usado pela ordem cronológica)
     ''' </summary>
     MasterSIAF = enuBaseCentralizada
+    ' Forms under which the integrity marks (CP.Cripto) keep no backup table.
+    Mista = 4
+    FPR = 5
+    Siconfi = 7
+    FinanceiroSemReplica = 8
+    PPATemporario = 9
+    ''' <summary>
+    ''' A base do PPA, com o valor de enuBancoFinanceira.Banco_PA (base das tabelas com integridade)
+    ''' </summary>
+    PPAGeral = 6
+    ''' <summary>
+    ''' A base da integração (base das tabelas com integridade)
+    ''' </summary>
+    Integracao = 10
 End Enum

@@ -22,4 +22,8 @@ Public Class NaturezaReceitaDaoMock
     Public Function ObterNaturezaTCE(parIdNaturezaReceitaPPA As Integer, parExercicio As Short, parDataBasePpa As VBLibrary.DAODatabase) As NaturezaReceita Implements INaturezaReceitaDao.ObterNaturezaTCE
         Return New NaturezaReceita With {.IdNaturezaReceita = parIdNaturezaReceitaPPA, .Codigo = "1.1.1.1.1", .Descricao = "NATUREZA DE RECEITA TCE TESTE"}
     End Function
+    Public Function ObterIdNaturezaAno(parAno As Integer, parDataBasePPA As VBLibrary.DAODatabase) As SULibrary.clsContainer Implements INaturezaReceitaDao.ObterIdNaturezaAno
+        Throw New NotImplementedException
+    End Function
+
 End Class

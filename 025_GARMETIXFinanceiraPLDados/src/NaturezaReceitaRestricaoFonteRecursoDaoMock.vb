@@ -84,4 +84,12 @@ Public Class NaturezaReceitaRestricaoFonteRecursoDaoMock
         ' Same date filter without the id filter, so it yields all three records or none.
         Return resultado.Where(Function(m) m.DataInicio <= dataPpa AndAlso m.DataFim >= dataPpa).ToList()
     End Function
+    Public Function Atualizar(objetoAtualizar As NaturezaReceitaRestricaoFonteRecurso, parDataBasePa As VBLibrary.DAODatabase) As Boolean Implements INaturezaReceitaRestricaoFonteRecursoDao.Atualizar
+        Throw New NotImplementedException
+    End Function
+
+    Public Function ObterPorNaturezaFonte(id As Integer, cdFonteRecurso As Integer, parExercicio As Integer, parDataBasePa As VBLibrary.DAODatabase) As NaturezaReceitaRestricaoFonteRecurso Implements INaturezaReceitaRestricaoFonteRecursoDao.ObterPorNaturezaFonte
+        Throw New NotImplementedException
+    End Function
+
 End Class

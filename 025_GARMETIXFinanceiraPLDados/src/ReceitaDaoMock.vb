@@ -46,4 +46,8 @@ Public Class ReceitaDaoMock
         }.Where(Function(r) r.IdNaturezaReceita = parIdNaturezaReceita).ToList()
     End Function
 
+    Public Function ObterSqlConsultaPrevisaoReceita(parLista As ICollection(Of Dominio.Receita)) As String Implements IReceitaDao.ObterSqlConsultaPrevisaoReceita
+        Throw New NotImplementedException
+    End Function
+
 End Class

@@ -31,4 +31,6 @@ Public Enum TipoMeioComunicacaoTextoJuridicoPublicidadeEnum
     DiarioEletronicoTribunalContasEstado = 12
     <Description("13 - Portal Nacional de Contratações Públicas")>
     PortalNacionalContratacoesPublicas = 13
+    ' Name used by the publication mock (a state newspaper).
+    Jornal = JornalEstadual
 End Enum
