@@ -20,4 +20,8 @@ Public Enum TipoDocumentoEnumerador
     NotaFiscal = 5
     <Description("Fatura PePAC")>
     FaturaPePAC = 6
+
+    ' Names used by the chronological order of payments.
+    Empenho = EmpenhoOrcamentario
+    RestosAPagar = EmpenhoRestos
 End Enum
