@@ -5,4 +5,6 @@ Public Enum StatusIntegracao As Integer
     HABILITADA = 2
     DESABILITADA = 1
     NAO_UTILIZA = 0
+    ' An integration in use.
+    Integrado = HABILITADA
 End Enum

@@ -16,4 +16,8 @@ Public Enum enuTipoBaseDados
     ''' Base Singular
     ''' </summary>
     enuBaseAutonoma = 3
+    ''' <summary>
+    ''' Accounting by phase, the form of the units that share the centralized base (idFormaContabilizacao 1)
+    ''' </summary>
+    POR_FASE = enuBaseCentralizada
 End Enum

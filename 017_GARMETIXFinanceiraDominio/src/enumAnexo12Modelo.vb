@@ -5,4 +5,6 @@ Public Enum enumAnexo12Modelo
     MODELOAnexo12_PCASP = 1
     MODELOAnexo12_ANTERIOR = 2
     MODELOAnexo12_TCEES = 3
+    ' The 2020 model that shows the natures down to the third level.
+    Lei4320_ModeloDriveSDR2020_3noAnexo12 = 4
 End Enum

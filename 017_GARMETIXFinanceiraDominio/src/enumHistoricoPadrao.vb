@@ -268,6 +268,7 @@ Public Enum enumHistoricoPadrao
     ALTERACAO_VALOR = enuHistoricoPadrao_AlteracaoContrato
     RESCISAO_CONTRATO = RescisaoContrato
     ESTORNO_RESCISAO_CONTRATO = EstornoRescisaoContrato
+    CREDITO_RESCISAO = RescisaoContrato
     INCLUSAO_EXCLUSAO_ALTERACAO_DOTACAO_PROVISORIA = 887
     ESTORNO_UTILIZACAO_DOTACAO_PROVISORIA = 888
 End Enum

@@ -17,6 +17,7 @@ Public Enum enumSistemaOrigem As Integer
     ' idSistema 1 like enuSistemaCP; the outside integration (STAFE) writes the third-party 99.
     <Description("GARMETIX CP")> SIAFI = enuSistemaCP
     <Description("GARMETIX CP")> FINANCEIRO = enuSistemaCP
+    <Description("GARMETIX CP")> FINANCEIRA = enuSistemaCP
     <Description("GARMETIX CP")> US = enuSistemaCP
     <Description("GARMETIX CP")> UsarSistemaEntrada = enuSistemaCP
     <Description("Terceiro")> STAFE = enuSistemaTerceiro

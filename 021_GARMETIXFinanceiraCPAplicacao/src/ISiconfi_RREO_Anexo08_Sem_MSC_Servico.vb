@@ -32,30 +32,6 @@ Public Interface ISiconfi_RREO_Anexo08_Sem_MSC_Servico
     Function Obter_Disponibilidade_Financeira(parListaValores As List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer
 
     ''' <summary>
-    ''' Takes only the tax-revenue container, so it can run before any other calculation. Its
-    ''' result feeds the FUNDEB and minimum-limit calculations.
-    ''' </summary>
-    Function Calcular_Receita_Resultante_de_Impostos(parReceitaResultanteImpostos As SULibrary.clsContainer) As SULibrary.clsContainer
-    ''' <summary>
-    ''' Needs the tax-revenue container as well as the FUNDEB one, so the tax revenue must be
-    ''' computed first.
-    ''' </summary>
-    Function Calcular_Receita_Recebida_do_FUNDEB(PARReceitaResultanteImpostos As SULibrary.clsContainer, parReceitaRecebidaFUNDEB As SULibrary.clsContainer) As SULibrary.clsContainer
-    Function Calcular_Recursos_Recebidos_Exercicios_Anteriores(parReceitaRecebidaFUNDEB As SULibrary.clsContainer, parRecursosRecebidosExerciciosAnteriores As SULibrary.clsContainer) As SULibrary.clsContainer
-    Function Calcular_Indicador_Constituicao_Federal(parReceitaRecebidaFUNDEB As SULibrary.clsContainer, parDespesasCusteadasRecursosFUNDEB As SULibrary.clsContainer, parIndicadorConstituicaoFederal As SULibrary.clsContainer) As SULibrary.clsContainer
-    Function Calcular_Indicador_Maximo(parReceitaRecebidaFUNDEB As SULibrary.clsContainer, parDespesasCusteadasRecursosFUNDEB As SULibrary.clsContainer, parIndicadorMaximo As SULibrary.clsContainer) As SULibrary.clsContainer
-    ''' <summary>
-    ''' Takes the starting month, the FUNDEB revenue and FUNDEB-funded spending, the surplus
-    ''' indicator, other typical spending and registered unpaid commitments. Its result is the
-    ''' input to Calcular_Limite_Minimo_Constitucional.
-    ''' </summary>
-    Function Calcular_Despesas_Limite_Minimo_Constitucional(pardtMesInicial As Int16, parReceitaRecebidaFUNDEB As SULibrary.clsContainer, parDespesasCusteadasRecursosFUNDEB As SULibrary.clsContainer, parIndicadorAplicacaoSuperavit As SULibrary.clsContainer, parDespesasAcoesTipicasExcetoFUNDEB As SULibrary.clsContainer, parDespesasLimiteMinimoConstitucional As SULibrary.clsContainer, parRestosAPagarInscritos As SULibrary.clsContainer) As SULibrary.clsContainer
-    ''' <summary>
-    ''' Must run after Calcular_Despesas_Limite_Minimo_Constitucional, because it takes that
-    ''' container together with the tax revenue.
-    ''' </summary>
-    Function Calcular_Limite_Minimo_Constitucional(pardtMesInicial As Int16, parReceitaResultanteImpostos As SULibrary.clsContainer, parDespesasLimiteMinimoConstitucional As SULibrary.clsContainer, parLimiteMinimoConstitucional As SULibrary.clsContainer) As SULibrary.clsContainer
-    ''' <summary>
     ''' Works by fiscal year (parExercicio), not by month range. It combines both the main and
     ''' the auxiliary availability containers.
     ''' </summary>

@@ -8,7 +8,6 @@ Imports GARMETIX.Financeira.CP.Aplicacao.ConstantesRegrasSiconfi_RREO_Anexo08
 ''' rule set by ParametrosSistema.Exercicio.
 ''' </summary>
 Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
-    Implements ISiconfi_RREO_Anexo08Servico
     Implements ISiconfi_RREO_Anexo08_Conferencia_Servico
 
 #Region "Variáveis e Atributos"
@@ -399,7 +398,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
 #Region "ISiconfi_RREO_Anexo08Servico"
 
-    Public Function Obter_Receita_Resultante_de_Impostos(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Receita_Resultante_de_Impostos
+    Public Function Obter_Receita_Resultante_de_Impostos(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Receita_Resultante_de_Impostos
 
         Dim RetQuadro As clsContainer
 
@@ -421,7 +420,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
         Return RetQuadro
     End Function
-    Public Function Obter_Receita_Recebida_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Receita_Recebida_do_FUNDEB
+    Public Function Obter_Receita_Recebida_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Receita_Recebida_do_FUNDEB
 
         Dim RetQuadro As clsContainer
 
@@ -442,7 +441,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
         Return RetQuadro
     End Function
-    Public Function Obter_Recursos_Recebidos_Exercicios_Anteriores(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Recursos_Recebidos_Exercicios_Anteriores
+    Public Function Obter_Recursos_Recebidos_Exercicios_Anteriores(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Recursos_Recebidos_Exercicios_Anteriores
 
         Dim RetQuadro As clsContainer
 
@@ -463,7 +462,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
         Return RetQuadro
     End Function
-    Public Function Obter_Despesas_Recursos_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Despesas_Recursos_do_FUNDEB
+    Public Function Obter_Despesas_Recursos_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Despesas_Recursos_do_FUNDEB
 
         Dim RetQuadro As clsContainer
 
@@ -483,7 +482,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
         Return RetQuadro
     End Function
-    Public Function Obter_Despesas_Custeadas_Recursos_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Despesas_Custeadas_Recursos_do_FUNDEB
+    Public Function Obter_Despesas_Custeadas_Recursos_do_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Despesas_Custeadas_Recursos_do_FUNDEB
 
         Dim RetQuadro As clsContainer
 
@@ -503,7 +502,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
         Return RetQuadro
     End Function
-    Public Function Obter_Indicador_Constituicao_Federal(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Indicador_Constituicao_Federal
+    Public Function Obter_Indicador_Constituicao_Federal(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Indicador_Constituicao_Federal
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -521,7 +520,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
         Return RetQuadro
     End Function
-    Public Function Obter_Indicador_Maximo(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Indicador_Maximo
+    Public Function Obter_Indicador_Maximo(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Indicador_Maximo
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -539,7 +538,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
         Return RetQuadro
     End Function
-    Public Function Obter_Indicador_Aplicacao_Superavit(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Indicador_Aplicacao_Superavit
+    Public Function Obter_Indicador_Aplicacao_Superavit(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Indicador_Aplicacao_Superavit
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -557,7 +556,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
         Return RetQuadro
     End Function
-    Public Function Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB
+    Public Function Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB
 
         Dim RetQuadro As clsContainer
 
@@ -578,7 +577,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Limite_Minimo_Constitucional(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Despesas_Limite_Minimo_Constitucional
+    Public Function Obter_Despesas_Limite_Minimo_Constitucional(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Despesas_Limite_Minimo_Constitucional
 
         Dim RetQuadro As clsContainer
 
@@ -599,7 +598,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
     End Function
 
-    Public Function Obter_Limite_Minimo_Constitucional(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Limite_Minimo_Constitucional
+    Public Function Obter_Limite_Minimo_Constitucional(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Limite_Minimo_Constitucional
 
         Dim RetQuadro As clsContainer
 
@@ -619,7 +618,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         Return RetQuadro
 
     End Function
-    Public Function Obter_Restos_APagar_Inscritos(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Restos_APagar_Inscritos
+    Public Function Obter_Restos_APagar_Inscritos(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Restos_APagar_Inscritos
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -639,7 +638,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         Return RetQuadro
     End Function
 
-    Public Function Obter_Receitas_Adicionais_Financiamento_Ensino(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Receitas_Adicionais_Financiamento_Ensino
+    Public Function Obter_Receitas_Adicionais_Financiamento_Ensino(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Receitas_Adicionais_Financiamento_Ensino
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -720,7 +719,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
     End Sub
 
-    Public Function Obter_Despesas_Custeadas_Receitas_Adicionais(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Despesas_Custeadas_Receitas_Adicionais
+    Public Function Obter_Despesas_Custeadas_Receitas_Adicionais(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Despesas_Custeadas_Receitas_Adicionais
 
         Dim RetQuadro As clsContainer
         If ParametrosSistema.Exercicio < 2022 Then
@@ -741,7 +740,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
     End Function
 
-    Public Function Obter_Total_Geral_Despesas_Educacao(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Total_Geral_Despesas_Educacao
+    Public Function Obter_Total_Geral_Despesas_Educacao(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Total_Geral_Despesas_Educacao
         Dim RetQuadro As clsContainer
 
         If ParametrosSistema.Exercicio < 2022 Then
@@ -769,7 +768,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
         End If
         Return RetQuadro
     End Function
-    Public Function Obter_Disponibilidade_Financeira_Auxiliar(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Disponibilidade_Financeira_Auxiliar
+    Public Function Obter_Disponibilidade_Financeira_Auxiliar(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Disponibilidade_Financeira_Auxiliar
 
         Dim RetQuadro As clsContainer
         If ParametrosSistema.Exercicio < 2022 Then
@@ -789,7 +788,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
 
     End Function
 
-    Public Function Obter_Disponibilidade_Financeira(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Obter_Disponibilidade_Financeira
+    Public Function Obter_Disponibilidade_Financeira(parListaValores As List(Of Siconfi_RREO_Anexo08ViewModel)) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Obter_Disponibilidade_Financeira
 
         Dim RetQuadro As clsContainer
         If ParametrosSistema.Exercicio < 2022 Then
@@ -813,7 +812,7 @@ Public Class Siconfi_RREO_Anexo08_Conferencia_Servico
     ''' Sets Normal formatting on every row whose nrLinha equals parnrLinha, including detail
     ''' rows sharing that nrLinha. nrLinha is compared as a number after converting its text.
     ''' </summary>
-    Public Function Ajustar_Linha(parnrLinha As Short, parcdLinha As String, parLinhas As clsContainer) As clsContainer Implements ISiconfi_RREO_Anexo08Servico.Ajustar_Linha
+    Public Function Ajustar_Linha(parnrLinha As Short, parcdLinha As String, parLinhas As clsContainer) As clsContainer Implements ISiconfi_RREO_Anexo08_Conferencia_Servico.Ajustar_Linha
         parLinhas.MoveFirst()
         While parLinhas.EOF = False
             If CDbl(parLinhas.FieldByName("nrLinha").AsString) = parnrLinha Then

@@ -241,7 +241,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
     ''' Loads balances for the month range and maps each DTO into a view model; an empty result
     ''' gives an empty list. The returned list is the input for every Obter_ table method.
     ''' </summary>
-    Public Function ObterValores_Siconfi_RREO_Anexo08_Sem_MSC(parMesInicial As Short, parMesFinal As Short) As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel) Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.ObterValores_Siconfi_RREO_Anexo08_Sem_MSC
+    Public Function ObterValores_Siconfi_RREO_Anexo08_Sem_MSC(parMesInicial As Short, parMesFinal As Short) As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel) Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.ObterValores_Siconfi_RREO_Anexo08_Sem_MSC
 
         Dim locLista As New List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)
         Dim locRetorno As List(Of Siconfi_RREO_Anexo08_Sem_MSC_DTO) = locSiconfi_RREO_Anexo08_Sem_MSC_Dao.ObterValoresSiconfi_RREO_Anexo08_Sem_MSC_DAO(parMesInicial, parMesFinal)
@@ -254,7 +254,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Receita_Resultante_de_Impostos(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receita_Resultante_de_Impostos
+    Public Function Obter_Receita_Resultante_de_Impostos(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receita_Resultante_de_Impostos
 
         Dim locReceitaResultanteImpostos As clsContainer
         ' The layout choice reads the system-wide exercise, not the exercise passed to the
@@ -268,7 +268,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Receita_Recebida_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receita_Recebida_do_FUNDEB
+    Public Function Obter_Receita_Recebida_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receita_Recebida_do_FUNDEB
 
         ' Each table below is built the same way from its own four constants. These must
         ' belong together, since every line key used in the rule dictionaries must be a key of
@@ -281,7 +281,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Recursos_Recebidos_Exercicios_Anteriores(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Recursos_Recebidos_Exercicios_Anteriores
+    Public Function Obter_Recursos_Recebidos_Exercicios_Anteriores(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Recursos_Recebidos_Exercicios_Anteriores
 
         Dim locRecursosRecebidosExerciciosAnteriores As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroRecursosRecebidosExerciciosAnteriores_Sem_MSC,
                                                                                                                                        ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroRecursosRecebidosExerciciosAnteriores_Sem_MSC,
@@ -291,7 +291,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Recursos_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Recursos_do_FUNDEB
+    Public Function Obter_Despesas_Recursos_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Recursos_do_FUNDEB
 
         Dim locDespesasRecursosFUNDEB As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroDespesasRecursosFUNDEB_Sem_MSC,
                                                                                                                                   ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroDespesasRecursosFUNDEB_Sem_MSC,
@@ -301,7 +301,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Custeadas_Recursos_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Custeadas_Recursos_do_FUNDEB
+    Public Function Obter_Despesas_Custeadas_Recursos_do_FUNDEB(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Custeadas_Recursos_do_FUNDEB
 
         Dim locDespesasCusteadasRecursosFUNDEB As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroDespesasCusteadasRecursosFUNDEB_Sem_MSC,
                                                                                                                                           ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroDespesasCusteadasRecursosFUNDEB_Sem_MSC,
@@ -311,7 +311,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Indicador_Constituicao_Federal(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Constituicao_Federal
+    Public Function Obter_Indicador_Constituicao_Federal(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Constituicao_Federal
 
         Dim locIndicadorConstituicaoFederal As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroIndicadorConstituicaoFederal_Sem_MSC,
                                                                                                                                         ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroIndicadorConstituicaoFederal_Sem_MSC,
@@ -321,7 +321,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Indicador_Maximo(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Maximo
+    Public Function Obter_Indicador_Maximo(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Maximo
 
         Dim locIndicadorMaximo As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroIndicadorMaximo_Sem_MSC,
                                                                                                                        ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroIndicadorMaximo_Sem_MSC,
@@ -331,7 +331,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Indicador_Aplicacao_Superavit(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Aplicacao_Superavit
+    Public Function Obter_Indicador_Aplicacao_Superavit(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Indicador_Aplicacao_Superavit
 
         Dim locIndicadorAplicacaoSuperavit As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroIndicadorAplicacaoSuperavit_Sem_MSC,
                                                                                                                                        ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroIndicadorAplicacaoSuperavit_Sem_MSC,
@@ -341,7 +341,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB
+    Public Function Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Acoes_Tipicas_Exceto_FUNDEB
 
         Dim locDespesasAcoesTipicasExcetoFUNDEB As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroDespesasAcoesTipicasExcetoFUNDEB_Sem_MSC,
                                                                                                                                             ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroDespesasAcoesTipicasExcetoFUNDEB_Sem_MSC,
@@ -351,7 +351,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Limite_Minimo_Constitucional(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Limite_Minimo_Constitucional
+    Public Function Obter_Despesas_Limite_Minimo_Constitucional(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Limite_Minimo_Constitucional
 
         Dim locDespesasLimiteMinimoConstitucional As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroDespesasLimiteMinimoConstitucional_Sem_MSC,
                                                                                                                                              ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroDespesasLimiteMinimoConstitucional_Sem_MSC,
@@ -361,7 +361,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Limite_Minimo_Constitucional(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Limite_Minimo_Constitucional
+    Public Function Obter_Limite_Minimo_Constitucional(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Limite_Minimo_Constitucional
 
         Dim locLimiteMinimoConstitucional As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroLimiteMinimoConstitucional_Sem_MSC,
                                                                                                                                        ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroLimiteMinimoConstitucional_Sem_MSC,
@@ -371,7 +371,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Restos_APagar_Inscritos(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Restos_APagar_Inscritos
+    Public Function Obter_Restos_APagar_Inscritos(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Restos_APagar_Inscritos
 
         Dim locRestosAPagarInscritos As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroRestosAPagarInscritos_Sem_MSC,
                                                                                                                                ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroRestosAPagarInscritos_Sem_MSC,
@@ -381,7 +381,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Receitas_Adicionais_Financiamento_Ensino(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receitas_Adicionais_Financiamento_Ensino
+    Public Function Obter_Receitas_Adicionais_Financiamento_Ensino(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Receitas_Adicionais_Financiamento_Ensino
 
         Dim locReceitasAdicionaisFinanciamentoEnsino As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroReceitasAdicionaisFinanciamentoEnsino_Sem_MSC,
                                                                                                                                                     ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroReceitasAdicionaisFinanciamentoEnsino_Sem_MSC,
@@ -391,7 +391,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Despesas_Custeadas_Receitas_Adicionais(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Custeadas_Receitas_Adicionais
+    Public Function Obter_Despesas_Custeadas_Receitas_Adicionais(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Despesas_Custeadas_Receitas_Adicionais
 
         Dim locDespesasCusteadasReceitasAdicionais As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroDespesasCusteadasReceitasAdicionais_Sem_MSC,
                                                                                                                                                 ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroDespesasCusteadasReceitasAdicionais_Sem_MSC,
@@ -401,7 +401,7 @@ Partial Public Class Siconfi_RREO_Anexo08_Sem_MSC_Servico
 
     End Function
 
-    Public Function Obter_Total_Geral_Despesas_Educacao(parListaValores As System.Collections.Generic.List(Of GARMETIX.Financeira.CP.Dominio.Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Total_Geral_Despesas_Educacao
+    Public Function Obter_Total_Geral_Despesas_Educacao(parListaValores As System.Collections.Generic.List(Of Siconfi_RREO_Anexo08_Sem_MSC_ViewModel)) As SULibrary.clsContainer Implements GARMETIX.Financeira.CP.Aplicacao.ISiconfi_RREO_Anexo08_Sem_MSC_Servico.Obter_Total_Geral_Despesas_Educacao
 
         Dim locTotalGeralDespesasEducacao As clsContainer = funConstroiQuadroNatureza(parListaValores, ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntListaRelColComContaQuadroTotalGeralDespesasEducacao_Sem_MSC,
                                                                                                                                          ConstantesSiconfi_RREO_Anexo08_Sem_MSC.cntDicLinhaQuadroTotalGeralDespesasEducacao_Sem_MSC,

@@ -21,4 +21,8 @@ Public Enum TipoMovimentoIntegracaoGP
     ApropriacaoEncargosFGTS = 17
     ApropriacaoEncargosSuplementares1 = 18
     ApropriacaoEncargosSuplementares2 = 19
+    ' Names of the DAO: the budget commitment, and the payroll deductions received as revenue,
+    ' whose accounts may belong to any unit.
+    Empenho = EmpenhoOrcamentario
+    DeducaoRecebida = Descontos
 End Enum

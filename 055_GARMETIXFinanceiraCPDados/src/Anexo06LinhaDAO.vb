@@ -26,7 +26,7 @@ Public Class Anexo06LinhaDAO
 
   Public Function Adicionar(ByVal anexo06linha As Anexo06Linha,
                             ByVal parDataBasePPA As VBLibrary.DAODatabase) As Boolean _
-    Implements CP.Dominio.IAnexo06LinhaDAO.Adicionar
+    Implements IAnexo06LinhaDAO.Adicionar
 
     Dim sape As AutoStringBuilder = "INSERT INTO RF_ANEXO06_LINHA" &
                                      "(" &
@@ -59,7 +59,7 @@ Public Class Anexo06LinhaDAO
                     ByVal parTipo As String,
                     ByVal parSomenteAnaliticas As Boolean,
                     ByVal parDataBasePPA As VBLibrary.DAODatabase) As System.Collections.Generic.ICollection(Of Anexo06Linha) _
-    Implements CP.Dominio.IAnexo06LinhaDAO.ObterTodos
+    Implements IAnexo06LinhaDAO.ObterTodos
 
     Dim sql As AutoStringBuilder = ""
 

@@ -26,7 +26,7 @@ Public Class Anexo06MetaDAO
                               ByVal parUnidadeGestora As Integer,
                               ByVal parNumLinha As Integer,
                               ByVal parTipo As String,
-                              ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements CP.Dominio.IAnexo06MetaDAO.ExisteValor
+                              ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements IAnexo06MetaDAO.ExisteValor
     Return supExisteSQL("" _
                         & "SELECT ID " _
                         & "FROM META_ANUAL_VALOR " _
@@ -47,7 +47,7 @@ Public Class Anexo06MetaDAO
                                 ByVal parNumLinha As Integer,
                                 ByVal parTipo As String,
                                 ByVal parValor As Decimal,
-                                ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements CP.Dominio.IAnexo06MetaDAO.AdicionaValor
+                                ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements IAnexo06MetaDAO.AdicionaValor
     Return supExecutaSQL("" _
                          & "INSERT INTO META_ANUAL_VALOR " _
                          & "( " _
@@ -78,7 +78,7 @@ Public Class Anexo06MetaDAO
                                 ByVal parNumLinha As Integer,
                                 ByVal parTipo As String,
                                 ByVal parValor As Decimal,
-                                ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements CP.Dominio.IAnexo06MetaDAO.AtualizaValor
+                                ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Boolean Implements IAnexo06MetaDAO.AtualizaValor
     Return supExecutaSQL("" _
                          & "UPDATE META_ANUAL_VALOR SET " _
                          & String.Format(" VALOR = {0}",
@@ -99,7 +99,7 @@ Public Class Anexo06MetaDAO
                              ByVal parUnidadeGestora As Integer,
                              ByVal parNumLinha As Integer,
                              ByVal parTipo As String,
-                             ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Decimal Implements CP.Dominio.IAnexo06MetaDAO.ObterValor
+                             ByVal parDataBaseCPE As VBLibrary.DAODatabase) As Decimal Implements IAnexo06MetaDAO.ObterValor
     Return supValorSQL("" _
                        & "SELECT VALOR " _
                        & "FROM META_ANUAL_VALOR " _
@@ -121,7 +121,7 @@ Public Class Anexo06MetaDAO
                              ByVal parExercicioInicial As Integer,
                              ByVal parExercicioFinal As Integer,
                              ByVal parDataBaseCPE As VBLibrary.DAODatabase) As System.Collections.Generic.ICollection(Of Anexo06Meta) _
-    Implements CP.Dominio.IAnexo06MetaDAO.ObterTodos
+    Implements IAnexo06MetaDAO.ObterTodos
 
     Return supEnumeraSQL(Of Anexo06Meta)("" _
                                           & "SELECT * " _
@@ -140,7 +140,7 @@ Public Class Anexo06MetaDAO
                                  parExercicioInicial As Integer,
                                  parExercicioFinal As Integer,
                                  parDataBaseCPE As DAODatabase) As Boolean _
-   Implements CP.Dominio.IAnexo06MetaDAO.ExisteRegistro
+   Implements IAnexo06MetaDAO.ExisteRegistro
     Return supExisteSQL("" _
                         & "SELECT TOP 1 1" _
                         & " FROM META_ANUAL_VALOR" _

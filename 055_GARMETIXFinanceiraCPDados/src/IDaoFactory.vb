@@ -53,6 +53,7 @@ Public Interface IDaoFactory
     ReadOnly Property ESfingeDAO() As IESfingeDAO
     ReadOnly Property BalanceteReceitaExtraDao() As IBalanceteReceitaExtraDao
     ReadOnly Property BalanceteDespesaExtraDao() As IBalanceteDespesaExtraDao
+    ReadOnly Property RelRelacionamentoDeParaReceitaDao() As IRelRelacionamentoDeParaReceitaDao
 
 End Interface
 

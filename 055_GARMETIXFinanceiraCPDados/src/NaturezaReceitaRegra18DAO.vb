@@ -323,7 +323,7 @@ Public Class NaturezaReceitaRegra18DAO
     End Get
   End Property
 
-  Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas() As String
+  Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas() As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitasJurosMultas
     Get
       Return "(.dbo.funRetornaNivel(CDNATUREZARECEITA,1) = 2 And .dbo.funRetornaNivel(CDNATUREZARECEITA, 7) In (2,4,5,6,7,8,9) )"
     End Get

@@ -689,7 +689,7 @@ Public Class NaturezaReceitaRegra19DAO
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveis
         Get
             Return "(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '2.2.3%' )"
         End Get
@@ -707,7 +707,7 @@ Public Class NaturezaReceitaRegra19DAO
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveisIntra
         Get
             Return " (" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '8.2.3%' )"
         End Get
@@ -1201,19 +1201,19 @@ Public Class NaturezaReceitaRegra19DAO
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU
         Get
             Return " (SUBSTRING(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA,1,14) IN ('1.1.1.8.01.1.9'))"
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISS As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISS As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaISS
         Get
             Return " (SUBSTRING(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA,1,14) IN ('1.1.1.8.02.3.9'))"
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISQN As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISQN As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaISQN
         Get
             Return " (SUBSTRING(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA,1,14) IN ('1.1.1.3.03.1.9'))"
         End Get

@@ -1081,7 +1081,7 @@ Public Class NaturezaReceitaRegra20DAO
     ''' calls the database function funRetornaNivel in the dbo schema, which must exist where
     ''' the query runs. It does not use the alias.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas As String
+    Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitasJurosMultas
         Get
             Dim vlSQLFiltro As String = "(.dbo.funRetornaNivel(CDNATUREZARECEITA,1) = 2 And .dbo.funRetornaNivel(CDNATUREZARECEITA, 7) In (2,4,5,6,7,8,9) )"
 
@@ -2009,7 +2009,7 @@ Public Class NaturezaReceitaRegra20DAO
     ''' Not part of the interface, as are the two filters below. Each takes the single code
     ''' ending in 9 under its base.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaIPTU
 
         Get
             Dim vlSQLFiltro As String = ""
@@ -2019,7 +2019,7 @@ Public Class NaturezaReceitaRegra20DAO
             Return vlSQLFiltro
         End Get
     End Property
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISS As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISS As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaISS
 
         Get
             Dim vlSQLFiltro As String = ""
@@ -2030,7 +2030,7 @@ Public Class NaturezaReceitaRegra20DAO
         End Get
     End Property
 
-    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISQN As String
+    Public ReadOnly Property ObterSQLFiltroReceitaAtualizacaoMonetariaISQN As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitaAtualizacaoMonetariaISQN
 
         Get
             Dim vlSQLFiltro As String = ""

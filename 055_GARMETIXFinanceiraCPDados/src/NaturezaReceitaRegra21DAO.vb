@@ -2670,7 +2670,7 @@ Public Class NaturezaReceitaRegra21DAO
     ''' and not an interface member, so callers reach it only through a
     ''' NaturezaReceitaRegra21DAO reference.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas As String
+    Public ReadOnly Property ObterSQLFiltroReceitasJurosMultas As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroReceitasJurosMultas
         Get
             Return "(.dbo.funRetornaNivel(CDNATUREZARECEITA,1) = 2 And " & _
                             ".dbo.funRetornaNivel(CDNATUREZARECEITA, 7) In (2,4,5,6,7,8,9) )"
@@ -2712,7 +2712,7 @@ Public Class NaturezaReceitaRegra21DAO
     ''' All of 2.2.3 by prefix. It is Public without Implements, so it is reachable only through
     ''' the class type.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveis
         Get
             Return "(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '2.2.3%' )"
         End Get
@@ -2741,7 +2741,7 @@ Public Class NaturezaReceitaRegra21DAO
     ''' All of 8.2.3. Like ObterSQLFiltroAlienacaoBensIntangiveis, it is Public and outside the
     ''' interface.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveisIntra
         Get
             Return " (" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '8.2.3%' )"
         End Get

@@ -1535,7 +1535,7 @@ Public Class NaturezaReceitaRegra22DAO
     ''' This is Public and not part of the interface, so callers reach it only through a
     ''' NaturezaReceitaRegra22DAO reference. It starts with "(" and no leading space.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveis As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveis
         Get
             Return "(" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '2.2.3%' )"
         End Get
@@ -1561,7 +1561,7 @@ Public Class NaturezaReceitaRegra22DAO
     ''' This is Public and outside the interface, like ObterSQLFiltroAlienacaoBensIntangiveis.
     ''' It is the '8.2.3' form of that filter.
     ''' </summary>
-    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String
+    Public ReadOnly Property ObterSQLFiltroAlienacaoBensIntangiveisIntra As String Implements INaturezaReceitaRegraDAO.ObterSQLFiltroAlienacaoBensIntangiveisIntra
         Get
             Return " (" & glfAliasCampoPPANaturezaReceita & "CDNATUREZARECEITA LIKE '8.2.3%' )"
         End Get

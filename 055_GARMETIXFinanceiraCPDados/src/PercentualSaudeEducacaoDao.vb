@@ -20,7 +20,7 @@ Public Class PercentualSaudeEducacaoDao
   End Sub
 
   Public Function ObterPercentualSaude(ByVal parDataBaseMovto As VBLibrary.DAODatabase) As Decimal _
-   Implements CP.Dominio.IPercentualSaudeEducacaoDao.ObterPercentualSaude
+   Implements IPercentualSaudeEducacaoDao.ObterPercentualSaude
     Dim sql As String = " SELECT VlMovimento" &
       "  FROM RelLRFGastosSaude" &
     String.Format(" WHERE cdReduzido = {0}",
@@ -36,7 +36,7 @@ Public Class PercentualSaudeEducacaoDao
 
 
   Public Function ObterPercentualEducacao(ByVal parDataBaseMovto As VBLibrary.DAODatabase) As Decimal _
-    Implements CP.Dominio.IPercentualSaudeEducacaoDao.ObterPercentualEducacao
+    Implements IPercentualSaudeEducacaoDao.ObterPercentualEducacao
     Dim sqlPercentual As String = "SELECT pcGastosEducacao FROM ParametrosMovimento WHERE pcGastosEducacao > 0"
 
     Return supValorSQL(sqlPercentual,

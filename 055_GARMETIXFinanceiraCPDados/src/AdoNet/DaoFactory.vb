@@ -7,11 +7,7 @@ Namespace AdoNet
 Public Class DaoFactory
 	Implements IDaoFactory
 
-    ''' <summary>
-    ''' This property has no Implements clause. It is reachable through DaoFactory only, never
-    ''' through IDaoFactory.
-    ''' </summary>
-    Public ReadOnly Property RelRelacionamentoDeParaReceitaDao() As IRelRelacionamentoDeParaReceitaDao
+    Public ReadOnly Property RelRelacionamentoDeParaReceitaDao() As IRelRelacionamentoDeParaReceitaDao Implements IDaoFactory.RelRelacionamentoDeParaReceitaDao
         Get
             ' Unqualified type names here are resolved first in the AdoNet namespace and then in
             ' enclosing namespaces. A class of the same name added to AdoNet would therefore be
