@@ -90,6 +90,16 @@ Partial Public Class DAORecordset
         End Get
     End Property
 
+    ''' <summary>The 0-based position of the current row (-1 when there is none); set, it moves there.</summary>
+    Public Property AbsolutePosition As Integer
+        Get
+            Return If(EOF OrElse BOF, -1, _posicao)
+        End Get
+        Set(value As Integer)
+            _posicao = value
+        End Set
+    End Property
+
     ''' <summary>VB6 MoveLast (the options are DAO's and change nothing here).</summary>
     Public Sub MoveLast(ByVal Options As Integer)
         MoveLast()
@@ -199,7 +209,22 @@ Partial Public Class DAODatabase
             Return New DAOTableDefs(Me)
         End Get
     End Property
+
+    ''' <summary>How the framework's queries read rows into objects (an option of supEnumeraSQL,
+    ''' supExisteSQL, supExecutaSQL): every mode reads all the rows, read-only.</summary>
+    Public Enum ModoEnumeracao
+        moeVBFW5 = 0
+        moeCreateReadOnly = 4
+    End Enum
 End Class
+
+''' <summary>Options of the framework's reads (combined with Or): a compact, forward-only read.
+''' The rows are read whole into memory here, so they change nothing in what a query gives.</summary>
+<Flags>
+Public Enum dbAppLibrary
+    dblCompact = 1
+    dblForwardOnly = 8
+End Enum
 
 Public Class DAOTableDefs
     Private ReadOnly _banco As DAODatabase
