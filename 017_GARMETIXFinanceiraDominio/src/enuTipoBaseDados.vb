@@ -34,6 +34,7 @@ Public Enum enuTipoBaseDados
     ''' A base da integração (base das tabelas com integridade)
     ''' </summary>
     Integracao = 10
+    ''' <summary>
     ''' Accounting by phase, the form of the units that share the centralized base (idFormaContabilizacao 1)
     ''' </summary>
     POR_FASE = enuBaseCentralizada
