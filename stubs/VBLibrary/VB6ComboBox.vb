@@ -15,6 +15,56 @@ Public Class VB6ComboBox
     ''' <summary>VB6 Validate: raised before the focus leaves; Cancel keeps it here.</summary>
     Public Shadows Event Validate(ByRef Cancel As Boolean)
 
+    ''' <summary>VB6 KeyPress: KeyAscii set to 0 swallows the key, another value types that one.</summary>
+    Public Shadows Event KeyPress(ByRef KeyAscii As Short)
+    ''' <summary>VB6 KeyDown: KeyCode set to 0 swallows the key; Shift is 1 Shift, 2 Ctrl, 4 Alt.</summary>
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+    Public Shadows Event KeyUp(ByRef KeyCode As Short, ByRef Shift As Short)
+    ''' <summary>VB6 Change: the text of the edit part changed (typed, or set by code), not a choice
+    ''' from the list; a drop-down list has no edit part.</summary>
+    Public Event Change()
+    ''' <summary>VB6 Scroll: the open list was scrolled (by the wheel).</summary>
+    Public Event Scroll()
+
+    Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+        Dim tecla = CShort(AscW(e.KeyChar))
+        RaiseEvent KeyPress(tecla)
+        If tecla = 0 Then
+            e.Handled = True
+        ElseIf tecla <> AscW(e.KeyChar) Then
+            e.KeyChar = ChrW(tecla)
+        End If
+        MyBase.OnKeyPress(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        Dim codigo = CShort(e.KeyCode), shift = ShiftVB6(e)
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+        MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyUp(e As KeyEventArgs)
+        Dim codigo = CShort(e.KeyCode), shift = ShiftVB6(e)
+        RaiseEvent KeyUp(codigo, shift)
+        If codigo = 0 Then e.Handled = True
+        MyBase.OnKeyUp(e)
+    End Sub
+
+    Private Shared Function ShiftVB6(ByVal e As KeyEventArgs) As Short
+        Return CShort(If(e.Shift, 1, 0) + If(e.Control, 2, 0) + If(e.Alt, 4, 0))
+    End Function
+
+    Protected Overrides Sub OnTextChanged(e As EventArgs)
+        MyBase.OnTextChanged(e)
+        If DropDownStyle <> ComboBoxStyle.DropDownList AndAlso (SelectedIndex < 0 OrElse Text <> GetItemText(SelectedItem)) Then RaiseEvent Change()
+    End Sub
+
+    Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+        MyBase.OnMouseWheel(e)
+        If DroppedDown Then RaiseEvent Scroll()
+    End Sub
+
     Protected Overrides Sub OnValidating(e As CancelEventArgs)
         Dim cancela = e.Cancel
         RaiseEvent Validate(cancela)
