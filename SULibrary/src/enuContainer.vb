@@ -38,6 +38,10 @@ Public Enum enuContainerDataType
     [Integer] = ctnInteger
     ctInteger = ctnInteger
     Int = ctnInteger
+    edFieldInteger = ctnInteger
+    ctdtString = ctnString
+    edField = ctnString
+    ctdtMemo = ctnMemo
 
     dtCurrency = ctnCurrency
     cntCURRENCY = ctnCurrency

@@ -52,9 +52,14 @@ Partial Public Module modSUSQL
     ''' <summary>Opens the program's database (glbDataBaseODBC, also glbDatabase) from the [ODBC32]
     ''' section of its INI file; True when it opened.</summary>
     Public Function supAbreBancoDadosODBC(ByVal parArquivoINI As String) As Boolean
+        Return supAbreBancoDadosODBC(parArquivoINI, "ODBC32")
+    End Function
+
+    ''' <summary>The same, from the named section of the INI file.</summary>
+    Public Function supAbreBancoDadosODBC(ByVal parArquivoINI As String, ByVal parSecao As String) As Boolean
         Dim banco As VBLibrary.DAODatabase = Nothing
         Try
-            If Not supAbreBancoDadosODBC(parArquivoINI, "ODBC32", banco) Then Return False
+            If Not supAbreBancoDadosODBC(parArquivoINI, parSecao, banco) Then Return False
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
             supSMsgBox("Não foi possível abrir o banco de dados: " & ex.Message, MsgBoxStyle.Critical)

@@ -65,6 +65,14 @@ Partial Public Module modSULIB
         Return VerificaPermissao(parMenu, parAcao, True)
     End Function
 
+    ''' <summary>The maker's authorisation token for a protected function or change. Its tokens and
+    ''' their validation are the maker's and not in the tree: no token is accepted here (False), and
+    ''' the user is told unless parSilencioso.</summary>
+    Public Function supVerificaAutorizacaoToken(ByVal parFuncao As Object, Optional ByVal parToken As String = "", Optional ByVal parDescricao As String = "", Optional ByVal parSilencioso As Boolean = False) As Boolean
+        If Not parSilencioso Then supSMsgBox("Esta operação exige um token de autorização, que não pode ser validado nesta instalação.", MsgBoxStyle.Exclamation)
+        Return False
+    End Function
+
     ''' <summary>Reads what the user may not do in the function (saving, deleting): the buttons of
     ''' those actions are then disabled by supAtribuiPermissaoBotoes.</summary>
     Public Sub supLePermissoesFuncao(ByVal parMenu As Object)

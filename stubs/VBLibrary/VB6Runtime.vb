@@ -97,6 +97,26 @@ Public NotInheritable Class VB6FileMethods
         VB.FileSystem.FileClose(FileNumbers)
     End Sub
 
+    ''' <summary>VB6 LOF: the open file's length in bytes.</summary>
+    Public Shared Function LOF6(ByVal FileNumber As Integer) As Long
+        Return VB.FileSystem.LOF(FileNumber)
+    End Function
+
+    ''' <summary>VB6 Seek: the 1-based position of the next read or write.</summary>
+    Public Shared Function FileSeek6(ByVal FileNumber As Integer) As Long
+        Return VB.FileSystem.Seek(FileNumber)
+    End Function
+
+    ''' <summary>VB6 Seek #: moves to the 1-based position.</summary>
+    Public Shared Sub FileSeek6(ByVal FileNumber As Integer, ByVal Position As Long)
+        VB.FileSystem.Seek(FileNumber, Position)
+    End Sub
+
+    ''' <summary>VB6 Get #: fills the byte array from the file (at the 1-based position, or the current one with -1).</summary>
+    Public Shared Sub FileGet6(ByVal FileNumber As Integer, ByRef Value As Byte(), Optional ByVal RecordNumber As Long = -1, Optional ByVal ArrayIsDynamic As Boolean = False, Optional ByVal StringIsFixedLength As Boolean = False)
+        VB.FileSystem.FileGet(FileNumber, Value, RecordNumber, ArrayIsDynamic, StringIsFixedLength)
+    End Sub
+
     ''' <summary>VB6 Print #: the values on one line.</summary>
     Public Shared Sub FilePrintLine6(ByVal FileNumber As Integer, ParamArray Output As Object())
         VB.FileSystem.PrintLine(FileNumber, Output)
