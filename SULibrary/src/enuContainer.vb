@@ -41,6 +41,7 @@ Public Enum enuContainerDataType
     edFieldInteger = ctnInteger
     ctdtString = ctnString
     edField = ctnString
+    TIPO_STRING = ctnString
     ctdtMemo = ctnMemo
 
     dtCurrency = ctnCurrency

@@ -60,6 +60,33 @@ Partial Public NotInheritable Class VB6VariantMethods
         Return TypeOf Expression Is DBNull
     End Function
 
+    ''' <summary>VB6's Missing: an optional argument not passed.</summary>
+    Public Shared ReadOnly Property Missing6 As Object
+        Get
+            Return Reflection.Missing.Value
+        End Get
+    End Property
+
+    ''' <summary>Turns each optional argument that still holds the migration's "not passed" marker
+    ''' ("(Empty Value)" with a vertical tab and a form feed) into Missing6.</summary>
+    Public Shared Sub FixOptionalParameter6(ByRef p1 As Object, Optional ByRef p2 As Object = Nothing, Optional ByRef p3 As Object = Nothing, Optional ByRef p4 As Object = Nothing, Optional ByRef p5 As Object = Nothing, Optional ByRef p6 As Object = Nothing, Optional ByRef p7 As Object = Nothing, Optional ByRef p8 As Object = Nothing, Optional ByRef p9 As Object = Nothing, Optional ByRef p10 As Object = Nothing, Optional ByRef p11 As Object = Nothing)
+        p1 = Ausente(p1)
+        p2 = Ausente(p2)
+        p3 = Ausente(p3)
+        p4 = Ausente(p4)
+        p5 = Ausente(p5)
+        p6 = Ausente(p6)
+        p7 = Ausente(p7)
+        p8 = Ausente(p8)
+        p9 = Ausente(p9)
+        p10 = Ausente(p10)
+        p11 = Ausente(p11)
+    End Sub
+
+    Private Shared Function Ausente(ByVal valor As Object) As Object
+        Return If(TypeOf valor Is String AndAlso CStr(valor) = "(Empty Value)" & vbVerticalTab & vbFormFeed, Missing6, valor)
+    End Function
+
     ''' <summary>VB6 Val: the number at the start of the value's text (0 when none).</summary>
     Public Shared Function Val6(ByVal Expression As Object) As Double
         Return VB.Conversion.Val(Expression)

@@ -224,3 +224,28 @@ Namespace MSComctlLib
         tvwTreelinesPlusMinusPictureText = 7
     End Enum
 End Namespace
+
+''' <summary>The constants of the VB6 common controls 2 (month view).</summary>
+Namespace MSComCtl2
+
+    Public Enum MonthConstants
+        mvwJanuary = 1
+        mvwFebruary = 2
+        mvwMarch = 3
+        mvwApril = 4
+        mvwMay = 5
+        mvwJune = 6
+        mvwJuly = 7
+        mvwAugust = 8
+        mvwSeptember = 9
+        mvwOctober = 10
+        mvwNovember = 11
+        mvwDecember = 12
+    End Enum
+
+    ''' <summary>VB6's day numbers (1 Sunday to 7 Saturday).</summary>
+    Public Enum DayConstants
+        mvwSunday = 1
+        VbSunday = mvwSunday
+    End Enum
+End Namespace
