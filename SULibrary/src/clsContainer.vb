@@ -405,6 +405,16 @@ Partial Public Class clsContainerField
         End Set
     End Property
 
+    ''' <summary>AsShort under the name some callers write ("ashort").</summary>
+    Public Property AShort As Short
+        Get
+            Return AsShort
+        End Get
+        Set(value As Short)
+            AsShort = value
+        End Set
+    End Property
+
     Public Property AsCurrency As Decimal
         Get
             Dim v = Value

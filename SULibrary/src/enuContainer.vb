@@ -167,6 +167,7 @@ Public Enum TipoRecordset
     snpDynaset = dbOpenDynaset
     LeituraCriacaoEdicao = dbOpenDynaset
     MANIPULACAO = dbOpenDynaset
+    TP_DYNASET = dbOpenDynaset
     SQLRowsetUpdatable = dbOpenDynaset
     RcAutomatico = dbOpenDynaset
     telaRow = dbOpenDynaset

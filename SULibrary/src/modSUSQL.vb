@@ -16,6 +16,12 @@ Partial Public Module modSUSQL
     Public glbPlataforma As Integer = 2
     ''' <summary>The platform of a database reached through ODBC (SQL Server).</summary>
     Public Const plODBC As Integer = 2
+    ''' <summary>The SQL Server platform (glbPlataforma's value for it).</summary>
+    Public Const tpSQLServer As Integer = 2
+    ''' <summary>supCreateRecordset's kind for a query: its rows read (a statement that returns none is run).</summary>
+    Public Const tpQuery As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    ''' <summary>supCreateRecordset's kind for creating or filling a stored procedure: run as an action.</summary>
+    Public Const tpSPInsertUpdate As TipoRecordset = TipoRecordset.ActionQuery
     ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
     Public glbMensagemErroODBC As String = ""
 
