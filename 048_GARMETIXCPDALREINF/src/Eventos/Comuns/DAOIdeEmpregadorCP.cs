@@ -24,7 +24,7 @@ namespace GARMETIX.CP.DAL.REINF.Eventos.Comuns
             {
                 cnn.Open();
 
-                cnn.Query(@" SELECT 1 as tpInsc, '00000000000000' as nrInsc").FirstOrDefault();
+                ITEmpregador = cnn.Query<TEmpregador>(@" SELECT 1 as tpInsc, '00000000000000' as nrInsc").FirstOrDefault();
             }
 
             return ITEmpregador;

@@ -16,7 +16,7 @@ namespace GARMETIX.CP.DAL.REINF.Eventos.Comuns
             // Defaults for tpAmb and procEmi; the row read below replaces this object.
             ITIdeCadastro ideEvento = new TIdeCadastro();
             ideEvento.tpAmb = 2;
-            ideEvento.procEmi = eSocial.Layouts.Comuns.EProcEmi.Um;
+            ideEvento.procEmi = (int)eSocial.Layouts.Comuns.EProcEmi.Um;
 
             using (var cnn = ConexoesCP.ObterPorAlgumaOutraRegra().Connection)
             {
