@@ -65,7 +65,7 @@ Public Class IProcessoClass
     ''' An empty enum getter returns the zero value of the enum, whether or not the enum names a
     ''' member for 0.
     ''' </summary>
-    Public ReadOnly Property TipoCredenciamento As [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
+    Public ReadOnly Property TipoCredenciamento As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
         Get
 
         End Get

@@ -714,7 +714,7 @@ TratErro:
         Dim vlstrAjusteAudespui_Licenca As clsAjusteAudesp_Licenca
 
         Dim vlstrCodigoAjuste As AUDESP_SEQUENCIA
-        Using vlfrmProgress As New [AS].Comum.frmASGenericProgress("Aguarde..", True, False)
+        Using vlfrmProgress As New Global.[AS].Comum.frmASGenericProgress("Aguarde..", True, False)
 
             ' When the load fails, Exit Function leaves the result False as set at the start, and
             ' the Using block still closes the progress form.

@@ -641,7 +641,7 @@ Public Class clsAjusteAudesp_Empenhos
     ''' </summary>
     Public Sub RemoveRelacionamentoAjuste(AnoPedidoEmpenho As Short, NumeroPedidoEmpenho As Short)
 
-        [AS].Comum.clsSQL.RawExecuta($"UPDATE AJUSTEAUDESP_EMPENHOS SET
+        Global.[AS].Comum.clsSQL.RawExecuta($"UPDATE AJUSTEAUDESP_EMPENHOS SET
                             FL_RELACIONA_AJUSTE = 'N'
                             WHERE DT_ANO_EMPENHO = {AnoPedidoEmpenho}
                               AND NR_EMPENHO = {NumeroPedidoEmpenho}")

@@ -227,11 +227,11 @@ Public Class clsAjusteAudesp_Veiculos
 
                 ' Como já existe, apenas atualiza
                 vlAuxX = vlAuxX & "UPDATE AJUSTEAUDESP_VEICULOS"
-                vlAuxX = vlAuxX & "   SET FK_AJUSTEAUDESP = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parFK_AJUSTEAUDESP, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "     , CD_FORNECEDOR = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_FORNECEDOR, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "     , DT_PUBLICACAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.DT_PUBLICACAO, enuContainerDataType.ctnDATA, False)
-                vlAuxX = vlAuxX & "     , CD_TPVEICULO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_TPVEICULO, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "     , FL_ATOSOFICIAIS = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.FL_ATOSOFICIAIS, enuContainerDataType.ctnSTRING, False)
+                vlAuxX = vlAuxX & "   SET FK_AJUSTEAUDESP = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parFK_AJUSTEAUDESP, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "     , CD_FORNECEDOR = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_FORNECEDOR, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "     , DT_PUBLICACAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.DT_PUBLICACAO, enuContainerDataType.ctnDATA, False)
+                vlAuxX = vlAuxX & "     , CD_TPVEICULO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_TPVEICULO, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "     , FL_ATOSOFICIAIS = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.FL_ATOSOFICIAIS, enuContainerDataType.ctnSTRING, False)
                 vlAuxX = vlAuxX & " WHERE FK_AJUSTEAUDESP = " & parFK_AJUSTEAUDESP
                 vlAuxX = vlAuxX & "   AND CD_TPVEICULO = " & Me.CD_TPVEICULO
 
@@ -245,11 +245,11 @@ Public Class clsAjusteAudesp_Veiculos
                 vlAuxX = vlAuxX & "       CD_TPVEICULO,"
                 vlAuxX = vlAuxX & "       FL_ATOSOFICIAIS)"
                 vlAuxX = vlAuxX & " VALUES ("
-                vlAuxX = vlAuxX & "         " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parFK_AJUSTEAUDESP, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "       , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_FORNECEDOR, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "       , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.DT_PUBLICACAO, enuContainerDataType.ctnDATA, False)
-                vlAuxX = vlAuxX & "       , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_TPVEICULO, enuContainerDataType.ctnINT, False)
-                vlAuxX = vlAuxX & "       , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Me.FL_ATOSOFICIAIS, enuContainerDataType.ctnSTRING, False)
+                vlAuxX = vlAuxX & "         " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parFK_AJUSTEAUDESP, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "       , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_FORNECEDOR, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "       , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.DT_PUBLICACAO, enuContainerDataType.ctnDATA, False)
+                vlAuxX = vlAuxX & "       , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.CD_TPVEICULO, enuContainerDataType.ctnINT, False)
+                vlAuxX = vlAuxX & "       , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Me.FL_ATOSOFICIAIS, enuContainerDataType.ctnSTRING, False)
                 vlAuxX = vlAuxX & "       )"
 
             End If
@@ -340,7 +340,7 @@ Public Class clsAjusteAudesp_Veiculos
                                                      idAjusteAudesp,
                                                      codigoTipoVeiculo)
 
-        Return [AS].Comum.clsSQL.LerValorAsBoolean(comandoSQL)
+        Return Global.[AS].Comum.clsSQL.LerValorAsBoolean(comandoSQL)
 
     End Function
 

@@ -40,7 +40,7 @@ Public Class clsAnexoObraDoc
 
         Dim rs As DAORecordset = Nothing
 
-        [AS].Comum.clsSQL.Consulta("select ID_Arquivo, FL_TCE, FL_Portal, Descricao, Data_Inclusao, Codigo_Usuario" & _
+        Global.[AS].Comum.clsSQL.Consulta("select ID_Arquivo, FL_TCE, FL_Portal, Descricao, Data_Inclusao, Codigo_Usuario" & _
                                            " from Anexo_Obra_Doc where ID=" & id, rs, eExecFlag.Executa)
         Try
             If rs.EOF Then Throw New Exception("Registro do documento não encontrado")

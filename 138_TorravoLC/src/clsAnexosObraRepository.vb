@@ -7,7 +7,7 @@ Public Class clsAnexosObraRepository
     ''' </summary>
     Public Shared Sub ExcluirAnexosObra(ByVal idObra As Integer)
 
-        Dim batch As New [AS].Comum.clsBatchSQL()
+        Dim batch As New Global.[AS].Comum.clsBatchSQL()
         batch.QueryFlags = 512
 
         Dim excluir = Sub(tabela As String, where As String)

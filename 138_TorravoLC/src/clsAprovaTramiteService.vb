@@ -349,7 +349,7 @@ Public Class clsAprovaTramiteService
     Public Sub CarregaComboTramite(ByRef pComboTramite As SUControls.SUComboBox, ByVal pCdRoteiro As Short)
 
         Dim rsTramites As DAORecordset
-        Call [AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLTramitesRoteiro(pCdRoteiro), rsTramites, 0)
+        Call Global.[AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLTramitesRoteiro(pCdRoteiro), rsTramites, 0)
 
         ' The combo is cleared only when the roteiro has steps. With none, the previous items stay
         ' in place.
@@ -643,7 +643,7 @@ Public Class clsAprovaTramiteService
     Private Function funRetornaDadosFornecedor(ByVal parcdFornecedor As Integer) As String
 
         Dim lToolTipFornecedor As String = ""
-        Dim lToolTip As New [AS].Comum.clsAsToolTip
+        Dim lToolTip As New Global.[AS].Comum.clsAsToolTip
         Dim lFornecedor As New clsFornecedor
 
         'Busca o Fornecedor na Base de Dados
@@ -728,7 +728,7 @@ Public Class clsAprovaTramiteService
     Private Function funRetornaDadosDespesa(ByVal parcdDespesa As Integer, ByVal parExercicio As Short) As String
 
         Dim lToolTipDespesa As String = ""
-        Dim lToolTip As New [AS].Comum.clsAsToolTip
+        Dim lToolTip As New Global.[AS].Comum.clsAsToolTip
         Dim lDespesa As New clsDespesa
 
         'Busca a Despesa na Base de Dados
@@ -1054,7 +1054,7 @@ Public Class clsAprovaTramiteService
 
         ' A year or number of 0 equals Nothing here and is reported before the process is loaded.
         If pAno = Nothing Or pNumero = Nothing Then
-            Call [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Ano ou Número do Processo não informado.", Nothing)
+            Call Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Ano ou Número do Processo não informado.", Nothing)
         End If
         Dim lProcLic As New clsProcessoLicitatorioReduzido(pAno, pNumero)
         ' And does not short-circuit, so both codes are always read.
@@ -1144,12 +1144,12 @@ Public Class clsAprovaTramiteService
 
         ' Only the latest vigência row for the organ, roteiro and step is used. Its date and
         ' sequence select the approver and substitute lists.
-        Call [AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLUltimaVigenciaOrgaoTramiteUsuario(pCdOrgaoReduzido, pCdRoteiro, pNrOrdemTramite), rsUltimaVigencia, 0)
+        Call Global.[AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLUltimaVigenciaOrgaoTramiteUsuario(pCdOrgaoReduzido, pCdRoteiro, pNrOrdemTramite), rsUltimaVigencia, 0)
 
         ' With no vigência row the user has no permission.
         If rsUltimaVigencia.EOF = False Then
 
-            Call [AS].Comum.clsSQL.Consulta(
+            Call Global.[AS].Comum.clsSQL.Consulta(
                     clsAprovaTramiteRepository.RetornaSQLAprovadoresOrgaoTramiteUsuario(
                     pCdOrgaoReduzido, pCdRoteiro, pNrOrdemTramite,
                      rsUltimaVigencia("dtVigencia").Value, rsUltimaVigencia("nrSequencia").Value), rsAprovadores, 0)
@@ -1168,7 +1168,7 @@ Public Class clsAprovaTramiteService
             rsAprovadores.Close()
 
             'Verifica Substitutos
-            Call [AS].Comum.clsSQL.Consulta(
+            Call Global.[AS].Comum.clsSQL.Consulta(
                 clsAprovaTramiteRepository.RetornaSQLSubstitutosOrgaoTramite(
                 pCdOrgaoReduzido, pCdRoteiro, pNrOrdemTramite, rsUltimaVigencia("dtVigencia").Value, rsUltimaVigencia("nrSequencia").Value), rsAprovadores, 0)
 
@@ -1193,13 +1193,13 @@ Public Class clsAprovaTramiteService
 
         Dim lReturn As Double = 0
 
-        Call [AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLVlTotalCotacao(pardtAnoProcesso, parNrProcesso), rsCotacaoItem, 0)
+        Call Global.[AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLVlTotalCotacao(pardtAnoProcesso, parNrProcesso), rsCotacaoItem, 0)
 
         Do While rsCotacaoItem.EOF = False
             ' Each line is rounded to 2 decimals before summing. For example, 3 × 1.3333 = 3.9999
             ' adds 4.00. Two lines of 0.004 each add 0.00 in total, not 0.01. With no rows the
             ' total is 0.
-            lReturn = lReturn + [AS].Comum.clsFormataNumero.Round(rsCotacaoItem("qtItemPesquisa").Value * rsCotacaoItem("vlCotacaoItem").Value, 2)
+            lReturn = lReturn + Global.[AS].Comum.clsFormataNumero.Round(rsCotacaoItem("qtItemPesquisa").Value * rsCotacaoItem("vlCotacaoItem").Value, 2)
 
             rsCotacaoItem.MoveNext()
         Loop
@@ -1220,7 +1220,7 @@ Public Class clsAprovaTramiteService
         Dim rsTramite As DAORecordset
         Dim lidSequencia As Integer = 1	 ''1 é variável de retorno caso não tenha mais nada na tabela APROVATRAMITE
 
-        Call [AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLSequenciaTramite(pTramite, pCdRoteiro, pnrOrdemTramite), rsTramite, 0)
+        Call Global.[AS].Comum.clsSQL.Consulta(clsAprovaTramiteRepository.RetornaSQLSequenciaTramite(pTramite, pCdRoteiro, pnrOrdemTramite), rsTramite, 0)
 
         ' A missing row or a null idSequencia starts the sequence at 1; otherwise the next value
         ' is the returned idSequencia plus one.

@@ -20,7 +20,7 @@ Public Class clsClasseObraTCERespository
     Public Shared Function RecuperaDescricaoClasseObraTCE(parIdClasseObra As Int16) As String
         Dim sqlSelect As String = String.Empty
 
-        Using qryClasse As New [AS].Comum.clsQuery
+        Using qryClasse As New Global.[AS].Comum.clsQuery
             qryClasse.Append("SELECT DS_TIPO_FAMILIA ")
             qryClasse.Append("	 FROM TIPO_FAMILIA_TCE ")
             qryClasse.Append($"	WHERE PKID = {parIdClasseObra}")

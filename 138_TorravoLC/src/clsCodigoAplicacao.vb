@@ -45,7 +45,7 @@ Public Class clsCodigoAplicacao
     ''' </summary>
     Public Sub ConsultaF2(pAno As Short, ByRef pFormChamador As SUControls.SUForm)
 
-        Dim oF2 = New [AS].Comum.clsConsultaF2()
+        Dim oF2 = New Global.[AS].Comum.clsConsultaF2()
         Dim srtSql As New System.Text.StringBuilder(String.Empty)
 
         srtSql.AppendLine("SELECT CA.dtAno, CA.CdAplicacao, CA.nmAplicacao, CA.ID")

@@ -3,7 +3,7 @@ Imports SULibrary
 Imports VBLibrary
 
 Partial Public Class clsContrato
-    Implements [AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
     ''' <summary>
     ''' Se é possível pesquisar Dotações Orçamentárias de acordo com ano do Contrato

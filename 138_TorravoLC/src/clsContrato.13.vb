@@ -6,13 +6,13 @@ Imports [AS].Comum.modXLIB
 Imports VBLibrary.VB6Methods
 
 Partial Public Class clsContrato
-    Implements [AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
     ' Contém as informações do banco de dados
     Private cDados As New SULibrary.clsContainer
 
     ' Objeto que relaciona outras classes
-    Private glfRelacionamentos As New [AS].Comum.clsListaObjeto
+    Private glfRelacionamentos As New Global.[AS].Comum.clsListaObjeto
 
     ' String que contem os campos a serem utilizados na busca
     Private glfWhere As String = ""
@@ -285,7 +285,7 @@ Partial Public Class clsContrato
                     lstrSQL = lstrSQL & " AND P.cdFornecedor = " & cdFornecedor
                     lstrSQL = lstrSQL & " AND P.inVencedor = 'S'"
                 End If
-                [AS].Comum.clsSQL.RawConsulta(lstrSQL, lrsRecordSet, Nothing)
+                Global.[AS].Comum.clsSQL.RawConsulta(lstrSQL, lrsRecordSet, Nothing)
 
                 If Not lrsRecordSet.EOF Then
                     lvlRetorno = CDec(lrsRecordSet("VlContrato").Value)
@@ -540,7 +540,7 @@ Partial Public Class clsContrato
                                ByVal numeroProcesso As Integer, _
                                ByVal codigoFinalidadeProcesso As Short, _
                                ByVal codigoTipoProcesso As Short, _
-                               ByVal tipoCredenciamentoProcesso As [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento, _
+                               ByVal tipoCredenciamentoProcesso As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento, _
                                ByVal codigoTipoModalidade As Short, _
                                ByVal AnoContrato As Short, _
                                ByVal codigoUnidadeGestora As Short, _

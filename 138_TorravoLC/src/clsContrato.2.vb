@@ -162,7 +162,7 @@ Partial Public Class clsContrato
         vSQL &= " ,C.VALOR_PERCENTUAL_FEDERAL"
         ' This condition and the one on the join below must stay identical. These columns use the
         ' IT alias, which only exists when that join is added.
-        If glbPrefeitura.UF = [AS].Comum.enuUF.PR Then
+        If glbPrefeitura.UF = Global.[AS].Comum.enuUF.PR Then
             vSQL &= " , IT.cdIntegrante AS cdResponsavel"
             vSQL &= " , IT.nmIntegrante AS nmResponsavel"
         Else
@@ -208,7 +208,7 @@ Partial Public Class clsContrato
         vSQL &= "        AND TIPOPROCESSO.cdTpModalidade = PROCESSO.cdTipoModalidade "
         vSQL &= " INNER JOIN FORNECEDOR ON FORNECEDOR.cdFornecedor = I.cdFornecedor "
 
-        If glbPrefeitura.UF = [AS].Comum.enuUF.PR Then
+        If glbPrefeitura.UF = Global.[AS].Comum.enuUF.PR Then
             vSQL &= "  LEFT JOIN Integrante IT"
             vSQL &= "    ON IT.PKID = C.ID_RESPONSAVEL"
         End If

@@ -10,7 +10,7 @@ Imports [AS].Comum.modASLIB
 
 
 Partial Public Class clsContrato
-    Implements [AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
     ''' <summary>
     ''' Records a price readjustment for the contract in cDados. Returns True when it is written,

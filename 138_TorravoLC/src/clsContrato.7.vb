@@ -3,7 +3,7 @@ Imports SULibrary
 Imports VBLibrary
 
 Partial Public Class clsContrato
-    Implements [AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
     ''' <summary>
     ''' Builds the item listing for one contract of one UG, with the balance still left to contract.

@@ -3,7 +3,7 @@ Imports [AS].Comum
 #End Region
 
 Partial Public Class clsContrato
-    Implements [AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
 #Region "Declarações"
     Private cTermosAditivos As SULibrary.clsContainer
@@ -652,11 +652,11 @@ Partial Public Class clsContrato
     ''' The enum value is stored as its integer code, and any code is returned even when it matches
     ''' no enum member.
     ''' </summary>
-    Public Property TipoCredenciamento As [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
+    Public Property TipoCredenciamento As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
         Get
             Return CInt(cDados.FieldByName("inCredenciamento").AsInteger)
         End Get
-        Set(ByVal value As [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento)
+        Set(ByVal value As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento)
             cDados.FieldByName("inCredenciamento").AsInteger = value
         End Set
     End Property

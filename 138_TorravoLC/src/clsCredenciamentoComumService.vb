@@ -14,7 +14,7 @@ Public Class clsCredenciamentoComumService
 		Dim repo As New clsLicitaconRemessaDAO(processo.PKID, processo.cdUnidadeGestora,
 												processo.DtAnoProcesso, processo.NrProcesso, processo.nrModalidade)
 		TrataBoolEx(repo.AtualizarRemessa(
-								menu, [AS].Comum.modXLIB.glbPrefeitura.sgUF, tipoEvento,
+								menu, Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF, tipoEvento,
 								funcionalidade, glbCdUsuario, glbnmUsuario, String.Empty))
 		repo.ExibirMensagemUsuario(glbPrefeitura.sgUF)
 	End Sub

@@ -3,7 +3,7 @@ Imports SULibrary
 
 Partial Public Class clsCredenciamentoFornecedorService
 	Public Shared Function FornecedorExisteParaProcesso(idProcesso As Integer, cdFornecedor As Integer) As Boolean
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(String.Format("select 1 from Proponente where FK_Processo_Licitatorio={0} and cdFornecedor={1}",
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(String.Format("select 1 from Proponente where FK_Processo_Licitatorio={0} and cdFornecedor={1}",
 																  idProcesso, cdFornecedor))
 	End Function
 
@@ -23,7 +23,7 @@ Partial Public Class clsCredenciamentoFornecedorService
 			End If
 		End If
 
-		[AS].Comum.clsSQL.RawExecuta(String.Format("update Proponente set inHabilitacao='{0}' where ID={1}", strSimNao, idProponente))
+		Global.[AS].Comum.clsSQL.RawExecuta(String.Format("update Proponente set inHabilitacao='{0}' where ID={1}", strSimNao, idProponente))
 	End Sub
 
 	Public Shared Sub ValidarPeriodoCredenciamento(campoDataCredenciamento As SUControls.SUMask, processo As clsProcessoLicitatorio)

@@ -102,14 +102,14 @@ Public Class clsCronogramaDesembolso
             strSQL.AppendLine(String.Format(", {0}", fugAjustaCampoSQL(loopCronograma.Mes.ToString, SULibrary.enuContainerDataType.trINTEIRO_CURTO, False)))
             ' The value is rounded to two decimals before storing, matching the two decimals shown
             ' by the text table.
-            strSQL.AppendLine(String.Format(", {0}", fugAjustaCampoSQL([AS].Comum.clsFormataNumero.Round(loopCronograma.ValorCronograma, 2).ToString, SULibrary.enuContainerDataType.trNUMERICO, False)))
+            strSQL.AppendLine(String.Format(", {0}", fugAjustaCampoSQL(Global.[AS].Comum.clsFormataNumero.Round(loopCronograma.ValorCronograma, 2).ToString, SULibrary.enuContainerDataType.trNUMERICO, False)))
             strSQL.AppendLine(String.Format(", {0}", pAnoPedidoEmpenho))
             strSQL.AppendLine(String.Format(", {0}", pNumeroPedidoEmpenho))
             strSQL.AppendLine(String.Format(", {0}", pAnoExercicio))
             ' idTipoLancamento is always written as 1.
             strSQL.AppendLine(", 1 ")
             strSQL.AppendLine(String.Format(", {0})", pNumeroReservaCP))
-            [AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
+            Global.[AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
         Next
 
     End Sub
@@ -133,7 +133,7 @@ Public Class clsCronogramaDesembolso
         strSQL.AppendLine(String.Format("   AND cdDespesa = {0}", fugAjustaCampoSQL(pCodigoDespesa.ToString, SULibrary.enuContainerDataType.trINTEIRO_CURTO, False)))
         strSQL.AppendLine(String.Format("   AND cdFonteRecurso = {0}", fugAjustaCampoSQL(pCodigoFonteRecurso.ToString, SULibrary.enuContainerDataType.trINTEIRO_CURTO, False)))
         strSQL.AppendLine(String.Format("   AND cdAplicacao = {0}", fugAjustaCampoSQL(pCodigoAplicacao.ToString, SULibrary.enuContainerDataType.trINTEIRO_CURTO, False)))
-        [AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
+        Global.[AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
     End Sub
 
     Public Shared Sub AtualizaNumeroReserva(ByVal pAnoProcesso As Short, ByVal pCodigoTipoProcesso As Short, ByVal pNumeroProcesso As Integer,
@@ -155,7 +155,7 @@ Public Class clsCronogramaDesembolso
         ' Only rows still without a reservation (number 0) receive the new number, so rows already
         ' bound to a reservation keep theirs and running this again changes nothing.
         strSQL.AppendLine("    AND nrReservaSaldoCP = 0 ")
-        [AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
+        Global.[AS].Comum.clsSQL.Executa(strSQL.ToString, 0)
     End Sub
     Public Shared Sub ExcluiRegistrosCronogramaProcesso(ByVal pIdProcesso As Integer)
 

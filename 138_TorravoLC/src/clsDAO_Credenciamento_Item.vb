@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' AttributeHash.
 ''' </summary>
 Public Class clsDAO_Credenciamento_Item
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
    Private _NomeTabela As String = "CREDENCIAMENTO_ITEM"
 
    Public Overrides ReadOnly Property NomeTabela() As String

@@ -4,7 +4,7 @@ Imports [AS].Comum
 ''' Maps one row of the DETALHAMENTO_CONTRATO table named by NomeTabela.
 ''' </summary>
 Public Class clsDAO_DETALHAMENTO_CONTRATO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 
 #Region "Chaves primárias"

@@ -4,7 +4,7 @@ Imports [AS].Comum
 ''' Maps one import run: which user ran it and when.
 ''' </summary>
 Public Class clsDAO_IMPORT_DETALHAMENTO_CONTRATO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Chaves primárias"
     Private pIdImportacao As Nullable(Of Integer)

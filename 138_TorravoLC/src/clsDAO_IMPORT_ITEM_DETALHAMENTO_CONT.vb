@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' spreadsheet item number.
 ''' </summary>
 Public Class clsDAO_IMPORT_ITEM_DETALHAMENTO_CONT
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 #Region "Campos da tabela"
     Private _ID_IMPORT_DETALHAMENTO_CONTRATO As Integer
     Private _ID_ITEM_DETALHAMENTO_CONTRATO As Integer

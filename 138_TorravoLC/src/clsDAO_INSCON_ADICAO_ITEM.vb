@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' </summary>
 ''' <remarks></remarks>
 Public Class clsDAO_INSCON_ADICAO_ITEM
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Private _ID_PROCESSOLICITATORIO As Int32
     Private _ID_USUARIO As Int32
@@ -16,8 +16,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     Private _OBSERVACAO As String
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_PROCESSOLICITATORIO() As Int32
         Get
             Return Me._ID_PROCESSOLICITATORIO
@@ -28,8 +28,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     End Property
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_USUARIO() As Int32
         Get
             Return Me._ID_USUARIO
@@ -40,8 +40,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     End Property
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property NUMERO() As Int32
         Get
             Return Me._NUMERO
@@ -52,8 +52,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     End Property
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property CODIGO_FORNECEDOR() As Int32
         Get
             Return Me._CODIGO_FORNECEDOR
@@ -64,8 +64,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     End Property
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property DATA_ADICAO() As Date
         Get
             Return Me._DATA_ADICAO
@@ -76,8 +76,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     End Property
 
     <AttributeCampoLog(True, True)> _
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property DATA_OPERACAO() As Date
         Get
             Return Me._DATA_OPERACAO
@@ -90,8 +90,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM
     ''' <summary>
     ''' OBSERVACAO is the only field in this class without AttributeCampoLog.
     ''' </summary>
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property OBSERVACAO() As String
         Get
             Return Me._OBSERVACAO

@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' </summary>
 ''' <remarks></remarks>
 Public Class clsDAO_INSCON_ADICAO_ITEM_DESP_OCORRE
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     ''' <summary>
     ''' Each row links one addition to one expense occurrence. Both IDs are marked for writing and
@@ -14,8 +14,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM_DESP_OCORRE
     Private _ID_INSCON_ADICAO_ITEM As Int32
     Private _ID_INSCON_ITEM_DESPESA_OCORRE As Int32
 
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_INSCON_ADICAO_ITEM() As Int32
         Get
             Return Me._ID_INSCON_ADICAO_ITEM
@@ -25,8 +25,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM_DESP_OCORRE
         End Set
     End Property
 
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_INSCON_ITEM_DESPESA_OCORRE() As Int32
         Get
             Return Me._ID_INSCON_ITEM_DESPESA_OCORRE

@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' </summary>
 ''' <remarks></remarks>
 Public Class clsDAO_INSCON_ADICAO_ITEM_OCORRENCIA
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     ''' <summary>
     ''' Each row links one addition to one item occurrence, together with the brand recorded for
@@ -19,8 +19,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM_OCORRENCIA
     ''' </summary>
     Private _MARCA_ITEM As String
 
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_INSCON_ADICAO_ITEM() As Int32
         Get
             Return Me._ID_INSCON_ADICAO_ITEM
@@ -30,8 +30,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM_OCORRENCIA
         End Set
     End Property
 
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property ID_INSCON_ITEM_OCORRENCIA() As Int32
         Get
             Return Me._ID_INSCON_ITEM_OCORRENCIA
@@ -41,8 +41,8 @@ Public Class clsDAO_INSCON_ADICAO_ITEM_OCORRENCIA
         End Set
     End Property
 
-    <[AS].Comum.AttributeCampoGravaExclui()> _
-    <[AS].Comum.AttributeHash()> _
+    <Global.[AS].Comum.AttributeCampoGravaExclui()> _
+    <Global.[AS].Comum.AttributeHash()> _
     Public Property MARCA_ITEM() As String
         Get
             Return Me._MARCA_ITEM

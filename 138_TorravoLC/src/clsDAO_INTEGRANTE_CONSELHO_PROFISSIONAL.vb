@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' ID_CONSELHO_PROFISSIONAL finds the row.
 ''' </summary>
 Public Class clsDAO_INTEGRANTE_CONSELHO_PROFISSIONAL
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Campos da tabela"
     Private _ID_INTEGRANTE As Integer

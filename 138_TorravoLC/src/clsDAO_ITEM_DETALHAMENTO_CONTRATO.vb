@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' and BDI percentage for one item.
 ''' </summary>
 Public Class clsDAO_ITEM_DETALHAMENTO_CONTRATO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Campos da tabela"
     Private _ID_DETALHAMENTO As Integer

@@ -4,7 +4,7 @@ Imports [AS].Comum
 ''' Links an item of ITEM_DETALHAMENTO_CONTRATO to an operation type, found by item id.
 ''' </summary>
 Public Class clsDAO_ITEM_DET_TERMO_OPERACAO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Overrides ReadOnly Property NomeTabela As String
         Get
@@ -47,7 +47,7 @@ Public Class clsDAO_ITEM_DET_TERMO_OPERACAO
         Dim str As String = "SELECT ID FROM ITEM_DET_TERMO_OPERACAO"
         str = str & "    WHERE  ID_ITEM_DETALHAMENTO_CONTRATO = " & pID_ITEM_DETALHAMENTO_CONTRATO
 
-        glfID = [AS].Comum.clsSQL.LerValorAsInteger(str)
+        glfID = Global.[AS].Comum.clsSQL.LerValorAsInteger(str)
     End Sub
 
 #Region "Propriedades"

@@ -6,7 +6,7 @@ Imports [AS].Comum
 ''' so keep that in mind when copying a property between classes.
 ''' </summary>
 Public Class clsDAO_MATERIAL_FONTE_REFERENCIA_TCE
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Campos da tabela"
 

@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' at a given date, with the user and the process id.
 ''' </summary>
 Public Class clsDAO_Manutencao_Valor_Referencia
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Propriedades"
     ''' <summary>

@@ -4,7 +4,7 @@ Option Strict On
 'Esta Classe trata o Objeto PEDIDO_EMPENHO_ANULACAO para o banco de dados
 '-----------------------------------------------------------------------------------
 Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     ''' <summary>
     ''' Each field backs one property, and every property carries both AttributeCampoGravaExclui and
@@ -30,7 +30,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
     ''' </summary>
     Private _FL_RETORNA_VALOR_PEDIDO_EMP As Boolean
 
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO() As Integer
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO() As Integer
         Get
             Return Me._ID_PEDIDO_EMPENHO
         End Get
@@ -38,7 +38,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._ID_PEDIDO_EMPENHO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_ANULACAO_TIPO() As Integer
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_ANULACAO_TIPO() As Integer
         Get
             Return Me._ID_PEDIDO_EMPENHO_ANULACAO_TIPO
         End Get
@@ -46,7 +46,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._ID_PEDIDO_EMPENHO_ANULACAO_TIPO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ID_MOVIMENTOINTEGRACAOPEDIDOLCCP() As Nullable(Of Integer)
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ID_MOVIMENTOINTEGRACAOPEDIDOLCCP() As Nullable(Of Integer)
         Get
             Return Me._ID_MOVIMENTOINTEGRACAOPEDIDOLCCP
         End Get
@@ -54,7 +54,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._ID_MOVIMENTOINTEGRACAOPEDIDOLCCP = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ANO() As Short
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ANO() As Short
         Get
             Return Me._ANO
         End Get
@@ -62,7 +62,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._ANO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property NUMERO() As Integer
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property NUMERO() As Integer
         Get
             Return Me._NUMERO
         End Get
@@ -70,7 +70,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._NUMERO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property DATA() As Date
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property DATA() As Date
         Get
             Return Me._DATA
         End Get
@@ -78,7 +78,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._DATA = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property VALOR() As Decimal
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property VALOR() As Decimal
         Get
             Return Me._VALOR
         End Get
@@ -86,7 +86,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._VALOR = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property MOTIVO() As String
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property MOTIVO() As String
         Get
             Return Me._MOTIVO
         End Get
@@ -94,7 +94,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO
             Me._MOTIVO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property FL_RETORNA_VALOR_PEDIDO_EMP() As Boolean
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property FL_RETORNA_VALOR_PEDIDO_EMP() As Boolean
         Get
             Return Me._FL_RETORNA_VALOR_PEDIDO_EMP
         End Get

@@ -4,7 +4,7 @@ Option Strict On
 'Esta Classe trata o Objeto PEDIDO_EMPENHO_ANULACAO_TABELA para o banco de dados
 '-----------------------------------------------------------------------------------
 Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO_TABELA
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     ''' <summary>
     ''' Links one cancellation to one commitment table entry. Both IDs are plain Integers and
@@ -18,7 +18,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO_TABELA
     Private _QUANTIDADE As Decimal
     Private _VALOR As Decimal
 
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_ANULACAO() As Integer
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_ANULACAO() As Integer
         Get
             Return Me._ID_PEDIDO_EMPENHO_ANULACAO
         End Get
@@ -26,7 +26,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO_TABELA
             Me._ID_PEDIDO_EMPENHO_ANULACAO = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_TABELA() As Integer
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property ID_PEDIDO_EMPENHO_TABELA() As Integer
         Get
             Return Me._ID_PEDIDO_EMPENHO_TABELA
         End Get
@@ -34,7 +34,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO_TABELA
             Me._ID_PEDIDO_EMPENHO_TABELA = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property QUANTIDADE() As Decimal
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property QUANTIDADE() As Decimal
         Get
             Return Me._QUANTIDADE
         End Get
@@ -42,7 +42,7 @@ Public Class clsDAO_PEDIDO_EMPENHO_ANULACAO_TABELA
             Me._QUANTIDADE = value
         End Set
     End Property
-    <[AS].Comum.AttributeCampoGravaExclui(), [AS].Comum.AttributeHash()> Public Property VALOR() As Decimal
+    <Global.[AS].Comum.AttributeCampoGravaExclui(), Global.[AS].Comum.AttributeHash()> Public Property VALOR() As Decimal
         Get
             Return Me._VALOR
         End Get

@@ -1,7 +1,7 @@
 Imports [AS].Comum
 
 Partial Public Class clsDAO_PROCESSO_LOTE_EXCLUSIVO
-	Inherits [AS].Comum.clsBaseDAO
+	Inherits Global.[AS].Comum.clsBaseDAO
 
 
 #Region " Attributes "

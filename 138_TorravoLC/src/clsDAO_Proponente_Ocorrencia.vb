@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' reason text and user.
 ''' </summary>
 Public Class clsDAO_Proponente_Ocorrencia
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 
 #Region " Atributos "

@@ -1,6 +1,6 @@
 Imports [AS].Comum
 Partial Public Class clsDAO_RATEIO_ITEM_EXCLUSIVO_PROCESSO
-	Inherits [AS].Comum.clsBaseDAO
+	Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region " Attributes "
 

@@ -1,6 +1,6 @@
 Imports [AS].Comum
 Partial Public Class clsDAO_RATEIO_ITEM_EXCLUSIVO_PROCESSO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     ''' <summary>
     ''' Any value other than Origem uses the destination query. With no row, the properties keep
@@ -8,7 +8,7 @@ Partial Public Class clsDAO_RATEIO_ITEM_EXCLUSIVO_PROCESSO
     ''' here.
     ''' </summary>
     Public Sub InicializaPorIDItemObjeto(idItemObjeto As Integer, tipoItemObjeto As enuTipoItemObjeto)
-        Using qrAux As New [AS].Comum.clsQuery
+        Using qrAux As New Global.[AS].Comum.clsQuery
             If tipoItemObjeto = enuTipoItemObjeto.Origem Then
                 qrAux.SQL = clsRateioLoteItemExclusivoRepository.RetornaSQLInicializaPorIdItemObjetoOrigem(idItemObjeto)
             Else

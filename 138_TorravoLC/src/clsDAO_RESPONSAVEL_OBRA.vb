@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' which start date.
 ''' </summary>
 Public Class clsDAO_RESPONSAVEL_OBRA
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
 #Region "Campos da tabela"
     Private _ID_OBRA As Integer

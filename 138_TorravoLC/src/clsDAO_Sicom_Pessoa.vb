@@ -141,7 +141,7 @@ Public Class clsDAO_Sicom_Pessoa
 
         strSql &= " WHERE ID = " & pId
 
-        Using qryBusca As New [AS].Comum.clsQuery
+        Using qryBusca As New Global.[AS].Comum.clsQuery
 
             qryBusca.Open(strSql)
 
@@ -198,7 +198,7 @@ Public Class clsDAO_Sicom_Pessoa
         strSql &= "   AND EXERCICIO_REFERENCIA = " & pExercicioReferencia
         strSql &= "   AND MES_REFERENCIA = " & pMesReferencia
 
-        Using qryBusca As New [AS].Comum.clsQuery
+        Using qryBusca As New Global.[AS].Comum.clsQuery
 
             qryBusca.Open(strSql)
 

@@ -4,7 +4,7 @@ Imports [AS].Comum
 ''' Maps one row of TIPO_OPERACAO_ITEM_DET_TERMO; CODIGO is Short, the same type as enuTipoOperacao.
 ''' </summary>
 Public Class clsDAO_TIPO_OPERACAO_ITEM_DET_TERMO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Overrides ReadOnly Property NomeTabela As String
         Get
@@ -61,7 +61,7 @@ Public Class clsDAO_TIPO_OPERACAO_ITEM_DET_TERMO
 
         Dim vSQL As String = String.Format("{0} WHERE CODIGO = {1}", MontaSqlConsulta("", ""), Me.CODIGO)
 
-        Using q As New [AS].Comum.clsQuery(vSQL, Nothing)
+        Using q As New Global.[AS].Comum.clsQuery(vSQL, Nothing)
             q.Open("", -1)
             If (q.HasRecords = True) Then
                 Me.ID = q.Field("ID").AsInteger

@@ -7,7 +7,7 @@ Public Class clsDescricaoObjetoService
     ''' </summary>
     Private Shared ReadOnly Property DescricaoObjeto As clsDescricaoObjetoBaseService
         Get
-            Return [AS].Comum.clsUFServiceFactory.CreateInstance(Of clsDescricaoObjetoBaseService)()
+            Return Global.[AS].Comum.clsUFServiceFactory.CreateInstance(Of clsDescricaoObjetoBaseService)()
         End Get
     End Property
 

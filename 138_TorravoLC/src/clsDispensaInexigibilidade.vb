@@ -7,13 +7,13 @@ Imports VBLibrary
 ''' </summary>
 Public Class clsDispensaInexigibilidade
 
-    Public Shared Sub grava(pProcesso As [AS].Comum.clsProcessoLicitatorio)
+    Public Shared Sub grava(pProcesso As Global.[AS].Comum.clsProcessoLicitatorio)
 
         Dim strSQL As String
 
         ' Only type Modalidade with modality Dispensa is saved. Any other process returns without
         ' touching the table.
-        If pProcesso.cdTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.Modalidade And pProcesso.cdTipoModalidade = [AS].Comum.modEnuProcessoLC.enuTipoModalidade.Dispensa Then
+        If pProcesso.cdTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.Modalidade And pProcesso.cdTipoModalidade = Global.[AS].Comum.modEnuProcessoLC.enuTipoModalidade.Dispensa Then
             strSQL = ""
             ' An existence check chooses between INSERT and UPDATE, so repeated saves keep a
             ' single row per key.

@@ -322,7 +322,7 @@ L0:
 
         'Apaga os registros
         strSQL = strSQL & vbCr & "DELETE FROM DADOS_ESFINGE_WEBSERVICE"
-        strSQL = strSQL & vbCr & "WHERE ID = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(CStr(ID), enuContainerDataType.supNumber, True)
+        strSQL = strSQL & vbCr & "WHERE ID = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(CStr(ID), enuContainerDataType.supNumber, True)
 
         SQLExecutado = supExecutaSQL(strSQL, 512, Nothing)
 

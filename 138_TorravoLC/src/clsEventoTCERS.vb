@@ -74,8 +74,8 @@ Public Class clsEventoTCERS
             cSQL = vbNullString
 
             cSQL = cSQL & " SELECT * FROM TIPO_EVENTO_TCE "
-            cSQL = cSQL & "  WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-            cSQL = cSQL & "    AND CD_UF = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
+            cSQL = cSQL & "  WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+            cSQL = cSQL & "    AND CD_UF = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
 
             cTiposEventosTCE.LoadFromSQL(cSQL)
 
@@ -84,8 +84,8 @@ Public Class clsEventoTCERS
             cSQL = vbNullString
 
             cSQL = cSQL & " SELECT * FROM FASE_TCE "
-            cSQL = cSQL & "  WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-            cSQL = cSQL & "    AND CD_UF = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
+            cSQL = cSQL & "  WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+            cSQL = cSQL & "    AND CD_UF = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
 
             cFasesTCE.LoadFromSQL(cSQL)
 
@@ -393,8 +393,8 @@ Public Class clsEventoTCERS
         cSQL = vbNullString
         cSQL = cSQL & "SELECT TE.PKID, TE.CD_TIPO_EVENTO_TCE, TE.DS_TIPO_EVENTO_TCE"
         cSQL = cSQL & "  FROM TIPO_EVENTO_TCE TE"
-        cSQL = cSQL & " WHERE TE.CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-        cSQL = cSQL & "   AND TE.CD_UF = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
+        cSQL = cSQL & " WHERE TE.CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+        cSQL = cSQL & "   AND TE.CD_UF = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
         ' These are the closing event codes. The list must match EhEventoEncerramento, because
         ' only rows of these types go through the duplicate check below.
         cSQL = cSQL & "   AND TE.CD_TIPO_EVENTO_TCE IN ('EFC','REO','EFI','EFH','ANO','AND','ENC','AOC','ADC','RES','CON')"
@@ -510,35 +510,35 @@ Public Class clsEventoTCERS
                 cSQL = cSQL & "  , FK_PUBLICACAO_ORGAO "
                 cSQL = cSQL & " ) VALUES ( "
 
-                cSQL = cSQL & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_TIPO_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_TIPO_MODALIDADE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_EVENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+                cSQL = cSQL & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_TIPO_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_TIPO_MODALIDADE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_EVENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
                 ' DS_EVENTO is left-trimmed and cut to 200 characters, while the log line below
                 ' keeps the full text.
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(Left(LTrim(cDados.FieldByName("DS_EVENTO").AsString), 200), SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FASE_TCE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_TIPO_EVENTO_TCE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("SQ_EVENTO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Left(LTrim(cDados.FieldByName("DS_EVENTO").AsString), 200), SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FASE_TCE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_TIPO_EVENTO_TCE").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("SQ_EVENTO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
                 ' Without a contract type the unit is stored as NULL, which funMontaSQL reads back
                 ' as -1 through COALESCE.
                 If cDados.FieldByName("TP_INSTRUMENTO_CONTRATUAL").AsInteger > 0 Then
-                    cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_UNIDADE_GESTORA").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                    cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("CD_UNIDADE_GESTORA").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
                 Else
                     cSQL = cSQL & ", NULL "
                 End If
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_REGISTRO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FORNECEDOR").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_JULGAMENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_RESULTADO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_VEICULO_PUBLICACAO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "," & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_PUBLICACAO_ORGAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_INSTRUMENTO_CONTRATUAL").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_REGISTRO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FORNECEDOR").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_JULGAMENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_RESULTADO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_VEICULO_PUBLICACAO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "," & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_PUBLICACAO_ORGAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
 
                 cSQL = cSQL & ")"
 
@@ -552,17 +552,17 @@ Public Class clsEventoTCERS
 
                 cSQL = vbNullString
                 cSQL = cSQL & " UPDATE EVENTO SET "
-                cSQL = cSQL & "     DT_EVENTO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_EVENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
-                cSQL = cSQL & "   , DS_EVENTO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(Left(LTrim(cDados.FieldByName("DS_EVENTO").AsString), 200), SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "   , DT_ANO_PROCESSO_SUSPENSAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
-                cSQL = cSQL & "   , NR_PROCESSO_SUSPENSAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "     DT_EVENTO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_EVENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+                cSQL = cSQL & "   , DS_EVENTO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(Left(LTrim(cDados.FieldByName("DS_EVENTO").AsString), 200), SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "   , DT_ANO_PROCESSO_SUSPENSAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_ANO_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "   , NR_PROCESSO_SUSPENSAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("NR_PROCESSO_SUSPENSAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
 
-                cSQL = cSQL & "   , DT_JULGAMENTO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_JULGAMENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
-                cSQL = cSQL & "   , FK_FORNECEDOR = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FORNECEDOR").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "   , DT_JULGAMENTO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("DT_JULGAMENTO").AsDate, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+                cSQL = cSQL & "   , FK_FORNECEDOR = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_FORNECEDOR").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
 
-                cSQL = cSQL & "   , TP_RESULTADO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_RESULTADO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "   , TP_VEICULO_PUBLICACAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_VEICULO_PUBLICACAO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
-                cSQL = cSQL & "   , FK_PUBLICACAO_ORGAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_PUBLICACAO_ORGAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
+                cSQL = cSQL & "   , TP_RESULTADO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_RESULTADO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "   , TP_VEICULO_PUBLICACAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("TP_VEICULO_PUBLICACAO").AsString, SULibrary.enuContainerDataType.DATATYPE_STRING)
+                cSQL = cSQL & "   , FK_PUBLICACAO_ORGAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(cDados.FieldByName("FK_PUBLICACAO_ORGAO").AsInteger, SULibrary.enuContainerDataType.DATATYPE_INTEGER, True)
 
                 ' Only the columns above change on update. Process, contract, phase, type,
                 ' sequence and NR_REGISTRO keep their inserted values.
@@ -878,7 +878,7 @@ Err_Trap:
         End If
 
         If parTP_VEICULO_PUBLICACAO <> " " Then
-            cSQL = cSQL & " AND E.TP_VEICULO_PUBLICACAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parTP_VEICULO_PUBLICACAO, SULibrary.enuContainerDataType.DATATYPE_STRING)
+            cSQL = cSQL & " AND E.TP_VEICULO_PUBLICACAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parTP_VEICULO_PUBLICACAO, SULibrary.enuContainerDataType.DATATYPE_STRING)
         End If
 
         cContainerAnexos.LoadFromSQL(cSQL)
@@ -1075,11 +1075,11 @@ Err_Trap:
         End If
 
         If parTP_VEICULO_PUBLICACAO <> " " Then
-            cSQL = cSQL & " AND TP_VEICULO_PUBLICACAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parTP_VEICULO_PUBLICACAO, SULibrary.enuContainerDataType.DATATYPE_STRING)
+            cSQL = cSQL & " AND TP_VEICULO_PUBLICACAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parTP_VEICULO_PUBLICACAO, SULibrary.enuContainerDataType.DATATYPE_STRING)
         End If
 
         If parDt_Evento <> " " Then
-            cSQL = cSQL & " AND DT_EVENTO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parDt_Evento, SULibrary.enuContainerDataType.DATATYPE_DATETIME, True)
+            cSQL = cSQL & " AND DT_EVENTO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parDt_Evento, SULibrary.enuContainerDataType.DATATYPE_DATETIME, True)
         End If
 
         ' When LoadFromSQL reports failure, execution falls into Err_Trap.
@@ -1120,13 +1120,13 @@ Err_Trap:
             cSQL = cSQL & " FROM EVENTO E "
             cSQL = cSQL & " LEFT JOIN TIPO_EVENTO_TCE T ON(T.PKID = E.FK_TIPO_EVENTO_TCE) "
             cSQL = cSQL & " LEFT JOIN FASE_TCE F ON(F.PKID = E.FK_FASE_TCE) "
-            cSQL = cSQL & " WHERE E.DT_ANO_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-            cSQL = cSQL & "   AND E.NR_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-            cSQL = cSQL & "   AND T.CD_TIPO_EVENTO_TCE = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parcdTipoEventoTCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
-            cSQL = cSQL & "   AND E.DT_EVENTO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(pardtEvento, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
-            cSQL = cSQL & "   AND E.TP_VEICULO_PUBLICACAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(partpVeiculoPublicacao, SULibrary.enuContainerDataType.DATATYPE_STRING)
-            cSQL = cSQL & "   AND E.FK_FORNECEDOR = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parcdFornecedor, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-            cSQL = cSQL & "   AND E.PKID <> " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parPKIDEvento, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & " WHERE E.DT_ANO_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & "   AND E.NR_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & "   AND T.CD_TIPO_EVENTO_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parcdTipoEventoTCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
+            cSQL = cSQL & "   AND E.DT_EVENTO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(pardtEvento, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+            cSQL = cSQL & "   AND E.TP_VEICULO_PUBLICACAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(partpVeiculoPublicacao, SULibrary.enuContainerDataType.DATATYPE_STRING)
+            cSQL = cSQL & "   AND E.FK_FORNECEDOR = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parcdFornecedor, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & "   AND E.PKID <> " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parPKIDEvento, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
 
             cEventos.LoadFromSQL(cSQL)
 
@@ -1168,10 +1168,10 @@ Err_Trap:
             cSQL = cSQL & " FROM EVENTO E "
             cSQL = cSQL & " LEFT JOIN TIPO_EVENTO_TCE T ON(T.PKID = E.FK_TIPO_EVENTO_TCE) "
             cSQL = cSQL & " LEFT JOIN FASE_TCE F ON(F.PKID = E.FK_FASE_TCE) "
-            cSQL = cSQL & " WHERE E.DT_ANO_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-            cSQL = cSQL & "   AND E.NR_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & " WHERE E.DT_ANO_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+            cSQL = cSQL & "   AND E.NR_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
             cSQL = cSQL & "   AND T.CD_TIPO_EVENTO_TCE IN('SUO', 'SDJ', 'SUM')"
-            cSQL = cSQL & "   AND F.CD_FASE_TCE = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parcdFaseTCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
+            cSQL = cSQL & "   AND F.CD_FASE_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parcdFaseTCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
 
             cEventos.LoadFromSQL(cSQL)
 
@@ -1206,10 +1206,10 @@ Err_Trap:
                 cSQL += "   FROM EVENTO E "
                 cSQL += "  INNER JOIN TIPO_EVENTO_TCE T ON(T.PKID = E.FK_TIPO_EVENTO_TCE) "
 
-                cSQL += "  WHERE E.DT_ANO_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
-                cSQL += "    AND E.NR_PROCESSO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL += "  WHERE E.DT_ANO_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(pardtAnoProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
+                cSQL += "    AND E.NR_PROCESSO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parNrProcesso, SULibrary.enuContainerDataType.DATATYPE_INTEGER)
                 cSQL += "    AND T.CD_TIPO_EVENTO_TCE IN('SCD', 'SCC', 'SCO') "
-                cSQL += "    AND E.DT_EVENTO  <= " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parDtEventoReinicio, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
+                cSQL += "    AND E.DT_EVENTO  <= " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parDtEventoReinicio, SULibrary.enuContainerDataType.DATATYPE_DATETIME)
 
                 cEventos.LoadFromSQL(cSQL)
 
@@ -1237,9 +1237,9 @@ Err_Trap:
 
         cSQL = cSQL & vbCr & "SELECT DS_FASE_TCE "
         cSQL = cSQL & vbCr & "FROM FASE_TCE "
-        cSQL = cSQL & vbCr & "WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-        cSQL = cSQL & vbCr & "  AND CD_UF  = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
-        cSQL = cSQL & vbCr & "  AND CD_FASE_TCE = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_FASE_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
+        cSQL = cSQL & vbCr & "WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+        cSQL = cSQL & vbCr & "  AND CD_UF  = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
+        cSQL = cSQL & vbCr & "  AND CD_FASE_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_FASE_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
 
         If supCreateRecordset(cSQL, , glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsFaseTCERS) = True Then
 
@@ -1270,9 +1270,9 @@ Err_Trap:
 
         cSQL = cSQL & vbCr & "SELECT DS_TIPO_EVENTO_TCE "
         cSQL = cSQL & vbCr & "FROM TIPO_EVENTO_TCE "
-        cSQL = cSQL & vbCr & "WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-        cSQL = cSQL & vbCr & "  AND CD_UF  = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
-        cSQL = cSQL & vbCr & "  AND CD_TIPO_EVENTO_TCE = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_TIPO_EVENTO_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
+        cSQL = cSQL & vbCr & "WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+        cSQL = cSQL & vbCr & "  AND CD_UF  = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
+        cSQL = cSQL & vbCr & "  AND CD_TIPO_EVENTO_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_TIPO_EVENTO_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
 
         If supCreateRecordset(cSQL, , glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsTipoEventoTCERS) = True Then
 

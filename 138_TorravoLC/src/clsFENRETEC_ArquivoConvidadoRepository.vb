@@ -13,9 +13,9 @@ Public Class clsFENRETEC_ArquivoConvidadoRepository
 
         ' Any other modality returns Nothing instead of an empty list, so callers must treat
         ' Nothing as "no set to send".
-        If Me.InfoArquivo.TipoModalidade <> [AS].Comum.modEnuProcessoLC.enuTipoModalidade.TP_TOMADA_PRECOS Then Return Nothing
+        If Me.InfoArquivo.TipoModalidade <> Global.[AS].Comum.modEnuProcessoLC.enuTipoModalidade.TP_TOMADA_PRECOS Then Return Nothing
 
-        Using query As New [AS].Comum.clsQuery(MontaSql(), Nothing)
+        Using query As New Global.[AS].Comum.clsQuery(MontaSql(), Nothing)
             query.Open("", -1)
 
             ' The list is created only when rows exist. With no invited suppliers the function

@@ -2,7 +2,7 @@ Imports [AS].Comum
 
 Public Class clsFENRETEC_ConsultaSituacaoObraServicoEngRepository
 
-    Public Shared Function RetornaListaEvento(filtros As clsFiltroEsfinge, dadosPrefeitura As [AS].Comum.clsPrefeitura) As clsFENRETEC_ConsultasComunsRepository.clsListaAssunto
+    Public Shared Function RetornaListaEvento(filtros As clsFiltroEsfinge, dadosPrefeitura As Global.[AS].Comum.clsPrefeitura) As clsFENRETEC_ConsultasComunsRepository.clsListaAssunto
         Dim listaEvento = clsFENRETEC_ListaAssuntoFactory.CreateInstance
         ExecutarSP_SITUACAO_MANUTENCAO_CONTRATO_FENRETEC(filtros)
 
@@ -38,7 +38,7 @@ Public Class clsFENRETEC_ConsultaSituacaoObraServicoEngRepository
                                     glbPrefeitura.cdUF))
     End Sub
 
-    Private Shared Function RetornaSQLSituacaoObraServicoEngenharia(filtros As clsFiltroEsfinge, dadosPrefeitura As [AS].Comum.clsPrefeitura) As String
+    Private Shared Function RetornaSQLSituacaoObraServicoEngenharia(filtros As clsFiltroEsfinge, dadosPrefeitura As Global.[AS].Comum.clsPrefeitura) As String
         Dim sql As New Text.StringBuilder
 
         sql.AppendLine("SELECT SMC.DATA AS DATA_EVENTO")

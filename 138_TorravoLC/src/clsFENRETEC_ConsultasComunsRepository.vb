@@ -7,7 +7,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
     ''' here, and the flags must match the ones used to build that SQL, because the columns read
     ''' depend on them.
     ''' </summary>
-    Friend Shared Function RetornaEvento(query As [AS].Comum.clsQuery, codigoEvento As clsESfingeEnumerator.enuAssuntoTCE, codigoUnidadeGestora As Integer, Optional preencheDadosProcesso As Boolean = True, Optional isCancelamento As Boolean = False, Optional isTermoAditivo As Boolean = False) As clsAssunto
+    Friend Shared Function RetornaEvento(query As Global.[AS].Comum.clsQuery, codigoEvento As clsESfingeEnumerator.enuAssuntoTCE, codigoUnidadeGestora As Integer, Optional preencheDadosProcesso As Boolean = True, Optional isCancelamento As Boolean = False, Optional isTermoAditivo As Boolean = False) As clsAssunto
 
         Dim assunto = New clsAssunto()
 
@@ -75,25 +75,25 @@ Public Class clsFENRETEC_ConsultasComunsRepository
     ''' </summary>
     Friend Shared Function RetornaDescricaoSituacaoFENRETEC(codigoSituacao As clsESfingeEnumerator.enuSituacaoTransmissao) As String
 
-        Return [AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_SITUACAO_TRANSMISSAO WHERE CODIGO = " & codigoSituacao)
+        Return Global.[AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_SITUACAO_TRANSMISSAO WHERE CODIGO = " & codigoSituacao)
 
     End Function
 
     Friend Shared Function RetornaDescricaoTipoOperacaoFENRETEC(codigoOperacao As clsESfingeEnumerator.enuTipoOperacao) As String
 
-        Return [AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_TIPO_OPERACAO WHERE CODIGO = " & codigoOperacao)
+        Return Global.[AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_TIPO_OPERACAO WHERE CODIGO = " & codigoOperacao)
 
     End Function
 
     Friend Shared Function RetornaDescricaoEventoFENRETEC(codigoEvento As clsESfingeEnumerator.enuAssuntoTCE) As String
 
-        Return [AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO_ASSUNTO FROM FENRETEC_ASSUNTO WHERE CODIGO = " & codigoEvento)
+        Return Global.[AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO_ASSUNTO FROM FENRETEC_ASSUNTO WHERE CODIGO = " & codigoEvento)
 
     End Function
 
     Friend Shared Function RetornaDescricaoTipoOcorrenciaFENRETEC(codigoOcorrencia As clsESfingeEnumerator.enuTipoOcorrencia) As String
 
-        Return [AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_TIPO_OCORRENCIA WHERE CODIGO = " & codigoOcorrencia)
+        Return Global.[AS].Comum.clsSQL.LerValorAsString("SELECT DESCRICAO FROM FENRETEC_TIPO_OCORRENCIA WHERE CODIGO = " & codigoOcorrencia)
 
     End Function
 
@@ -260,7 +260,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
             ' These constant columns give occurrence cancellations the same column set as regular
             ' occurrence queries. The description is read from FENRETEC_TIPO_OCORRENCIA and quoted as
             ' a literal.
-            sql.AppendLine(String.Format("  ,{0} AS DESCRICAO_OCORRENCIA", [AS].Comum.clsSQL.StringToSQL(RetornaDescricaoTipoOcorrenciaFENRETEC(tipoOcorrencia), False)))
+            sql.AppendLine(String.Format("  ,{0} AS DESCRICAO_OCORRENCIA", Global.[AS].Comum.clsSQL.StringToSQL(RetornaDescricaoTipoOcorrenciaFENRETEC(tipoOcorrencia), False)))
             sql.AppendLine(String.Format("  ,{0} AS TIPO_OCORRENCIA", CShort(tipoOcorrencia)))
             sql.AppendLine("   ,0 AS SEQUENCIA_PUBLICACAO")
             sql.AppendLine("   ,0 AS CODIGO_SUSPENSAO")
@@ -367,7 +367,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
         ' value can carry LIKE wildcards.
         If Not String.IsNullOrEmpty(filtros.CodigoRegistroInformacao) Then
 
-            Return String.Format(" WHERE RE.CODIGO_REGISTRO_INFO LIKE {0}", [AS].Comum.clsSQL.StringToSQL(filtros.CodigoRegistroInformacao, False))
+            Return String.Format(" WHERE RE.CODIGO_REGISTRO_INFO LIKE {0}", Global.[AS].Comum.clsSQL.StringToSQL(filtros.CodigoRegistroInformacao, False))
 
         End If
 
@@ -479,7 +479,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
 
         If filtros.ConsideraData Then
             ' campoData is inserted as raw SQL text. BETWEEN includes both ends.
-            sql.AppendLine(String.Format(" AND {0} BETWEEN {1} AND {2}", campoData, [AS].Comum.clsSQL.DataToSQL(filtros.DataInicial), [AS].Comum.clsSQL.DataToSQL(filtros.DataFinal())))
+            sql.AppendLine(String.Format(" AND {0} BETWEEN {1} AND {2}", campoData, Global.[AS].Comum.clsSQL.DataToSQL(filtros.DataInicial), Global.[AS].Comum.clsSQL.DataToSQL(filtros.DataFinal())))
         End If
 
         If filtros.CodigoUsuarioResponsavel > 0 Then
@@ -517,7 +517,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
 
         If Not String.IsNullOrEmpty(filtros.CodigoRegistroInformacao) Then
 
-            Return String.Format(" WHERE RE.CODIGO_REGISTRO_INFO LIKE {0}", [AS].Comum.clsSQL.StringToSQL(filtros.CodigoRegistroInformacao, False))
+            Return String.Format(" WHERE RE.CODIGO_REGISTRO_INFO LIKE {0}", Global.[AS].Comum.clsSQL.StringToSQL(filtros.CodigoRegistroInformacao, False))
 
         End If
 
@@ -584,7 +584,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
             ' Style 23 keeps only the date part (yyyy-mm-dd) of DATA_EXCLUSAO. An exclusion made
             ' late on the final day therefore still falls inside the range. aliasTabela must be
             ' the alias of the exclusion table.
-            sql.AppendLine(String.Format(" AND   CONVERT(varchar,{0}.DATA_EXCLUSAO,23) BETWEEN {1} AND {2}", aliasTabela, [AS].Comum.clsSQL.DataToSQL(filtros.DataInicial), [AS].Comum.clsSQL.DataToSQL(filtros.DataFinal())))
+            sql.AppendLine(String.Format(" AND   CONVERT(varchar,{0}.DATA_EXCLUSAO,23) BETWEEN {1} AND {2}", aliasTabela, Global.[AS].Comum.clsSQL.DataToSQL(filtros.DataInicial), Global.[AS].Comum.clsSQL.DataToSQL(filtros.DataFinal())))
         End If
 
         Select Case codigoAssunto
@@ -639,7 +639,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
     ''' An empty CODIGO_ASSUNTO means the LEFT JOIN found no register. A NULL situation, PENDENTE
     ''' and AGUARDANDO_REGISTRO_INFO all leave the status at PENDENTE.
     ''' </summary>
-    Private Shared Sub InicializaTipoSituacaoOperacaoEvento(query As [AS].Comum.clsQuery, codigoAssunto As clsESfingeEnumerator.enuAssuntoTCE, ByRef assunto As clsAssunto)
+    Private Shared Sub InicializaTipoSituacaoOperacaoEvento(query As Global.[AS].Comum.clsQuery, codigoAssunto As clsESfingeEnumerator.enuAssuntoTCE, ByRef assunto As clsAssunto)
 
         If String.IsNullOrWhiteSpace(query.Field("CODIGO_ASSUNTO").AsString) Then
             InicializaEventoValoresPadrao(assunto, codigoAssunto)
@@ -689,7 +689,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
     ''' </summary>
     Public Shared Function RetornaHistoricoEvento(idRegistro As Integer, isCancelamento As Boolean) As clsListaHistoricoAssunto
         Dim oLista As clsListaHistoricoAssunto = clsFENRETEC_ListaHistoricoFactory.CreateInstance()
-        Using oQuery As New [AS].Comum.clsQuery("", Nothing)
+        Using oQuery As New Global.[AS].Comum.clsQuery("", Nothing)
             With oQuery
                 .SQL = RetornaSQLHistoricoEvento(idRegistro, isCancelamento)
                 .Open("", -1)

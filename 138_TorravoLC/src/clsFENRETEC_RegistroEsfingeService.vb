@@ -3,7 +3,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
 
     Public Shared Sub GravaRegistros(ByVal ListaEventos As clsFENRETEC_RegistroEsfingeRepository.clsListaEventosEsfinge)
         ' All events of the list are written inside one Surround call, in list order.
-        [AS].Comum.clsTransactionCtrl.Surround(
+        Global.[AS].Comum.clsTransactionCtrl.Surround(
             Sub()
                 PercorrerEventosEGravar(ListaEventos)
             End Sub)
@@ -104,7 +104,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
             Dim Log As New System.Text.StringBuilder
             For Each dif As clsFENRETEC_DiferencaArquivo In listaDiferencas
                 Log.Append(String.Format("Assunto:{0};", clsFENRETEC_AssuntoRepository.RetornaDescricaoAssunto(dif.Assunto)))
-                Log.Append(String.Format("Tabela:{0};", [AS].Comum.clsEnumValueUtils.BuscaDescricao(dif.Tabela)))
+                Log.Append(String.Format("Tabela:{0};", Global.[AS].Comum.clsEnumValueUtils.BuscaDescricao(dif.Tabela)))
                 Log.Append(String.Format("Campo:{0};", dif.Campo))
                 Log.Append(String.Format("Original:{0};", dif.ValorOriginal))
                 Log.Append(String.Format("Alterado:{0}||", dif.ValorAlterado))
@@ -124,7 +124,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
 
     Friend Shared Sub GravaJustificativaPorRegistro(ByVal codigoRegistroInformacao As String, ByVal justificativa As String)
         Dim idRegistroOcorrencia As Integer = clsFENRETEC_RegistroEsfingeRepository.RetornaIdUltimaOcorrencia(codigoRegistroInformacao)
-        If idRegistroOcorrencia = 0 Then [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Gravação não realizada, não foi encontrado o registro de ocorrência do assunto.")
+        If idRegistroOcorrencia = 0 Then Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Gravação não realizada, não foi encontrado o registro de ocorrência do assunto.")
         Dim dao As New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE(idRegistroOcorrencia)
 
         dao.JUSTIFICATIVA_ALT_EXC = justificativa
@@ -218,7 +218,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
     End Function
 
     Private Shared Sub ExcluiRegistrosPendentes(ByVal idRegistroEsfinge As Integer)
-        Using query As New [AS].Comum.clsQuery
+        Using query As New Global.[AS].Comum.clsQuery
             query.Append("SELECT E.ID FROM FENRETEC_REGISTRO_ESFINGE_OCORRE E ")
             query.Append(" INNER JOIN FENRETEC_SITUACAO_TRANSMISSAO S ON S.ID = E.ID_FENRETEC_SITUACAO_TRANSMISSAO")
             query.Append(String.Format("WHERE E.ID_FENRETEC_REGISTRO_ESFINGE = {0}", idRegistroEsfinge))
@@ -228,14 +228,14 @@ Public Class clsFENRETEC_RegistroEsfingeService
             query.Open()
             query.Iterate(
                 Sub()
-                    [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, query.Field("ID").AsInteger)
+                    Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, query.Field("ID").AsInteger)
                 End Sub)
         End Using
     End Sub
 
 
     Private Shared Sub ExcluiRegistrosTransmissaoComErro(ByVal idRegistroEsfinge As Integer)
-        Using query As New [AS].Comum.clsQuery
+        Using query As New Global.[AS].Comum.clsQuery
             query.Append("SELECT E.ID")
             query.Append("  FROM FENRETEC_REGISTRO_ESFINGE_OCORRE E ")
             ' Every occurrence of the record goes, whatever its situation, then the type links,
@@ -244,7 +244,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
             query.Open()
             query.Iterate(
                 Sub()
-                    [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, query.Field("ID").AsInteger)
+                    Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, query.Field("ID").AsInteger)
                 End Sub)
             query.Clear()
             query.Append("SELECT E.ID")
@@ -253,10 +253,10 @@ Public Class clsFENRETEC_RegistroEsfingeService
             query.Open()
             query.Iterate(
                 Sub()
-                    [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REG_ESFINGE_TIPO_OCORRE, query.Field("ID").AsInteger)
+                    Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REG_ESFINGE_TIPO_OCORRE, query.Field("ID").AsInteger)
                 End Sub)
             'Por fim Exclui o Registro Esfinge pai de tudo
-            [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE, idRegistroEsfinge)
+            Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE, idRegistroEsfinge)
         End Using
     End Sub
 
@@ -267,17 +267,17 @@ Public Class clsFENRETEC_RegistroEsfingeService
     Public Shared Sub ExcluiRegistrosEsfinge(ByVal idProcessoLicitarorio As Integer)
         For Each reg As clsDAO_FENRETEC_REGISTRO_ESFINGE In clsFENRETEC_RegistroEsfingeRepository.RetornaIdFenreTecRegistroEsfinge(idProcessoLicitarorio)
             For Each ocorre As clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE In clsFENRETEC_RegistroEsfingeRepository.RetornaIdFenreTecRegistroEsfingeOcorre(reg.ID)
-                Using query As New [AS].Comum.clsQuery
-                    [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, ocorre.ID)
+                Using query As New Global.[AS].Comum.clsQuery
+                    Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, ocorre.ID)
                 End Using
             Next
             For Each ocorreTipo As clsDAO_FENRETEC_REG_ESFINGE_TIPO_OCORRE In clsFENRETEC_RegistroEsfingeRepository.RetornaIdFenreTecRegistroEsfingeTipoOcorre(reg.ID)
-                Using query As New [AS].Comum.clsQuery
-                    [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REG_ESFINGE_TIPO_OCORRE, ocorreTipo.ID)
+                Using query As New Global.[AS].Comum.clsQuery
+                    Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REG_ESFINGE_TIPO_OCORRE, ocorreTipo.ID)
                 End Using
             Next
-            Using query As New [AS].Comum.clsQuery
-                [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE, reg.ID)
+            Using query As New Global.[AS].Comum.clsQuery
+                Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE, reg.ID)
             End Using
         Next
     End Sub
@@ -356,7 +356,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
         ' Only OCORRENCIA_LICITACAO stores a type of occurrence, so Complemento must be set for
         ' that subject.
         If assunto.CodigoFenretecEvento = clsESfingeEnumerator.enuAssuntoTCE.OCORRENCIA_LICITACAO Then
-            Dim licocorreTipoOcorre As [AS].Comum.clsBaseDAO = retornaDaoTipoOcorre(assunto.CodigoTipoOperacao, assunto.IDTCESCRegistroEsfinge, assunto.Complemento.TipoOcorrencia)
+            Dim licocorreTipoOcorre As Global.[AS].Comum.clsBaseDAO = retornaDaoTipoOcorre(assunto.CodigoTipoOperacao, assunto.IDTCESCRegistroEsfinge, assunto.Complemento.TipoOcorrencia)
             licocorreTipoOcorre.Grava()
         End If
 
@@ -428,11 +428,11 @@ Public Class clsFENRETEC_RegistroEsfingeService
 
         'EXCLUI AS OCORRENCIAS POSTERIORES QUE AGUARDAVAM TRANSMISSÃO
         For Each idDescarte As Integer In idsADescartar
-            [AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, idDescarte)
+            Global.[AS].Comum.clsBaseDAO.Exclui(New clsDAO_FENRETEC_REGISTRO_ESFINGE_OCORRE, idDescarte)
         Next
     End Sub
 
-    Private Shared Function retornaDaoTipoOcorre(codigoTipoOperacao As clsESfingeEnumerator.enuTipoOperacao, iDTCESCRegistroEsfinge As Integer, tipoOcorrencia As clsESfingeEnumerator.enuTipoOcorrencia) As [AS].Comum.clsBaseDAO
+    Private Shared Function retornaDaoTipoOcorre(codigoTipoOperacao As clsESfingeEnumerator.enuTipoOperacao, iDTCESCRegistroEsfinge As Integer, tipoOcorrencia As clsESfingeEnumerator.enuTipoOcorrencia) As Global.[AS].Comum.clsBaseDAO
         Dim idTipoOcorrencia As Integer = clsFENRETEC_RegistroEsfingeRepository.RetornaIdTipoOcorrencia(tipoOcorrencia)
         ' For CANCELAR the ID given is a cancel record's, so the link goes in the cancel table.
         ' Nothing is saved here.
@@ -480,7 +480,7 @@ Public Class clsFENRETEC_RegistroEsfingeService
         ' Any other situation leaves the waiting occurrences untouched.
         If evento.CodigoSituacaoTransmissao = clsESfingeEnumerator.enuSituacaoTransmissao.SUCESSO _
             OrElse evento.CodigoSituacaoTransmissao = clsESfingeEnumerator.enuSituacaoTransmissao.ERRO Then
-            Using query = [AS].Comum.clsQuery.NewRaw
+            Using query = Global.[AS].Comum.clsQuery.NewRaw
                 query.Append("SELECT ID")
                 query.Append("  FROM FENRETEC_REGISTRO_ESFINGE_OCORRE")
                 query.Append(String.Format(" WHERE ID_FENRETEC_REGISTRO_ESFINGE = {0}", evento.IDTCESCRegistroEsfinge))

@@ -187,9 +187,9 @@ Public Class clsFinalidadeProcessoRepository
 
     Public Class clsFinalidadeTCE
 
-        <[AS].Comum.AttributeCampoCombo(True)>
+        <Global.[AS].Comum.AttributeCampoCombo(True)>
         Public Property Id() As Int32
-        <[AS].Comum.AttributeCampoCombo(False)>
+        <Global.[AS].Comum.AttributeCampoCombo(False)>
         Public Property Descricao() As String
 
     End Class

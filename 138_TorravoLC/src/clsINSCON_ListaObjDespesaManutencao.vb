@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Public Class clsINSCON_ListaObjDespesaManutencao
-    Inherits [AS].Comum.clsListaObj(Of clsINSCON_ObjDespesaManutencao)
+    Inherits Global.[AS].Comum.clsListaObj(Of clsINSCON_ObjDespesaManutencao)
 
     Public Sub New()
         MyBase.New(New List(Of clsINSCON_ObjDespesaManutencao))

@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Public Class clsINSCON_ListaObjDespesaReservaManutencao
-    Inherits [AS].Comum.clsListaObj(Of clsINSCON_ObjDespesaReservaManutencao)
+    Inherits Global.[AS].Comum.clsListaObj(Of clsINSCON_ObjDespesaReservaManutencao)
 
     Public Sub New()
         MyBase.New(New List(Of clsINSCON_ObjDespesaReservaManutencao))
@@ -22,10 +22,10 @@ Public Class clsINSCON_ListaObjDespesaReservaManutencao
     ''' action in the order of pListaAcao. A repeated action adds the same items again, and an
     ''' empty action list returns an empty list.
     ''' </summary>
-    Public Function RetornaListaSelecionadosPorAcao(pListaAcao As List(Of [AS].Comum.modEnuInscon.enuAcaoDespesaReservaManutencao)) As List(Of clsINSCON_ObjDespesaReservaManutencao)
+    Public Function RetornaListaSelecionadosPorAcao(pListaAcao As List(Of Global.[AS].Comum.modEnuInscon.enuAcaoDespesaReservaManutencao)) As List(Of clsINSCON_ObjDespesaReservaManutencao)
         Dim listaRetorno As New List(Of clsINSCON_ObjDespesaReservaManutencao)
         For Each Acao In pListaAcao
-            listaRetorno.AddRange(Me.glpLista.FindAll(Function(x As clsINSCON_ObjDespesaReservaManutencao) x.Despesa.ObjReserva.RegistroSelecionado = [AS].Comum.modEnuInscon.enumReservaRecurso_OpcaoSelecao.Selecao_pela_Fonte And x.Acao = Acao))
+            listaRetorno.AddRange(Me.glpLista.FindAll(Function(x As clsINSCON_ObjDespesaReservaManutencao) x.Despesa.ObjReserva.RegistroSelecionado = Global.[AS].Comum.modEnuInscon.enumReservaRecurso_OpcaoSelecao.Selecao_pela_Fonte And x.Acao = Acao))
         Next
 
         Return listaRetorno

@@ -151,7 +151,7 @@ Public Class clsINSCON_RepItem
         aSQL.AppendLine(String.Format(" WHERE ID_PROCESSOLICITATORIO = {0}", pIdProcesso))
         aSQL.AppendLine(String.Format("   AND NUMERO_LOTE = {0}", NumeroSQL(pNrLote)))
 
-        [AS].Comum.clsSQL.Consulta(aSQL.ToString, rst)
+        Global.[AS].Comum.clsSQL.Consulta(aSQL.ToString, rst)
         Try
             If Not rst.EOF Then
                 pDescricao = rst("DESCRICAO_LOTE").Value
@@ -223,7 +223,7 @@ Public Class clsINSCON_RepItem
     Public Shared Function RetornaValorEstimadoItem(ByVal pIdProcessoLicitatorio As Integer,
                                                     ByVal pNumeroLote As Integer,
                                                     ByVal pNumeroItem As Integer) As Decimal
-        Return [AS].Comum.clsSQL.RetornaValorSqlDecimal("SELECT VALOR_UNITARIO FROM VW_INSCON_ITEM_ULTOCORRENCIA " & _
+        Return Global.[AS].Comum.clsSQL.RetornaValorSqlDecimal("SELECT VALOR_UNITARIO FROM VW_INSCON_ITEM_ULTOCORRENCIA " & _
                                                       " WHERE ID_PROCESSOLICITATORIO = " & pIdProcessoLicitatorio & _
                                                       "   AND NUMERO_LOTE = " & pNumeroLote & _
                                                       "   AND NUMERO_ITEM = " & pNumeroItem, "VALOR_UNITARIO")
@@ -241,7 +241,7 @@ Public Class clsINSCON_RepItem
         aSQL.AppendLine("AND I.NUMERO_LOTE = " & pNumeroLote)
         aSQL.AppendLine("AND I.NUMERO_ITEM = " & pNumeroItem)
 
-        Return [AS].Comum.clsSQL.RetornaValorSqlDatePadraoNothing(aSQL.ToString, "DATA")
+        Return Global.[AS].Comum.clsSQL.RetornaValorSqlDatePadraoNothing(aSQL.ToString, "DATA")
     End Function
 
     ''' <summary>

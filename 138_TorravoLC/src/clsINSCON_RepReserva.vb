@@ -73,7 +73,7 @@ Public Class clsINSCON_RepReserva
 		End If
 
 		' If the query fails, an empty list is returned and the recordset is not closed.
-		If Not [AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
+		If Not Global.[AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
 			Return oResultado
 		End If
 
@@ -259,7 +259,7 @@ Public Class clsINSCON_RepReserva
 					"	         	INNER JOIN INSCON_ITEM_DESPESA_OCORRENCIA IIDO On IIDO.ID = E.ID_INSCON_ITEM_DESPESA_OCORRE" &
 					"	         	INNER JOIN INSCON_ITEM_DESPESA IID On IID.ID = IIDO.ID_INSCON_ITEM_DESPESA" &
 					"	         	INNER JOIN INSCON_DESPESA ID On ID.ID = IID.ID_INSCON_DESPESA" &
-					"		         LEFT JOIN ( SELECT SUM(" & [AS].Comum.clsSQL.CastAsDecMultiplyRound("A.QUANTIDADE", "A.VALOR", 2) & ") AS VALOR_ANULADO, ID.ID AS ID_INSCON_DESPESA" &
+					"		         LEFT JOIN ( SELECT SUM(" & Global.[AS].Comum.clsSQL.CastAsDecMultiplyRound("A.QUANTIDADE", "A.VALOR", 2) & ") AS VALOR_ANULADO, ID.ID AS ID_INSCON_DESPESA" &
 					"					           FROM PEDIDO_EMPENHO_ANULACAO_ITEM A" &
 					"					          INNER JOIN VW_PEDIDO_EMPENHO_DESPESA_ITEM E ON E.ID_PEDIDO_EMPENHO_ITEM = A.ID_PEDIDO_EMPENHO_ITEM" &
 					"					          INNER JOIN INSCON_ITEM_DESPESA_OCORRENCIA IIDO ON IIDO.ID = E.ID_INSCON_ITEM_DESPESA_OCORRE" &
@@ -303,7 +303,7 @@ Public Class clsINSCON_RepReserva
 			sSql &= "	OUTER APPLY ("
 			sSql &= "		SELECT TOP 1 *"
 			sSql &= "		FROM MANUTENCAO_VALOR_REFERENCIA"
-			sSql &= $"		WHERE DT_REFERENCIA <= {[AS].Comum.clsSQL.DataToSQL(pDataReservaRecurso)}"
+			sSql &= $"		WHERE DT_REFERENCIA <= {Global.[AS].Comum.clsSQL.DataToSQL(pDataReservaRecurso)}"
 			sSql &= "			AND ID_PROCESSOLICITATORIO = PL.PKID"
 			sSql &= "			AND NR_LOTE = IC_I.NUMERO_LOTE"
 			sSql &= "			AND NR_ITEM = IC_I.NUMERO_ITEM"
@@ -716,7 +716,7 @@ Public Class clsINSCON_RepReserva
 			sSql = MontaSQLReservaRecursoProcessoNormal(pIdProcessoLicitatorio, pCodigoTipoProcesso, pCodigoTipoModalidade, pDataHomologacao, pAnoExercicio, pIntegradoCP, pNomeBancoCPE, pDataReservaRecurso, pCodigoUsuario, pControlaPermissaoUsuarioPorOrgao)
 		End If
 
-		If Not [AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
+		If Not Global.[AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
 			Return oResultado
 		End If
 
@@ -784,7 +784,7 @@ Public Class clsINSCON_RepReserva
 
 		Dim oResultado As New List(Of clsINSCON_ObjReserva)
 
-		Using query As New [AS].Comum.clsQuery("", Nothing)
+		Using query As New Global.[AS].Comum.clsQuery("", Nothing)
 
 			query.Append("")
 			query.Append("SELECT D.dtAno,")
@@ -859,7 +859,7 @@ Public Class clsINSCON_RepReserva
 
 		sSql = _montaSQLReservaRecursoRequisicaoContratacaoVinculadoProcesso(pIdProcessoLicitatorio, pAnoExercicio, pDataReservaRecurso)
 
-		If Not [AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
+		If Not Global.[AS].Comum.clsSQL.ConsultaSqlPadrao(sSql, rs, 0) Then
 			Return oResultado
 		End If
 
@@ -1162,12 +1162,12 @@ Public Class clsINSCON_RepReserva
 
 		sSql &= "	  AND IC_O.CODIGO = " & 16
 
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
 
 	End Function
 
 	Public Shared Function ExisteReservaRecurso(pIdProcessoLicitatorio As Integer, pAnoExercicio As Short) As Boolean
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(_montaSqlComumExisteReservaRecurso(pIdProcessoLicitatorio, pAnoExercicio), Nothing)
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(_montaSqlComumExisteReservaRecurso(pIdProcessoLicitatorio, pAnoExercicio), Nothing)
 	End Function
 
 	''' <summary>
@@ -1180,7 +1180,7 @@ Public Class clsINSCON_RepReserva
 		If pIntegradoCP Then
 			sSql &= "   AND COALESCE((SELECT vlReservaSaldo -  vlEstornoReserva - vlBaixaReserva FROM " & pNomeBancoCPE & "..ReservaSaldo WHERE cdUnidadeGestora = DE.cdUnidadeGestora AND nrNotaReservaSaldo = IC_R.NUMERO_RESERVA_CP),0) > 0"
 		End If
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
 
 	End Function
 
@@ -1225,7 +1225,7 @@ Public Class clsINSCON_RepReserva
 			sSql &= "	  AND IC_R.CODIGO_TIPO_OCORRENCIA = " & 18
 		End If
 
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
 
 	End Function
 
@@ -1239,13 +1239,13 @@ Public Class clsINSCON_RepReserva
 		sSql &= _montaSQLComunReservaRecursoResumidoProcessoNormal(pIdProcessoLicitatorio, pAnoExercicio)
 		sSql &= "	  AND IC_R.CODIGO_TIPO_OCORRENCIA = " & 15
 
-		Return [AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
+		Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(sSql, Nothing)
 
 	End Function
 
 	Public Shared Function ExisteDespesaComDispensaReservaParcialFaseInstrumentoContratual(pIdProcessoLicitatorio As Integer, pAnoExercicio As Short) As Boolean
 
-		Using query As New [AS].Comum.clsQuery("", Nothing)
+		Using query As New Global.[AS].Comum.clsQuery("", Nothing)
 
 			query.Append(_montaSQLComunReservaRecursoResumidoProcessoNormal(pIdProcessoLicitatorio, pAnoExercicio))
 			query.Append("	  AND IC_R.CODIGO_TIPO_OCORRENCIA = " & 13)

@@ -21,7 +21,7 @@ Public Class clsIntegracao
         IntegrarSistema = False
         ' This switches on the system that is running, not on parSistema. The same request does
         ' different work depending on which module calls it.
-        Select Case [AS].Comum.modXLIB.glbSistema.Sistema
+        Select Case Global.[AS].Comum.modXLIB.glbSistema.Sistema
             Case enuSistemas.ControleMateria
                 Select Case parSistema
                     Case enuSistemas.GestaoDeFrotas
@@ -904,7 +904,7 @@ Public Class clsIntegracao
             prg.BotaoCancela = False
             prg.MostraJanela()
 
-            Select Case [AS].Comum.modXLIB.glbSistema.Sistema
+            Select Case Global.[AS].Comum.modXLIB.glbSistema.Sistema
                 Case enuSistemas.ControleMateria
                     Call funIntegra_CM_AF()
                 Case enuSistemas.LicitacaoContrato

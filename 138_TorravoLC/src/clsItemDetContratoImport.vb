@@ -10,7 +10,7 @@ Public Class clsItemDetContratoImport
     Public Property SequenciaImportacao As Long
     Public Property SequenciaOriginal As String
     Public Property FonteReferenciaDescricao As String
-    Public Property FonteReferenciaTipo As [AS].Comum.enuTipoFonteReferencia
+    Public Property FonteReferenciaTipo As Global.[AS].Comum.enuTipoFonteReferencia
     Public Property FonteReferenciaID As Integer
     Public Property MaterialId As Integer = 0
     Public Property MaterialCodigo As String

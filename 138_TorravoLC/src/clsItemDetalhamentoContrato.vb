@@ -19,7 +19,7 @@ Public Class clsItemDetalhamentoContrato
         Get
             ' Rounds to 2 decimals before any sign is applied. For example, 2.5 × 10.10 gives
             ' 25.25. PercentualBDI is not part of this total.
-            Dim valorTotal As Decimal = [AS].Comum.clsFormataNumero.Round(Me.Quantidade * Me.ValorUnitario, 2)
+            Dim valorTotal As Decimal = Global.[AS].Comum.clsFormataNumero.Round(Me.Quantidade * Me.ValorUnitario, 2)
             ' Only Decrescimo items become negative, so summing an amendment's items gives its net
             ' change. Acrescimo and Nenhum stay positive.
             If Me.TipoOperacaoTermoAditivo = clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Decrescimo Then
@@ -58,7 +58,7 @@ Public Class clsItemDetalhamentoContrato
     ''' </summary>
     Public Function RetornaQuantidadeAcrescimo() As String
         If Me.TipoOperacaoTermoAditivo = clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Acrescimo Then
-            Return [AS].Comum.clsString.FmtMoeda(Me.Quantidade, 2)
+            Return Global.[AS].Comum.clsString.FmtMoeda(Me.Quantidade, 2)
         End If
         Return String.Empty
     End Function
@@ -69,7 +69,7 @@ Public Class clsItemDetalhamentoContrato
     ''' </summary>
     Public Function RetornaQuantidadeDecrescimo() As String
         If Me.TipoOperacaoTermoAditivo = clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Decrescimo Then
-            Return [AS].Comum.clsString.FmtMoeda(Me.Quantidade, 2)
+            Return Global.[AS].Comum.clsString.FmtMoeda(Me.Quantidade, 2)
         End If
         Return String.Empty
     End Function

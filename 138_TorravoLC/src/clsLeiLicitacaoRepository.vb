@@ -21,7 +21,7 @@ Public Class clsLeiLicitacaoRepository
 
     Public Shared Function RetornaLista() As List(Of clsLeiLicitacaoViewModel)
         Dim listaModelos As New List(Of clsLeiLicitacaoViewModel)
-        Using qy As New [AS].Comum.clsQuery("", Nothing)
+        Using qy As New Global.[AS].Comum.clsQuery("", Nothing)
             ' Ordered by CODIGO, so the combo follows code order rather than alphabetical order.
             ' Only ID and ABREVIATURA are loaded.
             qy.Append(" SELECT ID, ABREVIATURA
@@ -39,7 +39,7 @@ Public Class clsLeiLicitacaoRepository
     End Function
 
     Public Shared Function RetornaLeiLicitacao(ID As Integer) As clsLeiLicitacaoViewModel
-        Using qy As New [AS].Comum.clsQuery("", Nothing)
+        Using qy As New Global.[AS].Comum.clsQuery("", Nothing)
             qy.Append(String.Format(" SELECT CODIGO, DESCRICAO, ABREVIATURA
                                FROM LEI_LICITACAO
                                WHERE ID = {0} ", ID))

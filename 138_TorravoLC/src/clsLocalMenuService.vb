@@ -4,7 +4,7 @@
 ''' gets locations from the same variant.
 ''' </summary>
 Public Class clsLocalMenuService
-    Public Shared Function RetornaLocalMenuComissaoLicitacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuComissaoLicitacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                              utilizaRitoProcessualLei14133 As Boolean) As String
 
         ' The flag alone does not decide the variant. It is passed along with the law to
@@ -18,7 +18,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuAdjudicacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuAdjudicacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                        utilizaRitoProcessualLei14133 As Boolean) As String
 
         ' Same test as the commission location, so adjudication stays on the same variant as
@@ -31,7 +31,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuDeliberacaoSuperior(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuDeliberacaoSuperior(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                                utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -42,7 +42,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuHomologacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuHomologacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                        utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -53,7 +53,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuPublicacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuPublicacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                       utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -64,7 +64,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuPublicacaoHomologacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuPublicacaoHomologacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                                  utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -75,7 +75,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuAnulacao(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuAnulacao(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                                  utilizaRitoProcessualLei14133 As Boolean) As String
 
         ' The method name says Anulacao, but the repository members it calls say
@@ -88,7 +88,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuRevogacaoProcesso(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuRevogacaoProcesso(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                                  utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -99,7 +99,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuSuspensaoProcesso(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuSuspensaoProcesso(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                              utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then
@@ -110,7 +110,7 @@ Public Class clsLocalMenuService
 
     End Function
 
-    Public Shared Function RetornaLocalMenuEdital(leiLicitacao As [AS].Comum.enuLeiLicitacao,
+    Public Shared Function RetornaLocalMenuEdital(leiLicitacao As Global.[AS].Comum.enuLeiLicitacao,
                                                   utilizaRitoProcessualLei14133 As Boolean) As String
 
         If clsProcessoLicitatorioService.UtilizaRitoProcesssualLei14133(leiLicitacao, utilizaRitoProcessualLei14133) Then

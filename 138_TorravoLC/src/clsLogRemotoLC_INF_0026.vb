@@ -3,7 +3,7 @@
 ''' orders of type code 1 exceed the value awarded for that item.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0026
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
     Public Sub New()
         MyBase.New("LC_INF_0026")
     End Sub

@@ -1,5 +1,5 @@
 Public Class clsLogRemotoLC_INF_0027
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0027")

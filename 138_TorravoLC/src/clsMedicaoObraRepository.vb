@@ -84,7 +84,7 @@ Public Class clsMedicaoObraRepository
                                                       pIdObra As Integer,
                                           ByRef pDataPosterior As Date) As Boolean
 
-        Using oQry As New [AS].Comum.clsQuery()
+        Using oQry As New Global.[AS].Comum.clsQuery()
             oQry.Append("SELECT M.DATA")
             oQry.Append("FROM MEDICAO_OBRA M")
             oQry.Append("INNER JOIN OBRA O ON O.ID = M.ID_OBRA")
@@ -135,7 +135,7 @@ Public Class clsMedicaoObraRepository
                                                                   ByRef pDescricaoMedicao As String) As Boolean
 
 
-        Using oQry As New [AS].Comum.clsQuery()
+        Using oQry As New Global.[AS].Comum.clsQuery()
             oQry.Append("SELECT M.CODIGO, M.DATA, m.DATA_INICIO, M.DATA_FIM")
 
             oQry.Append("  FROM MEDICAO_OBRA M")

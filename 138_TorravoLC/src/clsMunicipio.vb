@@ -84,7 +84,7 @@ Public Class clsMunicipio
 
         ' The SQL comes only from RetornaSQLConsulta, with no filter, so the dialog lists every
         ' municipality that has a matching UF and country, ordered by name.
-        Dim lVF2 As New [AS].Comum.clsConsultaF2
+        Dim lVF2 As New Global.[AS].Comum.clsConsultaF2
         Dim lSQL As New System.Text.StringBuilder(String.Empty)
 
         '----------------------------------------------------------------------------------------------------------------------
@@ -112,7 +112,7 @@ Public Class clsMunicipio
             .AdicionaCampoLista("cdPais", "País", 5, False, False)
             .AdicionaCampoLista("nmPais", "Nome do País", 15, False, False)
 
-            .ExecutaConsulta([AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
+            .ExecutaConsulta(Global.[AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
             ' If nothing is selected, the current ID and name are kept.
             If .ItemSelect <> String.Empty Then
                 ' Only ID and name are filled here. SiglaUF, UF, Pais, Municipio and CodigoIBGE
@@ -174,7 +174,7 @@ Public Class clsMunicipio
                            ByVal pais As Long, _
                            ByVal uf As Long) As Boolean
         'varivável que faz a busca dos dados.
-        Dim query As New [AS].Comum.clsQuery("")
+        Dim query As New Global.[AS].Comum.clsQuery("")
         'a busca será feita pelo modelo de query.
         query.Append(String.Format("SELECT * FROM Municipio WHERE cdPais = {0} AND cdMunicipio = {1} AND cdUF = {2}", _
                                    pais, municipio, uf))

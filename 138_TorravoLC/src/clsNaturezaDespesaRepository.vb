@@ -23,7 +23,7 @@ Public Class clsNaturezaDespesaRepository
     ''' quoted text but read back as a Long.
     ''' </summary>
     Friend Shared Function CarregaNaturezaDespesa(codigo As String, ano As Int16) As clsNaturezaDespesa
-        Using rst As New [AS].Comum.clsQuery("", Nothing)
+        Using rst As New Global.[AS].Comum.clsQuery("", Nothing)
             rst.Append("SELECT CdCategoriaEconomica,DsCategoriaEconomica")
             rst.Append("  FROM CategoriaEconomica")
             rst.Append($"WHERE cdCategoriaEconomica = {clsSQL.StringToSQL(codigo.ToString, False)}")

@@ -8,7 +8,7 @@ Public Class clsNaturezaDespesaService
     ''' selection writes codigo.
     ''' </summary>
     Public Shared Function ConsultaF2NaturezaDespesa(ano As Int16, ByRef codigo As Int64) As Boolean
-        Dim cf2 As New [AS].Comum.clsConsultaF2
+        Dim cf2 As New Global.[AS].Comum.clsConsultaF2
 
         With cf2
             .TituloConsulta = "Natureza da Despesa"
@@ -18,7 +18,7 @@ Public Class clsNaturezaDespesaService
             .Retorno = "CdCategoriaEconomica"
             .SQL = clsNaturezaDespesaRepository.MontaSQLConsultaF2NaturezaDespesa(ano)
 
-            .ExecutaConsulta([AS].Comum.clsConsultaF2.enuTipoConsultaF2.F2CargaInicial)
+            .ExecutaConsulta(Global.[AS].Comum.clsConsultaF2.enuTipoConsultaF2.F2CargaInicial)
         End With
 
         If String.IsNullOrEmpty(cf2.ItemSelect) Then
@@ -38,7 +38,7 @@ Public Class clsNaturezaDespesaService
 
 
         If IsNothing(NaturezaDespesa) Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Natureza da Despesa não cadastrada.", Nothing)
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Natureza da Despesa não cadastrada.", Nothing)
         End If
 
         Return NaturezaDespesa
@@ -55,7 +55,7 @@ Public Class clsNaturezaDespesaService
     Public Shared Sub ConfiguraCampoNaturezaDespesa(campo As ISUMask)
         ' Val returns 0 for an empty or non-numeric parameter, so in that case the field takes the
         ' 10-digit mask.
-        If Val([AS].Comum.modXLIB.funLeParametro("idPortaria35")) = 0 Then
+        If Val(Global.[AS].Comum.modXLIB.funLeParametro("idPortaria35")) = 0 Then
             campo.MaxLength = 10
             campo.Mask = "##########"
         Else

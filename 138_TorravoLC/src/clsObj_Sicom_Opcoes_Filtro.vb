@@ -58,7 +58,7 @@ Public Class clsObj_Sicom_Opcoes_Filtro
         glfCodigoUnidadeGestora = pCodigoUnidadeGestora
         ' Comes from the global prefecture current at construction, not from a parameter. Later
         ' prefecture changes are not picked up.
-        glfCodigoMunicipioTce = [AS].Comum.modXLIB.glbPrefeitura.cdMunicipioTCE
+        glfCodigoMunicipioTce = Global.[AS].Comum.modXLIB.glbPrefeitura.cdMunicipioTCE
         ' Loaded once, for this code and reference year. Setting CodigoUnidadeGestora or
         ' AnoReferencia afterwards does not reload it.
         glfUnidadeGestoraCP = clsRep_Unidade_Gestora_CP.RetornaDadosUnidadeGestora(pCodigoUnidadeGestora, pAnoReferencia)
@@ -99,7 +99,7 @@ Public Class clsObj_Sicom_Opcoes_Filtro
         loUnidadeFederacao.Inicializa(0, pCodigoPais, pCodigoUf)
 
         glfCodigoUnidadeGestora = pCodigoUnidadeGestora
-        glfCodigoMunicipioTce = [AS].Comum.modXLIB.glbPrefeitura.cdMunicipioTCE
+        glfCodigoMunicipioTce = Global.[AS].Comum.modXLIB.glbPrefeitura.cdMunicipioTCE
         glfUnidadeGestoraCP = clsRep_Unidade_Gestora_CP.RetornaDadosUnidadeGestora(pCodigoUnidadeGestora, pAnoReferencia)
         glfParametrosCpUtilizaDepartamento = clsRep_Parametros_CP.UtilizaDepartamento(pAnoReferencia)
         glfAnoReferencia = pAnoReferencia

@@ -320,7 +320,7 @@ Public Class clsPECronogramaDesembolso
             If mes.ValorCronograma > fValorDespesa Then
                 pMensagem = String.Format(String.Format("Valor informado para o mês {0} superior ao valor da despesa.", mes.Mes))
                 Return (False)
-            ElseIf glbBloqueiaCronograma AndAlso mes.ValorCronograma > 0 AndAlso [AS].Comum.clsMath.IsMaior(CDec(mes.ValorCronograma), CDec(mes.SaldoAte)) Then
+            ElseIf glbBloqueiaCronograma AndAlso mes.ValorCronograma > 0 AndAlso Global.[AS].Comum.clsMath.IsMaior(CDec(mes.ValorCronograma), CDec(mes.SaldoAte)) Then
                 pMensagem = String.Format(String.Format("Valor informado superior ao valor disponível para o mês {0}.", mes.Mes))
                 Return (False)
             ElseIf Me.CalculaTotal(sujeito) > fValorDespesa Then

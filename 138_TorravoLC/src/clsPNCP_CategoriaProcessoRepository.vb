@@ -19,7 +19,7 @@ Public Class clsPNCP_CategoriaProcessoRepository
 
         Dim idCategoria As System.Nullable(Of Integer)
 
-        idCategoria = [AS].Comum.clsSQL.LerValorAsIntegerNullable("SELECT ID FROM PNCP_CATEGORIA_PROCESSO WHERE CODIGO = " & CInt(categoria))
+        idCategoria = Global.[AS].Comum.clsSQL.LerValorAsIntegerNullable("SELECT ID FROM PNCP_CATEGORIA_PROCESSO WHERE CODIGO = " & CInt(categoria))
 
         Return idCategoria
     End Function
@@ -27,7 +27,7 @@ Public Class clsPNCP_CategoriaProcessoRepository
     Public Shared Function CarregaListaCategoriaPNCP() As List(Of clsCategoria)
 
         ' There is no ORDER BY, so the list comes back in whatever order the database returns.
-        Return [AS].Comum.clsSQL.EnumeraSql(Of clsCategoria)("SELECT ID, CODIGO, DESCRICAO FROM PNCP_CATEGORIA_PROCESSO").ToList()
+        Return Global.[AS].Comum.clsSQL.EnumeraSql(Of clsCategoria)("SELECT ID, CODIGO, DESCRICAO FROM PNCP_CATEGORIA_PROCESSO").ToList()
 
     End Function
 

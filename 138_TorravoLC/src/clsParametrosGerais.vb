@@ -94,10 +94,10 @@ Public Class clsParametrosGerais
     ''' exercise after 2007. RS with the process's own year 2017 or later. Or the funNrserie check
     ''' passes. And/Or do not short-circuit, so funNrserie is always called.
     ''' </summary>
-    Public Function DispensasLimiteJustificativaMesmaSequencia(ByVal pTipoProcesso As [AS].Comum.modEnuProcessoLC.enuTipoProcesso, ByVal pAnoProcesso As Short) As Boolean
-        Return (((pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And ([AS].Comum.modXLIB.glbUF.Value = "PR" Or [AS].Comum.modXLIB.glbUF.Value = "SC") And glbExercicio > 2007) _
-                Or ((pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And [AS].Comum.modXLIB.glbUF.Value = "RS" And pAnoProcesso >= 2017) _
-                Or ((pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = [AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And [AS].Comum.modControleVersao.funNrserie("03081033037")))
+    Public Function DispensasLimiteJustificativaMesmaSequencia(ByVal pTipoProcesso As Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso, ByVal pAnoProcesso As Short) As Boolean
+        Return (((pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And (Global.[AS].Comum.modXLIB.glbUF.Value = "PR" Or Global.[AS].Comum.modXLIB.glbUF.Value = "SC") And glbExercicio > 2007) _
+                Or ((pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And Global.[AS].Comum.modXLIB.glbUF.Value = "RS" And pAnoProcesso >= 2017) _
+                Or ((pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPLO Or pTipoProcesso = Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso.pcoPCOAnual) And Global.[AS].Comum.modControleVersao.funNrserie("03081033037")))
     End Function
 
 End Class

@@ -3,7 +3,7 @@
 ''' loaded by id or by year and number.
 ''' </summary>
 Public Class clsPedidoEmpenhoDAO
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Public Sub New()
         MyBase.New()
@@ -58,7 +58,7 @@ Public Class clsPedidoEmpenhoDAO
         sql.AppendLine(pWhere)
 
         Dim cursor As VBLibrary.DAORecordset
-        [AS].Comum.clsSQL.Consulta(sql.ToString, cursor)
+        Global.[AS].Comum.clsSQL.Consulta(sql.ToString, cursor)
         Try
             ' Only the first row is read. When nothing matches, every property keeps its default
             ' and glfID is left unset, so callers cannot tell "not found" from a blank request by
@@ -92,52 +92,52 @@ Public Class clsPedidoEmpenhoDAO
     End Sub
 
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PEDIDO_EMPENHO_TIPO As Int32
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PEDIDO_EMPENHO As Int32?
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ORDEM As Int16
 
-    <[AS].Comum.AttributeCampoGravaExclui>
+    <Global.[AS].Comum.AttributeCampoGravaExclui>
     Public Property OBSERVACAO As String
 
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PEDIDO_EMPENHO_TIPO_GERACAO As Int32
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property DATA_PAGAMENTO As Date
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property DATA As Date
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property CD_FORNECEDOR As Int32
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PROCESSOLICITATORIO As Int32
 
 
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property NUMERO As Int32
 
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ANO As Int16
 
     ''' <summary>
@@ -158,7 +158,7 @@ End Class
 ''' </summary>
 <Serializable()> _
 Public Class clsPedidoEmpenhoDAODespesa
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Public Sub New()
         MyBase.New()
@@ -249,7 +249,7 @@ Public Class clsPedidoEmpenhoDAODespesa
 
 
         Dim cursor As VBLibrary.DAORecordset
-        [AS].Comum.clsSQL.Consulta(pSql.ToString, cursor)
+        Global.[AS].Comum.clsSQL.Consulta(pSql.ToString, cursor)
         Try
             ' Only the first row fills the object. On no row the fields keep their defaults and
             ' glfID is not set, which DesfazVinculoReserva then relies on.
@@ -282,45 +282,45 @@ Public Class clsPedidoEmpenhoDAODespesa
         End Get
     End Property
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_FONTERECURSO As Int32
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_CODIGOAPLICACAO As Int32
 
 
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PEDIDO_EMPENHO As Int32
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_DESPESA As Int32
 
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property CODIGO_UG As Int16
 
 
-    <[AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property CODIGO_CONTA As Int32
 
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property VALOR As Decimal
     Public Sub DesfazVinculoReserva()
         ' This removes every reservation link row for this expense line, keyed by glfID. The
         ' instance must therefore have been loaded from the database, or the delete targets the
         ' default id.
-        [AS].Comum.clsSQL.Executa("DELETE FROM INSCON_RESERVA_PED_EMP_DESPESA WHERE ID_PEDIDO_EMPENHO_DESPESA = " & glfID)
+        Global.[AS].Comum.clsSQL.Executa("DELETE FROM INSCON_RESERVA_PED_EMP_DESPESA WHERE ID_PEDIDO_EMPENHO_DESPESA = " & glfID)
     End Sub
 End Class
 
@@ -334,7 +334,7 @@ End Class
 ''' This is one item of an expense line, table PEDIDO_EMPENHO_ITEM.
 ''' </summary>
 Public Class clsPedidoEmpenhoDAOItem
-    Inherits [AS].Comum.clsBaseDAO
+    Inherits Global.[AS].Comum.clsBaseDAO
 
     Public Sub New()
         MyBase.New()
@@ -373,40 +373,40 @@ Public Class clsPedidoEmpenhoDAOItem
         Me.ID_TIPO_EXECUCAO = pID_TIPO_EXECUCAO
     End Sub
 
-    <[AS].Comum.AttributeCampoLog(True),
-    [AS].Comum.AttributeCampoGravaExclui,
-    [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+    Global.[AS].Comum.AttributeCampoGravaExclui,
+    Global.[AS].Comum.AttributeHash>
     Public Property VALOR_UNITARIO As Decimal
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property QUANTIDADE As Decimal
 
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_INSCON_ITEM As Int32
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_INSCON_ITEM_DESPESA_OCORRE As Int32?
 
-    <[AS].Comum.AttributeCampoLog(True, True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True, True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_PEDIDO_EMPENHO_DESPESA As Int32
 
-    <[AS].Comum.AttributeCampoLog(True),
-     [AS].Comum.AttributeCampoGravaExclui,
-     [AS].Comum.AttributeHash>
+    <Global.[AS].Comum.AttributeCampoLog(True),
+     Global.[AS].Comum.AttributeCampoGravaExclui,
+     Global.[AS].Comum.AttributeHash>
     Public Property ID_TIPO_EXECUCAO As Integer
 
     ''' <summary>
     ''' The setter discards any value. The getter always recomputes from ID_INSCON_ITEM with a query
     ''' on each read.
     ''' </summary>
-    <[AS].Comum.AttributeCampoGravaExclui>
+    <Global.[AS].Comum.AttributeCampoGravaExclui>
     <Obsolete>
     Public Property ID_ITEM_OBJETO As Int32?
         Get
@@ -426,7 +426,7 @@ Public Class clsPedidoEmpenhoDAOItem
             sql.AppendLine("                         AND II.NUMERO_LOTE = IO.Lote")
             sql.AppendLine("                         AND II.NUMERO_ITEM = IO.nrItem")
             sql.AppendLine("WHERE II.ID = " & _ID_INSCON_ITEM)
-            Return [AS].Comum.clsSQL.LerValorAsInteger(sql.ToString)
+            Return Global.[AS].Comum.clsSQL.LerValorAsInteger(sql.ToString)
         End Get
         Set(ByVal pValue As Int32?)
         End Set
@@ -463,7 +463,7 @@ Public Class clsPedidoEmpenhoDAOItemLista
         ' Only items of the given expense line are read, one object per row.
         sql.AppendLine(String.Format("WHERE ID_PEDIDO_EMPENHO_DESPESA = {0}", pIdPedidoEmpenhoDespesa))
 
-        [AS].Comum.clsSQL.Consulta(sql.ToString, cursor)
+        Global.[AS].Comum.clsSQL.Consulta(sql.ToString, cursor)
         Try
             While Not cursor.EOF
                 ' The argument order follows the constructor that takes an ID, not the SELECT

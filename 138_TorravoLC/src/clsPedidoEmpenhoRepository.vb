@@ -12,7 +12,7 @@ Public Class clsPedidoEmpenhoRepository
     ''' </summary>
     Public Shared Function RetornaNumeroReservaCP(pIdPedidoEmpenhoDespesa As Integer) As Integer
 
-        Return [AS].Comum.clsSQL.LerValorAsInteger(_montaSqlRetornoNumeroSolicitacaoReserva("NUMERO_RESERVA_CP",
+        Return Global.[AS].Comum.clsSQL.LerValorAsInteger(_montaSqlRetornoNumeroSolicitacaoReserva("NUMERO_RESERVA_CP",
                                                                                           pIdPedidoEmpenhoDespesa))
 
     End Function
@@ -194,7 +194,7 @@ Public Class clsPedidoEmpenhoRepository
 
     Public Shared Function RetornaNumeroSolicitacao(pIdPedidoEmpenhoDespesa As Integer) As Integer
 
-        Return [AS].Comum.clsSQL.LerValorAsInteger(
+        Return Global.[AS].Comum.clsSQL.LerValorAsInteger(
             _montaSqlRetornoNumeroSolicitacaoReserva("NUMERO_SOLICITACAO",
                                                      pIdPedidoEmpenhoDespesa))
 
@@ -211,7 +211,7 @@ Public Class clsPedidoEmpenhoRepository
         ' handle Nothing when no matching movement exists.
         If Not integradoCP Then : Return Nothing : End If
 
-        Using sql As New [AS].Comum.clsQuery("")
+        Using sql As New Global.[AS].Comum.clsQuery("")
 
             sql.Append("SELECT dtAnoEmpenho, nrEmpenho, DATA_EMISSAO_EMPENHO ")
             sql.Append("  FROM MOVIMENTOINTEGRACAOPEDIDOLCCP")
@@ -262,7 +262,7 @@ Public Class clsPedidoEmpenhoRepository
 
         Dim retornoLista As New List(Of String)
 
-        Using sql = [AS].Comum.clsQuery.NewRaw("")
+        Using sql = Global.[AS].Comum.clsQuery.NewRaw("")
 
             sql.Append("SELECT PE.ID")
             sql.Append("     , PE.ANO")
@@ -305,7 +305,7 @@ Public Class clsPedidoEmpenhoRepository
 
                                 ' Only fully annulled orders are dropped; a partially annulled
                                 ' order stays in the list.
-                                If Not [AS].Comum.clsMath.IsIgual(valorAnulado, valorEmpenho) Then
+                                If Not Global.[AS].Comum.clsMath.IsIgual(valorAnulado, valorEmpenho) Then
 
                                     retornoLista.Add($"{sql.Field("NUMERO").AsInteger}/{sql.Field("ANO").AsInteger}")
 
@@ -333,10 +333,10 @@ Public Class clsPedidoEmpenhoRepository
 
         If maiorDescontoTabelaPreco Then
 
-            Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
+            Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
                                                   FROM VW_PEDIDO_EMPENHO_DESPESA_TABELA VW
                                                   WHERE VW.ID_PROCESSOLICITATORIO = {idProcessoLicitatorio}
-                                                    AND VW.DATA >= {[AS].Comum.clsSQL.DataToSQL(data)} 
+                                                    AND VW.DATA >= {Global.[AS].Comum.clsSQL.DataToSQL(data)} 
                                                     AND VW.LOTE = {numeroLote} 
                                                     AND VW.NUMERO_ITEM = {numeroItem} 
                                                     AND VW.CODIGO_TIPO_PEDIDO_EMPENHO = {enuTipoPedidoEmpenho.Requisicao} ")
@@ -344,10 +344,10 @@ Public Class clsPedidoEmpenhoRepository
 
         Else
 
-            Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
+            Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
                                                   FROM VW_PEDIDO_EMPENHO_DESPESA_ITEM VW
                                                   WHERE VW.ID_PROCESSOLICITATORIO = {idProcessoLicitatorio}
-                                                    AND VW.DATA >= {[AS].Comum.clsSQL.DataToSQL(data)} 
+                                                    AND VW.DATA >= {Global.[AS].Comum.clsSQL.DataToSQL(data)} 
                                                     AND VW.NUMERO_LOTE = {numeroLote} 
                                                     AND VW.NUMERO_ITEM = {numeroItem} 
                                                     AND VW.CODIGO_TIPO_PEDIDO_EMPENHO = {enuTipoPedidoEmpenho.Requisicao} ")
@@ -361,7 +361,7 @@ Public Class clsPedidoEmpenhoRepository
     Public Shared Function ExistePedidoEmpenho(idProcessoLicitatorio As Integer,
                                                codigoFornecedor As Integer) As Boolean
 
-        Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 PE.NUMERO
+        Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 PE.NUMERO
                                               FROM PEDIDO_EMPENHO PE
                                               WHERE PE.ID_PROCESSOLICITATORIO = {idProcessoLicitatorio}
                                                 AND PE.CD_FORNECEDOR = {codigoFornecedor} ")
@@ -378,7 +378,7 @@ Public Class clsPedidoEmpenhoRepository
 
         If maiorDescontoTabelaPreco Then
 
-            Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
+            Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
                                                   FROM VW_PEDIDO_EMPENHO_DESPESA_TABELA VW
                                                   WHERE VW.ID_PROCESSOLICITATORIO = {idProcessoLicitatorio}
                                                     AND VW.LOTE = {numeroLote} 
@@ -387,7 +387,7 @@ Public Class clsPedidoEmpenhoRepository
 
         Else
 
-            Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
+            Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 VW.ID
                                                   FROM VW_PEDIDO_EMPENHO_DESPESA_ITEM VW
                                                   WHERE VW.ID_PROCESSOLICITATORIO = {idProcessoLicitatorio}
                                                     AND VW.NUMERO_LOTE = {numeroLote} 
@@ -405,7 +405,7 @@ Public Class clsPedidoEmpenhoRepository
                                                         numeroProcesso As Integer,
                                                         codigoFornecedor As Integer) As Boolean
 
-        Return [AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 M.ID
+        Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros($" SELECT TOP 1 M.ID
                                               FROM MOVIMENTOINTEGRACAOPEDIDOLCCP M
                                               WHERE M.dtAnoProcesso = {anoProcesso}
                                                 AND M.cdTipoProcesso <> 99 

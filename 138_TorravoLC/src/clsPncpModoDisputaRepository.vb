@@ -3,7 +3,7 @@ Imports [AS].Comum
 Public Class clsPncpModoDisputaRepository
     Public Shared Function RetornaLista(codigoTipoProcesso As modEnuProcessoLC.enuTipoProcesso) As List(Of clsPncpModoDisputaViewModel)
         Dim listaModo As New List(Of clsPncpModoDisputaViewModel)
-        Using qy As New [AS].Comum.clsQuery("", Nothing)
+        Using qy As New Global.[AS].Comum.clsQuery("", Nothing)
 
             qy.Append(" SELECT ID, CODIGO, DESCRICAO ")
 

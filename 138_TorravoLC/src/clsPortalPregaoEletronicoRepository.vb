@@ -16,7 +16,7 @@ Public Class clsPortalPregaoEletronicoRepository
 
         ' The query selects the constant 1 when a link row exists, so the result is True only when
         ' the value read equals 1.
-        Return [AS].Comum.clsSQL.LerValorAsInteger("SELECT 1 FROM LCPE_PROCESSO WHERE ID_PROCESSOLICITATORIO = " & idProcesso & " ") = 1
+        Return Global.[AS].Comum.clsSQL.LerValorAsInteger("SELECT 1 FROM LCPE_PROCESSO WHERE ID_PROCESSOLICITATORIO = " & idProcesso & " ") = 1
 
     End Function
 

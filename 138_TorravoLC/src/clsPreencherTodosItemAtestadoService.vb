@@ -5,14 +5,14 @@ Public Class clsPreencherTodosItemAtestadoService
     ''' </summary>
     Friend Shared Sub ValidaPercentual(percentual As Decimal)
         If percentual > 100 Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("O percentual do Objeto Licitado não pode ultrapassar 100,00%.", Nothing)
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("O percentual do Objeto Licitado não pode ultrapassar 100,00%.", Nothing)
         End If
     End Sub
 
     Friend Shared Function CalculaQuantidadePorPercentual(idProcessoLicitatorio As Integer, nR_LOTE As Short, nR_ITEM As Short, percentual As Decimal) As Decimal
         Dim qtEstimativa As Decimal = 0
 
-        Using rsQtItemObjeto As New [AS].Comum.clsQuery("", Nothing)
+        Using rsQtItemObjeto As New Global.[AS].Comum.clsQuery("", Nothing)
             rsQtItemObjeto.SQL = clsPreencherTodosItemAtestadoRepository.RetornaSQLQuantidadeItem(idProcessoLicitatorio, nR_LOTE, nR_ITEM)
             rsQtItemObjeto.Open("", -1)
             ' Yields 0 when the query returns no row; with several rows, the last wins. 25% of 40

@@ -308,7 +308,7 @@ Partial Public Class clsProcessoLicitatorio
 
         Else
 
-            SQL = "SELECT SUM(" & [AS].Comum.clsSQL.CastAsDecMultiplyRound("PROPOSTA.VLCOTACAOPROPOSTA", "PROPOSTA.QTITEMADJUDICADO", 2) & ") AS TOTAL"
+            SQL = "SELECT SUM(" & Global.[AS].Comum.clsSQL.CastAsDecMultiplyRound("PROPOSTA.VLCOTACAOPROPOSTA", "PROPOSTA.QTITEMADJUDICADO", 2) & ") AS TOTAL"
             SQL += " FROM ATA "
             SQL += " INNER JOIN PROPOSTA ON ATA.dtAnoProcesso = PROPOSTA.dtAnoProcesso "
             SQL += "                    AND ATA.nrProcesso = PROPOSTA.nrProcesso "
@@ -370,7 +370,7 @@ Partial Public Class clsProcessoLicitatorio
                 strSql = strSql & "       UNIDADEMEDIDA.sgUnidadeMedida,"
                 strSql = strSql & "       ITEMOBJETO.vlCotacaoItem,"
                 strSql = strSql & "       ITEMOBJETO.dsPrazoExecucaoItem,"
-                strSql = strSql & "       " & [AS].Comum.clsSQL.CastAsDecMultiplyRound("ITEMOBJETO.qtItemObjeto", "ITEMOBJETO.vlCotacaoItem", 2) & " AS vlCotacaoTotalItem,"
+                strSql = strSql & "       " & Global.[AS].Comum.clsSQL.CastAsDecMultiplyRound("ITEMOBJETO.qtItemObjeto", "ITEMOBJETO.vlCotacaoItem", 2) & " AS vlCotacaoTotalItem,"
                 strSql = strSql & "       PRODUTO.dsMaterial,"
                 strSql = strSql & "       ITEMOBJETO.Lote,"
                 strSql = strSql & "       ITEMOBJETO.nmLote,"
@@ -402,7 +402,7 @@ Partial Public Class clsProcessoLicitatorio
                 strSql = strSql & "       ITEMOBJETO.CD_FONTE_REFERENCIA,"
                 strSql = strSql & "       FR.DS_FONTE_REFERENCIA,"
 
-                If [AS].Comum.modXLIB.glbUF.Value = "SC" Then
+                If Global.[AS].Comum.modXLIB.glbUF.Value = "SC" Then
                     ' In SC an empty or null item flag falls back to the process flag. 'N' prints
                     ' as not exclusive and any other value as exclusive.
                     strSql = strSql & "       CASE WHEN (ITEMOBJETO.INLC123_06 IS NULL OR ITEMOBJETO.INLC123_06 = '') THEN"
@@ -482,7 +482,7 @@ Partial Public Class clsProcessoLicitatorio
                 strSql = strSql & "       '' AS TP_QUANTIDADE,"
                 strSql = strSql & "       0 AS QT_MINIMAITEM,"
                 strSql = strSql & "       0 AS QT_MAXIMAITEM,"
-                If [AS].Comum.modXLIB.glbUF.Value = "SC" Then
+                If Global.[AS].Comum.modXLIB.glbUF.Value = "SC" Then
                     ' Table rows carry no item flag, so only the process flag decides.
                     strSql = strSql & "       CASE WHEN (PROCESSOLICITATORIO.INLC123_06 IS NULL OR PROCESSOLICITATORIO.INLC123_06 = 'N') THEN"
                     strSql = strSql & "         'Item não Exclusivo'"

@@ -7,7 +7,7 @@ Public Class clsRateioLoteItemExclusivoRequisicaoService
     ''' where it is on the exclusive side.
     ''' </summary>
     Friend Shared Sub ExcluiRelacionamentoItemPesquisa(idRequisicao As Integer)
-        Using DAC As New [AS].Comum.clsQuery("", Nothing)
+        Using DAC As New Global.[AS].Comum.clsQuery("", Nothing)
             DAC.SQL = clsRateioLoteItemExclusivoRepository.RetornaSQLIdItemPesquisa(idRequisicao)
             DAC.Open("", -1)
             DAC.Iterate(Sub()

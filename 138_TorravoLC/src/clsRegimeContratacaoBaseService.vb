@@ -14,7 +14,7 @@ Partial Friend Class clsRegimeContratacaoBaseService
     Public Sub Consulta(parcdFinalidade As Short, parcdTipoProcesso As Short, parcdTipoModalidade As Short, parCampoRetorno As ISUMask, parTpCredenciamento As Short, parIsPregaoEletronico As Short, parInEletronica As Short, _
                         parIdLeiLicitacao As Integer)
 
-        Dim f2Padrao As New [AS].Comum.clsConsultaF2
+        Dim f2Padrao As New Global.[AS].Comum.clsConsultaF2
 
         With f2Padrao
 
@@ -29,7 +29,7 @@ Partial Friend Class clsRegimeContratacaoBaseService
 
             .CampoRetorno = parCampoRetorno
 
-            .ExecutaConsulta([AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
+            .ExecutaConsulta(Global.[AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
 
         End With
 

@@ -8,8 +8,8 @@ Friend Class clsRegimeContratacaoRSService
     ''' </summary>
     Protected Overrides Function CampoObrigatorio(parcdFinalidade As Short, parProcesso As IProcesso, parDigitacaoItens As Boolean) As Boolean
 
-        Return (clsFinalidadeProcessoRepository.RetornaCodigoFinalidadeTce(parProcesso.tpCompra) = [AS].Comum.clsTceRS.FinalidadeTCE([AS].Comum.clsTceRS.enuFinalidadeProcessoTCE.NovaContratacao) OrElse
-                clsFinalidadeProcessoRepository.RetornaCodigoFinalidadeTce(parProcesso.tpCompra) = [AS].Comum.clsTceRS.FinalidadeTCE([AS].Comum.clsTceRS.enuFinalidadeProcessoTCE.Realinhamento)) AndAlso
+        Return (clsFinalidadeProcessoRepository.RetornaCodigoFinalidadeTce(parProcesso.tpCompra) = Global.[AS].Comum.clsTceRS.FinalidadeTCE(Global.[AS].Comum.clsTceRS.enuFinalidadeProcessoTCE.NovaContratacao) OrElse
+                clsFinalidadeProcessoRepository.RetornaCodigoFinalidadeTce(parProcesso.tpCompra) = Global.[AS].Comum.clsTceRS.FinalidadeTCE(Global.[AS].Comum.clsTceRS.enuFinalidadeProcessoTCE.Realinhamento)) AndAlso
                 (parProcesso.cdTipoProcesso <> 4 OrElse (parProcesso.cdTipoModalidade <> 4))
 
     End Function

@@ -13,7 +13,7 @@ Public Class clsRegimeContratacaoService
     ''' </summary>
     Private Shared ReadOnly Property RegimeContratacao() As clsRegimeContratacaoBaseService
         Get
-            Return [AS].Comum.clsUFServiceFactory.CreateInstance(Of clsRegimeContratacaoBaseService)()
+            Return Global.[AS].Comum.clsUFServiceFactory.CreateInstance(Of clsRegimeContratacaoBaseService)()
         End Get
     End Property
 

@@ -105,7 +105,7 @@ Public Class clsRep_Arquivo_EXEOBRAS
                                          pOpcoesFiltro.MesReferencia))
         End If
 
-        strSqlComum.AppendLine(String.Format("   AND FPT.CD_FINALIDADE_PROCESSO_TCE = {0} ", [AS].Comum.clsSQL.StringToSQL((1).ToString, False)))
+        strSqlComum.AppendLine(String.Format("   AND FPT.CD_FINALIDADE_PROCESSO_TCE = {0} ", Global.[AS].Comum.clsSQL.StringToSQL((1).ToString, False)))
 
 
         ' The year decides which process types each record receives. Detalhamento10 passes True
@@ -151,7 +151,7 @@ Public Class clsRep_Arquivo_EXEOBRAS
 
             Dim objExeobrasDetalhe10 As clsObj_Arquivo_EXEOBRAS.Detalhamento_10
 
-            Using qry As New [AS].Comum.clsQuery
+            Using qry As New Global.[AS].Comum.clsQuery
 
                 qry.Open(MontaSqlComum(pOpcoesFiltro,
                                        pSicomModuloObras,
@@ -205,7 +205,7 @@ Public Class clsRep_Arquivo_EXEOBRAS
                         If qry.Field("IN_LICITACAO_CONSORCIO_PUBLICO").AsInteger = 1 Then
                             objExeobrasDetalhe10.contDecLicitacao = 8
 
-                        ElseIf qry.Field("inCredenciamento").AsEnum(Of [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento) = [AS].Comum.modEnuProcessoLC.enuTipoCredenciamento.CARONA Then
+                        ElseIf qry.Field("inCredenciamento").AsEnum(Of Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento) = Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento.CARONA Then
 
                             ' For carona, 9 marks a managing body whose state is not MG and 4 one
                             ' inside MG. sgUF comes from the joins on the managing body's CNPJ.
@@ -266,7 +266,7 @@ Public Class clsRep_Arquivo_EXEOBRAS
 
             Dim objExeobrasDetalhe20 As clsObj_Arquivo_EXEOBRAS.Detalhamento_20
 
-            Using qry As New [AS].Comum.clsQuery
+            Using qry As New Global.[AS].Comum.clsQuery
 
                 qry.Open(MontaSqlComum(pOpcoesFiltro,
                                        pSicomModuloObras,

@@ -196,7 +196,7 @@ Public Class clsRep_Arquivo_RALIC
         Public Function GerarDetalhamento(pOpcoesFiltro As clsObj_Sicom_Opcoes_Filtro, pSicomModuloEdital As clsObj_Sicom_Modulo_Edital) As clsObj_Arquivo_RALIC.Detalhamento_10
             Dim myDetalhamento10 As clsObj_Arquivo_RALIC.Detalhamento_10 = Nothing
 
-            Using mySql As New [AS].Comum.clsQuery("")
+            Using mySql As New Global.[AS].Comum.clsQuery("")
 
                 mySql.Open(_retornaSql(pOpcoesFiltro, pSicomModuloEdital))
                 If Not mySql.EOF Then
@@ -283,7 +283,7 @@ Public Class clsRep_Arquivo_RALIC
                         .origemRecurso = mySql.Field("CodigoOrigemRecursoTce").AsShort,
                         .dscOrigemRecurso = myDscOrigemRecurso,
                         .qtdLotes = mySql.Field("QuantidadeLotes").AsInteger,
-                        .leiLicitacaoLC = CType(mySql.Field("codigoLeiLC").AsShort, [AS].Comum.enuLeiLicitacao),
+                        .leiLicitacaoLC = CType(mySql.Field("codigoLeiLC").AsShort, Global.[AS].Comum.enuLeiLicitacao),
                         .utilizaRitoProcessualLei14133 = mySql.Field("FL_UTILIZA_RITO_PROCESSUAL_LEI_14133").AsBoolean
                     }
                 End If
@@ -303,7 +303,7 @@ Public Class clsRep_Arquivo_RALIC
             Dim myDetalhamento11 As clsObj_Arquivo_RALIC.Detalhamento_11
             Dim myListaDetalhamento11 As New List(Of clsObj_Arquivo_RALIC.Detalhamento_11)
 
-            Using mySql As New [AS].Comum.clsQuery("")
+            Using mySql As New Global.[AS].Comum.clsQuery("")
                 mySql.Open(clsRep_Detalhamento11_RALIC_REDISPI._retornaSql(pSicomModuloEdital.IdProcessoLicitatorio, pSicomModuloEdital))
                 If Not mySql.EOF Then
                     Do While Not mySql.EOF
@@ -389,9 +389,9 @@ Public Class clsRep_Arquivo_RALIC
             Dim myDetalhamento12 As clsObj_Arquivo_RALIC.Detalhamento_12
             Dim myListaDetalhamento12 As New List(Of clsObj_Arquivo_RALIC.Detalhamento_12)
 
-            Using mySql As New [AS].Comum.clsQuery("")
+            Using mySql As New Global.[AS].Comum.clsQuery("")
                 ' CodigoTipoProcesso is cast to the enum the REDISPI query builder expects.
-                mySql.Open(clsRep_Detalhamento12_RALIC_REDISPI._retornaSql(pSicomModuloEdital.IdProcessoLicitatorio, CType(pSicomModuloEdital.CodigoTipoProcesso, [AS].Comum.modEnuProcessoLC.enuTipoProcesso), pDetalhamento11.codObraLocal, pDetalhamento11.idBemPublico, pDetalhamento10.qtdLotes, pDetalhamento11.nroLote))
+                mySql.Open(clsRep_Detalhamento12_RALIC_REDISPI._retornaSql(pSicomModuloEdital.IdProcessoLicitatorio, CType(pSicomModuloEdital.CodigoTipoProcesso, Global.[AS].Comum.modEnuProcessoLC.enuTipoProcesso), pDetalhamento11.codObraLocal, pDetalhamento11.idBemPublico, pDetalhamento10.qtdLotes, pDetalhamento11.nroLote))
                 If Not mySql.EOF Then
                     Do While Not mySql.EOF
                         ' codBemPublico and nroLote come from pDetalhamento11, not from the

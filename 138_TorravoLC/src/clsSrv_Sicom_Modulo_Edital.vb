@@ -280,7 +280,7 @@ Public Class clsSrv_Sicom_Modulo_Edital
                                                                                         Now.Date,
                                                                                         Now.ToString("HH:mm:ss"))
             objDAOSicomHistoricoModuloEdital.Grava(Nothing, False)
-            [AS].Comum.clsMsg.Informacao("Este processo já foi transmitido ao TCE/MG." & Environment.NewLine &
+            Global.[AS].Comum.clsMsg.Informacao("Este processo já foi transmitido ao TCE/MG." & Environment.NewLine &
                 "Com esta alteração, será necessário gerar e transmitir nova remessa do tipo Retificação.")
         End If
 

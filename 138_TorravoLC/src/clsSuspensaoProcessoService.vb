@@ -8,7 +8,7 @@ Imports SULibrary
 Public Class clsSuspensaoProcessoService
 
     Public Shared Sub CarregaComboMotivo(ByVal cboMotivo As SUControls.SUComboBox)
-        Using qryTemp = New [AS].Comum.clsQuery
+        Using qryTemp = New Global.[AS].Comum.clsQuery
             qryTemp.SQL = clsSuspensaoProcessoRepository.RetornaSQLCarregaComboMotivo()
             qryTemp.Open()
             ' ItemData is set on NewIndex right after AddItem, so each ID pairs with the
@@ -89,7 +89,7 @@ Public Class clsSuspensaoProcessoService
         Dim dataRetomadaEncontrada As Date = Date.MaxValue
         Dim encontrou As Boolean = False
 
-        Using qryTemp = New [AS].Comum.clsQuery
+        Using qryTemp = New Global.[AS].Comum.clsQuery
             qryTemp.SQL = clsSuspensaoProcessoRepository.RetornaSQLExisteSuspensaoPosteriorComRetomada(idProcesso, dataReferencia)
             qryTemp.Open()
             qryTemp.Iterate(
@@ -186,7 +186,7 @@ Public Class clsSuspensaoProcessoService
     End Function
 
     Public Shared Sub ExcluiSuspensoesProcesso(ByVal idProcesso As Integer, ByVal menu As Object)
-        Using qryTemp = New [AS].Comum.clsQuery
+        Using qryTemp = New Global.[AS].Comum.clsQuery
             qryTemp.SQL = clsSuspensaoProcessoRepository.retornaSQLSuspensoesProcesso(idProcesso)
             qryTemp.Open()
             ' Each suspension is deleted through Exclui, so every one writes its own process and

@@ -30,7 +30,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO
 
 		' Each state gets the same 24 rows, and MG gets a 25th. For N states the table has N × 24
 		' rows, plus 1 when MG is among them.
-		For Each UF In [AS].Comum.clsUnidadeFederacaoRepository.RetornaListaUF()
+		For Each UF In Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaListaUF()
 
 			With Lista
 
@@ -86,7 +86,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO
 			With {.CD_PAIS = codigoPais,
 				.CD_UF = codigoUF,
 				.CD_FINALIDADE_PROCESSO = finalidade,
-				.DS_FINALIDADE_PROCESSO = [AS].Comum.clsEnumValueUtils.BuscaDescricao(finalidade),
+				.DS_FINALIDADE_PROCESSO = Global.[AS].Comum.clsEnumValueUtils.BuscaDescricao(finalidade),
 				.ID_PNCP_CATEGORIA_PROCESSO = clsPNCP_CategoriaProcessoRepository.RetornaIdCategoria(MapCategoriaPNCPDefault(finalidade)),
 				.CODIGO_TIPO_CONTRATACAO_CP = MapTipoContratacaoCPDefault(finalidade),
 				.FL_ATIVA = ativa

@@ -3,7 +3,7 @@
 ''' state and code.
 ''' </summary>
 Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
-    Inherits [AS].Comum.clsTabelaFixa(Of clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsItem)
 
     Private _Tabela As String = "FINALIDADE_PROCESSO_TCE"
     ''' <summary>
@@ -23,7 +23,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     Private Function Item(cdUF As Short, cdFinalidadeProcessoTce As String, dsFinalidadeProcessoTce As String) As clsItem
         ' Every row takes its country from the current prefeitura. This is the same country
         ' used to look up each state's code, so the two key parts always agree.
-        Return New clsItem With {.CD_PAIS = [AS].Comum.modXLIB.glbPrefeitura.cdPais,
+        Return New clsItem With {.CD_PAIS = Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais,
                  .CD_UF = cdUF,
                  .CD_FINALIDADE_PROCESSO_TCE = cdFinalidadeProcessoTce,
                  .DS_FINALIDADE_PROCESSO_TCE = dsFinalidadeProcessoTce}
@@ -47,7 +47,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     End Function
 
     Private Sub AdicionaDadosUFPR(Dados As List(Of clsItem))
-        Dim CD_UF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.modXLIB.glbPrefeitura.cdPais, "PR")
+        Dim CD_UF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "PR")
         ' A zero code means the state is not registered for this country. That state's rows
         ' are skipped rather than added under CD_UF 0.
         If CD_UF = 0 Then
@@ -64,7 +64,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     End Sub
 
     Private Sub AdicionaDadosUFMG(Dados As List(Of clsItem))
-        Dim CD_UF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.modXLIB.glbPrefeitura.cdPais, "MG")
+        Dim CD_UF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "MG")
 
         If CD_UF = 0 Then
             Exit Sub
@@ -80,7 +80,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     End Sub
 
     Private Sub AdicionaDadosUFSC(Dados As List(Of clsItem))
-        Dim CD_UF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.modXLIB.glbPrefeitura.cdPais, "SC")
+        Dim CD_UF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "SC")
 
         If CD_UF = 0 Then
             Exit Sub
@@ -97,7 +97,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     End Sub
 
     Private Sub AdicionaDadosUFSP(Dados As List(Of clsItem))
-        Dim CD_UF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.modXLIB.glbPrefeitura.cdPais, "SP")
+        Dim CD_UF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "SP")
 
         If CD_UF = 0 Then
             Exit Sub
@@ -110,7 +110,7 @@ Public Class clsTabelaFixa_FINALIDADE_PROCESSO_TCE
     End Sub
 
     Private Sub AdicionaDadosUFRS(Dados As List(Of clsItem))
-        Dim CD_UF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.modXLIB.glbPrefeitura.cdPais, "RS")
+        Dim CD_UF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "RS")
 
         If CD_UF = 0 Then
             Exit Sub

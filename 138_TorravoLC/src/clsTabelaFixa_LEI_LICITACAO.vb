@@ -1,7 +1,7 @@
 Imports [AS].Comum
 
 Public Class clsTabelaFixa_LEI_LICITACAO
-    Inherits [AS].Comum.clsTabelaFixa(Of clsTabelaFixa_LEI_LICITACAO.clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsTabelaFixa_LEI_LICITACAO.clsItem)
 
     Public Overrides ReadOnly Property Tabela As String = "LEI_LICITACAO"
 

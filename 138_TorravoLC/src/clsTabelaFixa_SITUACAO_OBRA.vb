@@ -1,7 +1,7 @@
 Imports [AS].Comum
 
 Public Class clsTabelaFixa_SITUACAO_OBRA
-    Inherits [AS].Comum.clsTabelaFixa(Of clsTabelaFixa_SITUACAO_OBRA.clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsTabelaFixa_SITUACAO_OBRA.clsItem)
 
     Private _Tabela As String = "SITUACAO_OBRA"
     Public Overrides ReadOnly Property Tabela() As String

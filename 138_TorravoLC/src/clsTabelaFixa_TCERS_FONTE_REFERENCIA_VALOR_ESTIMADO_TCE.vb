@@ -3,7 +3,7 @@
 ''' country and the RS state.
 ''' </summary>
 Public Class clsTabelaFixa_TCERS_FONTE_REFERENCIA_VALOR_ESTIMADO_TCE
-    Inherits [AS].Comum.clsTabelaFixa(Of clsTabelaFixa_TCERS_FONTE_REFERENCIA_VALOR_ESTIMADO_TCE.clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsTabelaFixa_TCERS_FONTE_REFERENCIA_VALOR_ESTIMADO_TCE.clsItem)
 
     'Esta tabela-fixa faz parte do release 30 com data marcada de 30/09/2014
     'E a tela de manutenção de tabelas-fixas ainda não tinha controle de DT_INICIO_VALIDADE
@@ -33,8 +33,8 @@ Public Class clsTabelaFixa_TCERS_FONTE_REFERENCIA_VALOR_ESTIMADO_TCE
     Private Function Item(cdFonteReferencia As String, dsFonteReferencia As String, origemCadastroMateriais As Integer) As clsItem
         Return New clsItem With
         {
-            .CD_PAIS = [AS].Comum.modXLIB.glbPrefeitura.cdPais,
-            .CD_UF = [AS].Comum.clsSQL.LerValorAsShort(String.Format("SELECT cdUf FROM UnidadeFederacao WHERE cdPais = {0} AND sgUF = {1} ", [AS].Comum.modXLIB.glbPrefeitura.cdPais, "'RS'")),
+            .CD_PAIS = Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais,
+            .CD_UF = Global.[AS].Comum.clsSQL.LerValorAsShort(String.Format("SELECT cdUf FROM UnidadeFederacao WHERE cdPais = {0} AND sgUF = {1} ", Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais, "'RS'")),
             .CD_FONTE_REFERENCIA = cdFonteReferencia,
             .DS_FONTE_REFERENCIA = dsFonteReferencia,
             .ORIGEM_CADASTRO_MATERIAIS = origemCadastroMateriais

@@ -7,7 +7,7 @@ Imports [AS].Comum
 ''' built. Rows are built only for RS, and only when every supplied code resolves to a positive id.
 ''' </summary>
 Public Class clsTabelaFixa_TCERS_REMESSAS_DOCUMENTOS_TCE
-    Inherits [AS].Comum.clsTabelaFixa(Of clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsItem)
 
     Private _Tabela As String = "REMESSAS_DOCUMENTOS_TCE"
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports [AS].Comum
 
 Public Class clsTabelaFixa_TIPOLICITACAOTCE
-    Inherits [AS].Comum.clsTabelaFixa(Of clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsItem)
 
     Private _Tabela As String = "TIPOLICITACAOTCE"
     ''' <summary>

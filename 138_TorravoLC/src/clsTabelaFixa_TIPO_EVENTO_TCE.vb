@@ -67,7 +67,7 @@ Public Class clsTabelaFixa_TIPO_EVENTO_TCE
     Private Sub AdicionaDadosUFRS(ByVal Dados As List(Of clsItem))
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "RS")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "RS")
         ' Nothing for Int16 is 0, so only a zero code skips the rows. A negative code would still
         ' add them.
         If cdUF <> Nothing Then

@@ -86,7 +86,7 @@ Public Class clsTabelaFixa_TIPO_FUNCAO_INTEGRANTE
     Private Sub AdicionaDadosUFSP(ByVal Dados As List(Of clsItem))
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "SP")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "SP")
         ' Nothing for Int16 is 0, so only a zero code skips SP. A negative code would still add
         ' the rows.
         If cdUF <> Nothing Then
@@ -107,7 +107,7 @@ Public Class clsTabelaFixa_TIPO_FUNCAO_INTEGRANTE
     Private Sub AdicionaDadosUFRS(ByVal Dados As List(Of clsItem))
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "RS")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "RS")
         If cdUF <> Nothing Then
             Dados.Add(Item(cdUF, 1, "Equipe de Apoio"))
             Dados.Add(Item(cdUF, 2, "Servidor Designado"))
@@ -124,7 +124,7 @@ Public Class clsTabelaFixa_TIPO_FUNCAO_INTEGRANTE
     Private Sub AdicionaDadosUFPR(ByVal Dados As List(Of clsItem))
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "PR")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "PR")
         If cdUF <> Nothing Then
             Dados.Add(Item(cdUF, 1, "Leiloeiro"))
             Dados.Add(Item(cdUF, 2, "Membro"))
@@ -138,7 +138,7 @@ Public Class clsTabelaFixa_TIPO_FUNCAO_INTEGRANTE
     Private Sub AdicionaDadosUFMG(ByVal Dados As List(Of clsItem))
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "MG")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "MG")
         If cdUF <> Nothing Then
             Dados.Add(Item(cdUF, 1, "Leiloeiro"))
             Dados.Add(Item(cdUF, 2, "Membro / Equipe de Apoio"))

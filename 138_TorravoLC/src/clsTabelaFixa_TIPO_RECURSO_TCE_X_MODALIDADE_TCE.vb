@@ -5,7 +5,7 @@ Imports [AS].Comum
 ''' produced.
 ''' </summary>
 Public Class clsTabelaFixa_TIPO_RECURSO_TCE_X_MODALIDADE_TCE
-    Inherits [AS].Comum.clsTabelaFixa(Of clsTabelaFixa_TIPO_RECURSO_TCE_X_MODALIDADE_TCE.clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsTabelaFixa_TIPO_RECURSO_TCE_X_MODALIDADE_TCE.clsItem)
 
     Public Overrides ReadOnly Property Tabela As String = "TIPO_RECURSO_X_MODALIDADE_TCE"
 

@@ -80,7 +80,7 @@ Public Class clsTabelaFixa_TipoOrgaoOficialPublicacao
         Dim _List As New List(Of clsItem)
         ' Looked up once and shared by every set, so each "Edital de Convocação" and "Relação de
         ' Convidados" row points to the same process type.
-        Dim idTipoProcessoConvite As Integer = [AS].Comum.clsTipoProcessoService.RetornaIdTipoProcesso(CShort(4), CShort(3))
+        Dim idTipoProcessoConvite As Integer = Global.[AS].Comum.clsTipoProcessoService.RetornaIdTipoProcesso(CShort(4), CShort(3))
 
         AdicionaDadosUFRS(_List, idTipoProcessoConvite)
         AdicionaDadosUFSC(_List, idTipoProcessoConvite)
@@ -94,7 +94,7 @@ Public Class clsTabelaFixa_TipoOrgaoOficialPublicacao
     Private Sub AdicionaDadosUFRS(ByVal Dados As List(Of clsItem), ByVal idTipoProcessoConvite As Integer)
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "RS")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "RS")
         ' A zero or negative code skips every row of this state.
         If cdUF > 0 Then
             Dados.Add(Item(cdUF, 1, "Diário Oficial da União", "S", "S", "S", "S", Nothing))
@@ -119,7 +119,7 @@ Public Class clsTabelaFixa_TipoOrgaoOficialPublicacao
     Private Sub AdicionaDadosUFSP(ByVal Dados As List(Of clsItem), ByVal idTipoProcessoConvite As Integer)
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "SP")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "SP")
         If cdUF > 0 Then
             Dados.Add(Item(cdUF, 1, "DOU-Diário Oficial da União", "S", "S", "S", "S", Nothing))
             Dados.Add(Item(cdUF, 2, "DOE-Diário Oficial do Estado", "S", "S", "S", "S", Nothing))
@@ -141,7 +141,7 @@ Public Class clsTabelaFixa_TipoOrgaoOficialPublicacao
     Private Sub AdicionaDadosUFSC(ByVal Dados As List(Of clsItem), ByVal idTipoProcessoConvite As Integer)
         Dim cdUF As Int16
 
-        cdUF = [AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF([AS].Comum.glbPrefeitura.cdPais, "SC")
+        cdUF = Global.[AS].Comum.clsUnidadeFederacaoRepository.RetornaCodigoUF(Global.[AS].Comum.glbPrefeitura.cdPais, "SC")
         If cdUF > 0 Then
             Dados.Add(Item(cdUF, 1, "Diário Oficial da União", "S", "S", "S", "S", Nothing))
             Dados.Add(Item(cdUF, 2, "Diário Oficial do Estado", "S", "S", "S", "S", Nothing))

@@ -1,5 +1,5 @@
 Public Class clsTabelaFixa_TipoProcesso
-    Inherits [AS].Comum.clsTabelaFixa(Of clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsItem)
 
 
 #Region "Tabela Fixa"

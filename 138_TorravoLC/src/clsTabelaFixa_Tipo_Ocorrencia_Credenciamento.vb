@@ -2,7 +2,7 @@
 ''' Fixed list of credentialing event types, keyed by Codigo.
 ''' </summary>
 Public Class clsTabelaFixa_Tipo_Ocorrencia_Credenciamento
-    Inherits [AS].Comum.clsTabelaFixa(Of clsItem)
+    Inherits Global.[AS].Comum.clsTabelaFixa(Of clsItem)
 
 
 #Region "Tabela Fixa"

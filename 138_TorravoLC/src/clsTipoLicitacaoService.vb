@@ -8,7 +8,7 @@ Public Class clsTipoLicitacaoService
     ''' </summary>
     Private Shared ReadOnly Property TipoLicitacao As clsTipoLicitacaoBaseService
         Get
-            Return [AS].Comum.clsUFServiceFactory.CreateInstance(Of clsTipoLicitacaoBaseService)()
+            Return Global.[AS].Comum.clsUFServiceFactory.CreateInstance(Of clsTipoLicitacaoBaseService)()
         End Get
     End Property
 

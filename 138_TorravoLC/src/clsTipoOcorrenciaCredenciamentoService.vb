@@ -6,7 +6,7 @@ Public Class clsTipoOcorrenciaCredenciamentoService
     ''' </summary>
     Public Shared Function GetIDbyCodigo(tipo As enuTipoOcorrenciaCredenciamento) As Integer
 
-        Return CInt([AS].Comum.clsSQL.ConsultaScalar(String.Format("select ID from Tipo_Ocorrencia_Credenciamento where Codigo={0}", CInt(tipo)), Nothing))
+        Return CInt(Global.[AS].Comum.clsSQL.ConsultaScalar(String.Format("select ID from Tipo_Ocorrencia_Credenciamento where Codigo={0}", CInt(tipo)), Nothing))
 
     End Function
 
@@ -15,7 +15,7 @@ Public Class clsTipoOcorrenciaCredenciamentoService
     ''' </summary>
     Public Shared Function GetCodigoByID(id As Integer) As enuTipoOcorrenciaCredenciamento
 
-        Return CType(CInt([AS].Comum.clsSQL.ConsultaScalar(String.Format("select Codigo from Tipo_Ocorrencia_Credenciamento where ID={0}", id), Nothing)), enuTipoOcorrenciaCredenciamento)
+        Return CType(CInt(Global.[AS].Comum.clsSQL.ConsultaScalar(String.Format("select Codigo from Tipo_Ocorrencia_Credenciamento where ID={0}", id), Nothing)), enuTipoOcorrenciaCredenciamento)
 
     End Function
 

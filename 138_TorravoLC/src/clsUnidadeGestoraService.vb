@@ -6,14 +6,14 @@ Public Class clsUnidadeGestoraService
     ''' </summary>
     Shared Function ConsultaF2(dtAno As Short, ByRef cdUnidadeGestora As Short, Optional retornaUGsConsolidadas As Boolean = False) As Boolean
 
-        Dim objConsultaF2 As New [AS].Comum.clsConsultaF2
+        Dim objConsultaF2 As New Global.[AS].Comum.clsConsultaF2
         With objConsultaF2
             .TituloConsulta = "Unidade Gestora"
             .SQL = clsUnidadeGestoraRepository.MontaSQLConsulta(dtAno, retornaUGsConsolidadas)
             .Retorno = "cdUnidadeGestora"
             .AdicionaCampoLista("cdUnidadeGestora", "Código", 7)
             .AdicionaCampoLista("dsUnidadeGestora", "Unidade Gestora", 40)
-            .ExecutaConsulta([AS].Comum.clsConsultaF2.enuTipoConsultaF2.Sql)
+            .ExecutaConsulta(Global.[AS].Comum.clsConsultaF2.enuTipoConsultaF2.Sql)
             If String.IsNullOrEmpty(.ItemSelect) Then
                 ConsultaF2 = False
             Else
@@ -37,7 +37,7 @@ Public Class clsUnidadeGestoraService
 
         ' A TCE code of 0 counts as not registered.
         If unidadeGestoraSC.CodigoUgTCE = 0 Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Unidade Gestora do TCE não cadastrada.")
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Unidade Gestora do TCE não cadastrada.")
         End If
 
         Return unidadeGestoraSC
@@ -51,15 +51,15 @@ Public Class clsUnidadeGestoraService
     Private Shared Sub ValidaUnidadeGestora(unidadeGestora As clsUnidadeGestoraRepository.clsUnidadeGestora, retornaUGsConsolidadas As Boolean)
 
         If unidadeGestora Is Nothing Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Unidade Gestora não cadastrada.")
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Unidade Gestora não cadastrada.")
         End If
 
         If (Not retornaUGsConsolidadas) And (unidadeGestora.Codigo >= 9990) Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Não é permitido informar uma Unidade Gestora consolidada.")
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao("Não é permitido informar uma Unidade Gestora consolidada.")
         End If
 
         If Not unidadeGestora.PossuiPermissao Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao(String.Format("Este usuário não tem permissão de acesso à Unidade Gestora {0} - {1}.", unidadeGestora.Codigo, unidadeGestora.Descricao))
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao(String.Format("Este usuário não tem permissão de acesso à Unidade Gestora {0} - {1}.", unidadeGestora.Codigo, unidadeGestora.Descricao))
         End If
 
     End Sub
@@ -71,7 +71,7 @@ Public Class clsUnidadeGestoraService
 
         Dim UG_TCE = clsUnidadeGestoraRepository.RetornaCodigoUG_FENRETEC(codigo)
         If UG_TCE <> codigoTCE Then
-            [AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao(
+            Global.[AS].Comum.modTrataErrosCompat.LancaMsgInterrupcao(
                 String.Format("Código Unidade Gestora do TCE informada ({0}) é diferente do código da Unidade Gestora do TCE informada no filtro ({1}).",
                               UG_TCE, codigoTCE))
         End If

@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_CONSELHO_PROFISSIONAL
 '/ </summary>
 Public Class clsView_CONSELHO_PROFISSIONAL
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_CONSELHO_PROFISSIONAL
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' SELECT * passes through every column of this table in the CM integration base, with no
     ' filter on rows.
     query.Append("SELECT * FROM {0}.DBO.CONSELHO_PROFISSIONAL", glbSistema.IntegracaoCM.NomeBase)

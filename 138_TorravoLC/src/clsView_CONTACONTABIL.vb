@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_CONTACONTABIL
 '/ </summary>
 Public Class clsView_CONTACONTABIL
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   ''' <summary>
   ''' Unlike the Cadastros views, this one is VariavelAnual, matching the per-year base chosen in
@@ -18,7 +18,7 @@ Public Class clsView_CONTACONTABIL
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' The source base is looked up by AnoExercicio, so each exercise year reads its own
     ' CONTACONTABIL table.
     query.Append("SELECT * FROM {0}.dbo.CONTACONTABIL", glbSistema.IntegracaoCP(AnoExercicio).NomeBaseCPC)

@@ -8,13 +8,13 @@ Public Class clsView_CategoriaFornecedor
     Inherits clsViewBase
 
     Private _Tipo As TTipoView = TTipoView.Integracao
-    Public Overrides ReadOnly Property Tipo() As [AS].Comum.TTipoView
+    Public Overrides ReadOnly Property Tipo() As Global.[AS].Comum.TTipoView
         Get
             Return _Tipo
         End Get
     End Property
 
-    Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
         query.Append("SELECT * FROM {0}.dbo.CategoriaFornecedor", glbSistema.IntegracaoCM.NomeBase)
     End Sub
 

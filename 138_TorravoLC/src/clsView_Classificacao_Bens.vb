@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_Classificacao_Bens
 '/ </summary>
 Public Class clsView_Classificacao_Bens
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_Classificacao_Bens
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' Like the other Cadastros views, the table is qualified by the CM integration base name and
     ' the dbo schema.
     query.Append("SELECT * FROM {0}.dbo.Classificacao_Bens", glbSistema.IntegracaoCM.NomeBase)

@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_Classificacao_Obras
 '/ </summary>
 Public Class clsView_Classificacao_Obras
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_Classificacao_Obras
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' The {0} placeholder takes the CM integration base name, so rows come from that linked
     ' database, not the local one.
     query.Append("SELECT * FROM {0}.dbo.Classificacao_Obras", glbSistema.IntegracaoCM.NomeBase)

@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_ContaCorrenteFornecedor
 '/ </summary>
 Public Class clsView_ContaCorrenteFornecedor
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_ContaCorrenteFornecedor
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' SELECT * exposes every column of ContaCorrenteFornecedor, so a column added to that table
     ' also appears in this view.
     query.Append("SELECT * FROM {0}.dbo.ContaCorrenteFornecedor", glbSistema.IntegracaoCM.NomeBase)

@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_ContatosFornecedor
 '/ </summary>
 Public Class clsView_ContatosFornecedor
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_ContatosFornecedor
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' The table is read from the CM integration base, so this view follows whatever NomeBase is
     ' set to.
     query.Append("SELECT * FROM {0}.dbo.ContatosFornecedor", glbSistema.IntegracaoCM.NomeBase)

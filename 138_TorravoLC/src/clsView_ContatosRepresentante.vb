@@ -4,7 +4,7 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_ContatosRepresentante
 '/ </summary>
 Public Class clsView_ContatosRepresentante
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   Private _Tipo As TTipoView = TTipoView.Cadastros
 
@@ -14,7 +14,7 @@ Public Class clsView_ContatosRepresentante
     End Get
   End Property
 
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     ' The view adds no filter or column list, so all rows of the table in the CM integration
     ' base are returned.
     query.Append("SELECT * FROM {0}.dbo.ContatosRepresentante", glbSistema.IntegracaoCM.NomeBase)

@@ -4,14 +4,14 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_DATAVIEW_CONTRATO
 '/ </summary>
 Public Class clsView_DATAVIEW_CONTRATO
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
   ''' <summary>
   ''' Merges contracts into one set tagged by ORIGEM. LC rows join CONTRATO to its
   ''' InstrumentoContratual; MELVIREN rows come from the accreditation contract table, but only when
   ''' that module is integrated.
   ''' </summary>
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     query.Append("SELECT C.*")
     query.Append("  FROM (SELECT 'LC' AS ORIGEM ")
 

@@ -4,14 +4,14 @@ Imports [AS].Comum
 '/ Classe de implementação da view clsView_DATAVIEW_CONTRATO_ITEM
 '/ </summary>
 Public Class clsView_DATAVIEW_CONTRATO_ITEM
-  Inherits [AS].Comum.clsViewBase
+  Inherits Global.[AS].Comum.clsViewBase
 
 
   ''' <summary>
   ''' Builds one set of contract items tagged by ORIGEM: 'LC' rows come from the local
   ''' CONTRATO_ITEM table, and 'MELVIREN' rows from the accreditation module's table.
   ''' </summary>
-  Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+  Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
     query.Append("SELECT C.*")
     query.Append("  FROM (SELECT 'LC' AS ORIGEM ")
 

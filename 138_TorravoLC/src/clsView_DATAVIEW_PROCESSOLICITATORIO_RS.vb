@@ -3,7 +3,7 @@
 ''' of phases up to it (CD_TIPO_FASE_ANTERIORES).
 ''' </summary>
 Public Class clsView_DATAVIEW_PROCESSOLICITATORIO_RS
-    Inherits [AS].Comum.clsViewBase
+    Inherits Global.[AS].Comum.clsViewBase
 
     Private _Versao As Short = 9
     Protected Overrides ReadOnly Property Versao As Short
@@ -12,7 +12,7 @@ Public Class clsView_DATAVIEW_PROCESSOLICITATORIO_RS
         End Get
     End Property
 
-    Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
         With query
             .Append(" SELECT P.PKID AS ID_PROCESSOLICITATORIO,")
             .Append("        P.dtAnoProcesso,")

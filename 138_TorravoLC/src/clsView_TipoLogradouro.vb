@@ -4,7 +4,7 @@ Public Class clsView_TipoLogradouro : Inherits clsViewBase
 
    Public Overrides ReadOnly Property Tipo As TTipoView = TTipoView.LC
 
-   Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+   Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
       ' Trailing space keeps any clause appended later from running into the table name.
       query.Append("SELECT * FROM {0}.dbo.TipoLogradouro ", modXLIB.glbSistema.IntegracaoCM.NomeBase)
    End Sub

@@ -3,7 +3,7 @@ Imports [AS].Comum
 Public Class clsView_UNIDADEGESTORA : Inherits clsViewBase
 
    Public Overrides ReadOnly Property Tipo As TTipoView = TTipoView.LC
-   Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+   Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
       ' Aliases DTANO and cdUGTCE match clsView_UNIDADEGESTORALC's columns, so callers read either
       ' view alike; this one has no idSituacao.
       query.Append("SELECT YEAR(dtVigencia) AS DTANO,")

@@ -3,7 +3,7 @@ Imports [AS].Comum
 Public Class clsView_UNIDADEGESTORALC : Inherits clsViewBase
 
    Public Overrides ReadOnly Property Tipo As TTipoView = TTipoView.LC
-   Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+   Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
       ' Explicit columns hide new source columns; order matches clsView_UNIDADEGESTORA, with
       ' idSituacao placed before nrCNPJ.
       query.Append("SELECT DTANO,")

@@ -2,7 +2,7 @@ Imports [AS].Comum
 
 Public Class clsView_VW_DESPESA_ORGAO_CATEGORIA : Inherits clsViewBase
 
-   Protected Overrides Sub AdicionaSQL(ByVal query As [AS].Comum.clsQuery)
+   Protected Overrides Sub AdicionaSQL(ByVal query As Global.[AS].Comum.clsQuery)
       ' No {0} prefix here, so tables resolve in the connection's current database; the inner
       ' joins on dtAno drop unmatched expenses.
       query.Append("Select d.id, ")

@@ -1,7 +1,7 @@
 ''' <summary> View com ultima ocorrencia de homologação</summary>
-Public Class clsView_VW_INSCON_ITEMDESP_OCORREHOMOL : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEMDESP_OCORREHOMOL : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         '-----------------------------------------
         'Monta SQL para pegar a ultima ocorrencia
         '-----------------------------------------

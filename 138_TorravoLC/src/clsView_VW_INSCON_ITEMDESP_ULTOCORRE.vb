@@ -1,7 +1,7 @@
 '''<summary>View com a última ocorrencia de ItemDespesaOcorrencia</summary>
-Public Class clsView_VW_INSCON_ITEMDESP_ULTOCORRE : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEMDESP_ULTOCORRE : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         '-----------------------------------------
         'Monta SQL para pegar a ultima ocorrencia
         '-----------------------------------------
@@ -20,7 +20,7 @@ Public Class clsView_VW_INSCON_ITEMDESP_ULTOCORRE : Inherits [AS].Comum.clsViewB
     ''' Emits the select list and FROM for item-expense rows but does not define IO. The caller must
     ''' append an APPLY aliased IO that correlates on ID.ID, or the SQL is invalid.
     ''' </summary>
-    Public Shared Sub MontaSqlComumViewOcorrenciaItemDespesa(query As [AS].Comum.clsQuery)
+    Public Shared Sub MontaSqlComumViewOcorrenciaItemDespesa(query As Global.[AS].Comum.clsQuery)
         query.Append("select ID.ID ")
         query.Append("    , Id.ID_INSCON_ITEM")
         query.Append("	 , Id.Id_INSCON_DESPESA")

@@ -3,8 +3,8 @@
 ''' The process ID is read from the item, while the item-expense event views read it from
 ''' INSCON_DESPESA.
 ''' </summary>
-Public Class clsView_VW_INSCON_ITEM_DESPESA : Inherits [AS].Comum.clsViewBase
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+Public Class clsView_VW_INSCON_ITEM_DESPESA : Inherits Global.[AS].Comum.clsViewBase
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         query.Append("select")
         query.Append("  ICItemDesp.ID,")
         query.Append("  ICItemDesp.ID_INSCON_ITEM,")

@@ -2,9 +2,9 @@
 ''' Same columns as the plain item-expense view, plus product and unit-of-measure fields renamed to
 ''' upper-case names.
 ''' </summary>
-Public Class clsView_VW_INSCON_ITEM_DESPESA_PRODUM : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEM_DESPESA_PRODUM : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         query.Append("Select")
         query.Append("  ICItemDesp.ID,")

@@ -1,6 +1,6 @@
-Public Class clsView_VW_INSCON_ITEM_OCORREHOMOLOGA : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEM_OCORREHOMOLOGA : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         '-----------------------------------------
         'Monta SQL para pegar a ultima ocorrencia

@@ -2,9 +2,9 @@
 ''' Items joined to their product and unit of measure. The inner joins drop any item whose material
 ''' code has no product, or whose product has no unit row.
 ''' </summary>
-Public Class clsView_VW_INSCON_ITEM_PRODUM : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEM_PRODUM : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         query.Append("Select")
         query.Append("  ICItem.ID,")

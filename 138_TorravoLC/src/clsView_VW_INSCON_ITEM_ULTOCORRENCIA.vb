@@ -1,6 +1,6 @@
-Public Class clsView_VW_INSCON_ITEM_ULTOCORRENCIA : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_ITEM_ULTOCORRENCIA : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         '-----------------------------------------
         'Monta SQL para pegar a ultima ocorrencia
         '-----------------------------------------
@@ -19,7 +19,7 @@ Public Class clsView_VW_INSCON_ITEM_ULTOCORRENCIA : Inherits [AS].Comum.clsViewB
     ''' Selects from INSCON_ITEM as II and reads IO columns that it does not define. The caller must
     ''' append an APPLY aliased IO, correlated on II.ID.
     ''' </summary>
-    Public Shared Sub MontaSqlComumViewOcorrenciaItem(query As [AS].Comum.clsQuery)
+    Public Shared Sub MontaSqlComumViewOcorrenciaItem(query As Global.[AS].Comum.clsQuery)
         query.Append("select II.Id ")
         query.Append("    , II.NUMERO_ITEM")
         query.Append("	 , II.DESCRICAO_ITEM")

@@ -1,7 +1,7 @@
 Imports [AS].Comum
 
-Public Class clsView_VW_INSCON_ORGAO_DETALHE : Inherits [AS].Comum.clsViewBase
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+Public Class clsView_VW_INSCON_ORGAO_DETALHE : Inherits Global.[AS].Comum.clsViewBase
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         ' IO here is INSCON_ORGAO, not an event. The inner join drops rows whose ORGAO row is
         ' missing.
         query.Append("SELECT IO.ID, ")

@@ -1,6 +1,6 @@
-Public Class clsView_VW_INSCON_RESERVA_ULTOCORRE : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_INSCON_RESERVA_ULTOCORRE : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         query.Append(" SELECT IR.ID AS ID_INSCON_RESERVA, ")
         ' Holds INSCON_RESERVA_OCORRENCIA.ID of the reservation's latest event of any code, not

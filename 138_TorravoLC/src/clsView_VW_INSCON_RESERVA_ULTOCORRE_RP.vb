@@ -1,6 +1,6 @@
 ''' <summary> View usada para pesquisar a última ocorrencia da reserva que não esta amarada a uma despesa</summary>
-Public Class clsView_VW_INSCON_RESERVA_ULTOCORRE_RP : Inherits [AS].Comum.clsViewBase
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+Public Class clsView_VW_INSCON_RESERVA_ULTOCORRE_RP : Inherits Global.[AS].Comum.clsViewBase
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
         query.Append("SELECT IR.ID AS ID_INSCON_RESERVA , ")
         query.Append("	 IRO.ID AS ID_INSCON_RESERVA_OCORRE, ")
         query.Append("	 IR.NUMERO_RESERVA_CP , ")

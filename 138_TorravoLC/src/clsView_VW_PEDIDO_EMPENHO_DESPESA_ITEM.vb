@@ -3,9 +3,9 @@
 ''' are inner, so requests without an expense or item are left out. Items with a null ID_INSCON_ITEM
 ''' or ID_TIPO_EXECUCAO are left out too.
 ''' </summary>
-Public Class clsView_VW_PEDIDO_EMPENHO_DESPESA_ITEM : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_PEDIDO_EMPENHO_DESPESA_ITEM : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         query.Append("SELECT PE.ID")
         query.Append(" 	,PE.ANO")

@@ -1,6 +1,6 @@
-Public Class clsView_VW_PROCESSO_LICITATORIO : Inherits [AS].Comum.clsViewBase
+Public Class clsView_VW_PROCESSO_LICITATORIO : Inherits Global.[AS].Comum.clsViewBase
 
-    Protected Overrides Sub AdicionaSQL(query As [AS].Comum.clsQuery)
+    Protected Overrides Sub AdicionaSQL(query As Global.[AS].Comum.clsQuery)
 
         query.Append("SELECT P.*")
         query.Append("     , PC.FK_CARACTERISTICA_OBJETO")

@@ -199,7 +199,7 @@ ErrorHandler:
     Try
       ConsultaIntegrante(mskContratoResponsavel)
     Catch ex As Exception
-      [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+      Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
     End Try
   End Sub
 
@@ -218,7 +218,7 @@ ErrorHandler:
       End If
 
     Catch ex As Exception
-      [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+      Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
     End Try
   End Sub
 
@@ -527,7 +527,7 @@ ErrorHandler:
     Try
       subChamaTelaIntegrante()
     Catch ex As Exception
-      [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+      Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
     End Try
   End Sub
 #End Region

@@ -257,7 +257,7 @@ Partial Public Class frmAnexosLC
                     ' list of types serves both. Only the message differs, and for RS it also
                     ' names the apostila.
                     If mvntEntidade.FieldByName("fase").AsInteger <> 50 Then
-                        If glbPrefeitura.UF = [AS].Comum.enuUF.RS Then
+                        If glbPrefeitura.UF = Global.[AS].Comum.enuUF.RS Then
                             Call supSMsgBox("O tipo informado corresponde à Fase do Processo - " & mvntEntidade.FieldByName("DS_Fase").AsString & vbCrLf & "Informe um Tipo de Anexo referente à fase do Termo Aditivo/Apostila. ", vbExclamation)
                         Else
                             Call supSMsgBox("O tipo informado corresponde à Fase do Processo - " & mvntEntidade.FieldByName("DS_Fase").AsString & vbCrLf & "Informe um Tipo de Anexo referente à fase do Termo Aditivo. ", vbExclamation)
@@ -329,7 +329,7 @@ Partial Public Class frmAnexosLC
         End If
 
         'Não pode gravar documentos Futuro para TCE_RS
-        If glbPrefeitura.UF = [AS].Comum.enuUF.RS Then
+        If glbPrefeitura.UF = Global.[AS].Comum.enuUF.RS Then
             ' Only RS runs the modality check; other states skip it.
             If Not ValidaTipoAnexoTCExModalidade(parcdTipoDocumento) Then
                 Call supSMsgBox("Tipo de Anexo não disponível para a Modalidade do Processo conforme definido pelo TCE-RS.", vbExclamation)

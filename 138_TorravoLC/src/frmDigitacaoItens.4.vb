@@ -465,7 +465,7 @@ Partial Public Class frmDigitacaoItens
     End Sub
 
     Private Sub subMontaGrid()
-        Dim lobjQtde As New [AS].Comum.clsMascaraQtdeMaterial
+        Dim lobjQtde As New Global.[AS].Comum.clsMascaraQtdeMaterial
         Dim blnHabilitaColunasDespesa As Boolean
         Dim lstrHeaderItemDespesa As String = ""
 

@@ -517,9 +517,9 @@ Partial Public Class frmDigitacaoItens
 
     Private Sub mskcdProduto_ButtonClick() Handles mskcdProduto.ButtonClick
         'Rotina Genérica que abre Grid de Acordo com INTERFACE DO GRIP COM XLIB.DLL
-        Dim objMaterial As [AS].Comum.clsMaterial
+        Dim objMaterial As Global.[AS].Comum.clsMaterial
 
-        objMaterial = New [AS].Comum.clsMaterial
+        objMaterial = New Global.[AS].Comum.clsMaterial
 
         Try
 

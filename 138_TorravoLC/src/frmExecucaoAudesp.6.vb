@@ -333,7 +333,7 @@ Trata_Erro:
 
     Private Sub subConsultaExecucao()
 
-        Dim objConsulta As New [AS].Comum.clsConsultaF2
+        Dim objConsulta As New Global.[AS].Comum.clsConsultaF2
         With objConsulta
             .TituloConsulta = "Consulta Execuções de Ajustes"
             .NomeTabela = "EXECUCAOAUDESP"

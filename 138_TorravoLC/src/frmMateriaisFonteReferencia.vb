@@ -88,7 +88,7 @@ Public Class frmMateriaisFonteReferencia
     End Sub
     Private Sub frmMateriaisFonteReferencia_Load() Handles MyBase.Load
         Try
-            [AS].Comum.modXLIB.subInicializaForm(Me)
+            Global.[AS].Comum.modXLIB.subInicializaForm(Me)
             Me.sbbButtonBar.CenterForm()
             sbbButtonBar_Limpa()
 

@@ -43,7 +43,7 @@ Public Class frmPreencherTodosItemAtestado
                     Me.Close()
             End Select
         Catch ex As Exception
-            Call [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+            Call Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
         End Try
     End Sub
 
@@ -53,7 +53,7 @@ Public Class frmPreencherTodosItemAtestado
             If Not SULibrary.modSULIB.supValidaCampo(Me.mskPercLicitado) Then Exit Sub
             controller.ValidaPercentual()
         Catch ex As Exception
-            Call [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+            Call Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
         End Try
     End Sub
 

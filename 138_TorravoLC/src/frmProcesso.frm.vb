@@ -334,7 +334,7 @@ Partial Public Class frmProcessoAudesp
 
             ' The blank first entry is offered everywhere except when the municipality's state is
             ' SP. There the user must pick a type.
-            blnIncluiVazio = (glbPrefeitura.UF <> [AS].Comum.enuUF.SP)
+            blnIncluiVazio = (glbPrefeitura.UF <> Global.[AS].Comum.enuUF.SP)
 
             ' The combo's value is the TipoProcesso ID, and its text is dsTpProcesso.
             Call sugCarregaComboSQL(cboTipoLicitacaoOriginal, strSQL, "ID", "dsTpProcesso", blnIncluiVazio)

@@ -177,7 +177,7 @@ Partial Public Class frmProcessoAudesp
             lclContainer.MoveNext()
         End While
 
-        Call [AS].Comum.frmMsgBoxGrid.ShowForm(strmsg, , lclcontainercriarGrid)
+        Call Global.[AS].Comum.frmMsgBoxGrid.ShowForm(strmsg, , lclcontainercriarGrid)
 
         lclcontainercriarGrid = Nothing
         lclContainer = Nothing

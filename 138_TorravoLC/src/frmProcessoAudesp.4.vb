@@ -71,7 +71,7 @@ Partial Public Class frmProcessoAudesp
                     If cboFL_JULG_ATAJULGAMENTOPROPOSTA.ListIndex = 0 Then If funCampoPreenchido(tab2, mskDT_JULG_ATAJULGAMENTOPROPOSTA, 5) = False Then Exit Function
                     If funValidaCampoSimNao(tab2, cboFL_JULG_ATAJULGAMENTOPROPOSTA_Pregao, 5) = False Then Exit Function
                 Else
-                    If glfProcesso.cdTipoModalidade = [AS].Comum.modEnuProcessoLC.enuTipoModalidade.tpmPregao Then
+                    If glfProcesso.cdTipoModalidade = Global.[AS].Comum.modEnuProcessoLC.enuTipoModalidade.tpmPregao Then
                         If funValidaCampoSimNao(tab2, cboProcedimentoAberturaProposta, 5) = False Then Exit Function
                         If cboProcedimentoAberturaProposta.ListIndex = 0 Then If funCampoPreenchido(tab2, mskDtAtaAbertura, 5) = False Then Exit Function
                         If funValidaCampoSimNao(tab2, cboProcedimentoJulgamentoDocumentos, 5) = False Then Exit Function
@@ -110,7 +110,7 @@ Partial Public Class frmProcessoAudesp
             glfProcessoAudesp.DT_JULG_ATAJULGHABILITACAO = fugRetornaValorCampoData(mskDT_JULG_ATAJULGHABILITACAO)
             ' Pregão copies the _Pregao answer and date into the same record fields that other
             ' modalities fill from the frame controls, so only one of the two sets is ever kept.
-            If glfProcesso.cdTipoModalidade = [AS].Comum.modEnuProcessoLC.enuTipoModalidade.tpmPregao Then
+            If glfProcesso.cdTipoModalidade = Global.[AS].Comum.modEnuProcessoLC.enuTipoModalidade.tpmPregao Then
                 glfProcessoAudesp.FL_JULG_ATAJULGAMENTOPROPOSTA = fugRetornaValorComboSimNao(cboFL_JULG_ATAJULGAMENTOPROPOSTA_Pregao.ListIndex)
                 glfProcessoAudesp.DT_JULG_ATAJULGAMENTOPROPOSTA = fugRetornaValorCampoData(mskDT_JULG_ATAJULGAMENTOPROPOSTA_Pregao)
             Else

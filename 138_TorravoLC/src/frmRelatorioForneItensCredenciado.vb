@@ -56,7 +56,7 @@ Public Class frmRelatorioForneItensCredenciado
             Catch ex As Exception
                 ' Re-enables the year after a failed validation so the user can correct it.
                 mskdtAnoProcesso.Enabled = True
-                [AS].Comum.modTrataErrosCompat.ExibeException()
+                Global.[AS].Comum.modTrataErrosCompat.ExibeException()
             End Try
         End If
     End Sub
@@ -67,7 +67,7 @@ Public Class frmRelatorioForneItensCredenciado
         Try
             _controller.ConsultaF2Processo()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
     End Sub
 
@@ -155,7 +155,7 @@ Public Class frmRelatorioForneItensCredenciado
             habilitaVigencia()
 
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
     End Sub
 
@@ -185,7 +185,7 @@ Public Class frmRelatorioForneItensCredenciado
             Try
                 _controller.ValidaInicioVigencia()
             Catch ex As Exception
-                [AS].Comum.modTrataErrosCompat.ExibeException()
+                Global.[AS].Comum.modTrataErrosCompat.ExibeException()
             End Try
         End If
     End Sub
@@ -201,7 +201,7 @@ Public Class frmRelatorioForneItensCredenciado
             Try
                 _controller.ValidaFinalVigencia()
             Catch ex As Exception
-                [AS].Comum.modTrataErrosCompat.ExibeException()
+                Global.[AS].Comum.modTrataErrosCompat.ExibeException()
             End Try
         End If
     End Sub
@@ -212,7 +212,7 @@ Public Class frmRelatorioForneItensCredenciado
         Try
             _controller.ConsultaF2Fornecedor()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
 
     End Sub
@@ -226,7 +226,7 @@ Public Class frmRelatorioForneItensCredenciado
             Try
                 _controller.ValidaFornecedor()
             Catch ex As Exception
-                [AS].Comum.modTrataErrosCompat.ExibeException()
+                Global.[AS].Comum.modTrataErrosCompat.ExibeException()
             End Try
         End If
     End Sub
@@ -237,7 +237,7 @@ Public Class frmRelatorioForneItensCredenciado
         Try
             _controller.Imprime()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
 
     End Sub
@@ -248,7 +248,7 @@ Public Class frmRelatorioForneItensCredenciado
         Try
             _controller.ConsultaF2UnidadeGestora()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
     End Sub
     ''' <summary>
@@ -266,7 +266,7 @@ Public Class frmRelatorioForneItensCredenciado
             End If
         Catch ex As Exception
             mskcdUnidadeGestora.Enabled = True 'TORRAVO 23589
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
     End Sub
     ''' <summary>
@@ -276,7 +276,7 @@ Public Class frmRelatorioForneItensCredenciado
         Try
             _controller.ConsultaF2Modalidade()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
     End Sub
     ''' <summary>
@@ -295,7 +295,7 @@ Public Class frmRelatorioForneItensCredenciado
             'Habilita campos de vigência
             habilitaVigencia()
         Catch ex As Exception
-            [AS].Comum.modTrataErrosCompat.ExibeException()
+            Global.[AS].Comum.modTrataErrosCompat.ExibeException()
         End Try
 
     End Sub

@@ -569,7 +569,7 @@ LERRO:
                                     glbSQL = glbSQL & " , Null"
                                     glbSQL = glbSQL & " , Null"
                                     glbSQL = glbSQL & " , " & parAnexos.FieldByName("CD_FASE").AsInteger
-                                    glbSQL = glbSQL & " , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(ByVal6(parAnexos.FieldByName("ID_MEDICAO_CONTRATO").AsInteger), SULibrary.enuContainerDataType.supCtnTypeInteger, True)
+                                    glbSQL = glbSQL & " , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(ByVal6(parAnexos.FieldByName("ID_MEDICAO_CONTRATO").AsInteger), SULibrary.enuContainerDataType.supCtnTypeInteger, True)
 
                                 Case 4 'TermoAditivo e Apostilamento
                                     glbSQL = glbSQL & " , 0"
@@ -584,7 +584,7 @@ LERRO:
                                     glbSQL = glbSQL & " , Null"
                                     glbSQL = glbSQL & " , Null"
                                     glbSQL = glbSQL & " , " & parAnexos.FieldByName("CD_FASE").AsInteger
-                                    glbSQL = glbSQL & " , " & [AS].Comum.modXLIB.fugAjustaCampoSQL(ByVal6(parAnexos.FieldByName("ID_MEDICAO_CONTRATO").AsInteger), SULibrary.enuContainerDataType.supCtnTypeInteger, True)
+                                    glbSQL = glbSQL & " , " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(ByVal6(parAnexos.FieldByName("ID_MEDICAO_CONTRATO").AsInteger), SULibrary.enuContainerDataType.supCtnTypeInteger, True)
 
                                 Case Else
                                     glbSQL = glbSQL & " , 0"
@@ -653,7 +653,7 @@ LERRO:
                                 End If
                             End If
 
-                            Using mGenericProgress As New [AS].Comum.frmASGenericProgress(String.Format("Anexando Documento '{0}'", parAnexos.FieldByName("NM_ARQUIVO").AsString), True, True)
+                            Using mGenericProgress As New Global.[AS].Comum.frmASGenericProgress(String.Format("Anexando Documento '{0}'", parAnexos.FieldByName("NM_ARQUIVO").AsString), True, True)
 
                                 glbSQL = "  SELECT SB_ARQUIVO  "
                                 glbSQL = glbSQL & "  FROM ARQUIVO AS A "
@@ -747,7 +747,7 @@ LERRO:
                 If parFK_Comissao = 0 Then  ' se nao foi gerado pela comissao de licitacao
 
                     'RQ23704 ver se anexo esta marcado como "Enviar TCE-RS" 
-                    If [AS].Comum.modXLIB.glbPrefeitura.sgUF = "RS" AndAlso parAnexos.FieldByName("FL_ENVIAR_TCE").AsInteger = 1 Then
+                    If Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF = "RS" AndAlso parAnexos.FieldByName("FL_ENVIAR_TCE").AsInteger = 1 Then
                         ' One attachment marked FL_ENVIAR_TCE is enough to trigger the remittance
                         ' update after the loop.
                         If bolEnviaTCE = False Then bolEnviaTCE = True
@@ -762,7 +762,7 @@ LERRO:
         Loop
 
         'RQ23704 Solicita confirmação para atualizar remessa Fiscal apenas no Novo Cadastramento de Licitação e Não Credenciamento
-        If parAnexos.Count <> 0 AndAlso parFK_Comissao = 0 AndAlso [AS].Comum.modXLIB.glbPrefeitura.sgUF = "RS" Then
+        If parAnexos.Count <> 0 AndAlso parFK_Comissao = 0 AndAlso Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF = "RS" Then
 
 
             If bolEnviaTCE Then
@@ -780,7 +780,7 @@ LERRO:
                 End If
 
                 'Atualização para o Tce-Rs do processo licitatório RQ23704
-                If Not clsLicitarcon.AtualizarRemessa(parMenu, [AS].Comum.modXLIB.glbPrefeitura.sgUF, 2, 10, glbCdUsuario, glbnmUsuario, "") Then
+                If Not clsLicitarcon.AtualizarRemessa(parMenu, Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF, 2, 10, glbCdUsuario, glbnmUsuario, "") Then
                     Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     Exit Function
                 End If
@@ -933,7 +933,7 @@ LERRO:
                                          , ByVal parArquivo As String _
                                          , ByVal parDatabase As VBLibrary.DAODatabase _
                                          , ByVal parDatabaseODBC As VBLibrary.DAODatabase _
-                                         , Optional ByVal parInstanciaProgresso As [AS].Comum.frmASGenericProgress = Nothing) As Boolean
+                                         , Optional ByVal parInstanciaProgresso As Global.[AS].Comum.frmASGenericProgress = Nothing) As Boolean
 
         Dim lbolIgnoraMensagemAnterior As Boolean
         Dim mFile As Short
@@ -1439,9 +1439,9 @@ LERRO:
 
         mSQL = mSQL & " SELECT DS_TIPO_DOCUMENTO_ANEXO_TCE"
         mSQL = mSQL & "   FROM TIPO_DOCUMENTO_ANEXO_TCE "
-        mSQL = mSQL & "  WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-        mSQL = mSQL & "    AND CD_UF = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
-        mSQL = mSQL & "    AND CD_TIPO_DOCUMENTO_ANEXO_TCE = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_TIPO_DOCUMENTO_ANEXO_TCE, SULibrary.enuContainerDataType.supCtnTypeString, False)
+        mSQL = mSQL & "  WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+        mSQL = mSQL & "    AND CD_UF = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
+        mSQL = mSQL & "    AND CD_TIPO_DOCUMENTO_ANEXO_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_TIPO_DOCUMENTO_ANEXO_TCE, SULibrary.enuContainerDataType.supCtnTypeString, False)
 
         If mRST.LoadFromSQL(mSQL) = False Then GoTo LERRO
 
@@ -1585,8 +1585,8 @@ LFIM:
                 mSQL = mSQL & "   AND D.NR_TERMO_ADITIVO = " & parNR_TERMO_ADITIVO
             End If
 
-            mSQL = mSQL & " AND CAST(AQ.NM_ARQUIVO AS VARCHAR) = CAST(" & [AS].Comum.modXLIB.fugAjustaCampoSQL(parNM_ARQUIVO, SULibrary.enuContainerDataType.supCtnTypeString, True) & " AS VARCHAR)"
-            mSQL = mSQL & " AND AQ.DS_EXTENSAO = " & [AS].Comum.modXLIB.fugAjustaCampoSQL(parDS_EXTENSAO, SULibrary.enuContainerDataType.supCtnTypeString, True)
+            mSQL = mSQL & " AND CAST(AQ.NM_ARQUIVO AS VARCHAR) = CAST(" & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parNM_ARQUIVO, SULibrary.enuContainerDataType.supCtnTypeString, True) & " AS VARCHAR)"
+            mSQL = mSQL & " AND AQ.DS_EXTENSAO = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parDS_EXTENSAO, SULibrary.enuContainerDataType.supCtnTypeString, True)
             mSQL = mSQL & " AND AQ.NR_TAMANHO = " & parNR_TAMANHO
             mSQL = mSQL & " AND AQ.DT_ARQUIVO = #" & Format6(parDT_ARQUIVO, "mm/dd/yyyy hh:mm:ss") & "#"
 
@@ -1684,7 +1684,7 @@ LFIM:
                clascArquivo.Extensao = "ppt" Or clascArquivo.Extensao = "odt" Or _
                clascArquivo.Extensao = "ods" Or clascArquivo.Extensao = "odp" Then
                 'Ciclope 20736
-                If [AS].Comum.modXLIB.IsFileOpen(clascArquivo.NomeArquivo) Then
+                If Global.[AS].Comum.modXLIB.IsFileOpen(clascArquivo.NomeArquivo) Then
                     SULibrary.modSULIB.supSMsgBox("Não foi possível anexar. O arquivo '" & clascArquivo.NomeArquivo & "' está aberto. Para anexar feche o arquivo.", SULibrary.enuMsgBoxButtons.supOKOnly + SULibrary.enuMsgBoxButtons.supExclamation)
                     fugArquivoProcura = Nothing
                     Exit Function
@@ -1809,7 +1809,7 @@ LFIM:
             End If
 
             ' The duplicate check for the same owner is skipped for RS.
-            If [AS].Comum.modXLIB.glbPrefeitura.sgUF <> "RS" Then
+            If Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF <> "RS" Then
                 If fugAnexoUtilizado(parProcessoContrato, parDT_ANO_PROCESSO, parNR_PROCESSO, clsDadosAnexo.NomeArquivo, clsDadosAnexo.Extensao, clsDadosAnexo.Tamanho, clsDadosAnexo.DataArquivo, _
                                      parUNIDADE_GESTORA, _
                                      parDT_ANO_INSTRUMENTO_CONTRATUAL, _
@@ -1952,8 +1952,8 @@ LFIM:
         funFaseTCEContrato = False
 
         mSQL = mSQL & " SELECT FL_FASE_CONTRATO FROM FASE_TCE  "
-        mSQL = mSQL & "  WHERE CD_PAIS = " & [AS].Comum.modXLIB.glbPrefeitura.cdPais
-        mSQL = mSQL & "    AND CD_UF = " & [AS].Comum.modXLIB.glbPrefeitura.cdUF
+        mSQL = mSQL & "  WHERE CD_PAIS = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdPais
+        mSQL = mSQL & "    AND CD_UF = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
         mSQL = mSQL & "    AND PKID = " & parFK_FASE_TCE
 
         If mRST.LoadFromSQL(mSQL) Then

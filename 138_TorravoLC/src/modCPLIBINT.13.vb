@@ -231,21 +231,21 @@ Partial Public Module modCPLIBINT
             If paridmovimento = clsEnumeradores.enuidTipoLancamento.enuEstorno Then
                 If parPedidoEmpenho > 0 Then
                     supSMsgBox("Atenção. Gravação não permitida." & vbCr &
-                                String.Format("A versão do {0} ", "GARMETIX LC") & [AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
+                                String.Format("A versão do {0} ", "GARMETIX LC") & Global.[AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
                                 String.Format("Atualize a versão do {0} para que seja possível realizar o Estorno do Pedido de Empenho.", "GARMETIX CP"), vbExclamation + vbOKOnly)
                 Else
                     supSMsgBox("Atenção. Gravação não permitida." & vbCr &
-                                String.Format("A versão do {0} ", "GARMETIX LC") & [AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
+                                String.Format("A versão do {0} ", "GARMETIX LC") & Global.[AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
                                 String.Format("Atualize a versão do {0} para que seja possível realizar o Estorno da Reserva de Recurso.", "GARMETIX CP"), vbExclamation + vbOKOnly)
                 End If
             Else
                 If parPedidoEmpenho > 0 Then
                     supSMsgBox("Atenção. Gravação não permitida." & vbCr &
-                                String.Format("A versão do {0} ", "GARMETIX LC") & [AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
+                                String.Format("A versão do {0} ", "GARMETIX LC") & Global.[AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
                                 String.Format("Atualize a versão do {0} para que seja possível realizar a emissão do Pedido de Empenho.", "GARMETIX CP"), vbExclamation + vbOKOnly)
                 Else
                     supSMsgBox("Atenção. Gravação não permitida." & vbCr &
-                                String.Format("A versão do {0} ", "GARMETIX LC") & [AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
+                                String.Format("A versão do {0} ", "GARMETIX LC") & Global.[AS].Comum.clsVersaoSistema.SistemaFormatada & String.Format(" não está compatível com a versão do {0} ", "GARMETIX CP") & supEditaMascara(CStr(5200100), "###.##.##") & "." & vbCr &
                                 String.Format("Atualize a versão do {0} para que seja possível realizar a Solicitação de Reserva de Recurso.", "GARMETIX CP"), vbExclamation + vbOKOnly)
                 End If
             End If

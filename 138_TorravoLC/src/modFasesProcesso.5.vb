@@ -21,7 +21,7 @@ Partial Public Module modFasesProcesso
             Const clintMenu As Short = 460
             Dim dtAnoDefault As Short, nrProcessoDefault As Integer
             ' Used only by the PR maintenance phase below.
-            Const cllei As [AS].Comum.enuLeiLicitacao = enuLeiLicitacao.Lei8666
+            Const cllei As Global.[AS].Comum.enuLeiLicitacao = enuLeiLicitacao.Lei8666
 
             'Menu
             If parTipoChamada = enuTipoChamadaRoteiro.PermissoesMenu Then

@@ -27,10 +27,10 @@ Partial Public Module modFasesProcesso
             Dim CodFase As Short = 420
             ' Fixed to Lei_8666, the same law whose acronym is appended to the top menu caption,
             ' so every entry built here belongs to the 8666 quotation tender.
-            Dim intLeiLicitacao As enuLeiLicitacao = [AS].Comum.enuLeiLicitacao.Lei_8666
+            Dim intLeiLicitacao As enuLeiLicitacao = Global.[AS].Comum.enuLeiLicitacao.Lei_8666
 
             'Definição de Menus
-            If parTipoChamada = enuTipoChamadaRoteiro.PermissoesMenu Then CriaDefinicaoFasesIncluiMenu(parRoteiro, enuTipoRoteiro.FaseProcesso, "Tomada de Preço" & clsFasesProcessoService.RetornarSiglaLeiLicitacao([AS].Comum.enuLeiLicitacao.Lei_8666), "mnuTomadaPreco_", 1)
+            If parTipoChamada = enuTipoChamadaRoteiro.PermissoesMenu Then CriaDefinicaoFasesIncluiMenu(parRoteiro, enuTipoRoteiro.FaseProcesso, "Tomada de Preço" & clsFasesProcessoService.RetornarSiglaLeiLicitacao(Global.[AS].Comum.enuLeiLicitacao.Lei_8666), "mnuTomadaPreco_", 1)
             'Fase Interna - Menu
             If parTipoChamada = enuTipoChamadaRoteiro.PermissoesMenu Then CriaDefinicaoFasesIncluiMenu(parRoteiro, enuTipoRoteiro.FaseProcesso, "Fase Interna", "mnuTomadaPreco_FI", 2)
 

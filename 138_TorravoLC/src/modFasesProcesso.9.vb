@@ -18,7 +18,7 @@ Partial Public Module modFasesProcesso
          Dim miMenuNivelPermissao As Short = 440
          ' This routine covers contests under Lei8666 only. The value goes to the PR maintenance
          ' helper, and the root caption below uses the same law's sigla.
-         Dim menLeiFase As [AS].Comum.enuLeiLicitacao = enuLeiLicitacao.Lei8666
+         Dim menLeiFase As Global.[AS].Comum.enuLeiLicitacao = enuLeiLicitacao.Lei8666
          Dim AnoProcesso As Short
          Dim NrProcesso As Integer
 
@@ -276,7 +276,7 @@ Partial Public Module modFasesProcesso
 
          ' This test uses the enum glbPrefeitura.UF rather than the string glbUF used by the other
          ' state checks.
-         If glbPrefeitura.UF = [AS].Comum.enuUF.SP Then
+         If glbPrefeitura.UF = Global.[AS].Comum.enuUF.SP Then
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
             "Manutenção Audesp", enuFaseRoteiro.MenuAuxiliar, False,
             "frmProcessoAudesp", "mnuConcurso_MA15", Nothing, True,

@@ -547,7 +547,7 @@ Trata_Erro:
     ''' </summary>
     Public Function TipoNivelJulgamentoValido(ByVal pTipoNivelJulgamento As SUControls.ISUComboBox, ByVal pProposta() As glbProposta, ByRef pMensagem As String) As Boolean
 
-        If [AS].Comum.modXLIB.glbPrefeitura.UF = 21 AndAlso pTipoNivelJulgamento.ListCount > 0 AndAlso pTipoNivelJulgamento.ListIndex > -1 AndAlso pTipoNivelJulgamento.ItemData(pTipoNivelJulgamento.ListIndex) = enuTipoDeNivelJulgamento.Global AndAlso pProposta.Count > 1 Then
+        If Global.[AS].Comum.modXLIB.glbPrefeitura.UF = 21 AndAlso pTipoNivelJulgamento.ListCount > 0 AndAlso pTipoNivelJulgamento.ListIndex > -1 AndAlso pTipoNivelJulgamento.ItemData(pTipoNivelJulgamento.ListIndex) = enuTipoDeNivelJulgamento.Global AndAlso pProposta.Count > 1 Then
 
             Dim CodigoFornecedorVencedor As Integer = 0
 
@@ -740,7 +740,7 @@ Termina:
 
             ' For SP, removing the publication phase also sets PROCESSOAUDESP.ID_CONCLUIDO back to
             ' 'N' for the process. This only runs when the DELETE succeeded.
-            If ([AS].Comum.modXLIB.glbPrefeitura.sgUF = "SP" And pcdFaseProcesso = enuFaseProcesso.Publicacao) Then
+            If (Global.[AS].Comum.modXLIB.glbPrefeitura.sgUF = "SP" And pcdFaseProcesso = enuFaseProcesso.Publicacao) Then
 
                 ' Nothing & text yields text, so the UPDATE statement starts from empty.
                 glbSQL = Nothing

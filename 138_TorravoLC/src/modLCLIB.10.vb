@@ -94,7 +94,7 @@ Partial Public Module modLCLIB
                   " ,vlTomadaPreco2      " &
                   " ,vlConvite2          " &
                   " From VALORLICITACAO  " &
-                  " Where dtDiarioOficial <= " & [AS].Comum.modXLIB.fugAjustaCampoSQL(ptpDataReferencia, enuContainerDataType.dtmContainerTypeDate, False) &
+                  " Where dtDiarioOficial <= " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(ptpDataReferencia, enuContainerDataType.dtmContainerTypeDate, False) &
                   " order by dtDiarioOficial desc "
 
 

@@ -200,7 +200,7 @@ Partial Public Module modLCLIB
 
     Public Sub subConsultaTabelaRepresentanteEmail()
 
-        With New [AS].Comum.clsConsultaF2
+        With New Global.[AS].Comum.clsConsultaF2
             .TituloConsulta = "Representante"
             .NomeTabela = "Representante"
 
@@ -217,7 +217,7 @@ Partial Public Module modLCLIB
             .AdicionaCampoLista("NMREPRESENTANTE", "Nome", 25, False, False)
             .AdicionaCampoLista("DSNUMDESCCONTATO", "E-mail", 20, False, False)
 
-            .ExecutaConsulta([AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
+            .ExecutaConsulta(Global.[AS].Comum.clsConsultaF2.enuTipoConsultaF2.Normal)
 
         End With
 

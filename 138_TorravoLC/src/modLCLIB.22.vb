@@ -120,7 +120,7 @@ Partial Public Module modLCLIB
             ctrPropostas.LoadFromSQL(strComando, Nothing, 0, False)
 
             If ctrPropostas.Count > 0 Then
-                [AS].Comum.frmMsgBoxGrid.ShowForm("Os itens listados abaixo não foram adjudicados." & vbNewLine & vbNewLine & _
+                Global.[AS].Comum.frmMsgBoxGrid.ShowForm("Os itens listados abaixo não foram adjudicados." & vbNewLine & vbNewLine & _
                 "Acesse a Ajudicação e indique se o fornecedor é vencedor ou não dos itens antes de efetuar a " & parDeliberacaoHomologacao & ". " & vbNewLine, "Propostas", ctrPropostas, False, False, False, True, True, Nothing, False)
             Else
                 funValicaClassificacaoAdjudicacao = True

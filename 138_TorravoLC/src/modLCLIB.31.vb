@@ -29,7 +29,7 @@ Partial Public Module modLCLIB
 
 OnError_Renamed:
     Catch Excecao As Exception
-      Call [AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
+      Call Global.[AS].Comum.modTrataErrosCompat.ExibeException(Nothing)
       ' On any error the field is left editable, after the exception is shown.
       Return True
     End Try

@@ -805,7 +805,7 @@ Partial Public Module modLCLIB
 
                     ' With the integration on, a NULL inBloqueio counts as unblocked, the same as
                     ' 0.
-                    If [AS].Comum.modXLIB.glbInIntegradoCM Then
+                    If Global.[AS].Comum.modXLIB.glbInIntegradoCM Then
                         glbSQL = glbSQL & " AND (Produto.inBloqueio = 0 OR Produto.inBloqueio IS NULL)"
                     End If
 

@@ -336,7 +336,7 @@ Module modLCXREF
         xSql = xSql & " where dtAnoProcesso = " & pardtAnoProcesso
         xSql = xSql & "   and nrProcesso = " & parNrProcesso
         xSql = xSql & "   and cdTipoProcesso = " & parcdTipoProcesso
-        [AS].Comum.clsSQL.Consulta(xSql, AdoPL, 0)
+        Global.[AS].Comum.clsSQL.Consulta(xSql, AdoPL, 0)
 
         Dim idInsCon As Integer
         Dim inExclusiva As Boolean
@@ -384,7 +384,7 @@ Module modLCXREF
             xSql = xSql & "   and cdTipoProcesso = " & parcdTipoProcesso
         End If
 
-        Return [AS].Comum.clsSQL.ConsultaTemRegistros(xSql, Nothing)
+        Return Global.[AS].Comum.clsSQL.ConsultaTemRegistros(xSql, Nothing)
 
     End Function
 
@@ -1112,7 +1112,7 @@ Module modLCXREF
 
             ' The integer is converted straight to the enum. A value outside it still converts and
             ' simply matches neither member below.
-            Dim situacaoProcesso As enuSituacaoProcesso = [AS].Comum.clsSQL.RetornaValorSqlInteiro("SELECT stProcesso FROM ProcessoLicitatorio WHERE dtAnoProcesso = " & pardtAnoProcesso & _
+            Dim situacaoProcesso As enuSituacaoProcesso = Global.[AS].Comum.clsSQL.RetornaValorSqlInteiro("SELECT stProcesso FROM ProcessoLicitatorio WHERE dtAnoProcesso = " & pardtAnoProcesso & _
                                   " And nrProcesso = " & parNrProcesso & _
                                   " And cdTipoProcesso = " & parcdTipoProcesso, _
                                   "stProcesso")
@@ -1220,12 +1220,12 @@ Module modLCXREF
     ''' only when the first finds nothing. There is no Try here, so query errors go to the caller.
     ''' </summary>
     Function XRefOrgaoProcesso(ByVal parcdOrgaoReduzido As Integer, ByVal parExercicio As Short) As Boolean
-        If [AS].Comum.clsSQL.ConsultaTemRegistros("select TOP 1 cdOrgaoReduzido from OrgaoProcesso" &
+        If Global.[AS].Comum.clsSQL.ConsultaTemRegistros("select TOP 1 cdOrgaoReduzido from OrgaoProcesso" &
                                 " where dtAnoProcesso = " & parExercicio &
                                 "   and cdOrgaoReduzido = " & parcdOrgaoReduzido &
                                 "   and dtAnoExercicio = " & modLCLIB.glbExercicio, Nothing) Then
             Return True
-        ElseIf [AS].Comum.clsSQL.ConsultaTemRegistros("select TOP 1 O.cdOrgaoReduzido from InsCon_Orgao IO" &
+        ElseIf Global.[AS].Comum.clsSQL.ConsultaTemRegistros("select TOP 1 O.cdOrgaoReduzido from InsCon_Orgao IO" &
                                                         " inner join ProcessoLicitatorio PL on PL.PKID = IO.ID_ProcessoLicitatorio" &
                                                         " inner join Orgao O on O.ID = IO.ID_Orgao" &
                                                         " where PL.dtAnoProcesso = " & parExercicio &

@@ -8,7 +8,7 @@ Namespace LC
 ''' single row.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0012
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Private _Etapa As String
     Private _IdProcesso As Integer

@@ -10,7 +10,7 @@ Namespace LC
 ''' even though the process has no item left to request.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0013
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
 
     Public Sub New()

@@ -7,7 +7,7 @@ Namespace LC
 ''' Remote log entry LC_INF_0017: counts commitment requests linked to more than one expense row.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0017
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0017")

@@ -7,7 +7,7 @@ Namespace LC
 ''' Remote log entry LC_INF_0018: counts duplicated type-1 reservation movements.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0018
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0018")

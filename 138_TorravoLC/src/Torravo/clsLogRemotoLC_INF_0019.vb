@@ -7,7 +7,7 @@ Namespace LC
 ''' Remote log entry LC_INF_0019: counts repeated commitment numbers in SOLICITACAO.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0019
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0019")

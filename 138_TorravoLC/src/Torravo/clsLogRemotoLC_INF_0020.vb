@@ -8,7 +8,7 @@ Namespace LC
 ''' identity column.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0020
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0020")

@@ -8,7 +8,7 @@ Namespace LC
 ''' process.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0021
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0021")

@@ -7,7 +7,7 @@ Namespace LC
 ''' Remote log entry LC_INF_0022: counts contracts lacking their instrument.
 ''' </summary>
 Public Class clsLogRemotoLC_INF_0022
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0022")

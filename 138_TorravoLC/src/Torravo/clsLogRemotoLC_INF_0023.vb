@@ -4,7 +4,7 @@ Namespace LC
 
 
 Public Class clsLogRemotoLC_INF_0023
-    Inherits [AS].Comum.clsLogRemoto
+    Inherits Global.[AS].Comum.clsLogRemoto
 
     Public Sub New()
         MyBase.New("LC_INF_0022")
