@@ -8,7 +8,7 @@ Imports SULibrary
 Public Class InfoCamposContainerConsulta
 	Inherits Attribute
 
-	Public Sub New(descricaoColuna As String, tamanhoColuna As Short, tipoDadoContainer As SULibrary.enuContainerDataType, Optional campoPesquisa As Boolean = False, Optional campoRetorno As Boolean = False)
+	Public Sub New(descricaoColuna As String, Optional tamanhoColuna As Short = 0, Optional tipoDadoContainer As SULibrary.enuContainerDataType = SULibrary.enuContainerDataType.ctnString, Optional campoPesquisa As Boolean = False, Optional campoRetorno As Boolean = False)
 		Me.DescricaoColuna = descricaoColuna
 		Me.TamanhoColuna = tamanhoColuna
 		Me.TipoDadoContainer = tipoDadoContainer

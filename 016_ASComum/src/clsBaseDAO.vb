@@ -24,7 +24,7 @@ Public Class AttributeCampoLog
     Public UsaCampoGrava As Boolean
     Public UsaCampoExclui As Boolean
 
-    Public Sub New(usaCampoGrava As Boolean, usaCampoExclui As Boolean)
+    Public Sub New(usaCampoGrava As Boolean, Optional usaCampoExclui As Boolean = False)
         Me.UsaCampoGrava = usaCampoGrava
         Me.UsaCampoExclui = usaCampoExclui
     End Sub

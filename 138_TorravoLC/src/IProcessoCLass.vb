@@ -10,19 +10,19 @@ Public Class IProcessoClass
     ''' Reference-typed properties here return Nothing, so chained access such as
     ''' ProcessoDespesas.Member throws.
     ''' </summary>
-    Public ReadOnly Property ProcessoDespesas As IProcessoDespesas
+    Public ReadOnly Property ProcessoDespesas As IProcessoDespesas Implements IProcesso.ProcessoDespesas
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property ProcessoItens As IProcessoItens
+    Public ReadOnly Property ProcessoItens As IProcessoItens Implements IProcesso.ProcessoItens
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property Orgao As IOrgao
+    Public ReadOnly Property Orgao As IOrgao Implements IProcesso.Orgao
         Get
 
         End Get
@@ -31,31 +31,31 @@ Public Class IProcessoClass
     ''' <summary>
     ''' Numeric and Boolean properties return 0 or False.
     ''' </summary>
-    Public ReadOnly Property dtAnoProcesso As Short
+    Public ReadOnly Property dtAnoProcesso As Short Implements IProcesso.dtAnoProcesso
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property cdTipoProcesso As Short
+    Public ReadOnly Property cdTipoProcesso As Short Implements IProcesso.cdTipoProcesso
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property nrProcesso As Integer
+    Public ReadOnly Property nrProcesso As Integer Implements IProcesso.nrProcesso
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property cdTipoModalidade As Short
+    Public ReadOnly Property cdTipoModalidade As Short Implements IProcesso.cdTipoModalidade
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property EhRegistroPreco As Boolean
+    Public ReadOnly Property EhRegistroPreco As Boolean Implements IProcesso.EhRegistroPreco
         Get
 
         End Get
@@ -65,25 +65,25 @@ Public Class IProcessoClass
     ''' An empty enum getter returns the zero value of the enum, whether or not the enum names a
     ''' member for 0.
     ''' </summary>
-    Public ReadOnly Property TipoCredenciamento As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento
+    Public ReadOnly Property TipoCredenciamento As Global.[AS].Comum.modEnuProcessoLC.enuTipoCredenciamento Implements IProcesso.TipoCredenciamento
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property ProcessoAdjudicado As Boolean
+    Public ReadOnly Property ProcessoAdjudicado As Boolean Implements IProcesso.ProcessoAdjudicado
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property tpCompra As Short
+    Public ReadOnly Property tpCompra As Short Implements IProcesso.tpCompra
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property cdRegimeContratacao As Short
+    Public ReadOnly Property cdRegimeContratacao As Short Implements IProcesso.cdRegimeContratacao
         Get
 
         End Get
@@ -95,13 +95,13 @@ Public Class IProcessoClass
         End Get
     End Property
 
-    Public ReadOnly Property EhConcessao As Boolean
+    Public ReadOnly Property EhConcessao As Boolean Implements IProcesso.EhConcessao
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property idForma As Short
+    Public ReadOnly Property idForma As Short Implements IProcesso.idForma
         Get
 
         End Get
@@ -111,7 +111,7 @@ Public Class IProcessoClass
     ''' An empty String getter returns Nothing, not "", so .Trim or .Length on this result
     ''' throws NullReferenceException; the same holds for the other String properties below.
     ''' </summary>
-    Public ReadOnly Property dsPrazoExecucao As String
+    Public ReadOnly Property dsPrazoExecucao As String Implements IProcesso.dsPrazoExecucao
         Get
 
         End Get
@@ -135,7 +135,7 @@ Public Class IProcessoClass
         End Get
     End Property
 
-    Public ReadOnly Property cdUnidadeGestora As String
+    Public ReadOnly Property cdUnidadeGestora As String Implements IProcesso.cdUnidadeGestora
         Get
 
         End Get
@@ -145,31 +145,31 @@ Public Class IProcessoClass
     ''' An empty Date getter returns Date.MinValue (1/1/0001 00:00), so callers must treat that
     ''' value as "no date".
     ''' </summary>
-    Public ReadOnly Property dtExpedicao As Date
+    Public ReadOnly Property dtExpedicao As Date Implements IProcesso.dtExpedicao
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property PKID As Integer
+    Public ReadOnly Property PKID As Integer Implements IProcesso.PKID
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property PossuiProposta As Boolean
+    Public ReadOnly Property PossuiProposta As Boolean Implements IProcesso.PossuiProposta
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property EhPregaoEletronico As Short
+    Public ReadOnly Property EhPregaoEletronico As Short Implements IProcesso.EhPregaoEletronico
         Get
 
         End Get
     End Property
 
-    Public ReadOnly Property inEletronica As Short
+    Public ReadOnly Property inEletronica As Short Implements IProcesso.inEletronica
         Get
 
         End Get

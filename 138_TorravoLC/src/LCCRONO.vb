@@ -363,17 +363,17 @@ Public Module LCCRONO
     ''' be valid SQL literals.
     ''' </summary>
     Public Function funExcluiCronograma(ByVal pchOpcao As String, _
-                                        ByVal pDtAnoProcesso, _
-                                        ByVal pNrProcesso, _
-                                        ByVal ptipoProcesso, _
-                                        ByVal pDtAnoEmpenho, _
-                                        ByVal pnrEmpenho, _
-                                        ByVal pcdDespesa, _
-                                        ByVal pcdFonteRecurso, _
-                                        ByVal pcdAplicacao, _
+                                        ByVal pDtAnoProcesso As Object, _
+                                        ByVal pNrProcesso As Object, _
+                                        ByVal ptipoProcesso As Object, _
+                                        ByVal pDtAnoEmpenho As Object, _
+                                        ByVal pnrEmpenho As Object, _
+                                        ByVal pcdDespesa As Object, _
+                                        ByVal pcdFonteRecurso As Object, _
+                                        ByVal pcdAplicacao As Object, _
                                         ByVal pTipoExclusao As Short, _
                                         Optional ByVal pNrreservaSaldoCP As Int32 = 0, _
-                                        Optional ByVal pdtAnoExercicio = 0)
+                                        Optional ByVal pdtAnoExercicio As Object = 0)
 
         Dim rstReq As DAORecordset
 
@@ -488,8 +488,8 @@ Public Module LCCRONO
     ''' Deletes the type-1 rows of each expense key, starting at index 1. The first failure stops
     ''' the loop with False, and deletions already done remain.
     ''' </summary>
-    Public Function funExcluiCronogramaReservaVirada(ByVal pardtAnoProcesso, _
-                                        ByVal parNrProcesso, _
+    Public Function funExcluiCronogramaReservaVirada(ByVal pardtAnoProcesso As Object, _
+                                        ByVal parNrProcesso As Object, _
                                         ByRef parDespesas() As typCronogramaDespesa)
 
         Dim locIndice As Int32
@@ -583,15 +583,15 @@ Public Module LCCRONO
     ''' fails, False is returned and rows already inserted remain. The return is Int16, so True is
     ''' stored as -1 and False as 0.
     ''' </summary>
-    Public Function funGravaCronograma(ByVal pDtAnoProcesso, _
-                                        ByVal pNrProcesso, _
-                                        ByVal ptipoProcesso, _
+    Public Function funGravaCronograma(ByVal pDtAnoProcesso As Object, _
+                                        ByVal pNrProcesso As Object, _
+                                        ByVal ptipoProcesso As Object, _
                                         ByRef locCronoMes() As TypCronogramaMes, _
-                                        ByVal pDtAnoEmpenho, _
-                                        ByVal pnrEmpenho, _
-                                        ByVal pcdDespesa, _
-                                        ByVal pcdFonteRecurso, _
-                                        ByVal pcdAplicacao) As Int16
+                                        ByVal pDtAnoEmpenho As Object, _
+                                        ByVal pnrEmpenho As Object, _
+                                        ByVal pcdDespesa As Object, _
+                                        ByVal pcdFonteRecurso As Object, _
+                                        ByVal pcdAplicacao As Object) As Int16
         Try
 
             funGravaCronograma = False

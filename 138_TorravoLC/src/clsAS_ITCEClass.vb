@@ -27,10 +27,10 @@ Friend Class clsAS_ITCEClass
     End Sub
 
     ''' <summary>
-    ''' The default is a marker string rather than Nothing. It is passed ByRef to
+    ''' The default is Nothing, as the interface declares. It is passed ByRef to
     ''' FixOptionalParameter6, which can therefore replace it.
     ''' </summary>
-    Public Sub ChamaMetodo(ByVal parNomeMetodo As String, Optional ByRef parParametro As Object = "(Empty Value)" & vbVerticalTab & vbFormFeed) Implements clsAS_ITCE.ChamaMetodo
+    Public Sub ChamaMetodo(ByVal parNomeMetodo As String, Optional ByRef parParametro As Object = Nothing) Implements clsAS_ITCE.ChamaMetodo
         VBLibrary.VB6VariantMethods.FixOptionalParameter6(parParametro)
     End Sub
 

@@ -6,7 +6,7 @@ Public Class clsCESC_ListaArquivoCotacao
     ''' lista must be this same list type.
     ''' </summary>
     Public Overrides Function Equals(ByVal lista As Object) As Boolean
-        Return clsFENRETEC_ArquivoService.ComparaLista(Me, DirectCast(lista, clsCESC_ListaArquivoCotacao), ES.clsESfingeEnumerator.enuAssuntoTCE.HOMOLOGACAO_LICITACAO, ES.clsESfingeEnumerator.enuTabelaTCE.COTACAO)
+        Return clsFENRETEC_ArquivoService.ComparaLista(Me, DirectCast(lista, clsCESC_ListaArquivoCotacao), clsESfingeEnumerator.enuAssuntoTCE.HOMOLOGACAO_LICITACAO, clsESfingeEnumerator.enuTabelaTCE.COTACAO)
     End Function
 
 End Class

@@ -3,7 +3,7 @@ Imports VBLibrary
 Imports [AS].Comum
 
 Partial Public Class clsContrato
-    Inherits clsIConsulta
+    Implements clsIConsulta
 
     Public Sub Consulta(pardtAnoContrato As Short, Optional parProcesso As clsProcessoLicitatorio = Nothing)
         Dim strSQL As String = ""

@@ -3,7 +3,7 @@ Imports VBLibrary
 Imports [AS].Comum
 
 Partial Public Class clsContrato
-    Inherits clsIConsulta
+    Implements clsIConsulta
 
     ''' <summary>
     ''' Returns SQL listing the contract's items with quantities and prices as of the amendment

@@ -12,7 +12,7 @@ Imports Newtonsoft.Json.JsonConvert
 Imports LC.Resources.PT_BR
 
 Partial Public Class clsContrato
-    Inherits Global.[AS].Comum.clsIConsulta
+    Implements Global.[AS].Comum.clsIConsulta
 
     Private Function funCarregaAditivos() As SULibrary.clsContainer
 

@@ -13,7 +13,7 @@ Imports LC.Resources.strForm
 Imports LC.Resources.strRelatorio
 
 Partial Public Class clsContrato
-	Inherits clsIConsulta
+	Implements clsIConsulta
 
     ''' <summary>
     ''' Builds the query that lists one supplier's awarded items of one process still open for

@@ -7,7 +7,7 @@ Imports VBLibrary
 ''' </summary>
 Public Class clsDispensaInexigibilidade
 
-    Public Shared Sub grava(pProcesso As Global.[AS].Comum.clsProcessoLicitatorio)
+    Public Shared Sub grava(pProcesso As clsProcessoLicitatorio)
 
         Dim strSQL As String
 

@@ -76,7 +76,7 @@ Public Class clsFENRETEC_ArquivoConvidado
     End Sub
 
     Private Function PossuiDiferenca(ByVal nomeCampo As String, ByVal campoObjeto As Object, ByVal campoComparacao As Object) As Boolean
-        Return PossuiDiferencaComum(ES.clsESfingeEnumerator.enuAssuntoTCE.PRE_PUBLICACAO_EDITAL, ES.clsESfingeEnumerator.enuTabelaTCE.CONVIDADO_LICITACAO, nomeCampo, campoObjeto, campoComparacao)
+        Return PossuiDiferencaComum(clsESfingeEnumerator.enuAssuntoTCE.PRE_PUBLICACAO_EDITAL, clsESfingeEnumerator.enuTabelaTCE.CONVIDADO_LICITACAO, nomeCampo, campoObjeto, campoComparacao)
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean

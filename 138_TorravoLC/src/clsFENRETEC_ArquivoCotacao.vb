@@ -89,7 +89,7 @@ Public Class clsFENRETEC_ArquivoCotacao
     End Function
 
     Private Function PossuiDiferenca(ByVal nomeCampo As String, ByVal campoObjeto As Object, ByVal campoComparacao As Object) As Boolean
-        Return PossuiDiferencaComum(ES.clsESfingeEnumerator.enuAssuntoTCE.HOMOLOGACAO_LICITACAO, ES.clsESfingeEnumerator.enuTabelaTCE.COTACAO, nomeCampo, campoObjeto, campoComparacao)
+        Return PossuiDiferencaComum(clsESfingeEnumerator.enuAssuntoTCE.HOMOLOGACAO_LICITACAO, clsESfingeEnumerator.enuTabelaTCE.COTACAO, nomeCampo, campoObjeto, campoComparacao)
     End Function
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean

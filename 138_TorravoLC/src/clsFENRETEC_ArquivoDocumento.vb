@@ -100,7 +100,7 @@ Public Class clsFENRETEC_ArquivoDocumento
         ' The subject comes from the file name. Adding or removing an EDIT prefix changes which
         ' subject the differences are recorded under.
         Return PossuiDiferencaComum(RetornaTipoAssunto(),
-                                    ES.clsESfingeEnumerator.enuTabelaTCE.DOCUMENTO_LICITACAO,
+                                    clsESfingeEnumerator.enuTabelaTCE.DOCUMENTO_LICITACAO,
                                     nomeCampo,
                                     campoObjeto,
                                     campoComparacao)

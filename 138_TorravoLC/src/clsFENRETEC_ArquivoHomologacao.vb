@@ -17,10 +17,10 @@ Public Class clsFENRETEC_ArquivoHomologacao
     Public Property dataHomologacaoOuDataRatificacaoAutoridadeSuperior As Date
 
 
-    <PC_AttributeTexto(16, False, enuFormataCampo.NaoRemoveCaracteresEspeciais)>
+    <PC_AttributeTexto(16, False, clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
     Public Property numeroEdital As String
 
-    <PC_AttributeInteiro(8, , enuFormataCampo.Nenhum, True)>
+    <PC_AttributeInteiro(8, , clsTceMg.enuFormataCampo.Nenhum, True)>
     Public ReadOnly Property quantidadeRegistrosConsorcioParticipanteLicitacao As Integer
         Get
             ' A missing participant list counts as zero records rather than failing. The same
@@ -30,14 +30,14 @@ Public Class clsFENRETEC_ArquivoHomologacao
     End Property
 
 
-    <PC_AttributeInteiro(8, , enuFormataCampo.Nenhum, True)>
+    <PC_AttributeInteiro(8, , clsTceMg.enuFormataCampo.Nenhum, True)>
     Public ReadOnly Property quantidadeRegistrosCotacao As Integer
         Get
             Return If(IsNothing(participanteCotacaoLicitacao), 0, participanteCotacaoLicitacao.QuantidadeCotacao())
         End Get
     End Property
 
-    <PC_AttributeInteiro(8, , enuFormataCampo.Nenhum, True)>
+    <PC_AttributeInteiro(8, , clsTceMg.enuFormataCampo.Nenhum, True)>
     Public ReadOnly Property quantidadeRegistrosParticipanteCotacaoLicitacao As Integer
         Get
             Return If(IsNothing(participanteCotacaoLicitacao), 0, participanteCotacaoLicitacao.Count)
@@ -45,7 +45,7 @@ Public Class clsFENRETEC_ArquivoHomologacao
     End Property
 
 
-    <PC_AttributeInteiro(8, , enuFormataCampo.Nenhum, True)>
+    <PC_AttributeInteiro(8, , clsTceMg.enuFormataCampo.Nenhum, True)>
     Public ReadOnly Property quantidadeRegistrosPublicidadeHomologacao As Integer
         Get
             Return If(IsNothing(publicidadeHomologacao), 0, publicidadeHomologacao.Count)

@@ -15,7 +15,7 @@ Public Class clsFENRETEC_ArquivoMedicaoContrato
     <PC_AttributeInteiro(16)>
     Public Property numero As Integer
 
-    <PC_AttributeTexto(16, enuParam:=enuFormataCampo.NaoRemoveCaracteresEspeciais)>
+    <PC_AttributeTexto(16, , clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
     Public Property numeroContratoAditivo As String
 
     <PC_AttributeValor(16, 2)>

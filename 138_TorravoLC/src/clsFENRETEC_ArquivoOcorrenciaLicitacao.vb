@@ -4,7 +4,7 @@ Imports SULibrary.Utils.ClassFramework
 Public Class clsFENRETEC_ArquivoOcorrenciaLicitacao
     Inherits clsFENRETEC_ArquivoBase
 
-    <PC_AttributeTexto(16, , enuFormataCampo.NaoRemoveCaracteresEspeciais)>
+    <PC_AttributeTexto(16, , clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
     Public Property numeroEdital As String
 
     <PC_AttributeData()>
@@ -20,7 +20,7 @@ Public Class clsFENRETEC_ArquivoOcorrenciaLicitacao
     ''' Two-character code, left-padded with zeros. Equals shows it through its decision
     ''' description.
     ''' </summary>
-    <PC_AttributeTexto(2, True, enuFormataCampo.InsereZerosEsquerda)>
+    <PC_AttributeTexto(2, True, clsTceMg.enuFormataCampo.InsereZerosEsquerda)>
     Public Property tipoDecisaoOcorrencia As String
 
 

@@ -16,7 +16,7 @@ Public Class clsFENRETEC_ArquivoPrePublicacao
     <PC_AttributeTexto(4000)>
     Public Property descricaoObjetoLicitacao As String
 
-    <PC_AttributeTexto(100, enuFormataCampo:=clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
+    <PC_AttributeTexto(100, , clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
     Public Property emailTitularUnidade As String
 
     <PC_AttributeInteiro(2)>
@@ -25,7 +25,7 @@ Public Class clsFENRETEC_ArquivoPrePublicacao
     <PC_AttributeTexto(255)>
     Public Property nomeTitularUnidade As String
 
-    <PC_AttributeTexto(16, enuFormataCampo:=clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
+    <PC_AttributeTexto(16, , clsTceMg.enuFormataCampo.NaoRemoveCaracteresEspeciais)>
     Public Property numeroEdital As String
 
     <PC_AttributeData>
@@ -40,13 +40,13 @@ Public Class clsFENRETEC_ArquivoPrePublicacao
     <PC_AttributeInteiro(2)>
     Public Property tipoObjeto As Byte
 
-    <PC_AttributeValor>
+    <PC_AttributeValor(16)>
     Public Property valorTotalPrevisto As Nullable(Of Decimal)
 
-    <PC_AttributeTexto(1, dataVigenciaInicial:="27/08/2021")>
+    <PC_AttributeTexto(1, , , "27/08/2021")>
     Public Property indicativoOrcamentoSigiloso As String
 
-    <PC_AttributeInteiro(8, isCampoCalculado:=True)>
+    <PC_AttributeInteiro(8, , , True)>
     Public ReadOnly Property quantidadeRegistrosConvidadoLicitacao As Integer
         Get
             If IsNothing(convidadosLicitacao) Then
@@ -57,7 +57,7 @@ Public Class clsFENRETEC_ArquivoPrePublicacao
         End Get
     End Property
 
-    <PC_AttributeInteiro(8, isCampoCalculado:=True)>
+    <PC_AttributeInteiro(8, , , True)>
     Public ReadOnly Property quantidadeRegistrosDocumentoLicitacao As Integer
         Get
             If IsNothing(arquivosFisicoTexto) Then
@@ -68,7 +68,7 @@ Public Class clsFENRETEC_ArquivoPrePublicacao
         End Get
     End Property
 
-    <PC_AttributeInteiro(8, isCampoCalculado:=True)>
+    <PC_AttributeInteiro(8, , , True)>
     Public ReadOnly Property quantidadeRegistrosItemLicitacao As Integer
         Get
             If IsNothing(itensLicitacao) Then

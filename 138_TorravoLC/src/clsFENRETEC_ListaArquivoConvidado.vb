@@ -6,7 +6,7 @@ Public Class clsFENRETEC_ListaArquivoConvidado
     ''' must be this same list type.
     ''' </summary>
     Public Overrides Function Equals(ByVal lista As Object) As Boolean
-        Return clsFENRETEC_ArquivoService.ComparaLista(Me, DirectCast(lista, clsFENRETEC_ListaArquivoConvidado), ES.clsESfingeEnumerator.enuAssuntoTCE.PRE_PUBLICACAO_EDITAL, ES.clsESfingeEnumerator.enuTabelaTCE.CONVIDADO_LICITACAO)
+        Return clsFENRETEC_ArquivoService.ComparaLista(Me, DirectCast(lista, clsFENRETEC_ListaArquivoConvidado), clsESfingeEnumerator.enuAssuntoTCE.PRE_PUBLICACAO_EDITAL, clsESfingeEnumerator.enuTabelaTCE.CONVIDADO_LICITACAO)
     End Function
 
 End Class

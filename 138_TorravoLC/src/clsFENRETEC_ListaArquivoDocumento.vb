@@ -1,7 +1,7 @@
 Public Class clsFENRETEC_ListaArquivoDocumento
     Inherits List(Of clsFENRETEC_ArquivoDocumento)
 
-    Public Function PossuiDocumento(ByVal tipoDocumento As ES.clsESfingeEnumerator.enuTab59NaturezaArquivoTexto) As Boolean
+    Public Function PossuiDocumento(ByVal tipoDocumento As clsESfingeEnumerator.enuTab59NaturezaArquivoTexto) As Boolean
         Return Exists(Function(x) x.NaturezaArquivo = tipoDocumento)
     End Function
 
@@ -10,13 +10,13 @@ Public Class clsFENRETEC_ListaArquivoDocumento
         Dim arquivo As clsFENRETEC_ArquivoDocumento = FirstOrDefault()
         If IsNothing(arquivo) Then arquivo = DirectCast(lista, clsFENRETEC_ListaArquivoDocumento).FirstOrDefault()
 
-        Dim tipoAssunto As ES.clsESfingeEnumerator.enuAssuntoTCE
+        Dim tipoAssunto As clsESfingeEnumerator.enuAssuntoTCE
         ' When both lists are empty, tipoAssunto keeps the enum's default value.
         If Not (IsNothing(arquivo)) Then tipoAssunto = arquivo.RetornaTipoAssunto()
 
 
         Return clsFENRETEC_ArquivoService.ComparaLista(Me, DirectCast(lista, clsFENRETEC_ListaArquivoDocumento),
-            tipoAssunto, ES.clsESfingeEnumerator.enuTabelaTCE.DOCUMENTO_LICITACAO)
+            tipoAssunto, clsESfingeEnumerator.enuTabelaTCE.DOCUMENTO_LICITACAO)
 
     End Function
 

@@ -384,7 +384,7 @@ Public Class clsFornecedor
     ''' Adiciona o objeto parObjeto a coleção de relacionamentos.
     ''' </summary>
     ''' <param name="parObjeto">Objeto que se está adicionando a coleção de relacionamentos.</param>
-    Public Sub AdicionaRelacionamento(ByVal parObjeto As Object)
+    Public Sub AdicionaRelacionamento(ByVal parObjeto As Object) Implements Global.AS.Comum.clsIConsulta.AdicionaRelacionamento
         Call glfRelacionamentos.Adiciona(parObjeto)
     End Sub
 
@@ -401,7 +401,7 @@ Public Class clsFornecedor
     Public Function Consulta(ByVal parForm As Object, _
                     Optional ByVal parValorFiltro As String = Nothing, _
                     Optional ByVal parExibeCadastraNovo As Boolean = True, _
-                    Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean
+                    Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean Implements Global.AS.Comum.clsIConsulta.Consulta
         Dim locFormCadastro As Func(Of VBLibrary.VB6Form)
         Dim locTextoMenu As String, locNomeMenu As String
         Dim locFiltros As Torravo.AS.clsAS_FiltrosColuna = Nothing
@@ -505,7 +505,7 @@ Public Class clsFornecedor
 
     End Function
 
-    Public Function Existe(ByRef parMensagem As String) As Global.AS.Comum.enuTipoRetornoConsulta
+    Public Function Existe(ByRef parMensagem As String) As Global.AS.Comum.enuTipoRetornoConsulta Implements Global.AS.Comum.clsIConsulta.Existe
         Dim locrst As VBLibrary.DAORecordset
         Dim SQL As String = ""
         Dim locCPFCNPJSemFormatacao As String = ""
@@ -578,14 +578,14 @@ Public Class clsFornecedor
     ''' Remove o objeto parObjeto a coleção de relacionamentos.
     ''' </summary>
     ''' <param name="parObjeto">Objeto que se está removendo da coleção de relacionamentos.</param>
-    Public Sub RemoveRelacionamento(ByVal parObjeto As Object)
+    Public Sub RemoveRelacionamento(ByVal parObjeto As Object) Implements Global.AS.Comum.clsIConsulta.RemoveRelacionamento
         Call glfRelacionamentos.Remove(parObjeto)
     End Sub
 
     ''' <summary>
     ''' Remove todos objetos da coleção de relacionamentos.
     ''' </summary>
-    Public Sub RemoveTodosRelacionamentos()
+    Public Sub RemoveTodosRelacionamentos() Implements Global.AS.Comum.clsIConsulta.RemoveTodosRelacionamentos
         Call glfRelacionamentos.RemoveTodos()
     End Sub
 
@@ -720,7 +720,7 @@ Public Class clsFornecedor
     ''' Permite adicionar a string cWHERE ao SQL transparentemente. Ao ler o valor dessa propriedade esses valores são removidos.
     ''' </summary>
     ''' <returns>A string cWHERE.</returns>
-    Public Property Where() As String
+    Public Property Where() As String Implements Global.AS.Comum.clsIConsulta.Where
         Get
             Return glfWhere
         End Get

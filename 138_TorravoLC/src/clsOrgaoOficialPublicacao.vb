@@ -642,7 +642,7 @@ ExcluiTodos_Err:
 		Resume ExcluiTodos_Exit
 
 	End Function
-	Public Sub AdicionaRelacionamento(ByVal parObjeto)
+	Public Sub AdicionaRelacionamento(ByVal parObjeto) Implements clsIConsulta.AdicionaRelacionamento
 		On Error GoTo AdicionaRelacionamento_Err
 
 		glfRelacionamentos.Adiciona(parObjeto)
@@ -662,7 +662,7 @@ AdicionaRelacionamento_Err:
 	''' state, optionally filtered by supplier. When a row is picked, that record is reloaded by ID
 	''' and the result is True.
 	''' </summary>
-	Public Function Consulta(ByVal parForm As Object, Optional ByVal parValorFiltro As String = Nothing, Optional ByVal parExibeCadastraNovo As Boolean = True, Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean
+	Public Function Consulta(ByVal parForm As Object, Optional ByVal parValorFiltro As String = Nothing, Optional ByVal parExibeCadastraNovo As Boolean = True, Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean Implements clsIConsulta.Consulta
 		Dim objFiltros As clsAS_FiltrosColuna
 		Dim vlCamposRetorno As String = ""
 		Dim vlNomesCampos As String = ""
@@ -763,7 +763,7 @@ Consulta_Err:
 	''' The message is set up front for the caller to show. It is only meaningful when nothing is
 	''' found. The search uses cdFornecedor, so with no row loaded the value set beforehand is used.
 	''' </summary>
-	Public Function Existe(ByRef parMensagem As String) As enuTipoRetornoConsulta
+	Public Function Existe(ByRef parMensagem As String) As enuTipoRetornoConsulta Implements clsIConsulta.Existe
 		Dim rs As DAORecordset
 		Dim vlSQL As String
 
@@ -809,7 +809,7 @@ Existe_Err:
 		Resume Existe_Exit
 
 	End Function
-	Public Property Relacionamentos() As clsListaObjeto
+	Public Property Relacionamentos() As clsListaObjeto Implements clsIConsulta.Relacionamentos
 		Get
 			On Error GoTo Relacao_Objetos_Get_Err
 
@@ -841,7 +841,7 @@ Relacao_Objetos_Set_Err:
 
 		End Set
 	End Property
-	Public Sub RemoveRelacionamento(ByVal parObjeto)
+	Public Sub RemoveRelacionamento(ByVal parObjeto) Implements clsIConsulta.RemoveRelacionamento
 
 		On Error GoTo RemoveRelacionamento_Err
 
@@ -857,7 +857,7 @@ RemoveRelacionamento_Err:
 		Resume RemoveRelacionamento_Exit
 
 	End Sub
-	Public Sub RemoveTodosRelacionamentos()
+	Public Sub RemoveTodosRelacionamentos() Implements clsIConsulta.RemoveTodosRelacionamentos
 
 		On Error GoTo RemoveTodosRelacionamentos_Err
 
@@ -877,7 +877,7 @@ RemoveTodosRelacionamentos_Err:
 	''' Returns only the FROM and WHERE part, so callers add their own SELECT list and ORDER BY.
 	''' Only active records (status 0) with a type for the current state are included.
 	''' </summary>
-	Public ReadOnly Property SQL() As String
+	Public ReadOnly Property SQL() As String Implements clsIConsulta.SQL
 		Get
 			Dim vlTipoOrgaoOficialPublicacao As New clsTipoOrgaoOficialPublicacao
 			On Error GoTo SQL_Err
@@ -911,7 +911,7 @@ SQL_Err:
 
 		End Get
 	End Property
-	Public Property Where() As String
+	Public Property Where() As String Implements clsIConsulta.Where
 		Get
 			On Error GoTo Where_Get_Err
 

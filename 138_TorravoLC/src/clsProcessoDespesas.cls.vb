@@ -34,7 +34,7 @@ Partial Friend Class clsProcessoDespesas
   ''' then written one by one. The first failure stops the loop and returns False, leaving earlier
   ''' lines written and the cursor on the failing row.
   ''' </summary>
-  Public Function GravaProcessoDespesa() As Boolean
+  Public Function GravaProcessoDespesa() As Boolean Implements IProcessoDespesas.GravaProcessoDespesa
 
     If Not IProcessoDespesas_ExcluiProcessoDespesa Then
       GravaProcessoDespesa = False

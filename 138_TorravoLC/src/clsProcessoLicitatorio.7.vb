@@ -386,7 +386,7 @@ trata:      rs.Close()
         End Set
     End Property
 
-    Public Property PKID As Integer
+    Public Property PKID As Integer Implements IProcesso.PKID
         Get
             Return CInt(cProcesso.FieldByName("PKID").AsInteger)
         End Get

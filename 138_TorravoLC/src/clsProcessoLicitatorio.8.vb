@@ -17,7 +17,7 @@ Partial Public Class clsProcessoLicitatorio
     ''' Built on first read and kept in the container, so later reads return the same instance and
     ''' never run Inicializa again.
     ''' </summary>
-    Public ReadOnly Property ProcessoItens As IProcessoItens
+    Public ReadOnly Property ProcessoItens As IProcessoItens Implements IProcesso.ProcessoItens
         Get
 
             If Not cProcesso.FieldExists("PROCESSO_ITENS") Then
@@ -36,7 +36,7 @@ Partial Public Class clsProcessoLicitatorio
         End Get
     End Property
 
-    Public ReadOnly Property Orgao As IOrgao
+    Public ReadOnly Property Orgao As IOrgao Implements IProcesso.Orgao
         Get
 
             If Not cProcesso.FieldExists("PROCESSO_ORGAO") Then
@@ -53,7 +53,7 @@ Partial Public Class clsProcessoLicitatorio
         End Get
     End Property
 
-    Public ReadOnly Property ProcessoDespesas As IProcessoDespesas
+    Public ReadOnly Property ProcessoDespesas As IProcessoDespesas Implements IProcesso.ProcessoDespesas
         Get
 
             If Not cProcesso.FieldExists("PROCESSO_DESPESAS") Then
@@ -86,13 +86,13 @@ Partial Public Class clsProcessoLicitatorio
         End Get
     End Property
 
-    Public ReadOnly Property EhPregaoEletronico() As Short
+    Public ReadOnly Property EhPregaoEletronico() As Short Implements IProcesso.EhPregaoEletronico
         Get
             Return Me.inPregaoEletronico
         End Get
     End Property
 
-    Public ReadOnly Property inEletronica As Short
+    Public ReadOnly Property inEletronica As Short Implements IProcesso.inEletronica
         Get
             Return ProcessoComplemento.IN_ELETRONICA
         End Get

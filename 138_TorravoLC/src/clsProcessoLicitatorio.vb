@@ -12,8 +12,6 @@ Imports LC.Resources.Base
 Partial Public Class clsProcessoLicitatorio
     Implements IProcesso
 
-    Private cInfoProcesso                    As SULibrary.clsContainer
-    Private cClasses                         As SULibrary.clsContainer
     Private glfProcessoEncontrado            As Boolean
 
     ''' <summary>

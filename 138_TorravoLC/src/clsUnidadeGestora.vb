@@ -179,7 +179,7 @@ TrataErro:
 
     End Sub
 
-    Public Sub AdicionaRelacionamento(parObjeto As Object)
+    Public Sub AdicionaRelacionamento(parObjeto As Object) Implements clsIConsulta.AdicionaRelacionamento
 
         On Error GoTo TrataErro
 
@@ -199,7 +199,7 @@ TrataErro:
     ''' </summary>
     Public Function Consulta(ByVal parForm As Object, _
                              Optional ByVal parValorFiltro As String = Nothing, Optional ByVal parExibeCadastraNovo As Boolean = True, _
-                             Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean
+                             Optional ByVal parMensagemInclusaoNovoRegistro As String = Nothing) As Boolean Implements clsIConsulta.Consulta
 
         On Error GoTo TrataErro
 
@@ -247,7 +247,7 @@ TrataErro:
     ''' is not a forbidden consolidated unit, and the user has permission. Otherwise parMensagem
     ''' says why.
     ''' </summary>
-    Public Function Existe(ByRef parMensagem As String) As enuTipoRetornoConsulta
+    Public Function Existe(ByRef parMensagem As String) As enuTipoRetornoConsulta Implements clsIConsulta.Existe
 
         Dim rooRst As DAORecordset
 
@@ -307,13 +307,13 @@ TrataErro:
             glfRelacionamentos = value
         End Set
     End Property
-    Public Sub RemoveRelacionamento(parObjeto As Object)
+    Public Sub RemoveRelacionamento(parObjeto As Object) Implements clsIConsulta.RemoveRelacionamento
 
         glfRelacionamentos.Remove(parObjeto)
 
     End Sub
 
-    Public Sub RemoveTodosRelacionamentos()
+    Public Sub RemoveTodosRelacionamentos() Implements clsIConsulta.RemoveTodosRelacionamentos
 
         glfRelacionamentos.RemoveTodos()
 

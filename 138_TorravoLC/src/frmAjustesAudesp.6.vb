@@ -8,11 +8,6 @@ Partial Public Class frmAjustesAudesp
     Inherits SUControls.SUForm
 
     ''' <summary>
-    ''' Set whenever the user changes data on this screen; nothing here resets it.
-    ''' </summary>
-    Private Property HouveAlteracao As Boolean
-
-    ''' <summary>
     ''' Grid column enums start at 1 to match the grid's column numbers, while enuAbasTabPrincipal
     ''' starts at 0 to match tab indexes.
     ''' </summary>

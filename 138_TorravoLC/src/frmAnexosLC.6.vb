@@ -18,15 +18,6 @@ Imports VBLibrary
 Partial Public Class frmAnexosLC
     Inherits SUControls.SUForm
 
-    Const MSGDocumentoDigitalIBGEInvalido As String = "Não é possível enviar o documento para assinatura digital. " & vbNewLine &
-            "O município da entidade não está relacionado ao código Do IBGE." & vbNewLine &
-            "Acesse a função Município Do Módulo Cadastro e informe o código Do IBGE da sua entidade."
-
-    Const MSGDocumentoDigitalStatusInvalido As String = "O documento selecionado está com a situação 'Finalizado/Aguardando Assinatura'" & vbNewLine &
-            "Documentos com esta situação já foram enviados para o ambiente de assinatura digital e/ou já foram assinados." & vbNewLine &
-            "Se realizar o envio do documento na situação de 'Finalizado/Aguardando Assinatura' o documento será excluído do ambiente digital de assinatura e será reenviado para nova coleta de assinatura, e ficará com a situação 'Aguardando Assinatura'. " & vbNewLine &
-            "Deseja reenviar o documento para assinatura ?"
-
     'CONJUNTO DE DOCUMENTOS
 
     ''' <summary>

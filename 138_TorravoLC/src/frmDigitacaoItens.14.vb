@@ -229,7 +229,7 @@ TrataErro:
     ''' The form is shown modeless and not as an MDI child. An Integer Nothing is 0, so a help
     ''' context of 0 leaves the form's own value in place.
     ''' </summary>
-    Public Sub sugExibeDigitacaoItensMDI(parIProcesso As [AS].PainelProcesso.IProcesso,
+    Public Sub sugExibeDigitacaoItensMDI(parIProcesso As IProcesso,
                                      ByVal parTipoVisualizacao As enuTipoVisualizacao,
                                      Optional ByVal parTipoVisualizacaoSelecionada As enuTipoVisualizacao = enuTipoVisualizacao.enuVisItens,
                                      Optional ByVal parLote As Integer = 0,
@@ -261,7 +261,7 @@ TrataErro:
     ''' resets it again if initialization throws.
     ''' </summary>
     Public Sub sugExibeDigitacaoItensModal(parFormPai As Object,
-                                           parIProcesso As [AS].PainelProcesso.IProcesso,
+                                           parIProcesso As IProcesso,
                                            ByVal parTipoVisualizacao As enuTipoVisualizacao,
                                            Optional ByVal parTipoVisualizacaoSelecionada As enuTipoVisualizacao = enuTipoVisualizacao.enuVisItens,
                                            Optional ByVal parLote As Integer = 0,

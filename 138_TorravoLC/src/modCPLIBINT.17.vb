@@ -100,7 +100,7 @@ exit_funCarregaParametrosFonteRecurso:
   ''' failure as 0. Callers must test for nonzero rather than for 1. Any exception is swallowed and
   ''' leaves the result at 0.
   ''' </summary>
-  Private Function funProcessaEvento(ByRef parcdUG As Short, ByVal parcdTipoMovimento As Short, ByVal pardtMovimento, ByRef parVlMovimento As Decimal, ByRef parArgumento As Integer, ByRef parCategoria As Decimal, ByVal parSequenciaSistema As Integer, ByVal parcdDespesa, ByVal parcdFonteRecurso) As Short
+  Private Function funProcessaEvento(ByRef parcdUG As Short, ByVal parcdTipoMovimento As Short, ByVal pardtMovimento As Object, ByRef parVlMovimento As Decimal, ByRef parArgumento As Integer, ByRef parCategoria As Decimal, ByVal parSequenciaSistema As Integer, ByVal parcdDespesa As Object, ByVal parcdFonteRecurso As Object) As Short
 
     Dim cdGrupoEvento As Short
     Dim idClasseEvento As Short

@@ -26,7 +26,6 @@ Public Module modCPLIBINT
     Dim locPlataformaCP As Short
     'Pedido de Empenho
     Dim locTipoProcesso As Short
-    Dim locCaminho As String
 
 
     '-----------------------------------------------------------------------

@@ -7,7 +7,7 @@ Partial Public Module modCPLIBINT
     ''' Returns -1 only when a new MovimentoCronograma row is inserted. Any failed step, or a
     ''' sequence already present for the unit, leaves the result at 0.
     ''' </summary>
-    Private Function funAtualizaMovimentoCronograma(pardtMovimento As Date, parDtMesCronograma, parVlMes) As Short
+    Private Function funAtualizaMovimentoCronograma(pardtMovimento As Date, parDtMesCronograma As Object, parVlMes As Object) As Short
         Dim locNrSequenciaCronograma As Integer
         Dim loctabela As VBLibrary.DAORecordset
 
@@ -108,7 +108,7 @@ Partial Public Module modCPLIBINT
     End Function
     ' funçao para atualizar o saldo da dotaçao p/o cronograma - Antigo Segundo meta programa
 
-    Private Function funAtualizaSaldoCronograma(pardtMovimento As Date, parMes, parValor) As Short
+    Private Function funAtualizaSaldoCronograma(pardtMovimento As Date, parMes As Object, parValor As Object) As Short
         Dim loctabela As VBLibrary.DAORecordset
         Dim i As Short
 

@@ -12,7 +12,7 @@ Public Module modCamposTCE
                                         "As Despesas para o Processo podem ser informadas no " & _
                                         "módulo Processos do GARMETIX LC, no menu auxiliar, na funcionalidade " & _
                                         "Dotação Orçamentária/Conta Extra Orçamentária"
-    Public Function MostraCampoOrcamentoSigiloso(parCdTipoLicitacao, parcdTipoProcesso, parCdTipoModalidade As Short, parCampoOrcSigiloso As VBLibrary.VB6CheckBox, parDispensaEletronica As Boolean) As Boolean
+    Public Function MostraCampoOrcamentoSigiloso(parCdTipoLicitacao As Object, parcdTipoProcesso As Object, parCdTipoModalidade As Short, parCampoOrcSigiloso As VBLibrary.VB6CheckBox, parDispensaEletronica As Boolean) As Boolean
         Dim locSQL As String = ""
         Dim locContainer As New clsContainer
         Try
@@ -128,7 +128,7 @@ Public Module modCamposTCE
     ''' restricted to the municipality's country and UF. A null credenciamento or pregão flag drops
     ''' that filter, matching any value; the eletrônica flag is always applied.
     ''' </summary>
-    Private Function RetornaSQLConsultaTipoLicitacao(parcdTipoProcesso, parCdTipoModalidade As Short, parFlCredenciamento, parFlPregaoEletronico, parInEletronica As Long, parIdLeiLicitacao As Integer) As String
+    Private Function RetornaSQLConsultaTipoLicitacao(parcdTipoProcesso As Object, parCdTipoModalidade As Short, parFlCredenciamento As Object, parFlPregaoEletronico As Object, parInEletronica As Long, parIdLeiLicitacao As Integer) As String
         Dim pSQL As String = Nothing
 
         pSQL = pSQL & " Select * "
@@ -167,7 +167,7 @@ Public Module modCamposTCE
         RetornaSQLConsultaTipoLicitacao = pSQL
     End Function
 
-    Public Function ExisteTipoLicitacao(parcdTipoProcesso, parCdTipoModalidade As Object, parCdTipoLicitacao As Short, parDtExpedicao As String,
+    Public Function ExisteTipoLicitacao(parcdTipoProcesso As Object, parCdTipoModalidade As Object, parCdTipoLicitacao As Short, parDtExpedicao As String,
                                         parFlCredenciamento As Object, parFlPregaoEletronico As Object, parinMaiorDescontoTabela As Boolean,
                                         parInEletronica As Long, parIdLeiLicitacao As Integer) As Boolean
 
@@ -258,7 +258,7 @@ Public Module modCamposTCE
     End Function
 
 
-    Public Function NecessarioRecarregaCamposTCE(modalidade As clsModalidadeViewModel, ByRef campoTipoLicitacao,
+    Public Function NecessarioRecarregaCamposTCE(modalidade As clsModalidadeViewModel, ByRef campoTipoLicitacao As Object,
                                                  campoFinalidade As SUControls.SUMask, ByVal dataExpedicao As String, ByVal novoRegistro As Boolean) As Boolean
 
         NecessarioRecarregaCamposTCE = False
@@ -298,11 +298,11 @@ Public Module modCamposTCE
     ''' True means the selected type is not allowed and the field must be reloaded. 0 (nothing
     ''' selected) returns False, and an exception returns True so the caller clears the field.
     ''' </summary>
-    Private Function RecarregaCampoTipoLicitacao(parcdTipoProcesso,
+    Private Function RecarregaCampoTipoLicitacao(parcdTipoProcesso As Object,
                                                  parCdTipoModalidade As Short,
                                                  parCampoTipoLicitacao As Short,
-                                                 parFlCredenciamento,
-                                                 parFlPregaoEletronico,
+                                                 parFlCredenciamento As Object,
+                                                 parFlPregaoEletronico As Object,
                                                  parInEletronica As Long,
                                                  parIdLeiLicitacao As Integer) As Boolean
 
@@ -344,7 +344,7 @@ Public Module modCamposTCE
     ''' False, and an exception returns True. ExisteCodigoFinalidade is called with its message off
     ''' so only the message here is shown.
     ''' </summary>
-    Public Function RecarregaCampoFinalidade(modalidade As clsModalidadeViewModel, codigoTipoLicitacao, codigoFinalidade As Short, dataExpedicao As String) As Boolean
+    Public Function RecarregaCampoFinalidade(modalidade As clsModalidadeViewModel, codigoTipoLicitacao As Object, codigoFinalidade As Short, dataExpedicao As String) As Boolean
         Try
             If (codigoTipoLicitacao = 0 OrElse codigoFinalidade = 0) Then
                 recarregaCampoFinalidade = False
@@ -449,7 +449,7 @@ trataErro:
         supSMsgBox(supRetornaErroTraduzido(Err, True), vbCritical)
     End Function
      
-    Public Function ValidaFinalidadePorModalidade(parCdFinalidade, modalidade As clsModalidadeViewModel) As Boolean
+    Public Function ValidaFinalidadePorModalidade(parCdFinalidade As Object, modalidade As clsModalidadeViewModel) As Boolean
         Dim locSQL As String = ""
         Dim locContainer As New clsContainer
 
@@ -557,10 +557,10 @@ trataErro:
         End Try
     End Function
 
-    Public Function ValidaTipoLicitacao_LC_x_TCE(parcdTipoProcesso,
+    Public Function ValidaTipoLicitacao_LC_x_TCE(parcdTipoProcesso As Object,
                                                 parCdTipoModalidade As Short,
-                                                parFlCredenciamento,
-                                                parFlPregaoEletronico,
+                                                parFlCredenciamento As Object,
+                                                parFlPregaoEletronico As Object,
                                                 parInEletronica As Long,
                                                 parIdLeiLicitacao As Integer) As Boolean
 
@@ -705,7 +705,7 @@ trataErro:
         End Try
     End Sub
 
-    Public Function fugRetornaModalidadeTCE_RS(parcdTipoProcesso, parCdTipoModalidade, parinPregaoEletronico, parinCredenciamento As Object, parinRegistroPreco As Short, parInEletronica As Long, parIdLeiLicitacao As Integer) As String
+    Public Function fugRetornaModalidadeTCE_RS(parcdTipoProcesso As Object, parCdTipoModalidade As Object, parinPregaoEletronico As Object, parinCredenciamento As Object, parinRegistroPreco As Short, parInEletronica As Long, parIdLeiLicitacao As Integer) As String
         Dim locContainer As New clsContainer
         Dim strSQLwhere As String = ""
         Try

@@ -5,7 +5,6 @@ Imports [AS].Comum
 
 Partial Public Module modLCLIB
 
-    Public glbMascaraAplicacao As String
 
     ''' <summary>
     ''' Loads the year's general settings. If the integrated budget is active, they come from its

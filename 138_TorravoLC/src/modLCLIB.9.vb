@@ -377,7 +377,7 @@ Partial Public Module modLCLIB
 
     End Function
 
-    Function funProcuraOrdemRegistro(ByVal pdtAnoProcesso As String, ByVal pNrProcesso As String, ByVal pcdTipoProcesso As String, ByVal pFornecedor) As Short
+    Function funProcuraOrdemRegistro(ByVal pdtAnoProcesso As String, ByVal pNrProcesso As String, ByVal pcdTipoProcesso As String, ByVal pFornecedor As Object) As Short
 
         Dim wrec As VBLibrary.DAORecordset
         Dim wstrSQL As String = ""
@@ -413,7 +413,7 @@ Partial Public Module modLCLIB
 
     End Function
 
-    Function funProcuraOrdemRegistroPorData(ByVal pdtAnoProcesso As String, ByVal pNrProcesso As String, ByVal pcdTipoProcesso As String, ByVal pFornecedor, ByVal pData) As Short
+    Function funProcuraOrdemRegistroPorData(ByVal pdtAnoProcesso As String, ByVal pNrProcesso As String, ByVal pcdTipoProcesso As String, ByVal pFornecedor As Object, ByVal pData As Object) As Short
 
         '******************************************************************************************************************
         'DEVOLVE ordem do registro "ClassificacaoProposta" para data

@@ -155,7 +155,7 @@ TrataErro:
     '----------------------------------------------------------------
     Function ConsisteDespesaOrgao(ByRef parOrcamentario() As glbOrcamentario,
                                   ByRef parOrgao() As typOrgao,
-                                  pdtAnoProcesso) As Short
+                                  pdtAnoProcesso As Object) As Short
         '----------------------------------------------------------------
 
         On Error GoTo TrataErro
@@ -443,7 +443,7 @@ TrataErro:
     ''' </summary>
     Function ConsisteItemCronograma(ByRef tabItemObjeto() As glbItemObjeto,
                                     ByRef tabCronograma() As glbCronograma,
-                                    mskData) As Short
+                                    mskData As Object) As Short
 
         On Error GoTo TrataErro
 

@@ -381,7 +381,7 @@ Partial Public Module modLCWORD
 
     End Function
 
-    Public Function funSnapshot_FonteRecurso(ByVal pdtAnoProcesso, ByVal pcdTipoProcesso As Int16, ByVal pNrProcesso, ByVal pAnoExercicio) As String
+    Public Function funSnapshot_FonteRecurso(ByVal pdtAnoProcesso As Object, ByVal pcdTipoProcesso As Int16, ByVal pNrProcesso As Object, ByVal pAnoExercicio As Object) As String
 
         ' DISTINCT collapses a source that appears on several expense rows. Only expense rows of
         ' pAnoExercicio count.

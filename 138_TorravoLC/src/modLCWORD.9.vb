@@ -194,10 +194,10 @@ Partial Public Module modLCWORD
             supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical)
         End Try
     End Function
-    Public Function funSnapshot_InstrumentoContratual(ByVal pDtAnoContrato,
-                                                      ByVal pNrContrato,
-                                                      ByVal pTipoInstrumento,
-                                                      ByVal pcdTipoProcesso,
+    Public Function funSnapshot_InstrumentoContratual(ByVal pDtAnoContrato As Object,
+                                                      ByVal pNrContrato As Object,
+                                                      ByVal pTipoInstrumento As Object,
+                                                      ByVal pcdTipoProcesso As Object,
                                                       Optional ByVal pCdUnidadeGestora As Int16 = -1) As String
         Try
             glbSQL = "SELECT RIGHT('0000' + CAST(IC.cdUnidadeGestora AS VARCHAR) ,4) AS cdUnidadeGestora "
