@@ -242,6 +242,23 @@ Friend Module SUArrasto
         e.Effect = If(Origem(e) IsNot Nothing, DragDropEffects.Move, DragDropEffects.None)
     End Sub
 
+    Private _icone As Image
+    Private _cursorIcone As Cursor
+
+    ''' <summary>While a control with a DragIcon is dragged, the mouse shows that picture (the
+    ''' cursor made from it is kept for the next drag of the same picture).</summary>
+    Friend Sub MostraIcone(ByVal icone As Image, ByVal e As GiveFeedbackEventArgs)
+        If icone Is Nothing Then Exit Sub
+        If icone IsNot _icone Then
+            Using b As New Bitmap(icone)
+                _cursorIcone = New Cursor(b.GetHicon())
+            End Using
+            _icone = icone
+        End If
+        e.UseDefaultCursors = False
+        Cursor.Current = _cursorIcone
+    End Sub
+
     ''' <summary>Where the drop happened, in twips from the corner of the control.</summary>
     Friend Function PontoTwips(ByVal c As Control, ByVal e As DragEventArgs) As PointF
         Dim p = c.PointToClient(New Point(e.X, e.Y))

@@ -12,6 +12,15 @@ Partial Public Class SUCheckBox
     Public Shadows Event Click() Implements ISUCheckBox.Click
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
+    ''' <summary>VB6 Validate: raised before the focus leaves the box; Cancel keeps it here.</summary>
+    Public Shadows Event Validate(ByRef Cancel As Boolean)
+
+    Protected Overrides Sub OnValidating(e As CancelEventArgs)
+        Dim cancela = e.Cancel
+        RaiseEvent Validate(cancela)
+        e.Cancel = cancela
+        MyBase.OnValidating(e)
+    End Sub
 
     Public Property HelpContextID As Integer
 

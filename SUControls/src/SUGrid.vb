@@ -845,6 +845,19 @@ Partial Public Class SUGrid
         MyBase.OnValidating(e)
     End Sub
 
+    ''' <summary>The picture the mouse shows while the grid is dragged (Drag).</summary>
+    Public Property DragIcon As Image
+
+    ''' <summary>VB6 Drag: 1 (vbBeginDrag) drags the grid until the mouse is let go.</summary>
+    Public Sub Drag(Optional ByVal Action As Integer = VBRUN.DragConstants.vbBeginDrag)
+        VB6Support.Drag6(Me, Action)
+    End Sub
+
+    Protected Overrides Sub OnGiveFeedback(gfbevent As GiveFeedbackEventArgs)
+        MyBase.OnGiveFeedback(gfbevent)
+        SUArrasto.MostraIcone(DragIcon, gfbevent)
+    End Sub
+
     Protected Overrides Sub OnDragDrop(drgevent As DragEventArgs)
         MyBase.OnDragDrop(drgevent)
         Dim origem = SUArrasto.Origem(drgevent)

@@ -119,6 +119,36 @@ Public Class SUListBox
 
     Public Property HelpContextID As Integer
     Public Property Appearance As VB6AppearanceConstants = VB6AppearanceConstants.vb3D
+    ''' <summary>The picture the mouse shows while the list is dragged (Drag).</summary>
+    Public Property DragIcon As Drawing.Image
+
+    ''' <summary>VB6 MultiSelect: none (one entry), simple (each click toggles) or extended (Shift/Ctrl).</summary>
+    Public Property MultiSelect As VBRUN.MultiSelectConstants
+        Get
+            Select Case SelectionMode
+                Case SelectionMode.MultiSimple : Return VBRUN.MultiSelectConstants.vbMultiSelectSimple
+                Case SelectionMode.MultiExtended : Return VBRUN.MultiSelectConstants.vbMultiSelectExtended
+                Case Else : Return VBRUN.MultiSelectConstants.vbMultiSelectNone
+            End Select
+        End Get
+        Set(value As VBRUN.MultiSelectConstants)
+            Select Case value
+                Case VBRUN.MultiSelectConstants.vbMultiSelectSimple : SelectionMode = SelectionMode.MultiSimple
+                Case VBRUN.MultiSelectConstants.vbMultiSelectExtended : SelectionMode = SelectionMode.MultiExtended
+                Case Else : SelectionMode = SelectionMode.One
+            End Select
+        End Set
+    End Property
+
+    ''' <summary>VB6 Drag: 1 (vbBeginDrag) drags the list until the mouse is let go.</summary>
+    Public Sub Drag(Optional ByVal Action As Integer = VBRUN.DragConstants.vbBeginDrag)
+        VB6Support.Drag6(Me, Action)
+    End Sub
+
+    Protected Overrides Sub OnGiveFeedback(gfbevent As GiveFeedbackEventArgs)
+        MyBase.OnGiveFeedback(gfbevent)
+        SUArrasto.MostraIcone(DragIcon, gfbevent)
+    End Sub
 
     ''' <summary>The entries the designer gives (see SUListas.LeItemDataValues).</summary>
     Public Property ItemDataValues As String

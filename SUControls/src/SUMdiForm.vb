@@ -13,10 +13,6 @@ Imports VBLibrary
 Public Class SUMdiForm
     Inherits SUForm
 
-    ''' <summary>VB6 QueryUnloadConstants: why the window is closing.</summary>
-    Private Const vbFormControlMenu As Short = 0, vbFormCode As Short = 1, vbAppWindows As Short = 2,
-                  vbAppTaskManager As Short = 3
-
     Public Sub New()
         MyBase.New()
         IsMdiContainer = True
@@ -39,14 +35,7 @@ Public Class SUMdiForm
     End Sub
 
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
-        Dim modo As Short
-        Select Case e.CloseReason
-            Case CloseReason.UserClosing : modo = vbFormControlMenu
-            Case CloseReason.WindowsShutDown : modo = vbAppWindows
-            Case CloseReason.TaskManagerClosing : modo = vbAppTaskManager
-            Case Else : modo = vbFormCode
-        End Select
-        Dim args = ChamaProcedimento("MDIForm_QueryUnload", CShort(If(e.Cancel, -1, 0)), modo)
+        Dim args = ChamaProcedimento("MDIForm_QueryUnload", CShort(If(e.Cancel, -1, 0)), ModoUnload(e.CloseReason))
         Dim cancela = args IsNot Nothing AndAlso CShort(args(0)) <> 0
         If Not cancela Then
             args = ChamaProcedimento("MDIForm_Unload", 0S)

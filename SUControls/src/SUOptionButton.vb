@@ -10,6 +10,7 @@ Public Interface ISUOptionButton
     Property Text As String
     Property HelpContextID As Integer
     Property Top As Single
+    Property Left As Single
 End Interface
 
 ''' <summary>
@@ -26,6 +27,27 @@ Public Class SUOptionButton
     Public Shadows Event MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
 
     Public Property HelpContextID As Integer Implements ISUOptionButton.HelpContextID
+
+    Private _toolTip As ToolTip
+    Private _toolTipText As String = ""
+
+    Public Property ToolTipText As String
+        Get
+            Return _toolTipText
+        End Get
+        Set(value As String)
+            _toolTipText = If(value, "")
+            If _toolTip Is Nothing Then _toolTip = New ToolTip()
+            _toolTip.SetToolTip(Me, _toolTipText)
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Value As Boolean Implements ISUOptionButton.Value
@@ -73,7 +95,7 @@ Public Class SUOptionButton
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUOptionButton.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
