@@ -121,7 +121,8 @@ Public Class SUTab
 
     Protected Overrides Sub OnSelecting(e As TabControlCancelEventArgs)
         If Not _mudando AndAlso e.TabPage IsNot Nothing AndAlso _desabilitadas.Contains(e.TabPage) Then e.Cancel = True
-        If Not _mudando AndAlso Not _iniciando AndAlso Not e.Cancel AndAlso e.TabPage IsNot Nothing AndAlso SelectedTab IsNot Nothing AndAlso e.TabPage IsNot SelectedTab Then
+        ' The page shown until now is _anterior (SelectedTab may already name the next one).
+        If Not _mudando AndAlso Not _iniciando AndAlso Not e.Cancel AndAlso e.TabPage IsNot Nothing AndAlso _paginas.IndexOf(e.TabPage) <> _anterior Then
             Dim proxima = CShort(_paginas.IndexOf(e.TabPage)), cancela = False
             RaiseEvent Changing(proxima, cancela)
             e.Cancel = cancela
