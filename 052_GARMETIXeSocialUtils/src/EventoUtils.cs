@@ -19,21 +19,21 @@ namespace GARMETIX.eSocial.Utils
 	{
 		private static Logger logger = LogManager.GetCurrentClassLogger();
 
-		public static T ObterChavePorEvento<T>(string chaveSerializada) where T : ChaveEventoBase
+		public static T ObterChavePorEvento<T>(this string chaveSerializada) where T : ChaveEventoBase
 		{
 			return JSONHelper.Deserialize<T>(chaveSerializada);
 		}
-		public static bool EhEventoDeTabelas(EnumEvento evento)
+		public static bool EhEventoDeTabelas(this EnumEvento evento)
 		{
 			// Matching is by member name, so the event name must be spelled the same in both
 			// enums.
 			return Enum.IsDefined(typeof(EnumEventosTabelas), evento.ToString());
 		}
-		public static bool EhEventoNaoPeriodico(EnumEvento tipoEvento)
+		public static bool EhEventoNaoPeriodico(this EnumEvento tipoEvento)
 		{
 			return Enum.IsDefined(typeof(EnumEventosNaoPeriodicos), tipoEvento.ToString());
 		}
-		public static bool EhEventoPeriodico(EnumEvento tipoEvento)
+		public static bool EhEventoPeriodico(this EnumEvento tipoEvento)
 		{
 			return Enum.IsDefined(typeof(EnumEventosPeriodicos), tipoEvento.ToString());
 		}
@@ -418,7 +418,7 @@ namespace GARMETIX.eSocial.Utils
 
 			return nomeNovo;
 		}
-		public static string FormatarNomeEventoEsocial(EnumEvento enumEvento)
+		public static string FormatarNomeEventoEsocial(this EnumEvento enumEvento)
 		{
 			return FormatarNomeEventoEsocial(enumEvento.ToString());
 		}
