@@ -82,6 +82,10 @@ End Interface
 
 Partial Public Interface ISUSSTab
     Inherits ISUControl
+    Property Left As Single
+    Property Top As Single
+    Property Width As Single
+    Property Height As Single
 End Interface
 
 Partial Public Interface ISUCheckBox

@@ -169,8 +169,63 @@ Public Class SUTab
         Return Focus()
     End Function
 
+    ''' <summary>VB6 Tabs: how many pages there are; a larger number adds pages (captioned
+    ''' "Tab n"), a smaller one removes the last ones.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Property Tabs As Short
+        Get
+            Return CShort(_paginas.Count)
+        End Get
+        Set(value As Short)
+            While _paginas.Count < value
+                Dim p As New TabPage("Tab " & _paginas.Count) With {.UseVisualStyleBackColor = True}
+                TabPages.Add(p)
+            End While
+            While _paginas.Count > Math.Max(0, CInt(value))
+                Dim p = _paginas(_paginas.Count - 1)
+                _paginas.Remove(p) : _ocultas.Remove(p) : _desabilitadas.Remove(p)
+                TabPages.Remove(p)
+                p.Dispose()
+            End While
+        End Set
+    End Property
+
+    Private _tabsPerRow As Short
+
+    ''' <summary>VB6 TabsPerRow: the tabs share the width, that many to a row.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property TabsPerRow As Short
+        Get
+            Return _tabsPerRow
+        End Get
+        Set(value As Short)
+            _tabsPerRow = value
+            If value <= 0 Then Exit Property
+            SizeMode = TabSizeMode.Fixed
+            ItemSize = New Size(Math.Max(1, MyBase.Width \ value - 2), ItemSize.Height)
+        End Set
+    End Property
+
+    ''' <summary>VB6 Caption: the caption of the current page.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return If(SelectedTab Is Nothing, "", SelectedTab.Text)
+        End Get
+        Set(value As String)
+            If SelectedTab IsNot Nothing Then SelectedTab.Text = value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single Implements ISUSSTab.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -180,7 +235,7 @@ Public Class SUTab
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUSSTab.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -190,7 +245,7 @@ Public Class SUTab
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUSSTab.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -200,7 +255,7 @@ Public Class SUTab
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUSSTab.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get
