@@ -108,22 +108,16 @@ Public Class SUDirListBox
     End Sub
 End Class
 
-''' <summary>VB6 CommonDialog over the Windows Forms dialogs: ShowOpen/ShowSave fill FileName;
-''' with CancelError a cancelled dialog raises VB error 32755.</summary>
+''' <summary>The framework's common dialog: VBLibrary's VB6CommonDialog (open and save, Action 1
+''' and 2) over the form named ParentForm, plus the font dialog (Action 4: FontName and FontSize
+''' in and out; with CancelError a cancel raises VB error 32755).</summary>
 Public Class SUCommonDialog
-    Inherits Component
+    Inherits VB6CommonDialog
 
     Public Property Name As String = ""
     Public Property Name6 As String = ""
     Public Property ParentForm As Control
-    Public Property FileName As String = ""
-    Public Property Filter As String = ""
-    Public Property InitDir As String = ""
-    Public Property DialogTitle As String = ""
-    Public Property DefaultExt As String = ""
-    Public Property CancelError As Boolean
-    ''' <summary>VB6 cdl flags; &amp;H2 (cdlOFNOverwritePrompt) asks before overwriting.</summary>
-    Public Property Flags As Integer
+    Public Property FontName As String = ""
     Public Property FontSize As Single = 8
     Public Property OpenFileDialog As OpenFileDialog
     Public Property SaveFileDialog As SaveFileDialog
@@ -131,30 +125,33 @@ Public Class SUCommonDialog
     Public Property FontDialog As FontDialog
     Public Property PrintDialog As PrintDialog
 
-    Public Sub ShowOpen()
-        Using d As New OpenFileDialog()
-            Mostra(d)
-        End Using
-    End Sub
+    Protected Overrides ReadOnly Property Dono As IWin32Window
+        Get
+            Return TryCast(ParentForm, IWin32Window)
+        End Get
+    End Property
 
-    Public Sub ShowSave()
-        Using d As New SaveFileDialog()
-            d.OverwritePrompt = (Flags And &H2) <> 0
-            Mostra(d)
-        End Using
-    End Sub
+    ''' <summary>VB6 Action: 4 shows the font dialog; 1 and 2 the open and save dialogs.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Action As Short
+        Get
+            Return MyBase.Action
+        End Get
+        Set(value As Short)
+            If value = 4 Then ShowFont() Else MyBase.Action = value
+        End Set
+    End Property
 
-    Private Sub Mostra(ByVal d As FileDialog)
-        d.FileName = FileName
-        d.Filter = Filter
-        If InitDir <> "" Then d.InitialDirectory = InitDir
-        If DialogTitle <> "" Then d.Title = DialogTitle
-        If DefaultExt <> "" Then d.DefaultExt = DefaultExt
-        If d.ShowDialog(TryCast(ParentForm, IWin32Window)) = DialogResult.OK Then
-            FileName = d.FileName
-        ElseIf CancelError Then
-            Err.Raise(32755, , "Cancel was selected.")
-        End If
+    Public Sub ShowFont()
+        Using d As New FontDialog()
+            d.Font = New Drawing.Font(If(FontName = "", Control.DefaultFont.Name, FontName), If(FontSize > 0, FontSize, 8.0F))
+            If d.ShowDialog(Dono) = DialogResult.OK Then
+                FontName = d.Font.Name
+                FontSize = d.Font.Size
+            ElseIf CancelError Then
+                Err.Raise(32755, , "Cancel was selected.")
+            End If
+        End Using
     End Sub
 End Class
 
