@@ -510,13 +510,13 @@ Public Class SUMask
     Public Shadows Event Change As EventHandler
 
     Public Sub New()
-        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = BorderStyle.Fixed3D}
+        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D}
         Controls.Add(_caixa)
         Height = _caixa.PreferredHeight
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property TextBox As TextBox
+    Public ReadOnly Property TextBox As TextBox Implements ISUMask.TextBox
         Get
             Return _caixa
         End Get
@@ -527,7 +527,7 @@ Public Class SUMask
         Get
             ' The base constructor reads Text before the box exists.
             If _caixa Is Nothing Then Return ""
-            Return _caixa.Text
+            Return If(StripFormatation, ValueMask, _caixa.Text)
         End Get
         Set(value As String)
             If _caixa Is Nothing Then Exit Property
@@ -641,6 +641,7 @@ Public Class SUMask
         RaiseEvent KeyPress(ascii)
         If ascii = 0 Then e.Handled = True : Exit Sub
         If Char.IsControl(e.KeyChar) OrElse _caixa.ReadOnly Then Exit Sub
+        If Rejeitado(e.KeyChar) Then e.Handled = True : Exit Sub
         e.Handled = Not AceitaCaractere(e.KeyChar)
     End Sub
 
@@ -654,7 +655,7 @@ Public Class SUMask
                     InsereTexto(",")
                     Return False
                 End If
-                Return c = "-"c AndAlso _caixa.SelectionStart = 0 AndAlso Not _caixa.Text.Contains("-")
+                Return Sign AndAlso c = "-"c AndAlso _caixa.SelectionStart = 0 AndAlso Not _caixa.Text.Contains("-")
             Case SUMaskDataType.uscDate
                 If Not Char.IsDigit(c) Then Return False
                 Dim semBarras = _caixa.Text.Replace("/", "")
@@ -724,7 +725,7 @@ Public Class SUMask
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUMask.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -734,7 +735,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUMask.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -744,7 +745,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUMask.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -754,7 +755,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUMask.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get

@@ -520,7 +520,7 @@ Partial Public Class SUMask
 
     Public Property HelpContextID As Integer
     ''' <summary>Write a numeric value with thousands separators when leaving.</summary>
-    Public Property ThousandDelimiter As Boolean
+    Public Property ThousandDelimiter As Boolean Implements ISUMask.ThousandDelimiter
     ''' <summary>A numeric mask whose text is a code: kept as typed (leading zeros too).</summary>
     Public Property ConsiderNumberAsString As Boolean
     Public Property SelectionMode As SUMaskSelectionMode = SUMaskSelectionMode.None
@@ -540,7 +540,7 @@ Partial Public Class SUMask
     End Property
 
     ''' <summary>Shows the "..." button that raises ButtonClick.</summary>
-    Public Property HelpButton As Boolean
+    Public Property HelpButton As Boolean Implements ISUMask.HelpButton
         Get
             Return _botao IsNot Nothing AndAlso _botao.Visible
         End Get
@@ -575,7 +575,7 @@ Partial Public Class SUMask
     Private Sub CriaDescricao()
         If _descricao IsNot Nothing Then Exit Sub
         _descricao = New Label With {.Dock = DockStyle.Right, .AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft,
-                                     .BorderStyle = BorderStyle.Fixed3D, .AutoEllipsis = True}
+                                     .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D, .AutoEllipsis = True}
         Controls.Add(_descricao)
         _descricao.BringToFront()
         TextBox.BringToFront()
@@ -593,7 +593,7 @@ Partial Public Class SUMask
         End Set
     End Property
 
-    Public Property Alignment As SUMaskAlignment
+    Public Property Alignment As SUMaskAlignment Implements ISUMask.Alignment
         Get
             Return _alignment
         End Get
