@@ -36,6 +36,13 @@ Public Enum enuContainerDataType
     dt_INTEGER = ctnInteger
     dt_BYTE = ctnInteger
     [Integer] = ctnInteger
+    ctInteger = ctnInteger
+    Int = ctnInteger
+    edFieldInteger = ctnInteger
+    ctdtString = ctnString
+    edField = ctnString
+    TIPO_STRING = ctnString
+    ctdtMemo = ctnMemo
 
     dtCurrency = ctnCurrency
     cntCURRENCY = ctnCurrency
