@@ -135,6 +135,14 @@ Partial Public NotInheritable Class VB6Methods
         End If
     End Sub
 
+    ''' <summary>VB6 End: closes the open forms and ends the program there (the open files are
+    ''' closed); nothing after the call runs.</summary>
+    Public Shared Sub ApplicationExit6()
+        Application.Exit()
+        VB.FileSystem.FileClose()
+        Environment.Exit(0)
+    End Sub
+
     Public Shared ReadOnly Property Screen6 As VB6Screen
         Get
             Return VB6Screen.Instance
