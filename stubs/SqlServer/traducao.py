@@ -2,11 +2,13 @@
 
 sqlglot (dialect tsql to postgres) does the translation; the rules here cover only what it
 misses in the project's SQL: TOP (n) and TOP @p, @@IDENTITY, IDENTITY(1,1) columns, NOLOCK
-hints, OUTER/CROSS APPLY (as LATERAL joins where the query writes them), NEXT VALUE FOR, the transaction, USE, SET and CREATE DATABASE statements, bracketed names (matched
-case-insensitively, as SQL Server does), three-part names DB.DBO.TABLE (each database is a
-schema), the parameters' values, FLOAT/MONEY/IMAGE/UNIQUEIDENTIFIER types, COUNT as int, and
-PostgreSQL's errors as SQL Server's. The T-SQL functions and operators that PostgreSQL lacks
-(YEAR, SCOPE_IDENTITY, string +, bit = int, ...) are in tsql.sql, schema tsql.
+hints, OUTER/CROSS APPLY (as LATERAL joins where the query writes them), NEXT VALUE FOR, the
+target's name before the columns of an INSERT, the transaction, USE, SET and CREATE DATABASE
+statements, bracketed names (matched case-insensitively, as SQL Server does), three-part names
+DB.DBO.TABLE (each database is a schema), the parameters' values, FLOAT/MONEY/IMAGE/UNIQUEIDENTIFIER
+types, COUNT as int, and PostgreSQL's errors as SQL Server's. The T-SQL functions and operators
+that PostgreSQL lacks (YEAR, SCOPE_IDENTITY, string +, bit = int, FORMAT, ...) are in tsql.sql,
+schema tsql.
 """
 import datetime
 import decimal
@@ -32,6 +34,7 @@ REGRAS = [  # on the text outside literals, before sqlglot
 ]
 APLICA = re.compile(r'\b(OUTER|CROSS)\s+APPLY\b(\s*[\w.\[\]]+)?\s*\(', re.I)
 APELIDO = re.compile(r'\s*(AS\s+)?(\[[^\]]+\]|\w+)', re.I)
+INSERCAO = re.compile(r'(?is)^(INSERT\s+(?:INTO\s+)?[\w.\[\]]+\s*\()([^()]*)\)')
 PROXIMO = re.compile(r'\bNEXT\s+VALUE\s+FOR\s+([\w.\[\]]+)', re.I)
 TIPOS = {exp.DataType.Type.FLOAT: exp.DataType.Type.DOUBLE, exp.DataType.Type.UNIQUEIDENTIFIER: exp.DataType.Type.UUID,
          exp.DataType.Type.IMAGE: exp.DataType.Type.VARBINARY}
@@ -198,6 +201,8 @@ def traduzir_instrucao(texto, parametros):
             t = regra.sub(troca, t)
         t = PROXIMO.sub(lambda p: "NEXTVAL('%s')" % nome_tabela(p.group(1)).replace("'", "''"), t)
         return re.sub(r'(?i)\bTOP\s+@(\w+)', lambda p: 'TOP %d' % int(parametros.get(p.group(1).lower(), 0)), t)
+    # INSERT INTO T (T.A, T.B) as SQL Server takes it: the columns without the table's name.
+    texto = INSERCAO.sub(lambda m: m.group(1) + re.sub(r'[\w\[\]]+\s*\.\s*(?=[\w\[])', '', m.group(2)) + ')', texto)
     texto = fora_de_literais(laterais(texto), regras)
     try:
         arvore = sqlglot.parse_one(texto, read='tsql')
