@@ -281,7 +281,7 @@ Public Class AgenciaServico
 
     Private Function CalculaDigitoAgencia(parCodigoBacen As Integer, parCodigoAgencia As Integer) As String
         ' The digit rule is chosen by the bank's registry code.
-        Dim lInformacaoBancaria As IInformacoesBancarias = InformacoesBancariasFactory.Obter(parCodigoBacen)
+        Dim lInformacaoBancaria As IInformacoesBancariasServico = InformacoesBancariasFactory.Obter(parCodigoBacen)
         Return lInformacaoBancaria.CalcularDigitoAgencia(CStr(parCodigoAgencia))
     End Function
 

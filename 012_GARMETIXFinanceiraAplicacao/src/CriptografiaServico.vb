@@ -48,7 +48,7 @@ Public Class CriptografiaServico
 
         'Apenas para uso de [teste de unidade do Mock]
         If dataProviderMock = True Then
-            provider = Configuration.ConfigurationManager.OpenExeConfiguration(System.Reflection.Assembly.GetExecutingAssembly().Location()).AppSettings.Settings("DataProviderMock").Value
+            provider = ConfigurationManager.OpenExeConfiguration(System.Reflection.Assembly.GetExecutingAssembly().Location()).AppSettings.Settings("DataProviderMock").Value
             factory = DaoFactories.GetFactory(provider)
         End If
 

@@ -61,12 +61,12 @@ Public Class ElencoPadraoServico
         ' The four widths in parTamanhoColuna line up with the four headers in
         ' parCabecalhoView.
         If Not PesquisaTabela.fugExecutaTelaConsulta(Of ElencoPadraoViewModel)(
-            parPesquisa:=New ParametroPesquisaTabela(parConnect:=parDataBasePPA.Connect,
+            parParametros:=New ParametroPesquisaTabela(parConnect:=parDataBasePPA.Connect,
                                                     parSQL:=elencoPadraoDao.ObterSQLConsulta, parTitulacao:=ParametrosSistema.DescricaoElencoPadrao,
                                                     parNomeTabela:="PPAElencoPadraoTC", parOrdemSQL:="Codigo NivelContabil @Descricao UltimoNivel",
                                                     parOrdemView:="Codigo Descricao", parCabecalhoView:="[Código] [Descrição Nível Contábil] [Descrição Elenco Padrão TC] [Último Nível]",
                                                     parTamanhoColuna:="7 20 55 12", parTamanhoTela:=8000),
-                                                    parViewModel:=lElencoPadraoViewModel) Then
+                                                    parRetorno:=lElencoPadraoViewModel) Then
             Return Nothing
         End If
 

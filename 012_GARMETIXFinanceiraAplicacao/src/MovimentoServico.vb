@@ -221,7 +221,7 @@ Public Class MovimentoServico
         Else
             Dim lExercicio As Short = StringConexao.fugObterExercicioStringdeConexao(parDataBaseMovto.Connect)
             Dim tmpProximaNumeracaoServico = New ProximaNumeracaoServico()
-            lSequencia = tmpProximaNumeracaoServico.ObterProximaNumeracao(enumProximaNumeracao.seqMovimento, lExercicio, , parDataBasePPA)
+            lSequencia = tmpProximaNumeracaoServico.ObterProximaNumeracao(enumProximaNumeracao.seqMovimento, lExercicio, -1, parDataBasePPA)
         End If
         Return lSequencia
     End Function

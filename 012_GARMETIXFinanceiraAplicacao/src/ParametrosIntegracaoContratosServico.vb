@@ -88,7 +88,7 @@ Public Class ParametrosIntegracaoContratosServico
 
     Public Sub AlterarIntegracao(ByVal ativarIntegracao As Boolean, ByVal dataBasePPA As VBLibrary.DAODatabase) Implements IParametrosIntegracaoContratosServico.AlterarIntegracao
         If ativarIntegracao = True Then
-            AtivarIntegracao(dataBasePPA)
+            Me.AtivarIntegracao(dataBasePPA)
         Else
             DesativarIntegracao(dataBasePPA)
         End If

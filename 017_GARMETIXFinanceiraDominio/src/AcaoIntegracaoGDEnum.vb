@@ -8,4 +8,6 @@ Public Enum AcaoIntegracaoGDEnum As Integer
 
 	ReEmissao = 2
 
+	' An alteration republishes: the re-emission.
+	Alteracao = ReEmissao
 End Enum

@@ -9,4 +9,8 @@ Public Enum DiretorioGeracaoEnum As Integer
     ''' </summary>
     Diversos = 100
 
+    ' Directories of the bank participants file (PCO) and of the digital processes; they continue
+    ' from 4.
+    PCO = 4
+    PROCESSO_DIGITAL_GD = 5
 End Enum

@@ -6,4 +6,6 @@ Public Enum EToolTipType As Integer
     eWarning = 2
     eError = 3
     eErroContabilizacao = 4
+    ' Name used by the accounting notification.
+    [Error] = eError
 End Enum

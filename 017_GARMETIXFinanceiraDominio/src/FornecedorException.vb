@@ -12,4 +12,9 @@ Public Class FornecedorException
         MyBase.New(message)
     End Sub
 
+    ''' <summary>The supplier failed its validation: the message is the validation's.</summary>
+    Public Sub New(ByVal ex As FluentValidation.ValidationException)
+        MyBase.New(ex.Message, ex)
+    End Sub
+
 End Class

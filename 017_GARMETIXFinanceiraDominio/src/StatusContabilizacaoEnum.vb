@@ -9,4 +9,6 @@ Public Enum StatusContabilizacaoEnum
     <Description("Processado com erro")> ProcessadoComErro = 2
     <Description("Reprocessado")> Reprocessado = 3
     <Description("Em processamento")> EmProcessamento = 4
+    ' Name used by the accounting notification for a processing with error.
+    Erro = ProcessadoComErro
 End Enum

@@ -23,4 +23,11 @@ Public Enum StatusIntegracaoSiteGDEnum
     <Description("Cancelado")>
     Cancelado = 6
 
+    ' Names used by the document management service for the site's states: in processing is
+    ' processing, published and signed are finished; located continues from 7.
+    EmProcessamento = Processando
+    Publicado = Finalizado
+    Assinado = Finalizado
+    <Description("Localizado")>
+    Localizado = 7
 End Enum

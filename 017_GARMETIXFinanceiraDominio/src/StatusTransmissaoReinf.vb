@@ -10,4 +10,6 @@ Public Enum StatusTransmissaoReinf
     <Description("Retorno com Erro")> ErroRetorno = 5
     <Description("Processado")> Processado = 6
 
+    ' Name used by the liquidation documents' service for a processed send.
+    Sucesso = Processado
 End Enum

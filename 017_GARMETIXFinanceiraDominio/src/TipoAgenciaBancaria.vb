@@ -11,4 +11,7 @@ Public Enum TipoAgenciaBancaria As Integer
     <Description("Posto de Atendimento")>
     PostoAtendimento = 2
 
+    ' Names used by the agency service: a common agency, and an agency made from a service point.
+    Comum = Agencia
+    TC = PostoAtendimento
 End Enum

@@ -11,4 +11,10 @@ Public Enum TipoAtividadeFornecedor
     AssociacaoDesportiva = 2
     <Description("Produtor Rural")>
     ProdutorRural = 3
+    ' Names used by the application services for the same activities.
+    OutrasAtividades = Outros
+    PrestadorServico = Outros
+    AssociacaoDesportivaSemFinsLucrativos = AssociacaoDesportiva
+    ProdutorRuralPessoaFisica = ProdutorRural
+    CedenteRural = ProdutorRural
 End Enum

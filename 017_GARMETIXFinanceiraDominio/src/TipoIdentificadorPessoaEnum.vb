@@ -62,4 +62,8 @@ Public Enum TipoIdentificadorPessoaEnum
     ResponsavelReinf = ResponsavelPeloReinf
     <Description("Pessoa Física")>
     PESSOA_FISICA = 18
+    ' The unit's own responsible (a lookup with no organ, unit or subunit) continues from 19.
+    CPF_RESPONSAVEL_UG_REINF_COMO_GABARITO = ResponsavelPeloReinf
+    <Description("Unidade Gestora")>
+    UnidadeGestora = 19
 End Enum

@@ -11,4 +11,7 @@ Public Enum TipoObrigacaoReinf
     AssociacaoDesportiva = 3
     <Description("Produtor Rural")>
     ProdutorRural = 4
+    ' Names used by the REINF retention service.
+    Todas = Todos
+    PrestacaoServico = NFS
 End Enum

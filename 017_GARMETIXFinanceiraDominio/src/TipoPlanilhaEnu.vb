@@ -4,4 +4,8 @@ Public Enum TipoPlanilhaEnu
     ''' </summary>
     PLANILHA_EXCEL = 1
     PLANILHA_OPENOFFICE = 2
+    ' Names used by the user service: Excel, the forecast spreadsheet (from 3) and none (0).
+    Excel = PLANILHA_EXCEL
+    InPrevisao = 3
+    SemPlanilha = 0
 End Enum

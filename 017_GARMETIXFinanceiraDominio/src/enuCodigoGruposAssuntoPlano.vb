@@ -131,4 +131,6 @@ Public Enum enuCodigoGruposAssuntoPlano
     enuCGA_ProdutoFinanceiroCDB = 99
     <Description("Produto Financeiro - Outras Aplicações Financeiras")>
     enuCGA_ProdutoFinanceiroOutrasAplicacoesFinanceiras = 100
+    ' Name used by the COVID parameter services.
+    COVID19 = enuCGA_NaturezaReceitaCOVID19
 End Enum

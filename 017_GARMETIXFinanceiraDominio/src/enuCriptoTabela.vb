@@ -38,4 +38,37 @@ Public Enum enuCriptoTabela
     enuCriptoTabela_ParametrosIntegracaoLC = 29
     enuCriptoTabela_ParametroIntegracaoContrato = 30
     enuCriptoTabela_CertificadoDigital = 31
+    ' Names used by the integrity service (CriptografiaServico) for the tables above.
+    Parametro = enuCriptoTabela_Parametros
+    TMPDespesa = enuCriptoTabela_Despesa
+    TMPReceita = enuCriptoTabela_Receita
+    RegraValidacoes = enuCriptoTabela_RegrasValidacoes
+    RegraValidacoesPeriodos = enuCriptoTabela_RegrasValidacoesPeriodo
+    MovimentoBloqueado = enuCriptoTabela_MovimentoBloqueado
+    PPAPlanoContaOcorrencia = enuCriptoTabela_PPAPlanoContaOcorrencia
+    PPANatDespOcorrencia = enuCriptoTabela_PPANaturezaDespesaOcorrencia
+    PPANatRecOcorrencia = enuCriptoTabela_PPANaturezaReceitaOcorrencia
+    LiberacaoFuncionalidade = enuCriptoTabela_PPALiberacaoFuncionalidade
+    ConfigNatReceitaContaCont = enuCriptoTabela_ConfigNaturezaReceitaContaContabil
+    ParametrosAR = enuCriptoTabela_ParametrosIntegracaoAR
+    FonteDestinacao = enuCriptoTabela_FonteDestinacao
+    FonteDestinacaoRel = enuCriptoTabela_FonteDestinacaoRelacionamento
+    FonteDestinacaoOcor = enuCriptoTabela_FonteDestinacaoOcorrencia
+    PPAPlanoConta = enuCriptoTabela_PPAPlanoConta
+    PPANatDesp = enuCriptoTabela_PPANaturezaDespesa
+    PPANatRec = enuCriptoTabela_PPANaturezaReceita
+    NatDespSiconfi = enuCriptoTabela_Natureza
+    NatDespSiconfiOcor = enuCriptoTabela_NaturezaOcorrencia
+    NatDespSiconfiRel = enuCriptoTabela_NaturezaDespesaRelacionamento
+    NatRecSiconfiRel = enuCriptoTabela_NaturezaReceitaRelacionamento
+    PlanoContaSiconfi = enuCriptoTabela_PlanoContaSiconfi
+    PlanoContaSiconfiOcor = enuCriptoTabela_PlanoContaSiconfiOcorrencia
+    PlanoContaSiconfiRel = enuCriptoTabela_PlanoContaSiconfiRelacionamento
+    PPAFornecedor = enuCriptoTabela_PPAFornecedor
+    PPAUnidadeGestora = enuCriptoTabela_PPAUnidadeGestora
+    ParametrosIntegracaoLC = enuCriptoTabela_ParametrosIntegracaoLC
+    ParametroIntegracaoLC = enuCriptoTabela_ParametrosIntegracaoLC
+    ParametroIntegracaoContratos = enuCriptoTabela_ParametroIntegracaoContrato
+    IntegracaoContrato = enuCriptoTabela_ParametroIntegracaoContrato
+    CertificadoDigital = enuCriptoTabela_CertificadoDigital
 End Enum

@@ -258,4 +258,15 @@ Public Enum enuFormulario
   <Description("Altera Número do Processo")>
   ProcessoReinfAlteraNumero = 9275
 
+  ' Names used by the application services for the screens above; the quotation update, with
+  ' no screen above, continues from 9276.
+  frmCotacaoMoeda = CotacaoMoeda
+  TransmissaoEFDReinfFrm = EFDReinf
+  PROCESSO_REINF = ProcessoReinf
+  REINF0010_NotaFiscal = NotaFiscalServico
+  REINF0030_ParametroEFDReinf = ParametroEFDReinf
+  T_REINF_CONTRIBUINTE = ContribuinteReinf
+  tpFor_CertificadoDigital = CertificadoDigital
+  <Description("Atualização da Cotação da Moeda")>
+  AtualizacaoCotacaoMoeda = 9276
 End Enum

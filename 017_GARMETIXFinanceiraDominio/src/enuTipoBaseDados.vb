@@ -38,4 +38,10 @@ Public Enum enuTipoBaseDados
     ''' Accounting by phase, the form of the units that share the centralized base (idFormaContabilizacao 1)
     ''' </summary>
     POR_FASE = enuBaseCentralizada
+    ' Names used by the application services: the autonomous base, the decentralised one (MAI),
+    ' and the base integrated with the PCASP, which continues from 11.
+    Autonomo = enuBaseAutonoma
+    MAI = enuBaseDescentralizada
+    PCASPIntegracao = 11
+    tbdGestoraConsolidadora = PCASPIntegracao
 End Enum

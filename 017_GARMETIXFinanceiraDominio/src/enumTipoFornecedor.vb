@@ -9,4 +9,10 @@ Public Enum enumTipoFornecedor As Integer
     Outros = 5
     PESSOA_JURIDICA_ESTRANGEIRA = 6
     PESSOA_FISICA_ESTRANGEIRA = 7
+    ' Foreign suppliers of the Ministry of Economy's rule (a fictitious CNPJ); they continue from 8.
+    EstrangeiroOrgInternacional = 8
+    EstrangeiroOrgInternacOutro = 9
+    EstrangeiroOrgNaoGoverEdu = 10
+    EstrangeiroOrgNaoGoverEduOutro = 11
+    EstrangeiroOrgNaoGoverOutro = 12
 End Enum

@@ -21,4 +21,8 @@ Public Enum enumTipoLancamentoPadronizado As Integer
     enuTipoLancamentoPadronizado_ContabilizacaoAutomaticaDDR = 14
     enuTipoLancamentoPadronizado_PassivoFinanceiro = 15
 
+    ' Adjustments of the TCE current accounts for credit made available and received; they
+    ' continue from 16.
+    AJUSTECC_CREDITO_DISPONIBILIZADO = 16
+    AJUSTECC_CREDITO_RECEBIDO = 17
 End Enum

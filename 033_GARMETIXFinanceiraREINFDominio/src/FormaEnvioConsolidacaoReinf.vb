@@ -6,4 +6,7 @@ Imports System.ComponentModel
 Public Enum FormaEnvioConsolidacaoReinf
     <Description("Prefeitura/Consolidado")> ContribuintePrefeitura = 1I
     <Description("Contribuinte Individual")> ContribuinteIndividual = 2I
+    ' Names used by the contributor service: consolidated by the municipality, or per managing unit.
+    Consolidada = ContribuintePrefeitura
+    PorUnidadeGestora = ContribuinteIndividual
 End Enum

@@ -18,4 +18,8 @@ Public Interface IDaoFactory
     ReadOnly Property ContribuinteReinfDAO As IContribuinteReinfDAO
     ReadOnly Property ProcessoReinfContribuinteDAO As IProcessoReinfContribuinteDAO
 
+    ReadOnly Property NotaFiscalServicoDAO As INotaFiscalServicoDAO
+    ReadOnly Property NotaFiscalServicoProcessoDAO As INotaFiscalServicoProcessoDAO
+    ReadOnly Property ProcessoReinfRelatorioDao As IProcessoReinfRelatorioDAO
+
 End Interface
