@@ -38,6 +38,11 @@ Public Enum enuContainerDataType
     [Integer] = ctnInteger
     ctInteger = ctnInteger
     Int = ctnInteger
+    edFieldInteger = ctnInteger
+    ctdtString = ctnString
+    edField = ctnString
+    TIPO_STRING = ctnString
+    ctdtMemo = ctnMemo
 
     dtCurrency = ctnCurrency
     cntCURRENCY = ctnCurrency
@@ -162,6 +167,7 @@ Public Enum TipoRecordset
     snpDynaset = dbOpenDynaset
     LeituraCriacaoEdicao = dbOpenDynaset
     MANIPULACAO = dbOpenDynaset
+    TP_DYNASET = dbOpenDynaset
     SQLRowsetUpdatable = dbOpenDynaset
     RcAutomatico = dbOpenDynaset
     telaRow = dbOpenDynaset
