@@ -60,6 +60,11 @@ Partial Public NotInheritable Class VB6VariantMethods
         Return TypeOf Expression Is DBNull
     End Function
 
+    ''' <summary>VB6 Val: the number at the start of the value's text (0 when none).</summary>
+    Public Shared Function Val6(ByVal Expression As Object) As Double
+        Return VB.Conversion.Val(Expression)
+    End Function
+
     Public Shared Function IsObject6(ByVal Expression As Object) As Boolean
         Return Expression IsNot Nothing AndAlso Not TypeOf Expression Is ValueType AndAlso Not TypeOf Expression Is String AndAlso Not TypeOf Expression Is DBNull
     End Function
@@ -172,4 +177,9 @@ Namespace DAO
         ''' <summary>The statement is not written to the database's log.</summary>
         cdbQFO_NoLog = 1
     End Enum
+
+    Public Module DAOConstantes
+        ''' <summary>DAO's default cursor driver, given as a query's options: nothing asked.</summary>
+        Public Const dbUseDefaultCursor As Integer = -1
+    End Module
 End Namespace
