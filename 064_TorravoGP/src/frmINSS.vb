@@ -15,7 +15,7 @@ Partial Friend Class frmINSS
     End Property
 
     ' Cria instância do controlador, atribui e retorna
-    Public Function CriaAssociaControlador() As clrINSS
+    Public Function CriaAssociaControlador() As clrINSS Implements ISUFormControlado(Of clrINSS).CriaAssociaControlador
         ' The controller reaches the form's controls only through the references assigned here. A
         ' control it needs to handle must be added to this list too.
         Return New clrINSS(Me) With _

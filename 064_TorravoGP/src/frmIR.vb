@@ -20,7 +20,7 @@ Partial Friend Class frmIR : Inherits frmBase : Implements SULibrary.ISUFormCont
     ''' Each call builds a new controller. Only the one stored by Controlador receives this form's
     ''' events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrIR
+    Public Function CriaAssociaControlador() As clrIR Implements ISUFormControlado(Of clrIR).CriaAssociaControlador
         ' Object initializer values are assigned only after the clrIR constructor returns, so
         ' these control fields are still unset while that constructor runs. Any control the
         ' controller uses must be listed here, or it stays unset.

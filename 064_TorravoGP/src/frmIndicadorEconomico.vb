@@ -36,7 +36,7 @@ Partial Friend Class frmIndicadorEconomico
     ''' Calling it directly, instead of through Controlador, gives a second instance the form does
     ''' not keep.
     ''' </summary>
-    Public Function CriaAssociaControlador() As GP.clrIndicadorEconomico
+    Public Function CriaAssociaControlador() As GP.clrIndicadorEconomico Implements ISUFormControlado(Of clrIndicadorEconomico).CriaAssociaControlador
         Return New clrIndicadorEconomico(Me) With _
                {.mskDtCotacaoDia = Me.mskDtCotacaoDia, _
                 .mskcdIndicador = Me.mskcdIndicador, _

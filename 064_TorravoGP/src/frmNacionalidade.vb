@@ -10,7 +10,7 @@ Partial Class frmNacionalidade
     ''' </summary>
     Private glfControlador As clrNacionalidade
 
-    Public ReadOnly Property Controlador() As clrNacionalidade
+    Public ReadOnly Property Controlador() As clrNacionalidade Implements ISUFormControlado(Of clrNacionalidade).Controlador
         Get
             ' The first event to fire builds the controller here, and every later handler reuses
             ' that same instance.

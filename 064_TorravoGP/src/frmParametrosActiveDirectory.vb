@@ -16,7 +16,7 @@ Partial Class frmParametrosActiveDirectory
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrParametrosActiveDirectory
+    Public Function CriaAssociaControlador() As clrParametrosActiveDirectory Implements ISUFormControlado(Of clrParametrosActiveDirectory).CriaAssociaControlador
         Dim glfCon As New clrParametrosActiveDirectory(Me)
 
         ' Only these four controls are handed to the controller; the two hidden fields are not.

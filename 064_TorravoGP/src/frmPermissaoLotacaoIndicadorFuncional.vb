@@ -29,7 +29,7 @@ Partial Class frmPermissaoLotacaoIndicadorFuncional
     ''' Each call builds a new controller that is not cached. Use Controlador to get the instance
     ''' the handlers share.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrPermissaoLotacaoIndicadorFuncional
+    Public Function CriaAssociaControlador() As clrPermissaoLotacaoIndicadorFuncional Implements ISUFormControlado(Of clrPermissaoLotacaoIndicadorFuncional).CriaAssociaControlador
         ' Control references are copied when the controller is created. If Controlador is read
         ' before InitializeComponent has run, these are Nothing, and the cached controller keeps
         ' them.

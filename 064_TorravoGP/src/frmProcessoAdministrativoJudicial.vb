@@ -24,7 +24,7 @@ Partial Friend Class frmProcessoAdministrativoJudicial
 	''' Each call returns a new controller holding the control references current at that moment;
 	''' reassigning a form field afterwards does not reach a controller already built.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrProcessoAdministrativoJudicial
+	Public Function CriaAssociaControlador() As clrProcessoAdministrativoJudicial Implements ISUFormControlado(Of clrProcessoAdministrativoJudicial).CriaAssociaControlador
 		Return New clrProcessoAdministrativoJudicial(Me) With {
 			.CboTipoProcesso = CboTipoProcesso,
 			.txtNrProcesso = txtNrProcesso,

@@ -34,7 +34,7 @@ Friend Class frmTipoContaCorrente
     ''' Each call builds a new, uncached controller, so other code should go through Controlador to
     ''' share its state.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTipoContaCorrente
+    Public Function CriaAssociaControlador() As clrTipoContaCorrente Implements ISUFormControlado(Of clrTipoContaCorrente).CriaAssociaControlador
         Dim fe As New clrTipoContaCorrente(Me)
         fe.mskcdTipoContaCorrente = mskcdTipoContaCorrente
         fe.txtdsTipoContaCorrente = txtdsTipoContaCorrente

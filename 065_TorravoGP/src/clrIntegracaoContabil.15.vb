@@ -3,7 +3,7 @@ Imports VBLibrary.VB6ArrayMethods
 Imports VBLibrary.VB6Methods
 
 Partial Public Class clrIntegracaoContabil
-    Inherits Torravo.SULibrary.SUControlador
+    Inherits SULibrary.SUControlador
 
     ''' <summary>
     ''' Collects the break fields of record types 1 and 3 from base-table fields and then from

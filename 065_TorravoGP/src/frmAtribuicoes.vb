@@ -20,7 +20,7 @@ Public Class frmAtribuicoes
     ''' Each call builds a new controller. Only the Controlador property keeps one, so a direct call
     ''' leaves the handlers on the stored instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrAtribuicoes
+    Public Function CriaAssociaControlador() As clrAtribuicoes Implements ISUFormControlado(Of clrAtribuicoes).CriaAssociaControlador
         Return New clrAtribuicoes(Me) With {
                     .cmdCargoCadastrado = cmdCargoCadastrado,
             .mskCdCargo = mskCdCargo,

@@ -39,7 +39,7 @@ Partial Public Class frmCargoEvento
     ''' <summary>
     ''' Each call builds a new controller; only the Controlador property keeps and reuses one.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrCargoEvento
+    Public Function CriaAssociaControlador() As clrCargoEvento Implements ISUFormControlado(Of clrCargoEvento).CriaAssociaControlador
         Return New clrCargoEvento(Me) With {.cmdCargoCadastrado = cmdCargoCadastrado,
                .mskCdCargo = mskCdCargo, .txtcdFuncao = txtcdFuncao, .cmdFuncaoCadastrada = cmdFuncaoCadastrada,
                .sbbButtonBar = sbbButtonBar, .TrgEvento = TrgEvento}

@@ -22,7 +22,7 @@ Public Class frmDescricaoCargo
     ''' Each call builds a new controller. Calling this directly gives one separate from the
     ''' instance the event handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrDescricaoCargo
+    Public Function CriaAssociaControlador() As clrDescricaoCargo Implements ISUFormControlado(Of clrDescricaoCargo).CriaAssociaControlador
         ' The controls are copied into the controller here, so this must run after
         ' InitializeComponent has created them, or the controller receives Nothing.
         Return New clrDescricaoCargo(Me) With

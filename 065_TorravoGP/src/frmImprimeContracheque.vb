@@ -44,7 +44,7 @@ Partial Public Class frmImprimeContracheque
     ''' store its result, so calling it directly gives a second controller apart from the one the
     ''' Controlador property keeps.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrImprimeContracheque
+    Public Function CriaAssociaControlador() As clrImprimeContracheque Implements ISUFormControlado(Of clrImprimeContracheque).CriaAssociaControlador
         Dim X = New clrImprimeContracheque(Me)
         X.lstPrioridade = Me.lstPrioridade
         X.pnlAviso = Me.pnlAviso

@@ -18,7 +18,7 @@ Partial Public Class frmReorganizaVerba
     End Sub
 
 	
-	Public Shadows ReadOnly Property Controlador As GP.clrReorganizaVerba
+	Public Shadows ReadOnly Property Controlador As GP.clrReorganizaVerba Implements ISUFormControlado(Of clrReorganizaVerba).Controlador
 		Get
 			
 			' Created on first use and kept, so Form_Load and Form_Unload reach the same
@@ -33,7 +33,7 @@ Partial Public Class frmReorganizaVerba
 	End Property
 	
 	Private glfControlador As GP.clrReorganizaVerba
-	Public Function CriaAssociaControlador() As GP.clrReorganizaVerba
+	Public Function CriaAssociaControlador() As GP.clrReorganizaVerba Implements ISUFormControlado(Of clrReorganizaVerba).CriaAssociaControlador
 		
 		' Every call builds a new controller, so go through Controlador instead.
 		CriaAssociaControlador = New GP.clrReorganizaVerba(Me)

@@ -37,7 +37,7 @@ Partial Public Class frmResponsavel
     ''' Each call builds a new controller that no event of this form reaches. Only Controlador
     ''' caches one, so use that instead of calling this again.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrResponsavel
+    Public Function CriaAssociaControlador() As clrResponsavel Implements ISUFormControlado(Of clrResponsavel).CriaAssociaControlador
         ' The With block assigns these controls only after the clrResponsavel constructor has
         ' returned, so that constructor sees all of them as Nothing. Label10_001 and
         ' lbldtNascto_036 are never handed over.

@@ -60,7 +60,7 @@ Partial Public Class frmSeleciona
     ''' returns, so the constructor cannot use them yet. Calling this method directly builds a
     ''' separate controller that Controlador does not keep.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSeleciona
+    Public Function CriaAssociaControlador() As clrSeleciona Implements ISUFormControlado(Of clrSeleciona).CriaAssociaControlador
 
         Return New clrSeleciona(Me) With {.mskcdFiltro = mskcdFiltro,
                                            .cboTpCalculo = cboTpCalculo,

@@ -17,7 +17,7 @@ Partial Class frmManutencao13S
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrManutencao13S
+    Public Function CriaAssociaControlador() As clrManutencao13S Implements ISUFormControlado(Of clrManutencao13S).CriaAssociaControlador
         ' The controller sees only the controls listed here; a control added to the form must also
         ' be added to this list.
         Return New clrManutencao13S(Me) With {

@@ -27,7 +27,7 @@ Public Class frmGrupoAto
     ''' Cria um novo objeto de controle de visão e o associa ao formulário.
     ''' </summary>
     ''' <returns>Objeto de controle de visão</returns>
-    Public Function CriaAssociaControlador() As clrGrupoAto
+    Public Function CriaAssociaControlador() As clrGrupoAto Implements ISUFormControlado(Of clrGrupoAto).CriaAssociaControlador
         ' The control fields are read when this runs, so it must not be called before
         ' InitializeComponent, or the controller receives Nothing for each control.
         Return New clrGrupoAto(Me) With _

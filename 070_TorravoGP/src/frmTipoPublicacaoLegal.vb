@@ -26,7 +26,7 @@ Partial Public Class frmTipoPublicacaoLegal
     ''' It gets the form's own control instances, which are Nothing until InitializeComponent has
     ''' run.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTipoPublicacaoLegal
+    Public Function CriaAssociaControlador() As clrTipoPublicacaoLegal Implements ISUFormControlado(Of clrTipoPublicacaoLegal).CriaAssociaControlador
         Return New clrTipoPublicacaoLegal(Me) With {
             .mskcdTipoPublicacao = mskcdTipoPublicacao,
             .txtDsTipoPublicacao = txtDsTipoPublicacao,

@@ -44,7 +44,7 @@ Public Class frmAvaliacaoCadastro
     ''' Each call builds a new controller bound to this form. Only the one stored by Controlador
     ''' receives the events, so calling this elsewhere gives a separate instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrAvaliacaoCadastro
+    Public Function CriaAssociaControlador() As clrAvaliacaoCadastro Implements ISUFormControlado(Of clrAvaliacaoCadastro).CriaAssociaControlador
         Return New clrAvaliacaoCadastro(Me) With {
             .mskcdAvaliacao = Me.mskcdAvaliacao,
             .mskdsAvaliacao = Me.mskdsAvaliacao,

@@ -19,7 +19,7 @@ Partial Public Class frmAvaliacaoSituacao
     End Property
 
 #Region "Criação associação do formulário com o controlador"
-    Public Function CriaAssociaControlador() As clrAvaliacaoSituacao
+    Public Function CriaAssociaControlador() As clrAvaliacaoSituacao Implements ISUFormControlado(Of clrAvaliacaoSituacao).CriaAssociaControlador
         ' Each call builds a new controller that reads the control fields at that moment; before
         ' InitializeComponent runs they are Nothing. Use Controlador to get the shared one.
         Return New clrAvaliacaoSituacao(Me) With _

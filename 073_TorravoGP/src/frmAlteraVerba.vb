@@ -18,7 +18,7 @@ Partial Class frmAlteraVerba
     ''' Each call returns a new controller. Only the one cached through Controlador receives the
     ''' form's events, so a controller from a direct call is not the one the handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrAlteraVerba
+    Public Function CriaAssociaControlador() As clrAlteraVerba Implements ISUFormControlado(Of clrAlteraVerba).CriaAssociaControlador
         Return New clrAlteraVerba(Me) With {
                        .mskCdVerbaDe = Me.mskCdVerbaDe,
                        .mskcdVerbaPara = Me.mskcdVerbaPara,

@@ -23,7 +23,7 @@ Partial Public Class frmAtualizaIncidencias
     ''' Each call returns a new controller bound to this form. Go through Controlador instead, so
     ''' all handlers share one instance and its state.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrAtualizaIncidencias
+    Public Function CriaAssociaControlador() As clrAtualizaIncidencias Implements ISUFormControlado(Of clrAtualizaIncidencias).CriaAssociaControlador
         ' The initializer assigns these control fields only after the constructor returns, so the
         ' controller's constructor cannot use them yet.
         Return New clrAtualizaIncidencias(Me) With {

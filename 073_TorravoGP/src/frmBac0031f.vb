@@ -3,7 +3,7 @@ Partial Public Class frmBac0031f
 
     '# Coloca a propriedade Controlador como somente leitura, permitindo apenas
     '# a leitura do controlador
-    Public Shadows ReadOnly Property Controlador() As clrBac0031f
+    Public Shadows ReadOnly Property Controlador() As clrBac0031f Implements ISUFormControlado(Of clrBac0031f).Controlador
         Get
             ' Created on first read and then reused, so every handler below shares one controller
             ' however the form is first touched.

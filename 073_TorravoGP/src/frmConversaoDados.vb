@@ -11,7 +11,7 @@ Partial Public Class frmConversaoDados
     ''' Every handler below reaches the controller through this property. Whichever event fires
     ''' first creates it, and the same instance is then kept for the life of the form.
     ''' </summary>
-    Public Shadows ReadOnly Property Controlador() As clrConversaoDados
+    Public Shadows ReadOnly Property Controlador() As clrConversaoDados Implements ISUFormControlado(Of clrConversaoDados).Controlador
         Get
             If glfControlador Is Nothing Then
                 glfControlador = CriaAssociaControlador()

@@ -32,7 +32,7 @@ Public Class frmDependentesIRFF
     ''' Hands the controller references to the designer's controls. This is the only place here that
     ''' sets them, so a control the controller uses must be assigned here.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrDependentesIRFF
+    Public Function CriaAssociaControlador() As clrDependentesIRFF Implements ISUFormControlado(Of clrDependentesIRFF).CriaAssociaControlador
         Dim Controlador As New clrDependentesIRFF(Me)
 
         Controlador.sbbButtonBar = Me.sbbButtonBar

@@ -21,7 +21,7 @@ Partial Class frmFormPrincipal
     ''' Makes a new controller on every call without caching it; use Controlador to reach the shared
     ''' instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As Torravo.GP.clrFormPrincipal
+    Public Function CriaAssociaControlador() As Torravo.GP.clrFormPrincipal Implements ISUFormControlado(Of clrFormPrincipal).CriaAssociaControlador
         CriaAssociaControlador = New Torravo.GP.clrFormPrincipal(Me)
         CriaAssociaControlador.cmdCancela = cmdCancela
         CriaAssociaControlador.pnlExecucao = pnlExecucao

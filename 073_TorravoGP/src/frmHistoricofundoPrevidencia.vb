@@ -20,7 +20,7 @@ Partial Class frmHistoricofundoPrevidencia
     ''' <summary>
     ''' Each call makes a fresh controller; only the one held by Controlador receives these events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As Torravo.GP.clrHistoricofundoPrevidencia
+    Public Function CriaAssociaControlador() As Torravo.GP.clrHistoricofundoPrevidencia Implements ISUFormControlado(Of clrHistoricofundoPrevidencia).CriaAssociaControlador
         CriaAssociaControlador = New Torravo.GP.clrHistoricofundoPrevidencia(Me)
         CriaAssociaControlador.sbbButtonBar = sbbButtonBar
         CriaAssociaControlador.mskcdFundoPrevidencia = mskcdFundoPrevidencia

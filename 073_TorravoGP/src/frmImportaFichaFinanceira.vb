@@ -21,7 +21,7 @@ Partial Public Class frmImportaFichaFinanceira
     ''' Each call builds a new controller wired to this form's controls. Only the instance cached by
     ''' Controlador receives the form's events, so reach it through that property.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrImportaFichaFinanceira
+    Public Function CriaAssociaControlador() As clrImportaFichaFinanceira Implements ISUFormControlado(Of clrImportaFichaFinanceira).CriaAssociaControlador
         Return New clrImportaFichaFinanceira(Me) With {.cboTpCalculo = cboTpCalculo, _
                                                        .cboSqCalculo = cboSqCalculo, _
                                                        .pnlAviso = pnlAviso, _

@@ -15,7 +15,7 @@ Partial Public Class frmInicalizaIntegracaoContabilNova
     ''' Copies the grid and button bar references at creation, so this must not run before
     ''' InitializeComponent has built them.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrInicalizaIntegracaoContabilNova
+    Public Function CriaAssociaControlador() As clrInicalizaIntegracaoContabilNova Implements ISUFormControlado(Of clrInicalizaIntegracaoContabilNova).CriaAssociaControlador
         Return New clrInicalizaIntegracaoContabilNova(Me) With {.trgGrade = trgGrade, .sbbButtonBar = sbbButtonBar}
     End Function
     Private Sub Form_Load()

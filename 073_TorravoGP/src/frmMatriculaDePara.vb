@@ -21,7 +21,7 @@ Public Class frmMatriculaDePara
     ''' Each call builds a new controller; only the one stored by Controlador receives the form's
     ''' events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMatriculaDePara
+    Public Function CriaAssociaControlador() As clrMatriculaDePara Implements ISUFormControlado(Of clrMatriculaDePara).CriaAssociaControlador
 
         Return New clrMatriculaDePara(Me) With {.mskCdMatriculaDestino = Me.mskCdMatriculaDestino, _
                                                 .mskSqContratoDestino = Me.mskSqContratoDestino, _

@@ -32,7 +32,7 @@ Partial Public Class frmPrincipal
     ''' to reach the shared one. Any designer control the controller needs must also be assigned
     ''' here.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrPrincipal
+    Public Function CriaAssociaControlador() As clrPrincipal Implements ISUFormControlado(Of clrPrincipal).CriaAssociaControlador
 
         Return New clrPrincipal(Me) With {
            .panStatus = Me.panStatus,

@@ -460,7 +460,7 @@ WHERE IdCONC_Classificacao =  {classificado.ID}",
     ''' Whole-record check before saving. It repeats the cell rules, since a cell may never have
     ''' been visited. It then normalises the flags.
     ''' </summary>
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         If classificado.cdTipoAlteracaoPosse = 0 _
         AndAlso Not String.IsNullOrWhiteSpace(classificado.dtDesistencia) _
         AndAlso VB6Methods.IsDate6(classificado.dtDesistencia) Then
@@ -631,7 +631,7 @@ Where IdCONC_Classificacao = {classificado.ID}"
     ''' The host uses this event to point the class at the currently selected ranking entry. Any
     ''' other event is ignored.
     ''' </summary>
-    Public Sub Evento(parParametros As clsContainer)
+    Public Sub Evento(parParametros As clsContainer) Implements ITriggerTCE.Evento
         If parParametros.Fields("Evento").AsString = "InformarObjetosParaTrigger" Then
             classificado = parParametros.Fields("objClassificado").AsObject
         End If

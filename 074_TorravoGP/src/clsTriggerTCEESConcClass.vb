@@ -19,7 +19,7 @@ Friend Class clsTriggerTCEESConcClass
     Private classificados As List(Of ConcursoClassificado)
     Private classificado As ConcursoClassificado
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 

@@ -99,7 +99,7 @@ Class clsTriggerTCEESConcurso
     ''' <summary>
     ''' Always returns True. The real checks run in Critica and in the Leave handlers.
     ''' </summary>
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         ValidarCampos = True
     End Function
 

@@ -25,10 +25,10 @@ Friend Class clsTriggerTCERSTipoCargo
         Return True
     End Function
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
-    Public Sub Evento(parParametros As clsContainer)
+    Public Sub Evento(parParametros As clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 

@@ -14,7 +14,7 @@ Public Class frmComparaMediaSalarial
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrComparaMediaSalarial
+    Public Function CriaAssociaControlador() As clrComparaMediaSalarial Implements ISUFormControlado(Of clrComparaMediaSalarial).CriaAssociaControlador
         Dim grd As New clrComparaMediaSalarial(Me)
         ' The controller reaches the screen only through the controls assigned here, so a control
         ' it needs must be added to this list.

@@ -23,7 +23,7 @@ Public Class frmProgressaoFuncional
   ''' <summary>
   ''' Each call builds a new controller, and only the one cached by Controlador receives events.
   ''' </summary>
-  Public Function CriaAssociaControlador() As clrProgressaoFuncional
+  Public Function CriaAssociaControlador() As clrProgressaoFuncional Implements ISUFormControlado(Of clrProgressaoFuncional).CriaAssociaControlador
 
     CriaAssociaControlador = New clrProgressaoFuncional(Me) With {.chkProgressoesMes = chkProgressoesMes, .sbbButtonBar = sbbButtonBar, .mskdtReferencia = mskdtReferencia}
 

@@ -18,7 +18,7 @@ Public Class frmQuadroVagas
       Return glfControlador
     End Get
   End Property
-  Public Function CriaAssociaControlador() As clrQuadroVagas
+  Public Function CriaAssociaControlador() As clrQuadroVagas Implements ISUFormControlado(Of clrQuadroVagas).CriaAssociaControlador
 
     ' glfGrid is handed over as it stands at this moment, so assigning the field afterwards does
     ' not reach an existing controller.

@@ -18,7 +18,7 @@ Public Class frmVagasCargo
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrVagasCargo
+    Public Function CriaAssociaControlador() As clrVagasCargo Implements ISUFormControlado(Of clrVagasCargo).CriaAssociaControlador
         ' The control references are copied once, when the controller is built, and never
         ' refreshed. This must run after InitializeComponent, and any new control the controller
         ' reads has to be added here.

@@ -1749,7 +1749,7 @@ WHERE cdMatricula = {parParametros.FieldByName("CdMatricula").AsInteger}
     ''' <summary>
     ''' An empty CPF passes; only a filled CPF is checked.
     ''' </summary>
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         If Not String.IsNullOrWhiteSpace(Me.mskNrCpfInstituidor.Text) AndAlso Not supValidaCPF(Me.mskNrCpfInstituidor) Then
             supSMsgBox("Número do CPF inválido do Instituidor de Pensão.", vbExclamation)
             Return False
@@ -1857,7 +1857,7 @@ WHERE DP.CdTipoVinculoGP = {CInt(Val(mskCdVinculoEmpregaticio.Text))}"
     ''' Deletion is refused once any event row for the contract has SituacaoUId 6, which the message
     ''' treats as already sent to the TCE.
     ''' </summary>
-    Public Function CriticaExcluir(parParametros As clsContainer) As Boolean
+    Public Function CriticaExcluir(parParametros As clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
         Dim rst As DAORecordset = Nothing
         Dim strSql As String = String.Format("select EVc.cdMatricula from DORVOLIX_EVENTOFUNCIONARIO EVC left join DORVOLIX_EVENTOS EV on EV.UId = EVC.EventoUId
 where cdMatricula = {0}
@@ -1880,7 +1880,7 @@ and EV.SituacaoUId = 6",
         Return True
     End Function
 
-    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUGrid) As Boolean
+    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
 
         Return True
 

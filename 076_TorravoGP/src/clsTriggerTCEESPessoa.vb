@@ -41,7 +41,7 @@ Partial Friend Class clsTriggerTCEESPessoa
         End Set
     End Property
 
-    Sub Evento(ByVal parParametros As clsContainer)
+    Sub Evento(ByVal parParametros As clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -334,7 +334,7 @@ TratarErro:
     End Sub
 
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
 
         'Verifica se todos os campos foram preenchidos obrigatóriamente
         ValidarCampos = False

@@ -51,10 +51,10 @@ Friend Class clsTriggerTCEESRegEmpregado
 
     End Sub
 
-    Public Sub Evento(ByVal parParametros As clsContainer)
+    Public Sub Evento(ByVal parParametros As clsContainer) Implements ITriggerTCE.Evento
     End Sub
 
-    Function HeightCamposTCE() As Short
+    Function HeightCamposTCE() As Short Implements ITriggerTCE.HeightCamposTCE
 
     End Function
     ''' <summary>
@@ -1159,7 +1159,7 @@ Excluir_Erro:
     ''' Every combo returns to its blank item at position 0 rather than -1. On save, the blank item
     ''' stores Null or 0 as described in Gravar.
     ''' </summary>
-    Public Sub LimparForm() Implements ITriggerTCE.Limpar
+    Public Sub LimparForm() Implements ITriggerTCE.LimparForm
         mskNrContratoTempTCE.Text = ""
         mskAnoContratoTempTCE.Text = ""
         mskPrazoContratoTempTCE.Text = ""

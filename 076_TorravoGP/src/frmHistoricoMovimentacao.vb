@@ -19,7 +19,7 @@ Public Class frmHistoricoMovimentacao
     ''' Each call builds a new controller with the controls attached. Only the Controlador property
     ''' stores it.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrHistoricoMovimentacao
+    Public Function CriaAssociaControlador() As clrHistoricoMovimentacao Implements ISUFormControlado(Of clrHistoricoMovimentacao).CriaAssociaControlador
         Dim retorno As New clrHistoricoMovimentacao(Me)
         With retorno
             .chkGuiaTodos = chkGuiaTodos

@@ -25,7 +25,7 @@ Partial Public Class frmPessoa
 	''' here are assigned by this form, so a control added to the screen for the controller to use
 	''' must also be added to this list.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrPessoa
+	Public Function CriaAssociaControlador() As clrPessoa Implements ISUFormControlado(Of clrPessoa).CriaAssociaControlador
 		Return New clrPessoa(Me) With {
 				.mskCdLogradouro = Me.mskCdLogradouro,
 				.txtDsEndereco = Me.txtDsEndereco,

@@ -31,7 +31,7 @@ Partial Public Class frmQuadroHorario
   ''' Each call builds a new controller. Only the one stored by Controlador receives the forwarded
   ''' events.
   ''' </summary>
-  Public Function CriaAssociaControlador() As clrQuadroHorario
+  Public Function CriaAssociaControlador() As clrQuadroHorario Implements ISUFormControlado(Of clrQuadroHorario).CriaAssociaControlador
     Dim ObjControlador As New clrQuadroHorario(Me)
     With ObjControlador
       .chkListarMaiores = Me.chkListarMaiores

@@ -31,7 +31,7 @@ Partial Public Class frmRegistroEmpregado
     ''' call returns a fresh controller that is not stored in glfControlador, so the handlers would
     ''' keep using the old one. Reach the controller through Controlador instead.
     ''' </summary>
-    Public Overloads Function CriaAssociaControlador() As clrRegistroEmpregado
+    Public Overloads Function CriaAssociaControlador() As clrRegistroEmpregado Implements ISUFormControlado(Of clrRegistroEmpregado).CriaAssociaControlador
         ' Each member of the initializer is set to the form's control of the same name. Controls
         ' are reference types, so the controller reads and changes the controls on screen, not
         ' copies of their values. A control the controller must use has to be listed here too; a

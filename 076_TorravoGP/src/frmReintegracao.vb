@@ -20,7 +20,7 @@ Partial Public Class frmReintegracao
     ''' Each call builds a new controller bound to the current controls, so only the Controlador
     ''' getter should call it.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrReintegracao
+    Public Function CriaAssociaControlador() As clrReintegracao Implements ISUFormControlado(Of clrReintegracao).CriaAssociaControlador
         ' SelecaoFuncionario is handed over as it stands when the controller is built, so
         ' assigning the field afterwards does not reach the controller.
         Return New clrReintegracao(Me) With {

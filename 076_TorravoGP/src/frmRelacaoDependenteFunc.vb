@@ -46,7 +46,7 @@ Partial Public Class frmRelacaoDependenteFunc
     ''' Each call builds a new controller; calling this directly instead of going through
     ''' Controlador leaves the cached instance unchanged.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrRelacaoDependenteFunc
+    Public Function CriaAssociaControlador() As clrRelacaoDependenteFunc Implements ISUFormControlado(Of clrRelacaoDependenteFunc).CriaAssociaControlador
         ' Only the controls listed here are handed to the controller, so any other control it
         ' needs to reach must be added to this list.
         Return New clrRelacaoDependenteFunc(Me) With

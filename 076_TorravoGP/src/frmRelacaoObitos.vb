@@ -31,7 +31,7 @@ Public Class frmRelacaoObitos
 #End Region
 
 #Region "clrRelacaoObitos - Associações"
-    Public Function CriaAssociaControlador() As clrRelacaoObitos
+    Public Function CriaAssociaControlador() As clrRelacaoObitos Implements ISUFormControlado(Of clrRelacaoObitos).CriaAssociaControlador
         ' The controller works on these controls, so both must be passed here.
         Return New clrRelacaoObitos(Me) With {.sbbButtonBar = Me.sbbButtonBar,
                                               .txtdsCaminho = Me.txtdsCaminho}

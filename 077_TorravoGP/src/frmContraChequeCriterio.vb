@@ -18,7 +18,7 @@ Public Class frmContraChequeCriterio
     End Property
     Private glfControlador As Torravo.GP.clrContraChequeCriterio
 
-    Public Function CriaAssociaControlador() As clrContraChequeCriterio
+    Public Function CriaAssociaControlador() As clrContraChequeCriterio Implements ISUFormControlado(Of clrContraChequeCriterio).CriaAssociaControlador
         Dim lccControlador As New clrContraChequeCriterio(Me)
         '
         With lccControlador

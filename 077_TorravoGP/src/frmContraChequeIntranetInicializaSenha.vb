@@ -22,7 +22,7 @@ Partial Public Class frmContraChequeIntranetInicializaSenha
     ''' <remarks></remarks>
     ''' <revisionHistory><revision date="14/04/2008">Criação</revision></revisionHistory>
     Public ReadOnly Property Controlador() As clrContraChequeIntranetInicializaSenha _
-    Implements SULibrary.ISUForm(Of clrContraChequeIntranetInicializaSenha).Controlador
+    Implements SULibrary.ISUFormControlado(Of clrContraChequeIntranetInicializaSenha).Controlador
         Get
             ' Built on first use, so whichever handler or caller reaches Controlador first creates
             ' it; later calls reuse that same instance.

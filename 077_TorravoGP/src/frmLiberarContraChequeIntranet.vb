@@ -23,7 +23,7 @@ Partial Class frmLiberarContraChequeIntranet
     ''' Each call builds a new controller. Only the one kept by Controlador receives this form's
     ''' events, so go through that property.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrLiberarContraChequeIntranet
+    Public Function CriaAssociaControlador() As clrLiberarContraChequeIntranet Implements ISUFormControlado(Of clrLiberarContraChequeIntranet).CriaAssociaControlador
 
         Dim ctlControlador As New clrLiberarContraChequeIntranet(Me)
 

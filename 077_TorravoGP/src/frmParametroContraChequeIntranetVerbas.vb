@@ -15,7 +15,7 @@ Partial Public Class frmParametroContraChequeIntranetVerbas
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrParametroContraChequeIntranetVerbas
+    Public Function CriaAssociaControlador() As clrParametroContraChequeIntranetVerbas Implements ISUFormControlado(Of clrParametroContraChequeIntranetVerbas).CriaAssociaControlador
         ' Each control is copied onto the controller once, when it is created. A control added to
         ' the form must also be assigned here, or the controller's field for it stays Nothing.
         Return New clrParametroContraChequeIntranetVerbas(Me) With {.trgBases = Me.trgBases, .mskDtCompetencia = Me.mskDtCompetencia, .cboTpCalculo = Me.cboTpCalculo, .cboSqCalculo = Me.cboSqCalculo, .sbbButtonBar = Me.sbbButtonBar, .trgVerbas = Me.trgVerbas, .Label4 = Me.Label4, .Label1 = Me.Label1, .lbldsBase = Me.lbldsBase}

@@ -37,7 +37,7 @@ Partial Public Class frmEntidadeExternaTabelaIR
     ''' Hands the form and its designer controls to a new controller; any control the controller
     ''' needs must also be assigned here.
     ''' </summary>
-    Function CriaAssociaControlador() As clrEntidadeExternaTabelaIR
+    Function CriaAssociaControlador() As clrEntidadeExternaTabelaIR Implements ISUFormControlado(Of clrEntidadeExternaTabelaIR).CriaAssociaControlador
 
         Dim objControlador As New clrEntidadeExternaTabelaIR(Me)
 

@@ -22,7 +22,7 @@ Partial Class frmEventoFuncionario
     ''' before InitializeComponent, the controller gets Nothing for every control, and the property
     ''' keeps that instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrEventoFuncionario
+    Public Function CriaAssociaControlador() As clrEventoFuncionario Implements ISUFormControlado(Of clrEventoFuncionario).CriaAssociaControlador
         CriaAssociaControlador = New clrEventoFuncionario(Me) With {
             .cboNatureza = cboNatureza,
             .txtNmFuncionario = txtNmFuncionario,

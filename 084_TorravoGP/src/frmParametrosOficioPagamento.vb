@@ -20,7 +20,7 @@ Partial Public Class frmParametrosOficioPagamento
 	''' Each call builds a new controller; the property above calls it only while the field is
 	''' Nothing.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrParametrosOficioPagamento
+	Public Function CriaAssociaControlador() As clrParametrosOficioPagamento Implements ISUFormControlado(Of clrParametrosOficioPagamento).CriaAssociaControlador
 		Dim clrParam As New clrParametrosOficioPagamento(Me)
 
 		' The controller acts on these same control instances, so any control it uses must be

@@ -14,7 +14,7 @@ Partial Public Class frmDemonstrativoFerias
   End Property
 #End Region
 
-  Public Overloads Function CriaAssociaControlador() As clrDemonstrativoFerias
+  Public Overloads Function CriaAssociaControlador() As clrDemonstrativoFerias Implements ISUFormControlado(Of clrDemonstrativoFerias).CriaAssociaControlador
     ' Hands the controller references to this form's own controls, so it can only reach the
     ' controls listed here; Frame3D1 is not passed. Call it only after InitializeComponent, or
     ' these fields are still Nothing. Each call builds a new controller, separate from the one

@@ -26,7 +26,7 @@ Public Class frmInterrupcaoFerias
 	''' copies the current control references, so this must run after InitializeComponent, or the
 	''' controller keeps Nothing for those fields.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrInterrupcaoFerias
+	Public Function CriaAssociaControlador() As clrInterrupcaoFerias Implements ISUFormControlado(Of clrInterrupcaoFerias).CriaAssociaControlador
 		Return New clrInterrupcaoFerias(Me) With {
 		 .msknrDiasSaldoSemRemuner = Me.msknrDiasSaldoSemRemuner,
 		 .mskSaldo = Me.mskSaldo,

@@ -17,7 +17,7 @@ Public Class frmMapaFeriasInterrompidas
     ''' Each call builds a new controller; only Controlador caches one, so calling this directly
     ''' leaves the form's handlers on the cached instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMapaFeriasInterrompidas
+    Public Function CriaAssociaControlador() As clrMapaFeriasInterrompidas Implements ISUFormControlado(Of clrMapaFeriasInterrompidas).CriaAssociaControlador
         Return New clrMapaFeriasInterrompidas(Me) With {
                 .sbbButtonBar = sbbButtonBar,
                 .CboInSituacao = CboInSituacao,

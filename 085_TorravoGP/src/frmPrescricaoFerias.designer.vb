@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmPrescricaoFerias
-    Inherits GPFD.Classes.frmBase
+    Inherits frmBase
 
     Public WithEvents Frame3D1 As SUControls.SUFrame
     Public WithEvents MskDtAte As SUControls.SUMask

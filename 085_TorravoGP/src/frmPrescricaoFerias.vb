@@ -14,7 +14,7 @@ Partial Public Class frmPrescricaoFerias
     End Property
     Private glfControlador As clrPrescricaoFerias
 
-    Public Function CriaAssociaControlador() As clrPrescricaoFerias
+    Public Function CriaAssociaControlador() As clrPrescricaoFerias Implements ISUFormControlado(Of clrPrescricaoFerias).CriaAssociaControlador
         Return New clrPrescricaoFerias(Me) With {.mskCdTexto = Me.mskCdTexto, .sbbButtonBar = Me.sbbButtonBar, .mskDtDe = Me.mskDtDe, .MskDtAte = Me.MskDtAte}
     End Function
 

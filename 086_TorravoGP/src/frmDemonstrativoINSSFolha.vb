@@ -22,7 +22,7 @@ Partial Public Class frmDemonstrativoINSSFolha
     ''' holds just that one label. It is Nothing until then, so don't use it from code that runs
     ''' during designer setup.
     ''' </summary>
-    Public Label3 As Torravo.VBLibrary.VB6ControlArray(Of Torravo.SUControls.SULabel)
+    Public Label3 As VBLibrary.VB6ControlArray(Of SUControls.SULabel)
 
     Private dadosSelecaoFuncionario As Seleciona
     Private locSaltarDePagina As Short
@@ -92,7 +92,7 @@ Partial Public Class frmDemonstrativoINSSFolha
     Protected Overrides Sub InitializeComponents()
         MyBase.ObjectIsInitializing = True
         InitializeComponent()
-        Label3 = New Torravo.VBLibrary.VB6ControlArray(Of Torravo.SUControls.SULabel)(New Torravo.SUControls.SULabel() {Label3_000})
+        Label3 = New VBLibrary.VB6ControlArray(Of SUControls.SULabel)(New SUControls.SULabel() {Label3_000})
         MyBase.ObjectIsInitializing = False
     End Sub
 

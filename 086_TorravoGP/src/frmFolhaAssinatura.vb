@@ -9,7 +9,7 @@ Imports GPForms
 Imports GP.Main
 
 Partial Public Class frmFolhaAssinatura
-    Inherits Form.frmBase
+    Inherits frmBase
 
     Private dadosSelecaoFuncionario As GP.Selecao.Seleciona
     Private locCdCargoAnterior As Short

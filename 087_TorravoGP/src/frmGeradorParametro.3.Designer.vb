@@ -1,5 +1,5 @@
 Partial Class frmGeradorParametro
-    Inherits Torravo.Comum.frmBase
+    Inherits frmBase
 
     Public WithEvents txtNrTamanhoRegistro As SUControls.SUMask
     Public WithEvents txtdsFormatacao As SUControls.SUMask

@@ -13,7 +13,7 @@ Imports VBLibrary
 Imports VBLibrary.VB6ArrayMethods
 
 Partial Public Class frmGeradorParametro
-    Inherits Torravo.GP.Comum.frmBase
+    Inherits frmBase
 
 
     ''' <summary>

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmGeradorPermissao
-    Inherits Torravo.Comum.frmBase
+    Inherits frmBase
 
     Private components As System.ComponentModel.IContainer
     Public WithEvents tgrGerador As SUControls.SUGrid

@@ -23,7 +23,7 @@ Partial Public Class frmGeradorPermissao
     ''' <summary>
     ''' Cria um objeto da classe controladora associado a este form.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrGeradorPermissao
+    Public Function CriaAssociaControlador() As clrGeradorPermissao Implements ISUFormControlado(Of clrGeradorPermissao).CriaAssociaControlador
         ' The initializer assigns the controls only after the constructor returns, so
         ' clrGeradorPermissao's constructor cannot yet see mskcdUsuario, sbbButtonBar or
         ' tgrGerador.

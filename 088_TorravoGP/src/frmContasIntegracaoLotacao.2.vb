@@ -6,7 +6,7 @@ Partial Public Class frmContasIntegracaoLotacao
     ''' </summary>
     Private glfControlador As clrContasIntegracaoLotacao
 
-    Public Function CriaAssociaControlador() As clrContasIntegracaoLotacao
+    Public Function CriaAssociaControlador() As clrContasIntegracaoLotacao Implements ISUFormControlado(Of clrContasIntegracaoLotacao).CriaAssociaControlador
         ' The controller receives the form and each control it works with. A control the
         ' controller uses must be assigned here, or its property on the controller is never set.
         Return New clrContasIntegracaoLotacao(Me) With { _

@@ -18,7 +18,7 @@ Public Class frmContasRateio
         End Set
     End Property
 
-    Public Function CriaAssociaControlador() As clrContasRateio
+    Public Function CriaAssociaControlador() As clrContasRateio Implements ISUFormControlado(Of clrContasRateio).CriaAssociaControlador
         ' Each call builds a new controller bound to this form's three controls. Calling it
         ' directly gives an instance separate from the one Controlador keeps.
         Return New clrContasRateio(Me) With {.mskcdtipointegracao = mskcdtipointegracao, .sbbButtonBar = sbbButtonBar, .tgrnrCampo = tgrnrCampo}

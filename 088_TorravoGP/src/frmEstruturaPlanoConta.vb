@@ -18,7 +18,7 @@ Implements SULibrary.ISUFormControlado(Of clrEstruturaPlanoConta)
     ''' Each call builds a new controller bound to this form and its controls. Call it only through
     ''' Controlador; a second instance would not share state with the one the handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrEstruturaPlanoConta
+    Public Function CriaAssociaControlador() As clrEstruturaPlanoConta Implements ISUFormControlado(Of clrEstruturaPlanoConta).CriaAssociaControlador
         ' Controls are handed to the controller by reference. A control added to the form must
         ' also be set here before the controller can reach it.
         Return New Torravo.GP.clrEstruturaPlanoConta(Me) With {

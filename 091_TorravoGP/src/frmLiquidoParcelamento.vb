@@ -24,7 +24,7 @@ Partial Class frmLiquidoParcelamento
     ''' is not assigned here cannot be reached by the controller; Label1 and Label2 are never
     ''' passed.
     ''' </summary>
-    Function CriaAssociaControlador() As clrLiquidoParcelamento
+    Function CriaAssociaControlador() As clrLiquidoParcelamento Implements ISUFormControlado(Of clrLiquidoParcelamento).CriaAssociaControlador
         ' The form passes itself so the controller can reach it beyond the controls assigned
         ' below.
         Dim Controlador As New clrLiquidoParcelamento(Me)

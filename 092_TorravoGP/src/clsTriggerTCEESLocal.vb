@@ -131,11 +131,11 @@ Class clsTriggerTCEESLocal : Implements ITriggerTCE
 
     End Function
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -1265,23 +1265,23 @@ Proc_Err:
         currentTabIndex = suTabLocal.Tabs - 1
     End Sub
 
-    Function PodeInserirExcluirLinhaNoGrid(ByVal grid As SUControls.SUGrid) As Boolean
+    Function PodeInserirExcluirLinhaNoGrid(ByVal grid As SUControls.SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
 
         Return True
 
     End Function
 
-    Function CriticaExcluir(ByVal parParametros As SULibrary.clsContainer) As Boolean
+    Function CriticaExcluir(ByVal parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
 
         Return True
 
     End Function
 
-    Function CarregaSituacaoIntervalos(ByVal parIntervalos As SULibrary.clsContainer) As Boolean
+    Function CarregaSituacaoIntervalos(ByVal parIntervalos As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CarregaSituacaoIntervalos
         Return True
     End Function
 
-    Function BuscaTipoAfastamentoTela() As Integer
+    Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
         Return 0
     End Function
 End Class

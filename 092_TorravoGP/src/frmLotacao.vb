@@ -20,7 +20,7 @@ Public Class frmLotacao
     End Property
 
     'Esta função cria e associa um controlador ao formulario
-    Public Function CriaAssociaControlador() As clrLotacao
+    Public Function CriaAssociaControlador() As clrLotacao Implements ISUFormControlado(Of clrLotacao).CriaAssociaControlador
         ' The controller sees only the controls assigned here; a control added to the form must
         ' also be listed here before the controller can use it.
         Return New clrLotacao(Me) With {.mskcdOrganograma = Me.mskcdOrganograma, .sbbButtonBar = Me.sbbButtonBar, .trgLotacao = Me.trgLotacao, .lstLotacao = Me.lstLotacao, .txtcdLotacao = Me.txtcdLotacao, .mskcdnivel = Me.mskcdnivel, .chkPrincipal = Me.chkPrincipal, .mskdtRef = Me.mskdtRef, .OptLocTrab = Me.OptLocTrab, .chkIncluirDemitidos = Me.chkIncluirDemitidos, .cboConsultaLocal = Me.cboConsultaLocal, .optLocContabil = Me.optLocContabil, .lblIndicadorFuncional = Me.lblIndicadorFuncional, .Label3_000 = Me.Label3_000, .Label3_002 = Me.Label3_002}

@@ -14,7 +14,7 @@ Partial Class frmOrganogramaQuebra
     Private glfControlador As clrOrganogramaQuebra
 
     'Método para a inicialização do controlador
-    Public Function CriaAssociaControlador() As clrOrganogramaQuebra
+    Public Function CriaAssociaControlador() As clrOrganogramaQuebra Implements ISUFormControlado(Of clrOrganogramaQuebra).CriaAssociaControlador
 
         'Cria o controlador atribuindo-lhe o formulário (Me)
         Dim ControladorTemp As New clrOrganogramaQuebra(Me)

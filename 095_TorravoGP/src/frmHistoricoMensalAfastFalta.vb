@@ -18,7 +18,7 @@ Partial Class frmHistoricoMensalAfastFalta
     ''' Copies the control references at call time. If this runs before InitializeComponent, the
     ''' controller holds Nothing for every control.
     ''' </summary>
-    Public Function CriaAssociaControlador() As Torravo.GP.clrHistoricoMensalAfastFalta
+    Public Function CriaAssociaControlador() As Torravo.GP.clrHistoricoMensalAfastFalta Implements ISUFormControlado(Of clrHistoricoMensalAfastFalta).CriaAssociaControlador
         ' The controller gets the form itself plus each control it drives. A control missing from
         ' this list cannot be reached through the controller's properties.
         Return New Torravo.GP.clrHistoricoMensalAfastFalta(Me) With {.lblDtAdmissao = Me.lblDtAdmissao,

@@ -21,7 +21,7 @@ Public Class frmImportacaoMvAfastamento
   Implements SULibrary.ISUFormControlado(Of clrImportacaoMvAfastamento)
 
   Private glfControlador As clrImportacaoMvAfastamento
-  Public ReadOnly Property Controlador As clrImportacaoMvAfastamento
+  Public ReadOnly Property Controlador As clrImportacaoMvAfastamento Implements ISUFormControlado(Of clrImportacaoMvAfastamento).Controlador
     Get
       ' Created on first use, so whichever event fires first builds and wires the controller, even
       ' one that arrives before Form_Load.

@@ -32,7 +32,7 @@ Partial Public Class frmImportacaoMvContrato
     ''' Builds a controller bound to this form and hands it references to the controls listed here.
     ''' chkConsideraZero, the frames and the labels are not passed.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrImportacaoMvContrato
+    Public Function CriaAssociaControlador() As clrImportacaoMvContrato Implements ISUFormControlado(Of clrImportacaoMvContrato).CriaAssociaControlador
         CriaAssociaControlador = New clrImportacaoMvContrato(Me)
         With CriaAssociaControlador
             .cboFormatoDataO = cboFormatoDataO

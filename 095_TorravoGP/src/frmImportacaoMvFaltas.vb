@@ -21,7 +21,7 @@ Partial Public Class frmImportacaoMvFaltas
     ''' Controlador getter stores the result, so calling this directly gives a separate controller
     ''' that the event handlers never reach.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrImportacaoMvFaltas
+    Public Function CriaAssociaControlador() As clrImportacaoMvFaltas Implements ISUFormControlado(Of clrImportacaoMvFaltas).CriaAssociaControlador
         Return New clrImportacaoMvFaltas(Me) With {
             .cboFormatoDataO = cboFormatoDataO,
             .chkAno4Digitos = chkAno4Digitos,

@@ -16,7 +16,7 @@ Partial Public Class frmMovimentoMultiploVinculo
         End Set
     End Property
     Private glfControlador As clrMovimentoMultiploVinculo
-    Public Function CriaAssociaControlador() As clrMovimentoMultiploVinculo
+    Public Function CriaAssociaControlador() As clrMovimentoMultiploVinculo Implements ISUFormControlado(Of clrMovimentoMultiploVinculo).CriaAssociaControlador
         ' The controller keeps the control references as they are now, so the first read must come
         ' after InitializeComponent or it holds Nothing.
         Return New clrMovimentoMultiploVinculo(Me) With {.trgMovimentoMultiploVinculo = trgMovimentoMultiploVinculo, .sbbButtonBar = sbbButtonBar, .txtCdMatricula = txtCdMatricula, .txtNmFuncionario = txtNmFuncionario, .mskSqContrato = mskSqContrato}

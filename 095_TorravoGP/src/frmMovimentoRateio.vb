@@ -18,7 +18,7 @@ Partial Public Class frmMovimentoRateio
     '
     'Cria o controlador e associa com os controles
     '
-    Public Function CriaAssociaControlador() As clrMovimentoRateio
+    Public Function CriaAssociaControlador() As clrMovimentoRateio Implements ISUFormControlado(Of clrMovimentoRateio).CriaAssociaControlador
         ' The controller keeps these exact control instances, so replacing a control later leaves
         ' the controller holding the old one.
         Dim Controlador As New clrMovimentoRateio(Me) With {

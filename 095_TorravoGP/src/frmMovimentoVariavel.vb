@@ -27,7 +27,7 @@ Partial Public Class frmMovimentoVariavel
     ''' Each call returns a new controller that is not stored. Only the Controlador property caches
     ''' it, so calling this directly gives a second controller detached from glfControlador.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMovimentoVariavel
+    Public Function CriaAssociaControlador() As clrMovimentoVariavel Implements ISUFormControlado(Of clrMovimentoVariavel).CriaAssociaControlador
         ' The With block assigns these controls after the constructor has run. The constructor
         ' gets Me but cannot rely on these fields, and a control left out of this list stays
         ' Nothing in the controller.

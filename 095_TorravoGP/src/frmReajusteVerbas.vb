@@ -21,7 +21,7 @@ Public Class frmReajusteVerbas
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrReajusteVerbas
+    Public Function CriaAssociaControlador() As clrReajusteVerbas Implements ISUFormControlado(Of clrReajusteVerbas).CriaAssociaControlador
         ' Each call builds a new controller that this method does not store, so only the
         ' Controlador property should call it. A control the controller uses must also be assigned
         ' here, or the matching controller member stays unassigned.

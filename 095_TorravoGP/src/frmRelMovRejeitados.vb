@@ -7,7 +7,7 @@ Partial Class frmRelMovRejeitados
     ''' Every event handler reaches the controller through this property, so it is built once, on
     ''' the first event, after InitializeComponent has created the controls it is handed.
     ''' </summary>
-    Public ReadOnly Property Controlador As clrRelMovRejeitados
+    Public ReadOnly Property Controlador As clrRelMovRejeitados Implements ISUFormControlado(Of clrRelMovRejeitados).Controlador
         Get
             If glfControlador Is Nothing Then
                 glfControlador = CriaAssociaControlador()
@@ -19,7 +19,7 @@ Partial Class frmRelMovRejeitados
     ''' Builds a controller wired to this form's controls. The local variable hides the field, so a
     ''' direct call returns a new instance that Controlador does not keep.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrRelMovRejeitados
+    Public Function CriaAssociaControlador() As clrRelMovRejeitados Implements ISUFormControlado(Of clrRelMovRejeitados).CriaAssociaControlador
         Dim glfControlador = New clrRelMovRejeitados(Me)
         ' The controller works on these control references, so a control it needs must also be
         ' passed here.

@@ -24,7 +24,7 @@ Public Class frmPortalLiberarContraCheque
     ''' Each call builds a new controller bound to this form's controls. It does not replace the
     ''' cached instance that Controlador returns.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrPortalLiberarContraCheque
+    Public Function CriaAssociaControlador() As clrPortalLiberarContraCheque Implements ISUFormControlado(Of clrPortalLiberarContraCheque).CriaAssociaControlador
         Dim lclControlador As New clrPortalLiberarContraCheque(Me)
         With lclControlador
             .trgParamCCIntranet = trgParamCCIntranet

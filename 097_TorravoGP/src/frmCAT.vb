@@ -28,7 +28,7 @@ Partial Class frmCAT
     ''' Controlador property caches a controller, so calling this directly produces one that no
     ''' handler talks to.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrCAT
+    Public Function CriaAssociaControlador() As clrCAT Implements ISUFormControlado(Of clrCAT).CriaAssociaControlador
 
         Dim loControlador As clrCAT
 

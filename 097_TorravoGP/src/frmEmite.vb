@@ -21,7 +21,7 @@ Partial Class frmEmite
     ''' result, so calling this directly leaves a second controller that the event handlers never
     ''' use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrEmite
+    Public Function CriaAssociaControlador() As clrEmite Implements ISUFormControlado(Of clrEmite).CriaAssociaControlador
         Return New clrEmite(Me) With {
             .mskDtEmissaoAte = Me.mskDtEmissaoAte, 
             .mskDtEmissao = Me.mskDtEmissao, 

@@ -4,7 +4,7 @@ Imports VBLibrary
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmExamesCompl
-    Inherits GPForms.frmBase
+    Inherits frmBase
 
     'Requerido pelo Windows Form Designer
     Private components As IContainer

@@ -7,7 +7,7 @@ Partial Public Class frmFuncionario
 
     Private glfControlador As clrFuncionario
 
-    Public ReadOnly Property Controlador As clrFuncionario
+    Public ReadOnly Property Controlador As clrFuncionario Implements ISUFormControlado(Of clrFuncionario).Controlador
         Get
             ' The controller is built on first use and kept, so every handler on this form talks
             ' to the same instance and the same control references.

@@ -25,7 +25,7 @@ Public Class frmRespRegAmbiental
     ''' controller receives Nothing. Only Controlador keeps the result, so a direct call gives a
     ''' separate controller.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrRespRegAmbiental
+    Public Function CriaAssociaControlador() As clrRespRegAmbiental Implements ISUFormControlado(Of clrRespRegAmbiental).CriaAssociaControlador
         Return New clrRespRegAmbiental(Me) With { _
             .mskNrNIT = mskNrNIT, _
             .txtNmFuncionario = txtNmFuncionario, _

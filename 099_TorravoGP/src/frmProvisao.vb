@@ -18,7 +18,7 @@ Public Class frmProvisao
     ''' Each call builds a new controller; use Controlador to reuse the cached one. It copies the
     ''' control fields, so it must run after InitializeComponent has created them.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrProvisao
+    Public Function CriaAssociaControlador() As clrProvisao Implements ISUFormControlado(Of clrProvisao).CriaAssociaControlador
         CriaAssociaControlador = New clrProvisao(Me)
         CriaAssociaControlador.pnlExecucao = pnlExecucao
         CriaAssociaControlador.mskdtAte = mskdtAte

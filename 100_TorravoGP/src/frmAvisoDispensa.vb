@@ -28,7 +28,7 @@ Partial Class frmAvisoDispensa
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrAvisoDispensa
+    Public Function CriaAssociaControlador() As clrAvisoDispensa Implements ISUFormControlado(Of clrAvisoDispensa).CriaAssociaControlador
         ' The object initializer sets these controls after the clrAvisoDispensa constructor has
         ' run, so the constructor cannot use them yet. A control added in the designer must also
         ' be listed here before the controller can reach it.

@@ -5,7 +5,7 @@ Partial Public Class frmGeraTermoRescisao
     ''' Built on first access and cached, so every handler below works with the same controller for
     ''' the life of this form.
     ''' </summary>
-    Public ReadOnly Property Controlador() As clrGeraTermoRescisao
+    Public ReadOnly Property Controlador() As clrGeraTermoRescisao Implements ISUFormControlado(Of clrGeraTermoRescisao).Controlador
         Get
             If glfControlador Is Nothing Then
                 glfControlador = CriaAssociaControlador()
@@ -19,7 +19,7 @@ Partial Public Class frmGeraTermoRescisao
     ''' InitializeComponent has created them. Run earlier, the controller would hold Nothing for
     ''' each control.
     ''' </summary>
-    Function CriaAssociaControlador() As clrGeraTermoRescisao
+    Function CriaAssociaControlador() As clrGeraTermoRescisao Implements ISUFormControlado(Of clrGeraTermoRescisao).CriaAssociaControlador
             Return New clrGeraTermoRescisao(Me) With {.CboTipoCalculo = CboTipoCalculo, .sbbButtonBar = sbbButtonBar, .ChkTermoHomo = ChkTermoHomo, .chkUtilizarStimulsoft = chkUtilizarStimulsoft, .mskNrViasHomo = mskNrViasHomo, .ChkTermoQuitacao = ChkTermoQuitacao, .mskNrViasQuitacao = mskNrViasQuitacao, .ChkTermoRescisao = ChkTermoRescisao, .mskNrViasTRCT = mskNrViasTRCT, .chkImprimeTudo = chkImprimeTudo, .trgDataControl = trgDataControl, .trgmatricula = trgmatricula}
     End Function
     ''' <summary>

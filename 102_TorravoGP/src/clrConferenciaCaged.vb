@@ -2,7 +2,7 @@ Imports VBLibrary
 Imports Torravo.SULibrary
 
 Public Class clrConferenciaCaged
-    Inherits Torravo.SULibrary.SUControlador
+    Inherits SULibrary.SUControlador
 
     Private LocDataBaseEmpresaODBC As DAODatabase
     Private LocDataBaseEmpresa As DAODatabase

@@ -16,7 +16,7 @@ Partial Public Class frmGeraFundo
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrGeraFundo
+    Public Function CriaAssociaControlador() As clrGeraFundo Implements ISUFormControlado(Of clrGeraFundo).CriaAssociaControlador
         ' Control references are copied now, so if this runs before the controls exist, the
         ' controller receives Nothing for them.
         Return New clrGeraFundo(Me) With {.cboTipoFundo = Me.cboTipoFundo, .LblNmExecutavel = Me.LblNmExecutavel, .sbbButtonBar = Me.sbbButtonBar}

@@ -26,7 +26,7 @@ Public Class frmInstalacaoGPS
     ''' The controller gets control references only through this list. A control it needs that is
     ''' missing here stays unset on its side.
     ''' </summary>
-    Function CriaAssociaControlador() As clrInstalacaoGPS
+    Function CriaAssociaControlador() As clrInstalacaoGPS Implements ISUFormControlado(Of clrInstalacaoGPS).CriaAssociaControlador
         ' The constructor runs before any property in the With block is set, so clrInstalacaoGPS
         ' cannot reach these controls from its constructor; it sees them only afterwards.
         Return New clrInstalacaoGPS(Me) With {.picTabs = picTabs,

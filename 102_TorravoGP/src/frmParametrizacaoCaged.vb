@@ -34,7 +34,7 @@ Public Class frmParametrizacaoCaged
     ''' controller cannot reach them. A control that the controller must use has to be assigned here
     ''' as well.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParametrizacaoCaged
+    Public Function CriaAssociaControlador() As clrParametrizacaoCaged Implements ISUFormControlado(Of clrParametrizacaoCaged).CriaAssociaControlador
         Dim objControlador = New clrParametrizacaoCaged(Me)
         With objControlador
 

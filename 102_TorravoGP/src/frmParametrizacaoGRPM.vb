@@ -13,7 +13,7 @@ Public Class frmParametrizacaoGRPM
             Return glfControlador
         End Get
     End Property
-    Public Function CriaAssociaControlador() As GP.clrParametrizacaoGRPM
+    Public Function CriaAssociaControlador() As GP.clrParametrizacaoGRPM Implements ISUFormControlado(Of clrParametrizacaoGRPM).CriaAssociaControlador
         ' Only controls listed here are reachable by the controller. A control added to the form
         ' must also be added here.
         Return New GP.clrParametrizacaoGRPM(Me) With {.mskCdNivel = Me.mskCdNivel _

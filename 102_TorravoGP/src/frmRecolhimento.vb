@@ -26,7 +26,7 @@ Partial Public Class frmRecolhimento
     ''' Each call builds a new controller, but only the one created through Controlador is stored in
     ''' glfControlador.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrRecolhimento
+    Public Function CriaAssociaControlador() As clrRecolhimento Implements ISUFormControlado(Of clrRecolhimento).CriaAssociaControlador
         Dim lclrRecolhimento As clrRecolhimento
         Dim lfrmRecolhimento As frmRecolhimento
 

@@ -5,7 +5,7 @@ Partial Public Class frmSelecionaEntidadeExterna
 
     Private glfControlador As clrSelecionaEntidadeExterna
 
-    Public ReadOnly Property Controlador As clrSelecionaEntidadeExterna
+    Public ReadOnly Property Controlador As clrSelecionaEntidadeExterna Implements ISUFormControlado(Of clrSelecionaEntidadeExterna).Controlador
         Get
             ' Created on first use and then kept, so every handler below reaches the same
             ' controller and its state lasts between events.
@@ -19,7 +19,7 @@ Partial Public Class frmSelecionaEntidadeExterna
     ''' <summary>
     ''' Each call builds a new controller; use the Controlador property to reach the shared one.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSelecionaEntidadeExterna
+    Public Function CriaAssociaControlador() As clrSelecionaEntidadeExterna Implements ISUFormControlado(Of clrSelecionaEntidadeExterna).CriaAssociaControlador
         Dim ctrTemp As clrSelecionaEntidadeExterna
 
         ctrTemp = New clrSelecionaEntidadeExterna(Me)

@@ -12,7 +12,7 @@ Imports Torravo.SULibrary
 ''' the registration number, campo2 the contract sequence and campo3 the name shown in column 3.
 ''' </summary>
 Public Class clrAlvara
-	Inherits Torravo.SULibrary.SUControlador
+	Inherits SULibrary.SUControlador
 	
 	Private locPrimeiraVez As Short
 	

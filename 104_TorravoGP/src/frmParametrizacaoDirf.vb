@@ -15,7 +15,7 @@ Partial Public Class frmParametrizacaoDirf
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrParametrizacaoDirf
+    Public Function CriaAssociaControlador() As clrParametrizacaoDirf Implements ISUFormControlado(Of clrParametrizacaoDirf).CriaAssociaControlador
         ' The initializer copies the control references at the moment it runs. If this is called
         ' before InitializeComponent, the controller fields end up Nothing. Controls left out of
         ' this list, such as the two labels and the tab assists, are not set on the controller's

@@ -18,7 +18,7 @@ Public Partial Class frmParametrosComprovanteLaser
     ''' Each call builds a new controller, but the property keeps only the first one, so a later
     ''' call does not replace the one the handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParametrosComprovanteLaser
+    Public Function CriaAssociaControlador() As clrParametrosComprovanteLaser Implements ISUFormControlado(Of clrParametrosComprovanteLaser).CriaAssociaControlador
         CriaAssociaControlador = New clrParametrosComprovanteLaser(Me)
         ' Every control the controller works with must be handed over here; one left out stays
         ' unset on the controller.

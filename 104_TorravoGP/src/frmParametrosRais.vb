@@ -9,7 +9,7 @@ Public Class frmParametrosRais
     Implements ISUFormControlado(Of clrParametrosRais)
 
     Private glfControlador As clrParametrosRais
-    Public ReadOnly Property Controlador() As clrParametrosRais
+    Public ReadOnly Property Controlador() As clrParametrosRais Implements ISUFormControlado(Of clrParametrosRais).Controlador
         Get
             ' Built on first use, so whichever forwarded event comes first (normally Load) creates
             ' the controller, and every later event reuses that same instance.
@@ -24,7 +24,7 @@ Public Class frmParametrosRais
     ''' Each call makes a new controller wired to this form's controls. Only Controlador caches one,
     ''' so calling this directly gives a separate instance that the event handlers never use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParametrosRais
+    Public Function CriaAssociaControlador() As clrParametrosRais Implements ISUFormControlado(Of clrParametrosRais).CriaAssociaControlador
         Return New clrParametrosRais(Me) With {
             .tgrnrCampo = tgrnrCampo,
             .mskMes = mskMes,

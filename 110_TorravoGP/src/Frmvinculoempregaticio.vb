@@ -26,7 +26,7 @@ Partial Class frmVinculoEmpregaticio
     ''' Calling it directly does not replace the cached one in glfControlador. Any control the
     ''' controller needs to read or change must be assigned here, or the controller never sees it.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrVinculoEmpregaticio
+    Public Function CriaAssociaControlador() As clrVinculoEmpregaticio Implements ISUFormControlado(Of clrVinculoEmpregaticio).CriaAssociaControlador
         Return New clrVinculoEmpregaticio(Me) With {.picTabs = picTabs,
                                                     .cboInFGTS = cboInFGTS,
                                                     .cboTipoINSS = cboTipoINSS,

@@ -28,7 +28,7 @@ Friend Class clsTriggerFENRETECVinculoEmpresa
     End Sub
 
 
-    Public Sub Evento(parParametros As clsContainer)
+    Public Sub Evento(parParametros As clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -43,7 +43,7 @@ Friend Class clsTriggerFENRETECVinculoEmpresa
 
     End Function
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
 
         Return True
 

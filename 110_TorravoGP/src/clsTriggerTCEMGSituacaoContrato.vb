@@ -63,7 +63,7 @@ Friend Class clsTriggerTCEMGSituacaoContrato
 
 
     ''Eventos model business
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
         'Eventos para modificar comportamento da tela.
     End Sub
 
@@ -445,7 +445,7 @@ trataErro:
         cboTipoCargoAgentePolitico.ListIndex = 0
     End Sub
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         ValidarCampos = validarCampoDescricaoCargo()
     End Function
 
@@ -569,7 +569,7 @@ trataErro:
         Return True
     End Function
 
-    Public Function BuscaTipoAfastamentoTela() As Integer
+    Public Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
         Return 0
     End Function
 End Class

@@ -38,7 +38,7 @@ Partial Public Class clsTriggerTCEMGVinculoEmpresa
         End Set
     End Property
 
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -364,7 +364,7 @@ EXCLUIR_ERROR_HANDLER:
 
     End Sub
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Dim fValid As Boolean = False
 
         ' ItemData below 1 means the blank first entry, which is not accepted.

@@ -32,11 +32,11 @@ Friend Class clsTriggerTCERSVinculoEmpresa
     Private Function ITriggerTCE_Critica(parParametros As clsContainer) As Boolean Implements ITriggerTCE.Critica
         Return True
     End Function
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 
-    Public Sub Evento(parParametros As clsContainer)
+    Public Sub Evento(parParametros As clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 

@@ -12,7 +12,7 @@ Partial Public Class frmCategoriaTrabalhador
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As Torravo.GP.clrCategoriaTrabalhador
+    Public Function CriaAssociaControlador() As Torravo.GP.clrCategoriaTrabalhador Implements ISUFormControlado(Of clrCategoriaTrabalhador).CriaAssociaControlador
         ' The controller receives this form and direct references to its controls. A control added
         ' in the designer must also be passed here if the controller is to use it.
         Return New Torravo.GP.clrCategoriaTrabalhador(Me) With {.cmdCategoriaAnterior = Me.cmdCategoriaAnterior, .mskcdCategoria = Me.mskcdCategoria, .txtdsCategoria = Me.txtdsCategoria, .sbbButtonBar = Me.sbbButtonBar, .cmdPrimeiroCategoria = Me.cmdPrimeiroCategoria, .cmdProximoCategoria = Me.cmdProximoCategoria, .cmdUltimoCategoria = Me.cmdUltimoCategoria}

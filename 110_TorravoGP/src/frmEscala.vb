@@ -20,7 +20,7 @@ Partial Class frmEscala
     ''' property to get the shared one; calling this again would leave handlers and the new instance
     ''' with separate state.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrEscala
+    Public Function CriaAssociaControlador() As clrEscala Implements ISUFormControlado(Of clrEscala).CriaAssociaControlador
         ' The controller gets the form itself plus each control reference below. It is built after
         ' InitializeComponent, so these references are the live designer controls.
         Dim lclControlador As New clrEscala(Me)

@@ -22,7 +22,7 @@ Partial Public Class frmGrupoFuncional
     ''' Each call builds a new controller; only the one cached by Controlador receives the form's
     ''' events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrGrupoFuncional
+    Public Function CriaAssociaControlador() As clrGrupoFuncional Implements ISUFormControlado(Of clrGrupoFuncional).CriaAssociaControlador
         ' The initializer copies whatever the control fields hold at call time, so this must run
         ' after InitializeComponent; earlier, the controller would keep Nothing for every control.
         Return New clrGrupoFuncional(Me) With {.mskcdGrupoFuncional = mskcdGrupoFuncional, _

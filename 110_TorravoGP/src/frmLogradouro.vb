@@ -30,7 +30,7 @@ Partial Public Class frmLogradouro
     ''' Each call builds a new controller bound to this form's controls; go through Controlador so
     ''' the form keeps a single instance.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrLogradouro
+    Public Function CriaAssociaControlador() As clrLogradouro Implements ISUFormControlado(Of clrLogradouro).CriaAssociaControlador
         CriaAssociaControlador = New clrLogradouro(Me) _
         With {.mskcdLogradouro = mskcdLogradouro, _
               .mskCdMunicipio = mskCdMunicipio, _

@@ -28,7 +28,7 @@ Public Class frmSituacaoContrato
     ''' Each call builds a new controller holding the current controls. Only the one cached by
     ''' Controlador receives the form's events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSituacaoContrato
+    Public Function CriaAssociaControlador() As clrSituacaoContrato Implements ISUFormControlado(Of clrSituacaoContrato).CriaAssociaControlador
         Return New clrSituacaoContrato(Me) With {
             .mskcdSituacaoContrato = Me.mskcdSituacaoContrato,
             .txtdsSituacaoContrato = Me.txtdsSituacaoContrato,

@@ -20,7 +20,7 @@ Partial Public Class frmTCMGGera
     End Property
     Private glfControlador As clrTCMGGera
     'Função CriaAssociaControlador: Instancia o Controlador com as propriedades do designer, e retorna sua referência  
-    Public Overloads Function CriaAssociaControlador() As clrTCMGGera
+    Public Overloads Function CriaAssociaControlador() As clrTCMGGera Implements ISUFormControlado(Of clrTCMGGera).CriaAssociaControlador
         ' These are the form's own control objects, so the controller acts directly on the widgets
         ' this form shows.
         Return New clrTCMGGera(Me) With {

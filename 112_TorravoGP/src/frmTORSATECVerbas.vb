@@ -23,7 +23,7 @@ Partial Class frmTORSATECVerbas
     ''' glfControlador, so calling this directly returns a second controller, separate from the one
     ''' the event handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTORSATECVerbas
+    Public Function CriaAssociaControlador() As clrTORSATECVerbas Implements ISUFormControlado(Of clrTORSATECVerbas).CriaAssociaControlador
         Dim lobjCtrl As clrTORSATECVerbas
 
         lobjCtrl = New clrTORSATECVerbas(Me)

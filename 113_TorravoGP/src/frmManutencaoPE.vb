@@ -10,7 +10,7 @@ Partial Class frmManutencaoPE
     ''' Every handler below reaches the controller through this property, so the first event raised
     ''' creates it and later events reuse that same instance.
     ''' </summary>
-    Public ReadOnly Property Controlador() As clrManutencaoPE
+    Public ReadOnly Property Controlador() As clrManutencaoPE Implements ISUFormControlado(Of clrManutencaoPE).Controlador
         Get
             If glfControlador Is Nothing Then
                 glfControlador = CriaAssociaControlador()

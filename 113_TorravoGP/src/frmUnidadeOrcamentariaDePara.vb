@@ -19,7 +19,7 @@ Partial Public Class frmUnidadeOrcamentariaDePara
 
     End Property
 
-    Public Function CriaAssociaControlador() As clrUnidadeOrcamentariaDePara
+    Public Function CriaAssociaControlador() As clrUnidadeOrcamentariaDePara Implements ISUFormControlado(Of clrUnidadeOrcamentariaDePara).CriaAssociaControlador
         ' The controller keeps these control references and is cached, so creating it before
         ' InitializeComponent would leave both Nothing.
         Return New clrUnidadeOrcamentariaDePara(Me) With _

@@ -20,7 +20,7 @@ Partial Public Class frmGeraSigfis
    ''' Hands the controller the form's own controls; call only after InitializeComponent has run, or
    ''' each one it receives is Nothing.
    ''' </summary>
-   Public Function CriaAssociaControlador() As clrGeraSigfis
+   Public Function CriaAssociaControlador() As clrGeraSigfis Implements ISUFormControlado(Of clrGeraSigfis).CriaAssociaControlador
       CriaAssociaControlador = New clrGeraSigfis(Me)
       With CriaAssociaControlador
          .chkPessoal = chkPessoal

@@ -14,7 +14,7 @@ Partial Public Class frmLANVILIXParametrizacaoVerbasEmpresa
         End Get
     End Property
     Private glfControlador As Torravo.GP.clrLANVILIXParametrizacaoVerbasEmpresa
-    Public Function CriaAssociaControlador() As Torravo.GP.clrLANVILIXParametrizacaoVerbasEmpresa
+    Public Function CriaAssociaControlador() As Torravo.GP.clrLANVILIXParametrizacaoVerbasEmpresa Implements ISUFormControlado(Of clrLANVILIXParametrizacaoVerbasEmpresa).CriaAssociaControlador
         ' The controller receives the control references as they are at this moment. If
         ' Controlador is read before InitializeComponent has created the controls, the cached
         ' controller keeps Nothing for them, because it is never rebuilt.

@@ -22,7 +22,7 @@ Public Class frmLANVILIX_277_Responsaveis
     ''' Each call builds a new, uncached controller; only the one kept in glfControlador receives
     ''' the form's events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrLANVILIX_277_Responsaveis
+    Public Function CriaAssociaControlador() As clrLANVILIX_277_Responsaveis Implements ISUFormControlado(Of clrLANVILIX_277_Responsaveis).CriaAssociaControlador
         Dim lfc As New clrLANVILIX_277_Responsaveis(Me) With {
                     .txtCdMatriculaRespElaboracao = txtCdMatriculaRespElaboracao,
                     .txtNmRespElaboracao = txtNmRespElaboracao,

@@ -19,7 +19,7 @@ Partial Public Class frmSigBolsista
     ''' Hands the designer-created grid and button bar to the controller. If this runs before
     ''' InitializeComponent, the controller keeps Nothing for both.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSigBolsista
+    Public Function CriaAssociaControlador() As clrSigBolsista Implements ISUFormControlado(Of clrSigBolsista).CriaAssociaControlador
         Return New clrSigBolsista(Me) With {.sbbButtonBar = sbbButtonBar, .tgrnrCampo = tgrnrCampo}
     End Function
 #End Region

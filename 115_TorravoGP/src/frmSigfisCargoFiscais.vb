@@ -19,7 +19,7 @@ Partial Public Class frmSigfisCargoFiscais
     ''' Passes the grid and button bar as they are now. If this runs before InitializeComponent, the
     ''' controller keeps Nothing for them.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSigfisCargoFiscais
+    Public Function CriaAssociaControlador() As clrSigfisCargoFiscais Implements ISUFormControlado(Of clrSigfisCargoFiscais).CriaAssociaControlador
         Return New clrSigfisCargoFiscais(Me) With {.sbbButtonBar = sbbButtonBar, .tgrCargoResponsaveis = tgrCargoResponsaveis}
     End Function
 #End Region

@@ -28,7 +28,7 @@ Public Class frmSigfisOrgaoLotacao
 	''' Each call builds a new controller and does not update glfControlador; go through Controlador
 	''' to reach the shared one.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrSigfisOrgaoLotacao
+	Public Function CriaAssociaControlador() As clrSigfisOrgaoLotacao Implements ISUFormControlado(Of clrSigfisOrgaoLotacao).CriaAssociaControlador
 		Return New clrSigfisOrgaoLotacao(Me) With {
 			.trgOrgao = trgOrgao,
 			.mskCdNivel = mskCdNivel,

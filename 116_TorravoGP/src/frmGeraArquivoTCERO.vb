@@ -23,7 +23,7 @@ Public Class frmGeraArquivoTCERO
     ''' controller must reach has to be assigned here. A direct call gives an instance apart from
     ''' the one Controlador caches.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrGeraArquivoTCERO
+    Public Function CriaAssociaControlador() As clrGeraArquivoTCERO Implements ISUFormControlado(Of clrGeraArquivoTCERO).CriaAssociaControlador
         Return New clrGeraArquivoTCERO(Me) With
                {
                 .Dir1 = Me.Dir1,

@@ -20,7 +20,7 @@ Partial Class frmSELLEBEXSiapcCadastro
     ''' needs must be assigned here, because frames and Label12 are not passed and the controller
     ''' gets no other reference from this form.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrSELLEBEXSiapcCadastro
+    Public Function CriaAssociaControlador() As clrSELLEBEXSiapcCadastro Implements ISUFormControlado(Of clrSELLEBEXSiapcCadastro).CriaAssociaControlador
         ' The controller gets the form itself as well as the single controls assigned after it.
         Dim controlador As clrSELLEBEXSiapcCadastro = New clrSELLEBEXSiapcCadastro(Me)
         controlador.cboTpInscricao = Me.cboTpInscricao

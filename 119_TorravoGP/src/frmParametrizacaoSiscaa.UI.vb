@@ -30,7 +30,7 @@ Partial Public Class frmParametrizacaoSiscaa
     ''' Returns a new controller on every call, each wired to the same controls. Calling it outside
     ''' the Controlador property would leave two controllers driving one form.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParametrizacaoSiscaa
+    Public Function CriaAssociaControlador() As clrParametrizacaoSiscaa Implements ISUFormControlado(Of clrParametrizacaoSiscaa).CriaAssociaControlador
 
         Return New clrParametrizacaoSiscaa(Me) With
         {

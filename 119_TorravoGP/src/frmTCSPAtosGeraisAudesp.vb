@@ -11,7 +11,7 @@ Partial Public Class frmTCSPAtosGeraisAudesp
             glfControlador = Value
         End Set
     End Property
-    Public Function CriaAssociaControlador() As clrTCSPAtosGeraisAudesp
+    Public Function CriaAssociaControlador() As clrTCSPAtosGeraisAudesp Implements ISUFormControlado(Of clrTCSPAtosGeraisAudesp).CriaAssociaControlador
         ' Hands the controller this form's own control instances, so it reads and writes the same
         ' fields the user sees.
         Return New clrTCSPAtosGeraisAudesp(Me) With _

@@ -19,7 +19,7 @@ Partial Public Class frmTCSPAudespBaixaLogica
     ''' Each call builds a new controller and hands it this form's controls; only the Controlador
     ''' property stores the result.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPAudespBaixaLogica
+    Public Function CriaAssociaControlador() As clrTCSPAudespBaixaLogica Implements ISUFormControlado(Of clrTCSPAudespBaixaLogica).CriaAssociaControlador
         CriaAssociaControlador = New clrTCSPAudespBaixaLogica(Me)
         With CriaAssociaControlador
             .cmdBotaoConsultaEspecifica = cmdBotaoConsultaEspecifica

@@ -18,7 +18,7 @@ Partial Public Class frmTCSPAudespBaixaLogicaHabilitacoes
     ''' Only the grid and button bar go to the controller. Each call makes a new one, kept only by
     ''' the Controlador property.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPAudespBaixaLogicaHabilitacoes
+    Public Function CriaAssociaControlador() As clrTCSPAudespBaixaLogicaHabilitacoes Implements ISUFormControlado(Of clrTCSPAudespBaixaLogicaHabilitacoes).CriaAssociaControlador
         CriaAssociaControlador = New clrTCSPAudespBaixaLogicaHabilitacoes(Me)
         With CriaAssociaControlador
             .trgGrade = trgGrade

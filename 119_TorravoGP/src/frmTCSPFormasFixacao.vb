@@ -15,7 +15,7 @@ Partial Public Class frmTCSPFormasFixacao
     ''' Created on first use, so whichever event fires first builds the controller, and every later
     ''' call reuses that same instance.
     ''' </summary>
-    Public ReadOnly Property Controlador() As clrTCSPFormasFixacao
+    Public ReadOnly Property Controlador() As clrTCSPFormasFixacao Implements ISUFormControlado(Of clrTCSPFormasFixacao).Controlador
         Get
             If glfControlador Is Nothing Then
                 glfControlador = CriaAssociaControlador()
@@ -27,7 +27,7 @@ Partial Public Class frmTCSPFormasFixacao
     ''' Each call builds a new controller. Only the Controlador property stores it, so a direct call
     ''' gives a second instance that the form's events never reach.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPFormasFixacao
+    Public Function CriaAssociaControlador() As clrTCSPFormasFixacao Implements ISUFormControlado(Of clrTCSPFormasFixacao).CriaAssociaControlador
         ' The controller is given the form and these control references. A control it needs must
         ' be listed here, or this initializer does not set it.
         Return New clrTCSPFormasFixacao(Me) With _

@@ -21,7 +21,7 @@ Partial Public Class frmTCSPMotivoAfastamentoAudesp
     ''' Copies control references at call time, so it must not run before InitializeComponent has
     ''' created the controls.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPMotivoAfastamentoAudesp
+    Public Function CriaAssociaControlador() As clrTCSPMotivoAfastamentoAudesp Implements ISUFormControlado(Of clrTCSPMotivoAfastamentoAudesp).CriaAssociaControlador
         Dim AssoCtrlr As clrTCSPMotivoAfastamentoAudesp
         AssoCtrlr = New clrTCSPMotivoAfastamentoAudesp(Me)
         AssoCtrlr.trgAfastamentos = trgAfastamentos

@@ -20,7 +20,7 @@ Partial Public Class frmTCSPNaturezaDocumentoLegal
     ''' Control references are copied when this runs; calling it before InitializeComponent would
     ''' hand the controller Nothing.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPNaturezaDocumentoLegal
+    Public Function CriaAssociaControlador() As clrTCSPNaturezaDocumentoLegal Implements ISUFormControlado(Of clrTCSPNaturezaDocumentoLegal).CriaAssociaControlador
         Dim AssoCtrlr As clrTCSPNaturezaDocumentoLegal
         AssoCtrlr = New clrTCSPNaturezaDocumentoLegal(Me)
         AssoCtrlr.sbbButtonBar = sbbButtonBar

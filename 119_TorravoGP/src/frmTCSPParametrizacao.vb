@@ -21,7 +21,7 @@ Implements SULibrary.ISUFormControlado(Of clrTCSPParametrizacao)
         End Get
     End Property
 
-    Public Overloads Function CriaAssociaControlador() As clrTCSPParametrizacao
+    Public Overloads Function CriaAssociaControlador() As clrTCSPParametrizacao Implements ISUFormControlado(Of clrTCSPParametrizacao).CriaAssociaControlador
         ' The object initializer assigns these controls only after the controller's constructor
         ' returns, so that constructor cannot use them yet. A control left out of this list stays
         ' unset in the controller.

@@ -30,7 +30,7 @@ Public Class frmTCSPParametrizacaoCargos
     ''' properties not set in this initializer keep their default values, so a control the
     ''' controller needs must be added to this list.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTCSPParametrizacaoCargos
+    Public Function CriaAssociaControlador() As clrTCSPParametrizacaoCargos Implements ISUFormControlado(Of clrTCSPParametrizacaoCargos).CriaAssociaControlador
         ' The frames ocxFrame1, ocxFrame2, frmAgente and frmCargos are not handed over. Only the
         ' controls inside them are.
         Return New clrTCSPParametrizacaoCargos(Me) With {.sbbButtonBar = Me.sbbButtonBar, _

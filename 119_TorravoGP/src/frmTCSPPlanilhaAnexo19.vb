@@ -11,7 +11,7 @@ Partial Public Class frmTCSPPlanilhaAnexo19
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrTCSPPlanilhaAnexo19
+    Public Function CriaAssociaControlador() As clrTCSPPlanilhaAnexo19 Implements ISUFormControlado(Of clrTCSPPlanilhaAnexo19).CriaAssociaControlador
         ' Hands the controller this form's own controls; calling this before InitializeComponent
         ' would pass Nothing for each of them.
         Return New clrTCSPPlanilhaAnexo19(Me) With {.mskDestinoArquivo = mskDestinoArquivo, .mskData = mskData, .cmdAchaArquivo = cmdAchaArquivo, .sbbButtonBar = sbbButtonBar}

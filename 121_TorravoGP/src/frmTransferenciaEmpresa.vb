@@ -24,7 +24,7 @@ Partial Public Class frmTransferenciaEmpresa
     ''' Each call builds a new controller bound to this form's controls. Only the Controlador
     ''' property caches one, so calling this directly gives a second, separate controller.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTransferenciaEmpresa
+    Public Function CriaAssociaControlador() As clrTransferenciaEmpresa Implements ISUFormControlado(Of clrTransferenciaEmpresa).CriaAssociaControlador
         ' The With block assigns these properties after the constructor has run. The
         ' constructor gets Me but cannot yet read any of these control references through its
         ' own properties. Controls left out of this list, such as the Frame3D and Label ones,

@@ -32,7 +32,7 @@ Partial Public Class frmTransferenciaHistorico
     ''' moment. Only the property above stores the result, so calling this directly gives a second
     ''' controller that the form's handlers never use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTransferenciaHistorico
+    Public Function CriaAssociaControlador() As clrTransferenciaHistorico Implements ISUFormControlado(Of clrTransferenciaHistorico).CriaAssociaControlador
         ' SelecaoFuncionario is handed over by its current field value; assigning the field after
         ' this point does not change the controller's member.
         Return New clrTransferenciaHistorico(Me) With {

@@ -6,7 +6,7 @@ Imports Torravo.GP.TempoSerForms
 
 
 Public Class frmCodigoFaixaTempo
-    Inherits TempoSerForms.frmBase
+    Inherits frmBase
 
 
     Private WithEvents glfGrid As clsGridData

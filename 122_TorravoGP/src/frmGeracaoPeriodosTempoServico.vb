@@ -19,7 +19,7 @@ Partial Class frmGeracaoPeriodosTempoServico
     Private glfControlador As clrGeracaoPeriodosTempoServico
 
 
-    Public Function CriaAssociaControlador() As clrGeracaoPeriodosTempoServico
+    Public Function CriaAssociaControlador() As clrGeracaoPeriodosTempoServico Implements ISUFormControlado(Of clrGeracaoPeriodosTempoServico).CriaAssociaControlador
         ' Only the controls listed here are handed to the controller. A new control it must reach
         ' has to be added to this initializer.
         Return New clrGeracaoPeriodosTempoServico(Me) With {.CmdBotaoConsultaEspecifica = CmdBotaoConsultaEspecifica, .mskCdFaixaTempo = mskCdFaixaTempo, .mskSqContrato = mskSqContrato, .txtNmFuncionario = txtNmFuncionario, .txtCdMatricula = txtCdMatricula, .mskcdFaixaTempoFechado = mskcdFaixaTempoFechado, .chkConsideraAdmissao = chkConsideraAdmissao, .sbbButtonBar = sbbButtonBar, .LblDsFaixa = LblDsFaixa, .mskDtInicioMovto = mskDtInicioMovto, .mskDtFimApuracao = mskDtFimApuracao, .mskdtFimMovto = mskdtFimMovto, .mskPeriodosAnterioresNoGP = mskPeriodosAnterioresNoGP, .pnlAviso = pnlAviso, .pnlAviso1 = pnlAviso1}

@@ -22,7 +22,7 @@ Partial Class frmMovimentoFaixaTempo
     ''' controller, because the Controlador property calls this only once. Calling this directly
     ''' returns a separate controller that the property does not keep.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMovimentoFaixaTempo
+    Public Function CriaAssociaControlador() As clrMovimentoFaixaTempo Implements ISUFormControlado(Of clrMovimentoFaixaTempo).CriaAssociaControlador
         Dim lctr As New clrMovimentoFaixaTempo(Me)
         lctr.mskcdFaixaTempo = mskcdFaixaTempo
         lctr.OptInSituacaoPeriodo_000 = OptInSituacaoPeriodo_000

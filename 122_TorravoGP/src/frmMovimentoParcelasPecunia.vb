@@ -20,7 +20,7 @@ Partial Public Class frmMovimentoParcelasPecunia
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrMovimentoParcelasPecunia
+    Public Function CriaAssociaControlador() As clrMovimentoParcelasPecunia Implements ISUFormControlado(Of clrMovimentoParcelasPecunia).CriaAssociaControlador
         ' The control references are copied when the controller is built. First access must come
         ' after InitializeComponent, or the controller holds Nothing for each control. Calling
         ' this directly makes a new controller that is not stored in glfControlador.

@@ -20,7 +20,7 @@ Partial Public Class frmParamLeiComp17320 : Implements SULibrary.ISUFormControla
     ''' Each call returns a new controller bound to this form. Only the one cached by Controlador
     ''' receives events; a direct call yields a controller that no handler uses.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParamLeiComp17320
+    Public Function CriaAssociaControlador() As clrParamLeiComp17320 Implements ISUFormControlado(Of clrParamLeiComp17320).CriaAssociaControlador
         '^^^[Associação de Controles]	Neste método, associe o controlador aos controles visuais do formulário
         CriaAssociaControlador = New clrParamLeiComp17320(Me)
 

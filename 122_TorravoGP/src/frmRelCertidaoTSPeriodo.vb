@@ -19,7 +19,7 @@ Public Class frmRelCertidaoTSPeriodo
     ''' The controller receives the form's own control instances, so this must run after
     ''' InitializeComponent. Before that, these fields are still Nothing.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrRelCertidaoTSPeriodo
+    Public Function CriaAssociaControlador() As clrRelCertidaoTSPeriodo Implements ISUFormControlado(Of clrRelCertidaoTSPeriodo).CriaAssociaControlador
         Return New clrRelCertidaoTSPeriodo(Me) With {.mskFaixaTempo = Me.mskFaixaTempo,
                                                      .mskDtReferencia = Me.mskDtReferencia,
                                                      .mskSqContrato = Me.mskSqContrato,

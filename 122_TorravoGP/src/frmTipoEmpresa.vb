@@ -19,7 +19,7 @@ Partial Public Class frmTipoEmpresa
 
     Dim glfControlador As clrTipoEmpresa
 
-    Public Function CriaAssociaControlador() As clrTipoEmpresa 
+    Public Function CriaAssociaControlador() As clrTipoEmpresa Implements ISUFormControlado(Of clrTipoEmpresa).CriaAssociaControlador
         ' The object initializer sets these control fields only after the constructor returns, so
         ' the clrTipoEmpresa constructor sees just the form. Each call builds a new controller,
         ' and only the one cached by Controlador receives events.

@@ -15,7 +15,7 @@ Partial Public Class frmConsultaLog
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrConsultaLog
+    Public Function CriaAssociaControlador() As clrConsultaLog Implements ISUFormControlado(Of clrConsultaLog).CriaAssociaControlador
         ' The controller gets references to this form's own controls, so its changes show directly
         ' on screen. mskdtinicialU and mskdtfinalU must stay in this list for the user tab's dates
         ' to reach it.

@@ -17,7 +17,7 @@ Partial Class frmConsultaLogCampoBoletim
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrConsultaLogCampoBoletim
+    Public Function CriaAssociaControlador() As clrConsultaLogCampoBoletim Implements ISUFormControlado(Of clrConsultaLogCampoBoletim).CriaAssociaControlador
         ' The control references are copied once, when the controller is built. A control that is
         ' added or replaced later is not seen by the controller until it is also added here.
         Return New clrConsultaLogCampoBoletim(Me) With {.mskcdcampoboletim = mskcdcampoboletim, _

@@ -21,7 +21,7 @@ Partial Public Class frmExportacao
     ''' Each call builds a new controller bound to this form's controls. Apart from the first read
     ''' of Controlador, a call gives a separate instance that the handlers never use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrExportacao
+    Public Function CriaAssociaControlador() As clrExportacao Implements ISUFormControlado(Of clrExportacao).CriaAssociaControlador
         Return New clrExportacao(Me) With {
             .cboTipoFormatacao = cboTipoFormatacao,
             .chkNmCamposPrimeiraLinha = chkNmCamposPrimeiraLinha,

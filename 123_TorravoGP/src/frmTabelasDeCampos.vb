@@ -27,7 +27,7 @@ Public Class frmTabelasDeCampos
     ''' Hands the controller this form and each control it works on. Calling this again builds a
     ''' separate controller that the Controlador property does not use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTabelasDeCampos
+    Public Function CriaAssociaControlador() As clrTabelasDeCampos Implements ISUFormControlado(Of clrTabelasDeCampos).CriaAssociaControlador
         Return New clrTabelasDeCampos(Me) With {
             .msknrCampoBoletim = Me.msknrCampoBoletim,
             .mskcdTipoCadastro = Me.mskcdTipoCadastro,

@@ -27,7 +27,7 @@ Partial Public Class frmTipoCadastro
 	''' Gives the controller references to the designer's controls. A control added to the
 	''' form stays invisible to the controller until it is also assigned here.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrTipoCadastro
+	Public Function CriaAssociaControlador() As clrTipoCadastro Implements ISUFormControlado(Of clrTipoCadastro).CriaAssociaControlador
 		CriaAssociaControlador = New clrTipoCadastro(Me)
 		CriaAssociaControlador.mskcdtipocadastro = mskcdtipocadastro
 		CriaAssociaControlador.cboTipoTabela = cboTipoTabela

@@ -17,11 +17,11 @@ Friend Class clsTriggerFENRETECMotivoAfastVerba
     Private WithEvents Frame1 As SUControls.SUFrame
     Private locTabItens As String()
 
-    Sub Evento(parParametros As SULibrary.clsContainer)
+    Sub Evento(parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
-    Function ValidarCampos() As Boolean
+    Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 
@@ -219,19 +219,19 @@ ERRO:
     Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs As String())
     End Sub
 
-    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean
+    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
         Return True
     End Function
 
-    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean
+    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
         Return True
     End Function
 
-    Public Function CarregaSituacaoIntervalos(parIntervalos As clsContainer) As Boolean
+    Public Function CarregaSituacaoIntervalos(parIntervalos As clsContainer) As Boolean Implements ITriggerTCE.CarregaSituacaoIntervalos
         Return True
     End Function
 
-    Public Function BuscaTipoAfastamentoTela() As Integer
+    Public Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
         Return 0
     End Function
 

@@ -31,10 +31,10 @@ Friend Class clsTriggerFENRETECVerba
     Private WithEvents FORM_ME As VB6Form
     Private currentTabIndex As Short
 
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
     End Sub
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 

@@ -20,7 +20,7 @@ Friend Class clsTriggerTCEMGMotivoAfastVerba : Implements ITriggerTCE
     Private locTabItens() As String
 
     'EXECUTAR COM EVENTOS PARA INCLUIR CONTROLES NA TELA
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -30,7 +30,7 @@ Friend Class clsTriggerTCEMGMotivoAfastVerba : Implements ITriggerTCE
     End Function
 
     ' Critica da telas antes de procurar registros
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
 
         Dim blnRetorno As Boolean = True
 
@@ -345,17 +345,17 @@ ERR_EXCLUIR:
 
     End Sub
 
-    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean
+    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
 
         Return True
 
     End Function
 
-    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean
+    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
         Return True
     End Function
 
-    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean
+    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CarregaSituacaoIntervalos
         If parIntervalos.Count > 0 Then
             parIntervalos.MoveFirst()
             ' Every row is taken to share the first row's cdAfastamento, so one query fetches
@@ -385,7 +385,7 @@ ERR_EXCLUIR:
         Return True
     End Function
 
-    Public Function BuscaTipoAfastamentoTela() As Integer
+    Public Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
 
         Dim cdAfastamento As Integer
         ' Blank or non-numeric text returns 0, meaning no type.

@@ -29,7 +29,7 @@ Friend Class clsTriggerTCEMG_Verba
     Private currentTabIndex As Short
     Private tpNaturezaRubrica As String = ""
 
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 
@@ -62,7 +62,7 @@ Friend Class clsTriggerTCEMG_Verba
 
     End Sub
 
-    Function ValidarCampos() As Boolean
+    Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 

@@ -24,11 +24,11 @@ Friend Class clsTriggerTCEPRFundoPrev
         Return True
     End Function
 
-    Public Function ValidarCampos() As Boolean
+    Public Function ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
         Return True
     End Function
 
-    Public Sub Evento(ByVal parParametros As clsContainer)
+    Public Sub Evento(ByVal parParametros As clsContainer) Implements ITriggerTCE.Evento
 
     End Sub
 

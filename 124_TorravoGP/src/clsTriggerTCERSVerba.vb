@@ -31,7 +31,7 @@ Friend Class clsTriggerTCERSVerba
     Private WithEvents FORM_ME As VB6Form
     Dim currentTabIndex As Short
 
-    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer)
+    Public Sub Evento(ByVal parParametros As SULibrary.clsContainer) Implements ITriggerTCE.Evento
     End Sub
 
     Private Function Critica(parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.Critica

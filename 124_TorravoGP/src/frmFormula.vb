@@ -22,7 +22,7 @@ Public Class frmFormula : Implements SULibrary.ISUFormControlado(Of clrFormula)
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrFormula
+    Public Function CriaAssociaControlador() As clrFormula Implements ISUFormControlado(Of clrFormula).CriaAssociaControlador
         ' Every control the controller works with is handed over here by reference. A control
         ' added in the designer must also be listed here, or the matching field on the controller
         ' stays Nothing. This method returns a new controller on every call and does not store it,

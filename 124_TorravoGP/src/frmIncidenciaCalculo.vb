@@ -23,7 +23,7 @@ Public Class frmIncidenciaCalculo
 	End Property
 
 	' Cria o relacionamento entre o formulário e o controlador, associando os controles
-	Public Function CriaAssociaControlador() As clrIncidenciaCalculo
+	Public Function CriaAssociaControlador() As clrIncidenciaCalculo Implements ISUFormControlado(Of clrIncidenciaCalculo).CriaAssociaControlador
 		' The form passes the controller itself and each control reference only through this
 		' initializer. A control added in the designer reaches the controller only if it is also
 		' named here. Calling this directly builds a second controller that Controlador does not

@@ -20,7 +20,7 @@ Public Class frmInstalacaoCalendario
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrInstalacaoCalendario
+    Public Function CriaAssociaControlador() As clrInstalacaoCalendario Implements ISUFormControlado(Of clrInstalacaoCalendario).CriaAssociaControlador
         ' The controller works on these form controls directly. A mask's number need not match its
         ' frame: mskcdVerba_001 sits in fraVerba_002 (extra night hours) and mskcdVerba_002 in
         ' fraVerba_001 (excess day hours).

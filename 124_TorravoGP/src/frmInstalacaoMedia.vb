@@ -30,7 +30,7 @@ Public Class frmInstalacaoMedia : Inherits frmBase
 	''' Controlador receives the event handlers below, so this should not be called to get the
 	''' current controller.
 	''' </summary>
-	Public Function CriaAssociaControlador() As clrInstalacaoMedia
+	Public Function CriaAssociaControlador() As clrInstalacaoMedia Implements ISUFormControlado(Of clrInstalacaoMedia).CriaAssociaControlador
 		Return New clrInstalacaoMedia(Me) With { _
 			.cboinMesInicioPeriodo = Me.cboinMesInicioPeriodo, _
 			.cboinRefBaseMedia = Me.cboinRefBaseMedia, _

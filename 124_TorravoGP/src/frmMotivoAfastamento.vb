@@ -50,7 +50,7 @@ Partial Public Class frmMotivoAfastamento
     Public WithEvents mskcdVerba0 As SUControls.SUMask
     Public WithEvents lblCategoria As SUControls.SULabel
 
-    Public ReadOnly Property Controlador() As clrMotivoAfastamento
+    Public ReadOnly Property Controlador() As clrMotivoAfastamento Implements ISUFormControlado(Of clrMotivoAfastamento).Controlador
         Get
             ' The controller is created on first read and then reused, so every handler below
             ' shares one instance and one set of control references.
@@ -65,7 +65,7 @@ Partial Public Class frmMotivoAfastamento
     ''' references. Only the Controlador property stores the result, so a direct call yields a
     ''' second controller that nothing keeps.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrMotivoAfastamento
+    Public Function CriaAssociaControlador() As clrMotivoAfastamento Implements ISUFormControlado(Of clrMotivoAfastamento).CriaAssociaControlador
         CriaAssociaControlador = New clrMotivoAfastamento(Me)
         ' Each control is passed as the reference held at the moment of the call. A field not yet
         ' filled by InitializeComponent would arrive as Nothing, so this must run after the

@@ -21,7 +21,7 @@ Partial Public Class frmParametroMargemReal
     ''' Each call builds a new controller that is not cached in glfControlador. It copies the
     ''' control references as they are now, so the controls must already exist.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrParametroMargemReal
+    Public Function CriaAssociaControlador() As clrParametroMargemReal Implements ISUFormControlado(Of clrParametroMargemReal).CriaAssociaControlador
         Return New clrParametroMargemReal(Me) With {
             .sbbButtonBar = sbbButtonBar,
             .mskcdVerbaMarReal = mskcdVerbaMarReal,

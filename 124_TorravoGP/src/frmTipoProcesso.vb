@@ -28,7 +28,7 @@ Public Class frmTipoProcesso
     ''' The controller gets this form and the very control instances built in InitializeComponent. A
     ''' control it must drive has to be handed over here as well.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTipoProcesso
+    Public Function CriaAssociaControlador() As clrTipoProcesso Implements ISUFormControlado(Of clrTipoProcesso).CriaAssociaControlador
         Return New clrTipoProcesso(Me) With {
             .sbbButtonBar = sbbButtonBar,
             .mskCdTipoProcesso = mskCdTipoProcesso,

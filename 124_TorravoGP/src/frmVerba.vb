@@ -35,7 +35,7 @@ Partial Public Class frmVerba
   ''' list is not passed to it, and a field reassigned later does not reach a controller that
   ''' already exists.
   ''' </summary>
-  Public Function CriaAssociaControlador() As clrVerba
+  Public Function CriaAssociaControlador() As clrVerba Implements ISUFormControlado(Of clrVerba).CriaAssociaControlador
     Return New clrVerba(Me) With {
       .chkCompoeTetoRemuneratorio = Me.chkCompoeTetoRemuneratorio,
       .mskCodIncCPRP = Me.mskCodIncCPRP,

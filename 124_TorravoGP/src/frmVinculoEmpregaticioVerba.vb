@@ -23,7 +23,7 @@ Public Partial Class frmVinculoEmpregaticioVerba
         End Get
     End Property
 
-    Public Function CriaAssociaControlador() As clrVinculoEmpregaticioVerba
+    Public Function CriaAssociaControlador() As clrVinculoEmpregaticioVerba Implements ISUFormControlado(Of clrVinculoEmpregaticioVerba).CriaAssociaControlador
         ' The controller keeps the control references read at this moment. If Controlador is read
         ' before InitializeComponent has run, these would be Nothing, and the cached controller is
         ' never rebuilt. Each call makes a new controller, and calling this directly does not

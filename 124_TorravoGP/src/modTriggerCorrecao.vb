@@ -283,19 +283,19 @@ Err_cmdDeletar_Click:
         Next
     End Sub
 
-    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean
+    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
         Return True
     End Function
 
-    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean
+    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
         Return True
     End Function
 
-    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean
+    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CarregaSituacaoIntervalos
         Return True
     End Function
 
-    Public Function BuscaTipoAfastamentoTela() As Integer
+    Public Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
         Return 0
     End Function
 
@@ -366,19 +366,19 @@ Friend Class clsTriggerTCESP_Verba
 
     End Function
 
-    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean
+    Public Function PodeInserirExcluirLinhaNoGrid(grid As SUControls.SUGrid) As Boolean Implements ITriggerTCE.PodeInserirExcluirLinhaNoGrid
         Return True
     End Function
 
-    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean
+    Public Function CriticaExcluir(parParametros As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CriticaExcluir
         Return True
     End Function
 
-    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean
+    Public Function CarregaSituacaoIntervalos(parIntervalos As SULibrary.clsContainer) As Boolean Implements ITriggerTCE.CarregaSituacaoIntervalos
         Return True
     End Function
 
-    Public Function BuscaTipoAfastamentoTela() As Integer
+    Public Function BuscaTipoAfastamentoTela() As Integer Implements ITriggerTCE.BuscaTipoAfastamentoTela
         Return 0
     End Function
 

@@ -19,7 +19,7 @@ Partial Public Class frmDeclaracaoValeTransp
     ''' Receives the controls the designer created, so it must not run before InitializeComponent
     ''' has assigned them, or the controller would hold Nothing.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrDeclaracaoValeTransp
+    Public Function CriaAssociaControlador() As clrDeclaracaoValeTransp Implements ISUFormControlado(Of clrDeclaracaoValeTransp).CriaAssociaControlador
         Return New clrDeclaracaoValeTransp(Me) With {
             .sbbButtonBar = Me.sbbButtonBar,
             .mskCdTexto = Me.mskCdTexto,

@@ -18,7 +18,7 @@ Public Class frmManutencaoValeTransporte
     ''' at that moment. Only the Controlador property keeps one, so call this directly only if a
     ''' separate, uncached instance is wanted.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrManutencaoValeTransporte
+    Public Function CriaAssociaControlador() As clrManutencaoValeTransporte Implements ISUFormControlado(Of clrManutencaoValeTransporte).CriaAssociaControlador
         Dim objControlador As New clrManutencaoValeTransporte(Me)
         With objControlador
             .lblCdLotacao = Me.lblCdLotacao

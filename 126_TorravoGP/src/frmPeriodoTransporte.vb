@@ -13,7 +13,7 @@ Public Class frmPeriodoTransporte
     ''' <summary>
     ''' Retorna, após criar se necessário, o controlador do form.
     ''' </summary>
-    Public ReadOnly Property Controlador() As clrPeriodoTransporte
+    Public ReadOnly Property Controlador() As clrPeriodoTransporte Implements ISUFormControlado(Of clrPeriodoTransporte).Controlador
         Get
             ' The controller is created on first access. Every event handler below goes through
             ' this property, so whichever event fires first creates it.
@@ -29,7 +29,7 @@ Public Class frmPeriodoTransporte
     ''' <summary>
     ''' Cria e associa o controlador da forma
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrPeriodoTransporte
+    Public Function CriaAssociaControlador() As clrPeriodoTransporte Implements ISUFormControlado(Of clrPeriodoTransporte).CriaAssociaControlador
         ' The With block sets these controls only after the clrPeriodoTransporte constructor has
         ' returned, so that constructor cannot use them yet.
         Return New clrPeriodoTransporte(Me) With _

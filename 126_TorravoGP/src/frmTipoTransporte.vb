@@ -27,7 +27,7 @@ Partial Public Class frmTipoTransporte
     ''' Each call returns a new controller; only Controlador stores one, so an instance obtained
     ''' here directly is never reached by the form's events.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrTipoTransporte
+    Public Function CriaAssociaControlador() As clrTipoTransporte Implements ISUFormControlado(Of clrTipoTransporte).CriaAssociaControlador
 
         Return New clrTipoTransporte(Me) With
             {
