@@ -8,7 +8,6 @@ Imports SULibrary
 Partial Public Class clrAtoLegal
     Inherits SULibrary.SUControlador
 
-    Private Property locParametrosTCE As clsContainer
 
 #Region "Controles do Form"
 

@@ -22,7 +22,6 @@ Imports SULibrary.SUIntegridadeReferencial
 Partial Public Class clrAtoLegal
     Inherits SULibrary.SUControlador
 
-    Private WithEvents locParametrosTCE As SULibrary.clsContainer
 
 
     ''' <summary>

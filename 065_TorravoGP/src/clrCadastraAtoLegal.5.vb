@@ -10,7 +10,6 @@ Imports VBLibrary.VBRUN
 Partial Public Class clrCadastraAtoLegal
     Inherits SUControlador
 
-    Public Property ID_MovAtoLegal As Integer
 
     Sub sbbButtonBar_Exclui()
 

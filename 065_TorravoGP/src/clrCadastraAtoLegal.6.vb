@@ -7,7 +7,6 @@ Imports SULibrary
 Partial Public Class clrCadastraAtoLegal
     Inherits SUControlador
 
-    Public Property ID_MovAtoLegal As Integer
 
     ''' <summary>
     ''' Builds the UPDATE for MovimentoAtoLegal. Date literals go between # in mm/dd/yyyy form,

@@ -14,11 +14,6 @@ Imports GARMETIX.GP.AcessoDados
 Partial Public Class clrCadastraAtoLegal
     Inherits SULibrary.SUControlador
 
-    ''' <summary>
-    ''' Zero marks a new movement. Limpa in INTFER mode uses it to decide whether the document key
-    ''' fields are cleared too.
-    ''' </summary>
-    Public Property ID_MovAtoLegal As Integer
 
     ''' <summary>
     ''' Resets the form according to glbNmModulo, glbDocumentoLegal.InModulo and glfInProcesso, then

@@ -86,19 +86,16 @@ Partial Public Class clrDemonstrativoFolha
     'Tabela que Vai guardar os totais por quebra
     'MANUTENÇÃO MATRÍCULA NO SISTEMA
     Dim locVerbas() As typQualquer
-    Dim locTotNivelF() As typQualquer
     Dim locTotNivel13Salario() As typQualquer
     Dim locTotNivel13SalarioF() As typQualquer
     Dim locTotCargoF() As typQualquer
     'MANUTENÇÃO MATRÍCULA NO SISTEMA
-    Private locLinhaLotacao As String
     Private locTipoProcesso As Short
     'manutenção - histórico de datas
     Private locHistoricoDatas() As typQualquer
     Private locHistoricoDatasQuebra() As typQualquer
     Private locHistoricoDatasNivel(,,) As typQualquer
     'manutenção - histórico de datas
-    Private locVerbasAux() As typQualquer
     Private locOrdemF As Short
     Private ArrayWork() As typQualquer
     Dim locTabItens() As String

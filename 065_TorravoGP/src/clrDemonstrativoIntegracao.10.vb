@@ -5,13 +5,6 @@ Imports VBLibrary
 Partial Public Class clrDemonstrativoIntegracao
     Inherits SUControlador
 
-    Public Property mskdtDe As ISUMask
-    Public Property mskdtAte As ISUMask
-    Public Property cboSqCalculo As ISUComboBox
-    Public Property chkProvisao As ISUCheckBox
-    Public Property mskcdtipointegracao As ISUMask
-    Public Property lblmsg As ISULabel
-    Public Property optDtCompetencia As ISUOptionButton
 
 #Region "Verificacao de Criticas"
     ''' <summary>

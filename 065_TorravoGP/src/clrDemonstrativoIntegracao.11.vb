@@ -416,33 +416,18 @@ Partial Public Class clrDemonstrativoIntegracao
 
     End Sub
 
-    Public Property cboTipoCalculo As SUControls.ISUComboBox
 
-    Public Property mskdtDe As SUControls.ISUMask
 
-    Public Property mskdtAte As SUControls.ISUMask
 
-    Public Property cboSqCalculo As SUControls.ISUComboBox
 
-    Public Property chkProvisao As SUControls.ISUCheckBox
 
-    Public Property sbbButtonBar As SUControls.ISUButtonBar
 
-    Public Property mskcdtipointegracao As SUControls.ISUMask
 
-    Public Property lblmsg As SUControls.ISULabel
 
-    Public Property chkFolha As SUControls.ISUCheckBox
 
-    Public Property optDtCompetencia As SUControls.ISUOptionButton
 
-    Public Property frmProvisao As SUControls.ISUFrame
 
-    Public Property optProvisaoMes As SUControls.ISUOptionButton
 
-    Public Property optDtPagto As SUControls.ISUOptionButton
 
-    Public Property optProvisaoIntegral As SUControls.ISUOptionButton
 
-    Public Property pnlPercentual As SUControls.SUSSPanel
 End Class

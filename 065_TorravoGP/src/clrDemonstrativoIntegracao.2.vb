@@ -5,17 +5,6 @@ Imports VBLibrary
 Partial Public Class clrDemonstrativoIntegracao
     Inherits SUControlador
 
-    Public Property cboTipoCalculo As ISUComboBox
-    Public Property mskdtDe As ISUMask
-    Public Property mskdtAte As ISUMask
-    Public Property cboSqCalculo As ISUComboBox
-    Public Property chkProvisao As ISUCheckBox
-    Public Property mskcdtipointegracao As ISUMask
-    Public Property lblmsg As ISULabel
-    Public Property chkFolha As ISUCheckBox
-    Public Property optDtCompetencia As ISUOptionButton
-    Public Property frmProvisao As ISUFrame
-    Public Property pnlPercentual As SUSSPanel
 
 
 #Region "Botao Imprime"

@@ -9,12 +9,6 @@ Imports GP.GlobaisFormulario
 Partial Public Class clrDemonstrativoIntegracao
     Inherits SUControlador
 
-    Public Property cboTipoCalculo As SUControls.ISUComboBox
-    Public Property mskdtDe As SUControls.ISUMask
-    Public Property mskdtAte As SUControls.ISUMask
-    Public Property cboSqCalculo As SUControls.ISUComboBox
-    Public Property chkProvisao As SUControls.ISUCheckBox
-    Public Property frmProvisao As SUControls.ISUFrame
 
     Public Sub Form_Load()
         Try

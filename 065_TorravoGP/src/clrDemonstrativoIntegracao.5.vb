@@ -13,7 +13,6 @@ Imports GP.Rotinas
 Partial Public Class clrDemonstrativoIntegracao
     Inherits SULibrary.SUControlador
 
-    Public Property cboTipoCalculo As SUControls.ISUComboBox
 
 
     ''' <summary>

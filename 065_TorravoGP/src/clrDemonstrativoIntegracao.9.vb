@@ -12,14 +12,6 @@ Partial Public Class clrDemonstrativoIntegracao
 
 #Region "Declaração de Variaveis e Constantes"
 
-    Public Property cboTipoCalculo As ISUComboBox
-    Public Property mskdtDe As ISUMask
-    Public Property mskdtAte As ISUMask
-    Public Property mskcdtipointegracao As ISUMask
-    Public Property optDtCompetencia As ISUOptionButton
-    Public Property optProvisaoMes As ISUOptionButton
-    Public Property optDtPagto As ISUOptionButton
-    Public Property optProvisaoIntegral As ISUOptionButton
 
 #End Region
 

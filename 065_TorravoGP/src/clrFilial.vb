@@ -21,19 +21,15 @@ Inherits SULibrary.SUControlador
     Private loccdUFAnt As Short
     Private locCdMunicipioAnt As Double
     Private LocInclui As Short
-    Dim locStringCGC As String
     Private LocCdIndicadorSalario As Short
-    Private locChamada As String
     Private LocFormaPreenchimento As Short
     Private LocGravaRenumeracao As Short
     Private locPrimeiraVez As Boolean
     Dim ufFilialAnterior As String
     Dim ufFilialAtual As String
-    Dim glfclseSocialValida As New clseSocialValida
     'SMS nr.52902 - Inicio
     Private glfFilialMatrizAnt As Short
     'SMS nr.52902 - Fim
-    Private locParametrosTCE As New SULibrary.clsContainer
     Private locFactoryTriggerTCE As ITriggerTCE
     ''' <summary>
     ''' Branches of a company in ES get their own trigger, and every other state uses the generic

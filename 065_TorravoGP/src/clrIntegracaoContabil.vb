@@ -29,9 +29,6 @@ Partial Public Class clrIntegracaoContabil
     Dim locNrDiasUteis As Short
     Dim locAgencia As Short
     Dim locValorTotal As Decimal
-    Dim LocMascara As String
-    Dim locTrabalho As String
-    Dim locLinha As String
     Dim locDataGravacao As Object
     Dim LocCdOrganogramaContabil As Short
     Dim LocContadorInt As Short
@@ -40,10 +37,8 @@ Partial Public Class clrIntegracaoContabil
     Dim LocNiveis() As String
     Dim LocTabCriticas() As String
     Dim locNivelInteg As Short
-    Dim LocNomeTabelaWork As String
     Dim LoccdTipoObrigacao(,) As String
     Dim ArrayQuebraCampo() As typQualquer
-    Dim LocCdLotacao As String
     Dim snpMovimentoContabilidade As VBLibrary.DAORecordset
     Dim LocCamposTotal() As typQualquer
     Dim i As Short, x As Short, Y As Short

@@ -6,7 +6,6 @@ Imports VBLibrary
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices
 Partial Public Class clsHistoricoTSApuracao
-    Dim glfDtInicioPgtoFxTpo$
 
 
     ''' <summary>

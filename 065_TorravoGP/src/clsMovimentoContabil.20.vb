@@ -4,7 +4,6 @@ Imports SULibrary
 Imports VBLibrary
 
 Partial Public Class clsMovimentoContabil
-    Private Property locContainerICTipo As clsContainer
 
     Private Sub VerificaIndicadorFuncional()
         ' After this call index 0 is unused. Index 1 holds the indicator only when cdIndicador

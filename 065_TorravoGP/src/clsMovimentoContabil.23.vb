@@ -11,7 +11,6 @@ Partial Public Class clsMovimentoContabil
 
 
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
 
     ''' <summary>
     ''' Linear scan from the first row. It returns True only when matrícula, contrato and verba all

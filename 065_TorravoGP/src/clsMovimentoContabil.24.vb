@@ -4,11 +4,6 @@ Imports VBLibrary
 Partial Public Class clsMovimentoContabil
 #Region " Propriedades / Variáveis "
 
-    ''' <summary>
-    ''' inReferencia and cdOrganogramaContabil are read from the container's current row on every
-    ''' update, so it must be positioned before either pass runs.
-    ''' </summary>
-    Private WithEvents locContainerICTipo As SULibrary.clsContainer
 
 #End Region
 

@@ -9,7 +9,6 @@ Imports GP.Dominio
 
 Partial Public Class clsMovimentoContabil
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
 
     ''' <summary>
     ''' Fills each level-5 posting field that is ticked 'Sim' for the period, using the level-8

@@ -2,7 +2,6 @@ Imports SULibrary
 
 Partial Public Class clsMovimentoContabil
 
-    Private Property locContainerICTipo As clsContainer
 
     Private Sub AbreICTipo()
         'Seleciona o tipo de integração débito ou crédito

@@ -11,7 +11,6 @@ Imports VBLibrary.VB6ArrayMethods
 Partial Public Class clsMovimentoContabil
 
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
 
     Private Sub subSalvaLocalContabil(parTabelaWorkFicha As String)
 

@@ -25,7 +25,6 @@ Imports GP.Toast
 Imports System.Runtime.InteropServices
 
 Partial Public Class clsMovimentoContabil
-  Private Property locContainerICTipo As clsContainer
 
   ''' <summary>
   ''' Links work records to accounting locations for the exercise month and year, then reports

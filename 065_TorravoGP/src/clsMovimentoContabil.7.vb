@@ -6,7 +6,6 @@ Imports GP.DAO
 
 Partial Public Class clsMovimentoContabil
  ' Declaração de campos
-    Private Property locContainerICTipo As clsContainer
 
     ' Declaração de métodos private
     Private Sub CarregarSaldoParaRetencao(ByVal dadosSelecaoFuncionario As Seleciona)

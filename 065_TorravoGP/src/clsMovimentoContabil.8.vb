@@ -7,7 +7,6 @@ Imports GP.Dominio
 
 Partial Public Class clsMovimentoContabil
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
 
 
     ''' <summary>

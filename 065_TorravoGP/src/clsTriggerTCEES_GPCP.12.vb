@@ -4,7 +4,6 @@ Imports VBLibrary
 Partial Public Class clsTriggerTCEES_GPCP
     Implements clsTriggerTCE_GPCP
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
 
     Private Sub zzzCriaTabelaTempMovimento(PTabela)
         ' The table is created only when this check does not return True; an existing table is

@@ -5,7 +5,6 @@ Partial Public Class clsTriggerTCEES_GPCP
     Implements clsTriggerTCE_GPCP
 
 
-    Private WithEvents locContainerIC As clsContainer
 
 #Region "GERAÇÃO DO REGISTRO 11"
 

@@ -6,10 +6,6 @@ Imports VBLibrary
 Partial Public Class clsTriggerTCEES_GPCP
     Implements clsTriggerTCE_GPCP
 
-    ''' <summary>
-    ''' This container receives the loaded rows, and a new one is made before each load.
-    ''' </summary>
-    Private Property locContainerIC As SULibrary.clsContainer
 
 #Region "Geração de registros para TCE-ES"
     ' ALTERAÇÃO - NOVAS CLASSES DE VERBAS DO RPPS À PARTE 

@@ -10,7 +10,6 @@ Partial Public Class clsTriggerTCEES_GPCP
     'variaveis para o berç de parametros enviado por outro assembly;
     '
 
-    Private Property locContainerIC As clsContainer
 
     ''' <summary>
     ''' Reports whether any accounting posting exists in the month of parCompetencia, so that a

@@ -4,7 +4,6 @@ Imports VBLibrary
 Partial Public Class clsTriggerTCEES_GPCP
     Implements clsTriggerTCE_GPCP
 
-    Private Property locContainerIC As SULibrary.clsContainer
 
     ''' <summary>
     ''' Builds and saves record 12 for the reference month. glfdtCompetencia, glfdtMovimento and

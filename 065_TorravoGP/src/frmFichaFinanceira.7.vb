@@ -8,7 +8,6 @@ Imports SULibrary.modSUTOOLTIP
 Partial Public Class frmFichaFinanceira
     Inherits Torravo.GP.frmBase
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
     ''' <summary>
     ''' impressao do relatorio de empregado registro controlado

@@ -9,7 +9,6 @@ Partial Public Class frmFichaFinanceira
     #Region "Variaveis Locais"
     #End Region
 
-    Private Property SelecaoFuncionario() As clsSelecionarFuncionario
 
     Private Sub CarregaTipoProcesso()
         Me.cboTipoProcesso.Clear()

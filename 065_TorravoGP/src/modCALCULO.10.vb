@@ -22,14 +22,8 @@ Public Module modCALCULO
 	
 	Public snpWorkFerias As VBLibrary.DAORecordset
 
-	Dim locDtPagtoFerias As String
 	
-	Dim LocTipoPeriodo As VBLibrary.VB6FixedString
 	
-	''' <summary>
-	''' Filled outside this routine; only indexes 1 and 2 are read here.
-	''' </summary>
-	Dim locDiasFerias_2Mes() As Short
 	''' <summary>
 	''' Fills the vacation pay items for the current employee in arrayVerbaFicha, each reached
 	''' through arrayVerbaApontador by item code. It reads module state that must be set before the

@@ -5,7 +5,6 @@ Imports VBLibrary.VB6Methods
 Public Module modCALCULO
 
    Public glcinTransitaFolhaComp As Boolean
-   Public LocNomeTabelaValida As String
 
    Public Sub sp_DeletaFichaGeral(ByVal PData, ByVal PtpCalculo, ByVal PsqHabilitacao, ByVal PTabela)
       Dim lclinProcedureDeleta As String

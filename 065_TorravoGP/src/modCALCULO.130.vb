@@ -26,7 +26,6 @@ Imports GARMETIX.GP.Utils
 
 Partial Public Module modCALCULO
 
-	Private Property glbcls14Salario As cls14Salario
 
 	''' <summary>
 	''' Rotina responsável por verificar a existencia de afastamentos sem retorno ou de periodo de ferias em aberto

@@ -11,16 +11,6 @@ Public Module modFILTRO
 
     'Variáveis Globais do Filtro------------------------------------------------
     Public ArrayVariavel() As glbSnapshotVariavel
-    ''' <summary>
-    ''' Empty until LeituraMascaraOrganograma finds the main chart. It is also left empty when the
-    ''' query fails or returns no row.
-    ''' </summary>
-    Public locMascaraOrganograma As String
-    ''' <summary>
-    ''' Slots 1 to 58 are written and slot 0 is never written, so this array must be ReDim'd with an
-    ''' upper bound of at least 58 before HabilitaSnapshot runs.
-    ''' </summary>
-    Dim ArrayHabilitaSnapshot() As Short
     '----------------------------------------------------------------------------
 
     Public Sub HabilitaSnapshot(ByVal PTabela As Object, ByRef PnrCadastroVariavel As String, ByVal dadosSelecaoFuncionario As Seleciona)

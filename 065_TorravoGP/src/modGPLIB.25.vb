@@ -18,7 +18,6 @@ Partial Public Module modGPLIB
 
 #Region "AtualizaSQL"
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
 #End Region
 

@@ -8,7 +8,6 @@ Imports System.Windows.Forms
 
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     ''' <summary>
     ''' Each control after the first is shifted right by the first control's width and takes the

@@ -5,7 +5,6 @@ Imports SULibrary
 
 Partial Public Module modGPLIB
 
-Private Const ERROR_BAD_FORMAT As Integer = 11
 
 
 	' ====================================================================

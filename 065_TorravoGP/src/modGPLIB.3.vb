@@ -20,7 +20,6 @@ Imports LayoutsESocial.Utils
 
 
 Partial Public Module modGPLIB
-    Public glbTabelaWork2 As String
 
     Function RefazHistoricoAfastamentoIntervalo(pcdMatricula As Double, pSqContrato As Short, PcdMotivoAfastamento As Short) As Boolean
         ' The work table names include the main window handle, so each running instance uses its

@@ -16,7 +16,6 @@ Imports VBLibrary.modVBCrystalReports
 
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
 #Region "Public Functions"
 

@@ -16,7 +16,6 @@ Imports GP.DAO
 
 Partial Public Module modGPLIB
 
-    Private locFormulario As String
 
     Public Function Verifica_Parametros() As Short
         

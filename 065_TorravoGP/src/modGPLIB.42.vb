@@ -13,7 +13,6 @@ Imports System.Security.Cryptography
 Imports GARMETIX.eSocial
 
 Partial Module modGPLIB
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     Public Sub Inicializa_Modulo()
 

@@ -1,8 +1,6 @@
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
-    Public glbDiretorioWindows As String
 
     ''' <summary>
     ''' Clears the form's input controls; labels and buttons are left alone.

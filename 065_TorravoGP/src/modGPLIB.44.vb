@@ -7,7 +7,6 @@ Imports SULibrary
 
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     'Pessoa
 

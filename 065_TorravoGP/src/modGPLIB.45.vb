@@ -14,7 +14,6 @@ Imports GARMETIX.GP.AcessoDados
 
 Partial Public Module modGPLIB
 	
-    Const ERROR_BAD_FORMAT As Integer = 11
 	
 	'08/10/2003
 

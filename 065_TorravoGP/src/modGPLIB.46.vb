@@ -8,7 +8,6 @@ Imports SULibrary.dbVariables
 Imports GP.Bibli
 Partial Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     ''' <summary>
     ''' Resolves a person from the typed name and returns the result in module globals: glbCdPessoa,

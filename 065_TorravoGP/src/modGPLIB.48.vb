@@ -10,7 +10,6 @@ Imports GP.modComum
 Imports VBLibrary
 
 Partial Public Module modGPLIB
-    Private Const ERROR_BAD_FORMAT As Integer = 11
     '
     ' Variaveis utilizadas exclusivamente do Nome do Funcionário para a Parte Fixa - inicio
 

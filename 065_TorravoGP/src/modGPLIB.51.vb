@@ -20,10 +20,7 @@ Public Module modGPLIB
     Public GlblocLen As Short
     Public glbPessoaDuplicada As Double
 
-    Const ERROR_BAD_FORMAT = 11
 
-    Public glbnmFuncionario As String
-    Public GlbDarExitSub As String
 
     ''' <summary>
     ''' Looks up a person whose name starts with glbnmFuncionario. Exactly one match is taken

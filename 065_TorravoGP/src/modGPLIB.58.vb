@@ -19,7 +19,6 @@ Partial Public Module modGPLIB
 
 #Region " Declaracoes Mensageria"
 
-   Private Const WM_COPYDATA As Integer = 74&
 
 #End Region
 

@@ -9,7 +9,6 @@ Imports GP.Extensoes
 
 Partial Public Module modGPLIB
 
-    Private locTabela2 As String
 
     ''' <summary>
     ''' Copies every remaining row of snpWork into a work table, moving the cursor to EOF. When

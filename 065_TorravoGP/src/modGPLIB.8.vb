@@ -10,7 +10,6 @@ Imports GP.Comum
 
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     Public Sub BackupTrataErro()
         ' ** Declaração de Variáveis **

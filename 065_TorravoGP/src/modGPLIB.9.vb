@@ -28,7 +28,6 @@ Imports SULibrary.modSUVASCULHAR
 Imports SULibrary.modSUMASK
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     Private Function NumeroSql(ByVal valor As String) As String
         Return CDec(valor).ToString(System.Globalization.CultureInfo.InvariantCulture)

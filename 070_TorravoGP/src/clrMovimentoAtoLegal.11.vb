@@ -10,7 +10,6 @@ Partial Public Class clrMovimentoAtoLegal
 #Region "Variaveis"
 
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
 #End Region
 

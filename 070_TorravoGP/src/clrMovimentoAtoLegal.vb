@@ -42,7 +42,6 @@ Partial Public Class clrMovimentoAtoLegal
 	Dim glfContador As Short
 	Dim ArrayAnterior(,) As Object
 	Dim glfAux As Short
-	Dim glfAux2 As String
 	Dim glfAux3 As Short
 	Dim glfAux4 As Short
 	Dim glfAux5 As Short

@@ -10,7 +10,6 @@ Imports VBLibrary
 Partial Public Class clrConcurso
     Inherits SUControlador
 
-    Private Property locParametrosTCE As clsContainer
 
     Private Sub Leitura()
         picTabs.Enabled = True

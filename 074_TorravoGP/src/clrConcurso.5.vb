@@ -6,8 +6,6 @@ Partial Public Class clrConcurso
     Inherits SUControlador
 
 
-    Private Property locParametrosTCE As clsContainer
-    Private Property glfclsArquivo As clsArquivoBLL
 
 
 

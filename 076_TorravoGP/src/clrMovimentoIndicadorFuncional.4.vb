@@ -10,14 +10,6 @@ Partial Public Class clrMovimentoIndicadorFuncional
 
     Private glfIndicadores(,) As Object
 
-    Public WithEvents trgMovimento As SUControls.SUGrid
-    Public WithEvents pnlImprime As SUControls.ISUPictureBox
-    Public WithEvents fraInformar As SUControls.ISUFrame
-    Public WithEvents fraGera As SUControls.ISUFrame
-    Public WithEvents fraDados As SUControls.ISUFrame
-    Public WithEvents mskcdIndicador As SUControls.ISUMask
-    Public WithEvents optValor As SUControls.ISUOptionButton
-    Public WithEvents optMatricula As SUControls.ISUOptionButton
     Public WithEvents trgDataControl As SUControls.SUGrid
     Public WithEvents optIndicador As SUControls.ISUOptionButton
     Public WithEvents trgIndicadores As SUControls.ISUGrid

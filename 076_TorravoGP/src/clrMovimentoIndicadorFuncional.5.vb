@@ -12,7 +12,6 @@ Partial Public Class clrMovimentoIndicadorFuncional
 	''' description, 11 mandatory flag.
 	''' </summary>
 	Dim glfMovimento As Object(,)
-	Dim glfIndicadores As Object(,)
     ''' <summary>
     ''' Filled with the same values as glfMovimento while loading, except column 10, so it holds the
     ''' values as they were read.
@@ -20,8 +19,6 @@ Partial Public Class clrMovimentoIndicadorFuncional
     Dim glfArrayAnterior As Object(,)
 
     Public WithEvents txtCdMatricula As SUControls.ISUMask
-    Public WithEvents trgDataControl As SUControls.SUGrid
-    Public WithEvents trgIndicadores As SUControls.ISUGrid
 
     Private Sub cmdSeleciona_Click()
         On Error GoTo TrataErro

@@ -3,7 +3,6 @@ Imports SULibrary
 Partial Public Class clrMovimentoIndicadorFuncional
     Inherits SULibrary.SUControlador
 
-    Public WithEvents optIndicador As SUControls.ISUOptionButton
     Public WithEvents txtIntervaloDe As SUControls.ISUMask
     Public WithEvents txtIntervaloAte As SUControls.ISUMask
     Public WithEvents lblNmFuncionario As SUControls.ISULabel

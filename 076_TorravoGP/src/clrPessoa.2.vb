@@ -7,7 +7,6 @@ Imports Torravo.GP.Fechamento
 Partial Public Class clrPessoa
    Inherits SUControlador
 
-   Private locParametrosTCEE As New clsContainer
    Private OBJeSocialValida As New clseSocialValida
 
    '   Inclusão do eSocial V02_00_00 inicio

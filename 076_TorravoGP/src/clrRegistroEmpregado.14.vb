@@ -9,11 +9,6 @@ Partial Public Class clrRegistroEmpregado
     'REGITRO S-2200
 
 
-    ''' <summary>
-    ''' Holds the grid rows. Handlers move its Index to the active row before any FieldByName
-    ''' access.
-    ''' </summary>
-    Private WithEvents glfProcessoJudicial As SULibrary.clsContainer
 
     Public Sub trgProcessoJudicial_ButtonClick()
         Try

@@ -4,7 +4,6 @@ Imports VBLibrary
 Partial Public Class clrRegistroEmpregado
     Inherits SULibrary.SUControlador
 
-    Public ReadOnly Property QuadroVagas As clsQuadroVagas
 
     ''' <summary>
     ''' Returns "0" when vacancy control is off or the hire fits the budget. Otherwise it returns a

@@ -5,9 +5,6 @@ Imports GP.DAO
 Partial Public Class clrRegistroEmpregado
     Inherits SULibrary.SUControlador
 
-    Private Property glfProcessoJudicial As SULibrary.clsContainer
-    Private Property glfProJudClone As SULibrary.clsContainer
-    Private Property OBJeSocialValida As clseSocialValida
 
     Public WithEvents chkin14Sal As SUControls.ISUCheckBox
     Public WithEvents cboinfoCota As SUControls.ISUComboBox

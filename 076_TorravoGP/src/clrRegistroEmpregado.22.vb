@@ -13,7 +13,6 @@ Imports SUControls
 Partial Public Class clrRegistroEmpregado
 	Inherits SUControlador
 	
-	Private glfDtInicioPeriodo13s As String
 	
 	Public WithEvents ocxdtInicioPeriodo13s As ISUMask
 	

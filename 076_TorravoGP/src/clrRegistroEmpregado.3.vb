@@ -18,11 +18,9 @@ Imports GP.Dominio.eSocial
 Partial Public Class clrRegistroEmpregado
     Inherits SUControlador
 
-    Private WithEvents OBJeSocialValida As clseSocialValida
 
     '---------------------------------------------------------------------------
     'Sub do Custom Action Data
-    Private WithEvents locParametrosCustomAD As SULibrary.clsContainer
 
     '---------------------------------------------------------------------------
     Public WithEvents msknrProcessoJudicialAdmissao As ISUMask

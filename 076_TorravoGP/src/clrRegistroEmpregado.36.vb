@@ -26,7 +26,6 @@ Partial Public Class clrRegistroEmpregado
 #Region "Objetos de controle"
 
     'Selecao funcionario automatica
-    Public Overridable Property SelecaoFuncionario() As clsSelecionarFuncionario
 
     'Sustab1
 

@@ -12,22 +12,10 @@ Partial Public Class clrRegistroEmpregado
 
 #Region "Variaveis"
 
-    Public WithEvents sbbButtonBar As ISUButtonBar
-    Public WithEvents mskDtAdmissao As ISUMask
-    Public WithEvents mskCdMatricula As ISUMask
-    Public WithEvents mskCdCargo As ISUMask
     Public WithEvents ChkParticipaCIPA As ISUCheckBox
     Public WithEvents TxtDsCargoCipa As ISUMask
 
     Public WithEvents txtnrConcurso As ISUMask
-    Private glfRetorno As Short
-    Public WithEvents trgFundoPrevidencia As ISUGrid
-    Private glfFundoPrevidencia() As typQualquer
-    Public WithEvents TxtDsDescansoRemunerado As ISUMask
-    Private glfContador As Short
-    Public WithEvents trgBancos As ISUGrid
-    Private glfBancos() As typQualquer
-    Public WithEvents txtcdFuncaoCargo As ISUMask
     Public WithEvents txtDsConselhoRegional As ISUMask
 
 #End Region

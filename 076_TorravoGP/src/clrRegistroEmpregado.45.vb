@@ -39,7 +39,6 @@ Partial Public Class clrRegistroEmpregado
     Public WithEvents chkinContribuiINSS As SUControls.ISUCheckBox
     Public WithEvents chkPossuiBenSegDes As SUControls.ISUCheckBox
     Public WithEvents chkPossuiAcaoFiscal As SUControls.ISUCheckBox
-    Public WithEvents txtDsConselhoRegional As SUControls.ISUMask
     Public WithEvents chkPagaDiaDesligamento As SUControls.ISUCheckBox
     Public WithEvents mskDtInclusao As SUControls.ISUMask
 

@@ -128,9 +128,7 @@ Partial Public Class clrRegistroEmpregado
 
     Dim glfDigitoContaCorrente As Short
 
-    Dim glfDsUfTituloEleitor As String
 
-    Dim glfDsUfCartReservista As String
     Dim glfBtClick As Short
     ''' <summary>
     ''' Double stores whole numbers exactly only up to 2^53 (9,007,199,254,740,992). A person code
@@ -165,7 +163,6 @@ Partial Public Class clrRegistroEmpregado
     Dim glfduplicado As Boolean
 
     Dim glfTurno As Short
-    Dim glfDtInicioPeriodo13s As String
 
     Dim glfFoiSalvoDadosMovimentoCedencia As Boolean
 

@@ -2,7 +2,6 @@ Imports SULibrary
 Imports VBLibrary
 
 Partial Class clsFuncionario
-    Private Property glfClasseHistorico As clsHistorico
 
     Private Function zzzDataAdmissao_Altera() As Boolean
 

@@ -12,35 +12,6 @@ Partial Public Class clrEntidadeExterna
     Inherits SUControlador
 
 
-    Public Property mskCdEntidade As ISUMask
-    Public Property mskcdAgenteNocivo As ISUMask
-    Public Property txtnmEntidade As ISUMask
-    Public Property txtDtNascimento As ISUMask
-    Public Property cboTpInscricao As ISUComboBox
-    Public Property msknrInscricao As ISUMask
-    Public Property mskcdCategoria As ISUMask
-    Public Property mskcdCategoriaTrabalhadorESocial As ISUMask
-    Public Property mskNrContaCorrente As ISUMask
-    Public Property mskDigContaCorrente As ISUMask
-    Public Property mskNrBancoContaCor As ISUMask
-    Public Property mskNrAgenciaContaCor As ISUMask
-    Public Property txtCdMunicipio As ISUMask
-    Public Property mskNrEndereco As ISUMask
-    Public Property txtdsEndereco As ISUMask
-    Public Property MskCdBairro As ISUMask
-    Public Property mskCdCep As ISUMask
-    Public Property txtdsComplemento As ISUMask
-    Public Property mskCdLogradouro As ISUMask
-    Public Property SSTabEntidade As ISUSSTab
-    Public Property txtnrCampo1 As ISUMask
-    Public Property chkinConsideraSefip As ISUCheckBox
-    Public Property ChkinProdutorRural As ISUCheckBox
-    Public Property mskCdTipoLogradouro As ISUMask
-    Public Property cmdEntidadeAnterior As ISUCommandButton
-    Public Property msknrCaixaPostal As ISUMask
-    Public Property cmdPrimeiraEntidade As ISUCommandButton
-    Public Property cmdProximaEntidade As ISUCommandButton
-    Public Property cmdUltimaEntidade As ISUCommandButton
 
     Public Sub mskcdAgenteNocivo_Leave()
         Try

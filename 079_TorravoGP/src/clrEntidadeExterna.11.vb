@@ -4,23 +4,6 @@ Imports VBLibrary
 Partial Public Class clrEntidadeExterna
     Inherits SULibrary.SUControlador
 
-    Public Property txtNaEntidade As SUControls.ISUMask
-    Public Property txtnmEntidade As SUControls.ISUMask
-    Public Property cboTpInscricao As SUControls.ISUComboBox
-    Public Property TxtNmOrgaoIdentidade As SUControls.ISUMask
-    Public Property txtSgEstadoIdentidade As SUControls.ISUMask
-    Public Property txtNrIdentidade As SUControls.ISUMask
-    Public Property txtNrInscricaoEstadual As SUControls.ISUMask
-    Public Property lblNmPais As SUControls.ISULabel
-    Public Property txtCdMunicipio As SUControls.ISUMask
-    Public Property txtdsEndereco As SUControls.ISUMask
-    Public Property txtdsComplemento As SUControls.ISUMask
-    Public Property txtNrTelefone As SUControls.ISUMask
-    Public Property txtEmail As SUControls.ISUMask
-    Public Property SSTabEntidade As SUControls.ISUSSTab
-    Public Property txtnrCampo1 As SUControls.ISUMask
-    Public Property txtnrCampo2 As SUControls.ISUMask
-    Public Property txtNrFoneFax As SUControls.ISUMask
 
     ''' <summary>
     ''' Checks the city code against Municipio and shows its country and state on the screen.

@@ -17,8 +17,6 @@ Imports GP.Comum.modMessageBoxResult
 Partial Public Class clrEntidadeExterna
     Inherits SULibrary.SUControlador
 
-    Public Property mskCdEntidade As ISUMask
-    Public Property mskcdAgenteNocivo As ISUMask
 
 #Region " Métodos private"
     ''' <summary>

@@ -6,39 +6,6 @@ Imports VBLibrary.VB6Methods
 Partial Public Class clrEntidadeExterna
     Inherits SUControlador
 
-    Private Property glfclseSocialValida As clseSocialValida
-    Public Property cboContApr As ISUComboBox
-    Public Property mskNrProcessoAprendiz As ISUMask
-    Public Property cboRegPt As ISUComboBox
-    Public Property cboContEntEd As ISUComboBox
-    Public Property mskCdAtividadeEconomica As ISUMask
-    Public Property trgGrade As ISUGrid
-    Public Property txtNaEntidade As ISUMask
-    Public Property txtnmEntidade As ISUMask
-    Public Property cboTpInscricao As ISUComboBox
-    Public Property msknrInscricao As ISUMask
-    Public Property TxtNmOrgaoIdentidade As ISUMask
-    Public Property txtSgEstadoIdentidade As ISUMask
-    Public Property txtNrIdentidade As ISUMask
-    Public Property mskcdCategoria As ISUMask
-    Public Property mskNrContaCorrente As ISUMask
-    Public Property mskDigContaCorrente As ISUMask
-    Public Property mskNrBancoContaCor As ISUMask
-    Public Property mskNrAgenciaContaCor As ISUMask
-    Public Property txtNrInscricaoEstadual As ISUMask
-    Public Property lblNmPais As ISULabel
-    Public Property txtCdMunicipio As ISUMask
-    Public Property mskNrEndereco As ISUMask
-    Public Property txtdsEndereco As ISUMask
-    Public Property MskCdBairro As ISUMask
-    Public Property mskCdCep As ISUMask
-    Public Property txtdsComplemento As ISUMask
-    Public Property txtNrTelefone As ISUMask
-    Public Property txtEmail As ISUMask
-    Public Property mskCdLogradouro As ISUMask
-    Public Property msknrContrato As ISUMask
-    Public Property mskDtFimContrato As ISUMask
-    Public Property SSTabEntidade As ISUSSTab
 
     Sub MostraDadosPessoa()
 

@@ -9,47 +9,26 @@ Imports System.Runtime.CompilerServices
 Partial Public Class clrEntidadeExterna
     Inherits SULibrary.SUControlador
 
-    Private Property glfclseSocialValida As clseSocialValida
 
-    Public Property cboContApr As SUControls.ISUComboBox
 
-    Public Property mskNrProcessoAprendiz As SUControls.ISUMask
 
-    Public Property cboRegPt As SUControls.ISUComboBox
 
-    Public Property mskCdEntidade As SUControls.ISUMask
 
-    Public Property txtNaEntidade As SUControls.ISUMask
 
-    Public Property txtnmEntidade As SUControls.ISUMask
 
-    Public Property cboTpInscricao As SUControls.ISUComboBox
 
-    Public Property mskcdCategoria As SUControls.ISUMask
 
-    Public Property mskcdCategoriaTrabalhadorESocial As SUControls.ISUMask
 
-    Public Property mskDigContaCorrente As SUControls.ISUMask
 
-    Public Property txtCdMunicipio As SUControls.ISUMask
 
-    Public Property msknrContrato As SUControls.ISUMask
 
-    Public Property mskDtFimContrato As SUControls.ISUMask
 
-    Public Property SSTabEntidade As SUControls.ISUSSTab
 
-    Public Property txtnrCampo1 As SUControls.ISUMask
 
-    Public Property txtnrCampo2 As SUControls.ISUMask
 
-    Public Property chkinPessoa As SUControls.ISUCheckBox
 
-    Public Property sbbButtonBar As SUControls.ISUButtonBar
 
-    Public Property mskdsServicos As SUControls.ISUMask
 
-    Public Property mskDtIniContrato As SUControls.ISUMask
 
     Public Sub mskNrContrato_ButtonClick()
         Dim rs As DAORecordset

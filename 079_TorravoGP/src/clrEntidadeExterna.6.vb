@@ -13,25 +13,7 @@ Imports GARMETIX.eSocial.Layouts
 Partial Public Class clrEntidadeExterna
 	Inherits SUControlador
 	
-	Private Property locParametrosTCE() As clsContainer
 	
-	Public Property mskCdEntidade() As ISUMask
-	Public Property txtnmEntidade() As ISUMask
-	Public Property cboTpInscricao() As ISUComboBox
-	Public Property msknrInscricao() As ISUMask
-	Public Property lblNmPais() As ISULabel
-	Public Property txtCdMunicipio() As ISUMask
-	Public Property mskNrEndereco() As ISUMask
-	Public Property txtdsEndereco() As ISUMask
-	Public Property MskCdBairro() As ISUMask
-	Public Property mskCdCep() As ISUMask
-	Public Property txtdsComplemento() As ISUMask
-	Public Property mskCdLogradouro() As ISUMask
-	Public Property chkinConsideraSefip() As ISUCheckBox
-	Public Property ChkinProdutorRural() As ISUCheckBox
-	Public Property sbbButtonBar() As ISUButtonBar
-	Public Property mskCdTipoLogradouro() As ISUMask
-	Public Property cmdEntidadeAnterior() As ISUCommandButton
 	
 	''' <summary>
 	''' Choosing a street clears the address fields first, so they never mix values from a previous

@@ -8,45 +8,9 @@ Partial Public Class clrImprimeEvento
     Inherits SULibrary.SUControlador
 
 
-    Public Property chkImprimeTexto As SUControls.ISUCheckBox
-    Public Property optQuebraOcorrencia As SUControls.ISUOptionButton
-    Public Property optQuebraNivel As SUControls.ISUOptionButton
-    Public Property chkCicloVencido As SUControls.ISUCheckBox
-    Public Property mskdtCicloDe As SUControls.ISUMask
-    Public Property mskdtCicloAte As SUControls.ISUMask
-    Public Property OptSelPessoa As SUControls.ISUOptionButton
-    Public Property optApresPessoa As SUControls.ISUOptionButton
-    Public Property optOrdemAlfa As SUControls.ISUOptionButton
-    Public Property optOrdemNro As SUControls.ISUOptionButton
-    Public Property optOrdemLotAlfa As SUControls.ISUOptionButton
-    Public Property optOrdemData As SUControls.ISUOptionButton
-    Public Property optquebraEvento As SUControls.ISUOptionButton
-    Public Property mskdtEventoAte As SUControls.ISUMask
-    Public Property mskdtEventoDe As SUControls.ISUMask
-    Public Property optEventoSelecionado As SUControls.ISUOptionButton
-    Public Property TrgEvento As SUControls.ISUGrid
-    Public Property optOrdemLotNro As SUControls.ISUOptionButton
-    Public Property fraOrdemPessoa As SUControls.ISUFrame
-    Public Property optSelFuncionario As SUControls.ISUOptionButton
-    Public Property mskDtNasctoDe As SUControls.ISUMask
-    Public Property mskDtNasctoAte As SUControls.ISUMask
-    Public Property optImprNivel As SUControls.ISUOptionButton
-    Public Property chkMostraObs As SUControls.ISUCheckBox
-    Public Property optNatTodos As SUControls.ISUOptionButton
-    Public Property optNatPessoal As SUControls.ISUOptionButton
-    Public Property optNatContratual As SUControls.ISUOptionButton
-    Public Property optMasculino As SUControls.ISUOptionButton
-    Public Property optAmbosSexo As SUControls.ISUOptionButton
-    Public Property optImprEvento As SUControls.ISUOptionButton
-    Public Property optImprOcorrencia As SUControls.ISUOptionButton
-    Public Property optOrdemCodigo As SUControls.ISUOptionButton
-    Public Property frmQuebra As SUControls.ISUFrame
-    Public Property fraOrdemEvento As SUControls.ISUFrame
     Public Property OptFeminino As SUControls.ISUOptionButton
-    Public Property fraEventos As SUControls.ISUFrame
     Public Property optEventoTodos As SUControls.ISUOptionButton
     Public Property optApresEvento As SUControls.ISUOptionButton
-    Public Property frmImpressao As SUControls.ISUFrame
 
     Private Sub LeOpcoes()
 

@@ -3,7 +3,6 @@ Imports VB6 = VBLibrary.VB6Methods
 Partial Public Class clrIntegracaoContabilIC
     Inherits SULibrary.SUControlador
 
-    Private Property locContainerICTipo As SULibrary.clsContainer
     Public WithEvents mskdtDe As SUControls.ISUMask
     Public WithEvents mskdtAte As SUControls.ISUMask
     Public WithEvents cboSqCalculo As SUControls.ISUComboBox

@@ -4,7 +4,6 @@ Imports VBLibrary
 
 Partial Public Class clrIntegracaoContabilIC
     Inherits SULibrary.SUControlador
-    Private WithEvents locContainerICTipo As SULibrary.clsContainer
     Public WithEvents cmd As SUControls.SUCommonDialog
     Public WithEvents pnlPercentual As SUControls.SUSSPanel
 

@@ -100,11 +100,5 @@ Partial Public Class frmDemonstrativoIntegracaoIC
     Dim LocCdTipoIntegracao As Short
     Dim LocCdTipoIntegracaoCopia As String
 
-    ''' <summary>
-    ''' Because these are WithEvents, assigning them attaches any handlers declared with Handles,
-    ''' and setting them to Nothing detaches those handlers.
-    ''' </summary>
-    Private WithEvents locGeracaoMovimentoContabil As clsMovimentoContabil
-    Private WithEvents locContainerICTipo As SULibrary.clsContainer
 
 End Class

@@ -12,7 +12,6 @@ Partial Public Class clrBloqueiaCredito
 
 #Region "Variáveis Locais"
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
     Dim locPrimeiraVez As Short
     Dim snpMovimento As VBLibrary.DAORecordset

@@ -6,26 +6,9 @@ Partial Public Class clrImprimeCheque
     Inherits SUControlador
 
 #Region "Atributos"
-    Private dadosSelecaoFuncionario As Seleciona
-    Private locValor As Double
-    Private locInLiquido As Short
-    Private snpFuncionario As DAORecordset
-    Private locParametrosInvalidos As Short
-    Private LocMatricula As Integer
-    Private TabSelecao() As glbAlteracaoProgramada
-    Private snpCampoBoletim As DAORecordset
-    Private locNomeTabela As String
 #End Region
 
 #Region "Controles"
-    Public WithEvents txtMatriculaInicial As ISUMask
-    Public WithEvents mskSequenciaInicial As ISUMask
-    Public WithEvents optTipoDivisao_000 As ISUOptionButton
-    Public WithEvents mskQuantidadeCheques As ISUMask
-    Public WithEvents mskValorCheque As ISUMask
-    Public WithEvents optTipoPagamento_000 As ISUOptionButton
-    Public WithEvents optTipoDivisao_001 As ISUOptionButton
-    Public WithEvents mskValorMinimo As ISUMask
 #End Region
 
 #Region "Métodos"

@@ -6,7 +6,6 @@ Imports GP.DAO
 Partial Public Class clrImportacaoMv
     Inherits SUControlador
 
-    Private WithEvents glfTamanhoCampos As clsContainer
 
     Public WithEvents cboInRetificacao As ISUComboBox
     Public WithEvents tgrArquivoIntegracao As ISUGrid

@@ -8,10 +8,6 @@ Imports SUControls
 
 Partial Public Class clrImportacaoMv
 	Inherits SUControlador
-    ''' <summary>
-    ''' Maximum width per database column, keyed by the lower-cased column name.
-    ''' </summary>
-    Private Property glfTamanhoCampos As clsContainer
 
 	Dim locNomeArquivo As String = ""
 	Dim locNomeArquivoErro As String = ""

@@ -10,36 +10,8 @@ Imports VBLibrary.VB6ArrayMethods
 Partial Public Class clrImportacaoMvFixo
     Inherits SULibrary.SUControlador
 #Region "Variaveis"
-    Private locTabItens() As String
-    Private TabTabelaDBArquivo() As glbCamposTabela
-    Private TabArquivoIntegracao() As glbCamposTabela2
-    Private locPrimeiraVez As Short
-    Private locNumeroArquivo As Short
-    Private locNumeroArquivoErro As Object
-    Private locNomeArquivo As String
-    Private locRegistro As String
-    Private locProcessoCancelado As Short
-    Private locNmArquivo As String
     Private Y, i As Short
-    Dim LocVerbasFaltas As String
 
-    Public WithEvents cboFormatoDataO As SUControls.ISUComboBox
-    Public WithEvents chkAno4Digitos As SUControls.ISUCheckBox
-    Public WithEvents txtSeparadorCampo As SUControls.ISUMask
-    Public WithEvents cboTabela As SUControls.ISUComboBox
-    Public WithEvents cboTipoFormatacao As SUControls.ISUComboBox
-    Public WithEvents chkNmCamposPrimeiraLinha As SUControls.ISUCheckBox
-    Public WithEvents txtNMArquivoIntegracao As SUControls.ISUMask
-    Public WithEvents sbbButtonBar As SUControls.ISUButtonBar
-    Public WithEvents tgrTabelaDB As SUControls.ISUGrid
-    Public WithEvents txtinDelimitadorData As SUControls.ISUMask
-    Public WithEvents tgrArquivoIntegracao As SUControls.ISUGrid
-    Public WithEvents mskcdFormatacao As SUControls.ISUMask
-    Public WithEvents cmdFormatacaoAnterior As SUControls.ISUCommandButton
-    Public WithEvents txtdsFormatacao As SUControls.ISUMask
-    Public WithEvents lblComum1 As SUControls.ISULabel
-    Public WithEvents lblComum5 As SUControls.ISULabel
-    Public WithEvents cmdPrimeiraFormatacao As SUControls.ISUCommandButton
     Public WithEvents cmdProximaFormatacao As SUControls.ISUCommandButton
     Public WithEvents cmdUltimaFormatacao As SUControls.ISUCommandButton
 #End Region

@@ -404,9 +404,7 @@ Partial Public Class clrImportacaoMvFixo
 
     Public WithEvents chkConsideraZero As ISUCheckBox
 
-    Public WithEvents cmdProximaFormatacao As ISUCommandButton
 
-    Public WithEvents cmdUltimaFormatacao As ISUCommandButton
 
     Public WithEvents Pagina1 As ISUPictureBox
 

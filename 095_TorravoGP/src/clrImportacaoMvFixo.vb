@@ -32,12 +32,6 @@ Partial Public Class clrImportacaoMvFixo
     Private Const GRS_HSAME As Short = 0
     Private Const GRS_HCENTER As Short = 32
     Private Const GRS_LEFT As Short = 0
-    ''' <summary>
-    ''' These counters are class fields, so every method shares them. A method that loops on Y or i
-    ''' changes the value its caller is using.
-    ''' </summary>
-    Private Y As Short
-    Private i As Short
     Private snpSequenciaImportacao As DAORecordset
     Private snpCampos As DAORecordset
 

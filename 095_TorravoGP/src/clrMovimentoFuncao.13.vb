@@ -8,7 +8,6 @@ Imports Torravo.GP.ObjetosComuns
 Partial Public Class clrMovimentoFuncao
     Inherits SULibrary.SUControlador
 
-    Public ReadOnly Property QuadroVagas As clsQuadroVagas
 
     Private Sub EnviaeSocial(parCdMatricula As Integer, parSqContrato As Integer)
         Dim layS2200 As Torravo.GP.clseSocialLayoutS2200

@@ -21,7 +21,6 @@ Partial Public Class frmPortalAtualizaCadastro
 #Region "Declarações"
 
     Private WithEvents glfPessoaLista As SULibrary.clsContainer
-    Private WithEvents glfPessoaDadosPessoa As SULibrary.clsContainer
 
     Public WithEvents pnlAviso As SUControls.SUSSPanel
     Public WithEvents fraObservacao As SUControls.SUFrame

@@ -4,7 +4,6 @@ Imports VBLibrary
 Partial Public Class frmPortalAtualizaCadastro
     Inherits frmBase
 
-    Private Property glfPessoaDadosEdicao As SULibrary.clsContainer
 
 
 #Region "Funções..."

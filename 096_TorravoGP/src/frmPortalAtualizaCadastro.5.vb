@@ -8,10 +8,7 @@ Partial Public Class frmPortalAtualizaCadastro
 
     Inherits Torravo.GP.frmBase
 
-    Const HKEY_CURRENT_USER = &H80000001
 
-    Private Property glfPessoaDadosPessoa As clsContainer
-    Private Property glfGridAnexos As clsGridData
 
     Public WithEvents picCritica As SUControls.SUPictureBox
     Public WithEvents picDivergencia As SUControls.SUPictureBox

@@ -7,7 +7,6 @@ Partial Public Class frmPortalAtualizaCadastro
 
 
     ' Variáveis privadas
-    Private WithEvents glfPessoaDadosEdicao As clsContainer
     Public WithEvents fraLegenda As SUFrame
     Public WithEvents picEdicao As SUPictureBox
     Public WithEvents fraEdicao As SUFrame

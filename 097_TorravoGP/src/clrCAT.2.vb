@@ -11,7 +11,6 @@ Partial Public Class clrCAT
     Dim glfCdPaisEmitente   As Integer
     Dim glfCdEstadoEmitente As Integer
 
-    Private WithEvents glfESocialValida As clseSocialValida
 
     Public WithEvents txtCatOrig As ISUMask
     Public WithEvents lblDataCAT As ISULabel

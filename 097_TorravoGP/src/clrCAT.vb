@@ -5,7 +5,6 @@ Imports VBLibrary
 Partial Public Class clrCAT
     Inherits SULibrary.SUControlador
 
-    Private Property glfESocialValida As clseSocialValida
     ''' <summary>
     ''' Original report date; a reopened report's registration date must be later than this.
     ''' </summary>

@@ -93,7 +93,6 @@ Partial Public Class clrRescisaoColetiva
 
 	' Campo para guardar a 1a. data de operacao de rescisao para apuracao quinzenal
 
-    Private GLFContainerInstalacaoFerias As New SULibrary.clsContainer
 
     Private locContainerCAGEDAposentadoria As SULibrary.clsContainer
 

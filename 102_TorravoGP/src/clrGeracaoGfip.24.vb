@@ -271,11 +271,6 @@ Partial Public Class clrGeracaoGfip
     End Sub
 #End Region
 #Region "Bind"
-    Public Overridable Property optTipoSEFIP1 As ISUOptionButton
-    Public Overridable Property chkCompetencia13 As ISUCheckBox
-    Public Overridable Property mskdtCompetencia As ISUMask
-    Public Overridable Property CboinRecolhimentoPrevSocial As ISUComboBox
-    Public Overridable Property MskCdRecolhimento As ISUMask
 #End Region
 
 

@@ -4,8 +4,6 @@ Imports SULibrary
 Partial Class frmRMIPManutCadastral
     Inherits frmBase
 
-    Private Declare Function GetSystemMetrics Lib "user32" _
-      (ByVal nIndex As Short) As Short
 
     Public WithEvents trgDataControl As SUControls.SUGrid
     Public WithEvents trgMovimento As SUControls.SUGrid

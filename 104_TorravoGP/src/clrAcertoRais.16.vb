@@ -7,7 +7,6 @@ Partial Public Class clrAcertoRais
 
     Inherits SUControlador
 
-    Public Overridable Property SelecaoFuncionario As clsSelecionarFuncionario
 
     Public WithEvents PmskPisInicio As ISUMask
     Public WithEvents PmskPisFinal As ISUMask

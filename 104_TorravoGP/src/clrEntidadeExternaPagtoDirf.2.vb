@@ -1,7 +1,6 @@
 Partial Public Class clrEntidadeExternaPagtoDirf
     Inherits SULibrary.SUControlador
 
-    Private glfAliquotaDescRAT As Double
 
     Public WithEvents txtVlDescontoRAT As SUControls.ISUMask
 

@@ -5,14 +5,6 @@ Partial Public Class clrEntidadeExternaPagtoDirf
   Inherits SULibrary.SUControlador
 
 #Region "Variaveis Globais"
-  Dim glfAliquotaISS As Double
-  Dim glfAliquotaPIS As Double
-  Dim glfAliquotaIRPJ As Double
-  Dim glfAliquotaCofins As Double
-  Dim glfAliquotaCSLL As Double
-  Dim glfAliquotaOutrasEntidades As Double
-  Dim glfAliquotaINSS As Double
-  Dim glfAliquotaIRRF As Double
 #End Region
 
 #Region "Leitura"

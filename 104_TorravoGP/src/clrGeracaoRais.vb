@@ -70,7 +70,6 @@ Partial Public Class clrGeracaoRais
     Dim glfAte5SM As Short
     Dim glfAcima5SM As Short
 
-    Dim glfMascara As String
 
     Dim glfTamanhoMascara As Short
     Dim glfNivelCabecalho As Short
@@ -81,7 +80,6 @@ Partial Public Class clrGeracaoRais
     Dim glfDtFim As Object
     Dim glfDtInicio As Object
 
-    Dim glfSQLsalvo As String
 
     Dim glfAcessaDestino As Object
     Dim glfCdFilialAnt As Short
@@ -90,22 +88,16 @@ Partial Public Class clrGeracaoRais
 
     Dim glfInEmpresaAgrupada As Short
 
-    Dim glfNometabelaRAIS As String
 
-    Dim glfNmDiretorio As String
-    Dim glfTxtNomeArq As String
-    Dim glfAviso As String
     Dim glfMsgAgrupada As Short
 
 
     Dim glfNrIncricaoAnt As Double
     Dim glfNrIncricao As Double
-    Dim glfNmArquivoLog As String
 
     Dim glfcdAdmissaoant As Short
 
     'MOTIVO DE AFASTAMENTO
-    Dim glfsqlMotivo As String
     Dim glfDtIncioAfastamento As Object
     Dim glfDtFimAfastamento As Object
     Dim glfDtFimAfastamentoAnt As Object
@@ -129,7 +121,6 @@ Partial Public Class clrGeracaoRais
 
     Dim glfAfastamento() As typQualquer
 
-    Dim glfNomeTabela As String
 
     Dim glfInAcerto As Object
     Dim snpAcerto As DAORecordset
@@ -158,18 +149,14 @@ Partial Public Class clrGeracaoRais
 
     Dim glfArrayMeses() As Short
 
-    Dim glfDtFimPeriodo As String
-    Dim glfDtInicioPeriodo As String
 
 
-    Dim glfNomeTabelaTransf As String
     Dim glfTabelaWorkTranf As Object
 
     Dim glfApontador As Short
     Dim glfTransferido As Short
 
 
-    Dim glfdtFimTrab As String
     Dim glfcdDesligamento As Short
     Dim glfMesDesligamento As Short
     Dim glfPosicao As Short
@@ -182,7 +169,6 @@ Partial Public Class clrGeracaoRais
     Dim glfcdFilialFaltante As Short
     Dim glfMatriculas() As typQualquer
 
-    Dim glfdtRescisao As String
 
     Public WithEvents cboFilial As ISUComboBox
     Public WithEvents cboCGC As ISUComboBox

@@ -6,7 +6,6 @@ Imports VBLibrary.VB6ArrayMethods
 Partial Public Class clrTORSATECCadastramentoDiaria
     Inherits SULibrary.SUControlador
 
-    Private Declare Function GetSystemMetrics Lib "user32" (ByVal nIndex As Short) As Short
 
     Public WithEvents txtNmFuncionario As SUControls.ISUMask
 

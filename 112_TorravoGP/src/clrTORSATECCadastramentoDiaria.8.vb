@@ -9,7 +9,6 @@ Partial Public Class clrTORSATECCadastramentoDiaria
     Inherits SUControlador
     Private LocMovimento As Object(,)
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
     Public WithEvents optDiaria As ISUOptionButton
     Public WithEvents txtValor As ISUMask

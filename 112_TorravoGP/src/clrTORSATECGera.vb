@@ -10,19 +10,10 @@ Partial Public Class clrTORSATECGera
     Private snpProcesso As DAORecordset
     Private snpWk As DAORecordset
 
-    Private locRegistro As String
 
 
-    Private LocNmDiretorio As String
-    Private locNmArquivo As String
-    Private LocTxtNomeArq As String
-    Private locSeparador As VB6FixedString
 
-    Private LocDtInicio As String
-    Private LocDtFim As String
-    Private locDrive As String
 
-    Private LocTemErro As Short
     Private locCancela As Short
     Private LocTotalReg As Double
 
@@ -33,7 +24,6 @@ Partial Public Class clrTORSATECGera
     Private locprivez As Short
 
     Private locIdentificador As Double
-    Private locDtCompetencia As Object
     Private locDtControle As Object
     Private locTpCalculo As Short
     Private LocTemRemuneracao As Short

@@ -6,26 +6,10 @@ Partial Public Class clrMovimentoFaixaTempo
     Inherits SUControlador
 
     'Variaveis Globais
-    Dim snpFaixaTempo               As DAORecordset
-    Dim snpHistoricoFaixaTempo      As DAORecordset
-    Dim snpHistoricoFaixaTempoConcessao  As DAORecordset  'SMS 90902 - 27/10/2009
-    ''' <summary>
-    ''' Element 0 is left unused, and grant rows live from index 1.
-    ''' </summary>
-    Dim LocDiasLicenca()            As typQualquer
-    Dim LocDiasLicencaAnt()         As typQualquer
-    Dim i                           As Short
-    Dim LocDtFimConcessaoAnterior
-    Dim LocInCalculoFechado         As Short
-    Dim GlfInPagamentoPecunia       As Short          'SMS 41137 - 18/09/06
 
     'SMS 41137 - 18/09/06
     'Implementação do controle das licenças periodo-aquisitivo
-    Dim GlfID_Ato_Legal_Faixa_Tempo          As Integer
-    Dim GlfID_Ato_Legal_Faixa_Tempo_Controle As Integer
 
-    Private WithEvents glfExclusao     As clsContainer
-    Dim glfsqContrato   As Short
 
     Public WithEvents mskcdFaixaTempo           As ISUMask
     Public WithEvents OptInSituacaoPeriodo_000  As ISUOptionButton

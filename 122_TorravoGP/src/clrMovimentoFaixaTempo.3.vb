@@ -5,9 +5,7 @@ Imports SUControls
 Partial Public Class clrMovimentoFaixaTempo
     Inherits SUControlador
 
-    Dim locUtilizaAtoLegal As Int16
 
-    Private Property glfExclusao As clsContainer
     Public WithEvents txtCdMatricula As ISUMask
     Public WithEvents mskSqContrato As ISUMask
 

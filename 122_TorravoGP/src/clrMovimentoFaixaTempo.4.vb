@@ -8,11 +8,9 @@ Imports GP.Dominio
 Partial Public Class clrMovimentoFaixaTempo
     Inherits SUControlador
 
-    Private WithEvents SelecaoFuncionario As clsSelecionarFuncionario
 
     Public WithEvents cmdAtoLegal As SUControls.ISUCommandButton
 
-    Dim locFaixaEhLicenccaPremio As Boolean
 
     Public Sub mskCdFaixaTempo_ButtonClick()
 

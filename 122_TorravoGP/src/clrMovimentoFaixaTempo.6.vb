@@ -11,8 +11,6 @@ Imports GP.Dominio
 Partial Public Class clrMovimentoFaixaTempo
 	Inherits SULibrary.SUControlador
 	
-    Private LocExclGrid As Short
-    Private Linhas As Short
 
 	Public WithEvents CmdBotaoConsultaEspecifica As SUControls.ISUCommandButton
 	Public WithEvents txtNmFuncionario As SUControls.ISUMask

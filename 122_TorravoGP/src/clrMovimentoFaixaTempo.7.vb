@@ -7,11 +7,6 @@ Imports VBLibrary.VB6ArrayMethods
 Partial Public Class clrMovimentoFaixaTempo
     Inherits SUControlador
 
-    Private locQuebrouCargo As Short
-    Private SnpExcluiReverterTS As DAORecordset
-    Private locTabNiveis() As GlbTotais
-    Private locEntrouForm As Short
-    Private locExcluiLinhaDiasLicenca As Short
 
     Private Sub ExcluiLinhaDiasLicenca()
 

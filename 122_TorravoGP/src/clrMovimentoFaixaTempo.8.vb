@@ -3,17 +3,6 @@ Imports SULibrary
 Partial Public Class clrMovimentoFaixaTempo
     Inherits SULibrary.SUControlador
 
-    Dim locCdCargoAnterior As Short
-    Dim locVlrTotalCargo As Double
-    Dim locSaltarDePagina As Short
-    Dim locImprimeCabecalho As Short
-    Dim locNivelCabecalho As Short
-    Dim LocTamanhoMascara As Short
-    Dim snpRelatorio As VBLibrary.DAORecordset
-    Dim snpFuncionario As VBLibrary.DAORecordset
-    Dim snpWork As VBLibrary.DAORecordset
-    Dim locprivez As Short
-    Dim snpControleQuebra As VBLibrary.DAORecordset
 
     ''' <summary>
     ''' Prints each selected employee's periods and their grants. It handles unit and cargo breaks,

@@ -10,7 +10,6 @@ Partial Class clrMovimentoFaixaTempo
 
 #Region " Declarações "
 
-    Private dadosSelecaoFuncionario As Seleciona
     Private locCdCargoAnterior As Short
     Private locVlrTotalCargo As Double
     Private locSaltarDePagina As Short
@@ -31,23 +30,18 @@ Partial Class clrMovimentoFaixaTempo
     Private LocDiasLicencaAnt() As typQualquer
     Private i As Short
 
-    Private locDtInicioPeriodo As String
     Private LocDtFimConcessaoAnterior
-    Private LocDtFimConcessaoInterrupcao As String
     Private LocNrDiasConceder As Short
     Private LocNrDiasInterrompidos As Short
     Private LocInConfirmaCancela As Short
     Private LocExclGrid As Short
-    Private locMsg As String
 
     Private locImprimeCabecalho As Short
     Private locNivelCabecalho As Short
 
-    Private locMascara As String
     Private LocTamanhoMascara As Short
 
     Private snpRelatorio, snpFuncionario As DAORecordset
-    Private locLinha As String
     Private snpWork As DAORecordset
 
     Private locprivez As Short
@@ -61,7 +55,6 @@ Partial Class clrMovimentoFaixaTempo
     Private locEntrouForm As Short
     Private locLen As Short
     Private LocDataEspecifica As Boolean
-    Private locNomeTabelaWorkMatric As String
 
     Private Linhas As Short
     'Variável para receber o valor do campo InCalculoFechado, da tabela de período, 
@@ -117,7 +110,6 @@ Partial Class clrMovimentoFaixaTempo
     End Property
 
     'Armazena o último código do funcionário selecionado
-    Private glfcdMatricula As String
     'Armazena o último sequencial do contrato de trabalho do funcionário selecionado
     Private glfsqContrato As Short
 
@@ -126,40 +118,9 @@ Partial Class clrMovimentoFaixaTempo
 #Region " Controles declarados/instanciados "
 #If Not IDE_SUGUI Then
 
-    Private WithEvents mskcdFaixaTempo As SUControls.ISUMask
     '-------------------------
     'COMPONENTES
     '-------------------------
-    Private WithEvents OptInSituacaoPeriodo_000 As SUControls.ISUOptionButton
-    Private WithEvents OptInSituacaoPeriodo_001 As SUControls.ISUOptionButton
-    Private WithEvents OptInSituacaoPeriodo_002 As SUControls.ISUOptionButton
-    Private WithEvents OptInSituacaoPeriodo_003 As SUControls.ISUOptionButton
-    Private WithEvents mskdtInicioPeriodo As SUControls.ISUMask
-    Private WithEvents trgDiasLicenca As SUControls.ISUGrid
-    Private WithEvents msknrDiasLicenca As SUControls.ISUMask
-    Private WithEvents msknrDiasConcedidos As SUControls.ISUMask
-    Private WithEvents msknrPortaria As SUControls.ISUMask
-    Private WithEvents mskdtInicioPagto As SUControls.ISUMask
-    Private WithEvents msknrSaldoDias As SUControls.ISUMask
-    Private WithEvents frmDiasLicenca As SUControls.ISUFrame
-    Private WithEvents msknrDiasFaltaAfast As SUControls.ISUMask
-    Private WithEvents mskdtFimPeriodo As SUControls.ISUMask
-    Private WithEvents mskdtFimExtencao As SUControls.ISUMask
-    Private WithEvents mskdtInicioSuspensao As SUControls.ISUMask
-    Private WithEvents mskDtFechamento As SUControls.ISUMask
-    Private WithEvents msknrProcesso As SUControls.ISUMask
-    Private WithEvents sbbButtonBar As SUControls.ISUButtonBar
-    Private WithEvents cmdAtoLegal As SUControls.ISUCommandButton
-    Private WithEvents txtCdMatricula As SUControls.ISUMask
-    Private WithEvents mskSqContrato As SUControls.ISUMask
-    Private WithEvents CmdBotaoConsultaEspecifica As SUControls.ISUCommandButton
-    Private WithEvents txtNmFuncionario As SUControls.ISUMask
-    Private WithEvents lbPeriodoAnteriorGP As SUControls.ISULabel
-    Private WithEvents frmDados As SUControls.ISUFrame
-    Private WithEvents cmdPeriodoAnteriorFxTpo As SUControls.ISUCommandButton
-    Private WithEvents cmdPrimeiroPeriodoFxTpo As SUControls.ISUCommandButton
-    Private WithEvents cmdProximoPeriodoFxTpo As SUControls.ISUCommandButton
-    Private WithEvents cmdUltimoPeriodoFxTpo As SUControls.ISUCommandButton
 #End If
 #End Region
 

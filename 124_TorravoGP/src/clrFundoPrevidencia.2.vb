@@ -14,11 +14,6 @@ Partial Public Class clrFundoPrevidencia
     Inherits SUControlador
 
 #Region "Atributos"
-    ''' <summary>
-    ''' Set only by FactoryTriggerTCE_Initialize, which picks the class from the company's state
-    ''' abbreviation.
-    ''' </summary>
-    Private locFactoryTriggerTCE As ITriggerTCE
 
 #End Region
 

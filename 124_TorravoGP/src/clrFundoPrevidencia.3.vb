@@ -5,15 +5,8 @@ Imports VBLibrary.VB6Methods
 Partial Public Class clrFundoPrevidencia
     Inherits SULibrary.SUControlador
 
-    Public WithEvents mskcdVerba10 As SUControls.ISUMask
-    Public WithEvents mskcdVerba11 As SUControls.ISUMask
-    Public WithEvents mskcdVerba12 As SUControls.ISUMask
-    Public WithEvents mskcdVerba13 As SUControls.ISUMask
     Public WithEvents txtdssuplementar1 As SUControls.ISUMask
     Public WithEvents txtdssuplementar2 As SUControls.ISUMask
-    Public WithEvents mskcdVerba1 As SUControls.ISUMask
-    Public WithEvents txtdsFundoPrevidencia As SUControls.ISUMask
-    Public WithEvents mskcdFundoPrevidencia As SUControls.ISUMask
 
     Public WithEvents sbbButtonBar As SUControls.ISUButtonBar
     Public WithEvents cmdFundoPrevidenciaAnterior As SUControls.ISUCommandButton

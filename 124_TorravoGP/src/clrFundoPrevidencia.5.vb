@@ -6,14 +6,6 @@ Partial Public Class clrFundoPrevidencia
 
     Private WithEvents glfclseSocialRubrica As clseSocialRubrica
 
-    Public WithEvents mskcdVerba0 As SUControls.ISUMask
-    Public WithEvents mskcdVerba3 As SUControls.ISUMask
-    Public WithEvents mskcdVerba4 As SUControls.ISUMask
-    Public WithEvents mskcdVerba5 As SUControls.ISUMask
-    Public WithEvents mskcdVerba6 As SUControls.ISUMask
-    Public WithEvents mskcdVerba7 As SUControls.ISUMask
-    Public WithEvents mskcdVerba8 As SUControls.ISUMask
-    Public WithEvents mskcdVerba9 As SUControls.ISUMask
 
 
     ''' <summary>

@@ -7,17 +7,6 @@ Partial Public Class clrFundoPrevidencia
     Private WithEvents locParametrosTCE As SULibrary.clsContainer
 
     Public WithEvents ocxFrameContribuicaoSuplementar As SUControls.ISUFrame
-    Public WithEvents cboTipoPlano As SUControls.ISUComboBox
-    Public WithEvents cboTipoPrevComplementar As SUControls.ISUComboBox
-    Public WithEvents mskcdVerba2 As SUControls.ISUMask
-    Public WithEvents chkRppsPrincipal As SUControls.ISUCheckBox
-    Public WithEvents Frame1 As SUControls.ISUFrame
-    Public WithEvents Frame2 As SUControls.ISUFrame
-    Public WithEvents chkInDeduzIRRF As SUControls.ISUCheckBox
-    Public WithEvents cmbtpPlanRP As SUControls.ISUComboBox
-    Public WithEvents msknrCNPJ As SUControls.ISUMask
-    Public WithEvents txtnmExecutavel As SUControls.ISUMask
-    Public WithEvents cmd As SUControls.SUCommonDialog
     Public WithEvents msknrContrato As SUControls.ISUMask
 
     ''' <summary>

@@ -11,9 +11,7 @@ Partial Public Class clrFundoPrevidencia
     Private glfVerbaPendente() As typVerbaPendente
     Private glfArrVerbaSequencia() As VerbaSequencia
     Private glfArrVerbaApontador() As VerbaApontador
-    Private glfclseSocialRubrica As New clseSocialRubrica
 
-    Private locParametrosTCE As New clsContainer
     Private locFactoryTriggerTCE As ITriggerTCE
 
     Private lofchkRppsPrincipal As Int16

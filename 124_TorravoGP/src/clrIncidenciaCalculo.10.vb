@@ -30,11 +30,6 @@ Partial Public Class clrIncidenciaCalculo
 		Dim cdVerba As Short
 	End Structure
 
-	''' <summary>
-	''' Must be set before zzzAtualizaIncidenciaTributaria runs, because that method calls it for
-	''' every added or removed item.
-	''' </summary>
-	Private Property glfclseSocialRubrica As clseSocialRubrica
 
 	Public Sub New(ByVal parForm As SUControls.ISUForm)
 		MyBase.New(parForm)

@@ -3,7 +3,6 @@ Imports VBLibrary
 
 Partial Public Class clrVerba
     Inherits SULibrary.SUControlador
-    Private Property glfclseSocialRubrica() As clseSocialRubrica
     Public WithEvents mskRubrica As SUControls.ISUMask
 
     ''' <summary>

@@ -47,9 +47,7 @@ Partial Public Class clrVerba
     Private somenteConsulta As Boolean
     Private Const TIPO_PROCESSO_PREMIO_ASSIDUIDADE As Short = 39
 
-    Private locParametrosTCE As New SULibrary.clsContainer
     Private locFactoryTriggerTCE As ITriggerTCE
-    Private glfclseSocialRubrica As New clseSocialRubrica
     Private glfclseSocialValida As clseSocialValida
     Private glfIDtpProcesso As Short
     Private WithEvents glfGridAfastamentos As SULibrary.clsGridData

@@ -20,7 +20,6 @@ Partial Public Class clrManutencaoValeTransporte
     Public WithEvents mskDtDescIni As SUControls.ISUMask
     Public WithEvents mskDtDescFim As SUControls.ISUMask
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
     Dim glfPrimeiraVez As Short
     Dim glfInQuebraVale As Short

@@ -8,10 +8,6 @@ Partial Public Class clrCalculoValeTransp
 
     Inherits SULibrary.SUControlador
 
-    Dim glfDtApura$
-    Dim glfDtRefDesconto$
-    Dim glfDtFimPeriodo$
-    Dim glfDtInicioPeriodo$
     Dim glfInCalculoFechado As Object
 
 

@@ -1,7 +1,6 @@
 Partial Public Class clrManutencaoValeTransporte
     Inherits SULibrary.SUControlador
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
 
     Public WithEvents chkEmDias As SUControls.ISUCheckBox
 

@@ -15,7 +15,6 @@ Imports GPForms
 Partial Public Class clrProtocoloValeTransp
 	Inherits SULibrary.SUControlador
 	
-	Private Declare Function GetSystemMetrics Lib "user32" (ByVal nIndex As Short) As Integer
 	
 	Public WithEvents lblDtFimPeriodo As SUControls.ISULabel
 	Public WithEvents chkImprimeValor As SUControls.ISUCheckBox
