@@ -64,7 +64,7 @@ Public Class clsGPCustomizacao
     ''' parRetorno is ByVal, so nothing written to it reaches the caller. Results are read back from
     ''' the input container instead.
     ''' </summary>
-    Private Function zzzExecutar(ByVal parComando As String, ByVal parDados, ByVal parRetorno) As Boolean
+    Private Function zzzExecutar(ByVal parComando As String, ByVal parDados As Object, ByVal parRetorno As Object) As Boolean
 
         zzzExecutar = glfCustom.Executar(parComando, parDados, parRetorno)
     End Function

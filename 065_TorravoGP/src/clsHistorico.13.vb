@@ -126,7 +126,7 @@ Erro:
     ''' Deletes salary history of the current contract. Filters with zero or blank values are left
     ''' out, so cargo 0 or an empty function cannot be targeted on their own.
     ''' </summary>
-    Private Function zzzExcluiHistoricoSalarial(ByVal pardtHistoricoMenorque, Optional ByVal parSimulado As Object = -1, Optional ByVal parMovimentoContrato = False, Optional ByVal parCdCargo = 0, Optional ByVal parnrNivelCargo = 0, Optional ByVal parcdFuncaoCargo As Object = "", Optional ByVal parcdMotivo = 0) As Boolean
+    Private Function zzzExcluiHistoricoSalarial(ByVal pardtHistoricoMenorque As Object, Optional ByVal parSimulado As Object = -1, Optional ByVal parMovimentoContrato As Object = False, Optional ByVal parCdCargo As Object = 0, Optional ByVal parnrNivelCargo As Object = 0, Optional ByVal parcdFuncaoCargo As Object = "", Optional ByVal parcdMotivo As Object = 0) As Boolean
 
 
         Dim strSql As String = ""
@@ -178,28 +178,28 @@ Erro:
     ''' Inserts one salary history entry dated glfDtInicioHistorico and returns True only if the
     ''' statement ran. Errors return False silently.
     ''' </summary>
-    Private Function zzzGravaHistoricoSalarial(ByVal parCdCargo,
-                                      ByVal parnrNivelCargo,
-                                      ByVal parFuncao,
-                                      ByVal parcdMotivo,
-                                      ByVal parGrupoSalarioFaixa,
-                                      ByVal parcdEstruturaSalarial,
-                                      ByVal parSequenciaFaixa,
-                                      ByVal parSalarioFaixa,
-                                      ByVal parSalario,
-                                      ByVal parMovtoFuncao,
-                                      ByVal parDtValidade,
-                                      ByVal parDtFinalValidade,
-                                      ByVal parDtInicioValidadeFixo,
-                                      ByVal parDtFinalValidadeFixo,
-                                      ByVal parcdIndicadorSalarioFixo,
-                                      ByVal parcdIndicadorSalarioFaixa,
-                                      ByVal partpPagamento,
-                                      ByVal parvlCotacaoIndicadorFaixa,
-                                      ByVal parvlCotacaoIndicadorFixo,
-                                      ByVal parNrHorasSalario,
-                                      ByVal pardtGravacao,
-                                      ByVal parSimulado, ByVal idCalculoSalarioRetroativo As Integer) As Boolean
+    Private Function zzzGravaHistoricoSalarial(ByVal parCdCargo As Object,
+                                      ByVal parnrNivelCargo As Object,
+                                      ByVal parFuncao As Object,
+                                      ByVal parcdMotivo As Object,
+                                      ByVal parGrupoSalarioFaixa As Object,
+                                      ByVal parcdEstruturaSalarial As Object,
+                                      ByVal parSequenciaFaixa As Object,
+                                      ByVal parSalarioFaixa As Object,
+                                      ByVal parSalario As Object,
+                                      ByVal parMovtoFuncao As Object,
+                                      ByVal parDtValidade As Object,
+                                      ByVal parDtFinalValidade As Object,
+                                      ByVal parDtInicioValidadeFixo As Object,
+                                      ByVal parDtFinalValidadeFixo As Object,
+                                      ByVal parcdIndicadorSalarioFixo As Object,
+                                      ByVal parcdIndicadorSalarioFaixa As Object,
+                                      ByVal partpPagamento As Object,
+                                      ByVal parvlCotacaoIndicadorFaixa As Object,
+                                      ByVal parvlCotacaoIndicadorFixo As Object,
+                                      ByVal parNrHorasSalario As Object,
+                                      ByVal pardtGravacao As Object,
+                                      ByVal parSimulado As Object, ByVal idCalculoSalarioRetroativo As Integer) As Boolean
 
 
         On Error GoTo Erro

@@ -695,7 +695,7 @@ Public Class clseSocialRubrica
     ''' (cdFundoPrevidencia = 1) is searched and a zero pay item returns 0 at once; otherwise every
     ''' other fund is searched.
     ''' </summary>
-    Public Function VerificaFundoPrevidencia(ByVal parVerba As Short, ByVal parIT, ByVal parFundoPadrao As Boolean) As Short
+    Public Function VerificaFundoPrevidencia(ByVal parVerba As Short, ByVal parIT As Object, ByVal parFundoPadrao As Boolean) As Short
         Dim rs As DAORecordset
         Dim sql As String = ""
 
@@ -749,7 +749,7 @@ Public Class clseSocialRubrica
     ''' 51 looks in cdverba, 52 in cdVerba13Slr, 53 in cdVerbaFerias. Any other code selects nothing
     ''' (1=0), so the result is False.
     ''' </summary>
-    Public Function VerificaBeneficiarioPensao(ByVal parVerba As Short, ByVal parIT) As Boolean
+    Public Function VerificaBeneficiarioPensao(ByVal parVerba As Short, ByVal parIT As Object) As Boolean
         Dim rs As DAORecordset
         Dim sql As String = ""
 

@@ -178,7 +178,7 @@ cmdUltimoDataCompetencia_Click_Error:
     ''' Returns -1 when at least one payroll record exists for the branch, competence, sequence and
     ''' type. Otherwise it returns 0.
     ''' </summary>
-    Private Function ExisteFicha(ByVal PFilial As Short, ByVal PTipo, ByVal pseq) As Short
+    Private Function ExisteFicha(ByVal PFilial As Short, ByVal PTipo As Object, ByVal pseq As Object) As Short
         ExisteFicha = 0
         glbSQL = "SELECT FichaFinanceira.cdMatricula"
         glbSQL = glbSQL & " from FichaFinanceira, Funcionario"

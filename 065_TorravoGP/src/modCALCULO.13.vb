@@ -119,7 +119,7 @@ Partial Public Module modCALCULO
 	End Function
 
 
-	Public Function funDataFinal(parFaixaTempo As Short, parMatricula, parSequencia) As Date
+	Public Function funDataFinal(parFaixaTempo As Short, parMatricula As Object, parSequencia As Object) As Date
 
 		' A missing end date reads as 2100-12-31, so an open-ended band is treated as running far
 		' into the future.

@@ -32,8 +32,8 @@ Partial Module modCALCULO
 	Public Function Calendario_Index(ByVal PtpCalendario As Short,
 									 ByVal PAusencia As Short,
 									 ByVal PVerba As Short,
-									 Optional ByVal PsqIntervalo = 0,
-									 Optional ByVal PdtCompetencia = "") As Short
+									 Optional ByVal PsqIntervalo As Object = 0,
+									 Optional ByVal PdtCompetencia As Object = "") As Short
 		Dim lTamanho As Short
 		Dim lContador As Short
 		Dim lIndexEncontrado As Short

@@ -80,7 +80,7 @@ Partial Module modCALCULO
         End If
     End Sub
 
-    Public Function ContaPeriodoFerias(PMatricula, PContrato, Optional PCalculo As Short = 0) As Short
+    Public Function ContaPeriodoFerias(PMatricula As Object, PContrato As Object, Optional PCalculo As Short = 0) As Short
         Dim lcNrDiasFeriasConcedido As Short
         locSQL = "Select * From PeriodoAquisicao"
         ' The queries filter by the current sncFuncionario row. PMatricula and PContrato are
@@ -171,7 +171,7 @@ Partial Module modCALCULO
 Sair:
 
     End Function
-    Public Function ConverteHoraDecimalRelogio(ByVal PHoras As Double, ParReferencia, PcdVerba) As Double
+    Public Function ConverteHoraDecimalRelogio(ByVal PHoras As Double, ParReferencia As Object, PcdVerba As Object) As Double
         Dim lcScan As Double
         Dim lcSegmento As Double
 
@@ -206,7 +206,7 @@ Sair:
 Sair:
 
     End Function
-    Public Function ConverteHoraRelogioDecimal(ByVal PHoras As Double, ParReferencia, PcdVerba) As Double
+    Public Function ConverteHoraRelogioDecimal(ByVal PHoras As Double, ParReferencia As Object, PcdVerba As Object) As Double
         Dim lcScan As Double
         Dim lcSegmento As Double
 

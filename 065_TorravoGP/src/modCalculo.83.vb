@@ -18,7 +18,7 @@ Imports GP.Global
 
 Partial Module modCALCULO
 
-  Public Sub GravaLiquido(PDtPgtoLiquido, PvlMensal As Double, PTpPensao, PcdBeneficiario)
+  Public Sub GravaLiquido(PDtPgtoLiquido As Object, PvlMensal As Double, PTpPensao As Object, PcdBeneficiario As Object)
 
     If GlfProcessaFeriasVencidasResc Then Exit Sub
 

@@ -39,9 +39,9 @@ Partial Module modComum
     ''' the latest history up to PdtFim or from the indicator's setup rules. Any query failure
     ''' ends the function at that point.
     ''' </summary>
-    Public Function GeraMovimentoIndicador(PSql, PTabelaWork, PTabelaFuncionario, _
-                                           PIndicador, ByRef PHistorico As Boolean, _
-                                           PDtInicio, PdtFim) As Short
+    Public Function GeraMovimentoIndicador(PSql As Object, PTabelaWork As Object, PTabelaFuncionario As Object, _
+                                           PIndicador As Object, ByRef PHistorico As Boolean, _
+                                           PDtInicio As Object, PdtFim As Object) As Short
 
         Dim Sql As String
         Dim vCdTabela As Short

@@ -14,7 +14,7 @@ Imports GARMETIX.eSocial.Builder.Deserializacao
 Partial Public Module modDOCUMENT
 
 #Region "VARIAVEIS"
-    Function CTR_CriaTabelaTempo(parTipoCertidao As String, ByVal PMatricula, ByVal PContrato, ByVal Pdtadmissao, ByVal PdtRescisao, ByVal PFilial, ByVal PEscala, parOutrosEmpregos As Boolean, parFev28 As Boolean, parGrupo) As Short
+    Function CTR_CriaTabelaTempo(parTipoCertidao As String, ByVal PMatricula As Object, ByVal PContrato As Object, ByVal Pdtadmissao As Object, ByVal PdtRescisao As Object, ByVal PFilial As Object, ByVal PEscala As Object, parOutrosEmpregos As Boolean, parFev28 As Boolean, parGrupo As Object) As Short
         Dim locNrMes As Short
         Dim locNrMesAte As Short
         Dim locNrAno As Short

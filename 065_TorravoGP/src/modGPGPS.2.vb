@@ -24,7 +24,7 @@ Partial Public Module modGPGPS
     Public Sub CalculaGPSEmpresa(ByVal PTomador As Boolean, _
                                  ByVal PInstalacaoGeral As Boolean, _
                                  ByVal PcdFilial As Short, _
-                                 ByVal PdtCompetencia, _
+                                 ByVal PdtCompetencia As Object, _
                                  ByVal PCompetencia13 As Boolean, _
                                  ByVal PtpCalculo As Short, _
                                  ByVal PAutonomo As Boolean, _

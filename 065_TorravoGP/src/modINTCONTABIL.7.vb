@@ -13,7 +13,7 @@ Partial Public Module modINTCONTABIL
     '''<param name="PtpCalculo"></param>
     '''<param name="PdtCompetencia"></param>
     '''<param name="PsqCalculo"></param>
-    Function ContasZeradas(ByVal PTabela As String, ByVal PcdTipoIntegracao, ByVal PtpCalculo, ByVal PdtCompetencia, ByVal PDtDe, ByVal PDtAte, ByVal PsqCalculo) As Short
+    Function ContasZeradas(ByVal PTabela As String, ByVal PcdTipoIntegracao As Object, ByVal PtpCalculo As Object, ByVal PdtCompetencia As Object, ByVal PDtDe As Object, ByVal PDtAte As Object, ByVal PsqCalculo As Object) As Short
         ' linha is a 132-column print line. supMontaLinha writes each field at a fixed start
         ' column with a given width and alignment.
         Dim linha As String = Space(132), CONTADEBITO As New VB6FixedString(2), wCdTipoClassificacaojaimpresso As String = ""

@@ -51,7 +51,7 @@ Public Module modMOVIMENT
     ''' <param name="PDtInicio">dtInicioAfastamento</param>
     ''' <param name="PdtFim">dtFimAfastamento</param>
     ''' <param name="PcdAfastamento">cdAfastamento</param>
-    Function GravaHistoricoAfastamentoIntervalos(ByVal pcdMatricula As Double, ByVal pSqContrato As Short, ByVal PDtInicio, ByVal PdtFim, ByVal PcdAfastamento As Short) As Boolean
+    Function GravaHistoricoAfastamentoIntervalos(ByVal pcdMatricula As Double, ByVal pSqContrato As Short, ByVal PDtInicio As Object, ByVal PdtFim As Object, ByVal PcdAfastamento As Short) As Boolean
 
         ' This runs before either rebuild, whichever branch follows.
         Call modGPLIB.RefazHistoricoAfastamentoIntervalo_VIGENCIA_DROP()
@@ -72,7 +72,7 @@ Public Module modMOVIMENT
     End Function
 
     'Monta o select e executa a query de afastamentoxintervalo - trabalhadora gestante
-    Public Function BuscaAfastamentoIntervalos(PcdAfastamento As Short, PsqIntervalo As Short, PCampoRetorno) As String
+    Public Function BuscaAfastamentoIntervalos(PcdAfastamento As Short, PsqIntervalo As Short, PCampoRetorno As Object) As String
 
         Dim strSQL As String
         Dim sncTemp As DAORecordset
@@ -495,10 +495,10 @@ Trata_Erro:
     Public Function VerificaMovtoDuplicado(pcdMatricula As String, _
                                            pSqContrato As String, _
                                            PVerba As String, _
-                                           PDtInicio, _
-                                           PdtFim, _
+                                           PDtInicio As Object, _
+                                           PdtFim As Object, _
                                            PTemArray As Boolean, _
-                                           PlocArray, _
+                                           PlocArray As Object, _
                                            POrigem As String) As Boolean
 
         Dim locControle As Short

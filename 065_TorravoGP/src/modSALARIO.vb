@@ -894,8 +894,8 @@ Final:
 
     End Sub
 
-    Public Function GeraHistoricoSalarial(PMatricula, PSequencia, PData, pCargo, PnrNivelCargo, PFuncao, ByVal pMotivo, PMotivoAnt,
-    PSequenciaFaixa, PGrupoSalarioFaixa, PcdEstruturaSalarial, ByVal PDtValidade, ByVal PDtFinalValidade, ByVal PMovtoFuncao, PTPPagamento, PSimulado As Short, Optional parOrigemLog As Short = 0,
+    Public Function GeraHistoricoSalarial(PMatricula As Object, PSequencia As Object, PData As Object, pCargo As Object, PnrNivelCargo As Object, PFuncao As Object, ByVal pMotivo As Object, PMotivoAnt As Object,
+    PSequenciaFaixa As Object, PGrupoSalarioFaixa As Object, PcdEstruturaSalarial As Object, ByVal PDtValidade As Object, ByVal PDtFinalValidade As Object, ByVal PMovtoFuncao As Object, PTPPagamento As Object, PSimulado As Short, Optional parOrigemLog As Short = 0,
     Optional ByVal parOrigemMovimentoContrato As Boolean = False, Optional ByVal idCalculoRetroativo As Integer = 0, Optional usarDataFolhaParaAtualizarHeader As Boolean = False) As Short
         Dim locSlrAntFaixa As Double
         Dim locSlrAntFixo As Double
@@ -1457,10 +1457,10 @@ Final:
 
     End Sub
 
-    Public Sub GeraHistoricoSalarialFaixa_Fixo(parMatricula, parContrato, parInFuncao, pCargo, PnrNivelCargo, parSequencia,
-    PcdGrupoSalarioFaixa, PcdEstruturaSalarial, ByRef retSalarioFaixa, ByRef retValidadeFixoDE, ByRef retValidadeFixoATE, ByRef retSalario,
-    PSimulado As Short, ByRef retInicioValidadeFaixa, ByRef retcdIndicadorSalarioFixo, ByRef retcdIndicadorSalarioFaixa, ByRef retFimValidadeFaixa,
-    ByRef retcdMotivoAlteracao, ByRef retNrHorasSalario)
+    Public Sub GeraHistoricoSalarialFaixa_Fixo(parMatricula As Object, parContrato As Object, parInFuncao As Object, pCargo As Object, PnrNivelCargo As Object, parSequencia As Object,
+    PcdGrupoSalarioFaixa As Object, PcdEstruturaSalarial As Object, ByRef retSalarioFaixa As Object, ByRef retValidadeFixoDE As Object, ByRef retValidadeFixoATE As Object, ByRef retSalario As Object,
+    PSimulado As Short, ByRef retInicioValidadeFaixa As Object, ByRef retcdIndicadorSalarioFixo As Object, ByRef retcdIndicadorSalarioFaixa As Object, ByRef retFimValidadeFaixa As Object,
+    ByRef retcdMotivoAlteracao As Object, ByRef retNrHorasSalario As Object)
 
         Dim rstlocal As DAORecordset
         Dim rstInstalacao As DAORecordset

@@ -2455,7 +2455,7 @@ Public Module modeSocial
     ''' message and writes them to a file. When there are none, it warns only if pOeracoes is
     ''' Nothing.
     ''' </summary>
-    Public Sub Mensagens_eSocial_FalhaEnvio(pListaCriticas As List(Of CamposCritica), pOeracoes)
+    Public Sub Mensagens_eSocial_FalhaEnvio(pListaCriticas As List(Of CamposCritica), pOeracoes As Object)
         If funHabilitaeSocial("Eventos") = 0 Then Exit Sub
         If pListaCriticas.Count > 0 Then
             supSMsgBox("Ocorreram Críticas que impedem a geração do Evento ao eSocial. Entre em contato com o Suporte do Produto.", 16)

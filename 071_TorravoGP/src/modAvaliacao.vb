@@ -23,7 +23,7 @@ Public Module modAvaliacao
     ''' absence 02/01–04/01. Day 02/01 jumps to 04/01 uncounted, then 05/01, 06/01 and 07/01 are
     ''' counted, and 07/01 is returned.
     ''' </summary>
-    Public Function ContaDiasEP(ByVal parDataInicio, ByVal parCdCargo, ByVal parNroDias As Short) As String
+    Public Function ContaDiasEP(ByVal parDataInicio As Object, ByVal parCdCargo As Object, ByVal parNroDias As Short) As String
         Dim I As Short
         Dim X As Short
         Dim flag As Boolean
@@ -95,7 +95,7 @@ Public Module modAvaliacao
     ''' entry whose Tipo is listed in parTipo. A day covered by several entries counts once.
     ''' Example: 01/01 to 10/01 with an absence 05/01–06/01 gives 2.
     ''' </summary>
-    Public Function ContaDiasFaltas(ByVal parDataInicio, ByVal pardataFim, ByVal parCdCargo, ByVal parTipo As String) As Short
+    Public Function ContaDiasFaltas(ByVal parDataInicio As Object, ByVal pardataFim As Object, ByVal parCdCargo As Object, ByVal parTipo As String) As Short
         Dim X As Short
         Dim I As Short
         Dim flag As Boolean
@@ -158,7 +158,7 @@ Public Module modAvaliacao
     ''' only when none covers it to the position period (Tipo 4) in force. Ties keep the pair seen
     ''' first, since the comparison is strict.
     ''' </summary>
-    Public Function ContaDiasFuncao(ByVal parDataInicio, ByVal pardataFim, ByVal parCdCargo, ByVal parTipo As String) As String
+    Public Function ContaDiasFuncao(ByVal parDataInicio As Object, ByVal pardataFim As Object, ByVal parCdCargo As Object, ByVal parTipo As String) As String
         Dim I As Short
         Dim K As Short
         Dim TmpCdCargo As Short
@@ -563,7 +563,7 @@ Public Module modAvaliacao
     ''' counts for evaluation. Returns "0" when none is found or the query fails. Dates go into the
     ''' SQL as #mm/dd/yyyy#, the month-first literal of DAO/Jet SQL.
     ''' </summary>
-    Public Function BuscaHistCargo_AVD(ByVal parMatricula, ByVal parContrato, ByVal parDataInicio, ByVal pardataFim, ByVal parCampo As String) As String
+    Public Function BuscaHistCargo_AVD(ByVal parMatricula As Object, ByVal parContrato As Object, ByVal parDataInicio As Object, ByVal pardataFim As Object, ByVal parCampo As String) As String
         Dim TmpSelect As String
         Dim tmpHistorico As DAORecordset
         Dim RESPONSE As Short
@@ -614,7 +614,7 @@ Public Module modAvaliacao
     ''' Takes the record with the latest dtHistorico among those whose dtValidade falls between the
     ''' dates, both ends included, with no motive filter. Returns "0" when none is found.
     ''' </summary>
-    Public Function BuscaHistDataCargo_AVD(ByVal parMatricula, ByVal parContrato, ByVal parDataInicio, ByVal pardataFim, ByVal parCampo As String) As String
+    Public Function BuscaHistDataCargo_AVD(ByVal parMatricula As Object, ByVal parContrato As Object, ByVal parDataInicio As Object, ByVal pardataFim As Object, ByVal parCampo As String) As String
         Dim TmpSelect As String
         Dim tmpHistorico As DAORecordset
         Dim RESPONSE As Short
@@ -649,7 +649,7 @@ Public Module modAvaliacao
     ''' date, "Anula", a limit message or empty. Returns "" when the situation cannot be read, and a
     ''' message without separators when the situation has no evaluation.
     ''' </summary>
-    Public Function CriticaAvaliacao(ByVal parCdMatricula As Integer, ByVal parsqMatricula As Short, ByVal parDataInicio, ByVal parCargo, ByVal parSeleciona As Boolean) As String
+    Public Function CriticaAvaliacao(ByVal parCdMatricula As Integer, ByVal parsqMatricula As Short, ByVal parDataInicio As Object, ByVal parCargo As Object, ByVal parSeleciona As Boolean) As String
         Dim I As Short
         Dim RESPONSE As Short
         Dim hstcontrato As DAORecordset
@@ -910,7 +910,7 @@ Public Module modAvaliacao
     ''' Writes the probation average as an inRevisao 3 row, deleting any earlier one for the same
     ''' date first so reruns do not pile up rows. If the delete fails, nothing is inserted.
     ''' </summary>
-    Private Sub GravaMedia(ByVal parCdMatricula As Integer, ByVal parSqContrato As Short, ByVal parcdAvaliacao As Short, ByVal pardtAvaliacao, ByVal parcdSituacaoContrato As Short, ByVal parNGDMedia)
+    Private Sub GravaMedia(ByVal parCdMatricula As Integer, ByVal parSqContrato As Short, ByVal parcdAvaliacao As Short, ByVal pardtAvaliacao As Object, ByVal parcdSituacaoContrato As Short, ByVal parNGDMedia As Object)
         Dim RESPONSE As Short
 
         glbSQL = "DELETE from AV_Funcionario"
@@ -975,7 +975,7 @@ Public Module modAvaliacao
     ''' Adds an evaluation on parDataAvaliacao unless one already exists on that date, so repeated
     ''' calls add one entry.
     ''' </summary>
-    Public Sub InsereCalendarioAvaliacao(ByVal parDataAvaliacao, ByVal parCargo As Short)
+    Public Sub InsereCalendarioAvaliacao(ByVal parDataAvaliacao As Object, ByVal parCargo As Short)
         Dim i As Short
 
         For i = 1 To UBound6(ArrayCalendarioAvaliacao, 1)
@@ -1125,7 +1125,7 @@ Public Module modAvaliacao
         Return True
     End Function
 
-    Public Function AtualizarAvaliacaoFuncionario(ByVal parCdMatricula As Integer, ByVal parSqContrato As Short, ByVal parcdAvaliacao As Short, ByVal pardtAvaliacao, ByVal parinRevisao As Short, ByVal parCampo As String, ByVal parConteudo, ByVal parTipoCampo As String) As Boolean
+    Public Function AtualizarAvaliacaoFuncionario(ByVal parCdMatricula As Integer, ByVal parSqContrato As Short, ByVal parcdAvaliacao As Short, ByVal pardtAvaliacao As Object, ByVal parinRevisao As Short, ByVal parCampo As String, ByVal parConteudo As Object, ByVal parTipoCampo As String) As Boolean
         '*===============================================================================================================================================
         '* Função...........: AtualizarAvaliacaoFuncionario()
         '* Objetivo.........: Função que executa a gravacao na tabela de movimento de avaliacao do funcionario.
@@ -1206,7 +1206,7 @@ Public Module modAvaliacao
     ''' clipped to the period. PIndicador names a column, so it is checked like one first, and a bad
     ''' name returns 0.
     ''' </summary>
-    Function VerificaDiasAusenAfast_Avaliacao(ByVal PMatricula, ByVal PContrato, ByVal PdtInicioPeriodo, ByVal PdtFimPeriodo, ByVal PTipoCalendario As Short, ByVal PIndicador, ByVal PFilial, ByVal PEscalaTrabalho) As Short
+    Function VerificaDiasAusenAfast_Avaliacao(ByVal PMatricula As Object, ByVal PContrato As Object, ByVal PdtInicioPeriodo As Object, ByVal PdtFimPeriodo As Object, ByVal PTipoCalendario As Short, ByVal PIndicador As Object, ByVal PFilial As Object, ByVal PEscalaTrabalho As Object) As Short
         Dim I As Integer
         Dim RESPONSE As Short
         Dim tmphistorico As DAORecordset

@@ -399,7 +399,7 @@ Partial Public Class clrSalarioFaixa
     ''' every code under it in the structure. Below the last level only deeper levels are included;
     ''' at the last level the range's own level is included too.
     ''' </summary>
-    Private Function VerificaFaixa(ByVal PEstrutura As Short, ByVal PFaixa As String, ByVal PNivel As Short, ByVal parGrupo, ByVal parNrSequencia) As Short
+    Private Function VerificaFaixa(ByVal PEstrutura As Short, ByVal PFaixa As String, ByVal PNivel As Short, ByVal parGrupo As Object, ByVal parNrSequencia As Object) As Short
         Dim rsCampos As DAORecordset
         Dim rsMatricula As DAORecordset
         Dim rsHistorico As DAORecordset

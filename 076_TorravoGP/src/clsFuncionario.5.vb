@@ -18,7 +18,7 @@ Partial Friend Class clsFuncionario
     '                    que foram feitas para trás.                                               '
     '                    Referencia:Modulo Recontrato Servidor e Avulso.                            '
     '-----------------------------------------------------------------------------------------------'
-    Private Function zzzGravaHistoricoAlteracaoCadastral(parMatricula, parContrato, parMsg As String, parConteudoAnterior) As Boolean
+    Private Function zzzGravaHistoricoAlteracaoCadastral(parMatricula As Object, parContrato As Object, parMsg As String, parConteudoAnterior As Object) As Boolean
         Dim objRs As DAORecordset
 
         glbSQL = "Select * FROM HistoricoAlteracaoCadastral WHERE " & _

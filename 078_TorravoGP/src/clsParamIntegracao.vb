@@ -28,7 +28,7 @@ Friend Class clsParamIntegracao
         End Get
     End Property
 
-    Public Function Grava(ByRef parMensagemErro As String, parSbbButtonBar) As Boolean
+    Public Function Grava(ByRef parMensagemErro As String, parSbbButtonBar As Object) As Boolean
         Dim clsContainer As clsContainerDB
 
         clsContainer = New clsContainerDB

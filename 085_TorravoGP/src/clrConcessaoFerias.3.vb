@@ -26,7 +26,7 @@ Partial Public Class clrConcessaoFerias
     ''' posted with "C" and the others with "D", always with -1. Movements are dated glbDtRef, not
     ''' PData.
     ''' </summary>
-    Sub GeraMovimentoRetificacao(PMatricula, PContrato, PData, pNrPeriodo As Object)
+    Sub GeraMovimentoRetificacao(PMatricula As Object, PContrato As Object, PData As Object, pNrPeriodo As Object)
 
         glbSQL = "Select FichaFinanceira.cdVerba, tpCategoria, vlMensal From FichaFinanceira,Verba"
 
@@ -444,7 +444,7 @@ Partial Public Class clrConcessaoFerias
     Private Function VerificaInterrupcaoFerias(ByVal pcdMatricula As Double,
                                                ByVal pSqContrato As Short,
                                                ByVal pNrPeriodo As Short,
-                                               ByVal PdtInicioConcessao) As Short
+                                               ByVal PdtInicioConcessao As Object) As Short
 
         Dim varSql As String
         Dim varDiasInterrompidos As Short

@@ -471,7 +471,7 @@ Fim:
     ''' Opens URL with the "open" verb and returns True on success, False otherwise. Each known
     ''' failure code shows its own message.
     ''' </summary>
-    Public Function zzzChamaAplicativoAssociado(ByVal Frm As VBLibrary.VB6Form, ByVal URL, ByVal WindowStyle) As Object
+    Public Function zzzChamaAplicativoAssociado(ByVal Frm As VBLibrary.VB6Form, ByVal URL As Object, ByVal WindowStyle As Object) As Object
 
         Dim wRetorno As Short
         Dim WindowHandle As Integer

@@ -883,10 +883,10 @@ Public Class clrLancamentoDespesaPlanoSaude
     ''' contract, operator, dependant and type code. An empty date, dependant or type returns
     ''' False without querying.
     ''' </summary>
-    Private Function funVerificaParcGerada(pardtDespesa _
+    Private Function funVerificaParcGerada(pardtDespesa As Object _
                                             , parhrDespesa As String _
-                                            , parnrDependente _
-                                            , partpDespesa _
+                                            , parnrDependente As Object _
+                                            , partpDespesa As Object _
                                             , parDescontada As Boolean) As Boolean
 
         Dim rc As Integer

@@ -18,8 +18,8 @@ Partial Public Class clrGeracaoGfip
     ' Retencao (Prev. e FGTS) foi informada para determinada
     ' matricula/Competencia/Tipo Calculo.
     '-----------------------------------------------------------
-    Private Function funRetornaVerbaRetencaoFichaFinanceira(ByVal parcdMatricula, _
-                                                            ByVal parsqContrato, _
+    Private Function funRetornaVerbaRetencaoFichaFinanceira(ByVal parcdMatricula As Object, _
+                                                            ByVal parsqContrato As Object, _
                                                             ByVal pardtCompetenciaFicha As Date, _
                                                             ByVal parTipoCalculo As TipoCalculo) As Boolean
 

@@ -20,9 +20,9 @@ Partial Public Class clrGeraTCEPE
     ''' Sums the configured pay items for one contract and month. It also returns weekly hours
     ''' derived from item 2200.
     ''' </summary>
-    Public Sub LeValorVerba(ByVal xTipoDado, ByVal xCdMatricula, _
+    Public Sub LeValorVerba(ByVal xTipoDado As Object, ByVal xCdMatricula As Object, _
                             ByVal xSqContrato As Short, _
-                            ByRef ParRetValor, ByRef parRetCargaHoraria)
+                            ByRef ParRetValor As Object, ByRef parRetCargaHoraria As Object)
         Dim xSQL As String
         Dim xAliasArq As String
         Dim wValorVerba As Double
@@ -98,8 +98,8 @@ Partial Public Class clrGeraTCEPE
     ''' Uses the same signed sum as LeValorVerba over the SOLLERIO_VerbaRemun13_GP items, without the
     ''' hours.
     ''' </summary>
-    Public Sub LeValorVerbaLiquido(ByVal xTipoDado, ByVal xCdMatricula, _
-                            ByVal xSqContrato As Short, ByRef parRetRemuneracaoLiquida)
+    Public Sub LeValorVerbaLiquido(ByVal xTipoDado As Object, ByVal xCdMatricula As Object, _
+                            ByVal xSqContrato As Short, ByRef parRetRemuneracaoLiquida As Object)
         Dim xSQL As String
         Dim xAliasArq As String
         Dim wValorVerba As Double
@@ -146,9 +146,9 @@ Partial Public Class clrGeraTCEPE
     ''' Sums the pension items for one contract and month. Only enumBaseCalculo selects the base
     ''' table, and any other value selects the value table.
     ''' </summary>
-    Public Sub subLeValorVerbaContribuicaoPrev(ByVal parTipoDado, ByVal parcdMatricula, ByVal parsqContrato As Short, _
+    Public Sub subLeValorVerbaContribuicaoPrev(ByVal parTipoDado As Object, ByVal parcdMatricula As Object, ByVal parsqContrato As Short, _
                                                ByVal parBaseValor As enuContrPrev, _
-                                               ByRef ParRetValor)
+                                               ByRef ParRetValor As Object)
         Dim xAliasArq As String
         Dim wValorVerba As Double
         Dim xSQL As String

@@ -93,7 +93,7 @@ Friend Class clsMovtoGeracaoBenefMat
     ''' Delete then reinsert: every row of the band is removed first, then the rows kept by the
     ''' filter are written back. Returns True only when both the delete and the write succeed.
     ''' </summary>
-    Function Grava(ByVal parDados As clsContainer, ByVal parSbbButtonBar) As Boolean
+    Function Grava(ByVal parDados As clsContainer, ByVal parSbbButtonBar As Object) As Boolean
 
         'OBJETO PARA GRAVACAO
         Dim objGravar As clsContainerDB
@@ -150,7 +150,7 @@ Friend Class clsMovtoGeracaoBenefMat
     ''' Removes the whole band in one statement, whatever rows parDados holds. Only its current
     ''' CD_FAIXA_TEMPO is used.
     ''' </summary>
-    Function Exclui(ByVal parDados As clsContainer, ByVal parSbbButtonBar) As Boolean
+    Function Exclui(ByVal parDados As clsContainer, ByVal parSbbButtonBar As Object) As Boolean
 
         If Not supCreateRecordset("DELETE * FROM  MOVIMENTO_GERACAO_BENEFICIO" _
             & " WHERE CD_FAIXA_TEMPO =" & parDados.Fields("CD_FAIXA_TEMPO").AsInteger) Then
@@ -166,7 +166,7 @@ Friend Class clsMovtoGeracaoBenefMat
     ''' Loads into the caller's container, not glfDados. The join to funcionario here matches on
     ''' registration only.
     ''' </summary>
-    Function Consulta(ByVal parCdFaixaTempo, ByVal parDados As clsContainer) As Boolean
+    Function Consulta(ByVal parCdFaixaTempo As Object, ByVal parDados As clsContainer) As Boolean
 
         Dim locSQL As String = "          SELECT mgb.cd_faixa_tempo,"
 
