@@ -8,7 +8,7 @@ Imports VBLibrary.VB6VariantMethods
 Imports Torravo.SULibrary
 Imports SUControls.Componentes
 Partial Friend Class frmFuPrGera
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     ''' <summary>
     ''' Builds the export for the month in mskdtCompetencia. Every exit after the target file is

@@ -8,7 +8,6 @@ Imports VBLibrary.VB6Operators
 Imports VBLibrary.Threed
 Imports VBLibrary.VB6Err
 Imports VBLibrary.VB6FileMethods
-Imports VBLibrary.VB6ControlArray
 Imports VBLibrary.VB6Array
 Imports VBLibrary.Debug
 Imports VBLibrary.Declare

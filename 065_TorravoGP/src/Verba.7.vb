@@ -350,7 +350,7 @@ Partial Public Module Verba
 
 End Module
 
-Public Module Enums
+Partial Public Module Enums
 
 
     ''' <summary>

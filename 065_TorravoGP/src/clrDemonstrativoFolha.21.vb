@@ -2,9 +2,7 @@ Imports GP.Dominio.DataModels
 Imports GP.Global
 Imports GP.Comum
 
-Imports VBLibrary = VBLibrary          ' Adicionados para reduzir o tamanho desta classe
 Imports VBRUN = VBLibrary.VBRUN        ' Adicionados para reduzir o tamanho desta classe
-Imports SULibrary = SULibrary          ' Adicionados para reduzir o tamanho desta classe
 
 Partial Public Class clrDemonstrativoFolha
     Inherits SULibrary.SUControlador

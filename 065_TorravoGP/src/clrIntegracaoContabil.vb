@@ -56,14 +56,6 @@ Partial Public Class clrIntegracaoContabil
     Friend WithEvents pnlCriticas As SUControls.SUSSPanel
     Friend WithEvents pnlPercentual As SUControls.SUSSPanel
 
-    Private Structure TypMovimentoContabilidade
-        Dim CdMatricula As Object
-        Dim SqContrato As Object
-        Dim DtCompetencia As Object
-        Dim Cdverba As Object
-        Dim sqCalculo As Object
-        Dim Vlverba As Object
-    End Structure
     Private locMovimentoContabilidade() As TypMovimentoContabilidade
     ''' <summary>
     ''' Closes grouping levels when a grouping field changes on the current row. Level 0 of

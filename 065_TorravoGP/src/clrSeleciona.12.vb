@@ -1,6 +1,5 @@
 Imports VB = Microsoft.VisualBasic
 Imports SULibrary.modSULIB
-Imports SUControls.ISUControl
 Imports VBLibrary.VB6ArrayMethods
 Imports VBLibrary.VB6FileMethods
 Imports VBLibrary.VB6Legacy

@@ -43,35 +43,3 @@ Public Class frmBase
     End Sub
 
 End Class
-
-' The screens name their base under the other namespaces the GP was built against; each of these
-' names is the one GP screen base.
-Namespace Global.Torravo
-    Public Class frmBase
-        Inherits Global.Torravo.GP.frmBase
-    End Class
-End Namespace
-
-Namespace Global.GP
-    Public Class frmBase
-        Inherits Global.Torravo.GP.frmBase
-    End Class
-End Namespace
-
-Namespace Global.SULibrary
-    Public Class frmBase
-        Inherits Global.Torravo.GP.frmBase
-    End Class
-End Namespace
-
-Namespace Global.SUControls
-    Public Class frmBase
-        Inherits Global.Torravo.GP.frmBase
-    End Class
-End Namespace
-
-Namespace Global.VBLibrary
-    Public Class frmBase
-        Inherits Global.Torravo.GP.frmBase
-    End Class
-End Namespace

@@ -1,7 +1,7 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmCalendario
 #Region "Código gerado pelo Windows Form Designer"
-    Inherits VBLibrary.frmBase
+    Inherits frmBase
 
     'O Form substitui o método Dispose para limpar a lista de componentes.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -17,11 +17,6 @@ Partial Public Module modDOCUMENT
 
     Dim lofNomeGPG As String = ""
 
-    Private Structure typHistoricoTempo
-        Dim DtInicio As Date
-        Dim DtFinal As Date
-        Dim NrHorasDiaDescrito As Single
-    End Structure
 
     Dim glfMtzHistoricoTempo() As typHistoricoTempo
     Dim glfNrDiasBrutoSeparado As Integer

@@ -1,5 +1,4 @@
 Imports VBLibrary.VB6Collection
-Imports VBLibrary.VB6ControlArray
 Imports VBLibrary.VB6Font
 Imports VBLibrary.VB6DataEnvironment
 Imports VBLibrary.VB6VariantArray

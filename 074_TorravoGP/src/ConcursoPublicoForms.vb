@@ -5,7 +5,7 @@ Imports VBLibrary
 ''' AutoNewForm6. Each setter stores the value as given, so assigning Nothing drops the held form
 ''' and the next get goes through AutoNewForm6 again.
 ''' </summary>
-Public Class ConcursoPublicoForms
+Friend Class ConcursoPublicoForms
 	
     Private Shared frmConcurso_lazy As frmConcurso
     

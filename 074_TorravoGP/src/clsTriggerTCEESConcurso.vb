@@ -615,7 +615,7 @@ trata_erro:
     ''' captions the ampersand marks the next letter as the access key. A copy is kept in
     ''' locTabItens.
     ''' </summary>
-    Public Sub clsTriggerTCE_IncluirNovaAba(ByRef parArrayTabs() As String) Implements ITriggerTCE.IncluirNovaAba
+    Public Sub clsTriggerTCE_IncluirNovaAba(ByRef parArrayTabs() As String)
         ' ReDim Preserve keeps the existing captions. The new caption always lands at the new
         ' upper bound.
         ReDim Preserve parArrayTabs(0 To UBound6(parArrayTabs, 1) + 1)

@@ -76,11 +76,3 @@ Sai_Funcao:
     End Function
 End Module
 
-Public Enum enuSituacao
-    enuCargo = 0
-    enuCargoLotacao = 1
-    enuCargoNivel = 2
-    enuTipoCargo = 3
-    enuTipoCargoLotacao = 4
-    enuTipoCargoNivel = 5
-End Enum

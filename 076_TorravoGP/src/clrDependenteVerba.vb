@@ -12,7 +12,7 @@ Imports GP.DAO
 ''' editing, copying to another contract, deleting with audit log, and the grouped per-verba
 ''' report.
 ''' </summary>
-Class clrDependenteVerba
+Public Class clrDependenteVerba
     Inherits SUControlador
 
     Private dadosSelecaoFuncionario As New Seleciona

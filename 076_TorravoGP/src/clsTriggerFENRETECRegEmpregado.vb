@@ -69,11 +69,11 @@ Friend Class clsTriggerFENRETECRegEmpregado
 
     Private parametrosForm As clsContainer
 
-    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String) Implements ITriggerTCE.IncluirNovaAbas
+    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String)
 
     End Sub
 
-    Public Sub IncluirNovaAba(parForm As VB6Form) Implements ITriggerTCE.IncluirNovaAba
+    Public Sub IncluirNovaAba(parForm As VB6Form)
         SSTab1 = parForm.Controls6("SSTab1")
 
         ' The new tab is made current so that SelectedTab returns it as the parent page for every

@@ -28,7 +28,7 @@ Friend Class clsTriggerTCEMGRegEmpregado
     Private containerIndex As clsContainer
 
 
-    Public Sub clsTriggerTCE_IncluirNovaAba(ByVal parArrayTabs As String()) Implements ITriggerTCE.clsTriggerTCE_IncluirNovaAba
+    Public Sub clsTriggerTCE_IncluirNovaAba(ByVal parArrayTabs As String())
     End Sub
 
     Public Function HeightCamposTCE() As Int16 Implements ITriggerTCE.HeightCamposTCE

@@ -117,7 +117,7 @@ Friend Class clsTriggerTCESPPessoa
     Public Function ValidarCampos() As Boolean Implements Torravo.GP.ITriggerTCE.ValidarCampos
         Return True
     End Function
-    Public Sub clsTriggerTCE_IncluirNovaAba(ByVal parArrayTabs As String()) Implements Torravo.GP.ITriggerTCE.IncluirNovaAba
+    Public Sub clsTriggerTCE_IncluirNovaAba(ByVal parArrayTabs As String())
         '' Nao deve incluir nova aba.
     End Sub
 

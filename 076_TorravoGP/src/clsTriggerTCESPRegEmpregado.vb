@@ -256,7 +256,7 @@ L0:
         cboTipoQualificacaoPensionista.Enabled = parHabilitar
     End Sub
 
-    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String) Implements ITriggerTCE.IncluirNovaAba
+    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String)
 
     End Sub
 

@@ -6,7 +6,7 @@ Imports Torravo.GP.DAO.DAOManager
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmPessoa
-    Inherits SUControls.frmBase
+    Inherits frmBase
     Implements SULibrary.ISUFormControlado(Of clrPessoa)
 
     ''' <summary>

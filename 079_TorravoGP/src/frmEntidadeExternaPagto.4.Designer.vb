@@ -1,5 +1,5 @@
 Partial Class frmEntidadeExternaPagto
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     Public WithEvents mskvlAliquotaOutrasEntidades As SUControls.SUMask
     Public WithEvents picTabs_TabPage5 As System.Windows.Forms.TabPage

@@ -19,7 +19,7 @@ Imports Torravo
 #End Region
 
 Partial Public Class frmGeradorParametro
-    Inherits Torravo.frmBase
+    Inherits frmBase
 
 
     Private Sub mskCdFormatacao_Leave() Handles mskCdFormatacao.Leave

@@ -6,7 +6,7 @@ Imports SULibrary.modSULIB
 Imports SUControls.SUTextBox
 
 Partial Public Class frmEventoContabil
-    Inherits VBLibrary.frmBase
+    Inherits frmBase
 
 #Region "Rotinas da Aplicação"
 

@@ -2,7 +2,7 @@ Imports SUControls
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmEventoVerbaIntegracao
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub InitializeComponents()

@@ -9,7 +9,7 @@ Imports SULibrary
 ''' saves.
 ''' </summary>
 Public Class frmEventoVerbaIntegracao
-    Inherits SULibrary.frmBase
+    Inherits frmBase
     Dim snpParametrosIntegracao As VBLibrary.DAORecordset
     ''' <summary>
     ''' Grid rows, indexed from 1. Slot 0 always exists and is never shown or saved. campo1 holds

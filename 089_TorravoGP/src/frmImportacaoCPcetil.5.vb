@@ -203,9 +203,4 @@ Partial Public Class frmImportacaoCPcetil
     Public WithEvents pnlAviso As SUControls.SUSSPanel
 
     ' Tabelas CP
-    Friend Structure typCPVB01
-        Dim Tipo As String
-        Dim Categoria As String
-        Dim Linha As String
-    End Structure
 End Class

@@ -4,7 +4,7 @@ Imports SULibrary
 Imports SUControls
 
 Partial Friend Class frmSysaliaMovimento
-    Inherits SUControls.frmBase
+    Inherits frmBase
 
     ''' <summary>
     ''' Loops until the chosen name contains pDefaultExt, warning and reopening the dialog

@@ -5,7 +5,6 @@ Imports VBLibrary.VBRUN
 Imports SULibrary.modSUSQL
 Imports SULibrary.modSULIB
 Imports SULibrary.modSUGRID
-Imports SUControls.ISUControl
 Imports SUControls.SUControl
 Imports SULibrary.SUMsgBox
 Imports SULibrary.modSUArray

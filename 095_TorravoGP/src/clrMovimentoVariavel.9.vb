@@ -4,7 +4,6 @@ Imports VBLibrary
 Partial Public Class clrMovimentoVariavel
     Inherits SULibrary.SUControlador
 
-    Private Property SelecaoFuncionario As clsSelecionarFuncionario
     Public WithEvents txtCdMatricula As SUControls.ISUMask
     Public WithEvents cboSqCalculoImprime As SUControls.ISUComboBox
     Public WithEvents txtNmFuncionario As SUControls.ISUMask

@@ -87,7 +87,7 @@ Class clsTriggerTCEMGAfastamento
     Private Function ITriggerTCE_ValidarCampos() As Boolean Implements ITriggerTCE.ValidarCampos
 
     End Function
-    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String) Implements ITriggerTCE.IncluirNovaAba
+    Public Sub clsTriggerTCE_IncluirNovaAba(parArrayTabs() As String)
 
     End Sub
 

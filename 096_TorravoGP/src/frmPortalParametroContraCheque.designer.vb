@@ -2,7 +2,7 @@ Imports VBLibrary
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmPortalParametroContraCheque
-    Inherits SULibrary.frmBase
+    Inherits frmBase
     Implements SULibrary.ISUFormControlado(Of clrPortalParametroContraCheque)
 
     'Form overrides dispose to clean up the component list.

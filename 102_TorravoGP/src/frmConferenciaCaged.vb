@@ -1,5 +1,5 @@
 Public Class frmConferenciaCaged
-    Inherits SUControls.frmBase
+    Inherits frmBase
     Implements SULibrary.ISUFormControlado(Of clrConferenciaCaged)
 
 	Private glfControlador As clrConferenciaCaged

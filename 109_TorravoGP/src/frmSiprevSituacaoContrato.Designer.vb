@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSiprevSituacaoContrato
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     Public WithEvents trgSituacaoContrato As SUControls.SUGrid
     Public WithEvents sbbButtonBar As SUControls.SUButtonBar

@@ -7,7 +7,7 @@ Imports SULibrary
 Imports GP.Comum
 
 Class frmSiprevSituacaoContrato
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     Private glfSituacaoContrato As clsSiprevSituacaoContrato
     Private WithEvents glfGrid As SULibrary.clsGridData

@@ -1,7 +1,7 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSiprevTipoEmpresa
 #Region "Windows Form Designer generated code "
-    Inherits Torravo.frmBase
+    Inherits frmBase
 
     <System.Diagnostics.DebuggerNonUserCode()> Protected Overrides Sub InitializeComponents()
         MyBase.ObjectIsInitializing = True

@@ -4,7 +4,7 @@ Imports VBLibrary.VB6Methods
 Imports VBLibrary.VBRUN.MousePointerConstants
 
 Friend Class frmSiprevTipoEmpresa
-    Inherits Torravo.frmBase
+    Inherits frmBase
 
 
     Private locCdMatricula As String

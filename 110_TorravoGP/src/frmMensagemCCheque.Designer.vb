@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmMensagemCCheque
-    Inherits Global.GP.frmBase
+    Inherits frmBase
     Friend WithEvents txtdsMensagem As SUControls.SUMask
     Friend WithEvents mskcdTexto As SUControls.SUMask
     Friend WithEvents mskDtValidade As SUControls.SUMask

@@ -5,7 +5,7 @@ Imports SUControls
 #End Region
 
 Partial Public Class frmMensagemCCheque
-    Inherits Global.GP.frmBase
+    Inherits frmBase
 
     Implements SULibrary.ISUFormControlado(Of clrMensagemCCheque)
 

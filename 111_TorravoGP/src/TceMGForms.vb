@@ -2,7 +2,7 @@
 ''' One shared backing field per form, so every caller reading a property goes through the same
 ''' field. Assigning a property replaces that field for all callers.
 ''' </summary>
-Public Class TceMGForms
+Friend Class TceMGForms
     Private Shared frmSIACECargos_lazy As frmSIACECargos
     Private Shared frmSIACEGera_lazy As frmSIACEGera
     Private Shared frmSIACEVerbas_lazy As frmSIACEVerbas

@@ -5,7 +5,7 @@ Imports VBLibrary
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmAtoPessoal
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     'Form overrides dispose to clean up the component list.
     <DebuggerNonUserCode()> _

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmGrauParentesco
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
 #Region " Código gerado pelo Windows Form Designer "
 

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmGrauParentescoDePara
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
 #Region " Código gerado pelo Windows Form Designer "
 

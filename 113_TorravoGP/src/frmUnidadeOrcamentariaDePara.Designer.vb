@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmUnidadeOrcamentariaDePara
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub InitializeComponents()

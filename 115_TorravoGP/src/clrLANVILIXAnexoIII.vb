@@ -1,6 +1,5 @@
 Option Explicit On
 Imports GPClasses
-Imports SUControls.ISUControl
 ''' <summary>
 ''' Form controller for the annex. A run goes from sbbButtonBar_Grava to subGeracao. It loads
 ''' payroll rows of the grouping company and its grouped companies into a work table, groups them by

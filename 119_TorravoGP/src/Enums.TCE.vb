@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Public Module Enums
+Partial Public Module Enums
     ''' <summary>
     ''' Zero is QuantidadeCaracteresEmpresa, so an unset value selects it.
     ''' </summary>

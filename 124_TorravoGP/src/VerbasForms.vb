@@ -2,7 +2,7 @@
 ''' One shared instance per screen type is held for the whole application, so every caller that
 ''' reads a property here gets the same form object until the property is set again.
 ''' </summary>
-Public Class VerbasForms
+Friend Class VerbasForms
     Shared frmAgenteNocivo_lazy As frmAgenteNocivo
     ''' <summary>
     ''' Every property below follows this same shape: a private _lazy backing field plus a property

@@ -1,5 +1,5 @@
 Partial Public Class frmVerba
-    Inherits SULibrary.frmBase
+    Inherits frmBase
 
     Public WithEvents lstVerbaIncidenciaPositivo As SUControls.SUListBox
     Public WithEvents lstIncidencia As SUControls.SUListBox

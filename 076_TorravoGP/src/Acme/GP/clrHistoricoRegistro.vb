@@ -4,7 +4,6 @@ Option Explicit On
 Imports Torravo.GP
 Imports SULibrary
 
-Namespace Global.Acme.GP
 Partial Public Class clrHistoricoRegistro
 	Inherits SULibrary.SUControlador
     Dim dadosSelecaoFuncionario As New Seleciona
@@ -130,4 +129,3 @@ Partial Public Class clrHistoricoRegistro
     Public WithEvents trgTempoServico As SUControls.ISUGrid
     Public WithEvents SSTab1 As SUControls.ISUSSTab
 End Class
-End Namespace
