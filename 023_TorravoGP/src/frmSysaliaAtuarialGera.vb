@@ -27,7 +27,7 @@ Imports SULibrary
 
 Partial Friend Class frmSysaliaAtuarialGera
 	Inherits frmBase
-	Private dadosSelecaoFuncionario As GPForms.Seleciona
+	Private dadosSelecaoFuncionario As Seleciona
 	Private snpParametro As VBLibrary.DAORecordset
 	'objects
 

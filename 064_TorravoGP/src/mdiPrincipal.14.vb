@@ -33,7 +33,7 @@ Imports ContabilForms
 
 Partial Class mdiPrincipal
 
-    Inherits Global.GP.Comum.GPMdiForm
+    Inherits GPMdiForm
 
     ''' <summary>
     ''' Every handler below follows the same order. supVerificaAutorizacao runs first and exits the

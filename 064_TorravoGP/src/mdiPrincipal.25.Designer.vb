@@ -1,5 +1,5 @@
 Partial Class mdiPrincipal
-    Inherits Global.GP.GPMdiForm
+    Inherits GPMdiForm
 
     Public WithEvents menuCP As SUControls.SUMenu
     Public WithEvents MenuR As SUControls.SUMenu

@@ -18,7 +18,6 @@ Imports System.Data.SqlClient
 Imports System.Linq
 Imports GP.Calculo
 Imports System.Data.Common
-Imports CamposAlteradoTab = System.Collections.Generic.List(Of GP.Dominio.CampoAlterado)
 
 Partial Public Class clrManutencaoEmpresa
 	Inherits SULibrary.SUControlador

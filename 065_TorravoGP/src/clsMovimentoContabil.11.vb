@@ -13,7 +13,7 @@ Partial Public Class clsMovimentoContabil
     ''' reversal charges. The exercise month comes from locAnoExercicio and locMesExercicio, not
     ''' from the selection.
     ''' </summary>
-    Private Sub GravaProvisao(ByVal dadosSelecaoFuncionario As Calculo.Seleciona)
+    Private Sub GravaProvisao(ByVal dadosSelecaoFuncionario As Seleciona)
 
         Dim locNumRegTrabalhado As Short
         Dim locNumRegProcessado As Short

@@ -11,7 +11,7 @@ Partial Public Module modCALCULO
     ''' Runs only for the payment parameter rows whose dtPagamento equals pData as text, for this
     ''' registration and contract. With no such row, nothing on the payroll record is changed.
     ''' </summary>
-    Private Sub MovtoTem1TercoFeriasMPV927_20(ByVal pMatricula As Long, ByVal pContrato As Integer, ByVal pData As String, ByVal dadosSelecaoFuncionario As Selecao.Seleciona, ByVal ptpRegimeContrato As String)
+    Private Sub MovtoTem1TercoFeriasMPV927_20(ByVal pMatricula As Long, ByVal pContrato As Integer, ByVal pData As String, ByVal dadosSelecaoFuncionario As Seleciona, ByVal ptpRegimeContrato As String)
 
         Dim c As DAORecordset
         Try

@@ -7,7 +7,7 @@ Partial Public Module modCONTABIL
     ''' dadosSelecaoFuncionario. It covers only pay items linked to process type 5, for the
     ''' competence in PDataDe, the calculation type PtpCalculo and the sequence PsqCalculo.
     ''' </summary>
-    Sub AtualizaIncidenciasContabeis(PTabela As Object, POrganograma As Object, PDataDe As Object, PDataAte As Object, PtpCalculo As Object, PsqCalculo As Object, dadosSelecaoFuncionario As DD.Seleciona)
+    Sub AtualizaIncidenciasContabeis(PTabela As Object, POrganograma As Object, PDataDe As Object, PDataAte As Object, PtpCalculo As Object, PsqCalculo As Object, dadosSelecaoFuncionario As Seleciona)
 
         Dim glcCont As Double
         Dim glcValor As Double

@@ -18,7 +18,7 @@ Partial Public Module modGPLIB
     ''' sqContrato, TpPensao and CdBeneficiario. For the periods tested below, NrBanco, NrAgencia,
     ''' NrConta, NrDigito and TpConta are then replaced with the values in force on the end date.
     ''' </summary>
-    Public Sub subTabWorkBeneficiarioCriacao(ByVal PTabela As String, ByVal dadosSelecaoFuncionario As BO.Seleciona)
+    Public Sub subTabWorkBeneficiarioCriacao(ByVal PTabela As String, ByVal dadosSelecaoFuncionario As Seleciona)
 
         Dim sSql As String = ""
         Dim cntRegBorder As Short

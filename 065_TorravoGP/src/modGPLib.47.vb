@@ -16,7 +16,6 @@ Imports System.Windows.Forms
 
 Partial Public Module modGPLIB
 
-    Private Const ERROR_BAD_FORMAT As Integer = 11
 
     Public Sub Objeto_cmdFuncionarioAnterior(ByVal PForm As VB6Form, ByVal PinDependente As Short)
 

@@ -14,7 +14,6 @@ Imports SULibrary.modSUUtil
 
 Partial Module modGPLIB
 
-    Const ERROR_BAD_FORMAT As Integer = 11
 
     '************************************************************************************************
     Public Sub Objeto_TxtNmFuncionario(ByVal PForm As VB6Form, PinDependente As Short, NomeForm As String)

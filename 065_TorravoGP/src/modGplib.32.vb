@@ -9,7 +9,6 @@ Imports VBLibrary.Legacy.Support
 Imports SULibrary
 
 Partial Public Module modGPLIB
-    Const ERROR_BAD_FORMAT As Integer = 11
 
     '-------------------------------------------------------------------------
     'FUNÇÃO : EditaFaixaSalarial

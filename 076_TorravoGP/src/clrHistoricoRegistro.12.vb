@@ -8,8 +8,6 @@ Imports Torravo.GP.modGPLIB
 Partial Public Class clrHistoricoRegistro
 	Inherits SULibrary.SUControlador
 
-    Public WithEvents optEspecificoexp As SUControls.ISUOptionButton
-    Public WithEvents optGeralexp As SUControls.ISUOptionButton
 
     ''' <summary>
     ''' Prints the personal data, documents, address, education and foreign-worker blocks from the

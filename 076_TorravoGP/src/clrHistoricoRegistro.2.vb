@@ -12,9 +12,7 @@ Partial Public Class clrHistoricoRegistro
     ''' </summary>
     Dim glfTabelaWorkHis As Object
 
-    Public WithEvents mskSqContrato As SUControls.ISUMask
 
-    Public WithEvents grdEvento As SUControls.ISUGrid
 
     Private Sub CarregaGridHistoricoCargaHoraria()
 

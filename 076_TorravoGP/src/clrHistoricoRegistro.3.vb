@@ -6,23 +6,11 @@ Partial Public Class clrHistoricoRegistro
 
     Inherits SUControlador
 
-    Public WithEvents chkGuiaTodos As ISUCheckBox
-    Public WithEvents chkGuiaBancario As ISUCheckBox
-    Public WithEvents chkGuiaCargaHor As ISUCheckBox
-    Public WithEvents chkGuiaDependente As ISUCheckBox
-    Public WithEvents chkGuiaEventos As ISUCheckBox
-    Public WithEvents chkGuiaSindicato As ISUCheckBox
-    Public WithEvents chkGuiaTempoAnterior As ISUCheckBox
 
-    Public WithEvents chkIndicadorFuncional As ISUCheckBox
 
-    Public WithEvents chkTempoServico As ISUCheckBox
 
-    Public WithEvents panExporta As ISUPictureBox
 
-    Public WithEvents fraExporta As ISUFrame
 
-    Public WithEvents fraImprime As ISUFrame
 
     Private Sub HistoricoBancarioImprime()
 

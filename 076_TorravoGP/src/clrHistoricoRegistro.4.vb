@@ -25,18 +25,6 @@ Partial Public Class clrHistoricoRegistro
 
 #End Region
 
-    Public WithEvents sbbButtonBar As SUControls.ISUButtonBar
-    Public WithEvents cmdCancelexporta As SUControls.ISUCommandButton
-    Public WithEvents txtNmFuncionario As SUControls.ISUMask
-    Public WithEvents txtCdMatricula As SUControls.ISUMask
-    Public WithEvents txtNrFichaRegistro As SUControls.ISUMask
-    Public WithEvents lblnmFilial As SUControls.ISULabel
-    Public WithEvents cmdOkexporta As SUControls.ISUCommandButton
-    Public WithEvents txtNmArquivo As SUControls.ISUMask
-    ''' <summary>
-    ''' Its value picks the S or N letter in the output name built on confirm.
-    ''' </summary>
-    Public WithEvents chkAcentuacao As SUControls.ISUCheckBox
 
     Private Sub cmdLayout_Click()
         Try

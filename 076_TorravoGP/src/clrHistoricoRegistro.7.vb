@@ -9,12 +9,6 @@ Imports SULibrary
 Partial Public Class clrHistoricoRegistro
 	Inherits SULibrary.SUControlador
 	
-	Public WithEvents grdHistoricoBancario As SUControls.ISUGrid
-	Public WithEvents grdHistoricoCargaHoraria As SUControls.ISUGrid
-	Public WithEvents grdHistoricoDependentes As SUControls.ISUGrid
-	Public WithEvents grdHistoricoSindicato As SUControls.ISUGrid
-	Public WithEvents grdHistoricoServicoAnterior As SUControls.ISUGrid
-	Public WithEvents grdIndicadorFuncional As SUControls.ISUGrid
 	
 	Public Sub Form_Load()
 		

@@ -13,7 +13,6 @@ Partial Public Class clrHistoricoRegistro
 
 #Region "Propriedades"
 
-    Public WithEvents trgTempoServico As ISUGrid
 #End Region
 
 #Region "Metodos do Quadro Historico de Tempo de Servico"

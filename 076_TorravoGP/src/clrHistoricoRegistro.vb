@@ -6,7 +6,6 @@ Imports SUControls
 Partial Public Class clrHistoricoRegistro
   Inherits SUControlador
 
-  Private dadosSelecaoFuncionario As Seleciona
 
   Private glfTabItens() As String
   Private glfcdpessoa As Double
@@ -14,14 +13,8 @@ Partial Public Class clrHistoricoRegistro
   Private glfSqcontrato As Short
   Private glfNumeroFile As Short
   Private SnpRelatorio As DAORecordset
-  Private glfLinha As String
   Private glfSalario As Double
-  Private glfDescansoSemanal As String
   Private glfHorario() As String
-  Private glfMascara As String
-  Private glfCdLotacao As String
-  Private glfRetorno As String
-  Private glfDtRef As String
 
   Private glfWorkSpaceWork As DAOWorkspace
   Private glfDataBaseEmpresaDestino As DAODatabase
@@ -31,9 +24,6 @@ Partial Public Class clrHistoricoRegistro
   Private glfCdEmpresa As Short
   Private glfCotacaoFaixa As Double
   Private glfCotacaoFixo As Double
-  Private glfDsFundoPrevidencia As String
-  Private glfDtAdmissao As String
-  Private glfdtRescisao As String
 
   Private WithEvents glfGridHistoricoBancario As clsGridData
   Private WithEvents glfGridHistoricoCargaHoraria As clsGridData
@@ -45,7 +35,6 @@ Partial Public Class clrHistoricoRegistro
   Private WithEvents glfGridHistoricoIndicadorFuncional As clsGridData
 
   Public WithEvents SelecaoFuncionario As clsSelecionarFuncionario
-  Friend WithEvents SSTab1 As ISUSSTab
 
   Private Sub Abre_DataBaseEmpresaDestino()
 Inicio:

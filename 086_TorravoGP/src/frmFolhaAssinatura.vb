@@ -11,7 +11,7 @@ Imports GP.Main
 Partial Public Class frmFolhaAssinatura
     Inherits frmBase
 
-    Private dadosSelecaoFuncionario As GP.Selecao.Seleciona
+    Private dadosSelecaoFuncionario As Seleciona
     Private locCdCargoAnterior As Short
     Private locVlrTotalCargo As Double
     ''' <summary>
