@@ -36,6 +36,12 @@ Public Enum enuContainerDataType
     dt_INTEGER = ctnInteger
     dt_BYTE = ctnInteger
     [Integer] = ctnInteger
+    ctInteger = ctnInteger
+    Int = ctnInteger
+    edFieldInteger = ctnInteger
+    ctdtString = ctnString
+    edField = ctnString
+    ctdtMemo = ctnMemo
 
     dtCurrency = ctnCurrency
     cntCURRENCY = ctnCurrency
