@@ -29,9 +29,6 @@ Partial Public Class clrIntegracaoContabil
     Dim locNrDiasUteis As Short
     Dim locAgencia As Short
     Dim locValorTotal As Decimal
-    Dim LocMascara As String
-    Dim locTrabalho As String
-    Dim locLinha As String
     Dim locDataGravacao As Object
     Dim LocCdOrganogramaContabil As Short
     Dim LocContadorInt As Short
@@ -40,10 +37,8 @@ Partial Public Class clrIntegracaoContabil
     Dim LocNiveis() As String
     Dim LocTabCriticas() As String
     Dim locNivelInteg As Short
-    Dim LocNomeTabelaWork As String
     Dim LoccdTipoObrigacao(,) As String
     Dim ArrayQuebraCampo() As typQualquer
-    Dim LocCdLotacao As String
     Dim snpMovimentoContabilidade As VBLibrary.DAORecordset
     Dim LocCamposTotal() As typQualquer
     Dim i As Short, x As Short, Y As Short
@@ -61,14 +56,6 @@ Partial Public Class clrIntegracaoContabil
     Friend WithEvents pnlCriticas As SUControls.SUSSPanel
     Friend WithEvents pnlPercentual As SUControls.SUSSPanel
 
-    Private Structure TypMovimentoContabilidade
-        Dim CdMatricula As Object
-        Dim SqContrato As Object
-        Dim DtCompetencia As Object
-        Dim Cdverba As Object
-        Dim sqCalculo As Object
-        Dim Vlverba As Object
-    End Structure
     Private locMovimentoContabilidade() As TypMovimentoContabilidade
     ''' <summary>
     ''' Closes grouping levels when a grouping field changes on the current row. Level 0 of

@@ -9,9 +9,9 @@ Imports GPForms
 Imports GP.Main
 
 Partial Public Class frmFolhaAssinatura
-    Inherits Form.frmBase
+    Inherits frmBase
 
-    Private dadosSelecaoFuncionario As GP.Selecao.Seleciona
+    Private dadosSelecaoFuncionario As Seleciona
     Private locCdCargoAnterior As Short
     Private locVlrTotalCargo As Double
     ''' <summary>
