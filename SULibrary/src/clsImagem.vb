@@ -1,0 +1,3 @@
+''' <summary>A picture the portal's screens keep (declared by them; no member is called yet).</summary>
+Public Class clsImagem
+End Class
