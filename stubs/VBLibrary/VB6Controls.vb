@@ -155,6 +155,102 @@ Public Class VB6CheckBox
     End Property
 End Class
 
+''' <summary>VB6 CommandButton: Caption, ToolTipText, Picture shown when Style is graphical,
+''' positions and sizes in twips.</summary>
+Public Class VB6CommandButton
+    Inherits Button
+
+    Private _picture As Image
+    Private _style As VBRUN.ButtonConstants = VBRUN.ButtonConstants.vbButtonStandard
+    Private _toolTip As ToolTip
+    Private _toolTipText As String = ""
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Public Property Style As VBRUN.ButtonConstants
+        Get
+            Return _style
+        End Get
+        Set(value As VBRUN.ButtonConstants)
+            _style = value
+            MostraImagem()
+        End Set
+    End Property
+
+    Public Property Picture As Image
+        Get
+            Return _picture
+        End Get
+        Set(value As Image)
+            _picture = value
+            MostraImagem()
+        End Set
+    End Property
+
+    Private Sub MostraImagem()
+        Image = If(_style = VBRUN.ButtonConstants.vbButtonGraphical, _picture, Nothing)
+    End Sub
+
+    Public Property ToolTipText As String
+        Get
+            Return _toolTipText
+        End Get
+        Set(value As String)
+            _toolTipText = If(value, "")
+            If _toolTip Is Nothing Then _toolTip = New ToolTip()
+            _toolTip.SetToolTip(Me, _toolTipText)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Left As Single
+        Get
+            Return LeftTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Top As Single
+        Get
+            Return TopTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Width As Single
+        Get
+            Return WidthTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Height As Single
+        Get
+            Return HeightTw(Me)
+        End Get
+        Set(value As Single)
+            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+        End Set
+    End Property
+End Class
+
 ''' <summary>A frame without border (a plain container); positions in twips.</summary>
 Public Class VB6FrameNoBorder
     Inherits Panel

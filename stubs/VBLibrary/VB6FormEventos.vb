@@ -2,15 +2,22 @@
 Imports System.ComponentModel
 Imports System.Windows.Forms
 
-''' <summary>VB6 form life and keys: Form_Initialize when created, Unload(Cancel) when closing
-''' (a non-zero Cancel keeps it open), Form_Terminate when disposed, KeyDown(KeyCode, Shift)
-''' VB6-style (KeyCode set to 0 swallows the key), and an MDIChild form opening inside the
-''' program's MDI window.</summary>
+''' <summary>VB6 form life and keys: Form_Initialize when created, Activate when it becomes the
+''' active form, QueryUnload(Cancel, UnloadMode) then Unload(Cancel) when closing (a non-zero Cancel
+''' keeps it open, and a QueryUnload that cancels skips Unload), Form_Terminate when disposed,
+''' KeyDown(KeyCode, Shift) VB6-style (KeyCode set to 0 swallows the key), MouseMove in twips, and
+''' an MDIChild form opening inside the program's MDI window.</summary>
 Partial Public Class VB6Form
 
     Private _terminado As Boolean
+    ''' <summary>Set while Unload6 closes the form: the code unloads it (vbFormCode).</summary>
+    Friend DescarregaPorCodigo As Boolean
 
+    Public Shadows Event Activate()
+    Public Event QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short)
     Public Event Unload(ByRef Cancel As Short)
+    ''' <summary>VB6 MouseMove: Button 1 left, 2 right, 4 middle; Shift 1 Shift, 2 Ctrl, 4 Alt; X, Y in twips.</summary>
+    Public Shadows Event MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef X As Single, ByRef Y As Single)
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event KeyPress(ByRef KeyAscii As Short)
 
@@ -54,11 +61,53 @@ Partial Public Class VB6Form
         MyBase.SetVisibleCore(value)
     End Sub
 
+    Private _ativado As Boolean
+
+    Protected Overrides Sub OnActivated(e As EventArgs)
+        MyBase.OnActivated(e)
+        _ativado = True
+        RaiseEvent Activate()
+    End Sub
+
+    ''' <summary>A form shown without being made active (no window manager under Xvfb) still gets
+    ''' the Activate that VB6 raises after Load.</summary>
+    Protected Overrides Sub OnShown(e As EventArgs)
+        MyBase.OnShown(e)
+        If Not _ativado Then
+            _ativado = True
+            RaiseEvent Activate()
+        End If
+    End Sub
+
     Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
         Dim cancela As Short = If(e.Cancel, -1S, 0S)
-        RaiseEvent Unload(cancela)
+        Dim modo As Short = ModoDescarga(e.CloseReason)
+        RaiseEvent QueryUnload(cancela, modo)
+        If cancela = 0 Then RaiseEvent Unload(cancela)
         e.Cancel = (cancela <> 0)
         MyBase.OnFormClosing(e)
+    End Sub
+
+    ''' <summary>VB6's UnloadMode: 0 the window's close box or menu, 1 the code (Unload), 2 Windows
+    ''' ending, 3 the task manager, 4 the MDI window closing, 5 the owner form closing.</summary>
+    Private Function ModoDescarga(ByVal motivo As CloseReason) As Short
+        If DescarregaPorCodigo Then Return 1
+        Select Case motivo
+            Case CloseReason.UserClosing : Return 0
+            Case CloseReason.WindowsShutDown : Return 2
+            Case CloseReason.TaskManagerClosing : Return 3
+            Case CloseReason.MdiFormClosing : Return 4
+            Case CloseReason.FormOwnerClosing : Return 5
+            Case Else : Return 1
+        End Select
+    End Function
+
+    Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+        MyBase.OnMouseMove(e)
+        Dim botao As Short = CShort(If(e.Button.HasFlag(MouseButtons.Left), 1, 0) Or If(e.Button.HasFlag(MouseButtons.Right), 2, 0) Or If(e.Button.HasFlag(MouseButtons.Middle), 4, 0))
+        Dim teclas = Control.ModifierKeys
+        Dim shift As Short = CShort(If(teclas.HasFlag(Keys.Shift), 1, 0) Or If(teclas.HasFlag(Keys.Control), 2, 0) Or If(teclas.HasFlag(Keys.Alt), 4, 0))
+        RaiseEvent MouseMove(botao, shift, VB6Support.PixelsToTwipsX(e.X), VB6Support.PixelsToTwipsY(e.Y))
     End Sub
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)

@@ -126,11 +126,17 @@ Partial Public NotInheritable Class VB6Methods
         Return Application.OpenForms.Count
     End Function
 
-    ''' <summary>VB6 Unload: closes and disposes the form.</summary>
+    ''' <summary>VB6 Unload: closes (UnloadMode vbFormCode) and disposes the form.</summary>
     Public Shared Sub Unload6(ByVal Obj As Object)
         Dim frm = TryCast(Obj, Form)
         If frm IsNot Nothing Then
-            frm.Close()
+            Dim frm6 = TryCast(frm, VB6Form)
+            If frm6 IsNot Nothing Then frm6.DescarregaPorCodigo = True
+            Try
+                frm.Close()
+            Finally
+                If frm6 IsNot Nothing Then frm6.DescarregaPorCodigo = False
+            End Try
             If Not frm.Modal AndAlso Not frm.IsDisposed Then frm.Dispose()
         End If
     End Sub

@@ -2,6 +2,7 @@
 using System;
 using System.Data;
 using System.IO;
+using System.Xml;
 using Stimulsoft.Report.Components;
 using Stimulsoft.Report.Dictionary;
 using Stimulsoft.Report.Units;
@@ -11,9 +12,13 @@ namespace Stimulsoft.Report
     /// <summary>
     /// Holds pages, styles and the data registered. No layout engine stands behind it: Compile and
     /// Render only mark the report, and Save writes what it holds as XML (see StiReportWriter).
+    /// A report loaded from a layout takes its data sources from it, and Save writes that layout
+    /// back (see StiReportLayout).
     /// </summary>
     public class StiReport
     {
+        private XmlDocument layout;
+
         /// <summary>A new report holds one blank page.</summary>
         public StiReport()
         {
@@ -70,7 +75,31 @@ namespace Stimulsoft.Report
         /// <summary>Writes the report as XML to the stream, which is left open.</summary>
         public void Save(Stream stream)
         {
-            StiReportWriter.Write(this, stream);
+            if (layout != null)
+                StiReportLayout.Write(this, layout, stream);
+            else
+                StiReportWriter.Write(this, stream);
+        }
+
+        public void Save(string path)
+        {
+            using (var stream = File.Create(path)) Save(stream);
+        }
+
+        public byte[] SaveToByteArray()
+        {
+            using (var stream = new MemoryStream())
+            {
+                Save(stream);
+                return stream.ToArray();
+            }
+        }
+
+        /// <summary>Loads a stored layout: its data sources and their columns.</summary>
+        public void Load(byte[] bytes)
+        {
+            ClearAllStates();
+            layout = StiReportLayout.Read(this, bytes);
         }
     }
 }

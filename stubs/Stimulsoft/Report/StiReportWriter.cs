@@ -36,7 +36,7 @@ namespace Stimulsoft.Report
                 w.WriteEndElement();
 
                 w.WriteStartElement("Dictionary");
-                foreach (StiDataTableSource fonte in report.Dictionary.DataSources) WriteDataSource(w, fonte);
+                foreach (StiDataSource fonte in report.Dictionary.DataSources) WriteDataSource(w, fonte);
                 w.WriteEndElement();
 
                 w.WriteStartElement("Pages");
@@ -47,24 +47,27 @@ namespace Stimulsoft.Report
             }
         }
 
-        private static void WriteDataSource(XmlWriter w, StiDataTableSource fonte)
+        private static void WriteDataSource(XmlWriter w, StiDataSource fonte)
         {
             w.WriteStartElement("DataSource");
             w.WriteAttributeString("Name", fonte.Name);
-            foreach (DataColumn coluna in fonte.Table.Columns)
+            foreach (StiDataColumn coluna in fonte.Columns)
             {
                 w.WriteStartElement("Column");
-                w.WriteAttributeString("Name", coluna.ColumnName);
-                w.WriteAttributeString("Type", coluna.DataType.FullName);
+                w.WriteAttributeString("Name", coluna.Name);
+                w.WriteAttributeString("Type", coluna.Type.FullName);
                 w.WriteEndElement();
             }
-            foreach (DataRow linha in fonte.Table.Rows)
+            if (fonte is StiDataTableSource tabela)
             {
-                if (linha.RowState == DataRowState.Deleted) continue;
-                w.WriteStartElement("Row");
-                foreach (DataColumn coluna in fonte.Table.Columns)
-                    w.WriteAttributeString(XmlConvert.EncodeLocalName(coluna.ColumnName), Convert.ToString(linha[coluna], CultureInfo.InvariantCulture));
-                w.WriteEndElement();
+                foreach (DataRow linha in tabela.Table.Rows)
+                {
+                    if (linha.RowState == DataRowState.Deleted) continue;
+                    w.WriteStartElement("Row");
+                    foreach (DataColumn coluna in tabela.Table.Columns)
+                        w.WriteAttributeString(XmlConvert.EncodeLocalName(coluna.ColumnName), Convert.ToString(linha[coluna], CultureInfo.InvariantCulture));
+                    w.WriteEndElement();
+                }
             }
             w.WriteEndElement();
         }

@@ -1,30 +1,68 @@
 // Stand-in for the Stimulsoft reports library, which is not to be had here: the data registered with a report and its data sources.
+using System;
 using System.Collections.Generic;
+using System.Collections.ObjectModel;
 using System.Data;
+using System.Linq;
 
 namespace Stimulsoft.Report.Dictionary
 {
-    /// <summary>A data source of the report: a registered table under its name.</summary>
-    public class StiDataTableSource
+    /// <summary>A column of a data source: its name and type.</summary>
+    public class StiDataColumn
     {
-        public StiDataTableSource(string name, DataTable table)
+        public StiDataColumn(string name, Type type)
         {
             Name = name;
-            Table = table;
+            Type = type;
         }
 
-        public string Name { get; }
+        public string Name { get; set; }
+        public Type Type { get; set; }
+    }
+
+    public class StiDataColumnsCollection : Collection<StiDataColumn>
+    {
+    }
+
+    /// <summary>A data source of the report: its name and its columns.</summary>
+    public class StiDataSource
+    {
+        public StiDataSource(string name)
+        {
+            Name = name;
+        }
+
+        public string Name { get; set; }
+        public StiDataColumnsCollection Columns { get; } = new StiDataColumnsCollection();
+    }
+
+    /// <summary>A data source made from a registered table: the table's columns, and its rows.</summary>
+    public class StiDataTableSource : StiDataSource
+    {
+        public StiDataTableSource(string name, DataTable table) : base(name)
+        {
+            Table = table;
+            foreach (DataColumn coluna in table.Columns)
+                Columns.Add(new StiDataColumn(coluna.ColumnName, coluna.DataType));
+        }
+
         public DataTable Table { get; }
+    }
+
+    public class StiDataSourcesCollection : Collection<StiDataSource>
+    {
+        /// <summary>The data sources as a list.</summary>
+        public new IList<StiDataSource> Items => base.Items;
     }
 
     /// <summary>
     /// DataStore holds the tables registered by name (StiReport.RegData); DataSources holds those the
-    /// report uses, made from the store by Synchronize.
+    /// report uses, made from the store by Synchronize (or read from a layout by StiReport.Load).
     /// </summary>
     public class StiDictionary
     {
         public Dictionary<string, DataTable> DataStore { get; } = new Dictionary<string, DataTable>();
-        public List<StiDataTableSource> DataSources { get; } = new List<StiDataTableSource>();
+        public StiDataSourcesCollection DataSources { get; } = new StiDataSourcesCollection();
 
         /// <summary>Drops every data source and every registered table.</summary>
         public void Clear()
@@ -38,7 +76,7 @@ namespace Stimulsoft.Report.Dictionary
         {
             foreach (KeyValuePair<string, DataTable> registro in DataStore)
             {
-                if (!DataSources.Exists(f => f.Name == registro.Key))
+                if (!DataSources.Any(f => f.Name == registro.Key))
                     DataSources.Add(new StiDataTableSource(registro.Key, registro.Value));
             }
         }
