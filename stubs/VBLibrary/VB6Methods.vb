@@ -126,13 +126,27 @@ Partial Public NotInheritable Class VB6Methods
         Return Application.OpenForms.Count
     End Function
 
-    ''' <summary>VB6 Unload: closes and disposes the form.</summary>
+    ''' <summary>VB6 Unload: closes (UnloadMode vbFormCode) and disposes the form.</summary>
     Public Shared Sub Unload6(ByVal Obj As Object)
         Dim frm = TryCast(Obj, Form)
         If frm IsNot Nothing Then
-            frm.Close()
+            Dim frm6 = TryCast(frm, VB6Form)
+            If frm6 IsNot Nothing Then frm6.DescarregaPorCodigo = True
+            Try
+                frm.Close()
+            Finally
+                If frm6 IsNot Nothing Then frm6.DescarregaPorCodigo = False
+            End Try
             If Not frm.Modal AndAlso Not frm.IsDisposed Then frm.Dispose()
         End If
+    End Sub
+
+    ''' <summary>VB6 End: closes the open forms and ends the program there (the open files are
+    ''' closed); nothing after the call runs.</summary>
+    Public Shared Sub ApplicationExit6()
+        Application.Exit()
+        VB.FileSystem.FileClose()
+        Environment.Exit(0)
     End Sub
 
     Public Shared ReadOnly Property Screen6 As VB6Screen
