@@ -226,6 +226,16 @@ Public Module modSUFORMS
         End Get
     End Property
 
+    Private _frmMontaMenus As Formularios.frmMontaMenus
+
+    ''' <summary>The menu-permissions window (VB6's default instance): the systems fill its lists.</summary>
+    Public ReadOnly Property frmMontaMenus As Formularios.frmMontaMenus
+        Get
+            If _frmMontaMenus Is Nothing OrElse _frmMontaMenus.IsDisposed Then _frmMontaMenus = New Formularios.frmMontaMenus()
+            Return _frmMontaMenus
+        End Get
+    End Property
+
     Private _frmCaminhoArquivo As Formularios.frmCaminhoArquivo
 
     ''' <summary>The file picker (one open at a time, as VB6's default instance).</summary>
