@@ -42,6 +42,13 @@ Partial Public Class clsContainer
         Return New clsContainerField(Me, _tabela.Columns(parNome).Ordinal)
     End Function
 
+    ''' <summary>The field of the given name on the current row (as FieldByName).</summary>
+    Default Public ReadOnly Property Item(ByVal parCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parCampo)
+        End Get
+    End Property
+
     ''' <summary>The field of the given name on the current row, added as a text field when the
     ''' container does not hold it yet.</summary>
     Public Function Fields(ByVal parNome As String) As clsContainerField
@@ -466,6 +473,13 @@ Partial Public Class clsContainerField
         Set(value As Boolean)
             Me.Value = value
         End Set
+    End Property
+
+    ''' <summary>The field's sum over all the container's rows (a null counts 0).</summary>
+    Public ReadOnly Property Sum As Decimal
+        Get
+            Return _container.SumWhere(Name, "")
+        End Get
     End Property
 
     ''' <summary>The value as a SQL text literal ('...' with the quotes doubled).</summary>
