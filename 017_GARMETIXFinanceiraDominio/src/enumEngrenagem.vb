@@ -218,4 +218,17 @@ Public Enum enumEngrenagem
     DotacaoProvisoria_Alteracao = 188
     ' The budget cash of the funding sources, asked for by the data layer; it continues from 189.
     CaixaOrcamentarioFR = 189
+    ' Names used by the PL budget changes (AlteracaoOrcamentariaViewModel).
+    CreditoSuplementar = enuCreditoSuplementar
+    EstornoCreditoSuplementar = enuEstornoCreditoSuplementar
+    CreditoEspecial = enuCreditoEspecial
+    EstornoCreditoEspecial = enuEstornoCreditoEspecial
+    CreditoExtraordinario = enuCreditoExtraordinario
+    EstornoCreditoExtraordinario = enuEstornoCreditoExtraordinario
+    ReducaoCredito = enuReducaoCredito
+    EstornoReducaoCredito = enuEstornoReducaoCredito
+    BloqueioCredito = enuBloqueioCredito
+    DesbloqueioCredito = enuDesbloqueioCredito
+    ProgFinanceiraAprovada = enuProgramacaoFinanceira
+    EstornoProgFinanceiraAprovada = enuEstornoProgramacaoFinanceira
 End Enum

@@ -1,8 +1,7 @@
 Imports GARMETIX.Financeira.PL.Dominio
 
 ''' <summary>
-''' The factory contract consumers resolve DAOs through. ValoresMovimentoDao and the TextoJuridico
-''' DAOs are not members, so code typed as IDaoFactory cannot reach them.
+''' The factory contract consumers resolve DAOs through.
 ''' </summary>
 Public Interface IDaoFactory
 
@@ -31,5 +30,9 @@ Public Interface IDaoFactory
     ReadOnly Property AvaliacaoProgramaDAO As IAvaliacaoProgramaDAO
     ReadOnly Property AvaliacaoProgramasMetasPPADAO As IAvaliacaoProgramasMetasPPADAO
     ReadOnly Property ScOrcamentoTceDAO As IScOrcamentoTceDAO
+    ReadOnly Property ValoresMovimentoDao As IValoresMovimentoDao
+    ReadOnly Property TextoJuridicoDAO As ITextoJuridicoDAO
+    ReadOnly Property TextoJuridicoArquivoDAO As ITextoJuridicoArquivoDAO
+    ReadOnly Property TextoJuridicoPublicidadeDAO As ITextoJuridicoPublicidadeDAO
 
 End Interface

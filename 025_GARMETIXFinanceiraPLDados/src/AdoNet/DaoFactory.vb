@@ -33,11 +33,7 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property has no Implements clause, so it is reachable only through the concrete
-        ''' DaoFactory type, not through IDaoFactory.
-        ''' </summary>
-        Public ReadOnly Property ValoresMovimentoDao() As IValoresMovimentoDao
+        Public ReadOnly Property ValoresMovimentoDao() As IValoresMovimentoDao Implements IDaoFactory.ValoresMovimentoDao
             Get
                 Return New ValoresMovimentoDao
             End Get
@@ -75,23 +71,19 @@ Namespace AdoNet
             End Get
         End Property
 
-        ''' <summary>
-        ''' This property and the two TextoJuridico properties below have no Implements clause.
-        ''' Callers holding only an IDaoFactory cannot reach them.
-        ''' </summary>
-        Public ReadOnly Property TextoJuridicoDAO() As ITextoJuridicoDAO
+        Public ReadOnly Property TextoJuridicoDAO() As ITextoJuridicoDAO Implements IDaoFactory.TextoJuridicoDAO
             Get
                 Return New TextoJuridicoDAO()
             End Get
         End Property
 
-        Public ReadOnly Property TextoJuridicoArquivoDAO() As ITextoJuridicoArquivoDAO
+        Public ReadOnly Property TextoJuridicoArquivoDAO() As ITextoJuridicoArquivoDAO Implements IDaoFactory.TextoJuridicoArquivoDAO
             Get
                 Return New TextoJuridicoArquivoDAO()
             End Get
         End Property
 
-        Public ReadOnly Property TextoJuridicoPublicidadeDAO() As ITextoJuridicoPublicidadeDAO
+        Public ReadOnly Property TextoJuridicoPublicidadeDAO() As ITextoJuridicoPublicidadeDAO Implements IDaoFactory.TextoJuridicoPublicidadeDAO
             Get
                 Return New TextoJuridicoPublicidadeDAO
             End Get

@@ -29,11 +29,7 @@ Public Class DaoFactory
             Return New CodigoExclusaoDaoMock()
         End Get
     End Property
-    ''' <summary>
-    ''' This has no Implements clause, so it is not part of IDaoFactory. Only a reference typed as
-    ''' DaoFactory can reach it.
-    ''' </summary>
-    Public ReadOnly Property ValoresMovimentoDao As IValoresMovimentoDao
+    Public ReadOnly Property ValoresMovimentoDao As IValoresMovimentoDao Implements IDaoFactory.ValoresMovimentoDao
         Get
             Return New ValoresMovimentoDaoMock()
         End Get
@@ -65,23 +61,19 @@ Public Class DaoFactory
     End Property
 
 
-    ''' <summary>
-    ''' The TextoJuridico properties also have no Implements clause. Their names match
-    ''' IDaoFactoryMock because VB ignores case, but this class declares only IDaoFactory.
-    ''' </summary>
-    Public ReadOnly Property TextoJuridicoDAO As ITextoJuridicoDAO
+    Public ReadOnly Property TextoJuridicoDAO As ITextoJuridicoDAO Implements IDaoFactory.TextoJuridicoDAO
         Get
             Return New TextoJuridicoDaoMock
         End Get
     End Property
 
-    Public ReadOnly Property TextoJuridicoArquivoDAO As ITextoJuridicoArquivoDAO
+    Public ReadOnly Property TextoJuridicoArquivoDAO As ITextoJuridicoArquivoDAO Implements IDaoFactory.TextoJuridicoArquivoDAO
         Get
             Return New TextoJuridicoArquivoDaoMock
         End Get
     End Property
 
-    Public ReadOnly Property TextoJuridicoPublicidadeDAO As ITextoJuridicoPublicidadeDAO
+    Public ReadOnly Property TextoJuridicoPublicidadeDAO As ITextoJuridicoPublicidadeDAO Implements IDaoFactory.TextoJuridicoPublicidadeDAO
         Get
             Return New TextoJuridicoPublicidadeDaoMock()
         End Get
