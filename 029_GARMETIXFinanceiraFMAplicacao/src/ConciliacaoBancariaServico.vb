@@ -1113,6 +1113,14 @@ Public Class ConciliacaoBancariaServico
     End Function
 
     ''' <summary>
+    ''' A soma dos valores dos movimentos selecionados na tela para conciliar. A Nothing list gives 0.
+    ''' </summary>
+    Public Function ObterValorAConciliar(parListaMovimentos As ICollection(Of ConciliacaoBancariaViewModel)) As Decimal Implements IConciliacaoBancariaServico.ObterValorAConciliar
+        If parListaMovimentos Is Nothing Then Return 0
+        Return parListaMovimentos.Where(Function(item) item.Selecionado).Sum(Function(item) item.Valor)
+    End Function
+
+    ''' <summary>
     ''' Only manual-type entries with idMovConciliado "S" are counted. A Nothing list gives 0.
     ''' </summary>
     Public Function ObterValorConciliacaoManual(parListaMovimentos As ICollection(Of ConciliacaoBancariaViewModel)) As Decimal Implements IConciliacaoBancariaServico.ObterValorConciliacaoManual

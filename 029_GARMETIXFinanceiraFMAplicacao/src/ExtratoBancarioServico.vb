@@ -384,6 +384,28 @@ Public Class ExtratoBancarioServico
 
     End Function
 
+    ''' <summary>
+    ''' Lê o arquivo do extrato (parDiretorio, o caminho do arquivo) pelo leitor do banco e da
+    ''' extensão: devolve o extrato com o cabeçalho do arquivo e, em parListaMovimentacao, os seus
+    ''' movimentos; Nothing quando o banco não tem leitor ou a conta do arquivo não é a selecionada.
+    ''' </summary>
+    Public Function ImportarArquivoExtrato(parExtratoBancario As ExtratoBancarioViewModel, parDiretorio As String, parContaBancaria As String, parCodigoBanco As Integer, ByRef parListaMovimentacao As List(Of MovimentacaoExtratoBancarioViewModel), parDataBaseMvto As VBLibrary.DAODatabase, parDataBasePPA As VBLibrary.DAODatabase) As ExtratoBancarioViewModel Implements IExtratoBancarioServico.ImportarArquivoExtrato
+        Dim leitor As ILeituraArquivoOFXServico = LeituraArquivoOFXFactory.Obter(parCodigoBanco, UCase(System.IO.Path.GetExtension(parDiretorio)))
+        If leitor Is Nothing Then
+            TratamentoExcecoes.sugRepassaMensagemExcecao($"Não há importação de extrato para o banco {parCodigoBanco:000}.")
+            Return Nothing
+        End If
+
+        Dim codigoBancoArquivo As Integer = parCodigoBanco
+        Dim contaBancariaArquivo As String = parContaBancaria
+        Using leitor
+            parListaMovimentacao = leitor.LerArquivoOFX(parDiretorio, codigoBancoArquivo, contaBancariaArquivo, parExtratoBancario)
+        End Using
+
+        If Not ValidarContaBancaria(contaBancariaArquivo, parContaBancaria) Then Return Nothing
+        Return parExtratoBancario
+    End Function
+
     Private Function ValidarContaBancaria(parContaBancariaExtrato As String, parContaBancaria As String) As Boolean
 
         ' Compared as Long, so leading zeros do not matter: "00123" equals "123". CLng fails on

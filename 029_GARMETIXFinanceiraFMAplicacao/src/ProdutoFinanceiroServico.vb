@@ -368,6 +368,27 @@ Partial Public Class ProdutoFinanceiroServico
     End Function
 
     ''' <summary>
+    ''' O texto de informações do produto (dica da tela): código, descrição, tipo e datas, os dados
+    ''' da conta bancária e os do TCE/TCM. Returns "" for Nothing.
+    ''' </summary>
+    Public Function MontarInformacoesAdicionais(parProdutoFinanceiroViewModel As ProdutoFinanceiroViewModel, parDataBasePA As DAODatabase) As String Implements IProdutoFinanceiroServico.MontarInformacoesAdicionais
+        If parProdutoFinanceiroViewModel Is Nothing Then Return ""
+
+        Dim strBuilder As AutoStringBuilder = ""
+        strBuilder &= $"Produto Financeiro: {vbCrLf}"
+        strBuilder &= $"---------------------------------------------------------{vbCrLf}"
+        strBuilder &= $"Código: {parProdutoFinanceiroViewModel.Codigo} - {parProdutoFinanceiroViewModel.Descricao}{vbCrLf}"
+        strBuilder &= $"Tipo: {Utils.FuncoesGerais.FugObterDescricaoEnumerador(parProdutoFinanceiroViewModel.Tipo)}{vbCrLf}"
+        strBuilder &= $"Data de Abertura: {parProdutoFinanceiroViewModel.DataAbertura:dd/MM/yyyy}"
+        If parProdutoFinanceiroViewModel.DataEncerramento > Date.MinValue Then
+            strBuilder &= $"{vbCrLf}Data de Encerramento: {parProdutoFinanceiroViewModel.DataEncerramento:dd/MM/yyyy}"
+        End If
+        strBuilder &= MontarInformacoesContaBancaria(parProdutoFinanceiroViewModel, parDataBasePA)
+        strBuilder &= MontarInformacoesAdicionaisTCE(parProdutoFinanceiroViewModel, parDataBasePA)
+        Return strBuilder
+    End Function
+
+    ''' <summary>
     ''' This returns an empty string when the bank account is not found.
     ''' </summary>
     Private Function MontarInformacoesContaBancaria(
