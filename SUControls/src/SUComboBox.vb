@@ -5,6 +5,11 @@ Imports VBLibrary
 Public Interface ISUComboBox
     Property ListIndex As Integer
     ReadOnly Property ListCount As Integer
+    Event Change As VB6ComboBox.ChangeEventHandler
+    Event Scroll As VB6ComboBox.ScrollEventHandler
+    Event KeyDown As VB6ComboBox.KeyDownEventHandler
+    Event KeyUp As VB6ComboBox.KeyUpEventHandler
+    Event KeyPress As VB6ComboBox.KeyPressEventHandler
 End Interface
 
 ''' <summary>The framework's combo box: a VB6 ComboBox (AddItem with ItemData, ListIndex -1 for
@@ -44,4 +49,60 @@ Public Class SUComboBox
             Return ListCount
         End Get
     End Property
+
+    ' The combo's VB6 events (VB6ComboBox's own) as the controllers' view names them.
+    Private Custom Event ISU_Change As VB6ComboBox.ChangeEventHandler Implements ISUComboBox.Change
+        AddHandler(value As VB6ComboBox.ChangeEventHandler)
+            AddHandler Change, value
+        End AddHandler
+        RemoveHandler(value As VB6ComboBox.ChangeEventHandler)
+            RemoveHandler Change, value
+        End RemoveHandler
+        RaiseEvent()
+        End RaiseEvent
+    End Event
+
+    Private Custom Event ISU_Scroll As VB6ComboBox.ScrollEventHandler Implements ISUComboBox.Scroll
+        AddHandler(value As VB6ComboBox.ScrollEventHandler)
+            AddHandler Scroll, value
+        End AddHandler
+        RemoveHandler(value As VB6ComboBox.ScrollEventHandler)
+            RemoveHandler Scroll, value
+        End RemoveHandler
+        RaiseEvent()
+        End RaiseEvent
+    End Event
+
+    Private Custom Event ISU_KeyDown As VB6ComboBox.KeyDownEventHandler Implements ISUComboBox.KeyDown
+        AddHandler(value As VB6ComboBox.KeyDownEventHandler)
+            AddHandler KeyDown, value
+        End AddHandler
+        RemoveHandler(value As VB6ComboBox.KeyDownEventHandler)
+            RemoveHandler KeyDown, value
+        End RemoveHandler
+        RaiseEvent(ByRef KeyCode As Short, ByRef Shift As Short)
+        End RaiseEvent
+    End Event
+
+    Private Custom Event ISU_KeyUp As VB6ComboBox.KeyUpEventHandler Implements ISUComboBox.KeyUp
+        AddHandler(value As VB6ComboBox.KeyUpEventHandler)
+            AddHandler KeyUp, value
+        End AddHandler
+        RemoveHandler(value As VB6ComboBox.KeyUpEventHandler)
+            RemoveHandler KeyUp, value
+        End RemoveHandler
+        RaiseEvent(ByRef KeyCode As Short, ByRef Shift As Short)
+        End RaiseEvent
+    End Event
+
+    Private Custom Event ISU_KeyPress As VB6ComboBox.KeyPressEventHandler Implements ISUComboBox.KeyPress
+        AddHandler(value As VB6ComboBox.KeyPressEventHandler)
+            AddHandler KeyPress, value
+        End AddHandler
+        RemoveHandler(value As VB6ComboBox.KeyPressEventHandler)
+            RemoveHandler KeyPress, value
+        End RemoveHandler
+        RaiseEvent(ByRef KeyAscii As Short)
+        End RaiseEvent
+    End Event
 End Class
