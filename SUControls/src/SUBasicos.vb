@@ -26,11 +26,54 @@ End Class
 
 Partial Public Class SUImage
     Inherits VB6Image
+
+    Private _toolTip As ToolTip
+    Private _toolTipText As String = ""
+
+    Public Property ToolTipText As String
+        Get
+            Return _toolTipText
+        End Get
+        Set(value As String)
+            _toolTipText = If(value, "")
+            If _toolTip Is Nothing Then _toolTip = New ToolTip()
+            _toolTip.SetToolTip(Me, _toolTipText)
+        End Set
+    End Property
 End Class
 
 ''' <summary>A framed container with its caption drawn in the border.</summary>
 Partial Public Class SUFrame
     Inherits GroupBox
+
+    ''' <summary>VB6 Caption: the text.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Private _semBorda As Boolean
+
+    ''' <summary>VB6 BorderStyle: none draws neither the frame's line nor its caption.</summary>
+    Public Shadows Property BorderStyle As VB6BorderStyleConstants
+        Get
+            Return If(_semBorda, VB6BorderStyleConstants.VB6None, VB6BorderStyleConstants.VB6FixedSingle)
+        End Get
+        Set(value As VB6BorderStyleConstants)
+            _semBorda = (value = VB6BorderStyleConstants.VB6None)
+            Invalidate()
+        End Set
+    End Property
+
+    Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        If _semBorda Then Exit Sub
+        MyBase.OnPaint(e)
+    End Sub
 
     Public Sub ZOrder(Optional ByVal Position As Integer = 0)
         If Position = 0 Then BringToFront() Else SendToBack()
@@ -169,6 +212,8 @@ Public Class SUImageList
     Public Property Name6 As String
     Public Property ParentForm As Control
     Public Property MaskColor As Color = Color.Magenta
+    ''' <summary>VB6 BackColor of the list: the colour the pictures are drawn on.</summary>
+    Public Property BackColor As Color = SystemColors.Window
 
     Public Property ImageList As ImageList
         Get

@@ -21,6 +21,26 @@ Partial Public Class SUCommandButton
     Public Property Style As VBRUN.ButtonConstants = VBRUN.ButtonConstants.vbButtonStandard
     Public Property MaskColor As Color = Color.Magenta
 
+    Private _useMaskColor As Boolean
+
+    ''' <summary>The Picture's MaskColor shows as transparent.</summary>
+    Public Property UseMaskColor As Boolean
+        Get
+            Return _useMaskColor
+        End Get
+        Set(value As Boolean)
+            _useMaskColor = value
+            MostraImagem()
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
     Public Property Picture As Image
         Get
             Return _picture
@@ -43,6 +63,11 @@ Partial Public Class SUCommandButton
 
     Private Sub MostraImagem()
         Dim img = If(Not Enabled AndAlso _disabledPicture IsNot Nothing, _disabledPicture, _picture)
+        If img IsNot Nothing AndAlso _useMaskColor Then
+            Dim b As New Bitmap(img)
+            b.MakeTransparent(MaskColor)
+            img = b
+        End If
         If img IsNot Nothing Then Image = img
     End Sub
 

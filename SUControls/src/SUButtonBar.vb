@@ -127,6 +127,68 @@ Public Class SUButtonBar
         End Set
     End Property
 
+    ''' <summary>Visibility of the button with that text (or 1-based position).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ButtonVisible(ByVal Key As Object) As Boolean Implements ISUButtonBar.ButtonVisible
+        Get
+            Dim b = _buttons.Find(Key)
+            Return b IsNot Nothing AndAlso b.Visible
+        End Get
+        Set(value As Boolean)
+            Dim b = _buttons.Find(Key)
+            If b IsNot Nothing Then b.Visible = value
+        End Set
+    End Property
+
+    ''' <summary>The designers' setting for a message on closing the form.</summary>
+    Public Property ClosingMessage As Boolean = True
+
+    Private _posiciona As Boolean = True
+
+    ''' <summary>False: the bar stays where the designer put it instead of lining the form's edge.</summary>
+    Public Property PositioningBar As Boolean
+        Get
+            Return _posiciona
+        End Get
+        Set(value As Boolean)
+            _posiciona = value
+            If Not value Then Dock = DockStyle.None
+        End Set
+    End Property
+
+    ''' <summary>Centres the bar's form on the screen (in the main window when it opens inside it).</summary>
+    Public Sub CenterForm()
+        Dim f = FindForm()
+        If f Is Nothing Then Exit Sub
+        Dim area = If(f.MdiParent IsNot Nothing, f.MdiParent.ClientRectangle, Screen.FromControl(f).WorkingArea)
+        f.Location = New Point(area.Left + Math.Max(0, (area.Width - f.Width) \ 2), area.Top + Math.Max(0, (area.Height - f.Height) \ 2))
+    End Sub
+
+    <Browsable(False)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
+    Private Property ISU_Enabled As Boolean Implements ISUButtonBar.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISU_Tag As Object Implements ISUButtonBar.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
+
     ''' <summary>The button whose event is being raised (or was raised last).</summary>
     <Browsable(False)>
     Public ReadOnly Property ActiveButton As SUButtonBarButton Implements ISUButtonBar.ActiveButton

@@ -24,6 +24,17 @@ Partial Public Class SUCheckBox
 
     Public Property HelpContextID As Integer
 
+    ''' <summary>VB6 Caption: the text.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Value As Short Implements ISUCheckBox.Value
         Get
@@ -79,7 +90,7 @@ Partial Public Class SUCheckBox
         End Set
     End Property
 
-    Private Property ISU_Text As String Implements ISUCheckBox.Text
+    Private Property ISU_Text As String Implements ISUCheckBox.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -118,7 +129,7 @@ Public Class SUTextBox
         RaiseEvent Change()
     End Sub
 
-    Private Property ISU_Text As String Implements ISUTextBox.Text
+    Private Property ISU_Text As String Implements ISUTextBox.Text, ISUControl.Text
         Get
             Return Text
         End Get

@@ -20,6 +20,34 @@ Public Class SUComboBox
 
     Private _itemDataValues As String = ""
 
+    ''' <summary>VB6 Locked: the user can't change the choice (the list doesn't open, keys and
+    ''' wheel do nothing); code still can.</summary>
+    Public Property Locked6 As Boolean
+
+    Protected Overrides Sub OnDropDown(e As EventArgs)
+        MyBase.OnDropDown(e)
+        If Locked6 Then BeginInvoke(New MethodInvoker(Sub() DroppedDown = False))
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        If Locked6 AndAlso e.KeyCode <> Keys.Tab AndAlso e.KeyCode <> Keys.Escape Then e.Handled = True : e.SuppressKeyPress = True
+        MyBase.OnKeyDown(e)
+    End Sub
+
+    Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+        If Locked6 Then e.Handled = True
+        MyBase.OnKeyPress(e)
+    End Sub
+
+    Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+        If Locked6 Then
+            Dim h = TryCast(e, HandledMouseEventArgs)
+            If h IsNot Nothing Then h.Handled = True
+            Exit Sub
+        End If
+        MyBase.OnMouseWheel(e)
+    End Sub
+
     ''' <summary>The entries the designer gives: text and ItemData in turn (see SUListas.LeItemDataValues).</summary>
     Public Property ItemDataValues As String
         Get

@@ -89,6 +89,15 @@ End Class
 Partial Public Class SUCommandButton
     Implements ISUControl
 
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     Public Property HelpContextID As Integer
 
     Private Property ISU_Name As String Implements ISUControl.Name
@@ -352,7 +361,7 @@ Partial Public Class SUFrame
         Return Focus()
     End Function
 
-    Private Property ISUF_Text As String Implements ISUFrame.Text
+    Private Property ISUF_Text As String Implements ISUFrame.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -396,7 +405,7 @@ Partial Public Class SUFrameNoBorder
         Return Focus()
     End Function
 
-    Private Property ISUF_Text As String Implements ISUFrame.Text
+    Private Property ISUF_Text As String Implements ISUFrame.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -408,6 +417,15 @@ End Class
 
 Partial Public Class SUImage
     Implements ISUControl, ISUImage
+
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 
     Private Property ISUI_Picture As Drawing.Image Implements ISUImage.Picture
         Get
@@ -470,6 +488,15 @@ End Class
 
 Partial Public Class SUPanel
     Implements ISUPanel
+
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 
     Private Property ISUC_Name As String Implements ISUControl.Name
         Get

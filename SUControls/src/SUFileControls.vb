@@ -160,6 +160,17 @@ Public Class SUMenu
     Inherits ToolStripMenuItem
 
     Public Property HelpContextID As Integer
+
+    ''' <summary>VB6 Caption: the text.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>VB6 FileListBox: the files of Path that match Pattern ("*.pdf", several separated

@@ -105,7 +105,7 @@ Partial Public Class SUGrid
     Public Property RemoveEmptyRowOnExit As Boolean
     Public Property KeyPreview As Boolean
     Public Property Editable As Boolean
-    Public Property ExitMode As SUGridSelectionExitMode = SUGridSelectionExitMode.ExitGrid
+    Public Property ExitMode As SUGridSelectionExitMode = SUGridSelectionExitMode.ExitGrid Implements ISUGrid.ExitMode
     Public Property LinesPerRow As Short = 1
     Public Property ExtendLastColumn As Boolean
     ''' <summary>The point (twips) that RowAtPoint and ColumnAtPoint look at.</summary>
@@ -114,7 +114,7 @@ Partial Public Class SUGrid
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property RefreshRow As Integer
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property RefreshColumn As Integer
+    Public Property RefreshColumn As Integer Implements ISUGrid.RefreshColumn
 
     ''' <summary>False holds the painting while many changes are made.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
@@ -184,7 +184,9 @@ Partial Public Class SUGrid
     End Property
 
     Public Function Column(ByVal Index As Integer) As SUGridColumn
-        Return Layout.Columns(Index - 1)
+        Dim c = Layout.Columns(Index - 1)
+        c.Grade = Me
+        Return c
     End Function
 
     ''' <summary>The current row (1-based, 0 for none); changing it raises RowChange.</summary>
@@ -227,7 +229,7 @@ Partial Public Class SUGrid
 
     ''' <summary>The text of the current cell: what is being typed while editing, else the cell's text.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overrides Property Text As String
+    Public Overrides Property Text As String Implements ISUGrid.Text
         Get
             If _editando Then Return _editor.Text
             If _rowIndex > 0 AndAlso _colIndex > 0 Then Return CellText(_rowIndex, _colIndex)
@@ -245,7 +247,7 @@ Partial Public Class SUGrid
         End Get
     End Property
 
-    Public ReadOnly Property ColumnAtPoint As Short
+    Public ReadOnly Property ColumnAtPoint As Short Implements ISUGrid.ColumnAtPoint
         Get
             Return CShort(ColunaNoPonto(VB6Support.TwipsToPixelsX(PointX)))
         End Get
@@ -308,7 +310,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    Public Property ColumnEditable(ByVal Index As Integer) As Boolean
+    Public Property ColumnEditable(ByVal Index As Integer) As Boolean Implements ISUGrid.ColumnEditable
         Get
             Return Column(Index).Editable
         End Get
@@ -344,7 +346,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    Public Property ColumnButton(ByVal Index As Integer) As Boolean
+    Public Property ColumnButton(ByVal Index As Integer) As Boolean Implements ISUGrid.ColumnButton
         Get
             Return Column(Index).Button
         End Get
@@ -371,7 +373,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    Public Property ColumnFontStyle(ByVal Index As Integer) As SUGridFontStyle
+    Public Property ColumnFontStyle(ByVal Index As Integer) As SUGridFontStyle Implements ISUGrid.ColumnFontStyle
         Get
             Return Column(Index).FontStyle
         End Get
@@ -380,7 +382,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    Public Property ColumnHeaderFontStyle(ByVal Index As Integer) As SUGridFontStyle
+    Public Property ColumnHeaderFontStyle(ByVal Index As Integer) As SUGridFontStyle Implements ISUGrid.ColumnHeaderFontStyle
         Get
             Return Column(Index).HeaderFontStyle
         End Get
@@ -419,7 +421,7 @@ Partial Public Class SUGrid
 
     Private Function LarguraColuna(ByVal Index As Integer) As Integer
         Dim c = Column(Index)
-        If Not c.Visible Then Return 0
+        If Not c.Visible OrElse Rolada(Index) Then Return 0
         Dim larg = TextRenderer.MeasureText("a", Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width * c.Width + 4
         If ExtendLastColumn AndAlso Index = UltimaColunaVisivel() Then
             larg = Math.Max(larg, AreaUtil().Width - EsquerdaColuna(Index))
@@ -437,7 +439,7 @@ Partial Public Class SUGrid
     Private Function EsquerdaColuna(ByVal Index As Integer) As Integer
         Dim x = 0
         For i = 1 To Index - 1
-            x += If(Column(i).Visible, LarguraColunaSemExtensao(i), 0)
+            x += If(Column(i).Visible AndAlso Not Rolada(i), LarguraColunaSemExtensao(i), 0)
         Next
         Return x
     End Function
@@ -502,7 +504,7 @@ Partial Public Class SUGrid
 
     Private Sub AjustaBarra()
         Dim visiveis = LinhasVisiveis()
-        _barra.Visible = _rows > visiveis
+        _barra.Visible = _rows > visiveis AndAlso VertScrollBar <> SUGridScrollBar.None
         If _barra.Visible Then
             _barra.Minimum = 1
             _barra.LargeChange = visiveis
@@ -555,7 +557,7 @@ Partial Public Class SUGrid
                 End Using
                 g.DrawRectangle(SystemPens.ControlDark, r)
                 Using f = FonteCom(Column(i).HeaderFontStyle)
-                    TextRenderer.DrawText(g, Column(i).Titulo, f, r, SystemColors.ControlText, Alinhamento(Column(i).HeaderAlign) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
+                    TextRenderer.DrawText(g, Column(i).Titulo, f, r, _headerFore, Alinhamento(Column(i).HeaderAlign) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
                 End Using
             Next
         End If
@@ -574,13 +576,26 @@ Partial Public Class SUGrid
         Dim status As SUGridCellStatusFlags = SUGridCellStatusFlags.None
         If linha = _rowIndex Then status = status Or SUGridCellStatusFlags.CurrentRow
         If linha = _rowIndex AndAlso col = _colIndex Then status = status Or SUGridCellStatusFlags.CurrentCell
-        Dim atual = (linha = _rowIndex)
-        Dim frente As Integer = VB6Support.ToOleColor6(If(atual, _selFore, ForeColor))
-        Dim fundo As Integer = VB6Support.ToOleColor6(If(atual, _selBack, BackColor))
+        ' What MarqueeStyle highlights: the whole current row, only the current cell, or nothing.
+        Dim atual As Boolean
+        Select Case _marquee
+            Case SUGridMarqueeStyle.HighlightRow, SUGridMarqueeStyle.HighlightRowRaiseCell : atual = (linha = _rowIndex)
+            Case SUGridMarqueeStyle.HighlightCell : atual = (linha = _rowIndex AndAlso col = _colIndex)
+            Case Else : atual = False
+        End Select
+        Dim semFoco = atual AndAlso Not ContainsFocus
+        Dim corFrente = If(atual, If(semFoco AndAlso Not InactiveForeColor.IsEmpty, InactiveForeColor, _selFore), ForeColor)
+        Dim corFundo = If(atual, If(semFoco AndAlso Not InactiveBackColor.IsEmpty, InactiveBackColor, _selBack), If(Column(col).BackColor.IsEmpty, BackColor, Column(col).BackColor))
+        Dim frente As Integer = VB6Support.ToOleColor6(corFrente)
+        Dim fundo As Integer = VB6Support.ToOleColor6(corFundo)
         Dim estilo = Column(col).FontStyle
         If Column(col).CellAttrs Then
             RaiseEvent FetchAttributes(status, 0S, linha, CShort(col), frente, fundo, estilo)
             RaiseEvent FetchAttributesExt(status, texto, linha, CShort(col), frente, fundo, estilo)
+            _referenceRow = 0
+        End If
+        If Column(col).ThousandDelimiter AndAlso Not Column(col).DoNotFormat AndAlso texto <> "" AndAlso IsNumeric(texto) Then
+            texto = CDec(texto).ToString("#,##0.##########", Globalization.CultureInfo.GetCultureInfo("pt-BR"))
         End If
         Using pincel As New SolidBrush(VB6Support.FromOleColor6(fundo))
             g.FillRectangle(pincel, r)
@@ -594,6 +609,15 @@ Partial Public Class SUGrid
             Using f = FonteCom(estilo)
                 TextRenderer.DrawText(g, texto, f, r, VB6Support.FromOleColor6(frente), Alinhamento(Column(col).Align) Or TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis)
             End Using
+        End If
+        If linha = _rowIndex AndAlso col = _colIndex Then
+            Select Case _marquee
+                Case SUGridMarqueeStyle.DottedCellBorder : ControlPaint.DrawFocusRectangle(g, r)
+                Case SUGridMarqueeStyle.SolidCellBorder, SUGridMarqueeStyle.HighlightRowRaiseCell
+                    Using caneta As New Pen(ForeColor, 2)
+                        g.DrawRectangle(caneta, r.X + 1, r.Y + 1, r.Width - 2, r.Height - 2)
+                    End Using
+            End Select
         End If
     End Sub
 #End Region
@@ -737,6 +761,10 @@ Partial Public Class SUGrid
             Case Keys.Right : If _rows > 0 Then MoveCelula(linha, ProximaColuna(col, 1), True)
             Case Keys.Left : If _rows > 0 Then MoveCelula(linha, ProximaColuna(col, -1), False)
             Case Keys.Tab, Keys.Enter
+                If tecla = Keys.Tab AndAlso Not AllowTabs Then
+                    If Parent IsNot Nothing Then Parent.SelectNextControl(Me, Not comShift, True, True, True)
+                    Return True
+                End If
                 Dim passo = If(comShift, -1, 1)
                 Dim prox = ProximaColuna(col, passo)
                 If prox = col OrElse (passo > 0 AndAlso prox < col) OrElse (passo < 0 AndAlso prox > col) Then
@@ -779,7 +807,7 @@ Partial Public Class SUGrid
         RaiseEvent ClickOnPoint(linha, CShort(col), botao, cancela)
         If cancela Then Exit Sub
         If linha > 0 AndAlso col > 0 Then
-            MoveCelula(linha, col, False)
+            If MoveCelula(linha, col, False) AndAlso e.Button = MouseButtons.Left Then CicloDaLista(linha, col)
             If Column(col).Button AndAlso e.X > CellBounds(linha, col).Right - 16 Then
                 RaiseEvent ButtonClick()
                 RaiseEvent ButtonClickExt(CShort(col))
@@ -790,6 +818,7 @@ Partial Public Class SUGrid
 
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
         MyBase.OnMouseUp(e)
+        MostraMenu(e)
         Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6(), x = VB6Support.PixelsToTwipsX(e.X), y = VB6Support.PixelsToTwipsY(e.Y)
         RaiseEvent MouseUp(b, s, x, y)
     End Sub
@@ -891,7 +920,7 @@ Partial Public Class SUGrid
 
 #Region "Twips"
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUGrid.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -901,7 +930,7 @@ Partial Public Class SUGrid
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUGrid.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -911,7 +940,7 @@ Partial Public Class SUGrid
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUGrid.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -921,7 +950,7 @@ Partial Public Class SUGrid
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUGrid.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get

@@ -615,6 +615,38 @@ Public Interface ISUGrid
     Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String)
     Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean)
     Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String)
+    Property Tag As Object
+    Property Left As Single
+    Property Top As Single
+    Property Width As Single
+    Property Height As Single
+    Property HelpContextID As Integer
+    Property ExitMode As SUGridSelectionExitMode
+    Property AllowTabs As Boolean
+    Property MarqueeStyle As SUGridMarqueeStyle
+    Property HeaderFontStyle As SUGridFontStyle
+    Property RefreshColumn As Integer
+    Property ReferenceRow As Integer
+    Property FirstVisibleColumn As Integer
+    ReadOnly Property ColumnAtPoint As Short
+    ReadOnly Property CellRectTop As Single
+    ReadOnly Property CellRectLeft As Single
+    ReadOnly Property CellRectWidth As Single
+    Property VListColumn As Integer
+    Property VListStyle As Integer
+    Property VListCount As Integer
+    Property VListDefault As Integer
+    Property VListData(ByVal Index As Integer) As String
+    Property VListText(ByVal Index As Integer) As String
+    Property VListPicture(ByVal Index As Integer) As Drawing.Image
+    Property ColumnStyle(ByVal Index As Integer) As Integer
+    Property ColumnEditable(ByVal Index As Integer) As Boolean
+    Property ColumnButton(ByVal Index As Integer) As Boolean
+    Property ColumnLocked(ByVal Index As Integer) As Boolean
+    Property ColumnScrollbar(ByVal Index As Integer) As SUGridScrollBar
+    Property ColumnFontStyle(ByVal Index As Integer) As SUGridFontStyle
+    Property ColumnHeaderFontStyle(ByVal Index As Integer) As SUGridFontStyle
+    Property ColumnDoNotFormat(ByVal Index As Integer) As Boolean
 End Interface
 
 Partial Public Class SUGridColumn
@@ -677,13 +709,13 @@ Partial Public Class SUGrid
     Private _headerBack As Color = SystemColors.Control
     Private WithEvents _lista As ComboBox
 
-    Public Property HelpContextID As Integer
+    Public Property HelpContextID As Integer Implements ISUGrid.HelpContextID
     Public Property HorzScrollBar As SUGridScrollBar = SUGridScrollBar.None
     Public Property LineInsertType As SUGridLineInsertType = SUGridLineInsertType.None
     Public Property InsertEmptyRowOnEnter As Boolean
     ''' <summary>The column whose value list the grid-level VListStyle applies to.</summary>
-    Public Property VListColumn As Integer
-    Public Property VListStyle As Integer
+    Public Property VListColumn As Integer Implements ISUGrid.VListColumn
+    Public Property VListStyle As Integer Implements ISUGrid.VListStyle
     ''' <summary>Kept for the program (the grid is always unbound here).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property DataMode As Integer
@@ -720,7 +752,7 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    Public Property HeaderFontStyle As SUGridFontStyle
+    Public Property HeaderFontStyle As SUGridFontStyle Implements ISUGrid.HeaderFontStyle
         Get
             Return If(Columns > 0, Column(1).HeaderFontStyle, SUGridFontStyle.Bold)
         End Get
@@ -740,9 +772,10 @@ Partial Public Class SUGrid
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ColumnText(ByVal Index As Integer) As String Implements ISUGrid.ColumnText
         Get
-            If Index = ColumnIndex Then Return Text
-            If RowIndex < 1 Then Return ""
-            Return CellText(RowIndex, Index)
+            Dim linha = If(_referenceRow > 0, _referenceRow, RowIndex)
+            If Index = ColumnIndex AndAlso linha = RowIndex Then Return Text
+            If linha < 1 Then Return ""
+            Return CellText(linha, Index)
         End Get
         Set(value As String)
             If RowIndex < 1 Then Exit Property

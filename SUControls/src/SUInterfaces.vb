@@ -6,6 +6,7 @@ Imports System.Windows.Forms
 
 Public Interface ISUControl
     Property Name As String
+    Property Text As String
     Property Enabled As Boolean
     Property Visible As Boolean
     Function Focus() As Boolean
@@ -23,6 +24,9 @@ Public Interface ISUButtonBar
     Event Limpa()
     Event Imprime()
     Event OutrosEventos(ByVal parEvento As String)
+    Property ButtonVisible(ByVal Key As Object) As Boolean
+    Property Enabled As Boolean
+    Property Tag As Object
 End Interface
 
 Public Interface ISUCheckBox
@@ -68,7 +72,6 @@ Partial Public Interface ISUComboBox
     Property ItemData(ByVal Index As Integer) As Object
     Property List(ByVal Index As Integer) As String
     ReadOnly Property NewIndex As Integer
-    Property Text As String
 End Interface
 
 Partial Public Interface ISUCommandButton
@@ -77,7 +80,6 @@ End Interface
 
 Partial Public Interface ISULabel
     Inherits ISUControl
-    Property Text As String
 End Interface
 
 Partial Public Interface ISUSSTab

@@ -14,7 +14,6 @@ Public Interface ISUListBox
     Property Selected(ByVal Index As Integer) As Boolean
     Property ItemData(ByVal Index As Integer) As Object
     ReadOnly Property NewIndex As Integer
-    Property Text As String
     Property Left As Single
     Property Top As Single
     Property Width As Single

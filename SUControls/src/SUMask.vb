@@ -475,7 +475,6 @@ Public Class SUMaskSettings
 End Class
 
 Public Interface ISUMask
-    Property Text As String
     Property Mask As String
     Property DataType As SUMaskDataType
 End Interface

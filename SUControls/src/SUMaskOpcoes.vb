@@ -379,3 +379,27 @@ Partial Public Class SUMask
         End Set
     End Property
 End Class
+
+''' <summary>A mask stands for its text where VB6 code uses the control as a value (its default
+''' property): as a string, a date or a number.</summary>
+Partial Public Class SUMask
+    Public Shared Widening Operator CType(ByVal Mascara As SUMask) As String
+        Return If(Mascara Is Nothing, "", Mascara.Text)
+    End Operator
+
+    Public Shared Narrowing Operator CType(ByVal Mascara As SUMask) As Date
+        Return CDate(Mascara.Text)
+    End Operator
+
+    Public Shared Narrowing Operator CType(ByVal Mascara As SUMask) As Long
+        Return CLng(Mascara.Text)
+    End Operator
+
+    Public Shared Operator &(ByVal Texto As String, ByVal Mascara As SUMask) As String
+        Return Texto & CStr(Mascara)
+    End Operator
+
+    Public Shared Operator &(ByVal Mascara As SUMask, ByVal Texto As String) As String
+        Return CStr(Mascara) & Texto
+    End Operator
+End Class

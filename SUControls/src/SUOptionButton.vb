@@ -7,7 +7,6 @@ Public Interface ISUOptionButton
     Inherits ISUControl
     Property Value As Boolean
     Property Checked As Boolean
-    Property Text As String
     Property HelpContextID As Integer
     Property Top As Single
     Property Left As Single

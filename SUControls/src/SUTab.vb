@@ -138,6 +138,15 @@ Public Class SUTab
         RaiseEvent Click(anterior)
     End Sub
 
+    Private Property ISU_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     Private Property ISU_Name As String Implements ISUControl.Name
         Get
             Return Name
