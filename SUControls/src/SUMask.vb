@@ -9,6 +9,8 @@ Public Enum SUMaskDataType
     uscAlphanumeric = 0
     uscNumeric = 1
     uscDate = 2
+    ''' <summary>The name the eSocial Extrator's designer gives a day/month/year date.</summary>
+    ufecDDMMAAAA = uscDate
     suString = uscAlphanumeric
     Numeric = uscNumeric
     cpCharacter = uscAlphanumeric

@@ -150,6 +150,7 @@ Public Enum SUMaskButton
     sumbVersion1 = Version1
     supMaskWith9 = Version1
     txtCalendar = Version1
+    ufbTodos = Version1
     v2 = Version1
     vbGetData = Version1
     vbfDateCombo = Version1
