@@ -44,10 +44,19 @@ Public Class AutoStringBuilder
         Return parBuilder & If(parOutro Is Nothing, "", parOutro.ToString())
     End Operator
 
+    Public Shared Operator &(ByVal parBuilder As AutoStringBuilder, ByVal parCaractere As Char) As AutoStringBuilder
+        Return parBuilder & CStr(parCaractere)
+    End Operator
+
     ''' <summary>Appends the value's text, as VB's "&amp;" does (CStr; Nothing or null add nothing).</summary>
     Public Shared Operator &(ByVal parBuilder As AutoStringBuilder, ByVal parValor As Object) As AutoStringBuilder
         Return parBuilder & If(parValor Is Nothing OrElse IsDBNull(parValor), "", CStr(parValor))
     End Operator
+
+    ''' <summary>Appends the text, as "&amp;=".</summary>
+    Public Sub Append(ByVal parTexto As String)
+        _texto.Append(parTexto)
+    End Sub
 
     ''' <summary>"+" (and "+=") with a text appends, as "&amp;".</summary>
     Public Shared Operator +(ByVal parBuilder As AutoStringBuilder, ByVal parTexto As String) As AutoStringBuilder

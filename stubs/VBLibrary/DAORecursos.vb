@@ -252,6 +252,17 @@ Public Class DAOTableDefs
     End Sub
 End Class
 
+''' <summary>A query kept under a name (DAO QueryDef): its SQL.</summary>
+Public Class DAOQueryDef
+    Friend Sub New(ByVal nome As String, ByVal sql As String)
+        Name = nome
+        Me.SQL = sql
+    End Sub
+
+    Public ReadOnly Property Name As String
+    Public Property SQL As String
+End Class
+
 ''' <summary>A table of the database and its indexes.</summary>
 Public Class DAOTableDef
     Private ReadOnly _banco As DAODatabase

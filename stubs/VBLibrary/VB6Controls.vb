@@ -251,6 +251,25 @@ Public Class VB6CommandButton
     End Property
 End Class
 
+''' <summary>VB6 TextBox: SelStart, SetFocus.</summary>
+Public Class VB6TextBox
+    Inherits TextBox
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property SelStart As Integer
+        Get
+            Return SelectionStart
+        End Get
+        Set(value As Integer)
+            SelectionStart = value
+        End Set
+    End Property
+
+    Public Sub SetFocus()
+        Focus()
+    End Sub
+End Class
+
 ''' <summary>A frame without border (a plain container); positions in twips.</summary>
 Public Class VB6FrameNoBorder
     Inherits Panel

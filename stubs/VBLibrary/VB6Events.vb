@@ -210,3 +210,9 @@ Friend Module VB6EventWiring
     End Sub
 
 End Module
+
+Namespace Events
+    ''' <summary>The type of a VB6 event without arguments (Click(), Change(), ...), for code that
+    ''' subscribes to one with a delegate.</summary>
+    Public Delegate Sub VB6EventHandler()
+End Namespace

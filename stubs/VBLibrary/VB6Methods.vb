@@ -117,6 +117,11 @@ Partial Public NotInheritable Class VB6Methods
         Return VB.Conversion.Str(Number)
     End Function
 
+    ''' <summary>VB6 Array: a new Object array of the values, from index 0.</summary>
+    Public Shared Function Array6(ParamArray valores() As Object) As Object()
+        Return CType(valores.Clone(), Object())
+    End Function
+
     Public Shared Function IsDate6(ByVal Expression As Object) As Boolean
         Return VB.Information.IsDate(Expression)
     End Function

@@ -2,21 +2,12 @@
 Imports System.ComponentModel
 Imports System.Windows.Forms
 
-''' <summary>The 3D frame (SSFrame): a captioned group box whose background picture is drawn as
-''' PictureBackgroundStyle says (as it is, tiled or stretched); Top in twips from code.</summary>
+''' <summary>The 3D frame (SSFrame): a VB6 frame whose background picture is drawn as
+''' PictureBackgroundStyle says (as it is, tiled or stretched).</summary>
 Public Class VB6SSFrame
-    Inherits GroupBox
+    Inherits VB6Frame
 
     Private _estiloFundo As Threed.Constants_PictureBackgroundStyle = Threed.Constants_PictureBackgroundStyle.ssPictureBackgroundNormal
-
-    Public Property Caption As String
-        Get
-            Return Text
-        End Get
-        Set(value As String)
-            Text = value
-        End Set
-    End Property
 
     Public Property PictureBackgroundStyle As Threed.Constants_PictureBackgroundStyle
         Get
@@ -29,16 +20,6 @@ Public Class VB6SSFrame
                 Case Threed.Constants_PictureBackgroundStyle.ssStretch : BackgroundImageLayout = ImageLayout.Stretch
                 Case Else : BackgroundImageLayout = ImageLayout.None
             End Select
-        End Set
-    End Property
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
-        Get
-            Return TopTw(Me)
-        End Get
-        Set(value As Single)
-            MyBase.Top = VB6Support.TwipsToPixelsY(value)
         End Set
     End Property
 End Class
