@@ -13,8 +13,9 @@ namespace GARMETIX.GP.Utils
         /// </summary>
         public SqlConnectionStringBuilder ReadConnectionStringSetting(string name)
         {
-            ConfigurationManager.RefreshSection("connectionStrings");
-            var setting = ConfigurationManager.ConnectionStrings[name];
+            // Read from the file each time: Mono's RefreshSection does not reload what
+            // AddOrUpdateConnectionStringSettings saved.
+            var setting = AbrirConfiguracao().ConnectionStrings.ConnectionStrings[name];
             if (setting == null)
                 return null;
             return new SqlConnectionStringBuilder(setting.ConnectionString);
@@ -30,8 +31,7 @@ namespace GARMETIX.GP.Utils
 
         public string ReadAppSetting(string chave)
         {
-            ConfigurationManager.RefreshSection("appSettings");
-            return ConfigurationManager.AppSettings[chave];
+            return AbrirConfiguracao().AppSettings.Settings[chave]?.Value;
         }
 
         public void AddOrUpdateAppSettings(string chave, string valor)

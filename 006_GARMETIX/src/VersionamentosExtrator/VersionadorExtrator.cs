@@ -1,6 +1,7 @@
 using DbUp;
 using DbUp.Engine;
 using GARMETIX.GP.AcessoDados.DatabaseUtils;
+using GARMETIX.GP.Utils;
 using GARMETIX.GP.Utils.Constantes;
 using GARMETIX.GP.Utils.HangfireUtils;
 using NLog;
@@ -53,6 +54,10 @@ namespace VersionamentosExtrator
                 // The string is rebuilt from its four parts alone, so any other keyword the caller
                 // passed is dropped.
                 connectionString = DBUtils.MontarConnectionString(connBuilder.DataSource, connBuilder.InitialCatalog, connBuilder.UserID, connBuilder.Password, senhaCriptografada);
+                // The code-based scripts read the extractor's connection string from the program's
+                // settings, where the Extrator keeps it with the password encrypted.
+                new AppConfigManager().AddOrUpdateConnectionStringSettings(ConstantesExtrator.ExtratorConnectionString, DBUtils.MontarConnectionString(connBuilder.DataSource, connBuilder.InitialCatalog, connBuilder.UserID,
+                    senhaCriptografada ? connBuilder.Password : SULibrary.modSUCRYPTO.supCriptografaXOR(connBuilder.Password, connBuilder.UserID)));
             }
             // If no argument matched, connectionString is null here and the failure only shows up
             // once the upgrade tries to connect.

@@ -19,6 +19,6 @@ namespace GARMETIX.GP.Utils.Constantes
         /// Key, in the extractor's parameters, of the comma-separated list of the GP tables
         /// already moved into the extractor's database.
         /// </summary>
-        public const string ListaTabelasMigradas = "ListaTabelasMigradas";
+        public const string ListaTabelasMigradas = "Lista_Tabelas_Migradas";
     }
 }
