@@ -36,9 +36,11 @@ namespace GARMETIX.GP.Utils
         }
 
         /// <summary>
-        /// When the last event went to the eSocial service, shared by every sender of the process.
+        /// When the last event went to the eSocial service, shared by every sender of the process;
+        /// before the first send, a day before the process started (the sender counts the gap in
+        /// milliseconds as an int, which a wider gap overflows).
         /// </summary>
-        public static DateTime DataUltimoEnvio { get; set; } = DateTime.MinValue;
+        public static DateTime DataUltimoEnvio { get; set; } = DateTime.Now.AddDays(-1);
 
         /// <summary>
         /// Milliseconds to keep between two sends.

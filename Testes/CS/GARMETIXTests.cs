@@ -9,7 +9,7 @@ namespace Testes.Versionador
     // on a database of the SQL Server stand-in that does not exist yet, then again on it once current.
     public class VersionadorExtratorTests
     {
-        static string Executar(params string[] argumentos)
+        internal static string Executar(params string[] argumentos)
         {
             var exe = Path.Combine(Path.GetDirectoryName(typeof(VersionamentosExtrator.VersionadorExtrator).Assembly.Location), "VersionamentosExtrator.exe");
             var inicio = new ProcessStartInfo("mono", "\"" + exe + "\" " + string.Join(" ", Array.ConvertAll(argumentos, a => "\"" + a + "\"")))
