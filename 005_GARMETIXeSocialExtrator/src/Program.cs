@@ -111,12 +111,12 @@ namespace GARMETIX.eSocial.Extrator
                 configurouCorretamenteExtrator = (eSocialFilaManager.InicializarConexoesComBanco().Count <= 0);
                 // Hangfire is tried even when the connections failed, and its own connection test
                 // then returns false.
-                configurouCorretamenteHangfire = ExtratorUtils.ConfigurarHangfire(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
+                configurouCorretamenteHangfire = ExtratorUtils.ConfigurarHangfire(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
                 if (configurouCorretamenteExtrator)
                 {
                     // NLog gets the Extrator connection string, so it is set up only after those
                     // connections started.
-                    ConfigureNLog.Configure(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
+                    ConfigureNLog.Configure(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
                 }
             }
             catch (Exception)
@@ -244,7 +244,7 @@ namespace GARMETIX.eSocial.Extrator
         {
             try
             {
-                var versionador = new VersionamentosExtrator.VersionadorExtrator(GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
+                var versionador = new VersionamentosExtrator.VersionadorExtrator(GARMETIX.GP.AcessoDados.ConnFactory.ConnectionFactory.ConexoesExtrator.BancoExtrator.ConnectionString);
                 UpdateSplashMessage("Atualizando banco de dados");
                 var atualizado = versionador.ProcessarVersionamentos();
                 if (!atualizado)

@@ -11,5 +11,13 @@ namespace GARMETIX.GP.Utils
         {
             return new string((texto ?? string.Empty).Where(char.IsDigit).ToArray());
         }
+
+        /// <summary>
+        /// The first tamanho characters of the text, or all of it when shorter: "Extrator" with 3 gives "Ext".
+        /// </summary>
+        public static string Left(this string texto, int tamanho)
+        {
+            return texto.Length <= tamanho ? texto : texto.Substring(0, tamanho);
+        }
     }
 }

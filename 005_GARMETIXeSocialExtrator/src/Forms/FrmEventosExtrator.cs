@@ -426,13 +426,13 @@ namespace GARMETIX.eSocial.Extrator.Forms
             if (lstEventos != null)
             {
                 int qtdProcessando = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Processando).Count();
-                int qtdAgendado = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Agendado).Count();
+                int qtdAgendado = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.EventoAgendado).Count();
                 // Falha and ErroCertificado are counted together with Pendente, and
                 // ExclusaoEfetivada is counted with Processado. Regerado, ExclusaoIgnorada and
                 // Obsoleto fall in no panel, so the four totals can add up to less than the number
                 // of rows.
-                int qtdPendente = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Pendente || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Falha || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.ErroCertificado).Count();
-                int qtdProcessado = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Processado || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.ExclusaoEfetivada).Count();
+                int qtdPendente = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.ProcessamentoPendente || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Falha || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.ErroCerrtificado).Count();
+                int qtdProcessado = lstEventos.Where(e => e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.EnvioConcluido || e.Status == GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.ExclusaoEfetivada).Count();
 
                 // "{0:00}" pads to at least two digits, so 7 shows as "07" and 123 as "123".
                 lProcessado.Text = string.Format("{0:00}", qtdProcessado);
@@ -550,7 +550,7 @@ namespace GARMETIX.eSocial.Extrator.Forms
                 var statusOriginal = eventoFila.Status;
                 // The row is marked Regerado before regeneration runs. On success it stays
                 // Regerado; on failure the original status is written back.
-                oFila.daoFila.UpdateStatus(eventoFila, GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.Regerado);
+                oFila.daoFila.UpdateStatus(eventoFila, GARMETIX.eSocial.Layouts.StatusEventoFilaESocial.EventoRegerado);
                 if (RegerarEventoConformeChave(eventoSelecionado))
                 {
                     MessageBox.Show("Evento Regerado com sucesso!");
@@ -814,28 +814,28 @@ namespace GARMETIX.eSocial.Extrator.Forms
             {
                 // Only a NaoAutorizado event enables the window's delete button. Every other
                 // status hides and disables it.
-                case StatusEventoComunicador.NaoAutorizado:
+                case StatusEventoComunicador.INCORRETO:
                     frm.ShowIcon = true;
                     frm.Icon = Icon.FromHandle(bmpVermelho.GetHicon());
                     frm.BackColor = Color.LightCoral;
                     frm.btnExcluievento.Visible = true;
                     frm.btnExcluievento.Enabled = true;
                     break;
-                case StatusEventoComunicador.Autorizado:
+                case StatusEventoComunicador.CORRETO:
                     frm.ShowIcon = true;
                     frm.Icon = Icon.FromHandle(bmpVerde.GetHicon());
                     frm.BackColor = Color.LightGreen;
                     frm.btnExcluievento.Visible = false;
                     frm.btnExcluievento.Enabled = false;
                     break;
-                case StatusEventoComunicador.Pendente:
+                case StatusEventoComunicador.ABERTO:
                     frm.ShowIcon = true;
                     frm.Icon = Icon.FromHandle(bmpAmarelo.GetHicon());
                     frm.BackColor = Color.LightYellow;
                     frm.btnExcluievento.Visible = false;
                     frm.btnExcluievento.Enabled = false;
                     break;
-                case StatusEventoComunicador.Processando:
+                case StatusEventoComunicador.PROCESSAMENTO:
                     frm.ShowIcon = true;
                     frm.Icon = Icon.FromHandle(bmpAzul.GetHicon());
                     frm.BackColor = Color.LightBlue;
@@ -976,7 +976,7 @@ namespace GARMETIX.eSocial.Extrator.Forms
                     if (result.Count > 0)
                     {
                         var eventoReporbado = operacoesFilaGP.daoFila.ObterPorId(evento.ID);
-                        operacoesFilaGP.daoFila.UpdateStatus(eventoReporbado, StatusEventoFilaESocial.ErroCertificado);
+                        operacoesFilaGP.daoFila.UpdateStatus(eventoReporbado, StatusEventoFilaESocial.ErroCerrtificado);
                     }
                     db.Close();
                 }

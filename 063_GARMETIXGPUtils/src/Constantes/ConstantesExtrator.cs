@@ -20,5 +20,10 @@ namespace GARMETIX.GP.Utils.Constantes
         /// already moved into the extractor's database.
         /// </summary>
         public const string ListaTabelasMigradas = "Lista_Tabelas_Migradas";
+
+        /// <summary>
+        /// Key, in the Extrator's app.config settings, saying whether the stored password is encrypted ("true").
+        /// </summary>
+        public const string SenhaExtratorCriptografada = "SenhaExtratorCriptografada";
     }
 }
