@@ -195,7 +195,7 @@ Partial Public Class clsContainer
     End Function
 
     ''' <summary>Sum of a field over the rows that meet a WHERE-like condition.</summary>
-    Public Function SumWhere(ByVal parCampo As String, ByVal parCondicao As String) As Decimal
+    Public Function SumWhere(ByVal parCampo As String, Optional ByVal parCondicao As String = "") As Decimal
         Dim total As Decimal = 0
         For Each linha In _tabela.Select(parCondicao)
             If Not IsDBNull(linha(parCampo)) AndAlso linha(parCampo) IsNot Nothing Then total += Convert.ToDecimal(linha(parCampo), CultureInfo.InvariantCulture)

@@ -28,8 +28,33 @@ Public Module modSUConstantes
     Public Const enuDirectSQL As TipoRecordset = TipoRecordset.ActionQuery
     Public Const tpExecutaSULib As TipoRecordset = TipoRecordset.ActionQuery
     Public Const XACCESS As TipoRecordset = TipoRecordset.ActionQuery
+    ' More names of the kinds of recordset.
+    Public Const TpRsPadrao As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const dbSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const adLockReadOnly As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const fgTypeReadOptimistic As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const adOpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const rdOpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const dbRsOpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const dbForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    ' More names of "no option".
+    Public Const dbDISPLAY53 As Integer = 0
+    Public Const enuSQLAtualizacao As Integer = 0
+    ' Field types (enuContainerDataType) under other names.
+    Public Const dbLong As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const srIntegerType As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const srDateType As enuContainerDataType = enuContainerDataType.ctnDate
+    Public Const srStringType As enuContainerDataType = enuContainerDataType.ctnString
+    Public Const dbText As enuContainerDataType = enuContainerDataType.ctnString
+    Public Const tgcNumeric As enuContainerDataType = enuContainerDataType.ctnCurrency
+    ' Return values under other names.
+    Public Const ccTrue As Boolean = True
+    Public Const ccFalse As Boolean = False
     ' Message box style of the framework's error messages.
     Public Const SUPSMsgCritic As Integer = MsgBoxStyle.Critical
+    Public Const ccExclamation As Integer = MsgBoxStyle.Exclamation
+    Public Const ccExclamationCritical As Integer = MsgBoxStyle.Critical
 End Module
 
 Namespace Aplicacao
@@ -46,4 +71,11 @@ Public Enum enuPlataforma
     SQLServer = 2
     SQLServer2005 = SQLServer
     Oracle = 3
+End Enum
+
+''' <summary>The buttons and icon of the framework's message box (VB6 MsgBox's numbers).</summary>
+Public Enum enuMsgBoxButtons
+    supOKOnly = MsgBoxStyle.OkOnly
+    supCritical = MsgBoxStyle.Critical
+    supExclamation = MsgBoxStyle.Exclamation
 End Enum

@@ -64,6 +64,11 @@ Partial Public Module modSUSQL
         Return ok
     End Function
 
+    ''' <summary>The query on the program's database (read-only rows), left in glbSnapShot.</summary>
+    Public Function supCreateRecordset(ByVal parSQL As String) As Boolean
+        Return supCreateRecordset(parSQL, 0, Nothing, Nothing, TipoRecordset.dbOpenSnapshot, glbPlataforma)
+    End Function
+
     ''' <summary>True when the query gives at least one row; False when it gives none, or when it
     ''' fails (then with the error in glbMensagemErroODBC, which is otherwise left empty).</summary>
     Public Function supExisteSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing) As Boolean
@@ -96,8 +101,10 @@ Partial Public Module modSUSQL
     End Function
 
     ''' <summary>Opens a query as snapshot number parIndice of glbMatrizSnapShot (closing the one
-    ''' held there); -1 (True) when it opened, 0 when it failed.</summary>
-    Public Function supCreateRecordsetMatrizSnapshot(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByVal parIndice As Integer) As Integer
+    ''' held there; the last one when no number is given); -1 (True) when it opened, 0 when it failed.</summary>
+    Public Function supCreateRecordsetMatrizSnapshot(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBancoDAO As Object = Nothing, Optional ByVal parBanco As DAODatabase = Nothing,
+                                                     Optional ByVal parTipo As TipoRecordset = TipoRecordset.dbOpenSnapshot, Optional ByVal parPlataforma As Integer = plODBC, Optional ByVal parIndice As Integer = -1) As Integer
+        If parIndice < 0 Then parIndice = UBoundGlbMatrizSnapShot
         Dim rs As DAORecordset = Nothing
         If Not supCreateRecordset(parSQL, parOpcoes, parBancoDAO, parBanco, parTipo, parPlataforma, rs) Then Return 0
         If parIndice > UBoundGlbMatrizSnapShot Then ReDim Preserve glbMatrizSnapShot(parIndice)
@@ -129,10 +136,10 @@ Partial Public Module modSUSQL
         Return New DAORecordset(tabela).AsEnumerable(Of T)().ToList()
     End Function
 
-    ''' <summary>The value of an entry of an INI file section ("" when it is not there).</summary>
-    Public Function supRetornaValorEntradaINI(ByVal parArquivoINI As String, ByVal parSecao As String, ByVal parEntrada As String) As String
+    ''' <summary>The value of an entry of an INI file section (parPadrao, "" unless given, when it is not there).</summary>
+    Public Function supRetornaValorEntradaINI(ByVal parArquivoINI As String, ByVal parSecao As String, ByVal parEntrada As String, Optional ByVal parPadrao As String = "") As String
         Dim valor As String = Nothing
-        Return If(supLeSecaoINI(parArquivoINI, parSecao).TryGetValue(parEntrada, valor), valor, "")
+        Return If(supLeSecaoINI(parArquivoINI, parSecao).TryGetValue(parEntrada, valor), valor, parPadrao)
     End Function
 
     ''' <summary>The value of a key of a connection string ("DATABASE" of "DSN=x;DATABASE=y" is
