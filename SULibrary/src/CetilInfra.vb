@@ -1,11 +1,13 @@
 ''' <summary>The integration interfaces under the name the GP services use (CetilInfra): the same
-''' commands as JalbeniaInfra's, and a service that makes them and stops.</summary>
+''' commands as JalbeniaInfra's, and a service that starts, makes them and stops.</summary>
 Namespace CetilInfra
 
-    ''' <summary>A module's service: it makes the command objects that serve each request and stops.</summary>
+    ''' <summary>A module's service: it starts on a module's settings (Inicializa, inside the caller's
+    ''' transaction when one is passed), makes the command objects that serve each request and stops.</summary>
     Public Interface IServico
         Function CriaComando(ByVal parComando As String) As IComando
         Sub Finaliza()
+        Sub Inicializa(ByVal parCaminho As String, ByRef parTransacao As Object)
     End Interface
 
     ''' <summary>A command of a service, in the older text-message form (JalbeniaInfra's).</summary>
