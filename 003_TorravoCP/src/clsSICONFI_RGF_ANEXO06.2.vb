@@ -3,14 +3,7 @@ Imports GARMETIX.Financeira.Dominio
 
 Partial Public Class clsSICONFI_RGF_ANEXO06
 
-    Private glfUG As Short
-    Private glfDtMesFinal As Short, glfDtMesInicial As Short
-    Private locMascara As String
-    Private locnrSerie As VBLibrary.VB6FixedString
 
-    Private glfDsComentario2 As String
-    Private glfDsComentario3 As String
-    Private glfIdImprimeRodape As String
 
     ''' <summary>
     ''' This is the entry point. It stores the options, checks the period, refreshes personnel

@@ -5,7 +5,6 @@ Imports SULibrary
 
 Partial Public Class clsSICONFI_RGF_ANEXO06
 
-    Dim locParentesesFechado As String
 
     ''' <summary>
     ''' Prints the consolidated debt block: the net debt with its share of RCL, then the Senate

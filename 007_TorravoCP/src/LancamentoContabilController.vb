@@ -69,8 +69,8 @@ Public Class LancamentoContabilController
 
     ''' <summary>Obtém unidade gestora informada no login/menu de seleção.</summary>
     ''' <param name="parUnidadeGestoraPadrao">UG informada no menu de selelção/login</param>
-    Public Sub ObterUnidadeGestoraPadrao(ByRef parUnidadeGestoraPadrao As GARMETIX.Financeira.Dominio.UnidadeGestoraDTO)
-        parUnidadeGestoraPadrao = New GARMETIX.Financeira.Dominio.UnidadeGestoraDTO
+    Public Sub ObterUnidadeGestoraPadrao(ByRef parUnidadeGestoraPadrao As UnidadeGestoraDTO)
+        parUnidadeGestoraPadrao = New UnidadeGestoraDTO
 
         ' 9999 in glbPermissaoUG selects the creation UG. Any other value uses the permission
         ' UG itself. Both codes are formatted with the mask "0000".
@@ -222,7 +222,7 @@ Trata:
     ''' Returns True even when a UG validation fails or sets a message. A runtime error jumps to
     ''' trata and returns False, leaving parMensagem as it stood at that point.
     ''' </summary>
-    Public Function ObterUnidadeGestora(parCdUnidadeGestora As Short, ByRef parDadosUnidadeGestora As GARMETIX.Financeira.Dominio.UnidadeGestoraDTO, ByRef parMensagem As String) As Boolean
+    Public Function ObterUnidadeGestora(parCdUnidadeGestora As Short, ByRef parDadosUnidadeGestora As UnidadeGestoraDTO, ByRef parMensagem As String) As Boolean
         On Error GoTo trata
         parMensagem = ""
         Dim objENA_UnidadeGestora As New clsUnidadeGestora

@@ -3,38 +3,38 @@
 ''' Natureza and NaturezasRelacionadas return the same objects as the interface members.
 ''' </summary>
 Public Class NaturezaDespesaSiops
-    Implements GARMETIX.Financeira.Dominio.INaturezaNegocio
+    Implements INaturezaNegocio
 
-    Private glfNaturezaBase As New GARMETIX.Financeira.Dominio.Natureza
+    Private glfNaturezaBase As New Natureza
     Private glfNaturezasRelacionadas As New Collection
     Private glfNaturezasRelacionadasBaseOrigem As New Collection
 
-    Private Function inicializar(ByVal parDataVigencia As Date) As Boolean Implements GARMETIX.Financeira.Dominio.INaturezaNegocio.Inicializar
+    Private Function inicializar(ByVal parDataVigencia As Date) As Boolean Implements INaturezaNegocio.Inicializar
         Err.Raise(911, "NaturezaDespesaSiops", "Método não implementado.")
     End Function
 
-    Private ReadOnly Property NaturezaBase() As GARMETIX.Financeira.Dominio.Natureza Implements GARMETIX.Financeira.Dominio.INaturezaNegocio.Natureza
+    Private ReadOnly Property NaturezaBase() As Natureza Implements INaturezaNegocio.Natureza
         Get
             Return Me.glfNaturezaBase
         End Get
     End Property
 
-    Private Property naturezaPai() As GARMETIX.Financeira.Dominio.INaturezaNegocio Implements GARMETIX.Financeira.Dominio.INaturezaNegocio.NaturezaPai
+    Private Property naturezaPai() As INaturezaNegocio Implements INaturezaNegocio.NaturezaPai
         Get
             Err.Raise(911, "NaturezaDespesaSiops", "Método não implementado.")
         End Get
-        Set(ByVal value As GARMETIX.Financeira.Dominio.INaturezaNegocio)
+        Set(ByVal value As INaturezaNegocio)
             Err.Raise(911, "NaturezaDespesaSiops", "Método não implementado.")
         End Set
     End Property
 
-    Private ReadOnly Property NaturezasRelacionadasBase() As Collection Implements GARMETIX.Financeira.Dominio.INaturezaNegocio.NaturezasRelacionadas
+    Private ReadOnly Property NaturezasRelacionadasBase() As Collection Implements INaturezaNegocio.NaturezasRelacionadas
         Get
             Return Me.glfNaturezasRelacionadas
         End Get
     End Property
 
-    Public ReadOnly Property Natureza() As GARMETIX.Financeira.Dominio.Natureza
+    Public ReadOnly Property Natureza() As Natureza
         Get
             Return Me.NaturezaBase
         End Get

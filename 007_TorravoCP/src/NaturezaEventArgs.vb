@@ -9,7 +9,7 @@ Public Class NaturezaEventArgs
 
     Public Event AtualizarProgresso(ByRef parMensagem As String, ByRef parPercentagemProgresso As Integer)
 
-    Private Sub IAtualizarProgresso_AtualizarProgresso(ByRef parMensagem As String, ByRef parPercentagemProgresso As Integer) Implements GARMETIX.Financeira.Dominio.IAtualizarProgresso.AtualizarProgresso
+    Private Sub IAtualizarProgresso_AtualizarProgresso(ByRef parMensagem As String, ByRef parPercentagemProgresso As Integer) Implements IAtualizarProgresso.AtualizarProgresso
         RaiseEvent AtualizarProgresso(parMensagem, parPercentagemProgresso)
     End Sub
 End Class

@@ -581,7 +581,7 @@ End Class
 Public Class ValidacaoLCPImplantacaoSaldo
     Implements IValidacaoLCP
 
-    Public Function Valida(ByRef parDadosLCP As GARMETIX.Financeira.CP.Dominio.LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
+    Public Function Valida(ByRef parDadosLCP As LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
         Dim mvarSql As String
         Dim objOpcoes As New SULibrary.clsContainer
 
@@ -608,7 +608,7 @@ End Class
 Public Class ValidacaoLCPNormal
     Implements IValidacaoLCP
 
-    Public Function Valida(ByRef parDadosLCP As GARMETIX.Financeira.CP.Dominio.LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
+    Public Function Valida(ByRef parDadosLCP As LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
         Dim mvarSql As String
         Dim objOpcoes As New SULibrary.clsContainer
 
@@ -871,7 +871,7 @@ End Class
 ''' </summary>
 Public Class ValidacaoTipoConta
     Implements IValidacaoLCP
-    Public Function Valida(ByRef parDadosLCP As GARMETIX.Financeira.CP.Dominio.LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
+    Public Function Valida(ByRef parDadosLCP As LanContabilPadronizadoDTO, ByRef parMensagem As String) As Boolean Implements IValidacaoLCP.Valida
         Dim mvarCabecalho As String = "Este processo exige que os tipos de contas usadas no LCP sejam de Conta Contábil ou Grupo de Assunto." & vbNewLine
         parMensagem = ""
 

@@ -18,30 +18,6 @@ Imports SULibrary
 Partial Public Class clsFiltro: Implements System.IDisposable
 
     '- coleções ------------------------------------------------------
-    Private glfCamposAgrupamento As Collection
-    Private glfCamposDisponiveis As Collection
-
-    Private glfGroupBy As String
-    Private glfSelect As String
-
-    Private glfUtilizaSubProjetoSubAtividade As Boolean
-    Private glfMascaraFonteRecurso As String
-
-    Private glfMascaraReceita As String
-    Private glfMascaraDespesa As String
-    Private glfMascaraAplicacao As String
-    Private glfNaturezaDespesa As clsNaturezaDespesa
-    Private glfNaturezaReceita As clsNaturezaReceita
-    Private glfBDNaturezaDespesa As clsObjBancoDados
-    Private glfBDNaturezaReceita As clsObjBancoDados
-    Private glfMascaraAcao As String
-
-    Private glfnrMascaraUnidade As Short
-    Private glfdsDepartamento As String
-    Private glfdsDeptoReduzido As String
-    Private glfnrMascaraDepartamento As Short
-
-    Private glfCarregouParametro As Boolean
 
     Public Function funConsultaTransferenciaFinanceira(ByVal parConsulta As Boolean, ByRef parCodigo As String, ByRef parDescricao As String) As Boolean
 

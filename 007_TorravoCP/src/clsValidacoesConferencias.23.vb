@@ -177,11 +177,11 @@ Partial Public Class clsValidacoesConferencias
                                 parContainer(rsCCSaldo("dsElementoComum").AsString).AsString = CacheCadastros.ObterNaturezaReceitaPorIDNaturezaReceita(rsSaldoZerado("idNaturezaReceitaOriginal").AsInteger)
 
                             ElseIf rsCCSaldo("nmCampoElemento").AsString = "ID_NATUREZA_DESPESA" Then
-                                Dim objNatureza As GARMETIX.Financeira.Dominio.Natureza
+                                Dim objNatureza As Natureza
                                 objNatureza = CacheCadastrosMSC.ObterNaturezaDespesa(rsSaldoZerado("ID_NATUREZA_DESPESA").AsInteger)
                                 If objNatureza IsNot Nothing Then parContainer(rsCCSaldo("dsElementoComum").AsString).AsString = objNatureza.CodigoNatureza
                             ElseIf rsCCSaldo("nmCampoElemento").AsString = "ID_NATUREZA_RECEITA" Then
-                                Dim objNatureza As GARMETIX.Financeira.Dominio.Natureza
+                                Dim objNatureza As Natureza
                                 objNatureza = CacheCadastrosMSC.ObterNaturezaReceita(rsSaldoZerado("ID_NATUREZA_RECEITA").AsInteger)
                                 If objNatureza IsNot Nothing Then parContainer(rsCCSaldo("dsElementoComum").AsString).AsString = objNatureza.CodigoNatureza
                             ElseIf rsCCSaldo("nmCampoElemento").AsString = "ID_FONTEDESTINACAO" Then

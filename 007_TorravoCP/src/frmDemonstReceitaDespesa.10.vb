@@ -13,7 +13,6 @@ Partial Public Class frmDemonstReceitaDespesa
 
 	'Variáveis para receber os dados da Procedure
 
-	Dim locSemCapital As Short
 	
 	
 	''' <summary>

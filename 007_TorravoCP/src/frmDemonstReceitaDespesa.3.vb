@@ -9,8 +9,6 @@ Imports GARMETIX.Financeira.Dominio
 Partial Public Class frmDemonstReceitaDespesa
     Inherits SUControls.SUForm
 
-    Dim locImprimeTotCapital As Short
-    Dim locdsCatEconomica As String
 
 
     Private Sub DespesaCapital()

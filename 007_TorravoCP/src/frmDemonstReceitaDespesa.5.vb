@@ -9,7 +9,6 @@ Partial Public Class frmDemonstReceitaDespesa
     '*Descricao................: variaveis utilizadas no relatorio
     '*
 
-    Dim locLinha As String
 
     '*
     '*Descricao................: Rotina de impressao das despesas correntes e capital

@@ -55,13 +55,6 @@ Partial Public Class frmPagtosPorDespesa
     Private locTotalUnidadeOrca As Decimal
     Private locTotalAgrupamento As Decimal
     Private locdsTitDepartamento As String = ""
-    Private locCategoriaNivel1 As Short
-    Private locCategoriaNivel2 As Short
-    Private locCategoriaNivel3 As Short
-    Private locCategoriaNivel4 As Short
-    Private locCategoriaNivel5 As Short
-    Private locCategoriaNivel6 As Short
-    Private locCategoriaNivel7 As Short
     Private locExercicio As String = ""
     Private locLinha As String = ""
 

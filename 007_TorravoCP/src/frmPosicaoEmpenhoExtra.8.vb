@@ -7,16 +7,11 @@ Imports VBLibrary
 Partial Public Class frmPosicaoEmpenhoExtra
     Inherits SUControls.SUForm
 
-    Dim snpRelatorio As DAORecordset,
-        snpMovimentoRestos As DAORecordset
+    Dim snpRelatorio As DAORecordset
 
-    Dim locDtMovimento As Date,
-            locLinha As String
+    Dim locDtMovimento As Date
 
-    Dim locnrEspecificacao As Short,
-        locnrEspecifExtra As Short,
-        locEspecificacao As Short,
-        locidNumeraLancamento As String
+    Dim locnrEspecificacao As Short
 
     Private Sub txtnrEmpenho_Leave() Handles txtnrEmpenho.Leave
         If supValidaCampo(txtnrEmpenho) Then

@@ -12,7 +12,6 @@ Imports GARMETIX.Financeira.Dominio.VariaveisGlobais
 Partial Public Class frmRazaoReceita
 	Inherits SUControls.SUForm
 	
-	Dim locdsTitulo2 As String
 	
 	Public WithEvents mskDiaFinal As SUControls.SUMask
 	Public WithEvents mskDiaInicial As SUControls.SUMask

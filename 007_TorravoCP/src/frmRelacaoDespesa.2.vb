@@ -49,7 +49,6 @@ Partial Public Class frmRelacaoDespesa
     ' Identificação do Relatório
 
     ' Titulos do Relatório
-    Dim locdsTitulo2 As String
 
     Private Sub cmdConfigura_Click()
         ' Criação do Box de Configuração do Relatório

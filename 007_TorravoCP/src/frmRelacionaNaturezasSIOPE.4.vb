@@ -41,7 +41,7 @@ Partial Public Class frmRelacionaNaturezasSIOPE
         For liContador = 1 To loNaturezaNegocio.NaturezasRelacionadas.Count
 
 
-            loRelacionamentoNatureza = CType(loNaturezaNegocio.NaturezasRelacionadas.Item(liContador), GARMETIX.Financeira.Dominio.INaturezaNegocio)
+            loRelacionamentoNatureza = CType(loNaturezaNegocio.NaturezasRelacionadas.Item(liContador), INaturezaNegocio)
 
             glfGridRelecionamentosEfetuados.Dados.Insert()
 

@@ -5,10 +5,10 @@ Module modAmbiente
     ''' <summary>
     ''' Utilitários de Interface do Usuário para uso geral
     ''' </summary>
-    Public ReadOnly Property glbAmbienteUI() As GARMETIX.Financeira.Dominio.clsUtilitariosUI
+    Public ReadOnly Property glbAmbienteUI() As clsUtilitariosUI
         Get
             ' Every access creates a new instance; state never carries between reads.
-            Return New GARMETIX.Financeira.Dominio.clsUtilitariosUI
+            Return New clsUtilitariosUI
         End Get
     End Property
 

@@ -9,7 +9,6 @@ Imports GARMETIX.Financeira.FM.Dominio
 Partial Public Module modAnexo12
 
 
-    Private locdsTitulo2 As String
 
     Private Sub ReceitaCorrente()
         Dim curCodigo As String

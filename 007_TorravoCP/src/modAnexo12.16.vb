@@ -5,18 +5,7 @@ Imports VBLibrary
 Partial Public Module modAnexo12
 
     'RECEITAS
-    Dim glfReceita As clsContainer, _
-        glfReceitaIndireta As clsContainer, _
-        snpReceitaCorrecao As DAORecordset, _
-        glfNivelImpressao As Int16, _
-        locVlCalculo As Decimal, _
-        locValor As Int16, _
-        locColuna As Int16, _
-        locPossuiReceitasIndiretas As Int16, _
-        locVlPrevisaoIni As Decimal, locVlPrevisaoAno As Decimal, locVlArrecadadoBim As Decimal, locVlArrecadadoAno As Decimal, _
-        locVlPrevisaoIniR As Decimal, locVlPrevisaoAnoR As Decimal, locVlArrecadadoBimR As Decimal, locVlArrecadadoAnoR As Decimal, _
-        glfPercentual As Boolean, _
-        glfExisteReceitaCorrecao As Boolean
+    Dim glfReceita As clsContainer
 
     'Planilha
 

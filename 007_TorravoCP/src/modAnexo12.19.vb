@@ -19,31 +19,7 @@ Partial Public Module modAnexo12
     ''' Module-level state shared by the query and print routines. It holds the reserve totals, the
     ''' current spreadsheet row and the formatting options for one line.
     ''' </summary>
-    Private locVlCalculo As Decimal,
-            locValor As Short,
-            locColuna As Short,
-            locVlOrcadoIni As Decimal,
-            locVlCredAdic As Decimal,
-            locVlOrcadoAno As Decimal,
-            locVlEmpenhadoBim As Decimal,
-            locVlEmpenhadoAno As Decimal,
-            locVlLiquidadoBim As Decimal,
-            locVlLiquidadoAno As Decimal,
-            locVlDespesaPagaBim As Decimal,
-            locVlDespesaPagaAno As Decimal,
-            locPercen As Decimal,
-            glfModelo As enumAnexo12Modelo,
-            glfTipoGeracao As enuAnexosTipoGeracao,
-            glfPercentual As Boolean,
-            locLinhaXLS As Integer,
-            locMascaraXLS As Short,
-            locFonteXLS As Short,
-            glfRetornaNivelNoSQL As Boolean,
-            inGrupo As String,
-            glfDataInicial As String,
-            glfDataFinal As String,
-            glfCdUG As String,
-            locReservaRPPS As String
+    Private locVlCalculo As Decimal
 
 
     '=================================================================================

@@ -9,7 +9,6 @@ Imports Domains = GARMETIX.Financeira.Dominio
 Imports GARMETIX.Financeira.Dominio
 Partial Public Module modAnexo12
 
-    Private glfDataFinal As String
 
     ''' <summary>
     '''     , Para que tenha a possibilidade de atender a estrutura apresentada abaixo no

@@ -2,8 +2,6 @@ Imports GARMETIX.Financeira.Dominio.VariaveisGlobais
 
 Partial Module modAnexo12
 
-    Private locNrSerie As VBLibrary.VB6FixedString
-    Private locUFPrefeitura As VBLibrary.VB6FixedString
     ''' <summary>
     ''' Prints one totals row at locLinhaXLS and leaves locLinhaXLS below it, two rows further down
     ''' through 2016 unless generating XML for MS.

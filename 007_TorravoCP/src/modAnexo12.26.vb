@@ -20,7 +20,6 @@ Partial Public Module modAnexo12
 
 #End Region
 #Region "XML"
-    Private glfCRestos As clsContainer
 #End Region
 #Region "Notas explicativas"
 #End Region

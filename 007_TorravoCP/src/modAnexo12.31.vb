@@ -6,7 +6,6 @@ Imports GARMETIX.Financeira.CP.Aplicacao
 Imports SULibrary
 
 Partial Module modAnexo12
-    Dim glfCDespesas As clsContainer
 
     Private Sub subXLSPulaLinha(ByVal parIncremento As Int16, ByRef parLinha As Integer)
         If Not glfUtilizaContainer Then

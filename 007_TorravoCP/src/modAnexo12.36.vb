@@ -5,14 +5,6 @@ Option Explicit On
 Partial Public Module modAnexo12
 
 
-    ''' <summary>
-    ''' These are the row and column positions of the deficit and surplus cells. They must be set
-    ''' before subImprimeValoresDeficit runs.
-    ''' </summary>
-    Private locColunaDeficitA As Short
-    Private locColunaDeficitB As Short
-    Private locColunaDeficitC As Short
-    Private locLinhaSuperavit As Short, locColunaSuperavitA As Short, locColunaSuperavitB As Short, locColunaSuperavitC As Short
 
 
 #Region "FINBR 3483"

@@ -16,9 +16,7 @@ Imports VBLibrary
 
 Partial Module modAnexo12
 	
-	Dim locMascara As String
 	
-	Dim glfCdUG As String
 	
 	
 	Private Sub ImprimeRelatorio2012()

@@ -4,8 +4,6 @@ Imports GARMETIX.Financeira.Dominio
 
 Partial Public Module modAnexo12
 
-    Dim locdsComentario2 As String
-    Dim locdsComentario3 As String
 
     ''' <summary>
     ''' Builds the annex data. Revenue rows come by level of the revenue classification, each row

@@ -25,10 +25,6 @@ Module modAnexo18
     ''' This holds the movement database used when parExercicio is not the current year.
     ''' </summary>
     Public glfDataBaseMvtoNovoODBC As DAODatabase
-    ''' <summary>
-    ''' This is the module-level source of per-category totals, filtered here by cdFuncao.
-    ''' </summary>
-    Dim glfContainerDesembolsoPorTipo As clsContainer
 
     ''' <summary>
     ''' This fills parContainerDesembolsos with one field per report line and two running totals:

@@ -10,7 +10,6 @@ Imports GARMETIX.Financeira.FM.Aplicacao
 
 
 Public Module modExportaDados
-    Private glfMsg As String
     Public Function funImportaCLP(ByVal glfArquivoZip As clsZIP, ByVal glfListaTabelas As clsContainer, ByVal glfArquivoOrigem As String, ByRef parTabMsgErro() As typMsgErroAtualiza, ByVal parNomeArquivoFisico As String, Optional ByVal parAtualizaInformacoes As clsAtualizaInformacoes = Nothing) As Boolean
         Dim glfCtDBOrigem As New clsContainerDB
         Dim glfCtDBDestino As New clsContainerDB

@@ -8,10 +8,6 @@ Imports VisualBasic6_Support
 
 Partial Public Module modFuncoesGerais
 
-    ''' <summary>
-    ''' Shown by funVerificaAtualizacaoPlanoContas only when parMsg is 2.
-    ''' </summary>
-    Public Const MSG_2 As String = "Existem atualizações que ainda não foram executadas. " & vbCrLf & vbCrLf & "Essas atualizações podem interferir na Prestação de Contas da Entidade e por este motivo é recomendado que as mesmas sejam executadas imediatamente através da funcionalidade Atualização de Informações que está disponível no GARMETIX CP (Utilitários)."
 
     Public Function fugMontacdAcaoCC_TCE(parcdDestino As Short, parcdProjetoAtividade As String, parcdSubProjetoSubAtividade As Integer, parnrEmpenho As String, parDtAnoEmissao As Short) As String
         Dim resultado As String = ""

@@ -19,7 +19,6 @@ Public Module modImpNota
 
     Private glfnrMargemEsquerda As Short
     Private glfnrMargemSuperior As Short
-    Private locDsConstante As String
 
     ''' <summary>
     ''' Fills one print field of a responsible official, chosen by cdCampoGerador. Each role takes a

@@ -14,14 +14,7 @@ Imports GARMETIX.Financeira.Dominio.VariaveisGlobais
 
 Partial Public Module modRecuperacaoSaldos
 
-    ''' <summary>
-    ''' snpMovimento must already be on the movement being recovered. snpMovimentacao is reopened on
-    ''' each call for the existence check.
-    ''' </summary>
-    Private snpMovimentacao As DAORecordset
-    Private snpMovimento As DAORecordset
 
-    Private TabContaContabil() As glbContaContabil
 
     Private Function RecuperaSaldoDispFinExercAnterior() As Boolean
 

@@ -429,12 +429,6 @@ End Module
         Dim vlCronograma As Decimal
     End Structure
 
-    Friend Structure typCronogramaComSaldo
-        Dim dtMesCronograma As Short
-        Dim vlSaldoCronograma As Decimal
-        Dim vlCronograma As Decimal
-    End Structure
-
     ''' <summary>
     ''' Same layout as typCronograma but a distinct type. VB will not assign one to the other, so
     ''' copy field by field.
