@@ -12,4 +12,11 @@ Public Class ContratoException
         MyBase.New(message)
     End Sub
 
+    ''' <summary>
+    ''' A contract refused by its rules: the message lists each rule's message, one a line.
+    ''' </summary>
+    Public Sub New(ByVal ex As FluentValidation.ValidationException)
+        MyBase.New(String.Join(Environment.NewLine, ex.Errors.Select(Function(e) e.ErrorMessage)), ex)
+    End Sub
+
 End Class

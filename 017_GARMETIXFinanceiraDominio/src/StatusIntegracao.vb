@@ -7,4 +7,7 @@ Public Enum StatusIntegracao As Integer
     NAO_UTILIZA = 0
     ' An integration in use.
     Integrado = HABILITADA
+    ' Names of the PM integration: integrated, or still in its natural (unused) state.
+    IntegracaoOK = HABILITADA
+    Natural = NAO_UTILIZA
 End Enum

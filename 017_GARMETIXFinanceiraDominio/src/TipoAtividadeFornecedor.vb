@@ -17,4 +17,6 @@ Public Enum TipoAtividadeFornecedor
     AssociacaoDesportivaSemFinsLucrativos = AssociacaoDesportiva
     ProdutorRuralPessoaFisica = ProdutorRural
     CedenteRural = ProdutorRural
+    Assoc_Desportiva_sem_Fins_Lucrativos = AssociacaoDesportiva
+    Produtor_Rural = ProdutorRural
 End Enum

@@ -13,4 +13,6 @@ Public Enum TipoInstituicaoEnum
     OrgaoFederal = 9
     ' The central management unit, asked for by the data layer; it continues from 10.
     UGCentral = 10
+    ' The federal union, as the contract checks name it.
+    Uniao = OrgaoFederal
 End Enum

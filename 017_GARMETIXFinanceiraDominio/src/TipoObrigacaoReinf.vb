@@ -14,4 +14,10 @@ Public Enum TipoObrigacaoReinf
     ' Names used by the REINF retention service.
     Todas = Todos
     PrestacaoServico = NFS
+    ' Names of the REINF creditor lookup.
+    CredorReinf = Todos
+    CredorReinfNFS = NFS
+    CredorReinfRPS = RPS
+    CredorReinfAssociacaoDesportiva = AssociacaoDesportiva
+    CredorReinfProdutorRural = ProdutorRural
 End Enum

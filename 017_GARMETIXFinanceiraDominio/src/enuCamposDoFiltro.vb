@@ -218,4 +218,5 @@ Public Enum enuCamposDoFiltro
     CredorReinfRPS = 9163
     CredorReinfAssociacaoDesportiva = 9164
     CredorReinfProdutorRural = 9165
+    CredorReinf = CredorReinfTodos
 End Enum

@@ -44,4 +44,8 @@ Public Enum enuTipoBaseDados
     MAI = enuBaseDescentralizada
     PCASPIntegracao = 11
     tbdGestoraConsolidadora = PCASPIntegracao
+    ' The centralized base under the names of the contract and GP-integration services: the
+    ' administration's units, each unit (UG) keeping its own phases in it.
+    Administracao = enuBaseCentralizada
+    UG = enuBaseCentralizada
 End Enum

@@ -101,7 +101,7 @@ Public Class CampoFiltroCredorReinfServico
 
     End Function
 
-    Public Function Consultar(parParametros As ParametrosCampoFiltroBase) As Boolean
+    Public Function Consultar(parParametros As ParametrosCampoFiltroBase) As Boolean Implements ICampoFiltroServico.Consultar
         ' The lookup is limited to the creation unit and the obligation's supplier condition.
         Dim fornecedor = servicoFornecedor.Consultar(ParametrosSistema.UGCriacao, entidade.sqlWhere, databaseCPC)
 

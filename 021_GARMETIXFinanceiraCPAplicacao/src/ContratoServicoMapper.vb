@@ -61,7 +61,7 @@ Public Class ContratoServicoMapper
         c.AddField("nrContratoInicial", enuContainerDataType.conString)
         c.AddField("cdTipoContratacao", enuContainerDataType.conInteger)
         c.AddField("cdFornecedor", enuContainerDataType.conInteger)
-        c.AddField("dtAnoProcesso", enuContainerDataType.conDrecno)
+        c.AddField("dtAnoProcesso", enuContainerDataType.conInteger)
         c.AddField("nrProcesso", enuContainerDataType.conString)
         c.AddField("dsObjeto", enuContainerDataType.conString)
         c.AddField("vlGarantia", enuContainerDataType.conDouble)

@@ -207,7 +207,7 @@ Public Class MovimentoIntegracaoGPServico
 
         ' The last-but-one argument is evaluated from ParametrosSistema at each call, so a change
         ' to FormaContabilizacao during an import affects the entries that follow.
-        Dim objUnidadeGestora As UnidadeGestora = unidadeGestoraServico.Obter(parCodigoUnidadeGestora, parDataBaseMovto, ParametrosSistema.FormaContabilizacao = enuTipoBaseDados.UG, False)
+        Dim objUnidadeGestora As UnidadeGestoraViewModel = unidadeGestoraServico.Obter(parCodigoUnidadeGestora, parDataBaseMovto, ParametrosSistema.FormaContabilizacao = enuTipoBaseDados.UG, False)
 
         If objUnidadeGestora Is Nothing Then
             TratamentoExcecoes. _

@@ -25,4 +25,11 @@ Public Enum TipoMovimentoIntegracaoGP
     ' whose accounts may belong to any unit.
     Empenho = EmpenhoOrcamentario
     DeducaoRecebida = Descontos
+    ' Names of the import checks, as the GP side checks the same movements: the payroll net
+    ' needs no unit, the budget commitments (ordinary and employer) need their expense, the
+    ' deductions their revenue account.
+    FOLHA = LiquidoFolha
+    PREVISAO_INICIAL = EmpenhoOrcamentario
+    GPCC = EmpenhoPatronalOrcamentario
+    PREVISAO = Descontos
 End Enum

@@ -74,4 +74,41 @@ Public Enum enuCamposRazaoCredor
 
     LinhaTexto = 35
 
+    ' The names of the creditor ledger service for the same fields: EO budget commitments, DE
+    ' extra documents, RP restos a pagar, and the blank and title lines.
+    EOEmpenhado = OrcamentarioEmpenhado
+    EOEmLiquidacao = OrcamentarioEmLiquidacao
+    EOLiquidado = OrcamentarioLiquidado
+    EORetido = OrcamentarioRetido
+    EOPago = OrcamentarioPagoFinanceiro
+    EOTotalPago = OrcamentarioTotalPago
+    EOSaldoLiquidar = OrcamentarioSaldoLiquidar
+    EOSaldoPagar = OrcamentarioSaldoPagar
+    DEEmitidoExercicio = ExtrasEmitidoExercicio
+    DEEmitidoExerciciosAnteriores = ExtrasEmitidoAnterior
+    DETotalEmitido = ExtrasTotalEmitido
+    DEAnulado = ExtrasAnulado
+    DERetido = ExtrasRetido
+    DEPago = ExtrasPagoFinanceiro
+    DETotalPago = ExtrasTotalPago
+    DESaldoPagar = ExtrasSaldoPagar
+    RPInscritoNaoProcessado = RestosInscritoNaoProcessado
+    RPInscritoProcessado = RestosInscritoProcessado
+    RPEmLiquidacao = RestosEmLiquidacao
+    RPLiquidado = RestosLiquidado
+    RPRetido = RestosRetido
+    RPPagoNaoProcessado = RestosPagoNaoProcessado
+    RPPagoProcessado = RestosPagoProcessado
+    RPPagoTotal = RestosTotalPago
+    RPCanceladoNaoProcessado = RestosCanceladoNaoProcessado
+    RPCanceladoProcessado = RestosCanceladoProcessado
+    RPCanceladoTotal = RestosTotalCancelado
+    RPSaldoLiquidar = RestosSaldoLiquidar
+    RPSaldoPagarNaoProcessado = RestosSaldoPagarNaoProcessado
+    RPSaldoPagarProcessado = RestosSaldoPagarProcessado
+    RPSaldoPagarTotal = RestosTotalPagar
+    TotalGeralAPagar = TotalGeralPagar
+    Branco = LinhaEmBranco
+    Titulo = LinhaTexto
+
 End Enum
