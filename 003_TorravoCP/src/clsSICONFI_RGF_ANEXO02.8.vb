@@ -13,7 +13,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
                                                    ByVal parMesInicial As Short, _
                                                    ByVal parMesFinal As Short, _
                                                    ByVal parUsaRPPS As Boolean, _
-                                                   ByVal parPeriodo As enuLRFPeriodoRestosANEXO02, _
+                                                   ByVal parPeriodo As enuLRFPeriodoRestos, _
                                                    ByRef parAte1oQuadrim As Decimal, _
                                                    ByRef parAte2oQuadrim As Decimal, _
                                                    ByRef parAte3oQuadrim As Decimal, _
@@ -151,15 +151,15 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
                 If Not rsTemp.EOF Then
                     ' This query assigns rather than adds, so any values the caller passed in are
                     ' replaced. Outputs the mode does not use are zeroed.
-                    If parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFQuadrimestral Then
+                    If parPeriodo = enuLRFPeriodoRestos.enuLRFQuadrimestral Then
                         parAte1oQuadrim = rsTemp.Item("vlRestos1oQuadrim").Value
                         parAte2oQuadrim = rsTemp.Item("vlRestos2oQuadrim").Value
                         parAte3oQuadrim = rsTemp.Item("vlRestos3oQuadrim").Value
-                    ElseIf parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFSemestral Then
+                    ElseIf parPeriodo = enuLRFPeriodoRestos.enuLRFSemestral Then
                         parAte1oQuadrim = rsTemp.Item("vlRestos1oSemestre").Value
                         parAte2oQuadrim = rsTemp.Item("vlRestos2oSemestre").Value
                         parAte3oQuadrim = 0
-                    ElseIf parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFAteMesFinal Then
+                    ElseIf parPeriodo = enuLRFPeriodoRestos.enuLRFAteMesFinal Then
                         parAte1oQuadrim = rsTemp.Item("vlRestosAtePeriodo").Value
                         parAte2oQuadrim = 0
                         parAte3oQuadrim = 0
@@ -204,17 +204,17 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
 
                 If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TpRs_ForwardReadOnly, glbPlataforma, rsTemp)) = 0 Then
                     If Not rsTemp.EOF Then
-                        If parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFQuadrimestral Then
+                        If parPeriodo = enuLRFPeriodoRestos.enuLRFQuadrimestral Then
                             ' This block accumulates, so it relies on the previous query having
                             ' set these outputs first.
                             parAte1oQuadrim = parAte1oQuadrim + rsTemp.Item("vlRestos1oQuadrim").Value
                             parAte2oQuadrim = parAte2oQuadrim + rsTemp.Item("vlRestos2oQuadrim").Value
                             parAte3oQuadrim = parAte3oQuadrim + rsTemp.Item("vlRestos3oQuadrim").Value
-                        ElseIf parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFSemestral Then
+                        ElseIf parPeriodo = enuLRFPeriodoRestos.enuLRFSemestral Then
                             parAte1oQuadrim = parAte1oQuadrim + rsTemp.Item("vlRestos1oSemestre").Value
                             parAte2oQuadrim = parAte2oQuadrim + rsTemp.Item("vlRestos2oSemestre").Value
                             parAte3oQuadrim = 0
-                        ElseIf parPeriodo = enuLRFPeriodoRestosANEXO02.enuLRFAteMesFinal Then
+                        ElseIf parPeriodo = enuLRFPeriodoRestos.enuLRFAteMesFinal Then
                             parAte1oQuadrim = parAte1oQuadrim + rsTemp.Item("vlRestosAtePeriodo").Value
                             parAte2oQuadrim = 0
                             parAte3oQuadrim = 0

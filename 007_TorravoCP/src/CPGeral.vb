@@ -35,30 +35,8 @@ Public NotInheritable Class CPGeral
 
     ''' <summary>
     ''' This is the pattern for every property from here down except mdiPrincipal. Each one is a
-    ''' plain pass-through to the VB default instance of the same form type. The behaviour
-    ''' described on the next two lines therefore applies to all of them.
+    ''' plain pass-through to the VB default instance of the same form type (My.Forms).
     ''' </summary>
-    Public Shared Property frmAnexo9() As frmAnexo9
-        Get
-            ' My.Forms creates the form on first read, using its parameterless constructor. It
-            ' also creates a fresh instance whenever the stored one is Nothing or has been
-            ' disposed. A form that was shown modelessly and then closed is disposed, so the
-            ' next read returns a new, blank form. A form shown with ShowDialog is only hidden
-            ' on close, so the same instance comes back with the values left on it. If a
-            ' form's constructor reads its own default instance, My.Forms detects the re-entry
-            ' and throws InvalidOperationException instead of recursing.
-            Return My.Forms.frmAnexo9
-        End Get
-        Set(ByVal value As frmAnexo9)
-            ' My.Forms only allows Nothing, or the instance it already holds, to be assigned.
-            ' Assigning the current instance does nothing. Assigning Nothing disposes the
-            ' current form and clears the slot, so the next read builds a new one. Any other
-            ' form object raises ArgumentException. This property cannot be used to install a
-            ' form built elsewhere.
-            My.Forms.frmAnexo9 = value
-        End Set
-    End Property
-
     Public Shared Property frmAnexoTCUIncisoX() As frmAnexoTCUIncisoX
         Get
             Return My.Forms.frmAnexoTCUIncisoX
@@ -308,15 +286,6 @@ Public NotInheritable Class CPGeral
         End Get
         Set(ByVal value As frmCalendario)
             My.Forms.frmCalendario = value
-        End Set
-    End Property
-
-    Public Shared Property frmCampoTexto() As frmCampoTexto
-        Get
-            Return My.Forms.frmCampoTexto
-        End Get
-        Set(ByVal value As frmCampoTexto)
-            My.Forms.frmCampoTexto = value
         End Set
     End Property
 

@@ -259,7 +259,7 @@ trata:
     ''' <param name="parcdContaContabil">LCP de débito encontrado</param>
     ''' <param name="parMensagem">Mensagem</param>
     ''' <param name="parGrupoAssunto">Assunto do lançamento</param> 
-    Public Function ConsultarContaContabilDebito(parCdUnidadeGestora As Short, pardtMovimento As Date, paridSistemaContaCredito As Int16, ByRef parcdContaContabil As Integer, ByRef parMensagem As String, parGrupoAssunto) As Boolean
+    Public Function ConsultarContaContabilDebito(parCdUnidadeGestora As Short, pardtMovimento As Date, paridSistemaContaCredito As Int16, ByRef parcdContaContabil As Integer, ByRef parMensagem As String, parGrupoAssunto As Object) As Boolean
         Try
             Return TipoContabilDebito.Consultar(parcdContaContabil, parCdUnidadeGestora, pardtMovimento, paridSistemaContaCredito, parcdContaContabil, parMensagem, parGrupoAssunto)
         Catch ex As Exception
@@ -307,7 +307,7 @@ trata:
     ''' <param name="parcdContaContabil">LCP de crédito encontrado</param>
     ''' <param name="parMensagem">Mensagem</param>
     ''' <param name="parGrupoAssunto">Assunto do lançamento</param>
-    Public Function ConsultarContaContabilCredito(parCdUnidadeGestora As Short, pardtMovimento As Date, paridSistemaContaDebito As Int16, ByRef parcdContaContabil As Integer, ByRef parMensagem As String, parGrupoAssunto) As Boolean
+    Public Function ConsultarContaContabilCredito(parCdUnidadeGestora As Short, pardtMovimento As Date, paridSistemaContaDebito As Int16, ByRef parcdContaContabil As Integer, ByRef parMensagem As String, parGrupoAssunto As Object) As Boolean
         Try
             Return TipoContabilCredito.Consultar(parcdContaContabil, parCdUnidadeGestora, pardtMovimento, paridSistemaContaDebito, parcdContaContabil, parMensagem, parGrupoAssunto)
         Catch ex As Exception

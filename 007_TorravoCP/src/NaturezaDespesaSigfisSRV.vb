@@ -1,7 +1,5 @@
 Imports GARMETIX.Financeira.CP.Aplicacao
 Imports GARMETIX.Financeira.CP.Dominio
-Imports SULibrary = Torravo.SULibrary
-Imports SUControls = Torravo.SUControls
 
 Imports System.Collections.Generic
 

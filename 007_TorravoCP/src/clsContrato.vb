@@ -20,7 +20,7 @@ Public Class clsContrato : Implements IclsContrato
     End Get
   End Property
 
-  Public Sub MapContratoFrom(contrato As ContratoViewModel)
+  Public Sub MapContratoFrom(contrato As ContratoViewModel) Implements IclsContrato.MapContratoFrom
     cDados.FieldByName("cdUnidadeGestora").AsInteger = contrato.CodigoUnidadeGestora
     cDados.FieldByName("dtAnoContratoInicial").AsInteger = contrato.Ano
     cDados.FieldByName("nrContratoInicial").AsString = contrato.Numero
@@ -50,11 +50,11 @@ Public Class clsContrato : Implements IclsContrato
     End If
   End Sub
 
-  Public Sub MapTermoAditivoContratoFrom(termo As TermoAditivoContratoViewModel)
+  Public Sub MapTermoAditivoContratoFrom(termo As TermoAditivoContratoViewModel) Implements IclsContrato.MapTermoAditivoContratoFrom
     cDados.FieldByName("NrTermoAditivo").AsString = termo.Numero
   End Sub
 
-  Public Sub MapContabilizacaoFrom(contabilizacao As ContratoContabilizacaoViewModel)
+  Public Sub MapContabilizacaoFrom(contabilizacao As ContratoContabilizacaoViewModel) Implements IclsContrato.MapContabilizacaoFrom
     cDados.FieldByName("dsComplementoHistorico").AsString = contabilizacao.DescricaoComplementoHistorico
     cDados.FieldByName("cdContaDebito").AsInteger = contabilizacao.CodigoContaDebito
     cDados.FieldByName("cdContaCredito").AsInteger = contabilizacao.CodigoContaCredito
@@ -522,7 +522,7 @@ Public Class clsContrato : Implements IclsContrato
   ''' step runs only if the one before succeeded. Balance consistency (ConsisteSaldoExclusao) is not
   ''' called here.
   ''' </summary>
-  Public Function Exclui(ByRef parMensagemErro As String) As Boolean
+  Public Function Exclui(ByRef parMensagemErro As String) As Boolean Implements IclsContrato.Exclui
     Dim lstrSQL As String
 
     ' Nao pode excluir pq ja teve empenho ou nota extra ou tem movimentacao em exercicio anterior
@@ -639,7 +639,7 @@ Public Class clsContrato : Implements IclsContrato
   ''' movement, engine call, account back-fill (2016+), and finally the log. The log is written even
   ''' when FugPodeContabilizarContrato blocks posting, and True is returned.
   ''' </summary>
-  Public Function Executa(ByRef parMensagemErro As String, Optional paridEmpenho As Short = 1) As Boolean
+  Public Function Executa(ByRef parMensagemErro As String, Optional paridEmpenho As Short = 1) As Boolean Implements IclsContrato.Executa
     Dim lngnrSequenciaMov As Integer
     Dim lngnrSequenciaMovAux As Integer
     Dim strControleFatoContabil As String = ""

@@ -516,7 +516,7 @@ Public Class clsEncerramentoExercicio
 
     '=====================================================================================================================================================
     Public Function funGravaLancamento(ByRef parMensagemErro As String,
-                                       Optional ByRef parCampoFoco As Object = Missing.Value,
+                                       Optional ByRef parCampoFoco As Object = Nothing,
                                        Optional parBarraProgresso As VB6ProgressBar = Nothing,
                                        Optional parCdUG As Short = 9999,
                                        Optional ByVal parlblReabertura As Object = Nothing) As Boolean
@@ -1773,7 +1773,7 @@ Public Class clsEncerramentoExercicio
 
     '------------------------------------------------------------------------------------------------------------------------
 
-    Private Function funValidaGravacao(Optional ByRef CampoFoco As Object = Missing.Value, Optional parEncerrado As Boolean = False) As Boolean
+    Private Function funValidaGravacao(Optional ByRef CampoFoco As Object = Nothing, Optional parEncerrado As Boolean = False) As Boolean
 
         ' Focus is set only for the complement field.
         If Not parEncerrado AndAlso glfCodigoCLP = 0 Then

@@ -108,7 +108,7 @@ Public Class clsNaturezaDespesa
    ''' The parameter value 0 means the current record. Rows where a code is listed as its own parent
    ''' are excluded. On error a message is shown and Nothing is returned.
    ''' </summary>
-   Public ReadOnly Default Property NaturezaDespesaFilhos(Optional parIdNaturezaDespesaAtual As Integer = 0) As clsContainer
+   Public ReadOnly Property NaturezaDespesaFilhos(Optional parIdNaturezaDespesaAtual As Integer = 0) As clsContainer
       Get
          Dim lobj_Container As New clsContainer
 

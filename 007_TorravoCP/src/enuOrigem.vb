@@ -40,6 +40,7 @@ End Enum
 
 Public Enum enuSituacaoPlanoConta
     enuSPCAtivada = 0
+    enuSPCAtiva = enuSPCAtivada
     enuSPCDesativada = 1
 End Enum
 

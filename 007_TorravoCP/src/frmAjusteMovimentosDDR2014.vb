@@ -33,7 +33,7 @@ Public Class frmAjusteMovimentosDDR2014
     ''' Each call builds a new controller that is not stored in glfControlador, so the form keeps
     ''' using the one cached by Controlador.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrAjusteMovimentosDDR2014
+    Public Function CriaAssociaControlador() As clrAjusteMovimentosDDR2014 Implements SULibrary.ISUFormControlado(Of clrAjusteMovimentosDDR2014).CriaAssociaControlador
         Return New clrAjusteMovimentosDDR2014(Me) With {.lblUG = Me.lblUG, _
                                                         .lblMovimento = Me.lblMovimento, _
                                                         .lblvlTotal = Me.lblvlTotal, _

@@ -30,7 +30,7 @@ Public Class frmConfigAssinaturaRelatorio
     End Property
 
 
-    Public Function CriaAssociaControlador() As clrConfigAssinaturaRelatorio
+    Public Function CriaAssociaControlador() As clrConfigAssinaturaRelatorio Implements SULibrary.ISUFormControlado(Of clrConfigAssinaturaRelatorio).CriaAssociaControlador
         ' The object initializer assigns these controls only after the constructor has run, so the
         ' controller's constructor cannot use them yet.
         Return New clrConfigAssinaturaRelatorio(Me) With {

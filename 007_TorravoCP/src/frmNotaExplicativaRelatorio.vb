@@ -41,7 +41,7 @@ Partial Public Class frmNotaExplicativaRelatorio
     ''' Each call returns a new controller wired to the current controls. Use Controlador instead,
     ''' or this instance will not be the one the event handlers use.
     ''' </summary>
-    Public Function CriaAssociaControlador() As clrNotaExplicativaRelatorio
+    Public Function CriaAssociaControlador() As clrNotaExplicativaRelatorio Implements SULibrary.ISUFormControlado(Of clrNotaExplicativaRelatorio).CriaAssociaControlador
         Return New clrNotaExplicativaRelatorio(Me) With {
                 .fraXML = fraXML,
                 .fraNotaExplicativa = fraNotaExplicativa,

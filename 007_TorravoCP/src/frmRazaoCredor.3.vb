@@ -20,8 +20,6 @@ Imports GARMETIX.Financeira.PL.Aplicacao.Interface
 Partial Public Class frmRazaoCredor
     Inherits SUControls.SUForm
 
-    Private Property glfRazaoCredor As RazaoCredorPadraoTela
-
 
 #Region "Impressao"
     Private Sub ImprimeFornecedores()

@@ -22,7 +22,7 @@ Partial Public Class frmRelReceitaCorLiqLRF
         End Get
     End Property
     Private glfControlador As clrRelReceitaCorLiqLRF
-    Function CriaAssociaControlador() As clrRelReceitaCorLiqLRF
+    Function CriaAssociaControlador() As clrRelReceitaCorLiqLRF Implements SULibrary.ISUFormControlado(Of clrRelReceitaCorLiqLRF).CriaAssociaControlador
         ' The controller gets this form, and its control fields are filled here rather than in its
         ' constructor.
         Dim loController As New clrRelReceitaCorLiqLRF(Me)

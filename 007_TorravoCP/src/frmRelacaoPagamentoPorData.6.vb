@@ -29,7 +29,6 @@ Imports VBLibrary.VB6StringMethods
 Imports VBLibrary.VB6ArrayMethods
 Imports VBLibrary.VB6Methods
 Imports VBLibrary.VB6VariantMethods
-Imports VBLibrary.VB6ControlArray
 Imports VBLibrary.VB6FileMethods
 Imports VBLibrary.VB6VarTypeConstants
 

@@ -1,5 +1,4 @@
 Imports VBMessageBox = SULibrary.VBMessageBox
-Imports vbLibrary = VBLibrary.Strings
 Imports VBLibrary
 Imports SULibrary.modSULIB
 Imports SULibrary.modSUSQL

@@ -5,7 +5,6 @@ Imports VBLibrary.VB6Frame
 Imports VBLibrary.VB6CheckBox
 Imports VBLibrary.VB6TextBox
 Imports VBLibrary.VB6CommandButton
-Imports VBLibrary.VB6ControlArray
 Imports VBLibrary.VB6ImageList
 Imports VBLibrary.VB8ComboBox.ArrayListA
 Imports SULibrary.modSUEXCEL.enuIndiceCores

@@ -512,7 +512,7 @@ Trata_Erro:
     ''' whether or not it was shown.
     ''' </summary>
     Public Function fugMensagemContaNaoPertenceGrupo(parGrupoAssunto As Object, pardtMovimento As Date, parCdUnidadeGestora As String, _
-                                                     parContaContabil As Integer, parMostraMensagem As Boolean, Optional parTipoConta As String = enuTipoConta.Analitica) As Boolean
+                                                     parContaContabil As Integer, parMostraMensagem As Boolean, Optional parTipoConta As String = "A") As Boolean
 
         Dim retorno As Boolean = True
         Dim glbMovimento As RecordSetFinanceira

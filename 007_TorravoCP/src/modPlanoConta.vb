@@ -716,7 +716,7 @@ Public Module modPlanoConta
     End Function
 
     Public Function fugNivelAnteriorCadastrado(parCdNivelContabil As String, pardtAlteracao As Date, parContainerVigencia As SULibrary.clsContainer _
-                                              , Optional paridSituacao As Int16 = GARMETIX.Financeira.Dominio.enuSituacaoPlanoConta.enuSPCAtiva _
+                                              , Optional paridSituacao As Int16 = enuSituacaoPlanoConta.enuSPCAtiva _
                                               ) _
                                               As Boolean
         Dim strSQL As String

@@ -19,4 +19,7 @@ Public Enum TipoConsultaFiltro
 
     SaldoDetalhadoDespesa = 7
 
+    ' The plain lookup by code, the default of CP's filter SQL (clsFiltro.fugRetornaSQLFiltro).
+    Codigo = NaoInformado
+
 End Enum

@@ -24,4 +24,10 @@ Public Enum enuBancoFinanceira
     <Description("IMAGENS")>
     Banco_Imagens
 
+    ' No database given (0): the default of CP's container tables (clsContainerDB), which then
+    ' keep the connections they were handed.
+    enuNenhum = 0
+    ' The movement database, whose other years are the LOA databases (CP's
+    ' fugExisteRegistroemOutroExercicio).
+    cpiTorravoAPG = Banco_Mvto
 End Enum

@@ -219,4 +219,9 @@ Public Enum enuCamposDoFiltro
     CredorReinfAssociacaoDesportiva = 9164
     CredorReinfProdutorRural = 9165
     CredorReinf = CredorReinfTodos
+    ' No field chosen (0), the default of a filter asked for one field only (CP's clsFiltro).
+    NENHUM = 0
+    ' Nothing to leave out of the filter grid: the default of the fields-to-exclude masks.
+    sqlexcluiCampoTipoDetalhe = NaoExcluiNada
+    stcClasseFuncional = NaoExcluiNada
 End Enum

@@ -269,4 +269,6 @@ Public Enum enuFormulario
   tpFor_CertificadoDigital = CertificadoDigital
   <Description("Atualização da Cotação da Moeda")>
   AtualizacaoCotacaoMoeda = 9276
+  ' No screen given, the default of CP's filter SQL (clsFiltro).
+  none = enuFormulario_NaoInformado
 End Enum

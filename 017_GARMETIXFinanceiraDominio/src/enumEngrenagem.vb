@@ -231,4 +231,8 @@ Public Enum enumEngrenagem
     DesbloqueioCredito = enuDesbloqueioCredito
     ProgFinanceiraAprovada = enuProgramacaoFinanceira
     EstornoProgFinanceiraAprovada = enuEstornoProgramacaoFinanceira
+    ' No engine event: the default of the date-movement checks (IValidacaoDataMovimento) and of
+    ' the entry screen's checks, which then check no event of their own.
+    Nenhuma = 0
+    Nenhum = 0
 End Enum

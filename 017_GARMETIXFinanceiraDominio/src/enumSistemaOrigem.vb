@@ -21,4 +21,6 @@ Public Enum enumSistemaOrigem As Integer
     <Description("GARMETIX CP")> US = enuSistemaCP
     <Description("GARMETIX CP")> UsarSistemaEntrada = enuSistemaCP
     <Description("Terceiro")> STAFE = enuSistemaTerceiro
+    ' The administrative system (AD), CP's default origin of a current-account check.
+    <Description("GARMETIX AD")> sisAdministrativo = enuSistemaAD
 End Enum

@@ -26,5 +26,9 @@ Public Interface IclsContrato
     Sub MapContratoFrom(contrato As ContratoViewModel)
     Sub MapTermoAditivoContratoFrom(termoAditivo As TermoAditivoContratoViewModel)
     Sub MapContabilizacaoFrom(contabilizacao As ContratoContabilizacaoViewModel)
+    ''' <summary>
+    ''' The supplier (credor) of the loaded contract.
+    ''' </summary>
+    Function funRetornaCredorContrato() As Integer
 
 End Interface

@@ -951,7 +951,7 @@ TrataErro:
 
     End Sub
 
-    Private Function funCarregaGerente(ByVal parcdChavePrimaria As Integer, parCdGerente) As Boolean
+    Private Function funCarregaGerente(ByVal parcdChavePrimaria As Integer, parCdGerente As Object) As Boolean
         glbSQL = "SELECT nmGerente, nrPortaria FROM PPAGERENTE WHERE cdChavePrimaria = " & parcdChavePrimaria & " AND cdGerente = " & Val(parCdGerente)
 
         If Not supCreateRecordset(glbSQL, 0, glbDataBasePA, glbDataBasePAODBC, 2, glbPlataforma) Then Exit Function

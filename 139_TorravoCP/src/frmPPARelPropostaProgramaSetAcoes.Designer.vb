@@ -24,7 +24,7 @@ Partial Class frmPPARelPropostaProgramaSetAcoes
     End Sub
 
     'Form overrides dispose to clean up the component list.
-    <System.Diagnostics.DebuggerNonUserCode()> Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+    <System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing Then
                 If Not (components Is Nothing) Then
