@@ -10,8 +10,8 @@ Imports VBLibrary
 
 Partial Public Module modConsultas
 
-    Public Function fugConsultaContrato(ByVal pardtMovimento As Date, ByVal parCdUG As String, ByRef pardtAno As Integer, ByRef parContrato As String, Optional ByVal parListaAnos As String = Empty,
-                                        Optional ByVal parCdTipoContratacao As Short = 0, Optional ByVal parCdCredor As Integer = 0, Optional ByVal parNrContrato As String = Empty) As Boolean
+    Public Function fugConsultaContrato(ByVal pardtMovimento As Date, ByVal parCdUG As String, ByRef pardtAno As Integer, ByRef parContrato As String, Optional ByVal parListaAnos As String = "",
+                                        Optional ByVal parCdTipoContratacao As Short = 0, Optional ByVal parCdCredor As Integer = 0, Optional ByVal parNrContrato As String = "") As Boolean
         '07/05/2019 - SMS 171013 - Adiciona da regra de contratos com vigências superadas mas possuem termos aditivos vigentes.
         'Originalmente a rotina de contratos retorna os contratos cuja data de término  maior ou igual que a data de movimento.
         '16/10/2019 - SMS 175606 - Adiciona o filtro do ano de execução em consultas de aditivos de contratos
@@ -19,7 +19,7 @@ Partial Public Module modConsultas
 
         Try
             glbConnect = glbDatabaseMvtoODBC.Connect
-            glbNomeDatabase = Empty
+            glbNomeDatabase = ""
             glbTituloConsulta = "Contratos"
             glbNomeTabela = "ContratoInicial"
             glbNomeColunas = "[Número] [Ano] [Tipo de Contrato] [Descrição] [Cód. Credor] [Nome Credor] [Assinatura] [Término]"
@@ -67,7 +67,7 @@ Partial Public Module modConsultas
         Try
 
             glbConnect = glbDataBasePAODBC.Connect
-            glbNomeDatabase = Empty
+            glbNomeDatabase = ""
             glbTituloConsulta = "Termos Aditivos do Convênio"
             glbNomeTabela = "PPATermosAditivosConvenio"
             glbNomeColunas = "[Número] [Ano] [Descrição] [Ano Convênio] [Número do Convênio]"
@@ -118,7 +118,7 @@ Partial Public Module modConsultas
     Public Function fugConsultaTermoAditivoContrato(ByVal parCdUG As String, ByVal parAnoContrato As String, ByVal parNumeroContrato As String, ByRef parnrTermoAditivo As String) As Boolean
         Try
             glbConnect = glbDatabaseMvtoODBC.Connect
-            glbNomeDatabase = Empty
+            glbNomeDatabase = ""
             glbTituloConsulta = "Termos Aditivos do Contrato"
             glbNomeTabela = "TermosAditivosContrato"
             glbNomeColunas = "[Número] [Ano] [Descrição] [Ano Contrato] [Número do Contrato]"
@@ -166,7 +166,7 @@ Partial Public Module modConsultas
         Return rsAdt
     End Function
 
-    Public Function fugRetornaContrato(ByVal pardtMovimento As Date, ByVal parCdUG As String, ByVal pardtAno As Integer, ByVal parContrato As String, Optional ByVal parListaAnos As String = Empty) As clsContainer
+    Public Function fugRetornaContrato(ByVal pardtMovimento As Date, ByVal parCdUG As String, ByVal pardtAno As Integer, ByVal parContrato As String, Optional ByVal parListaAnos As String = "") As clsContainer
         Dim rsContrato As clsContainer
         Dim strSQL As String
 
@@ -226,7 +226,7 @@ Partial Public Module modConsultas
                     Return False
                 End If
             End If
-            If Trim(parTermoAditivo) = Empty Then
+            If Trim(parTermoAditivo) = "" Then
                 strSQL = "SELECT * FROM TermosAditivosConvenio"
                 strSQL = strSQL & " WHERE cdUnidadeGestora = " & parUG
                 strSQL = strSQL & " AND dtAnoConvenioInicial = " & pardtAno
@@ -262,7 +262,7 @@ Partial Public Module modConsultas
                     Return False
                 End If
             End If
-            If Trim(parTermoAditivo) = Empty Then
+            If Trim(parTermoAditivo) = "" Then
                 strSQL = "SELECT * FROM TermosAditivosContrato"
                 strSQL = strSQL & " WHERE cdUnidadeGestora = " & parUG
                 strSQL = strSQL & " AND dtAnoContratoInicial = " & pardtAno
