@@ -276,12 +276,12 @@ Public Class NotaFiscalServicoServico
     End Function
 
     ''' <summary>
-    ''' Only a Nothing result counts as unlinked; a returned empty list still gives True. The
+    ''' Only a Nothing result counts as unlinked. The
     ''' lookup runs on the movement database, not PPA.
     ''' </summary>
     Public Function EhVinculadoDocumentoLiquidacao(parNotaFiscal As NotaFiscalServicoViewModel, parDataBaseMovto As VBLibrary.DAODatabase) As Boolean Implements INotaFiscalServicoServico.EhVinculadoDocumentoLiquidacao
         Dim serDocumentoLiquidacao As New Financeira.Aplicacao.DocumentoLiquidacaoServico(False)
-        Dim lisDocumentoLiquidacao As List(Of DocumentoLiquidacaoViewModel)
+        Dim lisDocumentoLiquidacao As DocumentoLiquidacaoViewModel
 
         lisDocumentoLiquidacao = serDocumentoLiquidacao.ObterPorNotaFiscalServico(parNotaFiscal.ID, parDataBaseMovto)
         EhVinculadoDocumentoLiquidacao = (lisDocumentoLiquidacao IsNot Nothing)
