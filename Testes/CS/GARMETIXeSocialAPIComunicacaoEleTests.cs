@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Net;
+using System.Reflection;
 using System.Net.Sockets;
 using System.Text;
 using System.Threading.Tasks;
@@ -49,6 +50,8 @@ namespace Testes.eSocialAPIComunicacao
             });
             try
             {
+                // The token cache is the process's: another test's token must not answer here.
+                typeof(TokenLocal).GetProperty("CacheDeResponseToken", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, null);
                 TokenLocal.Configurar(new ParametrosComunicador("http://127.0.0.1:" + porta, "usuario", "senha"));
 
                 var negado = TokenLocal.ObterToken();
