@@ -25,6 +25,444 @@ Public Enum SUMaskDataType
     cpDate = uscDate
     isDate = uscDate
     suData = uscDate
+    ''' <summary>The names the designers give the types. A form's name goes with the Mask it sets: digits make it numeric, day/month/year a date.</summary>
+    adDtDDMMYYYY = uscDate
+    Alpha = uscDate
+    ANSIVarChar = uscDate
+    asDateType = uscDate
+    billDate = uscDate
+    cagTypeDate = uscDate
+    CampoData = uscDate
+    cdDates = uscDate
+    Combo_DataType_1_Inteiro = uscDate
+    Combo_DataType_2_Competencia = uscDate
+    CommonDate = uscDate
+    ConstBDData = uscDate
+    ctdtCompleteDate = uscDate
+    Custom = uscDate
+    daDate = uscDate
+    Dado = uscDate
+    Data = uscDate
+    Data02 = uscDate
+    Data6 = uscDate
+    DataCompleta = uscDate
+    DataMesAno = uscDate
+    DataTypeDateMaskable = uscDate
+    Date1 = uscDate
+    Date_ = uscDate
+    DATE_BR = uscDate
+    DATE_DD_ESBARRABARRAMM_ESBARRABARRAYYYY = uscDate
+    Date_DDMMYYYY = uscDate
+    Date_DMY = uscDate
+    DATE_TYPE = uscDate
+    DATE_VALUE = uscDate
+    Date_YMD = uscDate
+    DateDB = uscDate
+    DateDDMMYYYY = uscDate
+    DateField = uscDate
+    DateIntegerYearMonth = uscDate
+    DateMask = uscDate
+    DateMonthYear = uscDate
+    DateNoValidate = uscDate
+    DateS = uscDate
+    DateShort = uscDate
+    DateString = uscDate
+    DateTime = uscDate
+    DateTimeOffset = uscDate
+    DateType = uscDate
+    DateTypeMMYYYY = uscDate
+    DateValue = uscDate
+    DateVersion = uscDate
+    Day = uscDate
+    DD_MM_YYYY = uscDate
+    ddByte = uscDate
+    ddmm = uscDate
+    DMA = uscDate
+    DoAnoData = uscDate
+    dscDate = uscDate
+    DT_Date = uscDate
+    dtData = uscDate
+    dtDate = uscDate
+    dtDateTime = uscDate
+    dtMaskDate = uscDate
+    dtmDate = uscDate
+    dtmonthyeardate = uscDate
+    enuMaskCheck = uscDate
+    FormattedString = uscDate
+    gdMesAno = uscDate
+    gdtDate = uscDate
+    hDate = uscDate
+    Hora = uscDate
+    isData = uscDate
+    maDate = uscDate
+    Mask = uscDate
+    MaskDataNumeric = uscDate
+    MaskDate = uscDate
+    MES_ANO = uscDate
+    MesAno = uscDate
+    miDate = uscDate
+    mskData = uscDate
+    mskDateTime = uscDate
+    mskDateType = uscDate
+    muData = uscDate
+    muDate = uscDate
+    muiData = uscDate
+    musDateTime = uscDate
+    Numeric_Date = uscDate
+    NumericWithoutDecimals = uscDate
+    ogDate = uscDate
+    ONLY_DATE = uscDate
+    orDate = uscDate
+    pDate = uscDate
+    Periodo = uscDate
+    psmDate = uscDate
+    sadDate = uscDate
+    sbDataTypeDate = uscDate
+    sbdtData = uscDate
+    sbTipoData = uscDate
+    sbyDtm = uscDate
+    SDate = uscDate
+    sdtData = uscDate
+    sdtDate = uscDate
+    sdtHora = uscDate
+    sgData = uscDate
+    sgiDate = uscDate
+    ShortDate = uscDate
+    slMesAno = uscDate
+    smDateBritish = uscDate
+    smdtData = uscDate
+    smdtDate = uscDate
+    smDtMesAno = uscDate
+    ssDate = uscDate
+    ssDtDate = uscDate
+    stDate = uscDate
+    sucmMES_ANO = uscDate
+    suDataTypeDate = uscDate
+    suDate = uscDate
+    SUDateTime = uscDate
+    suDTChar = uscDate
+    suDTDataDiaMesAno = uscDate
+    sudtDate = uscDate
+    sudtDateMonthYear = uscDate
+    sudtDateTime = uscDate
+    sudtDateYear = uscDate
+    sudtString = uscDate
+    sugDate = uscDate
+    suglDate = uscDate
+    sugpDate = uscDate
+    suHora = uscDate
+    suMaskDataDate = uscDate
+    suMaskDataNumeric = uscDate
+    suMaskDataTypeDate = uscDate
+    suMaskDataTypeString = uscDate
+    suMaskDate = uscDate
+    suMaskDTDateTime = uscDate
+    suMaskDtMonthYear = uscDate
+    suMaskMonth_Year = uscDate
+    suMaskTypeDate = uscDate
+    suMaskTypeMonthYear = uscDate
+    sumDate = uscDate
+    sumDateEuro = uscDate
+    sumdtDate = uscDate
+    suMesAnoTipo = uscDate
+    suMk_Formatted = uscDate
+    SUMonthYear = uscDate
+    sumskDDMMYY = uscDate
+    sungDateTime = uscDate
+    supData = uscDate
+    supDate = uscDate
+    supMaskDate = uscDate
+    sutDate = uscDate
+    suTime = uscDate
+    SUTypeDate = uscDate
+    suTypeDateTime = uscDate
+    suTypeTime = uscDate
+    tgrnrDT_DATE = uscDate
+    Time = uscDate
+    TipoData = uscDate
+    tipoTextoFormatado = uscDate
+    TypeDate = uscDate
+    TypeMasked = uscDate
+    UserData = uscDate
+    UsLegacyDate = uscDate
+    VBDataDate = uscDate
+    vbDate = uscDate
+    vbDateDDMMYYYY = uscDate
+    vbDateType = uscDate
+    vbLegacyDate = uscDate
+    vbNumberField = uscDate
+    vrtDate = uscDate
+    WideString = uscDate
+    adSmallInt = uscNumeric
+    AllCaps = uscNumeric
+    AllowNumbers = uscNumeric
+    Alphanumeric = uscNumeric
+    asvbCaracteres = uscNumeric
+    [Byte] = uscNumeric
+    ByteData = uscNumeric
+    cagTypeInteger = uscNumeric
+    calDecimal = uscNumeric
+    Caracter = uscNumeric
+    Caractere = uscNumeric
+    CDN_NUMERICO = uscNumeric
+    cdNumbers = uscNumeric
+    [Char] = uscNumeric
+    Character = uscNumeric
+    ConsiderAsString = uscNumeric
+    Constant = uscNumeric
+    ConvertToNumeric = uscNumeric
+    Cpf = uscNumeric
+    CTLong = uscNumeric
+    Currency = uscNumeric
+    daInt = uscNumeric
+    daNumeric = uscNumeric
+    Data01 = uscNumeric
+    DataTypeCurrency = uscNumeric
+    DataTypeInteger = uscNumeric
+    datNumerico_INT = uscNumeric
+    ddWord = uscNumeric
+    [Decimal] = uscNumeric
+    Decimal_Positivo = uscNumeric
+    dmtNumber = uscNumeric
+    DoNumeros = uscNumeric
+    [Double] = uscNumeric
+    DoubleType = uscNumeric
+    dscInteger = uscNumeric
+    dtInteger = uscNumeric
+    dtNumeric = uscNumeric
+    dtNumericInteger = uscNumeric
+    dtString = uscNumeric
+    dtVariant = uscNumeric
+    edtNumerico = uscNumeric
+    eHyphenNumeric = uscNumeric
+    Empty = uscNumeric
+    enuMaskNumerico = uscNumeric
+    ES_ALFANUM = uscNumeric
+    Fonelist = uscNumeric
+    gdtlong = uscNumeric
+    giMaskCodeType = uscNumeric
+    giMaskDataLong = uscNumeric
+    hInteger = uscNumeric
+    HoraAlfaNumerica = uscNumeric
+    Int = uscNumeric
+    Int32 = uscNumeric
+    Integer_Positive = uscNumeric
+    Integer_Renamed = uscNumeric
+    INTEGER_TYPE = uscNumeric
+    integernumber = uscNumeric
+    Integers = uscNumeric
+    IntegerType = uscNumeric
+    Inteiro = uscNumeric
+    InteiroSemSinal = uscNumeric
+    Intero = uscNumeric
+    [Long] = uscNumeric
+    LONG_ = uscNumeric
+    LongDataType = uscNumeric
+    LongInteger = uscNumeric
+    LongNumber = uscNumeric
+    LOVTYPE = uscNumeric
+    lsiDECIMAL = uscNumeric
+    maCode = uscNumeric
+    maNumeric = uscNumeric
+    MaskInteger = uscNumeric
+    maskIntegerNumber = uscNumeric
+    MD_STRING = uscNumeric
+    mdNumber = uscNumeric
+    miInteger = uscNumeric
+    msCode = uscNumeric
+    msInteiro = uscNumeric
+    mskCharacters = uscNumeric
+    mskDataTypeNumericInteger = uscNumeric
+    mskDecimal = uscNumeric
+    mskEditInteger = uscNumeric
+    mskInteger = uscNumeric
+    mskLookUpType = uscNumeric
+    mskNumeric = uscNumeric
+    mskStandard = uscNumeric
+    mskString = uscNumeric
+    mskTypeInteger = uscNumeric
+    msNumber = uscNumeric
+    msNumeric = uscNumeric
+    muiCodigo = uscNumeric
+    muInteger = uscNumeric
+    Mumber = uscNumeric
+    musLong = uscNumeric
+    muString = uscNumeric
+    muText = uscNumeric
+    muTipoInteiro = uscNumeric
+    N = uscNumeric
+    NaturalNumber = uscNumeric
+    ncInteger = uscNumeric
+    None = uscNumeric
+    Num = uscNumeric
+    NumberMask = uscNumeric
+    NumbersOnly = uscNumeric
+    NumberString = uscNumeric
+    NumberType = uscNumeric
+    NumberZeroIsValid = uscNumeric
+    NUMERIC_VALUE = uscNumeric
+    Numerica = uscNumeric
+    NumericAndLetters = uscNumeric
+    NumericDataType = uscNumeric
+    NumericField = uscNumeric
+    NumericMask = uscNumeric
+    Numerico = uscNumeric
+    Numericos = uscNumeric
+    NumericPositive = uscNumeric
+    NumericPositivo = uscNumeric
+    Numerics = uscNumeric
+    NumericType = uscNumeric
+    Numero = uscNumeric
+    Numérico = uscNumeric
+    ONLY_NUMBER = uscNumeric
+    OnlyNumbers = uscNumeric
+    orNumber = uscNumeric
+    pNumber = uscNumeric
+    ppIntegerUnsigned = uscNumeric
+    precInteger = uscNumeric
+    psmNumeric = uscNumeric
+    rs_Int = uscNumeric
+    sadInteger = uscNumeric
+    salNumeric = uscNumeric
+    saLong = uscNumeric
+    sbaNumeric = uscNumeric
+    sbDataTypeString = uscNumeric
+    sbdtNumeric = uscNumeric
+    sbInteger = uscNumeric
+    sbrDataTypeIntegerPositive = uscNumeric
+    sbTipoNumeric = uscNumeric
+    sdtCharacter = uscNumeric
+    sdtInteger = uscNumeric
+    sdtLong = uscNumeric
+    sdtString = uscNumeric
+    sgiNumeric = uscNumeric
+    sgmdtLong = uscNumeric
+    sgmNumerico = uscNumeric
+    sgTexto = uscNumeric
+    ShortInteger = uscNumeric
+    SignedLong = uscNumeric
+    Smallint = uscNumeric
+    smdtNumber = uscNumeric
+    smdtNumeric = uscNumeric
+    smInt = uscNumeric
+    sNumeric = uscNumeric
+    ssDtString = uscNumeric
+    ssInteger = uscNumeric
+    ssmInteger = uscNumeric
+    ssmskDTypeNumeric = uscNumeric
+    stInteger = uscNumeric
+    stNumber = uscNumeric
+    stNumeric = uscNumeric
+    Str = uscNumeric
+    [String] = uscNumeric
+    StringNumber = uscNumeric
+    StringType = uscNumeric
+    Striped = uscNumeric
+    SU_Integer = uscNumeric
+    suAlphaNumeric = uscNumeric
+    SUBytes = uscNumeric
+    sucmNUMERICO = uscNumeric
+    suCodigoType = uscNumeric
+    suCPF = uscNumeric
+    suDataTypeInteger = uscNumeric
+    suDataTypeNumber = uscNumeric
+    suDataTypeNumeric = uscNumeric
+    SUDecimal = uscNumeric
+    sudInteger = uscNumeric
+    sudtInteger = uscNumeric
+    sudtLong = uscNumeric
+    sudtNumber = uscNumeric
+    sudtNumerico = uscNumeric
+    suEdFormat = uscNumeric
+    sugpCurrency = uscNumeric
+    suInteger = uscNumeric
+    SUIntegerDataType = uscNumeric
+    suIntegerPositive = uscNumeric
+    suInteiro = uscNumeric
+    SuLong = uscNumeric
+    sumaInteger = uscNumeric
+    SUMaskData_Int = uscNumeric
+    suMaskDataString = uscNumeric
+    suMaskDataTypeInteger = uscNumeric
+    suMaskDataTypeNumber = uscNumeric
+    suMaskDataTypeNumberDecimalPonto = uscNumeric
+    suMaskDataTypeNumbers = uscNumeric
+    suMaskDataTypeNumeric = uscNumeric
+    suMaskInteger = uscNumeric
+    suMaskNumeric = uscNumeric
+    suMaskTypeInteger = uscNumeric
+    suMaskTypeLong = uscNumeric
+    suMaskTypeNumeric = uscNumeric
+    sumDataTypeStringNumeric = uscNumeric
+    sumdCodigo = uscNumeric
+    sumdtInteger = uscNumeric
+    sumdtNumber = uscNumeric
+    sumInteger = uscNumeric
+    sumIntegerPositive = uscNumeric
+    sumLong = uscNumeric
+    sumNRECORD = uscNumeric
+    sumNumber = uscNumeric
+    suN = uscNumeric
+    sungInteger = uscNumeric
+    sunType_NumericaInteira = uscNumeric
+    suNum = uscNumeric
+    SUNumber = uscNumeric
+    SUNumberReal = uscNumeric
+    suNumeric = uscNumeric
+    supDTText = uscNumeric
+    supLong = uscNumeric
+    supMaskDataInteger = uscNumeric
+    supmInteger = uscNumeric
+    supNumber = uscNumeric
+    supNumeric = uscNumeric
+    sutDataInteger = uscNumeric
+    suText = uscNumeric
+    sutNumber = uscNumeric
+    sutNumeric = uscNumeric
+    SUType1 = uscNumeric
+    suTypeNumberNaturals = uscNumeric
+    SUTypeNumeric = uscNumeric
+    suVar50 = uscNumeric
+    suWholeNumber = uscNumeric
+    sysCurrency = uscNumeric
+    szDataTypeStringZERO = uscNumeric
+    T_Text = uscNumeric
+    taCharacter = uscNumeric
+    Text = uscNumeric
+    Texto = uscNumeric
+    TextType = uscNumeric
+    tipoNumerico = uscNumeric
+    TipoNumero = uscNumeric
+    TypeInteger = uscNumeric
+    TypeNumeric = uscNumeric
+    TypeText = uscNumeric
+    ugmdtInteger = uscNumeric
+    [UInteger] = uscNumeric
+    umDataTypeCharacter = uscNumeric
+    UnsignedInteger = uscNumeric
+    UpperCase = uscNumeric
+    uscNONE = uscNumeric
+    uscString = uscNumeric
+    utLong = uscNumeric
+    Valor = uscNumeric
+    Varchar = uscNumeric
+    [Variant] = uscNumeric
+    vbInteger = uscNumeric
+    vbIntegerType = uscNumeric
+    vbLegacyInteger = uscNumeric
+    vbLong = uscNumeric
+    vbLowerCase = uscNumeric
+    vbNormal = uscNumeric
+    vbNumeric = uscNumeric
+    viNumeroCurto = uscNumeric
+    vrtInteger = uscNumeric
+    Whole = uscNumeric
+    Whole_Number = uscNumeric
+    WholeNumber = uscNumeric
+    WholeNumber_Optional_Change = uscNumeric
+    mskAplicacao = uscAlphanumeric
+    sgmNenhum = uscAlphanumeric
+    suChar = uscAlphanumeric
 End Enum
 
 ''' <summary>Settings that masks consult; a program may replace them (SUMask.Settings).</summary>
@@ -72,13 +510,13 @@ Public Class SUMask
     Public Shadows Event Change As EventHandler
 
     Public Sub New()
-        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = BorderStyle.Fixed3D}
+        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D}
         Controls.Add(_caixa)
         Height = _caixa.PreferredHeight
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property TextBox As TextBox
+    Public ReadOnly Property TextBox As TextBox Implements ISUMask.TextBox
         Get
             Return _caixa
         End Get
@@ -89,7 +527,7 @@ Public Class SUMask
         Get
             ' The base constructor reads Text before the box exists.
             If _caixa Is Nothing Then Return ""
-            Return _caixa.Text
+            Return If(StripFormatation, ValueMask, _caixa.Text)
         End Get
         Set(value As String)
             If _caixa Is Nothing Then Exit Property
@@ -203,6 +641,7 @@ Public Class SUMask
         RaiseEvent KeyPress(ascii)
         If ascii = 0 Then e.Handled = True : Exit Sub
         If Char.IsControl(e.KeyChar) OrElse _caixa.ReadOnly Then Exit Sub
+        If Rejeitado(e.KeyChar) Then e.Handled = True : Exit Sub
         e.Handled = Not AceitaCaractere(e.KeyChar)
     End Sub
 
@@ -216,7 +655,7 @@ Public Class SUMask
                     InsereTexto(",")
                     Return False
                 End If
-                Return c = "-"c AndAlso _caixa.SelectionStart = 0 AndAlso Not _caixa.Text.Contains("-")
+                Return Sign AndAlso c = "-"c AndAlso _caixa.SelectionStart = 0 AndAlso Not _caixa.Text.Contains("-")
             Case SUMaskDataType.uscDate
                 If Not Char.IsDigit(c) Then Return False
                 Dim semBarras = _caixa.Text.Replace("/", "")
@@ -286,7 +725,7 @@ Public Class SUMask
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUMask.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -296,7 +735,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUMask.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -306,7 +745,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUMask.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -316,7 +755,7 @@ Public Class SUMask
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUMask.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get

@@ -19,6 +19,11 @@ namespace GARMETIX.GP.Utils.Constantes
         /// Key, in the extractor's parameters, of the comma-separated list of the GP tables
         /// already moved into the extractor's database.
         /// </summary>
-        public const string ListaTabelasMigradas = "ListaTabelasMigradas";
+        public const string ListaTabelasMigradas = "Lista_Tabelas_Migradas";
+
+        /// <summary>
+        /// Key, in the Extrator's app.config settings, saying whether the stored password is encrypted ("true").
+        /// </summary>
+        public const string SenhaExtratorCriptografada = "SenhaExtratorCriptografada";
     }
 }
