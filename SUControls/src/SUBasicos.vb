@@ -80,7 +80,7 @@ Partial Public Class SUFrame
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUFrame.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -90,7 +90,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUFrame.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -100,7 +100,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUFrame.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -110,7 +110,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUFrame.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get

@@ -133,7 +133,7 @@ Partial Public Class SUCommandButton
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUCommandButton.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -143,7 +143,7 @@ Partial Public Class SUCommandButton
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUCommandButton.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get

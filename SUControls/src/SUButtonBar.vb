@@ -10,7 +10,7 @@ Imports VBLibrary
 ''' button; a button with CausesValidation first validates the control that has the focus (and
 ''' does nothing when that validation fails). Set as the form's CancelButton, Esc clicks "Limpa".
 ''' </summary>
-Public Class SUButtonBar
+Partial Public Class SUButtonBar
     Inherits UserControl
     Implements ISUButtonBar, IButtonControl, ISupportInitialize
 
@@ -235,6 +235,8 @@ Public Class SUButtonBar
                                           .TabStop = False, .Font = Font, .Tag = b}
             If b.Picture IsNot Nothing Then botao.Image = b.Picture : botao.TextImageRelation = TextImageRelation.ImageAboveText
             If b.SeparatorAfter Then botao.Margin = New Padding(3, 3, 12, 3)
+            TamanhoFixo(botao, b)
+            AddHandler botao.MouseDown, Sub(s, e) GuardaControleAtivo()
             AddHandler botao.Click, Sub(s, e) Executa(CType(CType(s, Control).Tag, SUButtonBarButton))
             b.Botao = botao
             _faixa.Controls.Add(botao)
@@ -245,6 +247,7 @@ Public Class SUButtonBar
     ''' <summary>Alt+AccessKey clicks the button (as does the key of an underlined letter).</summary>
     Protected Overrides Function ProcessMnemonic(charCode As Char) As Boolean
         If (ModifierKeys And Keys.Alt) = Keys.Alt Then
+            GuardaControleAtivo()
             For Each b In _buttons
                 If b.AccessKey <> "" AndAlso String.Equals(b.AccessKey, charCode.ToString(), StringComparison.OrdinalIgnoreCase) AndAlso b.Enabled AndAlso b.Visible Then
                     Executa(b)

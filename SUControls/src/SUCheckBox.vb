@@ -114,7 +114,7 @@ Partial Public Class SUCheckBox
 End Class
 
 ''' <summary>The framework's plain text box, with VB6's Change event.</summary>
-Public Class SUTextBox
+Partial Public Class SUTextBox
     Inherits TextBox
     Implements ISUTextBox, ISUControl
 

@@ -374,6 +374,42 @@ End Class
 Partial Public Class SUFrameNoBorder
     Implements ISUControl, ISUFrame
 
+    Private Property ISUF_Left As Single Implements ISUFrame.Left
+        Get
+            Return Left
+        End Get
+        Set(value As Single)
+            Left = value
+        End Set
+    End Property
+
+    Private Property ISUF_Top As Single Implements ISUFrame.Top
+        Get
+            Return Top
+        End Get
+        Set(value As Single)
+            Top = value
+        End Set
+    End Property
+
+    Private Property ISUF_Width As Single Implements ISUFrame.Width
+        Get
+            Return Width
+        End Get
+        Set(value As Single)
+            Width = value
+        End Set
+    End Property
+
+    Private Property ISUF_Height As Single Implements ISUFrame.Height
+        Get
+            Return Height
+        End Get
+        Set(value As Single)
+            Height = value
+        End Set
+    End Property
+
     Private Property ISUC_Name As String Implements ISUControl.Name
         Get
             Return Name

@@ -5,7 +5,7 @@ Imports VBLibrary
 
 ''' <summary>VB6 DriveListBox: lists the machine's drives (roots); Drive is the chosen one and
 ''' Change is raised when it changes. Setting a drive that isn't there raises VB error 68.</summary>
-Public Class SUDriveListBox
+Partial Public Class SUDriveListBox
     Inherits ComboBox
     Implements ISupportInitialize
 
@@ -54,7 +54,7 @@ End Class
 
 ''' <summary>VB6 DirListBox: the folders of Path, one per line; double-clicking one opens it
 ''' (Path changes and Change is raised).</summary>
-Public Class SUDirListBox
+Partial Public Class SUDirListBox
     Inherits ListBox
     Implements ISupportInitialize
 
@@ -175,7 +175,7 @@ End Class
 
 ''' <summary>VB6 FileListBox: the files of Path that match Pattern ("*.pdf", several separated
 ''' by ";"); FileName is the chosen one ("" for none).</summary>
-Public Class SUFileListBox
+Partial Public Class SUFileListBox
     Inherits ListBox
 
     Private _path As String = Directory.GetCurrentDirectory()

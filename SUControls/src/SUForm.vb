@@ -12,7 +12,7 @@ End Interface
 
 ''' <summary>The framework's form (a VB6 form), with VB6's QueryUnload (raised before the form
 ''' closes: Cancel keeps it open; UnloadMode says why it closes), Activate and MouseMove.</summary>
-Public Class SUForm
+Partial Public Class SUForm
     Inherits VB6Form
     Implements ISUForm
 

@@ -8,7 +8,7 @@ Imports VBLibrary
 ''' scale (Scale), CurrentX/CurrentY, Line (line, box or filled box; XorPen inverts), PrintLine,
 ''' text measures in scale units, a Picture and a tooltip.
 ''' </summary>
-Public Class SUPictureBox
+Partial Public Class SUPictureBox
     Inherits VB6PictureBox
 
     Private _superficie As Bitmap
@@ -33,9 +33,9 @@ Public Class SUPictureBox
     End Sub
 
     Public Property AutoRedraw As Boolean = True
-    Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen
-    Public Property CurrentX As Single
-    Public Property CurrentY As Single
+    Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen Implements ISUPictureBox.DrawMode
+    Public Property CurrentX As Single Implements ISUPictureBox.CurrentX
+    Public Property CurrentY As Single Implements ISUPictureBox.CurrentY
 
     Public Property Picture As Image
         Get
@@ -76,7 +76,7 @@ Public Class SUPictureBox
     End Property
 
     ''' <summary>Width of the drawing area in scale units.</summary>
-    Public Property ScaleWidth As Single
+    Public Property ScaleWidth As Single Implements ISUPictureBox.ScaleWidth
         Get
             Select Case _scaleMode
                 Case VBRUN.ScaleModeConstants.VbUser : Return If(_scaleWidth = 0, ClientSize.Width, _scaleWidth)
@@ -90,7 +90,7 @@ Public Class SUPictureBox
         End Set
     End Property
 
-    Public Property ScaleHeight As Single
+    Public Property ScaleHeight As Single Implements ISUPictureBox.ScaleHeight
         Get
             Select Case _scaleMode
                 Case VBRUN.ScaleModeConstants.VbUser : Return If(_scaleHeight = 0, ClientSize.Height, _scaleHeight)
@@ -123,7 +123,7 @@ Public Class SUPictureBox
     End Sub
 
     ''' <summary>Sets a user scale: (x1, y1) is the top-left corner, (x2, y2) the bottom-right.</summary>
-    Public Sub Scale(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+    Public Sub Scale(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single) Implements ISUPictureBox.Scale
         _scaleMode = VBRUN.ScaleModeConstants.VbUser
         _scaleLeft = x1 : _scaleTop = y1
         _scaleWidth = x2 - x1 : _scaleHeight = y2 - y1
@@ -175,7 +175,7 @@ Public Class SUPictureBox
 
     ''' <summary>Draws a line, a box or a filled box between two scale points, in the colour
     ''' given (the ForeColor when -1); with DrawMode XorPen the pixels are inverted instead.</summary>
-    Public Sub Line(ByVal Flags As VBRUN.GraphicsOptions, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, Optional ByVal Color As Integer = -1)
+    Public Sub Line(ByVal Flags As VBRUN.GraphicsOptions, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, Optional ByVal Color As Integer = -1) Implements ISUPictureBox.Line
         Dim cor = If(Color = -1, ForeColor, VB6Support.FromOleColor6(Color))
         Dim bmp = Surface
         Dim r = Rectangle.FromLTRB(CInt(Math.Min(PX(x1), PX(x2))), CInt(Math.Min(PY(y1), PY(y2))), CInt(Math.Max(PX(x1), PX(x2))), CInt(Math.Max(PY(y1), PY(y2))))
@@ -201,7 +201,7 @@ Public Class SUPictureBox
     End Sub
 
     ''' <summary>Writes text at CurrentX/CurrentY and moves to the start of the next line.</summary>
-    Public Sub PrintLine(ByVal Text As String)
+    Public Sub PrintLine(ByVal Text As String) Implements ISUPictureBox.PrintLine
         Using g = Graphics.FromImage(Surface), pincel As New SolidBrush(ForeColor)
             g.DrawString(If(Text, ""), Font, pincel, PX(CurrentX), PY(CurrentY))
         End Using
@@ -210,11 +210,11 @@ Public Class SUPictureBox
         Invalidate()
     End Sub
 
-    Public Function TextWidth(ByVal Str As String) As Single
+    Public Function TextWidth(ByVal Str As String) As Single Implements ISUPictureBox.TextWidth
         Return TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width * ScaleWidth / Math.Max(1, ClientSize.Width)
     End Function
 
-    Public Function TextHeight(ByVal Str As String) As Single
+    Public Function TextHeight(ByVal Str As String) As Single Implements ISUPictureBox.TextHeight
         Return TextRenderer.MeasureText(If(String.IsNullOrEmpty(Str), "M", Str), Font).Height * ScaleHeight / Math.Max(1, ClientSize.Height)
     End Function
 

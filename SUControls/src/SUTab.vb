@@ -284,7 +284,7 @@ End Class
 ''' (by Tab), it turns the tab control named TabObject to page TabPage and gives the focus to
 ''' that page's first control, so typing runs on from one page to the next.
 ''' </summary>
-Public Class SUTabAssist
+Partial Public Class SUTabAssist
     Inherits Control
 
     Public Property TabObject As String = ""
@@ -305,6 +305,7 @@ Public Class SUTabAssist
         If guia Is Nothing Then Exit Sub
         If Not guia.TabVisible(TabPage) OrElse Not guia.TabEnabled(TabPage) Then Exit Sub
         guia.Tab = TabPage
+        If Not AutoSelectNextControl Then Exit Sub
         Dim pagina = guia.SelectedTab
         If pagina IsNot Nothing Then
             BeginInvoke(New MethodInvoker(Sub() pagina.SelectNextControl(Nothing, True, True, True, True)))
