@@ -36,8 +36,7 @@ Partial Public Class SUImage
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 End Class

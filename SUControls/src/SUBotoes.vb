@@ -82,8 +82,7 @@ Partial Public Class SUCommandButton
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 

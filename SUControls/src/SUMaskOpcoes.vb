@@ -313,8 +313,7 @@ Partial Public Class SUMask
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(TextBox, _toolTipText)
+            SUFontes.MostraDica(TextBox, _toolTip, _toolTipText)
         End Set
     End Property
 

@@ -5,10 +5,9 @@ Imports VBLibrary
 
 ''' <summary>
 ''' The framework's main window (a VB6 MDIForm): the program's forms open inside it. Its VB6
-''' event procedures, written in the window's own class without a Handles clause, run as VB6 runs
-''' them: MDIForm_Load when it loads, MDIForm_Activate when it becomes active, MDIForm_MouseMove,
-''' and on closing MDIForm_QueryUnload(Cancel, UnloadMode) then, unless cancelled,
-''' MDIForm_Unload(Cancel).
+''' event procedures, written in the window's own class without a Handles clause, run with the
+''' VB6 form's events: MDIForm_Load when it loads, MDIForm_Activate, MDIForm_MouseMove, and on
+''' closing MDIForm_QueryUnload(Cancel, UnloadMode) then, unless cancelled, MDIForm_Unload(Cancel).
 ''' </summary>
 Public Class SUMdiForm
     Inherits SUForm
@@ -23,26 +22,24 @@ Public Class SUMdiForm
         ChamaProcedimento("MDIForm_Load")
     End Sub
 
-    Protected Overrides Sub OnActivated(e As EventArgs)
-        MyBase.OnActivated(e)
+    Private Sub SUMdiForm_Activate() Handles MyBase.Activate
         ChamaProcedimento("MDIForm_Activate")
     End Sub
 
-    Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
-        MyBase.OnMouseMove(e)
-        ChamaProcedimento("MDIForm_MouseMove", SUCommandButton.Botao6(e.Button), SUCommandButton.Shift6(),
-                          VB6Support.PixelsToTwipsX(e.X), VB6Support.PixelsToTwipsY(e.Y))
+    Private Sub SUMdiForm_MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single) Handles MyBase.MouseMove
+        ChamaProcedimento("MDIForm_MouseMove", Button, Shift, x, y)
     End Sub
 
-    Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
-        Dim args = ChamaProcedimento("MDIForm_QueryUnload", CShort(If(e.Cancel, -1, 0)), ModoUnload(e.CloseReason))
-        Dim cancela = args IsNot Nothing AndAlso CShort(args(0)) <> 0
-        If Not cancela Then
-            args = ChamaProcedimento("MDIForm_Unload", 0S)
-            cancela = args IsNot Nothing AndAlso CShort(args(0)) <> 0
-        End If
-        e.Cancel = cancela
-        MyBase.OnFormClosing(e)
+    ''' <summary>VB6Form raises QueryUnload and then, unless cancelled, Unload: the window's
+    ''' procedures run with them and what they set in Cancel goes back.</summary>
+    Private Sub SUMdiForm_QueryUnload(ByRef Cancel As Short, ByRef UnloadMode As Short) Handles MyBase.QueryUnload
+        Dim args = ChamaProcedimento("MDIForm_QueryUnload", Cancel, UnloadMode)
+        If args IsNot Nothing Then Cancel = CShort(args(0))
+    End Sub
+
+    Private Sub SUMdiForm_Unload(ByRef Cancel As Short) Handles MyBase.Unload
+        Dim args = ChamaProcedimento("MDIForm_Unload", Cancel)
+        If args IsNot Nothing Then Cancel = CShort(args(0))
     End Sub
 
     ''' <summary>Runs the window's procedure of that name taking these arguments; hands back the

@@ -6,12 +6,19 @@ Imports VBLibrary
 ' The VB6 members that the GP and CP forms and controllers use on the framework's basic
 ' controls: FontBold, Caption, SetFocus, hWnd, Alignment, positions in twips, and the like.
 
-''' <summary>Turns a font's bold on or off (VB6 FontBold).</summary>
+''' <summary>What the controls' VB6 looks share: FontBold and ToolTipText.</summary>
 Friend Module SUFontes
+    ''' <summary>The font with bold turned on or off.</summary>
     Friend Function ComNegrito(ByVal fonte As Font, ByVal negrito As Boolean) As Font
         Dim estilo = If(negrito, fonte.Style Or FontStyle.Bold, fonte.Style And Not FontStyle.Bold)
         Return If(estilo = fonte.Style, fonte, New Font(fonte, estilo))
     End Function
+
+    ''' <summary>Shows a tip over a control (the control's ToolTip made on first use).</summary>
+    Friend Sub MostraDica(ByVal controle As Control, ByRef dica As ToolTip, ByVal texto As String)
+        If dica Is Nothing Then dica = New ToolTip()
+        dica.SetToolTip(controle, texto)
+    End Sub
 End Module
 
 Partial Public Interface ISUCheckBox
@@ -199,8 +206,7 @@ Partial Public Class SUComboBox
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 
