@@ -508,7 +508,7 @@ Public Class SUMask
     Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     ''' <summary>VB6 Validate: raised before the focus leaves the mask; Cancel keeps it here.</summary>
     Public Shadows Event Validate(ByRef Cancel As Boolean)
-    Public Shadows Event Change As EventHandler
+    Public Shadows Event Change As VBLibrary.Events.VB6EventHandler
 
     Public Sub New()
         _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D}
@@ -634,7 +634,7 @@ Public Class SUMask
 
     Private Sub _caixa_TextChanged(sender As Object, e As EventArgs) Handles _caixa.TextChanged
         OnTextChanged(e)
-        RaiseEvent Change(Me, EventArgs.Empty)
+        RaiseEvent Change()
     End Sub
 
     Private Sub _caixa_KeyPress(sender As Object, e As KeyPressEventArgs) Handles _caixa.KeyPress

@@ -497,7 +497,7 @@ Partial Public Interface ISUMask
     ReadOnly Property FormattedText As String
     Property MaxLength As Integer
     Sub Clear()
-    Event ButtonClick()
+    Event ButtonClick As VBLibrary.Events.VB6EventHandler
     Event Leave As EventHandler
 End Interface
 
@@ -516,7 +516,7 @@ Partial Public Class SUMask
     Private _alignment As SUMaskAlignment = SUMaskAlignment.Left
     Private _scrollbars As SUMaskScrollbars = SUMaskScrollbars.None
 
-    Public Event ButtonClick() Implements ISUMask.ButtonClick
+    Public Event ButtonClick As VBLibrary.Events.VB6EventHandler Implements ISUMask.ButtonClick
 
     Public Property HelpContextID As Integer
     ''' <summary>Write a numeric value with thousands separators when leaving.</summary>
