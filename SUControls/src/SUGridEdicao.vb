@@ -647,6 +647,7 @@ Public Interface ISUGrid
     Property ColumnFontStyle(ByVal Index As Integer) As SUGridFontStyle
     Property ColumnHeaderFontStyle(ByVal Index As Integer) As SUGridFontStyle
     Property ColumnDoNotFormat(ByVal Index As Integer) As Boolean
+    Property ColumnEditAttributes(ByVal Index As Integer, ByVal Flag As SUGridEditAttributesFlags) As Boolean
 End Interface
 
 Partial Public Class SUGridColumn

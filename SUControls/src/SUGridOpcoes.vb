@@ -26,6 +26,8 @@ Partial Public Class SUGridColumn
     Public Property BackColor As Color = Color.Empty
     ''' <summary>The flags of the column's style (see SUColumnStyle: 8192 read-only; the low bits the alignment).</summary>
     Public Property Style As Integer
+    ''' <summary>The column's edit flags (SUGridEditAttributesFlags).</summary>
+    Public Property EditAttributes As SUGridEditAttributesFlags
 
     Friend Grade As SUGrid
 
@@ -246,6 +248,19 @@ Partial Public Class SUGrid
             c.Editable = (value And SUColumnStyle.csReadOnly) = 0
             c.Align = CType(value And 3, SUGridAlignment)
             Redesenha()
+        End Set
+    End Property
+
+    ''' <summary>One edit flag of a column; suChangeAllowed also makes the column editable.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property ColumnEditAttributes(ByVal Index As Integer, ByVal Flag As SUGridEditAttributesFlags) As Boolean Implements ISUGrid.ColumnEditAttributes
+        Get
+            Return (Column(Index).EditAttributes And Flag) = Flag
+        End Get
+        Set(value As Boolean)
+            Dim c = Column(Index)
+            c.EditAttributes = If(value, c.EditAttributes Or Flag, c.EditAttributes And Not Flag)
+            If (Flag And SUGridEditAttributesFlags.suChangeAllowed) <> 0 Then c.Editable = value
         End Set
     End Property
 

@@ -1058,4 +1058,16 @@ Public Module modSUInformacoes
     ''' <summary>Refresh flags of SUGrid.Refresh: 0 repaints what is shown; this one also
     ''' re-measures the header.</summary>
     Public Const sugGridRefreshIconHeaderDefault As Integer = 1
+    ''' <summary>ColumnEditAttributes flag: the value is shown left-aligned while edited.</summary>
+    Public Const sulEditDisplayLeft As Integer = SUGridEditAttributesFlags.suEditDisplayLeft
 End Module
+
+''' <summary>What a column allows while its cells are edited (SUGrid.ColumnEditAttributes):
+''' suChangeAllowed makes the column editable; the others are the program's settings of the
+''' editor, kept with the column.</summary>
+<Flags>
+Public Enum SUGridEditAttributesFlags
+    suDecimalEntry = 1
+    suEditDisplayLeft = 2
+    suChangeAllowed = 32
+End Enum
