@@ -26,18 +26,60 @@ End Class
 
 Partial Public Class SUImage
     Inherits VB6Image
+
+    Private _toolTip As ToolTip
+    Private _toolTipText As String = ""
+
+    Public Property ToolTipText As String
+        Get
+            Return _toolTipText
+        End Get
+        Set(value As String)
+            _toolTipText = If(value, "")
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
+        End Set
+    End Property
 End Class
 
 ''' <summary>A framed container with its caption drawn in the border.</summary>
 Partial Public Class SUFrame
     Inherits GroupBox
 
+    ''' <summary>VB6 Caption: the text.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    Private _semBorda As Boolean
+
+    ''' <summary>VB6 BorderStyle: none draws neither the frame's line nor its caption.</summary>
+    Public Shadows Property BorderStyle As VB6BorderStyleConstants
+        Get
+            Return If(_semBorda, VB6BorderStyleConstants.VB6None, VB6BorderStyleConstants.VB6FixedSingle)
+        End Get
+        Set(value As VB6BorderStyleConstants)
+            _semBorda = (value = VB6BorderStyleConstants.VB6None)
+            Invalidate()
+        End Set
+    End Property
+
+    Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        If _semBorda Then Exit Sub
+        MyBase.OnPaint(e)
+    End Sub
+
     Public Sub ZOrder(Optional ByVal Position As Integer = 0)
         If Position = 0 Then BringToFront() Else SendToBack()
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUFrame.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -47,7 +89,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUFrame.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -57,7 +99,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUFrame.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -67,7 +109,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUFrame.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get
@@ -169,6 +211,8 @@ Public Class SUImageList
     Public Property Name6 As String
     Public Property ParentForm As Control
     Public Property MaskColor As Color = Color.Magenta
+    ''' <summary>VB6 BackColor of the list: the colour the pictures are drawn on.</summary>
+    Public Property BackColor As Color = SystemColors.Window
 
     Public Property ImageList As ImageList
         Get

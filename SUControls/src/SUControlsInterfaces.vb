@@ -89,6 +89,15 @@ End Class
 Partial Public Class SUCommandButton
     Implements ISUControl
 
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     Public Property HelpContextID As Integer
 
     Private Property ISU_Name As String Implements ISUControl.Name
@@ -352,7 +361,7 @@ Partial Public Class SUFrame
         Return Focus()
     End Function
 
-    Private Property ISUF_Text As String Implements ISUFrame.Text
+    Private Property ISUF_Text As String Implements ISUFrame.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -364,6 +373,42 @@ End Class
 
 Partial Public Class SUFrameNoBorder
     Implements ISUControl, ISUFrame
+
+    Private Property ISUF_Left As Single Implements ISUFrame.Left
+        Get
+            Return Left
+        End Get
+        Set(value As Single)
+            Left = value
+        End Set
+    End Property
+
+    Private Property ISUF_Top As Single Implements ISUFrame.Top
+        Get
+            Return Top
+        End Get
+        Set(value As Single)
+            Top = value
+        End Set
+    End Property
+
+    Private Property ISUF_Width As Single Implements ISUFrame.Width
+        Get
+            Return Width
+        End Get
+        Set(value As Single)
+            Width = value
+        End Set
+    End Property
+
+    Private Property ISUF_Height As Single Implements ISUFrame.Height
+        Get
+            Return Height
+        End Get
+        Set(value As Single)
+            Height = value
+        End Set
+    End Property
 
     Private Property ISUC_Name As String Implements ISUControl.Name
         Get
@@ -396,7 +441,7 @@ Partial Public Class SUFrameNoBorder
         Return Focus()
     End Function
 
-    Private Property ISUF_Text As String Implements ISUFrame.Text
+    Private Property ISUF_Text As String Implements ISUFrame.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -408,6 +453,15 @@ End Class
 
 Partial Public Class SUImage
     Implements ISUControl, ISUImage
+
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 
     Private Property ISUI_Picture As Drawing.Image Implements ISUImage.Picture
         Get
@@ -470,6 +524,15 @@ End Class
 
 Partial Public Class SUPanel
     Implements ISUPanel
+
+    Private Property ISUC_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 
     Private Property ISUC_Name As String Implements ISUControl.Name
         Get

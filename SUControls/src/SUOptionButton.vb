@@ -7,7 +7,6 @@ Public Interface ISUOptionButton
     Inherits ISUControl
     Property Value As Boolean
     Property Checked As Boolean
-    Property Text As String
     Property HelpContextID As Integer
     Property Top As Single
     Property Left As Single
@@ -37,8 +36,7 @@ Public Class SUOptionButton
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 

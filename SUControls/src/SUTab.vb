@@ -138,6 +138,15 @@ Public Class SUTab
         RaiseEvent Click(anterior)
     End Sub
 
+    Private Property ISU_Text As String Implements ISUControl.Text
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     Private Property ISU_Name As String Implements ISUControl.Name
         Get
             Return Name
@@ -275,7 +284,7 @@ End Class
 ''' (by Tab), it turns the tab control named TabObject to page TabPage and gives the focus to
 ''' that page's first control, so typing runs on from one page to the next.
 ''' </summary>
-Public Class SUTabAssist
+Partial Public Class SUTabAssist
     Inherits Control
 
     Public Property TabObject As String = ""
@@ -296,6 +305,7 @@ Public Class SUTabAssist
         If guia Is Nothing Then Exit Sub
         If Not guia.TabVisible(TabPage) OrElse Not guia.TabEnabled(TabPage) Then Exit Sub
         guia.Tab = TabPage
+        If Not AutoSelectNextControl Then Exit Sub
         Dim pagina = guia.SelectedTab
         If pagina IsNot Nothing Then
             BeginInvoke(New MethodInvoker(Sub() pagina.SelectNextControl(Nothing, True, True, True, True)))
