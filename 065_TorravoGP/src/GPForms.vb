@@ -47,7 +47,7 @@ Public Class GPForms
     ''' unless the form clears them.
     ''' </summary>
     Public Shared Property frmSeleciona As New frmSeleciona
-    Public Shared Property frmSelecionaEntidade As New frmSelecionaEntidade
+    Public Shared Property frmSelecionaEntidade As New frmSelecionaEntidadeExterna
     Public Shared Property frmVeFoto As New frmVeFoto
 
 End Class

@@ -34,7 +34,7 @@ Partial Public Class clrMovimentoAtoLegal
 	Dim glfTipoEfetividade() As typQualquer
 	Dim glfTipoMovimento() As typQualquer
 	Dim glfTipoDocumento() As typQualquer
-	Dim ArrayWork() As typMovimentoAtoLegal
+	Dim ArrayWork() As typQualquer
 	Dim glfDtInicioValidade() As String
 	Dim glfDtFimValidade() As String
 	Dim glfTamanhoMascara As Short

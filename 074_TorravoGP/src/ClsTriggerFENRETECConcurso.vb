@@ -16,8 +16,8 @@ Friend Class clsTriggerFENRETECConcurso : Implements ITriggerTCE
 
     Private Const HEIGHT_CAMPOS_TCE As Short = 400
 
-    Private cargo As ConcursoCargo
-    Private cargos As List(Of ConcursoCargo)
+    Private cargo As clrConcurso.ConcursoCargo
+    Private cargos As List(Of clrConcurso.ConcursoCargo)
     Private ColunaTipoDistribuicaoVaga As SUGridColumn
     Private ColunaCadReserva As SUGridColumn
     Private ColunaEscolaridade As SUGridColumn
@@ -352,7 +352,7 @@ Where IdCONC_Cargo = {0}", Me.cargo.Id)
         Dim linha As Integer = 1
         ' cargos comes from the InformarObjetosParaTrigger event. linha is the 1-based position in
         ' that list and is used as the grid row, so list order must match row order.
-        For Each cargo As ConcursoCargo In cargos
+        For Each cargo As clrConcurso.ConcursoCargo In cargos
             If (((cargo.TipoDistribuicaoVaga > 0) AndAlso (cargo.TipoDistribuicaoVaga <> 1)) AndAlso (cargo.LocalDistribuicaoVaga = "")) Then
                 SULibrary.supSMsgBox("Obrigatório Caso Tipo de Distribuição de Vagas for diferente de 01 - Geral", vbExclamation)
                 gridCargo.RowIndex = linha
@@ -370,7 +370,7 @@ Where IdCONC_Cargo = {0}", Me.cargo.Id)
         Return True
     End Function
 
-    Private Sub Insert(cargo As ConcursoCargo)
+    Private Sub Insert(cargo As clrConcurso.ConcursoCargo)
         Dim sql As String = String.Format("
 INSERT INTO TCSCCONC_Cargo(
     IdCONC_Cargo,
@@ -407,7 +407,7 @@ values(
 
     End Sub
 
-    Private Sub Update(cargo As ConcursoCargo)
+    Private Sub Update(cargo As clrConcurso.ConcursoCargo)
         Dim sql As String = String.Format("
 UPDATE TCSCCONC_Cargo SET
     nrVagasIndios = {0},
@@ -432,7 +432,7 @@ WHERE IdCONC_Cargo =  {7}",
         Screen6.MousePointer = 0
     End Sub
 
-    Private Function Delete(cargo As ConcursoCargo) As Boolean
+    Private Function Delete(cargo As clrConcurso.ConcursoCargo) As Boolean
         Dim sql As String = String.Format("
 DELETE FROM TCSCCONC_Cargo
 WHERE IdCONC_Cargo =  {0}", cargo.Id)

@@ -77,7 +77,7 @@ Partial Public Class clrPessoa
     Private locPossuiIntegracaoEDUSoft As Boolean
     Private locErro As Boolean
 
-    Private glfClsSocialValida As eSocial.clseSocialValida
+    Private glfClsSocialValida As clseSocialValida
 
     ''' <summary>
     ''' With WithEvents, assigning a new instance moves every Handles-bound handler to that
@@ -129,7 +129,7 @@ Partial Public Class clrPessoa
     ''' </summary>
     Private locPrimeiraVez As Boolean
 
-    Private OBJeSocialValida_lazy As eSocial.clseSocialValida
+    Private OBJeSocialValida_lazy As clseSocialValida
 
     ''' <summary>
     ''' Each WithEvents control below binds its Handles handlers only once the field is assigned.

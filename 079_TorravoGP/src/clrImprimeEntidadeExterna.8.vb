@@ -323,7 +323,7 @@ Partial Public Class clrImprimeEntidadeExterna
 				' opens, so an earlier choice does not carry over.
 				ReDim glbSelecaoAutonomo2(0)
 				glbSelecaoAutonomo.inTipoEntidade = 1
-				supAbreFormModal(supInicializaFormModal(Of frmSelecionaEntidade, clrSelecionaEntidade)(), "", True)
+				supAbreFormModal(supInicializaFormModal(Of frmSelecionaEntidadeExterna, clrSelecionaEntidadeExterna)(), "", True)
 				Call supVoltaCampo(mskDtDe)
 			End If
 		Catch ex As Exception
@@ -342,7 +342,7 @@ Partial Public Class clrImprimeEntidadeExterna
 				mskdtAte.Enabled = True
 				ReDim glbSelecaoAutonomo2(0)
 				glbSelecaoAutonomo.inTipoEntidade = 1
-				supAbreFormModal(supInicializaFormModal(Of frmSelecionaEntidade, clrSelecionaEntidade)(), "", True)
+				supAbreFormModal(supInicializaFormModal(Of frmSelecionaEntidadeExterna, clrSelecionaEntidadeExterna)(), "", True)
 				supVoltaCampo(mskDtDe)
 			End If
 		Catch ex As Exception

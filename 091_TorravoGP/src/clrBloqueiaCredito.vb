@@ -15,7 +15,7 @@ Partial Public Class clrBloqueiaCredito
 	Dim locSaltarDePagina As Short
 	Dim locQuebrouCargo As Short
 	Dim snpControleQuebra As VBLibrary.DAORecordset
-	Dim locTabNiveis() As modComum.GlbTotais
+	Dim locTabNiveis() As GlbTotais
 	Dim locIndNivel As Short
 	Dim locImprimeCabecalho As Short
 	Dim locTpCalculo As Short

@@ -81,7 +81,7 @@ Public Class clsSelecaoCNAB240BLL
             If glfCNAB240_lazy Is Nothing Then
                 ' The instance is built from Remessa as it is at first access. A later Remessa is
                 ' not picked up unless this property is reset to Nothing.
-                glfCNAB240_lazy = New clsCNAB240Class(Remessa)
+                glfCNAB240_lazy = New clsCNAB240BLL(Remessa)
             End If
             Return glfCNAB240_lazy
         End Get

@@ -182,7 +182,7 @@ Partial Public Class clrGeracaoDirf
             If OptSelecionarTerceirosi0.Value Then
                 glfAbriuConsultaTerceiros = True
                 glbSelecaoAutonomo.inTipoEntidade = 1
-                frmSelecionaEntidade.Show(1, Nothing)
+                GPForms.frmSelecionaEntidade.Show(1, Nothing)
                 glfAbriuConsultaTerceiros = False
             ElseIf OptSelecionarTerceirosi1.Value Then
                 glfAbriuConsultaTerceiros = True
