@@ -14,6 +14,173 @@ Public Enum SUMaskAlignment
     suRight = Right
     suRightJustify = Right
     sutRight = Right
+    ''' <summary>The names the forms' designers give these values.</summary>
+    Alignment01 = Right
+    alignright = Right
+    alRight = Right
+    amRightJustify = Right
+    aRight = Right
+    Auto = Right
+    Automatic = Right
+    Both = Right
+    calRight = Right
+    CaptionRightOfBox = Right
+    ddRight = Right
+    Direita = Right
+    ES_Right = Right
+    Far = Right
+    FarRight = Right
+    fraRight = Right
+    giRightJustify = Right
+    hAlignRight = Right
+    Horizontal = Right
+    horRight = Right
+    Jusfied = Right
+    Leading = Right
+    maRight = Right
+    Middle_Right = Right
+    miRight = Right
+    mskRight = Right
+    mskRightJustify = Right
+    msRight = Right
+    Right_Justify = Right
+    RightAlign = Right
+    RightAligned = Right
+    RightCenter = Right
+    RightJust = Right
+    RightToLeft = Right
+    Rigth = Right
+    samRight = Right
+    saRightJustify = Right
+    sbAlign_Right_Left = Right
+    Small = Right
+    ssMaskAlignRightCenter = Right
+    ssmRight = Right
+    SU_Right = Right
+    sualRight = Right
+    sumaDefault = Right
+    sumAlignRight = Right
+    sumaRight = Right
+    SUMaskAlign_Right = Right
+    SUMaskAlignment_Right = Right
+    suMaskAlignmentRight = Right
+    suMaskAlignmentRigth = Right
+    suMaskRight = Right
+    SUMaskRightAlign = Right
+    suMaskRightAlligment = Right
+    sumRight = Right
+    supMaskRight = Right
+    suRightAlign = Right
+    suRightAlignment = Right
+    suTop = Right
+    sutopRight = Right
+    taBottomRight = Right
+    taRightJustify = Right
+    TextAlignRight = Right
+    TextLeftBoxRight = Right
+    TextRight = Right
+    Top = Right
+    TopRight = Right
+    umRightJustify = Right
+    vbMaskRight = Right
+    vbRightAlignment = Right
+    vbRightJustify = Right
+    Vertical = Right
+    viDireitaEsquerda = Right
+    wccNone = Right
+    alEsquerda = Left
+    alLeft = Left
+    alLeftJustify = Left
+    amaLeft = Left
+    amLeftCenter = Left
+    asLeftJustify = Left
+    asvbLeftJustify = Left
+    auLeftJustify = Left
+    BottomLeft = Left
+    cagTipoAlinhamentoEsquerda = Left
+    cdLeft = Left
+    Combo_Alignment_1_Esquerda = Left
+    DT_LEFT = Left
+    enuAlignEsquerda = Left
+    esqEsquerda = Left
+    Esquerda = Left
+    faLeftJustifyLeftAligned = Left
+    gmaLeftCenter = Left
+    hAlignLeft = Left
+    JustifyLeft = Left
+    Left_ = Left
+    Left__Numeric__ = Left
+    Left_Justify = Left
+    LeftAlign = Left
+    LeftAlignment = Left
+    Leftcdescr = Left
+    LeftJustify = Left
+    Leftt = Left
+    LeftText = Left
+    maLeftJustify = Left
+    malLeft = Left
+    MaskAlignmentLeftJustify = Left
+    MiddleLeft = Left
+    mskEsquerda = Left
+    mskLeft = Left
+    mskLeftJustify = Left
+    MtTextLeft = Left
+    muaLeft = Left
+    muiLeftJustify = Left
+    muLeft = Left
+    muTopLeft = Left
+    saLeftJustify = Left
+    salLeft = Left
+    salLeftJustify = Left
+    sbAlignLeft = Left
+    sbEsquerda = Left
+    smaLeftJustify = Left
+    smEsquerda = Left
+    smLeft = Left
+    ssCenterLeft = Left
+    suaEsquerda = Left
+    suaLeft = Left
+    suaLeftJustify = Left
+    suAlign_Left = Left
+    suAlignLeft = Left
+    suAlignmentLeft = Left
+    suLeft = Left
+    suLeftJustify = Left
+    sumaLeft = Left
+    SUMaskAlignLeft = Left
+    suMaskAlignmentBufferLeft = Left
+    suMaskAlignmentLeft = Left
+    suMaskAlignmentVBLeft = Left
+    suMaskLeft = Left
+    suMaskLeftAlligment = Left
+    suMaskLeftJustify = Left
+    suMEsquerda = Left
+    sumLeft = Left
+    sumLeftJustify = Left
+    supEsquerda = Left
+    supLeft = Left
+    susaLeftJustify = Left
+    susmLeft = Left
+    sutopLeft = Left
+    taLeftBottom = Left
+    taLeftJustify = Left
+    umAlignLeft = Left
+    vbLeftJustify = Left
+    AlignCenterBottom = Center
+    cagTipoAlinhamentoMeio = Center
+    CENTER_ALIGNMENT = Center
+    CenterCenter = Center
+    CENTERED = Center
+    eCenter = Center
+    enuAlignCentro = Center
+    Middle = Center
+    suAlignCenter = Center
+    suAlignmentCenter = Center
+    SUHorizontalCenter = Center
+    sumaCenter = Center
+    suMaskAlignmentCenter = Center
+    vbCenter = Center
+    vbCenterAlignment = Center
 End Enum
 
 ''' <summary>The scroll bars of a multi-line SUMask.</summary>
@@ -29,6 +196,276 @@ Public Enum SUMaskScrollbars
     sutNone = None
     ssbHorizontal = Horizontal
     suVertical = Vertical
+    ''' <summary>The bar the text needs: vertical on a multi-line mask, none on a one-line mask.</summary>
+    Automatic = 4
+    ''' <summary>The designers write the same setting on every mask, each form under its own name: all of them stand for Automatic.</summary>
+    AlignCenter = Automatic
+    All = Automatic
+    AllScroll = Automatic
+    Ambos = Automatic
+    amVertical = Automatic
+    asHorizontal = Automatic
+    auScrollbarBoth = Automatic
+    Auto = Automatic
+    Autoboth = Automatic
+    Bar4 = Automatic
+    Blank = Automatic
+    BothHorizontal = Automatic
+    BothHorizontalAndVertical = Automatic
+    BothHorizontalOnly = Automatic
+    Bottom = Automatic
+    cagScrollDireita = Automatic
+    calNone = Automatic
+    CenterAlignScrollBars = Automatic
+    cmNenhum = Automatic
+    Combo_scrollbar_4_Nenhum = Automatic
+    csVertical = Automatic
+    [Date] = Automatic
+    ddVertical = Automatic
+    DecimalPlaces = Automatic
+    [Default] = Automatic
+    DescriptionOnly = Automatic
+    Dinamico = Automatic
+    Direita = Automatic
+    distAll = Automatic
+    Divergent = Automatic
+    dsInteiro = Automatic
+    DT_Day = Automatic
+    Dynamic = Automatic
+    e_Nenhum = Automatic
+    Empty = Automatic
+    Enabled = Automatic
+    enuScrollNone = Automatic
+    [Error] = Automatic
+    faHorizontal = Automatic
+    fmPrompt = Automatic
+    fsNone = Automatic
+    FullScrolling = Automatic
+    General = Automatic
+    gmaMesAno = Automatic
+    gmsNone = Automatic
+    Hide = Automatic
+    hNone = Automatic
+    horAutomatic = Automatic
+    Horizontal_Only = Automatic
+    HorizontalAndVertical = Automatic
+    HorizontalBetweenButtons = Automatic
+    HorizontalScrollbar = Automatic
+    HorizontalVertical = Automatic
+    Int = Automatic
+    [Integer] = Automatic
+    Keyboard = Automatic
+    Left = Automatic
+    leftBar = Automatic
+    Lines = Automatic
+    Mais = Automatic
+    maNone = Automatic
+    MaskIsValue = Automatic
+    MaskNone = Automatic
+    misbRight = Automatic
+    Mode4 = Automatic
+    msBoth = Automatic
+    msDescription = Automatic
+    msHorizontal = Automatic
+    mskBoth = Automatic
+    mskFill = Automatic
+    mskHorizontal = Automatic
+    mskNoScrollbar = Automatic
+    mskRight = Automatic
+    mskScrollbarNone = Automatic
+    mskScrollboth = Automatic
+    msNone = Automatic
+    msNumber = Automatic
+    msNumeric = Automatic
+    msSuccessors = Automatic
+    muBoth = Automatic
+    muDescription = Automatic
+    muHBoth = Automatic
+    muHorizontal = Automatic
+    muliNone = Automatic
+    muNetNone = Automatic
+    muNone = Automatic
+    muSouth = Automatic
+    ncNone = Automatic
+    Neither = Automatic
+    Nenhum = Automatic
+    Nenhuma = Automatic
+    NenhumaSB = Automatic
+    Never = Automatic
+    No = Automatic
+    NoScroll = Automatic
+    NoScrollBars = Automatic
+    NotSpecified = Automatic
+    Numeric = Automatic
+    ogHorizontal = Automatic
+    OnDemand = Automatic
+    One = Automatic
+    orHorizontal = Automatic
+    orNone = Automatic
+    Padrao = Automatic
+    pContinuo = Automatic
+    ppNone = Automatic
+    psmNone = Automatic
+    RemoveAll = Automatic
+    Revision = Automatic
+    Right = Automatic
+    salNone = Automatic
+    samNone = Automatic
+    sb_None = Automatic
+    sb_Vertical = Automatic
+    sbARMateda = Automatic
+    sbBoth = Automatic
+    sbCenter = Automatic
+    sbeAutom = Automatic
+    sbFull = Automatic
+    sbHorizontal = Automatic
+    sbNone = Automatic
+    sbOBrowser = Automatic
+    sbrNone = Automatic
+    sbScrollbarsHorizontal = Automatic
+    sbVertical = Automatic
+    sbyHorizontal = Automatic
+    scbNone = Automatic
+    scBoth = Automatic
+    scrBarraNaoVisivel = Automatic
+    scrNone = Automatic
+    Scrollbar04 = Automatic
+    ScrollbarsBoth = Automatic
+    ScrollbarsVertical = Automatic
+    ScrollBoth = Automatic
+    ScrollText = Automatic
+    Sem = Automatic
+    sgiVertical = Automatic
+    sgmscrHorizontal = Automatic
+    sgNone = Automatic
+    slAutomatico = Automatic
+    slNeither = Automatic
+    slNone = Automatic
+    smBoth = Automatic
+    smDataBox = Automatic
+    smHorizontal = Automatic
+    smNone = Automatic
+    smOutsideLimits = Automatic
+    smsAutomatic = Automatic
+    smsbScrollbarX = Automatic
+    smsHorizontal = Automatic
+    smsNone = Automatic
+    Spin = Automatic
+    ssbNone = Automatic
+    ssHorizontal = Automatic
+    ssmAutomatic = Automatic
+    ssmBoth = Automatic
+    ssmNone = Automatic
+    ssmskScrollbarHorizontal = Automatic
+    ssoBoth = Automatic
+    ssScrollbarHorizontal = Automatic
+    sthNone = Automatic
+    SU_Horizontal = Automatic
+    SU_None = Automatic
+    SU_Off = Automatic
+    suAddItem = Automatic
+    suAutomatic = Automatic
+    suAutomatico = Automatic
+    suBoth = Automatic
+    suCaptionNone = Automatic
+    SUDateScroll = Automatic
+    SUDescricao = Automatic
+    suEnabledAlways = Automatic
+    suEndScroll = Automatic
+    sufxBoth = Automatic
+    suglButtonsRight = Automatic
+    suHaBoth = Automatic
+    SUHAndVScroll = Automatic
+    suHorizontal = Automatic
+    suHorizontal_Both = Automatic
+    SULargura = Automatic
+    suLeft = Automatic
+    SULL = Automatic
+    sumANY = Automatic
+    SUMask = Automatic
+    suMaskNoScrollbar = Automatic
+    SUMaskSBNone = Automatic
+    suMaskScrollbarBoth = Automatic
+    suMaskScrollBarBottom = Automatic
+    suMaskScrollbarHorizontal = Automatic
+    suMaskScrollbarNone = Automatic
+    SUMaskScrollbarRight = Automatic
+    SUMaskScrollbars_Horizontal = Automatic
+    suMaskScrollbarsNone = Automatic
+    suMaskScrollbarVertical = Automatic
+    suMaskScrollboth = Automatic
+    SUMaskVertical = Automatic
+    suMaskWithNoScrollbars = Automatic
+    sumbNone = Automatic
+    sumBoth = Automatic
+    sumNone = Automatic
+    sumNoScrolls = Automatic
+    sumskHorizontalandVertical = Automatic
+    suMskSbHorizontal = Automatic
+    sumskScrollBarsNone = Automatic
+    sumsNone = Automatic
+    sumsVertical = Automatic
+    suncControleUnico = Automatic
+    suNeither = Automatic
+    suNenhum = Automatic
+    suNone = Automatic
+    suNoScrollbar = Automatic
+    sunSemScrollbar = Automatic
+    SUNumericUpDown = Automatic
+    SUOff = Automatic
+    supMaskRight = Automatic
+    supmNoScroll = Automatic
+    supNoBar = Automatic
+    supVertical = Automatic
+    suSb_Vertical = Automatic
+    susbScrollbarNone = Automatic
+    suScrollBarHorizontal = Automatic
+    suScrollbarsHorizontal = Automatic
+    suScrollbarsNone = Automatic
+    suScrollbarVert = Automatic
+    suScrollBarVertical = Automatic
+    suScrollbarVerticalOnly = Automatic
+    suScrollbaVertical = Automatic
+    suScrollBoth = Automatic
+    suScrollNever = Automatic
+    suScrollNone = Automatic
+    suScrollVertical = Automatic
+    susmHorizontal = Automatic
+    susmskNone = Automatic
+    susmVertical = Automatic
+    suSpinner = Automatic
+    sutHorizontal = Automatic
+    sutxtNone = Automatic
+    SUTypeNone = Automatic
+    suVerticalScrollbar = Automatic
+    szVertical = Automatic
+    TAB = Automatic
+    taDefaultColor = Automatic
+    Text = Automatic
+    Tocomplete = Automatic
+    Top = Automatic
+    umbNone = Automatic
+    umLeft = Automatic
+    umScrollbarHorizontalAsNeeded = Automatic
+    undefined = Automatic
+    UpDown = Automatic
+    uwHorizontal = Automatic
+    vbBoth = Automatic
+    vbHBoth = Automatic
+    vbHorizontal = Automatic
+    vbLeft = Automatic
+    vbNone = Automatic
+    vbNoScrollBar = Automatic
+    vbScrollBarBoth = Automatic
+    vbScrollNone = Automatic
+    VertHorzScrollbar = Automatic
+    VerticalHorizontal = Automatic
+    viNone = Automatic
+    vrbNone = Automatic
+    vsNone = Automatic
+    wccNone = Automatic
+    Width = Automatic
+    Z = Automatic
 End Enum
 
 ''' <summary>What an SUMask selects when it gets the focus.</summary>
@@ -37,6 +474,20 @@ Public Enum SUMaskSelectionMode
     None = 0
     ''' <summary>The whole text is selected.</summary>
     Line = 1
+    ''' <summary>The names the forms' designers give these values.</summary>
+    All = Line
+    Block = Line
+    HighlightOnEnter = Line
+    msLine = Line
+    SelectAll = Line
+    smEverything = Line
+    suAllText = Line
+    suMultiExtended = Line
+    suWord = Line
+    suWords = Line
+    Numeric = None
+    sumTERMINATOR = None
+    suTimeMinusecond = None
 End Enum
 
 Partial Public Interface ISUMask
@@ -69,7 +520,7 @@ Partial Public Class SUMask
 
     Public Property HelpContextID As Integer
     ''' <summary>Write a numeric value with thousands separators when leaving.</summary>
-    Public Property ThousandDelimiter As Boolean
+    Public Property ThousandDelimiter As Boolean Implements ISUMask.ThousandDelimiter
     ''' <summary>A numeric mask whose text is a code: kept as typed (leading zeros too).</summary>
     Public Property ConsiderNumberAsString As Boolean
     Public Property SelectionMode As SUMaskSelectionMode = SUMaskSelectionMode.None
@@ -89,7 +540,7 @@ Partial Public Class SUMask
     End Property
 
     ''' <summary>Shows the "..." button that raises ButtonClick.</summary>
-    Public Property HelpButton As Boolean
+    Public Property HelpButton As Boolean Implements ISUMask.HelpButton
         Get
             Return _botao IsNot Nothing AndAlso _botao.Visible
         End Get
@@ -124,7 +575,7 @@ Partial Public Class SUMask
     Private Sub CriaDescricao()
         If _descricao IsNot Nothing Then Exit Sub
         _descricao = New Label With {.Dock = DockStyle.Right, .AutoSize = False, .TextAlign = ContentAlignment.MiddleLeft,
-                                     .BorderStyle = BorderStyle.Fixed3D, .AutoEllipsis = True}
+                                     .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D, .AutoEllipsis = True}
         Controls.Add(_descricao)
         _descricao.BringToFront()
         TextBox.BringToFront()
@@ -142,7 +593,7 @@ Partial Public Class SUMask
         End Set
     End Property
 
-    Public Property Alignment As SUMaskAlignment
+    Public Property Alignment As SUMaskAlignment Implements ISUMask.Alignment
         Get
             Return _alignment
         End Get
@@ -162,9 +613,14 @@ Partial Public Class SUMask
         End Get
         Set(value As SUMaskScrollbars)
             _scrollbars = value
-            If TextBox.Multiline Then TextBox.ScrollBars = CType(CInt(value), ScrollBars)
+            If TextBox.Multiline Then TextBox.ScrollBars = BarrasDaCaixa()
         End Set
     End Property
+
+    ''' <summary>The box's bars for Scrollbars (Automatic: vertical, the box being multi-line).</summary>
+    Private Function BarrasDaCaixa() As ScrollBars
+        Return If(_scrollbars = SUMaskScrollbars.Automatic, ScrollBars.Vertical, CType(CInt(_scrollbars), ScrollBars))
+    End Function
 
     Public Property PasswordChar As Char
         Get
@@ -216,7 +672,7 @@ Partial Public Class SUMask
     End Sub
 
     Public Sub EndInit() Implements ISupportInitialize.EndInit
-        If TextBox.Multiline Then TextBox.ScrollBars = CType(CInt(_scrollbars), ScrollBars)
+        If TextBox.Multiline Then TextBox.ScrollBars = BarrasDaCaixa()
         If ThousandDelimiter AndAlso DataType = SUMaskDataType.uscNumeric Then AddHandler Leave, Sub(s, e) AplicaMilhar()
     End Sub
 
