@@ -2,10 +2,19 @@ Public Class PropriedadesComputador
 
 #Region "WIN32"
 
-    Private Declare Function GetUserNameEx Lib "secur32" Alias "GetUserNameExA" (ByVal NameFormat As Integer,
-    ByVal lpNameBuffer As String, ByRef nSize As Integer) As Integer
+    ' secur32 and kernel32 are Windows DLLs, which Mono lacks: the two calls that the names need do
+    ' the same work over Environment (NameFormat 2 is DOMINIO\usuario), ending the text with Chr(0).
+    Private Shared Function GetUserNameEx(ByVal NameFormat As Integer, ByRef lpNameBuffer As String, ByRef nSize As Integer) As Integer
+        lpNameBuffer = Environment.UserDomainName & "\" & Environment.UserName & Chr(0)
+        nSize = lpNameBuffer.Length - 1
+        Return 1
+    End Function
 
-    Private Declare Function GetComputerName Lib "kernel32" Alias "GetComputerNameA" (ByVal lpBuffer As String, ByRef nSize As Integer) As Integer
+    Private Shared Function GetComputerName(ByRef lpBuffer As String, ByRef nSize As Integer) As Integer
+        lpBuffer = Environment.MachineName & Chr(0)
+        nSize = lpBuffer.Length - 1
+        Return 1
+    End Function
 
     Private Declare Function GetComputerNameEx Lib "kernel32" _
 Alias "GetComputerNameExA" (ByVal NameType As Integer, ByVal lpBuffer As String, ByRef lpnSize As Integer) As Integer
