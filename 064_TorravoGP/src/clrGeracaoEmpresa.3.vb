@@ -10,7 +10,6 @@ Imports SUControls
 Partial Public Class clrGeracaoEmpresa
     Inherits SUControlador
 
-    Private WithEvents lofEmpresas As clsEmpresasBLL
 
     Public WithEvents txtNmEmpresaDestino As ISUMask
     Public WithEvents txtNaEmpresaDestino As ISUMask

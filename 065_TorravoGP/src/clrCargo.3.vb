@@ -15,10 +15,6 @@ Imports VBLibrary.VBRUN.MousePointerConstants
 Partial Public Class clrCargo
     Inherits SUControlador
 
-    ''' <summary>
-    ''' Parameter container handed to the TCE trigger on delete.
-    ''' </summary>
-    Dim WithEvents locParametrosTCE As clsContainer
 
     Public WithEvents mskNrLei_eSocial As ISUMask
     Public WithEvents mskcdTipoCargo As ISUMask

@@ -11,7 +11,6 @@ Imports SUControls
 Partial Public Class clrCargo
     Inherits SULibrary.SUControlador
 
-    Private WithEvents glfclseSocialValida As clseSocialValida
 
     Public WithEvents trgFuncoes As SUControls.ISUGrid
     Public WithEvents mskqtVagas As SUControls.ISUMask

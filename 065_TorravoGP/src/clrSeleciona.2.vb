@@ -6,7 +6,6 @@ Imports VBLibrary.VBRUN.MousePointerConstants
 Partial Public Class clrSeleciona
     Inherits SULibrary.SUControlador
 
-    Private WithEvents locHistorico As clsHistorico
 
     Public WithEvents trgGrupoCargo As SUControls.ISUGrid
     Public WithEvents trgVinculo As SUControls.ISUGrid

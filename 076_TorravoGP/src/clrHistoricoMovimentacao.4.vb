@@ -10,16 +10,6 @@ Imports GP.Comum.Interfaces.Services
 Partial Public Class clrHistoricoMovimentacao
     Inherits SUControlador
 
-    Private WithEvents glfHistoricoAfastamento As clsGridData
-    Private WithEvents glfHistoricoCargo As clsGridData
-    Private WithEvents glfHistoricoSalarial As clsGridData
-    Private WithEvents glfHistoricoLotacao As clsGridData
-    Private WithEvents glfHistoricoFerias As clsGridData
-    Private WithEvents glfHistoricoVinculo As clsGridData
-    Private WithEvents glfFaixaTempo As clsGridData
-    Private WithEvents glfContatoSuplementar As clsGridData
-    Private WithEvents glfHistoricoBeneficiarios As clsGridData
-    Private WithEvents glfGridLocalContabil As clsGridData
 
 
 

@@ -18,7 +18,6 @@ Partial Public Class clrConcessaoFerias
     Public WithEvents trgDataFerias As SUControls.ISUGrid
     Public WithEvents chkInPagtoFolha As SUControls.ISUCheckBox
     Public WithEvents chkinPagaAdtoAnalitico As SUControls.ISUCheckBox
-    Private WithEvents glfClrReciboConcessao As clrReciboConcessao
 
     '=== Objetos de Trabalho.
 

@@ -20,7 +20,6 @@ Partial Public Class frmPortalAtualizaCadastro
     Inherits frmBase
 #Region "Declarações"
 
-    Private WithEvents glfPessoaLista As SULibrary.clsContainer
 
     Public WithEvents pnlAviso As SUControls.SUSSPanel
     Public WithEvents fraObservacao As SUControls.SUFrame

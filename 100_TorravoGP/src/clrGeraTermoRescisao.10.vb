@@ -13,12 +13,6 @@ Partial Public Class clrGeraTermoRescisao
 	Inherits SULibrary.SUControlador
 	
 	
-    Private WithEvents glfRelatorioTermoRescisao As SULibrary.clsRelatorioDesenvolvimento
-    Private WithEvents glfRelatorioTermoQuitacao As SULibrary.clsRelatorioDesenvolvimento
-    Private WithEvents glfRelatorioTermoHomologacao As SULibrary.clsRelatorioDesenvolvimento
-    Private WithEvents glfContainerTermoRescisao As SULibrary.clsContainer
-    Private WithEvents glfContainerTermoQuitacao As SULibrary.clsContainer
-    Private WithEvents glfContainerTermoHomologacao As SULibrary.clsContainer
 
     ''' <summary>
     ''' Returns the net severance as formatted text, summing every item LeValorVerba reads for the

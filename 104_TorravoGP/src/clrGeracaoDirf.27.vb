@@ -7,7 +7,6 @@ Partial Public Class clrGeracaoDirf
     Inherits SULibrary.SUControlador
 
     'Acréscimo de Variáveis para armazenar nova linha de cálculos DIRF
-    Dim WithEvents glfMolestiaGrave As clsMolestiaGrave
 
     ''' <summary>
     ''' Sums the employee share of health-plan dependents' charges in the base-year window of the

@@ -13,7 +13,6 @@ Partial Public Class clrTransferenciaEmpresa
 #End Region
 
 #Region "CONTROLES GLOBAIS GLF"
-    Private WithEvents glfContainerCamposFK As clsContainer
     Public WithEvents picTabs As ISUSSTab
     Public WithEvents mskcdEmpresa As ISUMask
     Public WithEvents mskCdCargo As ISUMask

@@ -12,7 +12,6 @@ Imports SULibrary
 Partial Public Class clrMotivoAfastamento
 	Inherits SUControlador
 	
-    Private WithEvents locParametrosTCE As clsContainer
 Public Sub mskMotivoDoAfastamentoTemporario_ButtonClick()
 	
 	Dim barFunesa As New clseSocialValida
