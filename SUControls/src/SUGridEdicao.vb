@@ -648,6 +648,7 @@ Public Interface ISUGrid
     Property ColumnHeaderFontStyle(ByVal Index As Integer) As SUGridFontStyle
     Property ColumnDoNotFormat(ByVal Index As Integer) As Boolean
     Property ColumnEditAttributes(ByVal Index As Integer, ByVal Flag As SUGridEditAttributesFlags) As Boolean
+    Property LineInsertType As SUGridLineInsertType
 End Interface
 
 Partial Public Class SUGridColumn
@@ -712,7 +713,7 @@ Partial Public Class SUGrid
 
     Public Property HelpContextID As Integer Implements ISUGrid.HelpContextID
     Public Property HorzScrollBar As SUGridScrollBar = SUGridScrollBar.None
-    Public Property LineInsertType As SUGridLineInsertType = SUGridLineInsertType.None
+    Public Property LineInsertType As SUGridLineInsertType = SUGridLineInsertType.None Implements ISUGrid.LineInsertType
     Public Property InsertEmptyRowOnEnter As Boolean
     ''' <summary>The column whose value list the grid-level VListStyle applies to.</summary>
     Public Property VListColumn As Integer Implements ISUGrid.VListColumn

@@ -178,6 +178,7 @@ End Enum
 Public Enum SUGridTextVListStyle
     ''' <summary>The names the forms' designers give these values.</summary>
     VList = SUGridListStyle.InternalList
+    [Default] = SUGridListStyle.ExternalList
 End Enum
 
 ''' <summary>A column's value-list style (SUGridListStyle) under the name some forms give it.</summary>

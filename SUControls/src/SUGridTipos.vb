@@ -338,6 +338,7 @@ Public Enum SUGridAlignment
     vbCenter = sugAlignCenter
     vtAlignCenter = sugAlignCenter
     wccCenter = sugAlignCenter
+    [Default] = sugAlignLeft
 End Enum
 
 Public Enum SUGridColumnDataType
@@ -793,6 +794,8 @@ Public Enum SUGridScrollBar
     suVertical = Vertical
     VScrollBar = Vertical
     suScrollBarBoth = Both
+    [False] = None
+    [In] = None
 End Enum
 
 ''' <summary>Where a column's value list comes from: its own VList (internal) or the program.</summary>
@@ -957,6 +960,7 @@ Public Enum SUGridFontStyle
     sgfsBoldUnderline = Bold Or Underline
     suBoldUnderline = Bold Or Underline
     fsUnderline = Underline
+    [Default] = Regular
 End Enum
 
 <Flags>

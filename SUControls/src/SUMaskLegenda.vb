@@ -181,6 +181,7 @@ Public Enum SUMaskAlignment
     suMaskAlignmentCenter = Center
     vbCenter = Center
     vbCenterAlignment = Center
+    [TRUE] = Right
 End Enum
 
 ''' <summary>The scroll bars of a multi-line SUMask.</summary>

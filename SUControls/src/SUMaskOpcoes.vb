@@ -155,6 +155,7 @@ Public Enum SUMaskButton
     vbGetData = Version1
     vbfDateCombo = Version1
     vrLupa = Version1
+    [New] = Version1
 End Enum
 
 ''' <summary>How a mask changes the case of what is typed.</summary>

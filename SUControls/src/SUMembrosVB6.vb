@@ -55,6 +55,7 @@ Partial Public Interface ISUFrame
 End Interface
 
 Partial Public Interface ISULabel
+    Sub Refresh()
     Property FontBold As Boolean
     Property Left As Single
     Property Top As Single
@@ -425,6 +426,10 @@ Partial Public Class SULabel
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
         MyBase.OnMouseDown(e)
         If DragMode = VBRUN.DragModeConstants.vbAutomatic AndAlso e.Button = MouseButtons.Left Then VB6Support.Drag6(Me)
+    End Sub
+
+    Private Sub ISU_Refresh() Implements ISULabel.Refresh
+        Refresh()
     End Sub
 
     Private Property ISU_Left As Single Implements ISULabel.Left
