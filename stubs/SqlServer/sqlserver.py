@@ -1,17 +1,20 @@
 """SQL Server stand-in: a small TDS 7.x server on 127.0.0.1 that answers the project's clients
 (Mono's System.Data.SqlClient and FreeTDS's ODBC driver) as SQL Server does, without encryption,
-and runs each batch on PostgreSQL after translating the T-SQL (traducao.py).
+and runs each batch on PostgreSQL: its control flow here (lote.py), each statement translated from
+T-SQL (traducao.py, reescrita.py).
 
 Each SQL Server database is a schema of one PostgreSQL database; a login names its database and
 the schema is made when first named. Served: login (with the collation ENVCHANGE), language
 batches, RPC calls (sp_executesql, sp_prepare/sp_execute/sp_prepexec/sp_unprepare), result sets,
 row counts, errors as SQL Server error tokens, transactions (in the batch or through the TDS
-transaction-manager requests), attention.
+transaction-manager requests), application locks (sp_getapplock, as PostgreSQL advisory locks),
+attention.
 
 Run: python3 sqlserver.py PORT POSTGRES_CONNINFO
 """
 import datetime
 import decimal
+import re
 import socketserver
 import struct
 import sys
@@ -19,6 +22,7 @@ import uuid
 
 import psycopg
 
+import lote
 import traducao
 
 VERSAO_SERVIDOR = (15, 0, 2000)
@@ -31,7 +35,7 @@ RETURNSTATUS, DONE, DONEPROC, DONEINPROC = 0x79, 0xFD, 0xFE, 0xFF
 DONE_MORE, DONE_ERROR, DONE_INXACT, DONE_COUNT, DONE_ATTN = 0x01, 0x02, 0x04, 0x10, 0x20
 
 # DONE's current command, by PostgreSQL's command tag
-COMANDOS = {'SELECT': 0xC1, 'INSERT': 0xC3, 'DELETE': 0xC4, 'UPDATE': 0xC5}
+COMANDOS = {'SELECT': 0xC1, 'INSERT': 0xC3, 'DELETE': 0xC4, 'UPDATE': 0xC5, 'MERGE': 0x117}
 
 # Column types sent, by PostgreSQL type oid
 INT_OIDS = {20: 8, 21: 2, 23: 4, 26: 4}
@@ -379,58 +383,51 @@ class Sessao(socketserver.BaseRequestHandler):
     def lote(self, sql, parametros=None, rpc=False):
         """Runs a batch; the tokens of its results. In an RPC each statement ends in DONEINPROC,
         with more (the DONEPROC) to follow."""
-        saida, fim, seguir = [], DONEINPROC if rpc else DONE, DONE_MORE if rpc else 0
-        try:
-            comandos = traducao.traduzir(sql, parametros or {})
-        except traducao.ErroSQL as e:
-            print('error %d: %s\n  %s' % (e.numero, e, sql), file=sys.stderr, flush=True)
-            return token_erro(e.numero, str(e)) + token_done(fim, seguir | DONE_ERROR, comando=0)
-        for i, comando in enumerate(comandos):
-            mais = DONE_MORE if i < len(comandos) - 1 else seguir
-            try:
-                tokens, contagem, verbo = self.executar(comando)
-            except psycopg.Error as e:
-                numero, mensagem = traducao.erro_sqlserver(e, sql)
-                print('error %d: %s\n  %s\n  %s' % (numero, mensagem, sql, comando.sql), file=sys.stderr, flush=True)
-                saida.append(token_erro(numero, mensagem))
-                saida.append(token_done(fim, seguir | DONE_ERROR | self.inxact(), comando=0))
-                break
-            saida.append(tokens)
-            if contagem is not None:
-                saida.append(token_done(fim, mais | DONE_COUNT | self.inxact(), contagem, COMANDOS.get(verbo, 0)))
+        fim, seguir = DONEINPROC if rpc else DONE, DONE_MORE if rpc else 0
+        resultados = lote.Interpretador(self, parametros).executar(sql)
+        saida = []
+        for n, (tokens, erro, contagem, verbo) in enumerate(resultados):
+            mais = DONE_MORE if n < len(resultados) - 1 else seguir
+            if erro:
+                saida.append(tokens + token_done(fim, mais | DONE_ERROR | self.inxact(), comando=0))
+            elif contagem is not None:
+                saida.append(tokens + token_done(fim, mais | DONE_COUNT | self.inxact(), contagem, COMANDOS.get(verbo, 0)))
             else:
-                saida.append(token_done(fim, mais | self.inxact(), comando=0))
+                saida.append(tokens + token_done(fim, mais | self.inxact(), comando=0))
         if not saida:
             saida.append(token_done(fim, seguir, comando=0))
         return b''.join(saida)
+
+    @staticmethod
+    def erro_tokens(numero, mensagem):
+        return token_erro(numero, mensagem)
+
+    @staticmethod
+    def registrar_erro(numero, mensagem, sql, traduzido=None):
+        print('error %d: %s\n  %s%s' % (numero, mensagem, sql, '\n  ' + traduzido if traduzido else ''),
+              file=sys.stderr, flush=True)
 
     def inxact(self):
         return DONE_INXACT if self.em_transacao else 0
 
     def executar(self, comando):
-        """One translated statement: (tokens, row count or None)."""
+        """One translated statement: (tokens, row count or None, command); PostgreSQL's errors as
+        SQL Server's (ErroSQL)."""
         tipo = comando.tipo
-        if tipo == 'begin':
-            return self.iniciar(), None, None
-        if tipo in ('commit', 'rollback'):
-            return self.terminar(tipo), None, None
+        try:
+            if tipo == 'begin':
+                return self.iniciar(), None, None
+            if tipo in ('commit', 'rollback'):
+                return self.terminar(tipo), None, None
+        except psycopg.Error as e:
+            raise traducao.ErroSQL(*traducao.erro_sqlserver(e)) from e
         if tipo == 'use':
             return self.usar(comando.sql), None, None
         if tipo == 'nada':
             return b'', None, None
-        ponto = self.em_transacao
-        if ponto:
-            self.pg.execute('SAVEPOINT instrucao')
-        try:
-            cur = self.pg.execute(comando.sql)
-        except psycopg.Error:
-            if ponto:
-                self.pg.execute('ROLLBACK TO SAVEPOINT instrucao')
-            raise
-        if ponto:
-            self.pg.execute('RELEASE SAVEPOINT instrucao')
+        cur = self.no_ponto(comando.sql)
         for extra in comando.depois:
-            self.pg.execute(extra)
+            self.no_ponto(extra)
         verbo = (cur.statusmessage or '').split(' ')[0]
         if cur.description is None:
             return b'', (cur.rowcount if cur.rowcount >= 0 and verbo in COMANDOS else None), verbo
@@ -448,6 +445,74 @@ class Sessao(socketserver.BaseRequestHandler):
             for c, v in zip(colunas, linha):
                 saida.append(c.nulo() if v is None else c.enc(v))
         return b''.join(saida), len(linhas), 'SELECT'
+
+    def no_ponto(self, sql):
+        """Runs a statement; in a transaction a failure undoes only that statement (a savepoint)."""
+        ponto = self.em_transacao
+        if ponto:
+            self.pg.execute('SAVEPOINT instrucao')
+        try:
+            cur = self.pg.execute(sql)
+        except psycopg.Error as e:
+            if ponto:
+                self.pg.execute('ROLLBACK TO SAVEPOINT instrucao')
+            if self.ignora_duplicada(e, sql):  # the table ignores duplicate keys: nothing inserted for them
+                return self.no_ponto(re.sub(r'(?is)( RETURNING .*)?$', lambda m: ' ON CONFLICT DO NOTHING' + (m.group(1) or ''),
+                                            sql, count=1))
+            numero, mensagem = traducao.erro_sqlserver(e, sql)
+            self.registrar_erro(numero, mensagem, sql)
+            raise traducao.ErroSQL(numero, mensagem) from e
+        if ponto:
+            self.pg.execute('RELEASE SAVEPOINT instrucao')
+        return cur
+
+    def ignora_duplicada(self, erro, sql):
+        """An INSERT that met a duplicate key in a table rebuilt WITH (IGNORE_DUP_KEY = ON)."""
+        if not isinstance(erro, psycopg.errors.UniqueViolation) or not sql.upper().startswith('INSERT') or \
+                'ON CONFLICT' in sql.upper() or not erro.diag.table_name:
+            return False
+        return self.pg.execute('SELECT 1 FROM tsql.ignora_duplicadas WHERE tabela = to_regclass(format(%s, %s::text, %s::text))',
+                               ('%I.%I', erro.diag.schema_name, erro.diag.table_name)).fetchone() is not None
+
+    def consultar(self, sql, resultado=True):
+        """The rows of a query (the batch's expressions and assignments)."""
+        cur = self.no_ponto(sql)
+        return cur.fetchall() if resultado and cur.description is not None else []
+
+    def descartar(self, sql):
+        """Runs a clean-up statement whose failure does not matter."""
+        try:
+            self.no_ponto(sql)
+        except traducao.ErroSQL:
+            pass
+
+    def trava(self, recurso, modo, dono, espera):
+        """sp_getapplock as a PostgreSQL advisory lock (by the resource's hash): 0 granted, -1
+        timed out, -999 a transaction's lock outside a transaction."""
+        transacao = str(dono).lower() == 'transaction'
+        if transacao and not self.em_transacao:
+            return -999
+        espera = -1 if espera is None else int(espera)
+        funcao = 'pg_%sadvisory_%slock%s' % ('try_' if espera == 0 else '', 'xact_' if transacao else '',
+                                            '_shared' if str(modo).lower() in ('shared', 'intentshared') else '')
+        if espera > 0:
+            self.pg.execute("SELECT set_config('lock_timeout', %s, %s)", (str(espera), self.em_transacao))
+        try:
+            linha = self.consultar('SELECT %s(hashtextextended(%s, 0))' % (funcao, traducao.literal(str(recurso)).sql('postgres')))
+        except traducao.ErroSQL:
+            return -1
+        finally:
+            if espera > 0:
+                self.pg.execute("SELECT set_config('lock_timeout', '0', %s)", (self.em_transacao,))
+        return -1 if linha and linha[0][0] is False else 0
+
+    def destrava(self, recurso, dono):
+        """sp_releaseapplock: a session's lock is released; a transaction's lasts to its end."""
+        if str(dono).lower() == 'transaction':
+            return 0
+        self.consultar('SELECT pg_advisory_unlock(hashtextextended(%s, 0)), pg_advisory_unlock_shared(hashtextextended(%s, 0))'
+                       % ((traducao.literal(str(recurso)).sql('postgres'),) * 2))
+        return 0
 
     def nome_original(self, tabela, coluna, nome):
         """A table column's name as its CREATE TABLE wrote it (kept as the column's comment)."""
@@ -502,8 +567,22 @@ class Sessao(socketserver.BaseRequestHandler):
         return tokens + token_done(DONE, 0, comando=0)
 
     def rpc(self, dados):
+        """The answer to an RPC request: one or more calls (a batch of them is separated by 0xFF
+        or 0x80), each ending in its RETURNSTATUS and DONEPROC."""
         ler = Leitor(dados)
         ler.cabecalhos()
+        respostas = []
+        while ler.p < len(dados):
+            respostas.append(self.chamada(ler, dados))
+            if ler.p < len(dados) and ler.d[ler.p] in (0x80, 0xFF):
+                ler.p += 1
+            else:
+                break
+        return b''.join(r + token_done(DONEPROC, DONE_MORE if i < len(respostas) - 1 else 0, comando=0xE0)
+                        for i, r in enumerate(respostas))
+
+    def chamada(self, ler, dados):
+        """One RPC call: its results and RETURNSTATUS."""
         n = ler.u16()
         proc = ler.u16() if n == 0xFFFF else ler.bytes(n * 2).decode('utf-16-le').lower()
         ler.u16()
@@ -514,7 +593,7 @@ class Sessao(socketserver.BaseRequestHandler):
             params.append((nome, ler.valor(ler.tipo())))
         nomes = {10: 'sp_executesql', 11: 'sp_prepare', 12: 'sp_execute', 13: 'sp_prepexec', 15: 'sp_unprepare'}
         proc = nomes.get(proc, proc)
-        saida = b''
+        saida, status = b'', 0
         if proc == 'sp_executesql':
             saida = self.lote(params[0][1], self.valores(params[1] if len(params) > 1 else None, params[2:]), True)
         elif proc in ('sp_prepare', 'sp_prepexec'):
@@ -529,8 +608,12 @@ class Sessao(socketserver.BaseRequestHandler):
         elif proc == 'sp_unprepare':
             self.preparados.pop(params[0][1], None)
         else:
-            saida = token_erro(2812, "Could not find stored procedure '%s'." % proc) + token_done(DONEINPROC, DONE_MORE | DONE_ERROR, comando=0)
-        return saida + struct.pack('<Bi', RETURNSTATUS, 0) + token_done(DONEPROC, 0, comando=0xE0)
+            try:
+                status = lote.Interpretador(self, {}).procedimento(
+                    proc.split('.')[-1].strip('[]'), [(n.lstrip('@').lower() or None, v) for n, v in params])
+            except traducao.ErroSQL as e:
+                saida = token_erro(e.numero, str(e)) + token_done(DONEINPROC, DONE_MORE | DONE_ERROR, comando=0)
+        return saida + struct.pack('<Bi', RETURNSTATUS, status)
 
     @staticmethod
     def valores(declaracao, params):
