@@ -196,12 +196,18 @@ Public Class VB6Screen
         End Get
     End Property
 
+    Private _mousePointer As Integer
+
+    ''' <summary>VB6 Screen.MousePointer: the program's pointer until set back (the hourglass on
+    ''' every form while it is vbHourglass).</summary>
     Public Property MousePointer As Integer
         Get
-            Return If(Cursor.Current Is Cursors.WaitCursor, VBRUN.MousePointerConstants.vbHourglass, VBRUN.MousePointerConstants.vbDefault)
+            Return _mousePointer
         End Get
         Set(value As Integer)
-            Cursor.Current = If(value = VBRUN.MousePointerConstants.vbHourglass, Cursors.WaitCursor, Cursors.Default)
+            _mousePointer = value
+            Application.UseWaitCursor = (value = VBRUN.MousePointerConstants.vbHourglass OrElse value = VBRUN.MousePointerConstants.vbArrowHourglass)
+            Cursor.Current = If(VB6Support.Cursor6(value), Cursors.Default)
         End Set
     End Property
 

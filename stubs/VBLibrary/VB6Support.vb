@@ -1,5 +1,6 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 Imports System.Drawing
+Imports System.Windows.Forms
 
 ''' <summary>Conversions between VB6's and .NET's notions of dates, colours and units.</summary>
 Public NotInheritable Class VB6Support
@@ -36,6 +37,27 @@ Public NotInheritable Class VB6Support
             Return 1440.0F / _dpiY
         End Get
     End Property
+
+    Private Shared ReadOnly Cursores As New Dictionary(Of Integer, Cursor) From {
+        {0, Cursors.Default}, {1, Cursors.Arrow}, {2, Cursors.Cross}, {3, Cursors.IBeam}, {5, Cursors.SizeAll},
+        {6, Cursors.SizeNESW}, {7, Cursors.SizeNS}, {8, Cursors.SizeNWSE}, {9, Cursors.SizeWE}, {10, Cursors.UpArrow},
+        {11, Cursors.WaitCursor}, {12, Cursors.No}, {13, Cursors.AppStarting}, {14, Cursors.Help}, {15, Cursors.SizeAll}}
+
+    ''' <summary>The cursor of a VB6 MousePointer (vbHourglass the wait cursor, ...); Nothing for
+    ''' vbCustom (99): the control keeps its own.</summary>
+    Public Shared Function Cursor6(ByVal MousePointer As Integer) As Cursor
+        Dim c As Cursor = Nothing
+        If Cursores.TryGetValue(MousePointer, c) Then Return c
+        Return If(MousePointer = VBRUN.MousePointerConstants.vbCustom, Nothing, Cursors.Default)
+    End Function
+
+    ''' <summary>The VB6 MousePointer of a cursor (vbDefault for one it has no number for).</summary>
+    Public Shared Function MousePointer6(ByVal cursor As Cursor) As Integer
+        For Each par In Cursores
+            If par.Value Is cursor Then Return par.Key
+        Next
+        Return VBRUN.MousePointerConstants.vbDefault
+    End Function
 
     Public Shared Function PixelsToTwipsX(ByVal pixels As Double) As Single
         Return CSng(pixels * TwipsPerPixelX)

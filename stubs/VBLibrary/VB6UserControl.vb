@@ -162,14 +162,15 @@ Public Class VB6UserControl
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    ''' <summary>VB6 MousePointer (vbHourglass shows the wait cursor).</summary>
+    ''' <summary>VB6 MousePointer (vbHourglass shows the wait cursor; vbCustom keeps the control's own).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property MousePointer As Integer
         Get
-            Return If(Cursor Is Cursors.WaitCursor, VBRUN.MousePointerConstants.vbHourglass, VBRUN.MousePointerConstants.vbDefault)
+            Return VB6Support.MousePointer6(Cursor)
         End Get
         Set(value As Integer)
-            Cursor = If(value = VBRUN.MousePointerConstants.vbHourglass, Cursors.WaitCursor, Cursors.Default)
+            Dim c = VB6Support.Cursor6(value)
+            If c IsNot Nothing Then Cursor = c
         End Set
     End Property
 

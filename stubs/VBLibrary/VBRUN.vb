@@ -37,9 +37,35 @@ Namespace VBRUN
         vbButtonGraphical = 1
     End Enum
 
+    ''' <summary>VB6 FillStyle; the designer files name the values under several spellings (aliases).</summary>
     Public Enum FillStyleConstants
         vbFSSolid = 0
         vbFSTransparent = 1
+        vbHorizontalLine = 2
+        Solid = vbFSSolid
+        vbSolid = vbFSSolid
+        vb6FillSolid = vbFSSolid
+        vb6FSSolid = vbFSSolid
+        flFillStandard = vbFSSolid
+        back = vbFSSolid
+        Transparent = vbFSTransparent
+    End Enum
+
+    ''' <summary>VB6 DrawStyle (vbTransparent, as a designer names it: vbInvisible).</summary>
+    Public Enum DrawStyleConstants
+        vbSolid = 0
+        vbInvisible = 5
+        vbInsideSolid = 6
+        vbTransparent = vbInvisible
+    End Enum
+
+    Public Enum ShapeConstants
+        vbShapeRectangle = 0
+        vbShapeSquare = 1
+        vbShapeOval = 2
+        vbShapeCircle = 3
+        vbShapeRoundedRectangle = 4
+        vbShapeRoundedSquare = 5
     End Enum
 
     Public Enum ComboBoxConstants
@@ -95,7 +121,11 @@ End Enum
 
     Public Enum MousePointerConstants
         vbDefault = 0
+        vbArrow = 1
         vbHourglass = 11
+        vbArrowHourglass = 13
+        vbCustom = 99
+        [Default] = vbDefault
     End Enum
 
     Public Enum ScaleModeConstants
