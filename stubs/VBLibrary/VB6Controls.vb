@@ -514,6 +514,19 @@ Public Class VB6Shape
     Public Property BackColor As Color = SystemColors.Window
     Public Property BackStyle As VB6BackStyleConstants = VB6BackStyleConstants.vb6bsTransparent
 
+    Private _shape As VBRUN.ShapeConstants = VBRUN.ShapeConstants.vbShapeRectangle
+
+    ''' <summary>The figure drawn: rectangle, square, oval, circle, rounded rectangle or square (a
+    ''' square or circle is centred in the control's area, its side the shorter one).</summary>
+    Public Property Shape As VBRUN.ShapeConstants
+        Get
+            Return _shape
+        End Get
+        Set(value As VBRUN.ShapeConstants)
+            _shape = value : Redesenha()
+        End Set
+    End Property
+
     Public Property Left As Single
         Get
             Return _left
@@ -549,18 +562,37 @@ Public Class VB6Shape
 
     Protected Overrides Sub Desenha(g As Graphics)
         Dim r As New Rectangle(VB6Support.TwipsToPixelsX(_left), VB6Support.TwipsToPixelsY(_top), Math.Max(0, VB6Support.TwipsToPixelsX(_width) - 1), Math.Max(0, VB6Support.TwipsToPixelsY(_height) - 1))
-        If BackStyle = VB6BackStyleConstants.vb6bsOpaque Then
-            Using b As New SolidBrush(BackColor)
-                g.FillRectangle(b, r)
-            End Using
+        If _shape = VBRUN.ShapeConstants.vbShapeSquare OrElse _shape = VBRUN.ShapeConstants.vbShapeCircle OrElse _shape = VBRUN.ShapeConstants.vbShapeRoundedSquare Then
+            Dim lado = Math.Min(r.Width, r.Height)
+            r = New Rectangle(r.X + (r.Width - lado) \ 2, r.Y + (r.Height - lado) \ 2, lado, lado)
         End If
-        If FillStyle = VBRUN.FillStyleConstants.vbFSSolid Then
-            Using b As New SolidBrush(FillColor)
-                g.FillRectangle(b, r)
+        Using figura As New Drawing2D.GraphicsPath()
+            Select Case _shape
+                Case VBRUN.ShapeConstants.vbShapeOval, VBRUN.ShapeConstants.vbShapeCircle
+                    figura.AddEllipse(r)
+                Case VBRUN.ShapeConstants.vbShapeRoundedRectangle, VBRUN.ShapeConstants.vbShapeRoundedSquare
+                    Dim raio = Math.Max(1, Math.Min(r.Width, r.Height) \ 4)
+                    figura.AddArc(r.X, r.Y, raio * 2, raio * 2, 180, 90)
+                    figura.AddArc(r.Right - raio * 2, r.Y, raio * 2, raio * 2, 270, 90)
+                    figura.AddArc(r.Right - raio * 2, r.Bottom - raio * 2, raio * 2, raio * 2, 0, 90)
+                    figura.AddArc(r.X, r.Bottom - raio * 2, raio * 2, raio * 2, 90, 90)
+                    figura.CloseFigure()
+                Case Else
+                    figura.AddRectangle(r)
+            End Select
+            If BackStyle = VB6BackStyleConstants.vb6bsOpaque Then
+                Using b As New SolidBrush(BackColor)
+                    g.FillPath(b, figura)
+                End Using
+            End If
+            If FillStyle = VBRUN.FillStyleConstants.vbFSSolid Then
+                Using b As New SolidBrush(FillColor)
+                    g.FillPath(b, figura)
+                End Using
+            End If
+            Using p As New Pen(BorderColor, BorderWidth)
+                g.DrawPath(p, figura)
             End Using
-        End If
-        Using p As New Pen(BorderColor, BorderWidth)
-            g.DrawRectangle(p, r)
         End Using
     End Sub
 End Class
