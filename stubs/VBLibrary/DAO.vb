@@ -23,6 +23,13 @@ Partial Public Class DAODatabase
         End Get
     End Property
 
+    ''' <summary>The database's name (the connection's database).</summary>
+    Public ReadOnly Property Name As String
+        Get
+            Return _conexao.Database
+        End Get
+    End Property
+
     Public Property QueryTimeout As Integer = 60
 
     ''' <summary>Rows touched by the last Execute.</summary>
@@ -119,6 +126,33 @@ Partial Public Class DAOWorkspace
 
     Public Sub Rollback()
         For Each b In _bancos : b.Rollback() : Next
+    End Sub
+End Class
+
+''' <summary>DAO's DBEngine (VB6Methods.DBEngine6): its default workspace opens databases; other
+''' workspaces are made by CreateWorkspace. Without Jet here, a database opens by an ODBC
+''' connect string.</summary>
+Public Class DAODBEngine
+    Friend Shared ReadOnly Instancia As New DAODBEngine()
+    Private ReadOnly _padrao As New DAOWorkspace()
+
+    Private Sub New()
+    End Sub
+
+    Public Property DefaultUser As String = "admin"
+    Public Property DefaultPassword As String = ""
+    Public Property SystemDB As String = ""
+
+    Public Function CreateWorkspace(ByVal Name As String, ByVal UserName As String, ByVal Password As String, Optional ByVal UseType As Object = Nothing) As DAOWorkspace
+        Return New DAOWorkspace()
+    End Function
+
+    Public Function OpenDatabase(ByVal Name As String, Optional ByVal Options As Object = Nothing, Optional ByVal [ReadOnly] As Boolean = False, Optional ByVal Connect As String = "") As DAODatabase
+        Return _padrao.OpenDatabase(Name, Options, [ReadOnly], If(Connect, ""))
+    End Function
+
+    ''' <summary>DAO Idle: lets the engine finish its background work; with no Jet there is none.</summary>
+    Public Sub Idle(Optional ByVal Action As Object = Nothing)
     End Sub
 End Class
 

@@ -1,6 +1,7 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 Imports System.Data.Common
 Imports System.Reflection
+Imports Microsoft.VisualBasic.CompilerServices
 
 ''' <summary>DAO's Null: what a field holds when the database has no value. It converts and
 ''' concatenates as VB's DBNull does ("" in text joined with &amp;).</summary>
@@ -77,6 +78,31 @@ Public NotInheritable Class DAONull
 End Class
 
 Partial Public Class DAORecordset
+
+    ''' <summary>The field of that name (as rs(name)).</summary>
+    Public Function dbItem(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    ''' <summary>DAO Filter: the condition (a WHERE, as DataView reads it: =, &lt;&gt;, AND, OR, LIKE,
+    ''' IN, #dates#) that OpenRecordset applies.</summary>
+    Public Property Filter As String = ""
+
+    ''' <summary>DAO Recordset.OpenRecordset: a new recordset of this one's rows that pass Filter.</summary>
+    Public Function OpenRecordset(Optional ByVal Type As Object = Nothing, Optional ByVal Options As Object = Nothing) As DAORecordset
+        Dim vista As New DataView(Table) With {.RowFilter = If(Filter, "")}
+        Return New DAORecordset(vista.ToTable())
+    End Function
+
+    ''' <summary>DAO Bookmark: the current row's mark; setting it goes back to that row.</summary>
+    Public Property Bookmark As Byte()
+        Get
+            Return BitConverter.GetBytes(AbsolutePosition)
+        End Get
+        Set(value As Byte())
+            AbsolutePosition = BitConverter.ToInt32(value, 0)
+        End Set
+    End Property
 
     ''' <summary>The field of that name (or 0-based position) on the current row.</summary>
     Public Function Field(ByVal Name As Object) As DAOField
@@ -185,6 +211,104 @@ Public Class DAOFields
 End Class
 
 Partial Public Class DAOField
+
+    ''' <summary>The value of a field, or the operand itself.</summary>
+    Private Shared Function ValorDe(ByVal operando As Object) As Object
+        Dim campo = TryCast(operando, DAOField)
+        Return If(campo Is Nothing, operando, campo.Value)
+    End Function
+
+    ' A field stands for its value where a value is expected (VB6's default property Value):
+    ' converted, joined with &, added and compared as VB does with the value itself.
+    Public Shared Widening Operator CType(ByVal f As DAOField) As String
+        Return CStr(f.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal f As DAOField) As Integer
+        Return CInt(f.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal f As DAOField) As Short
+        Return CShort(f.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal f As DAOField) As Long
+        Return CLng(f.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal f As DAOField) As Double
+        Return CDbl(f.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal f As DAOField) As Decimal
+        Return CDec(f.Value)
+    End Operator
+
+    Public Shared Operator &(ByVal a As DAOField, ByVal b As Object) As String
+        Return CStr(Operators.ConcatenateObject(a.Value, ValorDe(b)))
+    End Operator
+    Public Shared Operator &(ByVal a As Object, ByVal b As DAOField) As String
+        Return CStr(Operators.ConcatenateObject(ValorDe(a), b.Value))
+    End Operator
+    Public Shared Operator &(ByVal a As DAOField, ByVal b As DAOField) As String
+        Return CStr(Operators.ConcatenateObject(a.Value, b.Value))
+    End Operator
+
+    Public Shared Operator +(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.AddObject(a.Value, ValorDe(b))
+    End Operator
+    Public Shared Operator +(ByVal a As Object, ByVal b As DAOField) As Object
+        Return Operators.AddObject(ValorDe(a), b.Value)
+    End Operator
+    Public Shared Operator +(ByVal a As DAOField, ByVal b As DAOField) As Object
+        Return Operators.AddObject(a.Value, b.Value)
+    End Operator
+
+    Public Shared Operator =(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectEqual(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator <>(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectNotEqual(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator =(ByVal a As Object, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectEqual(ValorDe(a), b.Value, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As Object, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectNotEqual(ValorDe(a), b.Value, False)
+    End Operator
+    Public Shared Operator =(ByVal a As DAOField, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectEqual(a.Value, b.Value, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As DAOField, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectNotEqual(a.Value, b.Value, False)
+    End Operator
+    Public Shared Operator <(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectLess(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator >(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectGreater(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator <=(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectLessEqual(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator >=(ByVal a As DAOField, ByVal b As Object) As Object
+        Return Operators.CompareObjectGreaterEqual(a.Value, ValorDe(b), False)
+    End Operator
+
+    ''' <summary>DAO's type of the field, from the column's.</summary>
+    Public ReadOnly Property Type As DAODataTypeEnum
+        Get
+            Select Case System.Type.GetTypeCode(_coluna.DataType)
+                Case TypeCode.Boolean : Return DAODataTypeEnum.dbBoolean
+                Case TypeCode.Byte : Return DAODataTypeEnum.dbByte
+                Case TypeCode.Int16 : Return DAODataTypeEnum.dbInteger
+                Case TypeCode.Int32 : Return DAODataTypeEnum.dbLong
+                Case TypeCode.Int64 : Return DAODataTypeEnum.dbBigInt
+                Case TypeCode.Decimal : Return DAODataTypeEnum.dbDecimal
+                Case TypeCode.Single : Return DAODataTypeEnum.dbSingle
+                Case TypeCode.Double : Return DAODataTypeEnum.dbDouble
+                Case TypeCode.DateTime : Return DAODataTypeEnum.dbDate
+                Case TypeCode.String : Return If(_coluna.MaxLength > 0 AndAlso _coluna.MaxLength <= 255, DAODataTypeEnum.dbText, DAODataTypeEnum.dbMemo)
+            End Select
+            If _coluna.DataType Is GetType(Guid) Then Return DAODataTypeEnum.dbGUID
+            Return DAODataTypeEnum.dbLongBinary
+        End Get
+    End Property
 
     ''' <summary>Bytes (binary) or characters (text) of the value; 0 for Null.</summary>
     Public ReadOnly Property FieldSize As Integer

@@ -5,6 +5,7 @@ Imports System.Windows.Forms
 ''' <summary>VB6 ComboBox: AddItem with an ItemData number per item (an Index below 0 or past
 ''' the end appends), ListIndex (-1 for none), List, ListCount, NewIndex, Clear and RemoveItem;
 ''' Click is raised whenever the selection changes.</summary>
+<VB6Object("VB.ComboBox")>
 Public Class VB6ComboBox
     Inherits ComboBox
 

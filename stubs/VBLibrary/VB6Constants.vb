@@ -3,6 +3,10 @@ Imports System.Drawing
 
 ''' <summary>VB6's global key-code constants.</summary>
 Public Module VB6Constants
+    ''' <summary>Show's style: modal.</summary>
+    Public Const vbModal As Short = 1
+    ''' <summary>MousePointer: the hourglass.</summary>
+    Public Const vbHourglass As Short = VBRUN.MousePointerConstants.vbHourglass
     Public Const vbKeyBack As Short = 8
     Public Const vbKeyTab As Short = 9
     Public Const vbKeyReturn As Short = 13

@@ -24,6 +24,7 @@ Public Class VB6PictureBox
 End Class
 
 ''' <summary>VB6 Frame: a captioned frame holding controls; positions and sizes in twips.</summary>
+<VB6Object("VB.Frame")>
 Public Class VB6Frame
     Inherits GroupBox
 

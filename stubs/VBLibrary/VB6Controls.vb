@@ -20,6 +20,7 @@ Friend Module modTwips
 End Module
 
 ''' <summary>VB6 Label: Caption, transparent back style, positions in twips.</summary>
+<VB6Object("VB.Label")>
 Public Class VB6Label
     Inherits Label
 
@@ -112,6 +113,7 @@ End Class
 
 ''' <summary>VB6 CheckBox: Value 0 unchecked, 1 checked, 2 grayed. Setting Value from code
 ''' does not raise Click; a user's click toggles Value, then raises Click.</summary>
+<VB6Object("VB.CheckBox")>
 Public Class VB6CheckBox
     Inherits CheckBox
 
@@ -157,6 +159,7 @@ End Class
 
 ''' <summary>VB6 CommandButton: Caption, ToolTipText, Picture shown when Style is graphical,
 ''' positions and sizes in twips.</summary>
+<VB6Object("VB.CommandButton")>
 Public Class VB6CommandButton
     Inherits Button
 
@@ -252,6 +255,7 @@ Public Class VB6CommandButton
 End Class
 
 ''' <summary>VB6 TextBox: SelStart, SetFocus.</summary>
+<VB6Object("VB.TextBox")>
 Public Class VB6TextBox
     Inherits TextBox
 
@@ -268,6 +272,11 @@ Public Class VB6TextBox
     Public Sub SetFocus()
         Focus()
     End Sub
+End Class
+
+''' <summary>The 3D check box (SSCheck): a VB6 check box.</summary>
+Public Class VB6SSCheck
+    Inherits VB6CheckBox
 End Class
 
 ''' <summary>A frame without border (a plain container); positions in twips.</summary>

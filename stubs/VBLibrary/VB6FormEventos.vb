@@ -213,10 +213,30 @@ Public Class VB6FormControls
     Implements IEnumerable
 
     Private ReadOnly _lista As New List(Of Control)
+    Private ReadOnly _form As Control
 
     Public Sub New(ByVal form As Control)
+        _form = form
         Junta(form)
     End Sub
+
+    ''' <summary>VB6 Controls.Add: a new control of the class that bears the ProgID (VB6Object), of
+    ''' that name, in the container (the form when none); invisible until shown, as in VB6.</summary>
+    Public Function Add(ByVal ProgID As String, ByVal Name As String, Optional ByVal Container As Object = Nothing) As Object
+        If _lista.Exists(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase)) Then
+            Throw New ArgumentException("Já existe um controle com o nome '" & Name & "'.")
+        End If
+        Dim tipo = VB6ObjectAttribute.FindType(ProgID)
+        If tipo Is Nothing OrElse Not GetType(Control).IsAssignableFrom(tipo) Then
+            Throw New ArgumentException("Cadeia de classe inválida: " & ProgID)
+        End If
+        Dim novo = CType(Activator.CreateInstance(tipo), Control)
+        novo.Name = Name
+        novo.Visible = False
+        CType(If(Container, _form), Control).Controls.Add(novo)
+        _lista.Add(novo)
+        Return novo
+    End Function
 
     Private Sub Junta(ByVal pai As Control)
         For Each c As Control In pai.Controls

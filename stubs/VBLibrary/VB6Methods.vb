@@ -3,14 +3,11 @@ Imports System.Windows.Forms
 Imports VB = Microsoft.VisualBasic
 
 ''' <summary>VB6's run-time functions with VB6's semantics.</summary>
-Partial Public NotInheritable Class VB6Methods
-
-    Private Sub New()
-    End Sub
+Partial Public Module VB6Methods
 
     ''' <summary>VB6 Format: "dd/mm/yyyy"-style date masks (m is month outside a time, minute
     ''' after h), "YYYY"/"DD" in any case, numeric masks as in .NET.</summary>
-    Public Shared Function Format6(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
+    Public Function Format6(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
         If Expression Is Nothing OrElse TypeOf Expression Is DBNull Then Return ""
         If String.IsNullOrEmpty(Style) Then Return VB.Strings.Format(Expression, Style)
         If TypeOf Expression Is Date OrElse (TypeOf Expression Is String AndAlso LooksLikeDateMask(Style) AndAlso IsDate6(Expression)) Then
@@ -22,14 +19,14 @@ Partial Public NotInheritable Class VB6Methods
         Return VB.Strings.Format(Expression, Style)
     End Function
 
-    Private Shared Function LooksLikeDateMask(ByVal mask As String) As Boolean
+    Private Function LooksLikeDateMask(ByVal mask As String) As Boolean
         Dim m = mask.ToLowerInvariant()
         Return m.Contains("d") OrElse m.Contains("y") OrElse m.Contains("h") OrElse (m.Contains("m") AndAlso Not m.Contains("#") AndAlso Not m.Contains("0"))
     End Function
 
     ''' <summary>Turns a VB6 date mask into a .NET one: d/y in any case, m as month unless it
     ''' follows an h (then minutes), h as 24-hour hours, n as minutes.</summary>
-    Friend Shared Function ToNetDateMask(ByVal mask As String) As String
+    Friend Function ToNetDateMask(ByVal mask As String) As String
         Dim sb As New System.Text.StringBuilder
         Dim afterHour As Boolean = False
         Dim i As Integer = 0
@@ -61,10 +58,10 @@ Partial Public NotInheritable Class VB6Methods
         Return sb.ToString()
     End Function
 
-    Private Shared _app As VB6App
+    Private _app As VB6App
 
     ''' <summary>VB6's App object of the program.</summary>
-    Public Shared ReadOnly Property App6 As VB6App
+    Public ReadOnly Property App6 As VB6App
         Get
             If _app Is Nothing Then _app = New VB6App()
             Return _app
@@ -73,66 +70,94 @@ Partial Public NotInheritable Class VB6Methods
 
     ''' <summary>VB6 CreateObject: an object of the class that carries the ProgID (VB6Object
     ''' attribute) among the loaded assemblies; else COM's CreateObject (an error where there is no COM).</summary>
-    Public Shared Function CreateObject6(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
+    Public Function CreateObject6(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
         Dim tipo = VB6ObjectAttribute.FindType([Class])
         If tipo IsNot Nothing Then Return Activator.CreateInstance(tipo)
         Return VB.Interaction.CreateObject([Class], ServerName)
     End Function
 
-    Public Shared Function TypeName6(ByVal VarName As Object) As String
+    Public Function TypeName6(ByVal VarName As Object) As String
         Return VB.Information.TypeName(VarName)
     End Function
 
     ''' <summary>VB6 Timer: the seconds since midnight, with their fraction.</summary>
-    Public Shared Function Timer6() As Single
+    Public Function Timer6() As Single
         Return CSng(VB.DateAndTime.Timer)
     End Function
 
-    Public Shared Function Len6(ByVal Expression As Object) As Integer
+    Public Function Len6(ByVal Expression As Object) As Integer
         If Expression Is Nothing OrElse TypeOf Expression Is DBNull Then Return 0
         Return CStr(Expression).Length
     End Function
 
     ''' <summary>VB6 Left$: the first Length characters ("" for Nothing).</summary>
-    Public Shared Function Left6(ByVal Str As String, ByVal Length As Integer) As String
+    Public Function Left6(ByVal Str As String, ByVal Length As Integer) As String
         Return VB.Strings.Left(Str, Length)
     End Function
 
     ''' <summary>VB6 Right$: the last Length characters ("" for Nothing).</summary>
-    Public Shared Function Right6(ByVal Str As String, ByVal Length As Integer) As String
+    Public Function Right6(ByVal Str As String, ByVal Length As Integer) As String
         Return VB.Strings.Right(Str, Length)
     End Function
 
-    Public Shared Function Split6(ByVal Expression As String, Optional ByVal Delimiter As String = " ", Optional ByVal Limit As Integer = -1, Optional ByVal Compare As CompareMethod = CompareMethod.Binary) As String()
+    Public Function Split6(ByVal Expression As String, Optional ByVal Delimiter As String = " ", Optional ByVal Limit As Integer = -1, Optional ByVal Compare As CompareMethod = CompareMethod.Binary) As String()
         Return VB.Strings.Split(Expression, Delimiter, Limit, Compare)
     End Function
 
     ''' <summary>VB6 String: the first character of Character repeated Number times.</summary>
-    Public Shared Function String6(ByVal Number As Integer, ByVal Character As Object) As String
+    Public Function String6(ByVal Number As Integer, ByVal Character As Object) As String
         Dim c As Char = If(TypeOf Character Is String, CStr(Character)(0), ChrW(CInt(Character)))
         Return New String(c, Number)
     End Function
 
-    Public Shared Function Str6(ByVal Number As Object) As String
+    Public Function Str6(ByVal Number As Object) As String
         Return VB.Conversion.Str(Number)
     End Function
 
+    ''' <summary>VB6 Abs: the absolute value, of the value's own type (Null stays Null, Empty is 0).</summary>
+    Public Function Abs6(ByVal Number As Object) As Object
+        If Number Is Nothing Then Return 0
+        If IsDBNull(Number) OrElse TypeOf Number Is DAONull Then Return Number
+        Select Case Type.GetTypeCode(Number.GetType())
+            Case TypeCode.Decimal : Return Math.Abs(CDec(Number))
+            Case TypeCode.Double : Return Math.Abs(CDbl(Number))
+            Case TypeCode.Single : Return Math.Abs(CSng(Number))
+            Case TypeCode.Int64 : Return Math.Abs(CLng(Number))
+            Case TypeCode.Int32 : Return Math.Abs(CInt(Number))
+            Case TypeCode.Int16 : Return Math.Abs(CShort(Number))
+            Case TypeCode.Byte, TypeCode.UInt16, TypeCode.UInt32, TypeCode.UInt64 : Return Number
+            Case Else : Return Math.Abs(CDbl(Number))
+        End Select
+    End Function
+
+    ''' <summary>VB6 MsgBox: shows the message (the program's title when none is given); the button chosen.</summary>
+    Public Function MsgBox6(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+        Return VB.Interaction.MsgBox(Prompt, Buttons, Title)
+    End Function
+
+    ''' <summary>VB6's DAO DBEngine: opens databases and workspaces.</summary>
+    Public ReadOnly Property DBEngine6 As DAODBEngine
+        Get
+            Return DAODBEngine.Instancia
+        End Get
+    End Property
+
     ''' <summary>VB6 Array: a new Object array of the values, from index 0.</summary>
-    Public Shared Function Array6(ParamArray valores() As Object) As Object()
+    Public Function Array6(ParamArray valores() As Object) As Object()
         Return CType(valores.Clone(), Object())
     End Function
 
-    Public Shared Function IsDate6(ByVal Expression As Object) As Boolean
+    Public Function IsDate6(ByVal Expression As Object) As Boolean
         Return VB.Information.IsDate(Expression)
     End Function
 
-    Public Shared Function DoEvents6() As Integer
+    Public Function DoEvents6() As Integer
         Application.DoEvents()
         Return Application.OpenForms.Count
     End Function
 
     ''' <summary>VB6 Unload: closes (UnloadMode vbFormCode) and disposes the form.</summary>
-    Public Shared Sub Unload6(ByVal Obj As Object)
+    Public Sub Unload6(ByVal Obj As Object)
         Dim frm = TryCast(Obj, Form)
         If frm IsNot Nothing Then
             Dim frm6 = TryCast(frm, VB6Form)
@@ -148,25 +173,25 @@ Partial Public NotInheritable Class VB6Methods
 
     ''' <summary>VB6 End: closes the open forms and ends the program there (the open files are
     ''' closed); nothing after the call runs.</summary>
-    Public Shared Sub ApplicationExit6()
+    Public Sub ApplicationExit6()
         Application.Exit()
         VB.FileSystem.FileClose()
         Environment.Exit(0)
     End Sub
 
-    Public Shared ReadOnly Property Screen6 As VB6Screen
+    Public ReadOnly Property Screen6 As VB6Screen
         Get
             Return VB6Screen.Instance
         End Get
     End Property
 
-    Public Shared ReadOnly Property Clipboard6 As VB6Clipboard
+    Public ReadOnly Property Clipboard6 As VB6Clipboard
         Get
             Return VB6Clipboard.Instance
         End Get
     End Property
 
-End Class
+End Module
 
 ''' <summary>VB6's Screen object: sizes in twips.</summary>
 Public Class VB6Screen
@@ -253,6 +278,70 @@ Public NotInheritable Class VB6ArrayMethods
 
     ''' <summary>VB6 Erase: a dynamic array is released (Nothing); the other arrays that the
     ''' statement named come after it (passed by value, they are left to the caller).</summary>
+    ''' <summary>VB6 ReDim a(l To u [, l2 To u2 ...]): a new array whose last index in each dimension
+    ''' is u (a .NET array starts at 0); the elements of a class that stood for a VB6 user type are
+    ''' new instances, as VB6's were values. RedimPreserve6 keeps what fits of the old contents.</summary>
+    Public Shared Sub Redim6(Of T)(ByRef Arr As T(), ByVal Lower As Integer, ByVal Upper As Integer)
+        Arr = CType(NovoArray(GetType(T), Nothing, Upper), T())
+    End Sub
+
+    Public Shared Sub Redim6(Of T)(ByRef Arr As T(,), ByVal Lower1 As Integer, ByVal Upper1 As Integer, ByVal Lower2 As Integer, ByVal Upper2 As Integer)
+        Arr = CType(NovoArray(GetType(T), Nothing, Upper1, Upper2), T(,))
+    End Sub
+
+    Public Shared Sub Redim6(Of T)(ByRef Arr As T(,,), ByVal Lower1 As Integer, ByVal Upper1 As Integer, ByVal Lower2 As Integer, ByVal Upper2 As Integer, ByVal Lower3 As Integer, ByVal Upper3 As Integer)
+        Arr = CType(NovoArray(GetType(T), Nothing, Upper1, Upper2, Upper3), T(,,))
+    End Sub
+
+    Public Shared Sub Redim6(Of T)(ByRef Arr As T(,,,), ByVal Lower1 As Integer, ByVal Upper1 As Integer, ByVal Lower2 As Integer, ByVal Upper2 As Integer, ByVal Lower3 As Integer, ByVal Upper3 As Integer, ByVal Lower4 As Integer, ByVal Upper4 As Integer)
+        Arr = CType(NovoArray(GetType(T), Nothing, Upper1, Upper2, Upper3, Upper4), T(,,,))
+    End Sub
+
+    ''' <summary>ReDim of a Variant: the bounds as pairs (lower, upper) of each dimension.</summary>
+    Public Shared Sub Redim6(ByRef Arr As Object, ParamArray Bounds As Integer())
+        Arr = NovoArray(TipoDosElementos(Arr), Nothing, SoSuperiores(Bounds))
+    End Sub
+
+    Public Shared Sub RedimPreserve6(Of T)(ByRef Arr As T(), ByVal Lower As Integer, ByVal Upper As Integer)
+        Arr = CType(NovoArray(GetType(T), Arr, Upper), T())
+    End Sub
+
+    Public Shared Sub RedimPreserve6(Of T)(ByRef Arr As T(,), ByVal Lower1 As Integer, ByVal Upper1 As Integer, ByVal Lower2 As Integer, ByVal Upper2 As Integer)
+        Arr = CType(NovoArray(GetType(T), Arr, Upper1, Upper2), T(,))
+    End Sub
+
+    Public Shared Sub RedimPreserve6(ByRef Arr As Object, ParamArray Bounds As Integer())
+        Arr = NovoArray(TipoDosElementos(Arr), TryCast(Arr, Array), SoSuperiores(Bounds))
+    End Sub
+
+    Private Shared Function SoSuperiores(ByVal limites As Integer()) As Integer()
+        Return Enumerable.Range(0, Math.Max(1, limites.Length \ 2)).Select(Function(i) If(2 * i + 1 < limites.Length, limites(2 * i + 1), 0)).ToArray()
+    End Function
+
+    Private Shared Function TipoDosElementos(ByVal arr As Object) As Type
+        Return If(TypeOf arr Is Array, arr.GetType().GetElementType(), GetType(Object))
+    End Function
+
+    Private Shared Function NovoArray(ByVal tipo As Type, ByVal antigo As Array, ParamArray superiores As Integer()) As Array
+        Dim novo = Array.CreateInstance(tipo, superiores.Select(Function(u) Math.Max(0, u + 1)).ToArray())
+        Dim instancia = tipo.IsClass AndAlso tipo IsNot GetType(String) AndAlso tipo IsNot GetType(Object) AndAlso
+                        Not tipo.IsAbstract AndAlso tipo.GetConstructor(Type.EmptyTypes) IsNot Nothing
+        Dim indices(superiores.Length - 1) As Integer
+        For n = 0 To novo.Length - 1
+            Dim resto = n
+            For d = superiores.Length - 1 To 0 Step -1
+                indices(d) = resto Mod novo.GetLength(d)
+                resto \= novo.GetLength(d)
+            Next
+            If antigo IsNot Nothing AndAlso antigo.Rank = novo.Rank AndAlso Enumerable.Range(0, novo.Rank).All(Function(d) indices(d) < antigo.GetLength(d)) Then
+                novo.SetValue(antigo.GetValue(indices), indices)
+            ElseIf instancia Then
+                novo.SetValue(Activator.CreateInstance(tipo), indices)
+            End If
+        Next
+        Return novo
+    End Function
+
     Public Shared Sub Erase6(Of T)(ByRef Arr As T(), ParamArray Outros As Object())
         Arr = Nothing
     End Sub

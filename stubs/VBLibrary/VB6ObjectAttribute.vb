@@ -20,8 +20,18 @@ Public Class VB6ObjectAttribute
 
     Public Property TranslateProperties As String = ""
 
+    Private Shared ReadOnly Achados As New Concurrent.ConcurrentDictionary(Of String, Type)(StringComparer.OrdinalIgnoreCase)
+
     ''' <summary>Finds the type that carries this ProgID in the loaded assemblies.</summary>
     Public Shared Function FindType(ByVal progId As String) As Type
+        Dim achado As Type = Nothing
+        If Achados.TryGetValue(progId, achado) Then Return achado
+        achado = Procura(progId)
+        If achado IsNot Nothing Then Achados(progId) = achado
+        Return achado
+    End Function
+
+    Private Shared Function Procura(ByVal progId As String) As Type
         For Each asm In AppDomain.CurrentDomain.GetAssemblies()
             Dim tipos As Type()
             Try

@@ -4,11 +4,11 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports VB = Microsoft.VisualBasic
 
-Partial Public NotInheritable Class VB6Methods
+Partial Public Module VB6Methods
 
     ''' <summary>VB6 Dir: the first file (or folder, with vbDirectory) that matches the path's
     ''' pattern, "" when none.</summary>
-    Public Shared Function Dir6(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
+    Public Function Dir6(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
         Dim caminho = If(PathName, "")
         If (Attributes And FileAttribute.Directory) = FileAttribute.Directory AndAlso Directory.Exists(caminho) Then
             Return Path.GetFileName(caminho.TrimEnd("\"c, "/"c))
@@ -22,7 +22,7 @@ Partial Public NotInheritable Class VB6Methods
     End Function
 
     ''' <summary>VB6 Load: creates the form's window (and runs its Load) without showing it.</summary>
-    Public Shared Sub Load6(ByVal Obj As Object)
+    Public Sub Load6(ByVal Obj As Object)
         Dim frm = TryCast(Obj, Form)
         If frm IsNot Nothing AndAlso Not frm.IsHandleCreated Then
             Dim h = frm.Handle
@@ -30,15 +30,15 @@ Partial Public NotInheritable Class VB6Methods
     End Sub
 
     ''' <summary>VB6 IsNumeric: a number in the current culture (an empty text is not).</summary>
-    Public Shared Function IsNumeric6(ByVal Expression As Object) As Boolean
+    Public Function IsNumeric6(ByVal Expression As Object) As Boolean
         Return VB.Information.IsNumeric(Expression)
     End Function
 
     ''' <summary>VB6 CDate: a date or a text read as a date (dd/mm/yyyy here).</summary>
-    Public Shared Function CDate6(ByVal Expression As Object) As Date
+    Public Function CDate6(ByVal Expression As Object) As Date
         Return CDate(Expression)
     End Function
-End Class
+End Module
 
 Partial Public NotInheritable Class VB6VariantMethods
 
@@ -55,6 +55,16 @@ Partial Public NotInheritable Class VB6VariantMethods
             Return Nothing
         End Get
     End Property
+
+    ''' <summary>VB6 Chr: the character of that code (0-255 in the system's code page).</summary>
+    Public Shared Function Chr6(ByVal CharCode As Integer) As String
+        Return Microsoft.VisualBasic.Strings.Chr(CharCode)
+    End Function
+
+    ''' <summary>VB6 CurDir: the current folder (the drive argument does not matter here).</summary>
+    Public Shared Function CurDir6(Optional ByVal Drive As String = "") As String
+        Return IO.Directory.GetCurrentDirectory()
+    End Function
 
     Public Shared Function IsNull6(ByVal Expression As Object) As Boolean
         Return TypeOf Expression Is DBNull
@@ -145,6 +155,16 @@ Public NotInheritable Class VB6FileMethods
     End Sub
 
     ''' <summary>VB6 Print #: the values on one line.</summary>
+    ''' <summary>VB6 Line Input #: the next line of the file (without its line break).</summary>
+    Public Shared Function FileLineInput6(ByVal FileNumber As Integer) As String
+        Return FileSystem.LineInput(FileNumber)
+    End Function
+
+    ''' <summary>VB6 EOF: whether the file's end was reached.</summary>
+    Public Shared Function EOF6(ByVal FileNumber As Integer) As Boolean
+        Return FileSystem.EOF(FileNumber)
+    End Function
+
     Public Shared Sub FilePrintLine6(ByVal FileNumber As Integer, ParamArray Output As Object())
         VB.FileSystem.PrintLine(FileNumber, Output)
     End Sub
@@ -208,6 +228,59 @@ Public Module DAOConstantes
     Public Const vbKeyA As Short = 65
     Public Const vbKeyC As Short = 67
 End Module
+
+''' <summary>DAO's field types (DAOField.Type).</summary>
+Public Enum DAODataTypeEnum
+    dbBoolean = 1
+    dbByte = 2
+    dbInteger = 3
+    dbLong = 4
+    dbCurrency = 5
+    dbSingle = 6
+    dbDouble = 7
+    dbDate = 8
+    dbBinary = 9
+    dbText = 10
+    dbLongBinary = 11
+    dbMemo = 12
+    dbGUID = 15
+    dbBigInt = 16
+    dbDecimal = 20
+    dbTimeStamp = 23
+End Enum
+
+''' <summary>DAO's enumerations, by their DAO names.</summary>
+Namespace DAOEnums
+    Public Enum RecordsetTypeEnum
+        dbOpenTable = 1
+        dbOpenDynaset = 2
+        dbOpenSnapshot = 4
+        dbOpenForwardOnly = 8
+        dbOpenDynamic = 16
+    End Enum
+
+    Public Enum RecordsetOptionEnum
+        dbDenyWrite = 1
+        dbDenyRead = 2
+        dbReadOnly = 4
+        dbAppendOnly = 8
+        dbSQLPassThrough = 64
+        dbFailOnError = 128
+        dbSeeChanges = 512
+    End Enum
+
+    Public Enum WorkspaceTypeEnum
+        dbUseODBC = 1
+        dbUseJet = 2
+    End Enum
+
+    Public Enum DriverPromptEnum
+        dbDriverComplete = 0
+        dbDriverNoPrompt = 1
+        dbDriverPrompt = 2
+        dbDriverCompleteRequired = 3
+    End Enum
+End Namespace
 
 Namespace Enumeradores
     ''' <summary>Options (parOpcoes) of a query: emSQLPadrao, the standard 512.</summary>

@@ -3,15 +3,10 @@ Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Windows.Forms
 
-''' <summary>The 3D option button (SSOption): Value is whether it is chosen; its picture stands
-''' where PictureAlignment says; Validate is raised before the focus leaves.</summary>
-Public Class VB6SSOption
+''' <summary>VB6 OptionButton: Value is whether it is chosen.</summary>
+<VB6Object("VB.OptionButton")>
+Public Class VB6OptionButton
     Inherits RadioButton
-
-    Private _alinhamento As Threed.Constants_PictureAlignment = Threed.Constants_PictureAlignment.vb3dCenter
-
-    ''' <summary>VB6 Validate: Cancel keeps the focus here.</summary>
-    Public Event Validate(ByRef Cancel As Boolean)
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Value As Boolean
@@ -22,6 +17,17 @@ Public Class VB6SSOption
             Checked = value
         End Set
     End Property
+End Class
+
+''' <summary>The 3D option button (SSOption): an option button whose picture stands where
+''' PictureAlignment says; Validate is raised before the focus leaves.</summary>
+Public Class VB6SSOption
+    Inherits VB6OptionButton
+
+    Private _alinhamento As Threed.Constants_PictureAlignment = Threed.Constants_PictureAlignment.vb3dCenter
+
+    ''' <summary>VB6 Validate: Cancel keeps the focus here.</summary>
+    Public Event Validate(ByRef Cancel As Boolean)
 
     ''' <summary>Where the picture stands (the 3D controls' left/right/centre and top/middle/bottom).</summary>
     Public Property PictureAlignment As Threed.Constants_PictureAlignment

@@ -19,6 +19,7 @@ Public Enum VB6BorderStyleConstants
     None = 0
     vbBorderStyleNone = 0
     vbFixedSingle = 1
+    FixedSingle = 1
 End Enum
 
 Public Enum VB6AppearanceConstants
