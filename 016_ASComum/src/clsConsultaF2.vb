@@ -135,6 +135,9 @@ Public Class clsConsultaF2
         Arquitetura = 1
         ArquiteturaContainer = 2
         GridPaginada = 3
+        ' Names LC's lookups give the paged grid (each sets SQL and its columns).
+        Normal = GridPaginada : Sql = GridPaginada : ConsultaIntegral = GridPaginada
+        EditaGrid = GridPaginada : F2CargaInicial = GridPaginada
     End Enum
 
     ''' <summary>

@@ -17,6 +17,8 @@ Public Class clsFornecedorContato
         Email
         Site
         Outros
+        ' LC's names for the same kinds.
+        CTT_Telefone = Telefone : CTT_Fax = Fax : CTT_EMail = Email : CTT_Site = Site : CTT_Outros = Outros
     End Enum
 
     ''' <summary>

@@ -13,6 +13,8 @@ Public Class clsFornecedorEndereco
     Public Enum enuTpEndereco As Integer
         Comercial = 1
         Correspondencia = 2
+        ENU_EnderecoComercial = Comercial
+        ENU_EnderecoCorrespondencia = Correspondencia
     End Enum
 
     ''' <summary>

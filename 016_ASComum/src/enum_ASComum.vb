@@ -61,6 +61,9 @@ Public Enum enuUF As Short
     <EnumValue("RR", "Roraima")> RR : <EnumValue("SC", "Santa Catarina")> SC
     <EnumValue("SP", "São Paulo")> SP : <EnumValue("SE", "Sergipe")> SE
     <EnumValue("TO", "Tocantins")> TO_
+    ' The names LC's callers give four of the states.
+    <EnumValue("RJ", "Rio de Janeiro")> UF_RJ = RJ : <EnumValue("SP", "São Paulo")> São_Paulo = SP
+    <EnumValue("SC", "Santa Catarina")> Santa_Catarina = SC : <EnumValue("RS", "Rio Grande do Sul")> Rio_Grande_Do_Sul = RS
 End Enum
 
 ''' <summary>
@@ -156,6 +159,11 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     Empenho = 1
     Complementar = 2
     Requisicao = 3
+    ' The names LC's callers use: a plain request is the commitment request, one from a price
+    ' registry comes through a requisition; a pre-commitment is a kind of its own.
+    ENU_Pedido = Empenho
+    ENU_PedidoRegistroPreco = Requisicao
+    PreEmpenho = 4
 End Enum
 
 ''' <summary>
@@ -166,6 +174,7 @@ Public Enum enuLeiLicitacao
     <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> LEI_8666 = 1
     ''' <summary>14.133 - Licitações e Contratos Administrativos</summary>
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> LEI_14133 = 2
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133_21 = LEI_14133
 End Enum
 
 ''' <summary>
@@ -199,6 +208,11 @@ Public Enum enuModulosLC
     '''     Módulo Licitações e Contratos ADM.
     ''' </summary>
     <EnumValue("Módulo LC ADM", "")> ADM = 6
+    ' The names LC's location texts use: the process phases are in the Processos module, the
+    ' registers (Cadastros) in LC ADM, the accountability reports in the main module.
+    <EnumValue("Módulo Processos", "")> LC = PROCESSOS
+    <EnumValue("Módulo LC ADM", "")> [AS] = ADM
+    <EnumValue("Módulo Principal", "")> SC = PRINCIPAL
 End Enum
 
 ''' <summary>

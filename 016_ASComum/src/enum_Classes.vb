@@ -20,6 +20,10 @@ Public Enum enuTipoRetornoConsulta
     NaoExiste = 0      'Não Existe
     ExisteUM = 1       'Existe Um
     ExisteMais = 2     'Existe Muitos
+    ' The names LC's callers use for the same three answers.
+    NaoLocalizado = NaoExiste
+    Existe = ExisteUM : LocalizadoUnico = ExisteUM : achou = ExisteUM
+    LocalizadoVariosRegistros = ExisteMais : achou_nvariasocorrencias = ExisteMais
 End Enum
 
 Public Enum enuOcorrenciaINSCON As Integer

@@ -104,6 +104,34 @@ Public Module modEnuProcessoLC
     DispensaPorLimite = DISPENSA_POR_LIMITE
     <EnumValue("Dispensa por Justificativa")>
     DispensaPorJustificativa = DISPENSA_POR_JUSTIFICATIVA
+    ' The names LC's own callers use. The bidding kinds (price registry, pouch, the modalities)
+    ' are all type 4; credentialing, public call and joining another's price registry (carona)
+    ' are unenforceability, type 3, as LC's data marks them.
+    <EnumValue("Processo Licitatório")>
+    Licitacao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    ModalidadeLicitatoria = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    Modalidade = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    REGISTRO_PRECO = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    MALOTE = Licitatorio
+    <EnumValue("Dispensa por Limite")>
+    DispensaInexigibilidadeValorLancadoLei = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    DispensaInexigibilidadeValorLancadoArt = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Inexigibilidade")>
+    InexigibilidadeArt = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    CREDENCIAMENTO = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    Chamamento = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    Adesao = inexigibilidade
+    ' The first type past the two waivers (modLCUG.3 tells "tipo Dispensa" below it).
+    <EnumValue("Inexigibilidade")>
+    ConveniosConcedidos = inexigibilidade
   End Enum
 
   ''' <summary>
@@ -144,6 +172,8 @@ Public Module modEnuProcessoLC
     SUSPENSAO_PROCESSO = 101
     CREDENCIAMENTO_FORNECEDOR = 110
     CREDENCIAMENTO_ITENS = 111
+    ' LC's name for the publication whose removal reopens the Audesp process (SP).
+    Publicacao = PUBLICACAO_HOMOLOGACAO
   End Enum
 
   ''' <summary>
@@ -221,6 +251,8 @@ Public Module modEnuProcessoLC
     DispensaComDisputa = 4
     <EnumValue(" Não se Aplica")>
     NaoSeAplica = 5
+    <EnumValue("Aberto/Fechado")>
+    Aberto_Fechado = AbertoFechado
   End Enum
 
   ''' <summary>
@@ -269,6 +301,29 @@ Public Module modEnuProcessoLC
     AlienacaoBemTomadaPreco = ALIENACAO_BENS_TOMADA_PRECO
     <EnumValue("Pregão")>
     PregaoEletronico = PREGAO
+    ' More names LC's callers use. The Banco do Brasil portal's pregões are pregões; its external
+    ' price registry asks the same edital fields as a concorrência.
+    <EnumValue("Pregão")>
+    Pregão = PREGAO
+    <EnumValue("Pregão")>
+    PREGAO_ELETRONICO = PREGAO
+    <EnumValue("Pregão")>
+    BB_PREGAO_PRESENCIAL = PREGAO
+    <EnumValue("Pregão")>
+    BB_PREGAO_PRESENCIAL1 = PREGAO
+    <EnumValue("Pregão")>
+    MaiorLanceDiferenca = PREGAO
+    <EnumValue("Concorrência")>
+    RPL_EXTERNA = CONCORRENCIA
+    <EnumValue("Tomada de Preço")>
+    TOMADA_DE_PRECO = TOMADA_PRECO
+    <EnumValue("Concorrência - Alienação de Bens")>
+    AlienacaoConcorrencia = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    AlienacaoTomadaPreco = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Chamamento Público/Credenciamento")>
+    CH_ChamamentoPublico = CHAMAMENTO_CREDENCIAMENTO
+    Dispensa = NENHUMA
   End Enum
 
   ''' <summary>
@@ -290,6 +345,11 @@ Public Module modEnuProcessoLC
     CHAMAMENTO_PUBLICO = 3
     <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
     CARONA = 4
+    ' LC's names for the credentialing kinds that carry the "Chamamento Público/Credenciamento" label.
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    Credenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento PR)")>
+    NaoDefinido = CREDENCIAMENTO_PR
   End Enum
 
 End Module

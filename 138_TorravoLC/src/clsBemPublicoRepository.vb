@@ -130,15 +130,15 @@ Public Class clsBemPublicoRepository
     End Function
 
     Public Shared Function ConsultaDescricaoFuncaoBemPublicoTCE(parIdFuncao As Integer) As String
-        Return RetornaValorSqlString("SELECT DSFUNCAO AS DESCRICAO_FUNCAO FROM FUNCAO WHERE ID = " & parIdFuncao, "DESCRICAO_FUNCAO")
+        Return clsSQL.RetornaValorSqlString("SELECT DSFUNCAO AS DESCRICAO_FUNCAO FROM FUNCAO WHERE ID = " & parIdFuncao, "DESCRICAO_FUNCAO")
     End Function
 
     Public Shared Function ConsultaDescricaoBemPublicoTCE(parIdBemPublico As Integer) As String
-        Return RetornaValorSqlString("SELECT DESCRICAO AS DESCRICAO_BEM_PUBLICO FROM BEM_PUBLICO_TCE WHERE ID = " & parIdBemPublico, "DESCRICAO_BEM_PUBLICO")
+        Return clsSQL.RetornaValorSqlString("SELECT DESCRICAO AS DESCRICAO_BEM_PUBLICO FROM BEM_PUBLICO_TCE WHERE ID = " & parIdBemPublico, "DESCRICAO_BEM_PUBLICO")
     End Function
 
     Public Shared Function ConsultaDescricaoSubfuncaoBemPublicoTCE(parIdSubfuncaoBemPublico As Integer) As String
-        Return RetornaValorSqlString("SELECT DSPROGRAMA AS DESCRICAO_SUBFUNCAO FROM PROGRAMA WHERE ID = " & parIdSubfuncaoBemPublico, "DESCRICAO_SUBFUNCAO")
+        Return clsSQL.RetornaValorSqlString("SELECT DSPROGRAMA AS DESCRICAO_SUBFUNCAO FROM PROGRAMA WHERE ID = " & parIdSubfuncaoBemPublico, "DESCRICAO_SUBFUNCAO")
     End Function
 
     ''' <summary>

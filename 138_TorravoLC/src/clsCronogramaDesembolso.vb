@@ -57,7 +57,7 @@ Public Class clsCronogramaDesembolso
         Catch ex As Exception
             ' Errors go to supTrataErro and are not rethrown, so the list may hold only the months
             ' read before the failure.
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Sub

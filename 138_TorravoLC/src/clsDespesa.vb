@@ -209,7 +209,7 @@ Public Class clsDespesa
       Return supValorSQL(lSQL.ToString(), 0, glbDataBaseODBC, "inPossuiPermissao", 0)
     Catch ex As Exception
       ' A failing query is reported through supTrataErro and then read as no permission.
-      supTrataErro(Err, Nothing)
+      Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
       Return False
     End Try
   End Function

@@ -93,6 +93,8 @@ Public Class clsESfingeEnumerator
         <EnumValue("Não Considera")> Nao = 1
         <EnumValue("Considera Todas")> Todas = 2
         <EnumValue("Considera Somente com Contrato")> ComContrato = 3
+        ' The choice a unit without one stored takes.
+        <EnumValue("Não Considera")> AguaredarRespostaAssinado = Nao
     End Enum
 
     Public Enum enuColunasHistorico

@@ -438,7 +438,7 @@ Public Class clsPEAnulacaoRepository
             ' The WHERE clause keeps only the permission row of the current user, so a user
             ' with no row for this managing unit gets the "not found" message above. This
             ' check covers users whose row exists but does not grant access.
-            If query.Field("inPossuiPermissao").AsShort <> enuSimNao.Sim Then
+            If query.Field("inPossuiPermissao").AsShort <> enuSinNao.Sim Then
                 modTrataErrosCompat.LancaMsgInterrupcao("O Usuário não possui acesso a Unidade Gestora relacionada.", Nothing)
             End If
 

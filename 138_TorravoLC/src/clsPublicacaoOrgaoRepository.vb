@@ -33,7 +33,7 @@ Public Class clsPublicacaoOrgaoRepository
             ' The inner join drops any publication that has no licitação-subject row in this view,
             ' so such a publication is never returned.
             query.Append("  INNER JOIN VW_FENRETEC_REGESFINGE_ULT_OCORRE E ON E.ID_PUBLICACAO_ORGAO = PO.ID AND E.CODIGO_ASSUNTO = " & CShort(modEnuProcessoLC.enuFENRETEC_REGESFINGE_Assunto.licitacao))
-            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(modEnuProcessoLC.enuTipoPublicacao.Homologacao))
+            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(enuTipoPublicacao.Homologacao))
             query.Append("   AND P.ID_PROCESSO_LICITATORIO = " & idProcessoLicitatorio)
             query.Append("   AND P.SEQUENCIA = " & sequencia)
             ' Ordering by ID as well breaks ties between rows with the same date, so the same row
@@ -62,7 +62,7 @@ Public Class clsPublicacaoOrgaoRepository
             query.Append(" INNER JOIN PUBLICACAO_ORGAO PO")
             query.Append("    ON PO.ID_PUBLICACAO = P.ID")
             query.Append("  INNER JOIN VW_FENRETEC_REGESFINGE_ULT_OCORRE E ON E.ID_PUBLICACAO_ORGAO = PO.ID AND E.CODIGO_ASSUNTO = " & CShort(modEnuProcessoLC.enuFENRETEC_REGESFINGE_Assunto.contrato))
-            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(modEnuProcessoLC.enuTipoPublicacao.Extrato))
+            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(enuTipoPublicacao.Extrato))
             query.Append("   AND P.ID_PROCESSO_LICITATORIO = " & idProcessoLicitatorio)
             query.Append("   AND P.ID_INSTRUMENTO_CONTRATUAL = " & idInstrumentoContratual)
             query.Append("   AND P.SEQUENCIA = 1")
@@ -89,7 +89,7 @@ Public Class clsPublicacaoOrgaoRepository
             ' Additive terms are filtered by the contrato subject code, the same code used for
             ' contracts.
             query.Append("  INNER JOIN VW_FENRETEC_REGESFINGE_ULT_OCORRE E ON E.ID_PUBLICACAO_ORGAO = PO.ID AND E.CODIGO_ASSUNTO = " & CShort(modEnuProcessoLC.enuFENRETEC_REGESFINGE_Assunto.contrato))
-            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(modEnuProcessoLC.enuTipoPublicacao.TermoAditivo))
+            query.Append(" WHERE P.ID_TIPO_PUBLICACAO = " & CShort(enuTipoPublicacao.TermoAditivo))
             query.Append("   AND P.ID_PROCESSO_LICITATORIO = " & idProcessoLicitatorio)
             query.Append("   AND P.ID_TERMO_ADITIVO = " & idTermoAditivo)
             query.Append("   AND P.SEQUENCIA = 1")

@@ -68,7 +68,7 @@ Public Class clsRelatorioForneItensCredenciadoController
             ' CShort on the year relies on ValidaCamposProcesso having stopped the load when the
             ' year was blank.
             Dim processoLicitatorio = clsProcessoLicitatorioService.CarregaProcessoLicitatorioPorNumeroProcesso(CShort(Form.mskdtAnoProcesso.Text),
-                                                                                                                clsProcessoLicitatorioService.Modalidade.ChamamentoPublico,
+                                                                                                                modEnuProcessoLC.enuTipoProcesso.inexigibilidade,
                                                                                                                 CInt(Form.msknrProcesso.Text),
                                                                                                                 clsConversaoService.ParaShort(Form.mskcdUnidadeGestora.Text, 0))
             Form.msknrModalidade.Text = processoLicitatorio.NumeroModalidade.ToString()
@@ -124,7 +124,7 @@ Public Class clsRelatorioForneItensCredenciadoController
         Dim codigoFornecedor As Integer
         ' An empty year or process number becomes 0, so the supplier search still runs without a
         ' process.
-        If clsProponenteService.ConsultaF2(codigoFornecedor, clsConversaoService.ParaShort(Form.mskdtAnoProcesso.Text, 0), clsProcessoLicitatorioService.Modalidade.ChamamentoPublico, clsProponenteService.TipoProponente.Fornecedor, clsConversaoService.ParaInteger(Form.msknrProcesso.Text, 0)) Then
+        If clsProponenteService.ConsultaF2(codigoFornecedor, clsConversaoService.ParaShort(Form.mskdtAnoProcesso.Text, 0), modEnuProcessoLC.enuTipoProcesso.inexigibilidade, modEnuProcessoLC.enuTipoModalidade.CHAMAMENTO_CREDENCIAMENTO, clsConversaoService.ParaInteger(Form.msknrProcesso.Text, 0)) Then
             Form.mskcdFornecedor.Text = codigoFornecedor.ToString()
             SendKeys("{TAB}", False)
         End If
@@ -133,7 +133,7 @@ Public Class clsRelatorioForneItensCredenciadoController
     Friend Sub ValidaFornecedor()
         Try
             If String.IsNullOrWhiteSpace(Form.mskcdFornecedor.Text) Then Exit Sub
-            Dim fornecedor = clsProponenteService.CarregaProponente(CInt(Form.mskcdFornecedor.Text), clsConversaoService.ParaShort(Form.mskdtAnoProcesso.Text, 0), clsProcessoLicitatorioService.Modalidade.ChamamentoPublico, clsProponenteService.TipoProponente.Fornecedor, clsConversaoService.ParaInteger(Form.msknrProcesso.Text, 0))
+            Dim fornecedor = clsProponenteService.CarregaProponente(CInt(Form.mskcdFornecedor.Text), clsConversaoService.ParaShort(Form.mskdtAnoProcesso.Text, 0), modEnuProcessoLC.enuTipoProcesso.inexigibilidade, modEnuProcessoLC.enuTipoModalidade.CHAMAMENTO_CREDENCIAMENTO, clsConversaoService.ParaInteger(Form.msknrProcesso.Text, 0))
             Form.mskcdFornecedor.Description = fornecedor.NomeFantasia
 
         Catch ex As MsgInterrupcaoException
@@ -162,8 +162,8 @@ Public Class clsRelatorioForneItensCredenciadoController
             ValidaCamposProcesso(Form.msknrModalidade)
 
             Dim processoLicitatorio = clsProcessoLicitatorioService.CarregaProcessoLicitatorioPorNumeroModalidade(CShort(Form.mskdtAnoProcesso.Text),
-                                                                                                                clsProcessoLicitatorioService.Modalidade.ChamamentoPublico,
-                                                                                                                clsProcessoLicitatorioService.TipoProcesso.Licitatorio,
+                                                                                                                modEnuProcessoLC.enuTipoProcesso.inexigibilidade,
+                                                                                                                modEnuProcessoLC.enuTipoModalidade.CHAMAMENTO_CREDENCIAMENTO,
                                                                                                                 CInt(Form.msknrModalidade.Text),
                                                                                                                 clsConversaoService.ParaShort(Form.mskcdUnidadeGestora.Text, 0))
 

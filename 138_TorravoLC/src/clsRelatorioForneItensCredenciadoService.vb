@@ -18,7 +18,7 @@ Public Class clsRelatorioForneItensCredenciadoService
     End Sub
 
     Friend Shared Sub Imprime(filtro As clsRelatorioForneItensCredenciadoRepository.clsFiltro)
-        Dim objRelatorio As New clsRelatorioStimulsoftLC(NOME_RELATORIO, Resources.My.Resources.LCCredenciamentoDescredenciamento)
+        Dim objRelatorio As New clsRelatorioStimulsoftLC(NOME_RELATORIO, Global.Torravo.LC.My.Resources.Resources.LCCredenciamentoDescredenciamento)
         objRelatorio.MontaCabecalho(retornaTituloRelatorio(filtro))
 
         ' The filter itself is passed to the report so the chosen criteria can be printed.

@@ -13,7 +13,7 @@ Public Class clsView_ITEMDEMATERIAL
     ''' Unlike the other registry views, Tipo is Integracao. The table is read from the IntegracaoAF
     ''' base, not the CM one.
     ''' </summary>
-    Private _Tipo As TTipoView = TTipoView.Integracao
+    Private _Tipo As TTipoView = TTipoView.IntegracaoAF
 
     Public Overrides ReadOnly Property Tipo() As TTipoView
         Get

@@ -7,4 +7,7 @@ Public Enum enuTipoInstrumentoContratual
     CartaContrato = 2
     Autorizacao = 3
     OrdemServico = 4
+    ' The instruments that bind a commitment, as the request-annulment query names them.
+    ContratoEmpenho = Contrato
+    PropostaAdesao = CartaContrato
 End Enum

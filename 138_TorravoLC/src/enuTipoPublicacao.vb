@@ -8,4 +8,6 @@ Public Enum enuTipoPublicacao
     TermoAditivoAta = 6
     RESCISAO = 7
     Homologacao = 8
+    ' A contract's extract, as the publications of contracts are read.
+    Extrato = Contrato
 End Enum

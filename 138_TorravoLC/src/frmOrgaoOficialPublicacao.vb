@@ -1038,7 +1038,7 @@ Partial Public Class frmOrgaoOficialPublicacao
             If Not glfFornecedor.EOF Then
                 ' Only legal entities are accepted, even when the code was typed instead of chosen
                 ' through the filtered lookup.
-                If glfFornecedor.Tipo_Pessoa() <> TUTIPOPESSOA.tpPessoaJuridica Then
+                If glfFornecedor.Tipo_Pessoa() <> Global.AS.Comum.enuTipoPessoa.PessoaJuridica Then
                     supSMsgBox("Fornecedor deve ser pessoa jurídica.", 48)
                     mskcdfornecedor.Text = ""
                     supVoltaCampo(mskcdfornecedor)

@@ -76,7 +76,7 @@ Public Class frmPECronogramaDesembolso
             End If
 
         Catch ex As Exception
-            Call supTrataErro(Err, Nothing)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Sub
@@ -86,7 +86,7 @@ Public Class frmPECronogramaDesembolso
         Try
             observadores.Item(0).Fetch(Me, Row, Col, Value)
         Catch ex As Exception
-            Call supTrataErro(Err, Nothing)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Sub
@@ -119,7 +119,7 @@ Public Class frmPECronogramaDesembolso
             End If
 
         Catch ex As Exception
-            Call supTrataErro(Err, Nothing)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Sub

@@ -488,7 +488,7 @@ Trata_Erro:
                 lQuery.Append(" SELECT ID_PROPONENTE, COUNT(*) AS Quantidade ")
                 lQuery.Append(" FROM VW_CREDENCIAMENTO_ITEM_ATUAL ")
                 lQuery.Append(String.Format(" WHERE ID_PROCESSOLICITATORIO = {0} ", pIdProcesso))
-                lQuery.Append(String.Format("   AND CODIGO_TIPO_OCORRENCIA = {0} ", CShort(enuTipoOcorrencia.Cotacao)))
+                lQuery.Append(String.Format("   AND CODIGO_TIPO_OCORRENCIA = {0} ", CShort(enuTipoOcorrenciaCredenciamento.CREDENCIAMENTO)))
                 lQuery.Append(" GROUP BY ID_PROPONENTE ")
                 lQuery.Open("", -1)
 
@@ -547,7 +547,7 @@ Trata_Erro:
     ''' </summary>
     Public Function TipoNivelJulgamentoValido(ByVal pTipoNivelJulgamento As SUControls.ISUComboBox, ByVal pProposta() As glbProposta, ByRef pMensagem As String) As Boolean
 
-        If Global.[AS].Comum.modXLIB.glbPrefeitura.UF = 21 AndAlso pTipoNivelJulgamento.ListCount > 0 AndAlso pTipoNivelJulgamento.ListIndex > -1 AndAlso pTipoNivelJulgamento.ItemData(pTipoNivelJulgamento.ListIndex) = enuTipoDeNivelJulgamento.Global AndAlso pProposta.Count > 1 Then
+        If Global.[AS].Comum.modXLIB.glbPrefeitura.UF = 21 AndAlso pTipoNivelJulgamento.ListCount > 0 AndAlso pTipoNivelJulgamento.ListIndex > -1 AndAlso pTipoNivelJulgamento.ItemData(pTipoNivelJulgamento.ListIndex) = enuTP_NIVEL_JULGAMENTO.MenorPrecoGlobal AndAlso pProposta.Count > 1 Then
 
             Dim CodigoFornecedorVencedor As Integer = 0
 

@@ -61,7 +61,7 @@ Public Module modLCItens
     Public Function fugValidaTipoExecucaoValorFixo(parclsItem As clsContainer, parTipoCredenciamento As enuTipoCredenciamento) As Boolean
         Try
             If (parTipoCredenciamento = enuTipoCredenciamento.Credenciamento Or parTipoCredenciamento = enuTipoCredenciamento.NaoDefinido) Then
-                If parclsItem.LocateWhere("CODIGO_TIPO_EXECUCAO = " & CStr(enuTipoExecucao.ValorFixo), True) Then
+                If parclsItem.LocateWhere("CODIGO_TIPO_EXECUCAO = " & CStr(frmDigitacaoItens.enuTipoExecucao.enuValorFixo), True) Then
                     supSMsgBox("Existem itens com o Tipo de Execução por Valor Fixo." & vbCrLf & _
                                "Para processos cuja Natureza da Inexigibilidade é do tipo ""Chamamento Público/Credenciamento"", não será permitido a utilização do tipo de execução por valor fixo.", vbExclamation)
                     fugValidaTipoExecucaoValorFixo = False

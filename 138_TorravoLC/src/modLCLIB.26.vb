@@ -121,7 +121,7 @@ Partial Public Module modLCLIB
             For Each pi As Reflection.PropertyInfo In pObjeto.GetType.GetProperties
                 If pi.GetCustomAttributes(GetType(Global.AS.Comum.AttributeCampoLog), True).Length > 0 Then
                     If Not pi.GetValue(pObjeto, Nothing) Is Nothing Then
-                        If pTipoLog = enuTipoLog.GRAVACAO Then
+                        If pTipoLog = enuTipoLog.Grava Then
                             If CType(pi.GetCustomAttributes(GetType(Global.AS.Comum.AttributeCampoLog), True)(0), Global.AS.Comum.AttributeCampoLog).UsaCampoGrava Then
                                 strTextoLog &= pi.Name & ":" & pi.GetValue(pObjeto, Nothing).ToString & "; "
                             End If

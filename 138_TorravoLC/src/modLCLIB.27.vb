@@ -69,7 +69,7 @@ Partial Public Module modLCLIB
     ''' Inclui/altera o help topic id referente a funcionalidade para os controles que
     ''' responderão pela aplicação.
     ''' </summary>
-    Public Sub subPoeHelpContexIdObjetos(ByVal parForm As VB6Form)
+    Public Sub subPoeHelpContexIdObjetos(ByVal parForm As Object)
 
 
         Dim iytermo As Short

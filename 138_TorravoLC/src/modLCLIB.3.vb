@@ -55,7 +55,7 @@ Partial Public Module modLCLIB
                 wDizParticipantes = funVerificaQuadroSocietario(wrsParticipantes("cdFornecedor").Value, parDtVigencia)
                 If Not wDizParticipantes Then
                     wFornecedorQuadroSocietarioInvalido = True
-                    wParticipantes = (wParticipantes & wrsParticipantes("cdFornecedor").Value & " - " & ProcuraNmFornecedor(wrsParticipantes("cdFornecedor").Value) & Chr(13))
+                    wParticipantes = (wParticipantes & wrsParticipantes("cdFornecedor").Value & " - " & funProcuraNmFornecedor(wrsParticipantes("cdFornecedor").Value) & Chr(13))
                 End If
                 wrsParticipantes.MoveNext()
             Next

@@ -329,7 +329,7 @@ Partial Public Module modLCLIB
             Return True
 
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
             Return False
         End Try
 

@@ -271,7 +271,7 @@ Partial Public Module modLCUG
                     If supCreateRecordset("INSERT INTO ContaContabilExtraOrcamentaria (cdUnidadeGestora, cdContaContabil, idContaContabil," & _
                                        "dsContaContabil, cdNivelContabil)" & _
                                        " VALUES (" & parcdUnidadeGestora & ", " & arContas(i).cdContaContabil & ", " & _
-                                           "'A'," & Chr$(34) & supDuplicaAspas(arContas(i).dsContaContabil) & Chr$(34) & ", " & _
+                                           "'A'," & Chr(34) & supDuplicaAspas(arContas(i).dsContaContabil) & Chr(34) & ", " & _
                                            "'" & arContas(i).cdNivelContabil & "'" & _
                                        ")", _
                            0, glbDatabase, glbDataBaseODBC, TipoRecordset.Snapshot, glbPlataforma) <> 0 Then

@@ -1090,7 +1090,7 @@ TrataErro:
 
         Catch ex As Exception
             ' Errors return False through supTrataErro.
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
             Return False
         End Try
     End Function
