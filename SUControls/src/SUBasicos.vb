@@ -36,8 +36,7 @@ Partial Public Class SUImage
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 End Class
@@ -80,7 +79,7 @@ Partial Public Class SUFrame
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUFrame.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -90,7 +89,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUFrame.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get
@@ -100,7 +99,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
+    Public Shadows Property Width As Single Implements ISUFrame.Width
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Width)
         End Get
@@ -110,7 +109,7 @@ Partial Public Class SUFrame
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
+    Public Shadows Property Height As Single Implements ISUFrame.Height
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Height)
         End Get

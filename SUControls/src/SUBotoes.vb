@@ -82,8 +82,7 @@ Partial Public Class SUCommandButton
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(Me, _toolTipText)
+            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 
@@ -133,7 +132,7 @@ Partial Public Class SUCommandButton
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single
+    Public Shadows Property Left As Single Implements ISUCommandButton.Left
         Get
             Return VB6Support.PixelsToTwipsX(MyBase.Left)
         End Get
@@ -143,7 +142,7 @@ Partial Public Class SUCommandButton
     End Property
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single
+    Public Shadows Property Top As Single Implements ISUCommandButton.Top
         Get
             Return VB6Support.PixelsToTwipsY(MyBase.Top)
         End Get

@@ -338,6 +338,7 @@ Public Enum SUGridAlignment
     vbCenter = sugAlignCenter
     vtAlignCenter = sugAlignCenter
     wccCenter = sugAlignCenter
+    [Default] = sugAlignLeft
 End Enum
 
 Public Enum SUGridColumnDataType
@@ -793,6 +794,8 @@ Public Enum SUGridScrollBar
     suVertical = Vertical
     VScrollBar = Vertical
     suScrollBarBoth = Both
+    [False] = None
+    [In] = None
 End Enum
 
 ''' <summary>Where a column's value list comes from: its own VList (internal) or the program.</summary>
@@ -957,6 +960,7 @@ Public Enum SUGridFontStyle
     sgfsBoldUnderline = Bold Or Underline
     suBoldUnderline = Bold Or Underline
     fsUnderline = Underline
+    [Default] = Regular
 End Enum
 
 <Flags>
@@ -1058,4 +1062,16 @@ Public Module modSUInformacoes
     ''' <summary>Refresh flags of SUGrid.Refresh: 0 repaints what is shown; this one also
     ''' re-measures the header.</summary>
     Public Const sugGridRefreshIconHeaderDefault As Integer = 1
+    ''' <summary>ColumnEditAttributes flag: the value is shown left-aligned while edited.</summary>
+    Public Const sulEditDisplayLeft As Integer = SUGridEditAttributesFlags.suEditDisplayLeft
 End Module
+
+''' <summary>What a column allows while its cells are edited (SUGrid.ColumnEditAttributes):
+''' suChangeAllowed makes the column editable; the others are the program's settings of the
+''' editor, kept with the column.</summary>
+<Flags>
+Public Enum SUGridEditAttributesFlags
+    suDecimalEntry = 1
+    suEditDisplayLeft = 2
+    suChangeAllowed = 32
+End Enum

@@ -155,6 +155,7 @@ Public Enum SUMaskButton
     vbGetData = Version1
     vbfDateCombo = Version1
     vrLupa = Version1
+    [New] = Version1
 End Enum
 
 ''' <summary>How a mask changes the case of what is typed.</summary>
@@ -313,8 +314,7 @@ Partial Public Class SUMask
         End Get
         Set(value As String)
             _toolTipText = If(value, "")
-            If _toolTip Is Nothing Then _toolTip = New ToolTip()
-            _toolTip.SetToolTip(TextBox, _toolTipText)
+            SUFontes.MostraDica(TextBox, _toolTip, _toolTipText)
         End Set
     End Property
 

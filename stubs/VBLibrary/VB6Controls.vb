@@ -20,6 +20,7 @@ Friend Module modTwips
 End Module
 
 ''' <summary>VB6 Label: Caption, transparent back style, positions in twips.</summary>
+<VB6Object("VB.Label")>
 Public Class VB6Label
     Inherits Label
 
@@ -112,6 +113,7 @@ End Class
 
 ''' <summary>VB6 CheckBox: Value 0 unchecked, 1 checked, 2 grayed. Setting Value from code
 ''' does not raise Click; a user's click toggles Value, then raises Click.</summary>
+<VB6Object("VB.CheckBox")>
 Public Class VB6CheckBox
     Inherits CheckBox
 
@@ -157,6 +159,7 @@ End Class
 
 ''' <summary>VB6 CommandButton: Caption, ToolTipText, Picture shown when Style is graphical,
 ''' positions and sizes in twips.</summary>
+<VB6Object("VB.CommandButton")>
 Public Class VB6CommandButton
     Inherits Button
 
@@ -252,6 +255,7 @@ Public Class VB6CommandButton
 End Class
 
 ''' <summary>VB6 TextBox: SelStart, SetFocus.</summary>
+<VB6Object("VB.TextBox")>
 Public Class VB6TextBox
     Inherits TextBox
 
@@ -268,6 +272,11 @@ Public Class VB6TextBox
     Public Sub SetFocus()
         Focus()
     End Sub
+End Class
+
+''' <summary>The 3D check box (SSCheck): a VB6 check box.</summary>
+Public Class VB6SSCheck
+    Inherits VB6CheckBox
 End Class
 
 ''' <summary>A frame without border (a plain container); positions in twips.</summary>
@@ -514,6 +523,19 @@ Public Class VB6Shape
     Public Property BackColor As Color = SystemColors.Window
     Public Property BackStyle As VB6BackStyleConstants = VB6BackStyleConstants.vb6bsTransparent
 
+    Private _shape As VBRUN.ShapeConstants = VBRUN.ShapeConstants.vbShapeRectangle
+
+    ''' <summary>The figure drawn: rectangle, square, oval, circle, rounded rectangle or square (a
+    ''' square or circle is centred in the control's area, its side the shorter one).</summary>
+    Public Property Shape As VBRUN.ShapeConstants
+        Get
+            Return _shape
+        End Get
+        Set(value As VBRUN.ShapeConstants)
+            _shape = value : Redesenha()
+        End Set
+    End Property
+
     Public Property Left As Single
         Get
             Return _left
@@ -549,18 +571,37 @@ Public Class VB6Shape
 
     Protected Overrides Sub Desenha(g As Graphics)
         Dim r As New Rectangle(VB6Support.TwipsToPixelsX(_left), VB6Support.TwipsToPixelsY(_top), Math.Max(0, VB6Support.TwipsToPixelsX(_width) - 1), Math.Max(0, VB6Support.TwipsToPixelsY(_height) - 1))
-        If BackStyle = VB6BackStyleConstants.vb6bsOpaque Then
-            Using b As New SolidBrush(BackColor)
-                g.FillRectangle(b, r)
-            End Using
+        If _shape = VBRUN.ShapeConstants.vbShapeSquare OrElse _shape = VBRUN.ShapeConstants.vbShapeCircle OrElse _shape = VBRUN.ShapeConstants.vbShapeRoundedSquare Then
+            Dim lado = Math.Min(r.Width, r.Height)
+            r = New Rectangle(r.X + (r.Width - lado) \ 2, r.Y + (r.Height - lado) \ 2, lado, lado)
         End If
-        If FillStyle = VBRUN.FillStyleConstants.vbFSSolid Then
-            Using b As New SolidBrush(FillColor)
-                g.FillRectangle(b, r)
+        Using figura As New Drawing2D.GraphicsPath()
+            Select Case _shape
+                Case VBRUN.ShapeConstants.vbShapeOval, VBRUN.ShapeConstants.vbShapeCircle
+                    figura.AddEllipse(r)
+                Case VBRUN.ShapeConstants.vbShapeRoundedRectangle, VBRUN.ShapeConstants.vbShapeRoundedSquare
+                    Dim raio = Math.Max(1, Math.Min(r.Width, r.Height) \ 4)
+                    figura.AddArc(r.X, r.Y, raio * 2, raio * 2, 180, 90)
+                    figura.AddArc(r.Right - raio * 2, r.Y, raio * 2, raio * 2, 270, 90)
+                    figura.AddArc(r.Right - raio * 2, r.Bottom - raio * 2, raio * 2, raio * 2, 0, 90)
+                    figura.AddArc(r.X, r.Bottom - raio * 2, raio * 2, raio * 2, 90, 90)
+                    figura.CloseFigure()
+                Case Else
+                    figura.AddRectangle(r)
+            End Select
+            If BackStyle = VB6BackStyleConstants.vb6bsOpaque Then
+                Using b As New SolidBrush(BackColor)
+                    g.FillPath(b, figura)
+                End Using
+            End If
+            If FillStyle = VBRUN.FillStyleConstants.vbFSSolid Then
+                Using b As New SolidBrush(FillColor)
+                    g.FillPath(b, figura)
+                End Using
+            End If
+            Using p As New Pen(BorderColor, BorderWidth)
+                g.DrawPath(p, figura)
             End Using
-        End If
-        Using p As New Pen(BorderColor, BorderWidth)
-            g.DrawRectangle(p, r)
         End Using
     End Sub
 End Class
