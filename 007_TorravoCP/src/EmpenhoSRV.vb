@@ -4,7 +4,7 @@ Imports GARMETIX.Financeira.Dominio
 Imports GARMETIX.Financeira.Utils
 
 Public Class EmpenhoSRV
-    Private empenhoDAO As MelroNex.EmpenhoDAO = New MelroNex.EmpenhoDAO
+    Private empenhoDAO As EmpenhoDAO = New EmpenhoDAO
 
     ''' <summary>
     ''' Suggests the legal-basis code from the bidding type. Outside the rule's scope it returns 0,

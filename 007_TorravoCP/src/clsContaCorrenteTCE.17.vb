@@ -16,7 +16,7 @@ Partial Public Class clsContaCorrenteTCE
 										   ByVal parContaContabil As Integer,
 										   ByVal pardtAlteracao As Date,
 										   ByVal parValor As Decimal,
-										   ByVal parInsere As SULibrary.clsContainerDB)
+										   ByVal parInsere As clsContainerDB)
 
 		parInsere.Data.fieldbyname("cdUsuario").AsInteger = SULibrary.modSULIB.glbCdUsuario
 		parInsere.Data.fieldbyname("dtAtual").AsDate = modCalendario.fugRetornaDataCorrente
