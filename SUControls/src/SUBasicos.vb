@@ -41,20 +41,11 @@ Partial Public Class SUImage
     End Property
 End Class
 
-''' <summary>A framed container with its caption drawn in the border.</summary>
+''' <summary>A framed container with its caption drawn in the border: VB6Frame's (Caption,
+''' twips), the one that Controls6.Add("suComCtl.ocxFrame", ...) creates.</summary>
+<VB6Object("suComCtl.ocxFrame")>
 Partial Public Class SUFrame
-    Inherits GroupBox
-
-    ''' <summary>VB6 Caption: the text.</summary>
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Caption As String
-        Get
-            Return Text
-        End Get
-        Set(value As String)
-            Text = value
-        End Set
-    End Property
+    Inherits VB6Frame
 
     Private _semBorda As Boolean
 
@@ -78,43 +69,39 @@ Partial Public Class SUFrame
         If Position = 0 Then BringToFront() Else SendToBack()
     End Sub
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single Implements ISUFrame.Left
+    Private Property ISU_Left As Single Implements ISUFrame.Left
         Get
-            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+            Return Left
         End Get
         Set(value As Single)
-            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+            Left = value
         End Set
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single Implements ISUFrame.Top
+    Private Property ISU_Top As Single Implements ISUFrame.Top
         Get
-            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+            Return Top
         End Get
         Set(value As Single)
-            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+            Top = value
         End Set
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single Implements ISUFrame.Width
+    Private Property ISU_Width As Single Implements ISUFrame.Width
         Get
-            Return VB6Support.PixelsToTwipsX(MyBase.Width)
+            Return Width
         End Get
         Set(value As Single)
-            MyBase.Width = VB6Support.TwipsToPixelsX(value)
+            Width = value
         End Set
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single Implements ISUFrame.Height
+    Private Property ISU_Height As Single Implements ISUFrame.Height
         Get
-            Return VB6Support.PixelsToTwipsY(MyBase.Height)
+            Return Height
         End Get
         Set(value As Single)
-            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+            Height = value
         End Set
     End Property
 End Class
@@ -309,3 +296,11 @@ Friend Module SUArrasto
         Return New PointF(VB6Support.PixelsToTwipsX(p.X), VB6Support.PixelsToTwipsY(p.Y))
     End Function
 End Module
+
+Namespace Enumeracoes
+    ''' <summary>The button that Enter answers in a question (supFMsgBox's parBotaoPadrao):
+    ''' tDefaultNENHUM keeps the style's own default.</summary>
+    Public Enum Tecla
+        tDefaultNENHUM = 0
+    End Enum
+End Namespace

@@ -3,22 +3,22 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports VBLibrary
 
-''' <summary>A command button with VB6's members: a Picture (and DisabledPicture shown while
-''' disabled), a tooltip, VB6 mouse events and positions in twips.</summary>
+''' <summary>A command button with VB6CommandButton's members (Caption, ToolTipText, positions in
+''' twips) and its own Picture, shown whatever the Style (and DisabledPicture shown while disabled),
+''' and VB6 mouse events.</summary>
 Partial Public Class SUCommandButton
-    Inherits Button
+    Inherits VB6CommandButton
     Implements ISUCommandButton
 
     Private _picture As Image
     Private _disabledPicture As Image
-    Private _toolTip As ToolTip
-    Private _toolTipText As String = ""
 
     Public Shadows Event MouseDown(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     Public Shadows Event MouseMove(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
 
-    Public Property Style As VBRUN.ButtonConstants = VBRUN.ButtonConstants.vbButtonStandard
+    ''' <summary>VB6 Style, kept apart from VB6CommandButton's: this button shows its Picture in either style.</summary>
+    Public Shadows Property Style As VBRUN.ButtonConstants = VBRUN.ButtonConstants.vbButtonStandard
     Public Property MaskColor As Color = Color.Magenta
 
     Private _useMaskColor As Boolean
@@ -41,7 +41,7 @@ Partial Public Class SUCommandButton
         End Get
     End Property
 
-    Public Property Picture As Image
+    Public Shadows Property Picture As Image
         Get
             Return _picture
         End Get
@@ -76,13 +76,12 @@ Partial Public Class SUCommandButton
         MostraImagem()
     End Sub
 
-    Public Property ToolTipText As String Implements ISUCommandButton.ToolTipText
+    Private Property ISU_ToolTipText As String Implements ISUCommandButton.ToolTipText
         Get
-            Return _toolTipText
+            Return ToolTipText
         End Get
         Set(value As String)
-            _toolTipText = If(value, "")
-            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
+            ToolTipText = value
         End Set
     End Property
 
@@ -131,43 +130,21 @@ Partial Public Class SUCommandButton
         RaiseEvent MouseUp(b, s, x, y)
     End Sub
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Left As Single Implements ISUCommandButton.Left
+    Private Property ISU_Left As Single Implements ISUCommandButton.Left
         Get
-            Return VB6Support.PixelsToTwipsX(MyBase.Left)
+            Return Left
         End Get
         Set(value As Single)
-            MyBase.Left = VB6Support.TwipsToPixelsX(value)
+            Left = value
         End Set
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single Implements ISUCommandButton.Top
+    Private Property ISU_Top As Single Implements ISUCommandButton.Top
         Get
-            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+            Return Top
         End Get
         Set(value As Single)
-            MyBase.Top = VB6Support.TwipsToPixelsY(value)
-        End Set
-    End Property
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Width As Single
-        Get
-            Return VB6Support.PixelsToTwipsX(MyBase.Width)
-        End Get
-        Set(value As Single)
-            MyBase.Width = VB6Support.TwipsToPixelsX(value)
-        End Set
-    End Property
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Height As Single
-        Get
-            Return VB6Support.PixelsToTwipsY(MyBase.Height)
-        End Get
-        Set(value As Single)
-            MyBase.Height = VB6Support.TwipsToPixelsY(value)
+            Top = value
         End Set
     End Property
 End Class

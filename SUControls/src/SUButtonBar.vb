@@ -11,8 +11,8 @@ Imports VBLibrary
 ''' does nothing when that validation fails). Set as the form's CancelButton, Esc clicks "Limpa".
 ''' </summary>
 Partial Public Class SUButtonBar
-    Inherits UserControl
-    Implements ISUButtonBar, IButtonControl, ISupportInitialize
+    Inherits VB6UserControl
+    Implements ISUButtonBar, IButtonControl
 
     Private ReadOnly _buttons As SUButtonBarButtons
     Private ReadOnly _faixa As FlowLayoutPanel
@@ -96,7 +96,6 @@ Partial Public Class SUButtonBar
     Public Property Menu As Object Implements ISUButtonBar.Menu
 
     Public Property HelpContextID As Integer
-    Public Property KeyPreview As Boolean
 
     Public Property Align As VBRUN.AlignConstants
         Get
@@ -164,13 +163,6 @@ Partial Public Class SUButtonBar
         f.Location = New Point(area.Left + Math.Max(0, (area.Width - f.Width) \ 2), area.Top + Math.Max(0, (area.Height - f.Height) \ 2))
     End Sub
 
-    <Browsable(False)>
-    Public ReadOnly Property hWnd As Integer
-        Get
-            Return Handle.ToInt32()
-        End Get
-    End Property
-
     Private Property ISU_Enabled As Boolean Implements ISUButtonBar.Enabled
         Get
             Return Enabled
@@ -211,14 +203,20 @@ Partial Public Class SUButtonBar
             If f IsNot Nothing AndAlso Not f.Validate() Then Exit Sub
         End If
         _active = b
-        Select Case b.Text
-            Case "Grava" : RaiseEvent Grava()
-            Case "Exclui" : RaiseEvent Exclui()
-            Case "Limpa" : RaiseEvent Limpa()
-            Case "Imprime" : RaiseEvent Imprime()
-            Case "Consulta" : RaiseEvent Consulta()
-            Case Else : RaiseEvent OutrosEventos(b.Text)
-        End Select
+        Dim executava = b.IsExecuting
+        b.IsExecuting = True
+        Try
+            Select Case b.Text
+                Case "Grava" : RaiseEvent Grava()
+                Case "Exclui" : RaiseEvent Exclui()
+                Case "Limpa" : RaiseEvent Limpa()
+                Case "Imprime" : RaiseEvent Imprime()
+                Case "Consulta" : RaiseEvent Consulta()
+                Case Else : RaiseEvent OutrosEventos(b.Text)
+            End Select
+        Finally
+            b.IsExecuting = executava
+        End Try
     End Sub
 
     ''' <summary>Builds the visible buttons again from the collection.</summary>
@@ -258,11 +256,11 @@ Partial Public Class SUButtonBar
         Return MyBase.ProcessMnemonic(charCode)
     End Function
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    Public Overrides Sub BeginInit()
         _inicializando = True
     End Sub
 
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Public Overrides Sub EndInit()
         _inicializando = False
         Reconstroi()
     End Sub
@@ -300,7 +298,6 @@ Public Class SUButtonBarButton
     Public Property AccessKey As String = ""
     Public Property CausesValidation As Boolean = True
     Public Property [Default] As Boolean
-    Public Property SeparatorAfter As Boolean
     Public Property Tag As Object = ""
     Public Property Picture As Image
 
@@ -313,6 +310,19 @@ Public Class SUButtonBarButton
             If Botao IsNot Nothing Then Botao.Text = _text
         End Set
     End Property
+
+    ''' <summary>A wider gap after the button (set on a bar already built, it moves the buttons after it).</summary>
+    Public Property SeparatorAfter As Boolean
+        Get
+            Return _separador
+        End Get
+        Set(value As Boolean)
+            _separador = value
+            If Botao IsNot Nothing Then Botao.Margin = If(value, New Padding(3, 3, 12, 3), New Padding(3))
+        End Set
+    End Property
+
+    Private _separador As Boolean
 
     Public Property Enabled As Boolean
         Get
@@ -334,9 +344,27 @@ Public Class SUButtonBarButton
         End Set
     End Property
 
+    ''' <summary>True while the event of the button's click runs.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property IsExecuting As Boolean
+        Get
+            Return _executando
+        End Get
+        Friend Set(value As Boolean)
+            _executando = value
+        End Set
+    End Property
+
+    Private _executando As Boolean
+
     ''' <summary>Clicks the button, as the user would.</summary>
     Public Sub PerformClick()
         If Bar IsNot Nothing Then Bar.Executa(Me)
+    End Sub
+
+    ''' <summary>The same as PerformClick.</summary>
+    Public Sub Execute()
+        PerformClick()
     End Sub
 End Class
 
@@ -356,6 +384,16 @@ Public Class SUButtonBarButtons
         _lista.Add(Button)
         _bar.Reconstroi()
     End Sub
+
+    ''' <summary>Adds a button made of these settings (found later by its Text or Name; Key
+    ''' names it when Name is empty) and hands it back.</summary>
+    Public Function Add(ByVal Text As String, ByVal Key As String, ByVal [Default] As Boolean, ByVal Enabled As Boolean, ByVal Visible As Boolean,
+                        ByVal Picture As Image, ByVal Name As String, ByVal SeparatorAfter As Boolean) As SUButtonBarButton
+        Dim b As New SUButtonBarButton With {.Text = Text, .Name = If(String.IsNullOrEmpty(Name), If(Key, ""), Name), .Default = [Default],
+                                             .Enabled = Enabled, .Visible = Visible, .Picture = Picture, .SeparatorAfter = SeparatorAfter}
+        Add(b)
+        Return b
+    End Function
 
     Public Sub AddRange(ByVal Buttons As SUButtonBarButton())
         For Each b In Buttons

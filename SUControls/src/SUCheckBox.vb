@@ -3,10 +3,10 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports VBLibrary
 
-''' <summary>The framework's check box: VB6 Value (0 unchecked, 1 checked, 2 grayed) and a Click
+''' <summary>The framework's check box: VB6CheckBox's Value (0 unchecked, 1 checked, 2 grayed) and a Click
 ''' raised whenever the value changes, by the user or by code, as VB6 does.</summary>
 Partial Public Class SUCheckBox
-    Inherits CheckBox
+    Inherits VB6CheckBox
     Implements ISUCheckBox, ISUControl
 
     Public Shadows Event Click() Implements ISUCheckBox.Click
@@ -35,22 +35,12 @@ Partial Public Class SUCheckBox
         End Set
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Value As Short Implements ISUCheckBox.Value
+    Private Property ISU_Value As Short Implements ISUCheckBox.Value
         Get
-            Select Case CheckState
-                Case CheckState.Checked : Return 1
-                Case CheckState.Indeterminate : Return 2
-                Case Else : Return 0
-            End Select
+            Return CShort(Value)
         End Get
         Set(value As Short)
-            Select Case value
-                Case 0 : CheckState = CheckState.Unchecked
-                Case 1 : CheckState = CheckState.Checked
-                Case 2 : CheckState = CheckState.Indeterminate
-                Case Else : Throw New ArgumentException("Valor inválido para a propriedade Value.")
-            End Select
+            Me.Value = value
         End Set
     End Property
 
@@ -111,6 +101,15 @@ Partial Public Class SUCheckBox
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>The framework's plain text box, with VB6's Change event.</summary>
@@ -119,6 +118,8 @@ Partial Public Class SUTextBox
     Implements ISUTextBox, ISUControl
 
     Public Event Change() Implements ISUTextBox.Change
+    ''' <summary>VB6 KeyPress: KeyAscii set to 0 drops the key, another value types that one.</summary>
+    Public Shadows Event KeyPress(ByRef KeyAscii As Short)
 
     Public Property HelpContextID As Integer
 
@@ -127,6 +128,13 @@ Partial Public Class SUTextBox
     Protected Overrides Sub OnTextChanged(e As EventArgs)
         MyBase.OnTextChanged(e)
         RaiseEvent Change()
+    End Sub
+
+    Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+        Dim tecla = CShort(AscW(e.KeyChar))
+        RaiseEvent KeyPress(tecla)
+        SUFontes.AplicaTecla(e, tecla)
+        MyBase.OnKeyPress(e)
     End Sub
 
     Private Property ISU_Text As String Implements ISUTextBox.Text, ISUControl.Text
@@ -168,9 +176,24 @@ Partial Public Class SUTextBox
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>The framework's panel (a plain container).</summary>
 Partial Public Class SUPanel
     Inherits Panel
 End Class
+
+''' <summary>A check box's Value under the names some forms compare it with.</summary>
+Public Enum SymPbTrueFalse
+    SymFalse = 0
+    SymTrue = 1
+End Enum

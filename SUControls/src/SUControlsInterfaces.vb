@@ -179,6 +179,15 @@ Partial Public Class SULabel
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 Partial Public Class SUCheckBox
@@ -369,6 +378,15 @@ Partial Public Class SUFrame
             Text = value
         End Set
     End Property
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 Partial Public Class SUFrameNoBorder
@@ -449,6 +467,15 @@ Partial Public Class SUFrameNoBorder
             Text = value
         End Set
     End Property
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 Partial Public Class SUImage
@@ -520,6 +547,15 @@ Partial Public Class SUImage
     Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 Partial Public Class SUPanel
@@ -564,4 +600,13 @@ Partial Public Class SUPanel
     Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class

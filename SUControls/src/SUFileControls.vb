@@ -61,7 +61,16 @@ Partial Public Class SUDirListBox
     Private _path As String = ""
 
     Public Event Change()
+    ''' <summary>VB6 KeyPress: KeyAscii set to 0 drops the key, another value types that one.</summary>
+    Public Shadows Event KeyPress(ByRef KeyAscii As Short)
     Public Property HelpContextID As Integer
+
+    Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+        Dim tecla = CShort(AscW(e.KeyChar))
+        RaiseEvent KeyPress(tecla)
+        SUFontes.AplicaTecla(e, tecla)
+        MyBase.OnKeyPress(e)
+    End Sub
 
     Public Sub New()
         MyBase.New()
@@ -109,8 +118,9 @@ Partial Public Class SUDirListBox
 End Class
 
 ''' <summary>The framework's common dialog: VBLibrary's VB6CommonDialog (open and save, Action 1
-''' and 2) over the form named ParentForm, plus the font dialog (Action 4: FontName and FontSize
-''' in and out; with CancelError a cancel raises VB error 32755).</summary>
+''' and 2) over the form named ParentForm, plus the colour dialog (Action 3: Color out, and in
+''' with Flags cdlCCRGBInit, 1) and the font dialog (Action 4: FontName and FontSize in and out);
+''' with CancelError a cancel raises VB error 32755.</summary>
 Public Class SUCommonDialog
     Inherits VB6CommonDialog
 
@@ -119,6 +129,7 @@ Public Class SUCommonDialog
     Public Property ParentForm As Control
     Public Property FontName As String = ""
     Public Property FontSize As Single = 8
+    Public Property Color As Drawing.Color = Drawing.Color.Black
     Public Property OpenFileDialog As OpenFileDialog
     Public Property SaveFileDialog As SaveFileDialog
     Public Property ColorDialog As ColorDialog
@@ -131,16 +142,31 @@ Public Class SUCommonDialog
         End Get
     End Property
 
-    ''' <summary>VB6 Action: 4 shows the font dialog; 1 and 2 the open and save dialogs.</summary>
+    ''' <summary>VB6 Action: 3 shows the colour dialog, 4 the font dialog; 1 and 2 the open and save dialogs.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Shadows Property Action As Short
         Get
             Return MyBase.Action
         End Get
         Set(value As Short)
-            If value = 4 Then ShowFont() Else MyBase.Action = value
+            Select Case value
+                Case 3 : ShowColor()
+                Case 4 : ShowFont()
+                Case Else : MyBase.Action = value
+            End Select
         End Set
     End Property
+
+    Public Sub ShowColor()
+        Using d As New ColorDialog()
+            If (Flags And &H1) <> 0 Then d.Color = Color
+            If d.ShowDialog(Dono) = DialogResult.OK Then
+                Color = d.Color
+            ElseIf CancelError Then
+                Err.Raise(32755, , "Cancel was selected.")
+            End If
+        End Using
+    End Sub
 
     Public Sub ShowFont()
         Using d As New FontDialog()
@@ -155,22 +181,9 @@ Public Class SUCommonDialog
     End Sub
 End Class
 
-''' <summary>A menu entry of the framework's main windows; HelpContextID names its help page.</summary>
+''' <summary>A menu entry of the framework's main windows: VB6Menu's (Caption, HelpContextID naming its help page).</summary>
 Public Class SUMenu
-    Inherits ToolStripMenuItem
-
-    Public Property HelpContextID As Integer
-
-    ''' <summary>VB6 Caption: the text.</summary>
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Caption As String
-        Get
-            Return Text
-        End Get
-        Set(value As String)
-            Text = value
-        End Set
-    End Property
+    Inherits VB6Menu
 End Class
 
 ''' <summary>VB6 FileListBox: the files of Path that match Pattern ("*.pdf", several separated

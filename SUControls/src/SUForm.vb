@@ -10,12 +10,12 @@ Public Interface ISULabel
     Property Caption As String
 End Interface
 
-''' <summary>The framework's form (a VB6 form).</summary>
+''' <summary>The framework's form (a VB6 form); a controller may also hold it as a control (its Tag).</summary>
 Partial Public Class SUForm
     Inherits VB6Form
-    Implements ISUForm
+    Implements ISUForm, ISUControl
 
-    Private Property ISUForm_Text As String Implements ISUForm.Text
+    Private Property ISUForm_Text As String Implements ISUForm.Text, ISUControl.Text
         Get
             Return Text
         End Get
@@ -27,6 +27,46 @@ Partial Public Class SUForm
     Private Sub ISUForm_Close() Implements ISUForm.Close
         Close()
     End Sub
+
+    Private Property ISUC_Name As String Implements ISUControl.Name
+        Get
+            Return Name
+        End Get
+        Set(value As String)
+            Name = value
+        End Set
+    End Property
+
+    Private Property ISUC_Enabled As Boolean Implements ISUControl.Enabled
+        Get
+            Return Enabled
+        End Get
+        Set(value As Boolean)
+            Enabled = value
+        End Set
+    End Property
+
+    Private Property ISUC_Visible As Boolean Implements ISUControl.Visible
+        Get
+            Return Visible
+        End Get
+        Set(value As Boolean)
+            Visible = value
+        End Set
+    End Property
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
+
+    Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
+        Return Focus()
+    End Function
 End Class
 
 Partial Public Class SULabel

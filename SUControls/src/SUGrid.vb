@@ -14,7 +14,7 @@ Imports VBLibrary
 Partial Public Class SUGrid
     Inherits VB6UserControl
 
-    Private ReadOnly _layouts As New List(Of SUGridLayout)
+    Private ReadOnly _layouts As New SUGridLayouts
     Private _layoutIndex As Integer = 0
     Private _rows As Integer
     Private _rowIndex As Integer
@@ -77,7 +77,7 @@ Partial Public Class SUGrid
 
 #Region "Properties"
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-    Public ReadOnly Property Layouts As List(Of SUGridLayout)
+    Public ReadOnly Property Layouts As SUGridLayouts
         Get
             Return _layouts
         End Get
@@ -97,7 +97,7 @@ Partial Public Class SUGrid
     Private ReadOnly Property Layout As SUGridLayout
         Get
             If _layouts.Count = 0 Then _layouts.Add(New SUGridLayout)
-            Return _layouts(Math.Max(0, Math.Min(_layoutIndex, _layouts.Count - 1)))
+            Return _layouts(Math.Max(0, Math.Min(_layoutIndex, _layouts.Count - 1)) + 1)
         End Get
     End Property
 
@@ -107,7 +107,7 @@ Partial Public Class SUGrid
     Public Property Editable As Boolean
     Public Property ExitMode As SUGridSelectionExitMode = SUGridSelectionExitMode.ExitGrid Implements ISUGrid.ExitMode
     Public Property LinesPerRow As Short = 1
-    Public Property ExtendLastColumn As Boolean
+    Public Property ExtendLastColumn As Boolean Implements ISUGrid.ExtendLastColumn
     ''' <summary>The point (twips) that RowAtPoint and ColumnAtPoint look at.</summary>
     Public Property PointX As Single
     Public Property PointY As Single
@@ -184,9 +184,17 @@ Partial Public Class SUGrid
     End Property
 
     Public Function Column(ByVal Index As Integer) As SUGridColumn
-        Dim c = Layout.Columns(Index - 1)
+        Dim c = Layout.Columns(Index)
         c.Grade = Me
         Return c
+    End Function
+
+    ''' <summary>The columns of the current layout (Item 1-based, as Column(Index)).</summary>
+    Public Function Column() As SUGridColumns Implements ISUGrid.Column
+        For Each c In Layout.Columns
+            c.Grade = Me
+        Next
+        Return Layout.Columns
     End Function
 
     ''' <summary>The current row (1-based, 0 for none); changing it raises RowChange.</summary>

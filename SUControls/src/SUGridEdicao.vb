@@ -299,6 +299,8 @@ Public Enum SUGridLineInsertType
     suGridInsertLineAbove = AtBegin
     suGridInsertLineBefore = AtBegin
     TopRow = AtBegin
+    [New] = AddLine
+    [Class] = None
 End Enum
 
 ''' <summary>How a column offers its value list while editing.</summary>
@@ -599,6 +601,7 @@ Public Interface ISUGrid
     Property ColumnIndex As Integer
     Property Header As String
     Function Column(ByVal Index As Integer) As SUGridColumn
+    Function Column() As SUGridColumns
     Property ColumnText(ByVal Index As Integer) As String
     Property ColumnVisible(ByVal Index As Integer) As Boolean
     Property Editable As Boolean
@@ -615,13 +618,13 @@ Public Interface ISUGrid
     Event FetchToolTip(ByVal Row As Integer, ByVal Col As Short, ByVal ColumnText As String, ByRef Value As String)
     Event ClickOnPoint(ByVal Row As Integer, ByVal Col As Short, ByVal Botao As Short, ByRef Cancel As Boolean)
     Event FetchUnBound(ByRef Row As Integer, ByRef Col As Short, ByRef BookMark As Object, ByRef Value As String)
-    Property Tag As Object
     Property Left As Single
     Property Top As Single
     Property Width As Single
     Property Height As Single
     Property HelpContextID As Integer
     Property ExitMode As SUGridSelectionExitMode
+    Property ExtendLastColumn As Boolean
     Property AllowTabs As Boolean
     Property MarqueeStyle As SUGridMarqueeStyle
     Property HeaderFontStyle As SUGridFontStyle

@@ -275,3 +275,39 @@ Public Enum SUColumnStyle
     csEditable = 0
     csReadOnly = 8192
 End Enum
+
+''' <summary>A grid's value-list style (SUGridVListStyle) under the name some forms give it.</summary>
+Public Enum ISUGridStyles
+    ''' <summary>The cell is edited in a text box, with no list.</summary>
+    giGridTextBox = SUGridVListStyle.None
+End Enum
+
+Partial Public Class SUGrid
+    ''' <summary>A column's value-list style (SUGridVListStyle) under the name some forms give it.</summary>
+    Public Enum VListStyleConstants
+        vbVLNone = SUGridVListStyle.None
+    End Enum
+End Class
+
+''' <summary>Holds the combo style a grid column's value list takes, under the name some forms give it.</summary>
+Public NotInheritable Class SUCombo
+    Public Enum SUComboStyle
+        DropDownList = SUGridVListStyle.DropDownList
+    End Enum
+End Class
+
+''' <summary>The 1-based value-list entry a column offers first (SUGridColumn.VListDefault).</summary>
+Public Enum SUGridDefaultVList
+    Item1 = 1
+End Enum
+
+''' <summary>The grid's FillStyle under the name some forms give it: sgfNone is the plain fill, the default.</summary>
+Public Enum SUGridFillStyle
+    sgfNone = VBLibrary.VBRUN.FillStyleConstants.vbFSSolid
+End Enum
+
+''' <summary>A cell's state in its row, under the name some forms give SUGridCellStatusFlags.</summary>
+<Flags>
+Public Enum SUGridRowStateCell
+    None = SUGridCellStatusFlags.None
+End Enum

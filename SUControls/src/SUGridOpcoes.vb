@@ -385,7 +385,7 @@ Partial Public Class SUGrid
         Focus()
     End Sub
 
-    Private Property ISU_Tag As Object Implements ISUGrid.Tag
+    Private Property ISU_Tag As Object Implements ISUControl.Tag
         Get
             Return Tag
         End Get

@@ -657,6 +657,8 @@ Public Enum SUGridToolTipType
     Variable = sugToolTipCell
     Yes = sugToolTipCell
     NoDataBox = None
+    [ReadOnly] = sugToolTipCell
+    [Public] = sugToolTipCell
 End Enum
 
 Public Enum SUGridScrollBar
@@ -1036,6 +1038,22 @@ Partial Public Class SUGridColumn
         End Set
     End Property
 
+    ''' <summary>The column as text: its Header.</summary>
+    Public Overrides Function ToString() As String
+        Return Header
+    End Function
+
+    ''' <summary>Takes every setting and the value list of another column (not its grid).</summary>
+    Public Sub CopyFrom(ByVal Origem As SUGridColumn)
+        For Each p In GetType(SUGridColumn).GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+            If p.CanRead AndAlso p.CanWrite AndAlso p.GetIndexParameters().Length = 0 Then p.SetValue(Me, p.GetValue(Origem))
+        Next
+        VList.Clear()
+        For Each item In Origem.VList
+            VList.Add(New SUGridVListItem With {.Data = item.Data, .Text = item.Text, .Picture = item.Picture})
+        Next
+    End Sub
+
     ''' <summary>The text shown for a value: its VList text when translated, else the value.</summary>
     Public Function Traduz(ByVal valor As String) As String
         If Not VListTranslate Then Return valor
@@ -1049,7 +1067,46 @@ End Class
 ''' <summary>A set of columns the grid can show.</summary>
 Public Class SUGridLayout
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
-    Public ReadOnly Property Columns As New List(Of SUGridColumn)
+    Public ReadOnly Property Columns As New SUGridColumns
+
+    Public ReadOnly Property ColumnCount As Integer
+        Get
+            Return Columns.Count
+        End Get
+    End Property
+End Class
+
+''' <summary>A layout's columns, numbered from 1 as the programs number them: Item(1) is the
+''' first, Insert(Position, Column) puts the column in that place (Count + 1 appends).</summary>
+Public Class SUGridColumns
+    Inherits List(Of SUGridColumn)
+
+    Default Public Shadows Property Item(ByVal Index As Integer) As SUGridColumn
+        Get
+            Return MyBase.Item(Index - 1)
+        End Get
+        Set(value As SUGridColumn)
+            MyBase.Item(Index - 1) = value
+        End Set
+    End Property
+
+    Public Shadows Sub Insert(ByVal Position As Integer, ByVal Column As SUGridColumn)
+        MyBase.Insert(Position - 1, Column)
+    End Sub
+End Class
+
+''' <summary>The grid's layouts, numbered from 1 as the programs number them.</summary>
+Public Class SUGridLayouts
+    Inherits List(Of SUGridLayout)
+
+    Default Public Shadows Property Item(ByVal Index As Integer) As SUGridLayout
+        Get
+            Return MyBase.Item(Index - 1)
+        End Get
+        Set(value As SUGridLayout)
+            MyBase.Item(Index - 1) = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>What SUGrid.Refresh(Flags) does: FetchFromBuffer paints again from the program's data.</summary>
@@ -1064,6 +1121,34 @@ Public Module modSUInformacoes
     Public Const sugGridRefreshIconHeaderDefault As Integer = 1
     ''' <summary>ColumnEditAttributes flag: the value is shown left-aligned while edited.</summary>
     Public Const sulEditDisplayLeft As Integer = SUGridEditAttributesFlags.suEditDisplayLeft
+
+    ''' <summary>The grid's alignments under the names the programs give them.</summary>
+    Public Const sutgrAlignmentLeft As SUGridAlignment = SUGridAlignment.sugAlignLeft
+    Public Const sutgrAlignmentRight As SUGridAlignment = SUGridAlignment.sugAlignRight
+    Public Const SUGridAlignmentLeft As SUGridAlignment = SUGridAlignment.sugAlignLeft
+    Public Const SUGridAlignmentCenter As SUGridAlignment = SUGridAlignment.sugAlignCenter
+    Public Const SUGridAlignmentRight As SUGridAlignment = SUGridAlignment.sugAlignRight
+    Public Const SUGridTabelaEsquerda As SUGridAlignment = SUGridAlignment.sugAlignLeft
+    Public Const SUGridTabelaCentro As SUGridAlignment = SUGridAlignment.sugAlignCenter
+    Public Const SUGridTabelaDireita As SUGridAlignment = SUGridAlignment.sugAlignRight
+
+    ''' <summary>A column's data types under the names the programs give them.</summary>
+    Public Const sutgrColumnDataTypeChar As SUGridColumnDataType = SUGridColumnDataType.sugText
+    Public Const sutgrColumnDataTypeNumeric As SUGridColumnDataType = SUGridColumnDataType.sugNumber
+    Public Const sutgrColumnDataTypeDate As SUGridColumnDataType = SUGridColumnDataType.sugDate
+    Public Const sulGridColDataChar As SUGridColumnDataType = SUGridColumnDataType.sugText
+    Public Const sulGridColDataNumeric As SUGridColumnDataType = SUGridColumnDataType.sugNumber
+    Public Const sulGridColDataDate As SUGridColumnDataType = SUGridColumnDataType.sugDate
+
+    ''' <summary>A column's value-list type and scroll bar under the names the programs give them.</summary>
+    Public Const sutgrVListTypeCombo As SUGridVListType = SUGridVListType.Combo
+    Public Const sugScrollbarNone As SUGridScrollBar = SUGridScrollBar.None
+
+    ''' <summary>The mask's settings under the names the programs give them.</summary>
+    Public Const SUALIGN_LEFT_JUSTIFY As SUMaskAlignment = SUMaskAlignment.Left
+    Public Const SUDATA_NUMERIC_INTEGER As SUMaskDataType = SUMaskDataType.uscNumeric
+    Public Const SUDATA_NUMERIC_FLOAT As SUMaskDataType = SUMaskDataType.uscNumeric
+    Public Const SUSCROLL_NONE As SUMaskScrollbars = SUMaskScrollbars.None
 End Module
 
 ''' <summary>What a column allows while its cells are edited (SUGrid.ColumnEditAttributes):

@@ -10,6 +10,8 @@ Public Interface ISUControl
     Property Enabled As Boolean
     Property Visible As Boolean
     Function Focus() As Boolean
+    ''' <summary>The control's (or the form's) Tag.</summary>
+    Property Tag As Object
 End Interface
 
 Public Interface ISUButtonBar
@@ -56,6 +58,8 @@ Public Interface ISUPictureBox
     Property Enabled As Boolean
     Property Visible As Boolean
     Property Picture As Image
+    Property ForeColor As Color
+    Sub Cls()
 End Interface
 
 Public Interface ISUFrame

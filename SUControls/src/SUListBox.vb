@@ -376,6 +376,15 @@ Public Class SUListBox
             MyBase.Height = VB6Support.TwipsToPixelsY(value)
         End Set
     End Property
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>A list whose entries each have a check box, with the VB6 list's AddItem, ItemData,

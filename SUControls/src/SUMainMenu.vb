@@ -7,5 +7,5 @@ End Class
 
 ''' <summary>A separator line between the entries of a menu.</summary>
 Public Class SUMenuSeparator
-    Inherits ToolStripSeparator
+    Inherits VBLibrary.VB6MenuSeparator
 End Class

@@ -487,8 +487,9 @@ End Interface
 ''' a numeric (digits, one decimal comma, leading minus) or date (dd/mm/yyyy, completed on
 ''' leaving from SUMask.Settings) data type. KeyDown is raised VB6-style before the key acts.
 ''' </summary>
+<VB6Object("suMask.ocxMask")>
 Public Class SUMask
-    Inherits UserControl
+    Inherits VB6UserControl
     Implements ISUMask
 
     Private WithEvents _caixa As TextBox
@@ -558,7 +559,6 @@ Public Class SUMask
     End Property
 
     Public Property ConsiderNullAsZero As Boolean
-    Public Property KeyPreview As Boolean
     Public Property Align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignNone
 
     Public Property MaxLength As Integer
@@ -589,8 +589,9 @@ Public Class SUMask
         End Set
     End Property
 
+    ''' <summary>The handle of the box the text is typed in.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property hWnd As Integer
+    Public Shadows ReadOnly Property hWnd As Integer
         Get
             Return _caixa.Handle.ToInt32()
         End Get
@@ -619,6 +620,13 @@ Public Class SUMask
     End Sub
 
     ''' <summary>MouseUp over the box, x and y in twips from the mask's corner.</summary>
+    ''' <summary>VB6 DragMode: automatic drags the mask (VB6-style) when the box is pressed.</summary>
+    Public Property DragMode As VBRUN.DragModeConstants = VBRUN.DragModeConstants.vbManual
+
+    Private Sub _caixa_MouseDown(sender As Object, e As MouseEventArgs) Handles _caixa.MouseDown
+        If DragMode = VBRUN.DragModeConstants.vbAutomatic AndAlso e.Button = MouseButtons.Left Then VB6Support.Drag6(Me)
+    End Sub
+
     Private Sub _caixa_MouseUp(sender As Object, e As MouseEventArgs) Handles _caixa.MouseUp
         Dim b = SUCommandButton.Botao6(e.Button), s = SUCommandButton.Shift6()
         Dim x = VB6Support.PixelsToTwipsX(e.X + _caixa.Left), y = VB6Support.PixelsToTwipsY(e.Y + _caixa.Top)

@@ -182,6 +182,7 @@ Public Enum SUMaskAlignment
     vbCenter = Center
     vbCenterAlignment = Center
     [TRUE] = Right
+    [Default] = Right
 End Enum
 
 ''' <summary>The scroll bars of a multi-line SUMask.</summary>
@@ -467,6 +468,8 @@ Public Enum SUMaskScrollbars
     wccNone = Automatic
     Width = Automatic
     Z = Automatic
+    [Nothing] = Automatic
+    [False] = Automatic
 End Enum
 
 ''' <summary>What an SUMask selects when it gets the focus.</summary>
@@ -508,7 +511,6 @@ End Interface
 ''' Description is shown after it, DescriptionLength characters wide.
 ''' </summary>
 Partial Public Class SUMask
-    Implements ISupportInitialize
 
     Private _rotulo As Label
     Private _botao As Button
@@ -669,10 +671,7 @@ Partial Public Class SUMask
         End If
     End Sub
 
-    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-    End Sub
-
-    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    Public Overrides Sub EndInit()
         If TextBox.Multiline Then TextBox.ScrollBars = BarrasDaCaixa()
         If ThousandDelimiter AndAlso DataType = SUMaskDataType.uscNumeric Then AddHandler Leave, Sub(s, e) AplicaMilhar()
     End Sub

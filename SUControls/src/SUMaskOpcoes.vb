@@ -187,7 +187,6 @@ Public Enum SUMaskBorderStyle
 End Enum
 
 Partial Public Interface ISUMask
-    Property Tag As Object
     Property Required As Boolean
     Property Left As Single
     Property Top As Single
@@ -353,7 +352,7 @@ Partial Public Class SUMask
         Focus()
     End Sub
 
-    Private Property ISU_Tag As Object Implements ISUMask.Tag
+    Private Property ISU_Tag As Object Implements ISUControl.Tag
         Get
             Return Tag
         End Get

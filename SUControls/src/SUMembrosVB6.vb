@@ -14,6 +14,15 @@ Friend Module SUFontes
         Return If(estilo = fonte.Style, fonte, New Font(fonte, estilo))
     End Function
 
+    ''' <summary>What VB6's KeyPress handlers left in KeyAscii: 0 drops the key, another value types that one.</summary>
+    Friend Sub AplicaTecla(ByVal e As KeyPressEventArgs, ByVal tecla As Short)
+        If tecla = 0 Then
+            e.Handled = True
+        ElseIf tecla <> AscW(e.KeyChar) Then
+            e.KeyChar = ChrW(tecla)
+        End If
+    End Sub
+
     ''' <summary>Shows a tip over a control (the control's ToolTip made on first use).</summary>
     Friend Sub MostraDica(ByVal controle As Control, ByRef dica As ToolTip, ByVal texto As String)
         If dica Is Nothing Then dica = New ToolTip()
@@ -27,7 +36,6 @@ Partial Public Interface ISUCheckBox
 End Interface
 
 Partial Public Interface ISUComboBox
-    Property Tag As Object
     Property FontBold As Boolean
     Sub Refresh()
     Sub AddItemData(ByVal Value As Object)
@@ -37,7 +45,6 @@ Partial Public Interface ISUCommandButton
     Property BackColor As Color
     Property Left As Single
     Property Top As Single
-    Property Tag As Object
     Sub Refresh()
 End Interface
 
@@ -145,13 +152,12 @@ Partial Public Class SUCheckBox
         Focus()
     End Sub
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Shadows Property Top As Single Implements ISUCheckBox.Top
+    Private Property ISU_Top As Single Implements ISUCheckBox.Top
         Get
-            Return VB6Support.PixelsToTwipsY(MyBase.Top)
+            Return Top
         End Get
         Set(value As Single)
-            MyBase.Top = VB6Support.TwipsToPixelsY(value)
+            Top = value
         End Set
     End Property
 End Class
@@ -222,7 +228,19 @@ Partial Public Class SUComboBox
         Focus()
     End Sub
 
-    Private Property ISU_Tag As Object Implements ISUComboBox.Tag
+    ''' <summary>VB6 MousePointer (VBRUN's numbers; vbCustom, 99, keeps the combo's own cursor).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property MousePointer As Integer
+        Get
+            Return VB6Support.MousePointer6(Cursor)
+        End Get
+        Set(value As Integer)
+            Dim c = VB6Support.Cursor6(value)
+            If c IsNot Nothing Then Cursor = c
+        End Set
+    End Property
+
+    Private Property ISU_Tag As Object Implements ISUControl.Tag
         Get
             Return Tag
         End Get
@@ -248,13 +266,15 @@ Partial Public Class SUCommandButton
         End Set
     End Property
 
+    ''' <summary>VB6 MousePointer (VBRUN's numbers; vbCustom keeps the button's own cursor).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Caption As String
+    Public Property MousePointer As Integer
         Get
-            Return Text
+            Return VB6Support.MousePointer6(Cursor)
         End Get
-        Set(value As String)
-            Text = value
+        Set(value As Integer)
+            Dim c = VB6Support.Cursor6(value)
+            If c IsNot Nothing Then Cursor = c
         End Set
     End Property
 
@@ -277,7 +297,7 @@ Partial Public Class SUCommandButton
         End Set
     End Property
 
-    Private Property ISU_Tag As Object Implements ISUCommandButton.Tag
+    Private Property ISU_Tag As Object Implements ISUControl.Tag
         Get
             Return Tag
         End Get
@@ -365,6 +385,9 @@ Partial Public Class SUFrame
 End Class
 
 Partial Public Class SUImage
+    ''' <summary>The data control the image is bound to (for the program's data).</summary>
+    Public Property DataSource As VB6Data
+
     ''' <summary>VB6 Stretch: the picture fills the image's area.</summary>
     Public Property Stretch As Boolean
         Get
@@ -487,6 +510,8 @@ Partial Public Class SUPictureBox
     Public Property FillStyle As VBRUN.FillStyleConstants
     Public Property FillColor As Color = Color.Black
     Public Property DrawWidth As Short = 1
+    ''' <summary>VB6 DrawStyle: vbInvisible (vbTransparent) draws no lines or box outlines; filled boxes still fill.</summary>
+    Public Property DrawStyle As VBRUN.DrawStyleConstants = VBRUN.DrawStyleConstants.vbSolid
 
     Public Shadows Property DoubleBuffered As Boolean
         Get
@@ -578,6 +603,15 @@ Partial Public Class SUPictureBox
         End Get
         Set(value As Color)
             BackColor = value
+        End Set
+    End Property
+
+    Private Property ISU_ForeColor As Color Implements ISUPictureBox.ForeColor
+        Get
+            Return ForeColor
+        End Get
+        Set(value As Color)
+            ForeColor = value
         End Set
     End Property
 

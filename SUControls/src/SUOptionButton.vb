@@ -10,16 +10,17 @@ Public Interface ISUOptionButton
     Property HelpContextID As Integer
     Property Top As Single
     Property Left As Single
+    Property Font As Drawing.Font
 End Interface
 
 ''' <summary>
-''' The framework's option button: a VB6 OptionButton over a RadioButton. Value (or Checked) is
+''' The framework's option button: VB6OptionButton's, over a RadioButton. Value (or Checked) is
 ''' True for the chosen one of its container; Click is raised when it becomes the chosen one, by
 ''' the user or by code, as VB6 does, but not for the value the form is built with. Caption is the
 ''' text, Alignment puts the button on the right, Left/Top are in twips.
 ''' </summary>
 Public Class SUOptionButton
-    Inherits RadioButton
+    Inherits VB6OptionButton
     Implements ISUOptionButton
 
     Public Shadows Event Click As EventHandler
@@ -47,13 +48,12 @@ Public Class SUOptionButton
         End Get
     End Property
 
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Value As Boolean Implements ISUOptionButton.Value
+    Private Property ISU_Value As Boolean Implements ISUOptionButton.Value
         Get
-            Return Checked
+            Return Value
         End Get
         Set(value As Boolean)
-            Checked = value
+            Me.Value = value
         End Set
     End Property
 
@@ -112,6 +112,15 @@ Public Class SUOptionButton
         End Set
     End Property
 
+    Private Property ISU_Font As Drawing.Font Implements ISUOptionButton.Font
+        Get
+            Return Font
+        End Get
+        Set(value As Drawing.Font)
+            Font = value
+        End Set
+    End Property
+
     Private Property ISU_Checked As Boolean Implements ISUOptionButton.Checked
         Get
             Return Checked
@@ -160,4 +169,13 @@ Public Class SUOptionButton
     Private Function ISU_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class

@@ -163,7 +163,7 @@ Partial Public Class SUPictureBox
     End Property
 
     ''' <summary>Clears what was drawn; CurrentX/CurrentY go back to the origin.</summary>
-    Public Sub Cls()
+    Public Sub Cls() Implements ISUPictureBox.Cls
         Using g = Graphics.FromImage(Surface)
             g.Clear(BackColor)
         End Using
@@ -190,8 +190,8 @@ Partial Public Class SUPictureBox
             Using g = Graphics.FromImage(bmp), caneta As New Pen(cor), pincel As New SolidBrush(cor)
                 Select Case Flags
                     Case VBRUN.GraphicsOptions.BoxFilled : g.FillRectangle(pincel, r)
-                    Case VBRUN.GraphicsOptions.Box : g.DrawRectangle(caneta, r)
-                    Case Else : g.DrawLine(caneta, PX(x1), PY(y1), PX(x2), PY(y2))
+                    Case VBRUN.GraphicsOptions.Box : If DrawStyle <> VBRUN.DrawStyleConstants.vbInvisible Then g.DrawRectangle(caneta, r)
+                    Case Else : If DrawStyle <> VBRUN.DrawStyleConstants.vbInvisible Then g.DrawLine(caneta, PX(x1), PY(y1), PX(x2), PY(y2))
                 End Select
             End Using
         End If

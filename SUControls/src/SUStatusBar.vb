@@ -45,6 +45,10 @@ Public Class SUStatusBar
         End Get
     End Property
 
+    ''' <summary>The name of the user signed in, as the program gives it to the bar.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property UserName As String = ""
+
     ''' <summary>Milliseconds the mouse rests on a panel before its tooltip shows.</summary>
     Public Property Interval As Integer
         Get

@@ -272,6 +272,15 @@ Public Class SUTab
             MyBase.Height = VB6Support.TwipsToPixelsY(value)
         End Set
     End Property
+
+    Private Property ISUC_Tag As Object Implements ISUControl.Tag
+        Get
+            Return Tag
+        End Get
+        Set(value As Object)
+            Tag = value
+        End Set
+    End Property
 End Class
 
 ''' <summary>The tabbed panel under the name the CP forms give it (SSTab): the same control.</summary>
