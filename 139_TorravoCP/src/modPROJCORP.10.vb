@@ -16,7 +16,7 @@ Imports GARMETIX.Financeira.Utils.FuncoesMascaraNaturezas
 
 Partial Module modPROJCORP
 
-    Function funRetornaNivel(parCategoria As String, parnrNivel As Short) As Double
+    Private Function funRetornaNivel(parCategoria As String, parnrNivel As Short) As Double
 
         Return fugRetornaValorNivelNatureza(parCategoria, parnrNivel)
 
@@ -276,7 +276,7 @@ Partial Module modPROJCORP
     ''' Returns True when the user has access, meaning no row exists for this user, agency and unit.
     ''' A failed query rolls back and returns False.
     ''' </summary>
-    Function funVerificaAcessoOrgao(parCdOrgao As Short, parcdUnidade As Short) As Boolean
+    Private Function funVerificaAcessoOrgao(parCdOrgao As Short, parcdUnidade As Short) As Boolean
         '==================================================================================================
         ' Descrição : Abre a senha de acordo com o parametro de acesso do usuário a determinado orgao.
         '===================================================================================================
@@ -342,7 +342,7 @@ Partial Module modPROJCORP
     ''' the message itself. False means allowed. A failed query also returns False after rolling
     ''' back.
     ''' </summary>
-    Function funVerificaPermissaoNegadaOrgao(parOrgao As Short) As Boolean
+    Private Function funVerificaPermissaoNegadaOrgao(parOrgao As Short) As Boolean
         '=================================================================================================
         'Mostra msg de permissao negada de acesso ao órgão
         '=================================================================================================
@@ -402,7 +402,7 @@ Partial Module modPROJCORP
     ''' Returns True when access is denied and shows the message. False means allowed, which
     ''' includes a failed query after its rollback.
     ''' </summary>
-    Function funVerificaPermissaoNegadaUnidade(parOrgao As Short, parUnidade As Short) As Boolean
+    Private Function funVerificaPermissaoNegadaUnidade(parOrgao As Short, parUnidade As Short) As Boolean
         '=================================================================================================
         ' Mostra msg de permissao negada de acesso a Unidade
         '=================================================================================================

@@ -106,7 +106,7 @@ Partial Module modPROJCORP
     End Function
 
 
-    Public Function funBuscaFornecedor(ByVal parcdFornecedor As Integer, ByVal parCdUG As Integer, ByVal parMensagem As Boolean) As String
+    Private Function funBuscaFornecedor(ByVal parcdFornecedor As Integer, ByVal parCdUG As Integer, ByVal parMensagem As Boolean) As String
 
         Dim vAux1 As String = ""
         ' Zero-padded to four digits, so the string comparison with glbCdUgCriacao only matches
@@ -177,7 +177,7 @@ Final:
     End Function
 
 
-    Public Function funBuscaFuncao(ByVal parcdFuncao As Short, ByVal parMensagem As Boolean) As String
+    Private Function funBuscaFuncao(ByVal parcdFuncao As Short, ByVal parMensagem As Boolean) As String
 
 
         funBuscaFuncao = ""
@@ -205,7 +205,7 @@ Final:
     End Function
 
 
-    Public Function funBuscaObjetoDespesa(ByVal parcdObjetoDespesa As Integer, ByVal parMensagem As Boolean) As String
+    Private Function funBuscaObjetoDespesa(ByVal parcdObjetoDespesa As Integer, ByVal parMensagem As Boolean) As String
 
         Dim wSnapObj As DAORecordset
         Dim wCdUG As String
@@ -344,7 +344,7 @@ Final:
     End Function
 
 
-    Public Function funBuscaPrograma(ByVal parCdPrograma As Short, ByVal parMensagem As Boolean, Optional ByVal parPortaria42 As Integer = 0) As String
+    Private Function funBuscaPrograma(ByVal parCdPrograma As Short, ByVal parMensagem As Boolean, Optional ByVal parPortaria42 As Integer = 0) As String
 
         Dim lngPortaria42 As Integer
 
@@ -425,7 +425,7 @@ Final:
     End Function
 
 
-    Public Function funBuscaUG(ByVal parCdUnidadeGestora As Integer, ByVal parMensagem As Boolean, Optional ByVal parPesquisaGrupo As Boolean = False) As String
+    Private Function funBuscaUG(ByVal parCdUnidadeGestora As Integer, ByVal parMensagem As Boolean, Optional ByVal parPesquisaGrupo As Boolean = False) As String
 
 
         Dim wSnapshot As DAORecordset

@@ -445,7 +445,7 @@ finaliza:
         Return Mascara
     End Function
 
-    Function funIncluiLogCompleto(ByVal parFuncao As String, _
+    Private Function funIncluiLogCompleto(ByVal parFuncao As String, _
                                   ByVal ParServico As String) As Boolean
         Return (True)
     End Function
@@ -456,7 +456,7 @@ finaliza:
     ''' Returns the group description, or "" when the group is not found or the query cannot be
     ''' opened. parMensagem only decides whether the user is told.
     ''' </summary>
-    Function funBuscaGrupoUG(ByVal parcdGrupoUnidadeGestora As Integer, _
+    Private Function funBuscaGrupoUG(ByVal parcdGrupoUnidadeGestora As Integer, _
                              ByVal parMensagem As Boolean) As String
         Dim xRetorno As String = ""
 

@@ -120,7 +120,7 @@ Partial Module modPROJCORP
     'Retorno:      True  : Código de aplicação válido para a UG
     '              False : Exibe mensagem se necessário
     '---------------------------------------------------------------------------------------------------------------------------------
-    Function funValidaUGCodigoAplicacao(ByVal parCdUG As Short, ByVal parCodigoAplicacao As Double, ByVal parMensagem As Boolean) As Boolean
+    Private Function funValidaUGCodigoAplicacao(ByVal parCdUG As Short, ByVal parCodigoAplicacao As Double, ByVal parMensagem As Boolean) As Boolean
 
         Dim wrsCodigoAplicacao As DAORecordset
         Dim wrsGrupoUG As DAORecordset

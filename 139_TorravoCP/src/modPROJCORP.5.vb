@@ -18,7 +18,7 @@ Partial Module modPROJCORP
     ''' Builds period text from a start and end month. parTipo picks the output form: "NRO" gives
     ''' numbers, "/" or "DE" add the year, and any other non-empty text is placed before the year.
     ''' </summary>
-    Function funPeriodoExtenso(ByVal parMesInicial As Short, parMesFinal As Short, parTipo As String) As String
+    Private Function funPeriodoExtenso(ByVal parMesInicial As Short, parMesFinal As Short, parTipo As String) As String
         'Descrição...: Retornar o período por extenso: "de ... a ..."
 
         Dim IntNroMes As Object
