@@ -145,7 +145,7 @@ Public Class clsAprovaTramiteRepository
             obj_historico.idSituacao = rst("idSituacaoAtual").Value.ToString
             ' The substitute code is padded to five digits before the name, so code 42 becomes
             ' "00042 - " followed by the full name.
-            obj_historico.NmCompletoUsuario = TryCast(VB6VariantMethods.Right6(("00000" & rst("cdautorizadorsubstituto").Value.ToString), 5), String) & " - " & rst("NmCompletoUsuario").Value.ToString
+            obj_historico.NmCompletoUsuario = TryCast(VB6Methods.Right6(("00000" & rst("cdautorizadorsubstituto").Value.ToString), 5), String) & " - " & rst("NmCompletoUsuario").Value.ToString
             obj_historico.dsComentario = rst("dsObservacao").Value.ToString
             colLista.Add(obj_historico)
             rst.MoveNext()

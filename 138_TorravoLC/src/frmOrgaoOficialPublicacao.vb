@@ -767,7 +767,7 @@ Partial Public Class frmOrgaoOficialPublicacao
                 mskcdfornecedor.Text = supRetiraRetorno()
                 ' The selection is reset to Null so a later lookup cannot read this value. TAB
                 ' then leaves the field so mskcdFornecedor_Leave loads the supplier.
-                glbItemSelect = CType(VB6VariantMethods.Null6, VB6Variant)
+                glbItemSelect = VB6VariantMethods.Null6
                 supVoltaCampo(mskcdfornecedor)
                 SendKeys("{TAB}", False)
             End If
@@ -918,7 +918,7 @@ Partial Public Class frmOrgaoOficialPublicacao
 
             If glbItemSelect <> "" Then
                 mskDtVigencia.Text = glbItemSelect
-                glbItemSelect = CType(VB6VariantMethods.Null6, VB6Variant)
+                glbItemSelect = VB6VariantMethods.Null6
                 SendKeys("{TAB}", False)
             End If
 
