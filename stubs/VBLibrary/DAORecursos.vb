@@ -290,6 +290,28 @@ Partial Public Class DAOField
         Return Operators.CompareObjectGreaterEqual(a.Value, ValorDe(b), False)
     End Operator
 
+    ''' <summary>DAO Size: characters of a text column, bytes of a number's type.</summary>
+    Public ReadOnly Property Size As Integer
+        Get
+            If _coluna.DataType Is GetType(String) Then Return If(_coluna.MaxLength > 0, _coluna.MaxLength, 0)
+            Select Case System.Type.GetTypeCode(_coluna.DataType)
+                Case TypeCode.Boolean, TypeCode.Byte : Return 1
+                Case TypeCode.Int16 : Return 2
+                Case TypeCode.Int32, TypeCode.Single : Return 4
+                Case TypeCode.Int64, TypeCode.Double, TypeCode.DateTime : Return 8
+                Case TypeCode.Decimal : Return 16
+            End Select
+            Return 0
+        End Get
+    End Property
+
+    ''' <summary>The field's place in the recordset (from 0).</summary>
+    Public ReadOnly Property OrdinalPosition As Integer
+        Get
+            Return _coluna.Ordinal
+        End Get
+    End Property
+
     ''' <summary>DAO's type of the field, from the column's.</summary>
     Public ReadOnly Property Type As DAODataTypeEnum
         Get

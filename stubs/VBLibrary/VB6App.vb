@@ -48,6 +48,8 @@ End Class
 Public Class VB6Forms
     Implements IEnumerable
 
+    Friend Shared ReadOnly Abertos As New VB6Forms()
+
     Public Sub New(Optional ByVal programa As Assembly = Nothing)
     End Sub
 

@@ -142,6 +142,16 @@ Public Class VB6ComboBox
         End Get
     End Property
 
+    ''' <summary>VB6 Appearance: flat or 3D.</summary>
+    Public Property Appearance As VB6AppearanceConstants
+        Get
+            Return If(FlatStyle = FlatStyle.Flat, VB6AppearanceConstants.vbFlat, VB6AppearanceConstants.vb3D)
+        End Get
+        Set(value As VB6AppearanceConstants)
+            FlatStyle = If(value = VB6AppearanceConstants.vbFlat, FlatStyle.Flat, FlatStyle.Standard)
+        End Set
+    End Property
+
     Public Property Style As VBRUN.ComboBoxConstants
         Get
             Select Case DropDownStyle

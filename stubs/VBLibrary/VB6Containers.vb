@@ -1,15 +1,159 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 Imports System.ComponentModel
+Imports System.Drawing
 Imports System.Windows.Forms
 
-''' <summary>VB6 SSTab: a tabbed panel (its pages as a TabControl's).</summary>
+''' <summary>VB6 SSTab: a tabbed panel (its pages as a TabControl's): Tab is the current one (from
+''' 0), Tabs how many (more adds pages, fewer drops the last), TabCaption each one's title.</summary>
 Public Class VB6SSTab
     Inherits TabControl
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Tab As Integer
+        Get
+            Return SelectedIndex
+        End Get
+        Set(value As Integer)
+            SelectedIndex = value
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Tabs As Integer
+        Get
+            Return TabPages.Count
+        End Get
+        Set(value As Integer)
+            While TabPages.Count > value
+                TabPages.RemoveAt(TabPages.Count - 1)
+            End While
+            While TabPages.Count < value
+                TabPages.Add("Tab " & TabPages.Count)
+            End While
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property TabCaption(ByVal Index As Integer) As String
+        Get
+            Return TabPages(Index).Text
+        End Get
+        Set(value As String)
+            TabPages(Index).Text = value
+        End Set
+    End Property
 End Class
 
-''' <summary>VB6 PictureBox as a container: ActiveControl is the control inside it that has the focus.</summary>
+''' <summary>VB6 PictureBox as a container: ActiveControl is the control inside it that has the focus.
+''' It draws as VB6's does, in twips, onto a picture it keeps (so what is drawn stays): Line (a line,
+''' a box or a filled box), PrintLine at CurrentX/CurrentY, TextWidth, and the font's FontName,
+''' FontSize and FontBold.</summary>
 Public Class VB6PictureBox
     Inherits PictureBox
+
+    Private _desenho As Bitmap
+
+    ''' <summary>VB6 AutoRedraw: what is drawn is kept (here it always is).</summary>
+    Public Property AutoRedraw As Boolean
+
+    ''' <summary>Where the next PrintLine writes, in twips.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property CurrentX As Single
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property CurrentY As Single
+
+    Private Function Tela() As Graphics
+        Dim largura = Math.Max(1, ClientSize.Width), altura = Math.Max(1, ClientSize.Height)
+        If _desenho Is Nothing OrElse _desenho.Width < largura OrElse _desenho.Height < altura Then
+            Dim novo As New Bitmap(largura, altura)
+            Using g = Graphics.FromImage(novo)
+                g.Clear(BackColor)
+                If _desenho IsNot Nothing Then g.DrawImage(_desenho, 0, 0)
+            End Using
+            _desenho = novo
+            Image = _desenho
+        End If
+        Return Graphics.FromImage(_desenho)
+    End Function
+
+    Private Shared Function Cor(ByVal valor As Object, ByVal padrao As Color) As Color
+        If valor Is Nothing Then Return padrao
+        If TypeOf valor Is Color Then Return CType(valor, Color)
+        Return VB6Support.FromOleColor6(CInt(valor))
+    End Function
+
+    ''' <summary>VB6 Line (X1, Y1)-(X2, Y2), Color, [B|BF]: in twips; a box or filled box with Flags.</summary>
+    Public Sub Line(ByVal Flags As VBRUN.GraphicsOptions, ByVal X1 As Single, ByVal Y1 As Single, ByVal X2 As Single, ByVal Y2 As Single, Optional ByVal Color As Object = Nothing)
+        Dim a As New Point(VB6Support.TwipsToPixelsX(X1), VB6Support.TwipsToPixelsY(Y1))
+        Dim b As New Point(VB6Support.TwipsToPixelsX(X2), VB6Support.TwipsToPixelsY(Y2))
+        Dim c = Cor(Color, ForeColor)
+        Using g = Tela()
+            Dim r = Rectangle.FromLTRB(Math.Min(a.X, b.X), Math.Min(a.Y, b.Y), Math.Max(a.X, b.X), Math.Max(a.Y, b.Y))
+            Select Case Flags
+                Case VBRUN.GraphicsOptions.BoxFilled
+                    Using pincel As New SolidBrush(c)
+                        g.FillRectangle(pincel, r.X, r.Y, r.Width + 1, r.Height + 1)
+                    End Using
+                Case VBRUN.GraphicsOptions.Box
+                    Using caneta As New Pen(c)
+                        g.DrawRectangle(caneta, r)
+                    End Using
+                Case Else
+                    Using caneta As New Pen(c)
+                        g.DrawLine(caneta, a, b)
+                    End Using
+            End Select
+        End Using
+        CurrentX = X2
+        CurrentY = Y2
+        Invalidate()
+    End Sub
+
+    ''' <summary>VB6 Print: writes the texts at CurrentX/CurrentY, then goes to the next line.</summary>
+    Public Sub PrintLine(ParamArray Output As Object())
+        Dim texto = String.Concat(Output.Select(Function(o) If(o Is Nothing, "", CStr(o))))
+        Using g = Tela()
+            TextRenderer.DrawText(g, texto, Font, New Point(VB6Support.TwipsToPixelsX(CurrentX), VB6Support.TwipsToPixelsY(CurrentY)), ForeColor)
+        End Using
+        CurrentX = 0
+        CurrentY += VB6Support.PixelsToTwipsY(Font.Height)
+        Invalidate()
+    End Sub
+
+    ''' <summary>Width of the text in the box's font, in twips.</summary>
+    Public Function TextWidth(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
+    End Function
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FontName As String
+        Get
+            Return Font.Name
+        End Get
+        Set(value As String)
+            Font = New Font(value, Font.Size, Font.Style)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FontSize As Single
+        Get
+            Return Font.SizeInPoints
+        End Get
+        Set(value As Single)
+            Font = New Font(Font.FontFamily, value, Font.Style)
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FontBold As Boolean
+        Get
+            Return Font.Bold
+        End Get
+        Set(value As Boolean)
+            Font = New Font(Font, If(value, Font.Style Or FontStyle.Bold, Font.Style And Not FontStyle.Bold))
+        End Set
+    End Property
 
     Public ReadOnly Property ActiveControl As Control
         Get

@@ -36,6 +36,24 @@ Public Class VB6Label
         End Set
     End Property
 
+    ''' <summary>VB6 Alignment: the caption to the left, right or centre.</summary>
+    Public Property Alignment As VBRUN.AlignmentConstants
+        Get
+            Select Case TextAlign
+                Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight : Return VBRUN.AlignmentConstants.vbRightJustify
+                Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter : Return VBRUN.AlignmentConstants.vbCenter
+                Case Else : Return VBRUN.AlignmentConstants.vbLeftJustify
+            End Select
+        End Get
+        Set(value As VBRUN.AlignmentConstants)
+            Select Case value
+                Case VBRUN.AlignmentConstants.vbRightJustify : TextAlign = ContentAlignment.TopRight
+                Case VBRUN.AlignmentConstants.vbCenter : TextAlign = ContentAlignment.TopCenter
+                Case Else : TextAlign = ContentAlignment.TopLeft
+            End Select
+        End Set
+    End Property
+
     Public Property BackStyle As VB6BackStyleConstants
         Get
             Return _backStyle

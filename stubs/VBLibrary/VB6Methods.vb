@@ -135,6 +135,41 @@ Partial Public Module VB6Methods
         Return VB.Interaction.MsgBox(Prompt, Buttons, Title)
     End Function
 
+    ''' <summary>VB6 InputBox: what the user typed ("" when cancelled).</summary>
+    Public Function InputBox6(ByVal Prompt As String, Optional ByVal Title As String = "", Optional ByVal DefaultResponse As String = "", Optional ByVal XPos As Integer = -1, Optional ByVal YPos As Integer = -1) As String
+        Return VB.Interaction.InputBox(Prompt, Title, DefaultResponse, XPos, YPos)
+    End Function
+
+    ''' <summary>VB6 AppActivate: brings the program whose window has that title to the front.</summary>
+    Public Sub AppActivate6(ByVal Title As String, Optional ByVal Wait As Object = Nothing)
+        VB.Interaction.AppActivate(Title)
+    End Sub
+
+    ''' <summary>VB6 LoadPicture: the picture of the file (a blank one when it is not there, as the
+    ''' programs' own pictures are not shipped); no file name gives no picture.</summary>
+    Public Function LoadPicture6(Optional ByVal FileName As Object = Nothing, Optional ByVal Size As Object = Nothing, Optional ByVal ColorDepth As Object = Nothing, Optional ByVal X As Object = Nothing, Optional ByVal Y As Object = Nothing) As Drawing.Image
+        Dim arquivo = If(FileName Is Nothing, "", CStr(FileName))
+        If arquivo = "" Then Return Nothing
+        Dim caminho = arquivo.Replace("\"c, IO.Path.DirectorySeparatorChar)
+        If IO.File.Exists(caminho) Then Return Drawing.Image.FromFile(caminho)
+        Return New Drawing.Bitmap(16, 16)
+    End Function
+
+    Public Function CDbl6(ByVal Expression As Object) As Double
+        Return CDbl(Expression)
+    End Function
+
+    Public Function IsNothing6(ByVal Expression As Object) As Boolean
+        Return Expression Is Nothing
+    End Function
+
+    ''' <summary>VB6's Forms: the open forms.</summary>
+    Public ReadOnly Property Forms6 As VB6Forms
+        Get
+            Return VB6Forms.Abertos
+        End Get
+    End Property
+
     ''' <summary>VB6's DAO DBEngine: opens databases and workspaces.</summary>
     Public ReadOnly Property DBEngine6 As DAODBEngine
         Get
@@ -342,6 +377,11 @@ Public NotInheritable Class VB6ArrayMethods
         Return novo
     End Function
 
+    ''' <summary>A new array with index 0 to Upper, its user-type elements new instances (as Redim6).</summary>
+    Public Shared Function CreateArray6(Of T)(ByVal Lower As Integer, ByVal Upper As Integer) As T()
+        Return CType(NovoArray(GetType(T), Nothing, Upper), T())
+    End Function
+
     Public Shared Sub Erase6(Of T)(ByRef Arr As T(), ParamArray Outros As Object())
         Arr = Nothing
     End Sub
@@ -350,6 +390,13 @@ End Class
 Public NotInheritable Class VB6SpecialMethods
     Private Sub New()
     End Sub
+
+    ''' <summary>VB6's auto-instantiating form variable: the form it holds, or a new one when it
+    ''' holds none (or one already closed).</summary>
+    Public Shared Function AutoNewForm6(Of T As {Form, New})(ByRef Instancia As T) As T
+        If Instancia Is Nothing OrElse Instancia.IsDisposed Then Instancia = New T()
+        Return Instancia
+    End Function
 
     ''' <summary>Passes a copy, so a ByRef parameter cannot write back to the caller's value.</summary>
     Public Shared Function ByVal6(Of T)(ByVal Value As T) As T

@@ -66,6 +66,21 @@ Partial Public NotInheritable Class VB6VariantMethods
         Return IO.Directory.GetCurrentDirectory()
     End Function
 
+    ''' <summary>VB6 IsMissing: the optional argument was not passed (it holds Missing6).</summary>
+    Public Shared Function IsMissing6(ByVal ArgName As Object) As Boolean
+        Return TypeOf ArgName Is Reflection.Missing
+    End Function
+
+    Public Shared Function DatePart6(ByVal Interval As String, ByVal DateValue As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Integer
+        Return DateAndTime.DatePart(Interval, DateValue, DayOfWeek, WeekOfYear)
+    End Function
+
+    ''' <summary>VB6 Trim ("" for Null).</summary>
+    Public Shared Function Trim6(ByVal Str As Object) As String
+        If Str Is Nothing OrElse IsDBNull(Str) OrElse TypeOf Str Is DAONull Then Return ""
+        Return Strings.Trim(CStr(Str))
+    End Function
+
     Public Shared Function IsNull6(ByVal Expression As Object) As Boolean
         Return TypeOf Expression Is DBNull
     End Function

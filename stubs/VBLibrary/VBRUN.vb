@@ -1,6 +1,20 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 
 ''' <summary>Back style of a label: transparent lets the container show through.</summary>
+''' <summary>MsgBox's styles, by the names the migrated code gives them.</summary>
+Public Enum VB6MsgBoxStyle
+    OkOnly = 0
+    Critical = 16
+    Question = 32
+    Exclamation = 48
+    Information = 64
+    vbOKOnly = OkOnly
+    vbCritical = Critical
+    vbQuestion = Question
+    vbExclamation = Exclamation
+    vbInformation = Information
+End Enum
+
 Public Enum VB6BackStyleConstants
     vb6bsTransparent = 0
     vb6bsOpaque = 1
@@ -10,6 +24,12 @@ Public Enum VB6BackStyleConstants
     Opaque = 1
     vbTransparent = 0
     vbOpaque = 1
+    vbBSTransparent = 0
+    cc0Transparent = 0
+    b6Transparent = 0
+    ovTransparente = 0
+    fvbTransparent = 0
+    vb6TransparentBackStyle = 0
 End Enum
 
 Public Enum VB6BorderStyleConstants
@@ -20,6 +40,12 @@ Public Enum VB6BorderStyleConstants
     vbBorderStyleNone = 0
     vbFixedSingle = 1
     FixedSingle = 1
+    vbBSSolid = 1
+    vbBSSingle = 1
+    Solid = 1
+    cc1Fixed_Single = 1
+    VB6_FixedSingle = 1
+    vb6BorderStyleNone = 0
 End Enum
 
 Public Enum VB6AppearanceConstants
@@ -114,10 +140,28 @@ End Enum
 End Enum
 
     ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
+    ''' <summary>Line's B and BF: a box, a filled box.</summary>
     Public Enum GraphicsOptions
         None = 0
         Box = 1
         BoxFilled = 2
+        B = Box
+        BF = BoxFilled
+    End Enum
+
+    Public Enum VbMsgBoxStyle
+        vbOKOnly = 0
+        vbOKCancel = 1
+        vbYesNo = 4
+        vbCritical = 16
+        vbQuestion = 32
+        vbExclamation = 48
+        vbInformation = 64
+    End Enum
+
+    Public Enum ListStyleConstants
+        vbListStyleStandard = 0
+        vbListStyleCheckbox = 1
     End Enum
 
     Public Enum MousePointerConstants
