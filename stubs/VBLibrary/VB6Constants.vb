@@ -44,15 +44,12 @@ Public NotInheritable Class VBA
     End Function
 End Class
 
-Partial Public NotInheritable Class VB6VariantMethods
-    Private Sub New()
-    End Sub
-
+Partial Public Module VB6VariantMethods
     ''' <summary>VB6 IsEmpty: an uninitialised value (Nothing here).</summary>
-    Public Shared Function IsEmpty6(ByVal Expression As Object) As Boolean
+    Public Function IsEmpty6(ByVal Expression As Object) As Boolean
         Return Expression Is Nothing
     End Function
-End Class
+End Module
 
 ''' <summary>An image of a VB6 ImageList.</summary>
 Public Class VB6ListImage

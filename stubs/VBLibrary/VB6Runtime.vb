@@ -40,53 +40,53 @@ Partial Public Module VB6Methods
     End Function
 End Module
 
-Partial Public NotInheritable Class VB6VariantMethods
+Partial Public Module VB6VariantMethods
 
     ''' <summary>VB6 Null.</summary>
-    Public Shared ReadOnly Property Null6 As Object
+    Public ReadOnly Property Null6 As Object
         Get
             Return DBNull.Value
         End Get
     End Property
 
     ''' <summary>VB6 Empty.</summary>
-    Public Shared ReadOnly Property Empty6 As Object
+    Public ReadOnly Property Empty6 As Object
         Get
             Return Nothing
         End Get
     End Property
 
     ''' <summary>VB6 Chr: the character of that code (0-255 in the system's code page).</summary>
-    Public Shared Function Chr6(ByVal CharCode As Integer) As String
+    Public Function Chr6(ByVal CharCode As Integer) As String
         Return Microsoft.VisualBasic.Strings.Chr(CharCode)
     End Function
 
     ''' <summary>VB6 CurDir: the current folder (the drive argument does not matter here).</summary>
-    Public Shared Function CurDir6(Optional ByVal Drive As String = "") As String
+    Public Function CurDir6(Optional ByVal Drive As String = "") As String
         Return IO.Directory.GetCurrentDirectory()
     End Function
 
     ''' <summary>VB6 IsMissing: the optional argument was not passed (it holds Missing6).</summary>
-    Public Shared Function IsMissing6(ByVal ArgName As Object) As Boolean
+    Public Function IsMissing6(ByVal ArgName As Object) As Boolean
         Return TypeOf ArgName Is Reflection.Missing
     End Function
 
-    Public Shared Function DatePart6(ByVal Interval As String, ByVal DateValue As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Integer
+    Public Function DatePart6(ByVal Interval As String, ByVal DateValue As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Integer
         Return DateAndTime.DatePart(Interval, DateValue, DayOfWeek, WeekOfYear)
     End Function
 
     ''' <summary>VB6 Trim ("" for Null).</summary>
-    Public Shared Function Trim6(ByVal Str As Object) As String
+    Public Function Trim6(ByVal Str As Object) As String
         If Str Is Nothing OrElse IsDBNull(Str) OrElse TypeOf Str Is DAONull Then Return ""
         Return Strings.Trim(CStr(Str))
     End Function
 
-    Public Shared Function IsNull6(ByVal Expression As Object) As Boolean
+    Public Function IsNull6(ByVal Expression As Object) As Boolean
         Return TypeOf Expression Is DBNull
     End Function
 
     ''' <summary>VB6's Missing: an optional argument not passed.</summary>
-    Public Shared ReadOnly Property Missing6 As Object
+    Public ReadOnly Property Missing6 As Object
         Get
             Return Reflection.Missing.Value
         End Get
@@ -94,7 +94,7 @@ Partial Public NotInheritable Class VB6VariantMethods
 
     ''' <summary>Turns each optional argument that still holds the migration's "not passed" marker
     ''' ("(Empty Value)" with a vertical tab and a form feed) into Missing6.</summary>
-    Public Shared Sub FixOptionalParameter6(ByRef p1 As Object, Optional ByRef p2 As Object = Nothing, Optional ByRef p3 As Object = Nothing, Optional ByRef p4 As Object = Nothing, Optional ByRef p5 As Object = Nothing, Optional ByRef p6 As Object = Nothing, Optional ByRef p7 As Object = Nothing, Optional ByRef p8 As Object = Nothing, Optional ByRef p9 As Object = Nothing, Optional ByRef p10 As Object = Nothing, Optional ByRef p11 As Object = Nothing)
+    Public Sub FixOptionalParameter6(ByRef p1 As Object, Optional ByRef p2 As Object = Nothing, Optional ByRef p3 As Object = Nothing, Optional ByRef p4 As Object = Nothing, Optional ByRef p5 As Object = Nothing, Optional ByRef p6 As Object = Nothing, Optional ByRef p7 As Object = Nothing, Optional ByRef p8 As Object = Nothing, Optional ByRef p9 As Object = Nothing, Optional ByRef p10 As Object = Nothing, Optional ByRef p11 As Object = Nothing)
         p1 = Ausente(p1)
         p2 = Ausente(p2)
         p3 = Ausente(p3)
@@ -108,29 +108,29 @@ Partial Public NotInheritable Class VB6VariantMethods
         p11 = Ausente(p11)
     End Sub
 
-    Private Shared Function Ausente(ByVal valor As Object) As Object
+    Private Function Ausente(ByVal valor As Object) As Object
         Return If(TypeOf valor Is String AndAlso CStr(valor) = "(Empty Value)" & vbVerticalTab & vbFormFeed, Missing6, valor)
     End Function
 
     ''' <summary>VB6 Val: the number at the start of the value's text (0 when none).</summary>
-    Public Shared Function Val6(ByVal Expression As Object) As Double
+    Public Function Val6(ByVal Expression As Object) As Double
         Return VB.Conversion.Val(Expression)
     End Function
 
-    Public Shared Function IsObject6(ByVal Expression As Object) As Boolean
+    Public Function IsObject6(ByVal Expression As Object) As Boolean
         Return Expression IsNot Nothing AndAlso Not TypeOf Expression Is ValueType AndAlso Not TypeOf Expression Is String AndAlso Not TypeOf Expression Is DBNull
     End Function
 
     ''' <summary>VB6 DateAdd: "yyyy", "q", "m", "y", "d", "w", "ww", "h", "n", "s".</summary>
-    Public Shared Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
+    Public Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
         Return VB.DateAndTime.DateAdd(Interval.ToLowerInvariant(), Number, CDate(DateValue))
     End Function
 
     ''' <summary>VB6 DateDiff: the intervals crossed from Date1 to Date2 (negative when Date2 is earlier).</summary>
-    Public Shared Function DateDiff6(ByVal Interval As String, ByVal Date1 As Object, ByVal Date2 As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Long
+    Public Function DateDiff6(ByVal Interval As String, ByVal Date1 As Object, ByVal Date2 As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Long
         Return VB.DateAndTime.DateDiff(Interval.ToLowerInvariant(), CDate(Date1), CDate(Date2), DayOfWeek, WeekOfYear)
     End Function
-End Class
+End Module
 
 ''' <summary>VB6's file statements over numbered files (Open, Print #, Put #, Close, FreeFile).</summary>
 Public NotInheritable Class VB6FileMethods
