@@ -8,7 +8,8 @@ statements, bracketed names (matched case-insensitively, as SQL Server does), th
 DB.DBO.TABLE (each database is a schema), the parameters' values, FLOAT/MONEY/IMAGE/UNIQUEIDENTIFIER
 types, COUNT as int, and PostgreSQL's errors as SQL Server's. The T-SQL functions and operators
 that PostgreSQL lacks (YEAR, SCOPE_IDENTITY, string +, bit = int, FORMAT, ...) are in tsql.sql,
-schema tsql, with the catalog views that T-SQL reads (sys.*, INFORMATION_SCHEMA.TABLES/COLUMNS).
+schema tsql, with the catalog views that T-SQL reads (sys.*, INFORMATION_SCHEMA.TABLES/COLUMNS/
+TABLE_CONSTRAINTS/CONSTRAINT_COLUMN_USAGE, of the session's database).
 A schema S of database D other than dbo is schema "d$s". The statements that sqlglot does not
 read (MERGE, DELETE/UPDATE with TOP, OUTPUT or an alias, index and column DDL, ...) are rewritten
 by reescrita.py.
@@ -52,7 +53,7 @@ FICHA = re.compile(r"(?P<espaco>\s+|--[^\n]*|/\*.*?\*/)|(?P<texto>N?'(?:[^']|'')
                    r'|(?P<numero>0x[0-9A-Fa-f]*|\d+\.?\d*(?:[eE][-+]?\d+)?|\.\d+)'
                    r'|(?P<simbolo><>|!=|<=|>=|\+=|-=|\*=|/=|\|=|&=|\^=|%=|.)', re.S)
 ESQUEMAS_DO_SERVIDOR = {'sys', 'information_schema', 'tsql', 'pg_catalog'}
-VISOES_INFO = {'tables', 'columns'}
+VISOES_INFO = {'tables', 'columns', 'table_constraints', 'constraint_column_usage'}
 # DATEADD's parts by T-SQL's abbreviations, as PostgreSQL's interval units
 UNIDADES = {'ms': 'millisecond', 'mcs': 'microsecond', 'ss': 'second', 's': 'second', 'mi': 'minute', 'n': 'minute',
             'hh': 'hour', 'dd': 'day', 'd': 'day', 'dy': 'day', 'y': 'day', 'wk': 'week', 'ww': 'week', 'mm': 'month',

@@ -97,10 +97,27 @@ CREATE OR REPLACE VIEW infoschema.columns AS SELECT t.table_catalog, t.table_sch
    AND t.table_schema = tsql.schema_name(c.relnamespace::int)
   LEFT JOIN pg_attrdef d ON d.adrelid = c.oid AND d.adnum = a.attnum
   WHERE c.relnamespace IN (SELECT schema_id FROM sys.schemas);
+CREATE OR REPLACE VIEW infoschema.table_constraints AS SELECT t.table_catalog AS constraint_catalog,
+  t.table_schema AS constraint_schema, c.conname::text::tsql.citext AS constraint_name, t.table_catalog, t.table_schema,
+  t.table_name, (CASE c.contype WHEN 'p' THEN 'PRIMARY KEY' WHEN 'u' THEN 'UNIQUE' WHEN 'f' THEN 'FOREIGN KEY' ELSE 'CHECK' END)::text
+  AS constraint_type
+  FROM pg_constraint c JOIN sys.tables o ON o.object_id = c.conrelid
+  JOIN infoschema.tables t ON t.table_name = o.name AND t.table_schema = tsql.schema_name(o.schema_id)
+  WHERE c.contype IN ('p', 'u', 'f', 'c');
+CREATE OR REPLACE VIEW infoschema.constraint_column_usage AS SELECT k.table_catalog, k.table_schema, k.table_name,
+  coalesce(col_description(a.attrelid, a.attnum), a.attname)::text::tsql.citext AS column_name,
+  k.constraint_catalog, k.constraint_schema, k.constraint_name
+  FROM infoschema.table_constraints k
+  JOIN pg_constraint c ON c.conname::text::tsql.citext = k.constraint_name
+  JOIN sys.tables o ON o.object_id = c.conrelid AND o.name = k.table_name
+  JOIN pg_attribute a ON a.attrelid = c.conrelid AND a.attnum = ANY (c.conkey);
+CREATE OR REPLACE FUNCTION tsql.db_name() RETURNS text LANGUAGE sql STABLE AS 'SELECT current_schema()::text';
+CREATE OR REPLACE FUNCTION tsql.db_name(int) RETURNS text LANGUAGE sql STABLE AS 'SELECT nspname::text FROM pg_namespace WHERE oid = $1';
 -- Their columns are named in upper case, as SQL Server's (the names results give: see sqlserver.py).
 DO $$DECLARE c record; BEGIN
   FOR c IN SELECT attrelid::regclass AS visao, attname FROM pg_attribute WHERE attnum > 0
-             AND attrelid IN ('infoschema.tables'::regclass, 'infoschema.columns'::regclass) LOOP
+             AND attrelid IN ('infoschema.tables'::regclass, 'infoschema.columns'::regclass,
+                              'infoschema.table_constraints'::regclass, 'infoschema.constraint_column_usage'::regclass) LOOP
     EXECUTE format('COMMENT ON COLUMN %s.%I IS %L', c.visao, c.attname, upper(c.attname));
   END LOOP;
 END$$;

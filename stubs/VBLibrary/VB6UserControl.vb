@@ -162,6 +162,29 @@ Public Class VB6UserControl
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
+    ''' <summary>VB6 Align: an alignable control docked at the top, bottom, left or right of its
+    ''' form (vbAlignNone: where it was put).</summary>
+    Public Property Align As VBRUN.AlignConstants
+        Get
+            Select Case Dock
+                Case DockStyle.Top : Return VBRUN.AlignConstants.vbAlignTop
+                Case DockStyle.Bottom : Return VBRUN.AlignConstants.vbAlignBottom
+                Case DockStyle.Left : Return VBRUN.AlignConstants.vbAlignLeft
+                Case DockStyle.Right : Return VBRUN.AlignConstants.vbAlignRight
+                Case Else : Return VBRUN.AlignConstants.vbAlignNone
+            End Select
+        End Get
+        Set(value As VBRUN.AlignConstants)
+            Select Case value
+                Case VBRUN.AlignConstants.vbAlignTop : Dock = DockStyle.Top
+                Case VBRUN.AlignConstants.vbAlignBottom : Dock = DockStyle.Bottom
+                Case VBRUN.AlignConstants.vbAlignLeft : Dock = DockStyle.Left
+                Case VBRUN.AlignConstants.vbAlignRight : Dock = DockStyle.Right
+                Case Else : Dock = DockStyle.None
+            End Select
+        End Set
+    End Property
+
     ''' <summary>VB6 MousePointer (vbHourglass shows the wait cursor; vbCustom keeps the control's own).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property MousePointer As Integer
