@@ -79,8 +79,16 @@ End Class
 
 Partial Public Class DAORecordset
 
-    ''' <summary>The field of that name (as rs(name)).</summary>
+    ''' <summary>The field of that name (as rs(name)); datum and RDField are the same, as callers name it.</summary>
     Public Function dbItem(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function datum(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function RDField(ByVal Name As Object) As DAOField
         Return Item(Name)
     End Function
 
