@@ -30,6 +30,16 @@ Partial Public Class clsContainer
         Return _camposDoBanco.Contains(parNome)
     End Function
 
+    ''' <summary>FieldByName as VB6 code that names its getter calls it.</summary>
+    Public Function get_FieldByName(ByVal parNome As String) As clsContainerField
+        Return FieldByName(parNome)
+    End Function
+
+    ''' <summary>The field's values on every row, in order.</summary>
+    Friend Function ValoresCampo(ByVal parNome As String) As IEnumerable(Of Object)
+        Return _tabela.Rows.Cast(Of DataRow)().Select(Function(l) l(parNome))
+    End Function
+
     ''' <summary>A text field of that name.</summary>
     Public Sub AddField(ByVal parNome As String)
         AddField(parNome, enuContainerDataType.ctnString)
@@ -146,6 +156,12 @@ Partial Public Class clsContainer
 End Class
 
 Partial Public Class clsContainerField
+
+    ''' <summary>The field's values on all the container's rows, as text (as AsString reads them:
+    ''' a null or an empty date gives ""), joined by the separator.</summary>
+    Public Function Join(ByVal parSeparador As String) As String
+        Return String.Join(parSeparador, _container.ValoresCampo(Name).Select(Function(v) If(clsContainer.EhNulo(v) OrElse (TypeOf v Is Date AndAlso CDate(v) = Date.MinValue), "", CStr(v))))
+    End Function
 
     ''' <summary>True for a field the program added only in memory (not read from the database).</summary>
     Public ReadOnly Property MemoryField As Boolean

@@ -47,8 +47,20 @@ Public Class clsGenericas
     End Property
     ''' <summary>The program's command line.</summary>
     Public Property VBCommand As String = ""
-    ''' <summary>The object that runs the program's own routines (its clsSuporteVB6).</summary>
+    ''' <summary>The object that runs the program's own routines (its clsSuporteVB6); the
+    ''' framework's routines call back the one set last.</summary>
     Public Property SuporteVB6 As clsSuporteVB6
+        Get
+            Return _suporteVB6
+        End Get
+        Set(value As clsSuporteVB6)
+            _suporteVB6 = value
+            clsSuporteVB6.Atual = value
+        End Set
+    End Property
+    Private _suporteVB6 As clsSuporteVB6
+    ''' <summary>The program's main (MDI) window, set by the program; Nothing before.</summary>
+    Public Property MDI As Object
     Public Property ObjetoApp As Object
     Public Property ObjetoForms As Object
     Public Property ObjetoScreen As Object
@@ -81,6 +93,65 @@ Public Class clsGenericas
             End Select
         Next
     End Sub
+
+    Private Shared ReadOnly _unidades As String() = {"zero", "um", "dois", "três", "quatro", "cinco", "seis", "sete", "oito", "nove", "dez", "onze", "doze", "treze", "quatorze", "quinze", "dezesseis", "dezessete", "dezoito", "dezenove"}
+    Private Shared ReadOnly _dezenas As String() = {"", "", "vinte", "trinta", "quarenta", "cinquenta", "sessenta", "setenta", "oitenta", "noventa"}
+    Private Shared ReadOnly _centenas As String() = {"", "cento", "duzentos", "trezentos", "quatrocentos", "quinhentos", "seiscentos", "setecentos", "oitocentos", "novecentos"}
+    Private Shared ReadOnly _grupos As String()() = {New String() {"", ""}, New String() {"mil", "mil"}, New String() {"milhão", "milhões"}, New String() {"bilhão", "bilhões"}, New String() {"trilhão", "trilhões"}}
+
+    ''' <summary>A number in words, in lower case ("mil duzentos e trinta e quatro"); with parMoeda
+    ''' an amount in reais and centavos ("cem reais e cinquenta centavos", "um milhão de reais").
+    ''' Without parMoeda the decimals are left out.</summary>
+    Public Function NumeroPorExtenso(ByVal parValor As Decimal, ByVal parMoeda As Boolean) As String
+        Dim valor = Math.Abs(Math.Round(parValor, 2, MidpointRounding.AwayFromZero))
+        Dim inteiro = Decimal.Truncate(valor)
+        Dim centavos = CInt((valor - inteiro) * 100)
+        If Not parMoeda Then Return ExtensoInteiro(inteiro)
+        Dim texto = ""
+        If inteiro > 0 OrElse centavos = 0 Then
+            texto = ExtensoInteiro(inteiro)
+            ' "um milhão de reais", but "um milhão e cem reais".
+            If inteiro >= 1000000 AndAlso inteiro Mod 1000000 = 0 Then texto &= " de"
+            texto &= If(inteiro = 1, " real", " reais")
+        End If
+        If centavos > 0 Then texto &= If(texto = "", "", " e ") & ExtensoInteiro(centavos) & If(centavos = 1, " centavo", " centavos")
+        Return texto
+    End Function
+
+    Private Function ExtensoInteiro(ByVal parValor As Decimal) As String
+        If parValor = 0 Then Return _unidades(0)
+        Dim partes As New List(Of String)
+        Dim grupos As New List(Of Integer)
+        Dim resto = parValor
+        While resto > 0
+            grupos.Add(CInt(resto Mod 1000))
+            resto = Decimal.Truncate(resto / 1000)
+        End While
+        For i = grupos.Count - 1 To 0 Step -1
+            Dim g = grupos(i)
+            If g = 0 Then Continue For
+            Dim parte = If(i = 1 AndAlso g = 1, "", ExtensoCentena(g))
+            If i > 0 Then parte = (parte & " " & _grupos(i)(If(g = 1, 0, 1))).Trim()
+            ' The last group joins with "e" when it is below a hundred or a round hundred.
+            If partes.Count > 0 AndAlso i = 0 AndAlso (g < 100 OrElse g Mod 100 = 0) Then parte = "e " & parte
+            partes.Add(parte)
+        Next
+        Return String.Join(" ", partes)
+    End Function
+
+    Private Function ExtensoCentena(ByVal parValor As Integer) As String
+        If parValor = 100 Then Return "cem"
+        Dim partes As New List(Of String)
+        If parValor >= 100 Then partes.Add(_centenas(parValor \ 100))
+        Dim dezena = parValor Mod 100
+        If dezena >= 20 Then
+            partes.Add(_dezenas(dezena \ 10))
+            If dezena Mod 10 > 0 Then partes.Add(_unidades(dezena Mod 10))
+        ElseIf dezena > 0 Then
+            partes.Add(_unidades(dezena))
+        End If
+        Return String.Join(" e ", partes)
+    End Function
 
     ''' <summary>The text without accents (á gives a, Ç gives C).</summary>
     Public Function RetiraAcentuacao(ByVal parTexto As String) As String

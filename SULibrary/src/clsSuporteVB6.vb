@@ -16,11 +16,15 @@ Public MustInherit Class clsSuporteVB6
 
     ''' <summary>Adds the program's menus for an option.</summary>
     Public MustOverride Sub IncluiMenus(ByVal parOpcao As String)
+
+    ''' <summary>The program's routines that the framework calls back (the last one set in
+    ''' clsGenericas.SuporteVB6); Nothing before the program sets one.</summary>
+    Friend Shared Property Atual As clsSuporteVB6
 End Class
 
 ''' <summary>The database platform a connection reaches.</summary>
 Public Enum TipoPlataforma
-    Access = 1
-    SQLServer = 2
-    Oracle = 3
+    Access = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+    Oracle = enuPlataforma.Oracle
 End Enum

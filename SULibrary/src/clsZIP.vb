@@ -5,6 +5,8 @@ Imports System.IO.Compression
 Public Enum enuModoAberturaZip
     enuLeitura = 0
     enuAlterar = 1
+    ZipLeitura = enuLeitura
+    ZipGrava = enuAlterar
 End Enum
 
 ''' <summary>The framework's zip file: open it, list its entries, extract one into a folder, close.</summary>
@@ -27,6 +29,19 @@ Public Class clsZIP
         If entrada Is Nothing Then Err.Raise(53, "clsZIP", "Arquivo não encontrado no zip: " & CStr(parArquivo))
         Directory.CreateDirectory(parDestino)
         entrada.ExtractToFile(Path.Combine(parDestino, entrada.Name), True)
+    End Sub
+
+    ''' <summary>Adds a file to the zip, in parPasta inside it ("" for the top); an entry of the
+    ''' same name is replaced when parSubstitui, else it stays and the file is not added.</summary>
+    Public Sub Adiciona(ByVal parArquivo As String, ByVal parPasta As String, ByVal parSubstitui As Boolean)
+        Dim nome = parArquivo.Substring(parArquivo.LastIndexOfAny({"\"c, "/"c}) + 1)
+        If Not String.IsNullOrEmpty(parPasta) Then nome = parPasta.Replace("\"c, "/"c).TrimEnd("/"c) & "/" & nome
+        Dim existente = _zip.GetEntry(nome)
+        If existente IsNot Nothing Then
+            If Not parSubstitui Then Exit Sub
+            existente.Delete()
+        End If
+        _zip.CreateEntryFromFile(parArquivo, nome)
     End Sub
 
     Public Sub Fecha()

@@ -863,6 +863,8 @@ Public Enum enuContainerComparisonOperator
     ContainsRight = ctnEndsLike
     ContainsList = ctnListHas
     NotContainsList = ctnListHasNot
+    ComparisonO_Like = ctnLike
+    constanteIgual = ctnEqual
 End Enum
 
 ''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>

@@ -33,6 +33,24 @@ Partial Public Module modSUCRYPTO
 
     End Function
 
+    ''' <summary>A file's bytes ciphered as the framework's XOR ciphers a text (supCriptografaXOR):
+    ''' each byte XOR the XOR of the password's characters. False (and nothing given back) for an
+    ''' empty password.</summary>
+    Public Function supCriptografaXORArray(ByVal parOriginal() As Byte, ByRef parCriptografado() As Byte, ByVal parSenha As String) As Boolean
+        If String.IsNullOrEmpty(parSenha) Then Return False
+        Dim chave = 0
+        For Each c In parSenha
+            chave = chave Xor Asc(c)
+        Next
+        parCriptografado = If(parOriginal, New Byte() {}).Select(Function(b) CByte(b Xor (chave And &HFF))).ToArray()
+        Return True
+    End Function
+
+    ''' <summary>The bytes that supCriptografaXORArray ciphered with the same password (the same XOR).</summary>
+    Public Function supDescriptografaXORArray(ByVal parCriptografado() As Byte, ByRef parOriginal() As Byte, ByVal parSenha As String) As Boolean
+        Return supCriptografaXORArray(parCriptografado, parOriginal, parSenha)
+    End Function
+
     ''' <summary>The SHA-1 of the text's bytes in code page 1252 (as SQL Server hashes a VARCHAR), as
     ''' 40 upper-case hexadecimal digits (CONVERT(VARCHAR(40), HASHBYTES('SHA1', ...), 2)).</summary>
     Public Function supComputaSHA1Hex(ByVal parTexto As String) As String

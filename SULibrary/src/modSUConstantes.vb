@@ -55,6 +55,35 @@ Public Module modSUConstantes
     Public Const SUPSMsgCritic As Integer = MsgBoxStyle.Critical
     Public Const ccExclamation As Integer = MsgBoxStyle.Exclamation
     Public Const ccExclamationCritical As Integer = MsgBoxStyle.Critical
+    ' More kinds of recordset, each as its callers' statements use it.
+    Public Const adUseClient As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AS_OPEN_STATIC As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AD_STATIC_CURSOR As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TP_RS_ABERTURA_SIMPLES As TipoRecordset = TipoRecordset.ABERTURA_SIMPLES
+    ''' <summary>The kind numbered 2 (dbOpenDynaset).</summary>
+    Public Const TIPO_RECORDSET_2 As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const tpROForwordID As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const ccForwardOnlyRecordset As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const dbForwardOnlyBlocked As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const tpTable As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const TABELA_DESABILITADA As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const ccExecuteSQL As TipoRecordset = TipoRecordset.ActionQuery
+    ' More names of "no option".
+    Public Const tpLCT As Integer = 0
+    ' supCreateRecordset's failure.
+    Public Const MGDAO_ERRO As Boolean = False
+    ' More field types.
+    Public Const tgcCharacter As enuContainerDataType = enuContainerDataType.ctnString
+    ' Message box styles and answers under other names (VB6 MsgBox's numbers, which are the
+    ' system's MB_ ones).
+    Public Const ccQuestion As Integer = MsgBoxStyle.Question Or MsgBoxStyle.YesNo
+    Public Const ccFsYes As Integer = MsgBoxResult.Yes
+    Public Const MB_ICON_ERROR As Integer = MsgBoxStyle.Critical
+    Public Const MB_ICONWARNING As Integer = MsgBoxStyle.Exclamation
+    Public Const MB_ICONAsterisk As Integer = MsgBoxStyle.Information
+    ' supVerificaErro's answers: 1 try again (the caller's Resume), 2 give up.
+    Public Const ccGoNext As Integer = SULError.suBloqueio
+    Public Const ccGoCancel As Integer = SULError.suErroGeral
 End Module
 
 Namespace Aplicacao
@@ -73,9 +102,53 @@ Public Enum enuPlataforma
     Oracle = 3
 End Enum
 
+''' <summary>The platforms under the names other callers give them.</summary>
+Public Enum TpPlataforma
+    Access = enuPlataforma.Access
+    SQL_Server = enuPlataforma.SQLServer
+    Oracle_ODBC = enuPlataforma.Oracle
+End Enum
+
+Public Enum Plataforma
+    Access = enuPlataforma.Access
+    msAccess = enuPlataforma.Access
+    prAccess = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+    SQL_SERVER = enuPlataforma.SQLServer
+    Oracle = enuPlataforma.Oracle
+End Enum
+
+''' <summary>Where the program's database is served: the web server's is SQL Server.</summary>
+Public Enum ModoDispositivo
+    ServidorWeb = enuPlataforma.SQLServer
+End Enum
+
+''' <summary>supVerificaErro's answers: a lock the user wants to retry (the caller's Resume runs
+''' the statement again), or an error already reported (the caller gives up).</summary>
+Public Enum SULError
+    suBloqueio = 1
+    suErroGeral = 2
+End Enum
+
+''' <summary>Options (parOpcoes) of a query under another name: none.</summary>
+Public Enum tpConsulta
+    tpExecute = 0
+End Enum
+
 ''' <summary>The buttons and icon of the framework's message box (VB6 MsgBox's numbers).</summary>
 Public Enum enuMsgBoxButtons
     supOKOnly = MsgBoxStyle.OkOnly
     supCritical = MsgBoxStyle.Critical
     supExclamation = MsgBoxStyle.Exclamation
+End Enum
+
+''' <summary>Message box styles under the names other callers give them.</summary>
+Public Enum enuMsgBoxStyle
+    vbCritical = MsgBoxStyle.Critical
+    Exclamation = MsgBoxStyle.Exclamation
+    ccExclamationCritical = modSUConstantes.ccExclamationCritical
+End Enum
+
+Public Enum enuMsgBox
+    ENU_vbCritical = MsgBoxStyle.Critical
 End Enum

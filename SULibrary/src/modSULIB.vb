@@ -14,6 +14,8 @@ Partial Public Module modSULIB
     Public glbSQL As String = ""
     Public glbnmSistema As String = ""
     Public glbDiasPreservaLogSeguranca As Integer
+    ''' <summary>The folder of the program's databases and of the models of its documents.</summary>
+    Public glbPathDatabase As String = ""
 
     ' Extended query (supConsultaTabela2) settings, set by the caller before it opens.
     Public glbTituloConsulta As String = ""

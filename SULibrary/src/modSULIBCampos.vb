@@ -151,7 +151,7 @@ Partial Public Module modSULIB
 
     ''' <summary>A valid date from parAnoMinimo on; an empty field passes when parVazioValido has
     ''' the text the field shows empty.</summary>
-    Public Function supValidaDataEx(ByVal parCampo As Object, ByVal parVazioValido As String, ByVal parAnoMinimo As Integer) As Boolean
+    Public Function supValidaDataEx(ByVal parCampo As Object, Optional ByVal parVazioValido As String = "", Optional ByVal parAnoMinimo As Integer = 1753) As Boolean
         Dim t = TextoDe(parCampo).Trim()
         If t = "" Then Return True
         Dim d As Date
@@ -233,6 +233,67 @@ Partial Public Module modSULIB
         Return t
     End Function
 
+    ''' <summary>True for a mask's place of a character of the code (9 # 0 X A); the others are
+    ''' the mask's separators.</summary>
+    Private Function PosicaoMascara(ByVal parCaractere As Char) As Boolean
+        Return "9#0XA".IndexOf(Char.ToUpperInvariant(parCaractere)) >= 0
+    End Function
+
+    ''' <summary>The code without its mask's characters, completed on the right with parCaractere up
+    ''' to the mask's places ("31" with "#.#.##" and "0" gives "3100").</summary>
+    Public Function supCompletaMascara(ByVal parCodigo As Object, ByVal parMascara As String, ByVal parCaractere As String) As String
+        Dim codigo = supTiraMascara(If(supIsNull(parCodigo), "", CStr(parCodigo).Trim()))
+        Dim posicoes = If(parMascara, "").Count(AddressOf PosicaoMascara)
+        If codigo.Length >= posicoes OrElse String.IsNullOrEmpty(parCaractere) Then Return codigo
+        Return codigo.PadRight(posicoes, parCaractere(0))
+    End Function
+
+    ''' <summary>The code one level up in its mask: its last level (the last one it fills, even in
+    ''' part) taken off ("3100" or "31" with "#.#.##" give "31" and "3"); a code written in the mask
+    ''' comes back in it ("3.1.00" gives "3.1").</summary>
+    Public Function supDesceNivelMascara(ByVal parCodigo As Object, ByVal parMascara As String) As String
+        Dim texto = If(supIsNull(parCodigo), "", CStr(parCodigo).Trim())
+        Dim codigo = supTiraMascara(texto)
+        Dim fimNivel As New List(Of Integer) From {0}
+        Dim posicoes = 0
+        For Each m In If(parMascara, "")
+            If PosicaoMascara(m) Then
+                posicoes += 1
+            ElseIf posicoes > fimNivel.Last() Then
+                fimNivel.Add(posicoes)
+            End If
+        Next
+        Dim resultado = codigo.Substring(0, fimNivel.Where(Function(f) f < codigo.Length).DefaultIfEmpty(0).Max())
+        Return If(codigo.Length < texto.Length, supEditaMascara(resultado, parMascara), resultado)
+    End Function
+
+    ''' <summary>The key typed at the end of a field that follows a mask: a separator of the mask
+    ''' that comes next is written before a character of the code; the key is dropped (KeyAscii 0)
+    ''' when it does not fit the place (a digit for 9 # 0, a letter or digit for X A) or the mask is
+    ''' full. Control keys, and typing amid the text, are left as they are.</summary>
+    Public Sub supDigitaMascara(ByVal parCampo As Object, ByRef KeyAscii As Short, ByVal parMascara As String)
+        If KeyAscii < 32 OrElse String.IsNullOrEmpty(parMascara) Then Exit Sub
+        Dim caixa As TextBox = If(TypeOf parCampo Is SUMask, CType(parCampo, SUMask).TextBox, TryCast(parCampo, TextBox))
+        If caixa Is Nothing Then Exit Sub
+        Dim pos = caixa.SelectionStart
+        Dim texto = caixa.Text.Remove(pos, caixa.SelectionLength)
+        If pos < texto.Length Then Exit Sub
+        Dim tecla = ChrW(KeyAscii)
+        If pos < parMascara.Length AndAlso Not PosicaoMascara(parMascara(pos)) AndAlso tecla = parMascara(pos) Then Exit Sub
+        Dim separadores = ""
+        While pos < parMascara.Length AndAlso Not PosicaoMascara(parMascara(pos))
+            separadores &= parMascara(pos)
+            pos += 1
+        End While
+        Dim cabe = pos < parMascara.Length AndAlso If("90#".IndexOf(parMascara(pos)) >= 0, Char.IsDigit(tecla), Char.IsLetterOrDigit(tecla))
+        If Not cabe Then
+            KeyAscii = 0
+        ElseIf separadores <> "" Then
+            caixa.Text = texto & separadores
+            caixa.SelectionStart = caixa.TextLength
+        End If
+    End Sub
+
     ''' <summary>The text without the mask's characters (only letters and digits kept);
     ''' parRetirados tells how many were taken out.</summary>
     Public Function supTiraMascara(ByVal parTexto As String, Optional ByRef parRetirados As Integer = 0) As String
@@ -252,6 +313,25 @@ Partial Public Module modSULIB
         Dim grade = TryCast(parGrid, SUGrid)
         If grade Is Nothing OrElse grade.MovendoCelula Then Exit Sub
         grade.ProximaCelulaEditavel()
+    End Sub
+
+    ''' <summary>A key typed in the grid's current cell, as its column's type takes it: in a number
+    ''' the digits, the minus and the decimal comma (the full stop types the comma); in a date the
+    ''' digits and the slash; in a CPF/CNPJ the digits; other keys there are dropped (KeyAscii 0).
+    ''' Text columns and control keys take any key.</summary>
+    Public Sub supTGKeyPress(ByVal parGrid As Object, ByRef KeyAscii As Short)
+        Dim grade = TryCast(parGrid, SUGrid)
+        If grade Is Nothing OrElse KeyAscii < 32 OrElse grade.ColumnIndex < 1 Then Exit Sub
+        Dim tecla = ChrW(KeyAscii)
+        Select Case grade.Column(grade.ColumnIndex).DataType
+            Case SUGridColumnDataType.sugNumber, SUGridColumnDataType.sugCurrency
+                If tecla = "."c Then KeyAscii = AscW(","c) : Exit Sub
+                If Not (Char.IsDigit(tecla) OrElse tecla = ","c OrElse tecla = "-"c) Then KeyAscii = 0
+            Case SUGridColumnDataType.sugDate
+                If Not (Char.IsDigit(tecla) OrElse tecla = "/"c) Then KeyAscii = 0
+            Case SUGridColumnDataType.sugCPFCNPJ
+                If Not Char.IsDigit(tecla) Then KeyAscii = 0
+        End Select
     End Sub
 
     ''' <summary>When the grid gets the focus without a current cell, its first editable cell of the

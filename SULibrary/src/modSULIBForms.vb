@@ -236,6 +236,17 @@ Public Module modSUFORMS
         End Get
     End Property
 
+    Private _frmImpressaoFormatacaoDocumento As Formularios.frmImpressaoFormatacaoDocumento
+
+    ''' <summary>The formatted documents' window (VB6's default instance): its service (txtServico)
+    ''' is set before it is shown.</summary>
+    Public ReadOnly Property frmImpressaoFormatacaoDocumento As Formularios.frmImpressaoFormatacaoDocumento
+        Get
+            If _frmImpressaoFormatacaoDocumento Is Nothing OrElse _frmImpressaoFormatacaoDocumento.IsDisposed Then _frmImpressaoFormatacaoDocumento = New Formularios.frmImpressaoFormatacaoDocumento()
+            Return _frmImpressaoFormatacaoDocumento
+        End Get
+    End Property
+
     Private _frmCaminhoArquivo As Formularios.frmCaminhoArquivo
 
     ''' <summary>The file picker (one open at a time, as VB6's default instance).</summary>

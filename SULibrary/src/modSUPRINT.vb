@@ -3,6 +3,8 @@ Public Module modSUPRINT
 
     ''' <summary>The file on disk the last report was printed to (set by the program that prints it).</summary>
     Public glbNomeArquivoDisco As String = ""
+    ''' <summary>Set when the user cancels a report or document being made; the programs stop there.</summary>
+    Public glbRelatorioCancelado As Boolean
 End Module
 
 ''' <summary>A printer's settings as kept while a program changes them to print (the fields of the

@@ -100,7 +100,9 @@ Partial Public Module modSUSQL
     ''' <summary>Runs a statement; False (with the error shown) when it fails.</summary>
     Public Function supExecutaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As VBLibrary.DAODatabase = Nothing) As Boolean
         Try
-            BancoOuPadrao(parDataBasePPA).Execute(parSQL, parOpcoes)
+            Dim banco = BancoOuPadrao(parDataBasePPA)
+            banco.Execute(parSQL, parOpcoes)
+            glbRegistrosExecuteSQL = banco.RecordsAffected
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message

@@ -19,6 +19,8 @@ Partial Public Module modSUSQL
     Public glbSnapShot As DAORecordset
     ''' <summary>The workspace that opens other databases by connection string.</summary>
     Public glbWorkSpace As New DAOWorkspace()
+    ''' <summary>The rows that the last statement run by supCreateRecordset or supExecutaSQL touched.</summary>
+    Public glbRegistrosExecuteSQL As Integer
     ''' <summary>Numbered snapshots kept open by supCreateRecordsetMatrizSnapshot.</summary>
     Public glbMatrizSnapShot As DAORecordset() = New DAORecordset(0) {}
 
@@ -44,6 +46,7 @@ Partial Public Module modSUSQL
             Dim banco = BancoOuPadrao(If(parBanco, TryCast(parBancoDAO, DAODatabase)))
             If parTipo = TipoRecordset.ActionQuery OrElse EhComandoSQL(parSQL) Then
                 banco.Execute(parSQL, parOpcoes)
+                glbRegistrosExecuteSQL = banco.RecordsAffected
                 parRecordset = Nothing
             Else
                 parRecordset = banco.OpenRecordset(parSQL, parTipo, parOpcoes)
@@ -185,6 +188,48 @@ Partial Public Module modSUSQL
             supSMsgBox("Não foi possível bloquear " & parRecurso & ": " & ex.Message, MsgBoxStyle.Exclamation)
             Return False
         End Try
+    End Function
+
+    ''' <summary>What supTrataDependenciaTabela does with a table's constraints.</summary>
+    Public Enum enuFuncaoDependencia
+        enuListar = 1
+        enuRemover = 2
+    End Enum
+
+    ''' <summary>The constraints (primary key, unique, foreign keys, checks) of a table, or only
+    ''' those on one of its columns when parCampo is given, which stand in the way of changing or
+    ''' dropping it: 1 lists them in glbSnapShot (Type "CONSTRAINT" and Name, as the callers drop
+    ''' them), 2 drops them (glbSnapShot then lists those left: none when all went). False, with the
+    ''' error kept in glbMensagemErroODBC and shown, when it failed.</summary>
+    Public Function supTrataDependenciaTabela(ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parPlataforma As Integer, ByVal parTabela As String,
+                                              Optional ByVal parCampo As String = "", Optional ByVal parFuncao As enuFuncaoDependencia = enuFuncaoDependencia.enuRemover) As Boolean
+        Try
+            Dim banco = BancoOuPadrao(If(parBanco, TryCast(parBancoDAO, DAODatabase)))
+            Dim dependencias = LeDependencias(banco, parTabela, If(parCampo, ""))
+            If parFuncao = enuFuncaoDependencia.enuRemover AndAlso dependencias.Rows.Count > 0 Then
+                For Each linha As DataRow In dependencias.Rows
+                    banco.Execute("ALTER TABLE " & parTabela & " DROP CONSTRAINT " & CStr(linha("Name")))
+                Next
+                dependencias = LeDependencias(banco, parTabela, If(parCampo, ""))
+            End If
+            glbSnapShot = New DAORecordset(dependencias)
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            supSMsgBox("Não foi possível tratar as dependências da tabela " & parTabela & ": " & ex.Message, MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>The table's constraints (on the column, when one is named), foreign keys first.</summary>
+    Private Function LeDependencias(ByVal parBanco As DAODatabase, ByVal parTabela As String, ByVal parCampo As String) As DataTable
+        ' A not-null column is no constraint to drop (some servers list it as a check named *_not_null).
+        Dim sql = "SELECT DISTINCT 'CONSTRAINT' AS Type, TC.CONSTRAINT_NAME AS Name, CASE TC.CONSTRAINT_TYPE WHEN 'FOREIGN KEY' THEN 0 ELSE 1 END AS nrOrdem" &
+                  " FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS TC WHERE UPPER(TC.TABLE_NAME) = ?" &
+                  " AND TC.CONSTRAINT_TYPE IN ('PRIMARY KEY', 'UNIQUE', 'FOREIGN KEY', 'CHECK') AND TC.CONSTRAINT_NAME NOT LIKE '%not_null'"
+        If parCampo = "" Then Return supLeTabela(sql & " ORDER BY nrOrdem, Name", parBanco, parTabela.ToUpperInvariant())
+        Return supLeTabela(sql & " AND EXISTS (SELECT 1 FROM INFORMATION_SCHEMA.CONSTRAINT_COLUMN_USAGE CU WHERE CU.CONSTRAINT_NAME = TC.CONSTRAINT_NAME AND UPPER(CU.COLUMN_NAME) = ?)" &
+                           " ORDER BY nrOrdem, Name", parBanco, parTabela.ToUpperInvariant(), parCampo.ToUpperInvariant())
     End Function
 
 End Module

@@ -56,6 +56,73 @@ Namespace Testes.SULib
         End Sub
     End Class
 
+    ''' <summary>The formatted documents and the table dependencies on the SQL Server stand-in.</summary>
+    <Collection("SULibrary.glbDataBaseODBC")>
+    Public Class FormataDocumentoTestes
+
+        Private Shared Sub AbreBanco()
+            Dim ini = IO.Path.GetTempFileName()
+            IO.File.WriteAllText(ini, "[ODBC]" & vbCrLf & "DSN=GP" & vbCrLf & "Database=SULIBRARY" & vbCrLf & "UID=sa")
+            Assert.True(supAbreBancoDadosODBC(ini, "ODBC", glbDataBaseODBC))
+            IO.File.Delete(ini)
+        End Sub
+
+        ''' <summary>A model's fields are filled from the current row of their query's snapshot
+        ''' (dates as dd/mm/yyyy), once per repetition, into the output file.</summary>
+        <Fact>
+        Public Sub DocumentoPreenchidoPelasQuerysDoModelo()
+            AbreBanco()
+            Dim pasta = IO.Path.Combine(IO.Path.GetTempPath(), "fdtestes")
+            IO.Directory.CreateDirectory(IO.Path.Combine(pasta, "Documentos"))
+            IO.File.WriteAllText(IO.Path.Combine(pasta, "Documentos", "CERTID.EDC"), "Certificamos que «NOME», admitida em «ADMISSAO».")
+            Try
+                supExecutaSQL("DROP TABLE IF EXISTS FD_FormataDocumento; CREATE TABLE FD_FormataDocumento (cdTipoDocumento INT, nrDocumento INT, nrSequencia INT, dsDocumento VARCHAR(50), nmSubDiretorio VARCHAR(250), nmArquivoFisico VARCHAR(8), inTipoFormatacao INT, nrTotalCampos INT)")
+                supExecutaSQL("DROP TABLE IF EXISTS FD_FormataDocumentoCampoQuery; CREATE TABLE FD_FormataDocumentoCampoQuery (cdTipoDocumento INT, nrDocumento INT, nrSequencia INT, nrQuery INT, nrCampo INT, nmCampoWord VARCHAR(16), dsPergunta VARCHAR(255))")
+                supExecutaSQL("DROP TABLE IF EXISTS FD_FormataCampoQuery; CREATE TABLE FD_FormataCampoQuery (nrQuery INT, nrCampo INT, nmCampo VARCHAR(50), dsCampoUsuario VARCHAR(50), tpCampo INT)")
+                supExecutaSQL("INSERT INTO FD_FormataDocumento VALUES (7, 5, 0, 'Certidão', 'Documentos', 'CERTID', 2, 2)")
+                supExecutaSQL("INSERT INTO FD_FormataDocumentoCampoQuery VALUES (7, 5, 0, 2, 1, 'NOME', ''), (7, 5, 0, 2, 2, 'ADMISSAO', '')")
+                supExecutaSQL("INSERT INTO FD_FormataCampoQuery VALUES (2, 1, 'nmPessoa', 'Nome', 10), (2, 2, 'dtAdmissao', 'Admissão', 8)")
+                supExecutaSQL("DROP TABLE IF EXISTS FDPessoa; CREATE TABLE FDPessoa (cdPessoa INT, nmPessoa VARCHAR(20), dtAdmissao DATETIME)")
+                supExecutaSQL("INSERT INTO FDPessoa VALUES (1, 'Ana', '2024-03-01'), (2, 'Rui', '2001-12-31')")
+                glbPathDatabase = pasta
+                Assert.True(supInicializaImpressaoFormatacao(7, 5, 0, IO.Path.Combine(pasta, "saida"), 0, False))
+                glbFormataDocumento.nrRepeticoes = 2
+                Assert.False(supUtilizaQuery(3))
+                For pessoa = 1 To 2
+                    Assert.True(supUtilizaQuery(2))
+                    Assert.True(supCreateRecordsetMatrizSnapshot("SELECT * FROM FDPessoa WHERE cdPessoa = " & pessoa, 0, Nothing, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, UBoundGlbMatrizSnapShot) <> 0)
+                    supProcessaImpressaoFormatacao()
+                    ReDimGlbMatrizSnapShot(0)
+                Next
+                supFinalizaImpressaoFormatacao(True)
+                Assert.Equal("Certificamos que Ana, admitida em 01/03/2024." & vbFormFeed & "Certificamos que Rui, admitida em 31/12/2001.", IO.File.ReadAllText(IO.Path.Combine(pasta, "saida.EDC")))
+            Finally
+                glbPathDatabase = ""
+                IO.Directory.Delete(pasta, True)
+                glbDataBaseODBC.Close()
+                glbDataBaseODBC = Nothing
+            End Try
+        End Sub
+
+        ''' <summary>The constraints on a column are listed (function 1) as the callers drop them.</summary>
+        <Fact>
+        Public Sub DependenciasDaColunaListadas()
+            AbreBanco()
+            Try
+                Assert.True(supExecutaSQL("DROP TABLE IF EXISTS DepTeste; CREATE TABLE DepTeste (cdItem INT NOT NULL CONSTRAINT PK_DepTeste PRIMARY KEY, nmItem VARCHAR(10))"))
+                Assert.True(supTrataDependenciaTabela(Nothing, glbDataBaseODBC, glbPlataforma, "DepTeste", "nmItem", 1))
+                Assert.True(glbSnapShot.EOF)
+                Assert.True(supTrataDependenciaTabela(Nothing, glbDataBaseODBC, glbPlataforma, "DepTeste", "cdItem", 1))
+                Assert.Equal({"CONSTRAINT", "PK_DEPTESTE"}, {CStr(glbSnapShot("Type").Value), CStr(glbSnapShot("Name").Value).ToUpperInvariant()})
+                glbSnapShot.MoveNext()
+                Assert.True(glbSnapShot.EOF)
+            Finally
+                glbDataBaseODBC.Close()
+                glbDataBaseODBC = Nothing
+            End Try
+        End Sub
+    End Class
+
     Public Class ContainerTestes
 
         ''' <summary>Callers add fields by the type's number (5 text, 4 integer, 2 currency, 3 date, 1 Boolean).</summary>
@@ -70,6 +137,30 @@ Namespace Testes.SULib
             Assert.Equal("12345678000195", c.FieldByName("ID").AsString)
             Assert.Equal(New enuContainerDataType() {enuContainerDataType.ctnInteger, enuContainerDataType.ctnCurrency, enuContainerDataType.ctnDate, enuContainerDataType.ctnBoolean},
                          {"ID", "vlTermo", "DT_DE", "inDescontou"}.Select(Function(n) c.FieldByName(n).DataType).ToArray())
+        End Sub
+    End Class
+
+    Public Class RotinasTestes
+
+        ''' <summary>Amounts in words as the documents print them: "e" before a last group under a
+        ''' hundred or a round hundred, "de reais" after whole millions, centavos.</summary>
+        <Fact>
+        Public Sub NumeroPorExtenso()
+            Dim g As New clsGenericas
+            Assert.Equal("mil e cem reais", g.NumeroPorExtenso(1100D, True))
+            Assert.Equal("dois mil trezentos e quarenta e cinco reais e um centavo", g.NumeroPorExtenso(2345.01D, True))
+            Assert.Equal("um milhão de reais", g.NumeroPorExtenso(1000000D, True))
+            Assert.Equal("um real", g.NumeroPorExtenso(1D, True))
+            Assert.Equal("dezessete", g.NumeroPorExtenso(17D, False))
+        End Sub
+
+        ''' <summary>A code goes one level up in its mask and is completed with zeros to the mask's length.</summary>
+        <Fact>
+        Public Sub NiveisDaMascara()
+            Assert.Equal("31", supDesceNivelMascara("3100", "#.#.##"))
+            Assert.Equal("3", supDesceNivelMascara("31", "#.#.##"))
+            Assert.Equal("3.1", supDesceNivelMascara("3.1.05", "#.#.##"))
+            Assert.Equal("3100", supCompletaMascara("3.1", "#.#.##", "0"))
         End Sub
     End Class
 End Namespace
