@@ -61,7 +61,7 @@ Partial Public Module modSULIB
 
     ''' <summary>Whether the user may do parAcao in the function of the menu entry; the user is
     ''' told when not.</summary>
-    Public Function supVerificaAutorizacao(ByVal parMenu As Object, ByVal parAcao As String) As Boolean
+    Public Function supVerificaAutorizacao(ByVal parMenu As Object, Optional ByVal parAcao As String = "") As Boolean
         Return VerificaPermissao(parMenu, parAcao, True)
     End Function
 
@@ -103,7 +103,7 @@ Partial Public Module modSULIB
     End Function
 
     ''' <summary>Writes that the user opened the function.</summary>
-    Public Function supLog(ByVal parMenu As Object, ByVal parTexto As String) As Boolean
+    Public Function supLog(ByVal parMenu As Object, Optional ByVal parTexto As String = "") As Boolean
         Return Registra("U", parMenu, parTexto)
     End Function
 

@@ -97,7 +97,14 @@ Partial Public Module modSUSQL
         Return valores
     End Function
 
-    ''' <summary>Runs a statement; False (with the error shown) when it fails.</summary>
+    ''' <summary>Whether a failed statement is shown to the user: not when the options carry 128
+    ''' (the caller ignores the failure or reports it itself).</summary>
+    Friend Function MostraErroSQL(ByVal parOpcoes As Integer) As Boolean
+        Return parOpcoes = VBLibrary.DAO.dbUseDefaultCursor OrElse (parOpcoes And 128) = 0
+    End Function
+
+    ''' <summary>Runs a statement; False when it fails, with the error kept in glbMensagemErroODBC
+    ''' and shown unless parOpcoes has 128.</summary>
     Public Function supExecutaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parDataBasePPA As VBLibrary.DAODatabase = Nothing) As Boolean
         Try
             Dim banco = BancoOuPadrao(parDataBasePPA)
@@ -106,7 +113,7 @@ Partial Public Module modSUSQL
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
-            supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            If MostraErroSQL(parOpcoes) Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try
     End Function

@@ -54,7 +54,7 @@ Partial Public Module modSUSQL
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
-            If parOpcoes = VBLibrary.DAO.dbUseDefaultCursor OrElse (parOpcoes And 128) = 0 Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
+            If MostraErroSQL(parOpcoes) Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try
     End Function

@@ -25,6 +25,23 @@ Namespace Testes.SULib
         End Sub
     End Class
 
+    Public Class SilencioTestes
+
+        ''' <summary>A failed statement run with option 128 is reported by False and the error kept,
+        ''' with no message box (which would stop an unattended run).</summary>
+        <Fact>
+        Public Sub ErroSilenciosoComOpcao128()
+            Dim banco As New DAODatabase(New SqliteConnection("Data Source=:memory:"))
+            Try
+                Assert.False(supExecutaSQL("DROP TABLE NaoExiste", 128, banco))
+                Assert.Contains("NaoExiste", glbMensagemErroODBC)
+                Assert.False(supCreateRecordset("DROP TABLE NaoExiste", 640, Nothing, banco, TipoRecordset.ActionQuery, glbPlataforma))
+            Finally
+                banco.Close()
+            End Try
+        End Sub
+    End Class
+
     ''' <summary>modSUSQL on the program's database opened from its INI through the DSN GP (the
     ''' SQL Server stand-in, stubs/SqlServer).</summary>
     <Collection("SULibrary.glbDataBaseODBC")>
