@@ -49,7 +49,7 @@ Public Class clsItemValorFixoCasasDecimais
             End If
 
         Catch ex As Exception
-            Call supTrataErro(Err)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err)
             Return False
         End Try
 
@@ -134,7 +134,7 @@ Public Class clsItemValorFixoCasasDecimais
             Return True
 
         Catch ex As Exception
-            Call supTrataErro(Err)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err)
             Return False
         End Try
 

@@ -284,7 +284,7 @@ Public Class clsLicitaconHistoricoTransmissaoRemessaDAO
 
         Catch ex As Exception
             If glbInTransacao Then supRollback()
-            Call supTrataErro(Err, Nothing)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
             Return False
 
         End Try
@@ -314,7 +314,7 @@ Public Class clsLicitaconHistoricoTransmissaoRemessaDAO
 
         Catch ex As Exception
             If glbInTransacao Then supRollback()
-            Call supTrataErro(Err, Nothing)
+            Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
             Return False
 
         End Try
@@ -397,7 +397,7 @@ Public Class clsLicitaconHistoricoTransmissaoRemessaDAO
                                    .ToList
 
             Catch ex As Exception
-                Call supTrataErro(Err, Nothing)
+                Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             End Try
 
@@ -461,7 +461,7 @@ Public Class clsLicitaconHistoricoTransmissaoRemessaDAO
                 Return glfLista
 
             Catch ex As Exception
-                Call supTrataErro(Err, Nothing)
+                Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
                 Return Nothing
             End Try
 
@@ -493,7 +493,7 @@ Public Class clsLicitaconHistoricoTransmissaoRemessaDAO
 
             Catch ex As Exception
                 If glbInTransacao Then supRollback()
-                Call supTrataErro(Err, Nothing)
+                Call Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
                 Return False
 
             End Try

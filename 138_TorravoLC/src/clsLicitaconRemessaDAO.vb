@@ -479,7 +479,7 @@ Public Class clsLicitaconRemessaDAO
         Catch ex As Exception
 
             If glbInTransacao Then supRollback()
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -539,7 +539,7 @@ Public Class clsLicitaconRemessaDAO
         Catch ex As Exception
 
             If glbInTransacao Then supRollback()
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return True
 
@@ -579,7 +579,7 @@ Public Class clsLicitaconRemessaDAO
 
         Catch ex As Exception
 
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -639,7 +639,7 @@ Public Class clsLicitaconRemessaDAO
 
         Catch ex As Exception
 
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -693,7 +693,7 @@ Public Class clsLicitaconRemessaDAO
         Catch ex As Exception
 
             If glbInTransacao Then supRollback()
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -728,7 +728,7 @@ Public Class clsLicitaconRemessaDAO
         Catch ex As Exception
 
             If glbInTransacao Then supRollback()
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -799,7 +799,7 @@ Public Class clsLicitaconRemessaDAO
         Catch ex As Exception
 
             If glbInTransacao Then supRollback()
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
             Return False
 
@@ -893,7 +893,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -923,7 +923,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -965,7 +965,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1004,7 +1004,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1047,7 +1047,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1075,7 +1075,7 @@ Public Class clsLicitaconRemessaDAO
             Catch ex As Exception
 
                 If glbInTransacao Then supRollback()
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1134,7 +1134,7 @@ Public Class clsLicitaconRemessaDAO
 
             Catch ex As Exception
 
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1181,7 +1181,7 @@ Public Class clsLicitaconRemessaDAO
 
             Catch ex As Exception
 
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1242,7 +1242,7 @@ Public Class clsLicitaconRemessaDAO
 
             Catch ex As Exception
 
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 
@@ -1300,7 +1300,7 @@ Public Class clsLicitaconRemessaDAO
 
             Catch ex As Exception
 
-                supTrataErro(Err, Nothing)
+                Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
                 Return False
 

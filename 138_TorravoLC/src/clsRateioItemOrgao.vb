@@ -709,7 +709,7 @@ Public Class clsRateioItemOrgao
 
             Grava = True
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -737,7 +737,7 @@ Public Class clsRateioItemOrgao
             Exclui = True
             glfIdRateio = 0
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -780,7 +780,7 @@ Public Class clsRateioItemOrgao
             rel.AdicionaContainer("XML_ORGAOS", parConOrgaos)
             rel.MostraRelatorio()
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -885,7 +885,7 @@ Public Class clsRateioItemOrgao
             ExisteRateioPorItem = supValorSQL(sql, , , "ID") > 0
 
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -918,7 +918,7 @@ Public Class clsRateioItemOrgao
             End If
             r.Close()
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 

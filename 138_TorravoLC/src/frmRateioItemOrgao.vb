@@ -229,7 +229,7 @@ Friend Class frmRateioItemOrgao
             ' at the time.
             glfHouveAlteracao = False
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -469,7 +469,7 @@ Friend Class frmRateioItemOrgao
             VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             Call supLimpaForm(Me)
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -553,7 +553,7 @@ Friend Class frmRateioItemOrgao
             pContainer.Index = liNrLinha
 
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -613,7 +613,7 @@ Friend Class frmRateioItemOrgao
             VisualBasic6_Support.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             Call supLimpaForm(Me)
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -904,7 +904,7 @@ Friend Class frmRateioItemOrgao
                 End If
             End If
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 

@@ -166,7 +166,7 @@ Partial Public Module modFasesProcesso
         CriaDefinicaoFasesInclui(parRoteiro, parTIPO, pardsFase, enuFaseRoteiro.Menu, False, vbNullString, parMenu, , False, , , parNivel)
     End Sub
 
-    Public Sub CriaDefinicaoFasesInclui(parRoteiro As clsListaRoteiro, parTipo As enuTipoRoteiro, pardsFase As String, parFase As enuFaseRoteiro, parObrigatorio As Boolean, parFormulario As String, parMenu As String, Optional parParametros As String = Nothing, Optional parVisivel As Boolean = True, Optional parTipoExecucao As enuTipoExecucao = enuTipoExecucao.AmbienteIntegrado, Optional parIcone As enuImagensFiltro = enuImagensFiltro.OpcionalDesmarcado, Optional parNivel As Short = 3, Optional pardsFaseRoteiro As String = Nothing, Optional parMensagemAbertura As String = Nothing, Optional parKey As String = "")
+    Public Sub CriaDefinicaoFasesInclui(parRoteiro As clsListaRoteiro, parTipo As enuTipoRoteiro, pardsFase As String, parFase As enuFaseRoteiro, Optional parObrigatorio As Boolean = False, Optional parFormulario As String = Nothing, Optional parMenu As String = Nothing, Optional parParametros As String = Nothing, Optional parVisivel As Boolean = True, Optional parTipoExecucao As enuTipoExecucao = enuTipoExecucao.AmbienteIntegrado, Optional parIcone As enuImagensFiltro = enuImagensFiltro.OpcionalDesmarcado, Optional parNivel As Short = 3, Optional pardsFaseRoteiro As String = Nothing, Optional parMensagemAbertura As String = Nothing, Optional parKey As String = "")
         Dim ob As New clsRoteiro
 
         Try

@@ -79,7 +79,7 @@ trata:
 
         Catch ex As Exception
 
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
         End Try
 
@@ -141,7 +141,7 @@ trata:
 
         Catch ex As Exception
 
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
 
         End Try
 

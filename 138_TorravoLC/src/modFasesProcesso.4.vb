@@ -34,7 +34,7 @@ Partial Public Module modFasesProcesso
                                             enuTipoRoteiro.FaseProcesso, _
                                             "Concorrência Concessão" & clsFasesProcessoService.RetornarSiglaLeiLicitacao(enuLeiLicitacao.Concorrencia_Concessao), _
                                             "mnuConcorrencCo_", _
-                                             NivelMenu:=1)
+                                             parNivel:=1)
             End If
 
             ' The Fase Interna header is added only for the permissions list, ahead of the FI
@@ -44,7 +44,7 @@ Partial Public Module modFasesProcesso
                                              enuTipoRoteiro.FaseProcesso, _
                                              "Fase Interna", _
                                              "mnuConcorrencCo_FI", _
-                                             NivelMenu:=2)
+                                             parNivel:=2)
             End If
 
             ' The caption and menu name come from ConcorrenciaConcessaoLei8666 in the repository,
@@ -173,7 +173,7 @@ Partial Public Module modFasesProcesso
                                              enuTipoRoteiro.FaseProcesso, _
                                             "Fase Externa", _
                                             "mnuConcorrencCo_FE", _
-                                            NivelMenu:=2)
+                                            parNivel:=2)
             End If
 
             ' Whether the commission is marked is decided by ComissaoObrigatoria from the call
@@ -380,7 +380,7 @@ Partial Public Module modFasesProcesso
                 CriaDefinicaoFasesIncluiMenu(parRoteiro, _
                                              enuTipoRoteiro.FaseProcesso, _
                                             "Menu Auxiliar", "mnuConcorrencCo_MA", _
-                                            NivelMenu:=2)
+                                            parNivel:=2)
             End If
 
             ' The named arguments show the parameter slots used positionally elsewhere. The sixth
@@ -392,9 +392,9 @@ Partial Public Module modFasesProcesso
                                      enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmComposicaodoProcesso",
                                      "mnuConcorrencCo_MA01", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
@@ -432,9 +432,9 @@ Partial Public Module modFasesProcesso
                                      "frmAnexosLC",
                                      "mnuConcorrencCo_MA06",
                                      "glbParametro|0|nrProcesso|" & nrProcesso & "|dtAnoProcesso|" & dtAnoProcesso & "|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             ' The Evento entry exists only when EstadoPossuiEvento is set, and its parameter
             ' carries the module value from clsEventoService.ProcessoLicitatorio.
@@ -446,9 +446,9 @@ Partial Public Module modFasesProcesso
                                        "frmEvento",
                                         "mnuConcorrencCo_MA15",
                                         "Modulo|" & clsEventoService.ProcessoLicitatorio & "||||",
-                                        DefaultExecuta:=True,
-                                        TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                        parVisivel:=True,
+                                        parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
             ' The balance query is offered only when glbinIntegradoCP is nonzero. Zero leaves it
             ' out of every mode, including the permissions list.
@@ -459,9 +459,9 @@ Partial Public Module modFasesProcesso
                                         enuFaseRoteiro.MenuAuxiliar, ,
                                         "frmConsultaDotacao",
                                         "mnuConcorrencCo_MA07", ,
-                                        DefaultExecuta:=True,
-                                        TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                        parVisivel:=True,
+                                        parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
@@ -469,9 +469,9 @@ Partial Public Module modFasesProcesso
                                      enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmCopiaProcesso",
                                      "mnuConcorrencCo_MA09", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                     enuTipoRoteiro.FaseProcesso,
@@ -479,9 +479,9 @@ Partial Public Module modFasesProcesso
                                     enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmExclusaoFases",
                                     "mnuConcorrencCo_MA16", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             If clsFasesProcessoService.EstadoPossuiCancelamentoVencedorLicitacao Then
                 CriaDefinicaoFasesInclui(parRoteiro,
@@ -490,9 +490,9 @@ Partial Public Module modFasesProcesso
                                           enuFaseRoteiro.MenuAuxiliar, ,
                                           "frmCancelamentoVencLicitacao",
                                           "mnuConcorrencCo_MA11", ,
-                                          DefaultExecuta:=True,
-                                          TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                          parVisivel:=True,
+                                          parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
             ' The process maintenance entry is added only when glbUF.Value is "RS".
             If glbUF.Value = "RS" Then
@@ -502,9 +502,9 @@ Partial Public Module modFasesProcesso
                                       enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmManutencaoProcesso",
                                      "mnuConcorrencCo_MA14", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
             ' This check reads the state from glbPrefeitura.UF as an enum value, while the
             ' neighbouring checks compare glbUF to text.
@@ -515,9 +515,9 @@ Partial Public Module modFasesProcesso
                                       enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmProcessoAudesp",
                                      "mnuConcorrencCo_MA15", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
             ' This helper also receives DefinicaoFase and the shared CodigoMenuSuspensao, not the
             ' caller's mode.
@@ -536,9 +536,9 @@ Partial Public Module modFasesProcesso
                                      enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmLinhaTempo",
                                      "mnuConcorrencCo_MA17", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             ' This check compares glbUF itself to "MG", not glbUF.Value as the RS and PR tests do.
             If glbUF = "MG" Then
@@ -548,9 +548,9 @@ Partial Public Module modFasesProcesso
                                      enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmManutencaoProcessoTCEMG",
                                      "mnuConcorrencCo_MA18", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
 
             ' This entry depends on EstadoPossuiResponsavelLicitacao, not on the "MG" test above.
@@ -562,9 +562,9 @@ Partial Public Module modFasesProcesso
                                       enuFaseRoteiro.MenuAuxiliar, ,
                                      "frmResponsavelLicitacaoTCE",
                                      "mnuConcorrencCo_MA19", ,
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
             End If
 
             ' This helper also receives DefinicaoFase and CodigoMenuSuspensao regardless of
@@ -581,7 +581,7 @@ Partial Public Module modFasesProcesso
                                              enuTipoRoteiro.FaseProcesso,
                                              "Impressão",
                                              "mnuConcorrencCo_FD",
-                                             NivelMenu:=2)
+                                             parNivel:=2)
             End If
 
             ' Printout entries pass "Impressão" in the cls slot. The class that actually prints is
@@ -590,12 +590,12 @@ Partial Public Module modFasesProcesso
                                      enuTipoRoteiro.FaseProcesso,
                                      "Edital",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD01",
-                                     param:="cls|Imprime_Concessao|glbParametro|1|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD01",
+                                     parParametros:="cls|Imprime_Concessao|glbParametro|1|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
@@ -604,20 +604,20 @@ Partial Public Module modFasesProcesso
                                      "Impressão",
                                      "mnuConcorrencCo_FD02",
                                      "cls|Imprime_DocumentosExigidos|glbParametro|41|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Laudo de Análise Jurídica",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD03",
-                                     param:="cls|Imprime_LaudoAnalise|glbParametro|1|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD03",
+                                     parParametros:="cls|Imprime_LaudoAnalise|glbParametro|1|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
@@ -626,32 +626,32 @@ Partial Public Module modFasesProcesso
                                      "Impressão",
                                      "mnuConcorrencCo_FD04",
                                     "cls|Imprime_ImprimeDocumento|glbParametro|441030|",
-                                    DefaultExecuta:=True,
-                                    TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                    parVisivel:=True,
+                                    parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                     enuTipoRoteiro.FaseProcesso,
                                     "Termo de Documentação",
                                     enuFaseRoteiro.Impressao, ,
-                                    cls:="Impressão",
-                                    nome:="mnuConcorrencCo_FD05",
-                                    param:="cls|Imprime_RelJuntada|glbParametro|41|",
-                                    DefaultExecuta:=True,
-                                    TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                    parFormulario:="Impressão",
+                                    parMenu:="mnuConcorrencCo_FD05",
+                                    parParametros:="cls|Imprime_RelJuntada|glbParametro|41|",
+                                    parVisivel:=True,
+                                    parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             ' glbExercicio is read into the caption when the list is built. A later change to it
             ' does not update entries already built.
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Reserva de Recurso (" & glbExercicio & ")",
-                                     enuFaseRoteiro.Impressao, , cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD06",
-                                                param:="cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Solicitacao|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     enuFaseRoteiro.Impressao, , parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD06",
+                                                parParametros:="cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Solicitacao|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
 
             ' Like the entry above, the caption captures glbExercicio at build time. It shares
@@ -659,34 +659,34 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Dispensa de Reserva (" & glbExercicio & ")",
-                                     enuFaseRoteiro.Impressao, , cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD07",
-                                                param:="cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Dispensa - Processo|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     enuFaseRoteiro.Impressao, , parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD07",
+                                                parParametros:="cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Dispensa - Processo|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                       "Recibo de Entrega",
                                       enuFaseRoteiro.Impressao, ,
-                                      cls:="Impressão",
-                                      nome:="mnuConcorrencCo_FD08",
-                                      param:="cls|Imprime_ReciboEntrega|glbParametro|1|",
-                                      DefaultExecuta:=True,
-                                      TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                      parFormulario:="Impressão",
+                                      parMenu:="mnuConcorrencCo_FD08",
+                                      parParametros:="cls|Imprime_ReciboEntrega|glbParametro|1|",
+                                      parVisivel:=True,
+                                      parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Lista de Presença",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD09",
-                                     param:="cls|Imprime_ListaPresenca|glbParametro|NORMAL|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD09",
+                                     parParametros:="cls|Imprime_ListaPresenca|glbParametro|NORMAL|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
 
             ' Concatenating True puts its string form, "True", into the parameter, so the value
@@ -695,57 +695,57 @@ Partial Public Module modFasesProcesso
                                      enuTipoRoteiro.FaseProcesso,
                                      "Impressão de Ata",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD10",
-                                     param:="cls|Imprime_ImprimeAta|UtilizaClasse|" & True & "|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD10",
+                                     parParametros:="cls|Imprime_ImprimeAta|UtilizaClasse|" & True & "|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                       "Parecer Técnico",
                                       enuFaseRoteiro.Impressao, ,
-                                      cls:="Impressão",
-                                      nome:="mnuConcorrencCo_FD11",
-                                      param:="cls|Imprime_ParecerTecnico|",
-                                      DefaultExecuta:=True,
-                                      TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                      imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                      parFormulario:="Impressão",
+                                      parMenu:="mnuConcorrencCo_FD11",
+                                      parParametros:="cls|Imprime_ParecerTecnico|",
+                                      parVisivel:=True,
+                                      parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                      parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Parecer Jurídico",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD12",
-                                     param:="cls|Imprime_ParecerModalidade",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD12",
+                                     parParametros:="cls|Imprime_ParecerModalidade",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                     enuTipoRoteiro.FaseProcesso,
                                     "Anulação de Processo",
                                     enuFaseRoteiro.Impressao, ,
-                                    cls:="Impressão",
-                                    nome:="mnuConcorrencCo_FD14",
-                                    param:="cls|Imprime_Anulacao|",
-                                    DefaultExecuta:=True,
-                                    TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                    parFormulario:="Impressão",
+                                    parMenu:="mnuConcorrencCo_FD14",
+                                    parParametros:="cls|Imprime_Anulacao|",
+                                    parVisivel:=True,
+                                    parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                    enuTipoRoteiro.FaseProcesso,
                                    "Revogação de Processo",
                                    enuFaseRoteiro.Impressao, ,
-                                   cls:="Impressão",
-                                   nome:="mnuConcorrencCo_FD15",
-                                   param:="cls|Imprime_Revogacao|",
-                                   DefaultExecuta:=True,
-                                   TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                   parFormulario:="Impressão",
+                                   parMenu:="mnuConcorrencCo_FD15",
+                                   parParametros:="cls|Imprime_Revogacao|",
+                                   parVisivel:=True,
+                                   parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             ' The two printouts share Imprime_Deserta and are told apart only by the glbParametro
             ' text. Keep it identical to the captions used by the phase entries.
@@ -753,46 +753,46 @@ Partial Public Module modFasesProcesso
                                      enuTipoRoteiro.FaseProcesso,
                                      "Licitação Deserta",
                                     enuFaseRoteiro.Impressao, ,
-                                    cls:="Impressão",
-                                    nome:="mnuConcorrencCo_FD16",
-                                    param:="cls|Imprime_Deserta|glbParametro|Licitação Deserta|",
-                                    DefaultExecuta:=True,
-                                    TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                    parFormulario:="Impressão",
+                                    parMenu:="mnuConcorrencCo_FD16",
+                                    parParametros:="cls|Imprime_Deserta|glbParametro|Licitação Deserta|",
+                                    parVisivel:=True,
+                                    parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                      enuTipoRoteiro.FaseProcesso,
                                      "Licitação Frustrada",
                                      enuFaseRoteiro.Impressao, ,
-                                     cls:="Impressão",
-                                     nome:="mnuConcorrencCo_FD17",
-                                     param:="cls|Imprime_Deserta|glbParametro|Licitação Frustrada|",
-                                     DefaultExecuta:=True,
-                                     TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                     parFormulario:="Impressão",
+                                     parMenu:="mnuConcorrencCo_FD17",
+                                     parParametros:="cls|Imprime_Deserta|glbParametro|Licitação Frustrada|",
+                                     parVisivel:=True,
+                                     parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                     enuTipoRoteiro.FaseProcesso,
                                     "Adjudicação",
                                     enuFaseRoteiro.Impressao, ,
-                                    cls:="Impressão",
-                                    nome:="mnuConcorrencCo_FD18",
-                                   param:="cls|Imprime_Adjudicacao|UtilizaClasse|" & True & "|",
-                                    DefaultExecuta:=True,
-                                    TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                    parFormulario:="Impressão",
+                                    parMenu:="mnuConcorrencCo_FD18",
+                                   parParametros:="cls|Imprime_Adjudicacao|UtilizaClasse|" & True & "|",
+                                    parVisivel:=True,
+                                    parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             CriaDefinicaoFasesInclui(parRoteiro,
                                       enuTipoRoteiro.FaseProcesso,
                                       "Homologação",
                                       enuFaseRoteiro.Impressao, ,
-                                      cls:="Impressão",
-                                      nome:="mnuConcorrencCo_FD19",
-                                       param:="cls|Imprime_Homologacao|UtilizaClasse|" & True & "|",
-                                      DefaultExecuta:=True,
-                                      TipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
-                                     imagemFiltro:=enuImagensFiltro.OpcionalDesmarcado)
+                                      parFormulario:="Impressão",
+                                      parMenu:="mnuConcorrencCo_FD19",
+                                       parParametros:="cls|Imprime_Homologacao|UtilizaClasse|" & True & "|",
+                                      parVisivel:=True,
+                                      parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
+                                     parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
         Catch ex As Exception
             ' Any exception ends the build at the failing step, so every later entry is skipped.

@@ -43,7 +43,7 @@ Partial Public Module modFasesProcesso
                                            clsMenuProcessoLicitatorioRepository.ConcursoLei8666.Caption, _
                                            enuFaseRoteiro.FaseInterna, True, _
                                            "frmConcurso", clsMenuProcessoLicitatorioRepository.ConcursoLei8666.Tag, Nothing, True, _
-                                           enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                           enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          ' The boolean after the phase is fixed here. For Publicação and Comissão de Licitação the
@@ -51,34 +51,34 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Documentação Obrigatória", enuFaseRoteiro.FaseInterna, True, _
                                         "frmDocumentosExigidos", "mnuConcurso_FI02", "glbParametro|44|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                  "Laudo de Análise Jurídica", enuFaseRoteiro.FaseInterna, False, _
                                  "frmLaudoAnalise", "mnuConcurso_FI03", "glbParametro|4|", True, _
-                                 enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                 enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                    "Aviso de Licitação", enuFaseRoteiro.FaseInterna, False, _
                                    "frmImprimeDocumento", "mnuConcurso_FI04", "glbParametro|444049|Me.Caption|Edital (Aviso)|", True, _
-                                   enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                   enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                    "Termo de Documentação", enuFaseRoteiro.FaseInterna, False, _
                                    "frmRelJuntada", "mnuConcurso_FI05", "glbParametro|44|", True, _
-                                   enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                   enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' Reserva and Dispensa open the same form. Only the parameter text after glbParametro
          ' tells the two apart, so it has to match exactly what that form expects.
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Reserva de Recurso", enuFaseRoteiro.FaseInterna, True, _
                                         "frmSolicitacaoDispensaReserva", "mnuConcurso_FI06", "glbParametro|Solicitacao", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                          "Dispensa de Reserva", enuFaseRoteiro.FaseInterna, False, _
                                          "frmSolicitacaoDispensaReserva", "mnuConcurso_FI07", "glbParametro|Dispensa - Processo|", True, _
-                                         enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                         enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' Whether this step is required is decided by _defineFasePublicacaoObrigatoria on every
          ' call. The enum is concatenated as its numeric value, giving
@@ -88,12 +88,12 @@ Partial Public Module modFasesProcesso
                                  "frmPublicacao", "mnuConcurso_FI08", "glbParametro|44|" & _
                                                                       "TipoTelaPublicacao|" & enuTelaPublicacao.Fase & _
                                                                       "|", True, _
-                                 enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                 enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Recibo de Entrega", enuFaseRoteiro.FaseInterna, False, _
                                         "frmReciboEntrega", "mnuConcurso_FI09", "glbParametro|1|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' External-phase group header. It must come before the FE entries so they are grouped
          ' under it.
@@ -106,20 +106,20 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Comissão de Licitação", enuFaseRoteiro.FaseExterna, clsFasesProcessoService.ComissaoObrigatoria(parTipoChamada, parProcesso), _
                                         "frmComissaoJulgadora", "mnuConcurso_FE01", Nothing, True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          ' Lista de Presença is required only when glbUF is exactly "PR" and optional in every
          ' other state. The comparison is an ordinary string equality, so case matters.
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Lista de Presença", enuFaseRoteiro.FaseExterna, glbUF.Value = "PR", _
              "frmListaPresenca", "mnuConcurso_FE02", "glbParametro|NORMAL|", True, _
-              enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+              enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Habilitação de Fornecedor", enuFaseRoteiro.FaseExterna, True, _
                                      "frmExtratoHabilitacao", "mnuConcurso_FE03", "glbParametro|NORMAL|", True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' Called at this point so the qualification entry lands between Habilitação and Proposta
          ' Comercial. Its key FE30 is outside the FE01–FE18 run used by the inline entries.
@@ -129,48 +129,48 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Proposta Comercial", enuFaseRoteiro.FaseExterna, True, _
                                      "frmPropostaComercial", "mnuConcurso_FE04", "glbParametro|PROPOSTA|", True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Desclassificação de Fornecedor", enuFaseRoteiro.FaseExterna, False, _
                                      "frmDesclassificacaoFornecedor", "mnuConcurso_FE05", "glbParametro|NORMAL|", True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Mapa Comparativo de Preços", enuFaseRoteiro.FaseExterna, False, _
                                      "frmMapa", "mnuConcurso_FE06", "glbParametro|NORMAL|", True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                     "Impressão de Ata", enuFaseRoteiro.FaseExterna, False, _
                                     "frmImprimeAta", "mnuConcurso_FE08", Nothing, True, _
-                                    enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                    enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Parecer Técnico", enuFaseRoteiro.FaseExterna, False, _
                                      "frmParecerTecnico", "mnuConcurso_FE09", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Parecer Jurídico", enuFaseRoteiro.FaseExterna, False, _
                                      "frmParecerModalidade", "mnuConcurso_FE10", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Recurso Administrativo", enuFaseRoteiro.FaseExterna, False, _
                                      "frmExtratoRecurso", "mnuConcurso_FE11", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Anulação de Processo", enuFaseRoteiro.FaseExterna, False, _
                                      "frmAnulacao", "mnuConcurso_FE12", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Revogação de Processo", enuFaseRoteiro.FaseExterna, False, _
                                      "frmRevogacao", "mnuConcurso_FE13", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' Placed between Revogação and Licitação Deserta, so any suspension entry appears at that
          ' point in the external phase.
@@ -181,22 +181,22 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                     "Licitação Deserta", enuFaseRoteiro.FaseExterna, False, _
                                     "frmDeserta", "mnuConcurso_FE14", "Me.Caption|Licitação Deserta|", True, _
-                                    enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                    enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                     "Licitação Frustrada", enuFaseRoteiro.FaseExterna, False, _
                                     "frmDeserta", "mnuConcurso_FE15", "Me.Caption|Licitação Frustrada|", True, _
-                                    enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                    enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Adjudicação", enuFaseRoteiro.FaseExterna, True, _
                                      "frmAdjudicacao", "mnuConcurso_FE16", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Homologação", enuFaseRoteiro.FaseExterna, True, _
                                      "frmHomologacao", "mnuConcurso_FE17", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          ' Publication of the homologation follows Homologação directly, so it stays after the
@@ -216,7 +216,7 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                 "Composição do Processo", enuFaseRoteiro.MenuAuxiliar, False, _
                                 "frmComposicaodoProcesso", "mnuConcurso_MA01", Nothing, True, _
-                                enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          ' UF-specific auxiliary entries are added with the bare "mnuConcurso" prefix, ahead of
          ' Anexos.
@@ -239,13 +239,13 @@ Partial Public Module modFasesProcesso
                                   "frmAnexosLC", "mnuConcurso_MA06", "glbParametro|0|" & _
                                                                      "nrProcesso|" & NrProcesso & "|" & _
                                                                      "dtAnoProcesso|" & AnoProcesso & "|", True, _
-                                 enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                 enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
          If clsFasesProcessoService.EstadoPossuiEvento Then
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, _
                                                                              "frmEvento", "mnuConcurso_MA15", "Modulo|" & enuEventoProcessoLicitatorio.Todos & "||||", True, _
-                                                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
          ' Consulta Saldo de Despesa is offered only when glbinIntegradoCP is nonzero. Any nonzero
          ' value counts as integrated.
@@ -253,7 +253,7 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Consulta Saldo de Despesa", enuFaseRoteiro.MenuAuxiliar, False, _
                                      "frmConsultaDotacao", "mnuConcurso_MA07", Nothing, True, _
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
 
          ' Listed only in states where EstadoPossuiCancelamentoVencedorLicitacao holds.
@@ -261,7 +261,7 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
                                      "Cancelamento do Vencedor da Licitação", enuFaseRoteiro.MenuAuxiliar, False,
                                      "frmCancelamentoVencLicitacao", "mnuConcurso_MA09", Nothing, True,
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
 
 
@@ -270,7 +270,7 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
                                      "Manutenção do Processo", enuFaseRoteiro.MenuAuxiliar, False,
                                      "frmManutencaoProcesso", "mnuConcurso_MA14", Nothing, True,
-                                     enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                     enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          End If
 
@@ -280,7 +280,7 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
             "Manutenção Audesp", enuFaseRoteiro.MenuAuxiliar, False,
             "frmProcessoAudesp", "mnuConcurso_MA15", Nothing, True,
-            enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+            enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
 
 
@@ -294,13 +294,13 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
                         "Linha do Tempo", enuFaseRoteiro.MenuAuxiliar, False,
                         "frmLinhaTempo", "mnuConcurso_MA16", Nothing, True,
-                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          If glbUF = "MG" Then
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
                                   "Manutenção do Processo - TCE/MG", enuFaseRoteiro.MenuAuxiliar, False,
                                   "frmManutencaoProcessoTCEMG", "mnuConcurso_MA17", Nothing, True,
-                                  enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                  enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
 
          ' Gated by EstadoPossuiResponsavelLicitacao, not by a direct UF comparison like the
@@ -309,7 +309,7 @@ Partial Public Module modFasesProcesso
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso,
                                     "Responsáveis por Licitação - TCE/MG", enuFaseRoteiro.MenuAuxiliar, False,
                                     "frmResponsavelLicitacaoTCE", "mnuConcurso_MA18", Nothing, True,
-                                    enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                    enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
          subAdicionaMenuDotacaoOrcamentariaContaExtra(parRoteiro, enuTipoChamadaRoteiro.RoteiroFase, parProcesso, 440)
 
@@ -324,107 +324,107 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                  "Edital", enuFaseRoteiro.Impressao, False, _
                                  "Impressão", "mnuConcurso_FD01", "cls|Imprime_Concurso|", True, _
-                                 enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                 enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                          "Documentação Obrigatória", enuFaseRoteiro.Impressao, False, _
                                          "Impressão", "mnuConcurso_FD02", "cls|Imprime_DocumentosExigidos|glbParametro|44|", True, _
-                                         enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                         enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              ' The parameter after Imprime_LaudoAnalise matches FI03. A change to one should be
              ' copied to the other.
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                       "Laudo de Análise Jurídica", enuFaseRoteiro.Impressao, False, _
                                       "Impressão", "mnuConcurso_FD03", "cls|Imprime_LaudoAnalise|glbParametro|4|", True, _
-                                      enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                      enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              ' FD04 carries the same glbParametro value as FI04 but not its "Me.Caption|Edital
              ' (Aviso)|" pair.
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                        "Aviso de Licitação", enuFaseRoteiro.Impressao, False, _
                                        "Impressão", "mnuConcurso_FD04", "cls|Imprime_ImprimeDocumento|glbParametro|444049|", True, _
-                                       enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                       enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                        "Termo de Documentação", enuFaseRoteiro.Impressao, False, _
                                        "Impressão", "mnuConcurso_FD05", "cls|Imprime_RelJuntada|glbParametro|44|", True, _
-                                       enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                       enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              ' The caption is rebuilt on each call from glbExercicio. With glbExercicio 7 the
              ' label reads "Reserva de Recurso (7)".
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                             "Reserva de Recurso (" & glbExercicio & ")", enuFaseRoteiro.Impressao, False, _
                                             "Impressão", "mnuConcurso_FD06", "cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Solicitacao|", True, _
-                                            enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                            enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              ' Same print routine as FD06. Only the glbParametro text separates Dispensa from
              ' Reserva.
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Dispensa de Reserva (" & glbExercicio & ")", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD07", "cls|Imprime_SolicitacaoDispensaReserva|glbParametro|Dispensa - Processo|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Recibo de Entrega", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD08", "cls|Imprime_ReciboEntrega|glbParametro|1|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Lista de Presença", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD09", "cls|Imprime_ListaPresenca|glbParametro|NORMAL|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              ' Only Ata, Adjudicação and Homologação prints add "UtilizaClasse|True|".
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Impressão de Ata", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD10", "cls|Imprime_ImprimeAta|UtilizaClasse|True|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                          "Parecer Técnico", enuFaseRoteiro.Impressao, False, _
                                          "Impressão", "mnuConcurso_FD11", "cls|Imprime_ParecerTecnico|", True, _
-                                         enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                         enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Parecer Jurídico", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD12", "cls|Imprime_ParecerModalidade", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
         CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Anulação de Processo", enuFaseRoteiro.Impressao, False, _
                                         "Impressão", "mnuConcurso_FD14", "cls|Imprime_Anulacao|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
         CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Revogação de Processo", enuFaseRoteiro.Impressao, False, _
                                         "Impressão", "mnuConcurso_FD15", "cls|Imprime_Revogacao|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
         ' Deserta and Frustrada share Imprime_Deserta. The glbParametro text carries the caption
         ' that the phase entries pass as "Me.Caption".
         CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Licitação Deserta", enuFaseRoteiro.Impressao, False, _
                                         "Impressão", "mnuConcurso_FD16", "cls|Imprime_Deserta|glbParametro|Licitação Deserta|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
         CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                         "Licitação Frustrada", enuFaseRoteiro.Impressao, False, _
                                         "Impressão", "mnuConcurso_FD17", "cls|Imprime_Deserta|glbParametro|Licitação Frustrada|", True, _
-                                        enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                        enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Adjudicação", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD18", "cls|Imprime_Adjudicacao|UtilizaClasse|True|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
              CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                              "Homologação", enuFaseRoteiro.Impressao, False, _
                                              "Impressão", "mnuConcurso_FD19", "cls|Imprime_Homologacao|UtilizaClasse|True|", True, _
-                                             enuTipoExecucao.AmbienteIntegrado, TipoImagem:=enuImagensFiltro.OpcionalDesmarcado, NoRotulo:=3, Menus:=Nothing)
+                                             enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
 
       Catch ex As Exception
