@@ -64,6 +64,12 @@ Public Enum enuUF As Short
     ' The names LC's callers give four of the states.
     <EnumValue("RJ", "Rio de Janeiro")> UF_RJ = RJ : <EnumValue("SP", "São Paulo")> São_Paulo = SP
     <EnumValue("SC", "Santa Catarina")> Santa_Catarina = SC : <EnumValue("RS", "Rio Grande do Sul")> Rio_Grande_Do_Sul = RS
+    <EnumValue("RS", "Rio Grande do Sul")> RioGrandeSul = RS : <EnumValue("RS", "Rio Grande do Sul")> RioGrandeDoSul = RS
+    <EnumValue("RS", "Rio Grande do Sul")> RIO_GRANDE_SUL = RS : <EnumValue("SP", "São Paulo")> SaoPaulo = SP
+    <EnumValue("SP", "São Paulo")> SAO_PAULO = SP : <EnumValue("MG", "Minas Gerais")> MinasGerais = MG
+    <EnumValue("MG", "Minas Gerais")> MINAS_GERAIS = MG : <EnumValue("SC", "Santa Catarina")> SantaCatarina = SC
+    <EnumValue("GO", "Goiás")> GO = GO_ : <EnumValue("GO", "Goiás")> Goias = GO_
+    <EnumValue("CE", "Ceará")> enuCE = CE
 End Enum
 
 ''' <summary>
@@ -85,6 +91,15 @@ Public Enum enuTipoMascara As Integer
     VisualizacaoComPonto
     VisualizacaoSemPonto
     EdicaoGrid
+    ' The names LC gives the masks: the field's edit mask, and the grid's (the same as the display
+    ' one with thousands points).
+    Preenchimento = EdicaoCampo
+    enuTodos = EdicaoCampo
+    tipoVALOR = EdicaoCampo
+    QuantidadeMaterial = VisualizacaoComPonto
+    MascaraPadraoSistema_QuantidadeDespesa = VisualizacaoComPonto
+    mskQuantidadeMaterial = EdicaoGrid
+    tipoQUANTIDADE = EdicaoGrid
 End Enum
 
 Public Enum enuTipoObjetoBanco As Integer
@@ -175,6 +190,28 @@ Public Enum enuLeiLicitacao
     ''' <summary>14.133 - Licitações e Contratos Administrativos</summary>
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> LEI_14133 = 2
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133_21 = LEI_14133
+    ' The names LC gives the two laws.
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei8666 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> L8666 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei8666_1993 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei_8666_93 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> enuLeiLicitacao8666 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Licitacao8666 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei_8666_Licitacao = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei868693 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> LeiFederal8_666_1993 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> LeiFederal = LEI_8666
+    ' The law the phase definitions of the older modalities (Lei 8.666) name after their modality.
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Leilao = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Pregao = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Estadual = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> LeiComplementar123 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Concorrencia_Concessao = LEI_8666
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133 = LEI_14133
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133_2021 = LEI_14133
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei_14133_2021 = LEI_14133
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> enuLeiLicitacao14133 = LEI_14133
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Licitacao1433 = LEI_14133
 End Enum
 
 ''' <summary>

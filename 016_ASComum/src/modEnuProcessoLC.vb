@@ -55,6 +55,10 @@ Public Module modEnuProcessoLC
     ServicoComumEngenharia
     <EnumValue("Serviço Especial de Engenharia")>
     ServicoEspecialEngenharia
+    ' The purpose LC's MG purpose filter adds to the contest ones for a price registry: purchases and
+    ' other services.
+    <EnumValue("Compra e outros Serviços")>
+    RegistroPrecos = CompraOutroServico
   End Enum
 
   ''' <summary>
@@ -132,6 +136,45 @@ Public Module modEnuProcessoLC
     ' The first type past the two waivers (modLCUG.3 tells "tipo Dispensa" below it).
     <EnumValue("Inexigibilidade")>
     ConveniosConcedidos = inexigibilidade
+    ' The names the process services and phase definitions give the four types (by their checks:
+    ' the waivers and the inexigibility, whose credentialing kind is read, take a legal basis; a
+    ' bidding has modalities).
+    <EnumValue("Dispensa por Limite")>
+    Dispensa = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Limite")>
+    enuTipoProcessoTombo = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Limite")>
+    Compra = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Limite")>
+    Diversos = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    DispensaJustificativa = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Dispensa por Justificativa")>
+    DELIA_X_Lei8666 = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Dispensa por Justificativa")>
+    enuTipoProcessoEmpenho = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Dispensa por Justificativa")>
+    Servico = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Inexigibilidade")>
+    Inexibilidade = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    DispensaInexigibilidade = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    enuTipoProcessoLicitacao = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    Obra = inexigibilidade
+    <EnumValue("Processo Licitatório")>
+    Licitatório = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    CONCURSO = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    Concessao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    PreQualificacao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    enuTpProcAlienacao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    enuTipoProcessoConcurso = Licitatorio
   End Enum
 
   ''' <summary>
@@ -324,6 +367,72 @@ Public Module modEnuProcessoLC
     <EnumValue("Chamamento Público/Credenciamento")>
     CH_ChamamentoPublico = CHAMAMENTO_CREDENCIAMENTO
     Dispensa = NENHUMA
+    ' More names LC's process services give the modalities: the ones shown with the ME/EPP
+    ' priority beside the pregão (concorrência, tomada de preço, convite), the revenue ones that
+    ' carry no reserve over (leilão and the two alienations), the waivers' none.
+    <EnumValue("Concorrência")>
+    Concorrência = CONCORRENCIA
+    <EnumValue("Concorrência")>
+    enuModalidadeConcorrencia = CONCORRENCIA
+    <EnumValue("Tomada de Preço")>
+    RDC = TOMADA_PRECO
+    <EnumValue("Concorrência")>
+    PRESENCIAL = CONCORRENCIA
+    <EnumValue("Chamamento Público/Credenciamento")>
+    ChamamentoPublicoCredenciamento = CHAMAMENTO_CREDENCIAMENTO
+    <EnumValue("Chamamento Público/Credenciamento")>
+    enuModalidadeAutorizacaoFornecimento = CHAMAMENTO_CREDENCIAMENTO
+    <EnumValue("Tomada de Preço")>
+    TomadadePreço = TOMADA_PRECO
+    <EnumValue("Tomada de Preço")>
+    TomadaDePrecos = TOMADA_PRECO
+    <EnumValue("Convite")>
+    Selecao = CONVITE
+    <EnumValue("Tomada de Preço")>
+    ELETRONICO = TOMADA_PRECO
+    <EnumValue("Convite")>
+    SEMI_PRESENCIAL = CONVITE
+    <EnumValue("Concurso")>
+    modConcurso = CONCURSO
+    <EnumValue("Concurso")>
+    enuModalidadeConcurso = CONCURSO
+    <EnumValue("Concurso")>
+    RegistroPrecos = CONCURSO
+    <EnumValue("Leilão")>
+    Leilão = LEILAO
+    <EnumValue("Leilão")>
+    enuModalidadeConcursoCredenciamento = LEILAO
+    <EnumValue("Leilão")>
+    FASE_UNICA = LEILAO
+    <EnumValue("Concorrência - Alienação de Bens")>
+    AlienacaoBens = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Concorrência - Alienação de Bens")>
+    AlienaçãodeBensC = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Concorrência - Alienação de Bens")>
+    enuModalidadeAlienacaoBem = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Concorrência - Alienação de Bens")>
+    DUAS_FASES = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    AlienacaoDeBensTomadaPreco = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    AlienaçãodeBensTP = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    enuModalidadeAlienacaoDireta = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    ParcelamentoSolo = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    OUTRAS = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Pregão")>
+    enuModalidadePregao = PREGAO
+    <EnumValue("Pregão")>
+    EletronicoPregao = PREGAO
+    <EnumValue("Pregão")>
+    pregao_menor_preco = PREGAO
+    <EnumValue("Pregão")>
+    Variavel_Pregao = PREGAO
+    enuModalidadePreBanco = NENHUMA
+    <EnumValue("Chamamento Público/Credenciamento")>
+    CREDENCIAMENTO = CHAMAMENTO_CREDENCIAMENTO
   End Enum
 
   ''' <summary>
@@ -350,6 +459,32 @@ Public Module modEnuProcessoLC
     Credenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS
     <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento PR)")>
     NaoDefinido = CREDENCIAMENTO_PR
+    ' More names LC's process services and item entry give the kinds (the plain inexigibility, the
+    ' price registry joined (carona), the MG credentialing with its minimum and maximum quantities).
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Nenhum = NAO_CREDENCIAMENTO
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Inexigibilidade = NAO_CREDENCIAMENTO
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    NaoCredenciamento = NAO_CREDENCIAMENTO
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Inexigivel = NAO_CREDENCIAMENTO
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    enuTipoCredenciamentoProprio = NAO_CREDENCIAMENTO
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    Dispensavel = CARONA
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    enuTipoCredenciamentoUtilizacao = CARONA
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento PR)")>
+    pesquisa_mercado_credenciamento = CREDENCIAMENTO_PR
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    enuReCredenciamento = CREDENCIAMENTO_MG
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    Audesp = CREDENCIAMENTO_MG
+    <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
+    CHAMADA_PUBLICA = CHAMAMENTO_PUBLICO
+    <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
+    enuPreQualificacao = CHAMAMENTO_PUBLICO
   End Enum
 
 End Module

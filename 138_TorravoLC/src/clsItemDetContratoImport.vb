@@ -32,7 +32,7 @@ Public Class clsItemDetContratoImport
     ''' <summary>
     ''' Inseridos via importação de objetos de TA.
     ''' </summary>
-    Public Property TipoOperacaoTermoAditivo As enuTipoOperacao
+    Public Property TipoOperacaoTermoAditivo As clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao
     Public Property IdItemDetalhamento As Integer
 
 
@@ -99,12 +99,12 @@ Public Class clsItemDetContratoImport
     Public Function RetornaQuantidadeAcrescimo() As String
         ' Returns an empty string for any operation other than Acrescimo, so a row shows its
         ' quantity in only one of the two columns.
-        If (Me.TipoOperacaoTermoAditivo <> enuTipoOperacao.Acrescimo) Then Return String.Empty
+        If (Me.TipoOperacaoTermoAditivo <> clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Acrescimo) Then Return String.Empty
         Return clsString.FmtMoeda(Me.Quantidade, 2)
     End Function
 
     Public Function RetornaQuantidadeDecrescimo() As String
-        If (Me.TipoOperacaoTermoAditivo <> enuTipoOperacao.Decrescimo) Then Return String.Empty
+        If (Me.TipoOperacaoTermoAditivo <> clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Decrescimo) Then Return String.Empty
         Return clsString.FmtMoeda(Me.Quantidade, 2)
     End Function
 
@@ -116,7 +116,7 @@ Public Class clsItemDetContratoImport
     ''' </summary>
     Public Function ValorTotalItem() As Decimal
         Dim oValor As Decimal = Math.Round(Me.Quantidade * Me.ValorUnitario, 2)
-        If (Me.TipoOperacaoTermoAditivo = enuTipoOperacao.Decrescimo) Then Return oValor * -1
+        If (Me.TipoOperacaoTermoAditivo = clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Decrescimo) Then Return oValor * -1
         Return oValor
     End Function
 

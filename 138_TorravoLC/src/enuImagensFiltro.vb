@@ -15,4 +15,10 @@ Public Enum enuImagensFiltro
     imgAnulacao
     imgImpressao
     imgAlteracao
+    ''' <summary>
+    ''' The bounds CriaDefinicaoFasesInclui reads: an icon passed above the optional ones is kept,
+    ''' else a mandatory entry takes the mandatory icon.
+    ''' </summary>
+    Opcional = OpcionalMarcado
+    Obrigatorio = ObrigatorioDesmarcado
 End Enum

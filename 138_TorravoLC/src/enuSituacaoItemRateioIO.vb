@@ -10,4 +10,17 @@ Public Enum enuSituacaoItemRateioIO
     Bloqueado = 6
     BloqueadoReqAnterior = 7
     BloqueadoExercicioPosterior = 8    
+    ' The names the split form and its query give the same states (by the texts the form shows).
+    NaoRateado = SemRateio
+    Digitado = RateioPendenteGravacao
+    Excluido = RateioPendenteExclusao
+    RateioAlterado = RateioPendenteExclusao
+    Gravado = ComRateioGravado
+    RateioEmitido = ComRateioGravado
+    Divergente = RateioDivergenteAdjudicacao
+    ItemJaMovimentado = Bloqueado
+    BloqueadoReqEmpAnterior = BloqueadoReqAnterior
+    RateioEmitidoAnteriormente = BloqueadoReqAnterior
+    BloqueadoRequisicao = BloqueadoExercicioPosterior
+    MovimentacaoSaldoNegativoExercicioPosterior = BloqueadoExercicioPosterior
 End Enum

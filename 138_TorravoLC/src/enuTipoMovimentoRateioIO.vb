@@ -6,4 +6,10 @@ Public Enum enuTipoMovimentoRateioIO
     TransferenciaEntrada = 2
     TransferenciaSaida = 3
     Requisicao = 4
+    ' The names the split's queries give the movements (the split itself, and the transfers and
+    ' requisitions that block it).
+    RateioIO = Rateio
+    TransferenciaIO = TransferenciaEntrada
+    QuebraIO = TransferenciaSaida
+    Empenho = Requisicao
 End Enum

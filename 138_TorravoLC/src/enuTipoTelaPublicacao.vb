@@ -4,4 +4,12 @@
 Public Enum enuTipoTelaPublicacao
     Processo = 0
     Contrato = 1
+    ' The names the phase definitions give the process's publication screen.
+    Padrao = Processo
+    TelaPadrao = Processo
+    Publicacao = Processo
+    PublicacaoEdital = Processo
+    ModalidadeLicitacao = Processo
+    IncluirEdital = Processo
+    Justificativa = Processo
 End Enum
