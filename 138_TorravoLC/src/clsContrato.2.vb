@@ -92,7 +92,7 @@ Partial Public Class clsContrato
             vSQL &= "    AND TERMO.nrInstrumentoContratual = I.nrInstrumentoContratual"
             vSQL &= "    AND TERMO.cdUnidadeGestora = C.cdUnidadeGestora"
             ' Enum values are concatenated as their numeric values.
-            vSQL &= "    AND TIPO.cdTermoAditivoTCE = " & clsTermoAditivoTipoAditivoTAE.enuTipoAditivoTAE.cdProrrogacao
+            vSQL &= "    AND TIPO.cdTermoAditivoTCE = " & enuTipoAditivoTCEPR.Prazo
             vSQL &= "    AND TIPO.idTipoOperacaoAditivoContrato = " & Enumeradores.TipoOperacaoAditivoContrato.Bilateral_Consensual_Acordo_Concordancia_ambas_as_partes
             vSQL &= "  ORDER BY TERMO.dtExpiracao DESC) AS dtProrrogacao,"
         Else
@@ -271,7 +271,7 @@ Partial Public Class clsContrato
             vSelect = vSelect &
             " WHERE TAxTA.dtAnoInstrumentoContratual = " & cDados.FieldByName("dtAnoInstrumentoContratual").AsInteger &
             "   AND TAxTA.nrInstrumentoContratual = " & cDados.FieldByName("nrInstrumentoContratual").AsInteger &
-            "   AND TAxTA.cdTermoAditivoTCE = " & clsTermoAditivoTipoAditivoTAE.enuTipoAditivoTAE.cdCessao &
+            "   AND TAxTA.cdTermoAditivoTCE = " & enuTipoAditivoTCEPR.CESSAO_CONTRATUAL &
             "   AND TA.dtTermoAditivo <= " & supRetornaDataSQL(parDataVigencia) &
             "   AND TAxTA.cdUnidadeGestora = " & cDados.FieldByName("cdUnidadeGestora").AsInteger &
             " ORDER BY TA.dtTermoAditivo"
@@ -320,7 +320,7 @@ Partial Public Class clsContrato
             vSelect = vSelect &
             " WHERE TAxTA.dtAnoInstrumentoContratual = " & cDados.FieldByName("dtAnoInstrumentoContratual").AsInteger &
             "   AND TAxTA.nrInstrumentoContratual = " & cDados.FieldByName("nrInstrumentoContratual").AsInteger &
-            "   AND TAxTA.cdTermoAditivoTCE = " & clsTermoAditivoTipoAditivoTAE.enuTipoAditivoTAE.cdRescisao &
+            "   AND TAxTA.cdTermoAditivoTCE = " & enuTipoAditivoTCEPR.INEXECUCAO_RESCISAO &
             "   AND TAxTA.cdUnidadeGestora = " & cDados.FieldByName("cdUnidadeGestora").AsInteger &
             " ORDER BY TA.dtTermoAditivo"
 

@@ -134,7 +134,7 @@ Public Class clsFD_SQL_ProcessoDespesa
 			' IC_IO.VALOR_UNITARIO, and a zero there makes SQL Server raise a division error.
 			varSQL = varSQL &
 					 " 	,SUM(CASE TE.CODIGO " &
-					 " 			WHEN " & enumTipoExecucao.Quantidade_Global &
+					 " 			WHEN " & enuTipoExecucaoItem.Quantidade &
 					 " 				THEN " & Global.AS.Comum.clsSQL.CastAsDecMultiplyRound("IC_IDO.QUANTIDADE", "CP.vlCotacaoProposta", 2) &
 					 " 			ELSE ROUND(" & Global.AS.Comum.clsSQL.CastAsDecMultiplyRound("IC_IDO.VALOR", "CP.vlCotacaoProposta", 2) & " / " &
 												"IC_IO.VALOR_UNITARIO, 2) " &

@@ -91,4 +91,16 @@ Friend Class clsFinalidadeProcessoMGService
         Return New String() {CStr(1), CStr(7)}
     End Function
 
+    ''' <summary>
+    ''' The TCE-MG purposes (CD_FINALIDADE_PROCESSO_TCE, as clsTabelaFixa_FINALIDADE_PROCESSO_TCE
+    ''' lists them for MG) that a waiver or an inexigibility may take: works and engineering
+    ''' services (1), purchases and other services (2), property lease (3), purchases for works (7).
+    ''' </summary>
+    Private Enum enuFinalidadeProcessoTCE As Short
+        ExecucaoSem_serviço_Engenharia = 1
+        Compra = 2
+        AquisicaoBem = 3
+        ConservacaoManutencao = 7
+    End Enum
+
 End Class

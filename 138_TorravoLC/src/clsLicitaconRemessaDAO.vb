@@ -1477,7 +1477,7 @@ Public Class clsLicitaconRemessaDAO
             lclsSQL.AppendLine("                                                                                  AND E.TP_INSTRUMENTO_CONTRATUAL = " & CInt(enuTipoInstrumentoContratual.Contrato))
             lclsSQL.AppendLine("                                                                                  AND E.NR_INSTRUMENTO_CONTRATUAL = C.nrInstrumentoContratual ")
             lclsSQL.AppendLine("                                                                                  AND E.CD_UNIDADE_GESTORA = C.cdUnidadeGestora) ")
-            lclsSQL.AppendLine(fugWhereSQLPadraoContratoRS(pLayoutTCE.DtInicialGeracao, pLayoutTCE.DtFinalGeracao, CInt(pLayoutTCE.IdUG), pLayoutTCE.GerarProcessosDeDispensa, False, clsTipoInstrumentoContratual.enuTipoInstrumentoContratual.Contrato))
+            lclsSQL.AppendLine(fugWhereSQLPadraoContratoRS(pLayoutTCE.DtInicialGeracao, pLayoutTCE.DtFinalGeracao, CInt(pLayoutTCE.IdUG), pLayoutTCE.GerarProcessosDeDispensa, False, enuTipoInstrumentoContratual.Contrato))
 
             If pPKIDModalidadeTCE > 0 Then
                 lclsSQL.AppendLine("  AND MO.FK_MODALIDADE_TCE = " & fugAjustaCampoSQL(pPKIDModalidadeTCE.ToString, enuContainerDataType.Int, False))
@@ -1686,7 +1686,7 @@ Public Class clsLicitaconRemessaDAO
             lclsSQL.AppendLine("                                                                                  AND E.TP_INSTRUMENTO_CONTRATUAL = " & CInt(enuTipoInstrumentoContratual.Contrato))
             lclsSQL.AppendLine("                                                                                  AND E.NR_INSTRUMENTO_CONTRATUAL = C.nrInstrumentoContratual ")
             lclsSQL.AppendLine("                                                                                  AND E.CD_UNIDADE_GESTORA = C.cdUnidadeGestora) ")
-            lclsSQL.AppendLine(fugWhereSQLPadraoContratoRS(pLayoutTCE.DtInicialGeracao, pLayoutTCE.DtFinalGeracao, CInt(pLayoutTCE.IdUG), pLayoutTCE.GerarProcessosDeDispensa, False, clsTipoInstrumentoContratual.enuTipoInstrumentoContratual.Contrato))
+            lclsSQL.AppendLine(fugWhereSQLPadraoContratoRS(pLayoutTCE.DtInicialGeracao, pLayoutTCE.DtFinalGeracao, CInt(pLayoutTCE.IdUG), pLayoutTCE.GerarProcessosDeDispensa, False, enuTipoInstrumentoContratual.Contrato))
 
             If pPKIDModalidadeTCE > 0 Then
                 lclsSQL.AppendLine("  AND MO.FK_MODALIDADE_TCE = " & fugAjustaCampoSQL(pPKIDModalidadeTCE.ToString, enuContainerDataType.Int, False))

@@ -204,9 +204,9 @@ Public Class clsProcessoInstrumentoContratual
         Dim pTemSaldo As Boolean = clsSQL.ConsultaTemRegistros(
                                     String.Format("SELECT 1 FROM PROCESSOLICITATORIO WHERE cdTipoProcesso = {0} AND inCredenciamento IN ({1},{2},{3}) AND PKID = {4}",
                                                   CInt(enuTipoProcesso.Licitacao),
-                                                  CInt(enuStatusRegistroPrecoInscon.DemaisFornecedores),
-                                                  CInt(enuStatusRegistroPrecoInscon.FornecedorPrimeiroColocado),
-                                                  CInt(enuStatusRegistroPrecoInscon.TodosFornecedores),
+                                                  CInt(enuTipoCredenciamento.CREDENCIAMENTO_DEMAIS_ESTADOS),
+                                                  CInt(enuTipoCredenciamento.CREDENCIAMENTO_PR),
+                                                  CInt(enuTipoCredenciamento.CREDENCIAMENTO_MG),
                                                   glfIdProcessoLicitatorio),
                                     Nothing
                                     )

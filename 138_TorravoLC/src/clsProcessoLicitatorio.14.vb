@@ -359,7 +359,7 @@ TrataErro:
                 Dim dtconc As Integer = Me.ProcessoItens.ItemObjeto.FieldByName("dtAnoProcesso").AsInteger
                 ' This relies on the enum order: codes up to EMANDAMENTO are checked by summed
                 ' quantity, every later code by summed value.
-                Dim tipoItemUtilizaQtd As Boolean = Me.ProcessoItens.ItemObjeto.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger <= enuTipoExecucaoItemObjeto.EMANDAMENTO
+                Dim tipoItemUtilizaQtd As Boolean = Me.ProcessoItens.ItemObjeto.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger <= enuTipoExecucaoItem.Quantidade
 
                 Dim intLote As Integer = Me.ProcessoItens.ItemObjeto.FieldByName("lote").AsInteger
                 Dim intItem As Integer = Me.ProcessoItens.ItemObjeto.FieldByName("nritem").AsInteger
@@ -490,7 +490,7 @@ TrataErro:
                  "   AND I.NRPROCESSO = " & Me.NrProcesso & _
                  "   AND I.DTANOEXERCICIO = " & pAnoExercicio & _
                  "   AND I.CDTIPOPROCESSO = " & Me.cdTipoProcesso & _
-                 "   AND TE.CODIGO = " & enuTipoExecucaoItemObjeto.EMANDAMENTO & _
+                 "   AND TE.CODIGO = " & enuTipoExecucaoItem.Quantidade & _
                  " GROUP BY I.LOTE, I.NRITEM, P.DAMATERIAL" & _
                  " HAVING SUM(QTDEITEM) <> (SELECT SUM(P.QTITEMADJUDICADO)" & _
                  "                            FROM PROPOSTA AS P" & _

@@ -84,7 +84,7 @@ Partial Public Class clsProcessoLicitatorio
 
     Public Shared Function IsFlagProcessoHomologado(flag As Short) As Boolean
         ' Both Homologado and HomologadoSemEmpenho count as ratified.
-        Return New Short() {modEnuProcesso.enuStProcesso.Homologado, modEnuProcesso.enuStProcesso.HomologadoSemEmpenho}.Contains(flag)
+        Return New Short() {enuSituacaoProcesso.Homologado, enuSituacaoProcesso.DeliberacaoSuperiorAprovado}.Contains(flag)
     End Function
 
 

@@ -310,13 +310,13 @@ trata:      rs.Close()
         Get
             ' Same rule as IsProcessoHomologado, but the Boolean is converted to Short, giving -1
             ' or 0.
-            Return stProcesso = enuStProcesso.Homologado Or stProcesso = enuStProcesso.HomologadoEmbasadoExcesso
+            Return stProcesso = enuSituacaoProcesso.Homologado Or stProcesso = enuSituacaoProcesso.DeliberacaoSuperiorAprovado
         End Get
     End Property
 
     Public ReadOnly Property IsProcessoHomologado As Boolean
         Get
-            Return stProcesso = enuStProcesso.Homologado Or stProcesso = enuStProcesso.HomologadoEmbasadoExcesso
+            Return stProcesso = enuSituacaoProcesso.Homologado Or stProcesso = enuSituacaoProcesso.DeliberacaoSuperiorAprovado
         End Get
     End Property
 

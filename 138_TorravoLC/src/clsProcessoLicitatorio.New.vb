@@ -12,4 +12,22 @@ Partial Public Class clsProcessoLicitatorio
         End Get
     End Property
 
+    ''' <summary>
+    ''' The process's complement (its PROCESSOLICITATORIO_COMPLEMENTO row), built on first read with the
+    ''' process's keys and kept in the container as the other classes of the process.
+    ''' </summary>
+    Public ReadOnly Property ProcessoComplemento As clsProcessoComplemento
+        Get
+
+            If Not cProcesso.FieldExists("PROCESSOLICITATORIO_COMPLEMENTO") Then
+                Call subAdicionaClasse("PROCESSOLICITATORIO_COMPLEMENTO")
+                cProcesso.FieldByName("PROCESSOLICITATORIO_COMPLEMENTO").AsObject = New clsProcessoComplemento
+                CProcessoComplemento(cProcesso.FieldByName("PROCESSOLICITATORIO_COMPLEMENTO").AsObject).InicializaContainer(Me.NrProcesso, Me.DtAnoProcesso, Me.cdTipoProcesso, Me.cdTipoModalidade, Me.PKID)
+            End If
+
+            Return cProcesso.FieldByName("PROCESSOLICITATORIO_COMPLEMENTO").AsObject
+
+        End Get
+    End Property
+
 End Class

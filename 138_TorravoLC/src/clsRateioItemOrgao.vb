@@ -410,7 +410,7 @@ Public Class clsRateioItemOrgao
         End If
 
         MontaSQLItens &= "             LEFT JOIN RATEIO_IO_MOVIMENTO_EMPRPITEM EM ON(EM.ID_PEDIDO_EMPENHO_ITEM = PEI.ID) "
-        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoMovimentoEmpenho.EmpenhoOriginal
+        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoPedidoEmpenhoNovo.Empenho
         MontaSQLItens &= "               AND PL.PKID = " & glfProcesso.PKID
         MontaSQLItens &= "               AND PE.ANO = " & glfAnoExercicio
         MontaSQLItens &= "               AND EM.ID IS NULL"
@@ -446,7 +446,7 @@ Public Class clsRateioItemOrgao
             MontaSQLItens &= "        INNER JOIN ITEMOBJETO IO ON(IO.ID = PEI.ID_ITEM_OBJETO) "
         End If
 
-        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoMovimentoEmpenho.EmpenhoOriginal
+        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoPedidoEmpenhoNovo.Empenho
         MontaSQLItens &= "               And PL.PKID = " & glfProcesso.PKID
         MontaSQLItens &= "               And PE.ANO < " & glfAnoExercicio
         MontaSQLItens &= "             GROUP BY "

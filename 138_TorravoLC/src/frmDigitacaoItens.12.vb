@@ -602,7 +602,7 @@ funEfetuaValidacoesTela_Error:
 
                 ' The same expense split goes to ItemDespesa for a normal expense type and to
                 ' ItemContaExtra otherwise.
-                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesa.Normal Then
+                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then
                     glfIProcesso.ProcessoItens.ItemDespesa = glfDigItemDespesa
                 Else
                     glfIProcesso.ProcessoItens.ItemContaExtra = glfDigItemDespesa

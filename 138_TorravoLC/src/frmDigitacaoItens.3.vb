@@ -457,7 +457,7 @@ Partial Public Class frmDigitacaoItens
         Try
 
             ' Only normal processes are checked; every other kind returns with nothing changed.
-            If glfIProcesso.ProcessoDespesas.TipoDespesa <> enuTipoDespesaProcesso.tdpProcessoNormal Then Exit Sub
+            If glfIProcesso.ProcessoDespesas.TipoDespesa <> enuTipoDespesaProcesso.tdpProcessoDespesa Then Exit Sub
 
             ' obtém os dados da clone de itemXdespesa
             wpcCloneItemDespesaOrdemAno.LoadFieldsFromContainer(glfCloneItemDespesa)

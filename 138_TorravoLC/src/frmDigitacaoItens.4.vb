@@ -230,7 +230,7 @@ Partial Public Class frmDigitacaoItens
 
                 Do While Not lcntDestino.EOF
 
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = tdpProcessoNOOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
                         If lcntDestino.FieldByName("Lote").AsInteger = glfCloneItemDespesa.FieldByName("Lote").AsInteger And _
                              lcntDestino.FieldByName("nrItem").AsInteger = glfCloneItemDespesa.FieldByName("nrItem").AsInteger And _
                              lcntDestino.FieldByName("cdDespesa").AsInteger = glfCloneItemDespesa.FieldByName("cdDespesa").AsInteger And _
@@ -268,7 +268,7 @@ Partial Public Class frmDigitacaoItens
                         ' Fixed-value items take the value as entered and derive the quantity,
                         ' e.g. 150.00 / 30.00 = 5. Otherwise the value is derived, e.g. Round(3 ×
                         ' 12.50, 2) = 37.50.
-                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoDespesaVlFixo Then
+                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoItem.ValorFixo Then
                             glfDigItemDespesa.FieldByName("qtdeItem").Value = glfCloneItemDespesa.FieldByName("vl_estimado").Value / glfDigItem.FieldByName("vlCotacaoItem").Value
                             glfDigItemDespesa.FieldByName("VL_ESTIMADO").Value = glfCloneItemDespesa.FieldByName("vl_estimado").Value
                         Else
@@ -285,7 +285,7 @@ Partial Public Class frmDigitacaoItens
 
                     glfDigItemDespesa.Insert()
 
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = tdpProcessoNOOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
 
                         glfDigItemDespesa.FieldByName("dtAnoExercicio").Value = glfCloneItemDespesa.FieldByName("dtAnoExercicio").Value
                         glfDigItemDespesa.FieldByName("cdDespesa").Value = glfCloneItemDespesa.FieldByName("cdDespesa").Value
@@ -308,7 +308,7 @@ Partial Public Class frmDigitacaoItens
 
                     ' When the item is not found, the inserted row gets no VL_ESTIMADO.
                     If glfDigItem.LocateWhere("lote = " & glfCloneItemDespesa.FieldByName("Lote").AsInteger & " and nrItem = " & glfCloneItemDespesa.FieldByName("nrItem").AsInteger, True) Then
-                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoDespesaVlFixo Then
+                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoItem.ValorFixo Then
                             glfDigItemDespesa.FieldByName("qtdeItem").Value = glfCloneItemDespesa.FieldByName("vl_estimado").Value / glfDigItem.FieldByName("vlCotacaoItem").Value
                             glfDigItemDespesa.FieldByName("VL_ESTIMADO").Value = glfCloneItemDespesa.FieldByName("vl_estimado").Value
                         Else
@@ -370,7 +370,7 @@ Partial Public Class frmDigitacaoItens
                         lvlCotacaoItem = glfDigItem.FieldByName("vlCotacaoItem").AsCurrency
                         ' The option buttons follow the item's execution type. The "#" tag
                         ' brackets the programmatic change.
-                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoDespesaVlFixo Then
+                        If glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoItem.ValorFixo Then
                             Call subOptionTag("#")
                             optQuantidade.Value = False
                             optValorFixo.Value = True
@@ -398,7 +398,7 @@ Partial Public Class frmDigitacaoItens
             ' An item with no expense links yet is offered every account of the process as a
             ' candidate row, budget or extra-budget by the process type.
             If lcntItensDespesas.Count <= 0 Then
-                If glfIProcesso.ProcessoDespesas.TipoDespesa = tdpProcessoNOOrcamentario Then
+                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
                     lcntItensDespesas.LoadFromContainer(glfIProcesso.ProcessoDespesas.ProcessoDespesa, "", False)
                 Else
                     lcntItensDespesas.LoadFromContainer(glfIProcesso.ProcessoDespesas.ProcessoExtraOrcamentario, "", False)
@@ -530,7 +530,7 @@ Partial Public Class frmDigitacaoItens
 
             Select Case glfTipoTela
                 Case enuTela.enuItens, enuTela.enuDespesa
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = tdpProcessoNOOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
                         If optQuantidade.Value Then
                             lblTotalQuantidade.Visible = True
                             lblTotalQuantidade.Left = 7000

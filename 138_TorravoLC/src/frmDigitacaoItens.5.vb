@@ -197,7 +197,7 @@ Partial Public Class frmDigitacaoItens
 
                     ' Quantities are always zeroed, but VL_ESTIMADO is cleared only when the
                     ' process expense type is Razao.
-                    If CType(glfIProcesso.ProcessoDespesas.TipoDespesa, enuPessoaDespesa) = enuPessoaDespesa.Razao Then
+                    If CType(glfIProcesso.ProcessoDespesas.TipoDespesa, enuTipoDespesaProcesso) = enuTipoDespesaProcesso.tdpProcessoDespesa Then
                         glfCloneItemDespesa.FieldByName("VL_ESTIMADO").AsCurrency = 0.0@
                     End If
 
@@ -257,7 +257,7 @@ Partial Public Class frmDigitacaoItens
             subOptionTag("#")
 
             'Mensagem nao disponivel para esta situacao em ordem de n. 260
-            If (glfTipoProduto = enuTipoItemProdutoServico.MaterialConsumo Or glfTipoProduto = enuTipoItemProdutoServico.MaterialPermanente) And optValorFixo.Value Then
+            If (glfTipoProduto = enuTipoProduto.enuMaterialConsumo Or glfTipoProduto = enuTipoProduto.enuBensPatrimoniais) And optValorFixo.Value Then
                 ' The rules are tried in this order: material products, a zero quote on a process
                 ' that is not adjudicated, works/services with a quantity other than 1, then
                 ' credentialing. Each rejection switches back to quantity execution, sets the
@@ -291,7 +291,7 @@ Partial Public Class frmDigitacaoItens
                 trgItemDespesa.Tag = ""
                 If glfTipoTela = enuTela.enuItens Then supVoltaCampo(txtvlCotacaoItem)
                 Exit Sub
-            ElseIf glfTipoProduto = enuTipoItemProdutoServico.ObrasServicos And rdrQuantidadeItem <> 1 And optValorFixo.Value = True Then
+            ElseIf glfTipoProduto = enuTipoProduto.enuObrasServicos And rdrQuantidadeItem <> 1 And optValorFixo.Value = True Then
                 supSMsgBox("Seleção não permitida." & vbNewLine & vbNewLine & _
                             "O Tipo de Execução Valor Fixo não se aplica a produtos de Obras e Serviços que tenham quantidade diferente de 1." & vbNewLine & vbNewLine & _
                             "Se o quantitativo for diferente de 1, utilize o Tipo de Execução Quantidade para o referido item/produto.", vbExclamation)
@@ -308,7 +308,7 @@ Partial Public Class frmDigitacaoItens
             ElseIf (CType(glfIProcesso.TipoCredenciamento, enuTipoCredenciamento) = enuTipoCredenciamento.credenciamento _
                              Or CType(glfIProcesso.TipoCredenciamento, enuTipoCredenciamento) = enuTipoCredenciamento.pesquisa_mercado_credenciamento _
                              Or clsTipoProcessoService.IsChamamentoPublicoCredenciamento(glfIProcesso.cdTipoProcesso, glfIProcesso.cdTipoModalidade)) _
-                AndAlso (enuTipoItemProdutoServico.ObrasServicos = glfTipoProduto And 1 = rdrQuantidadeItem And optValorFixo.Value = True) Then
+                AndAlso (enuTipoProduto.enuObrasServicos = glfTipoProduto And 1 = rdrQuantidadeItem And optValorFixo.Value = True) Then
 
                 ' This branch is reached only for works/services with a quantity of exactly 1,
                 ' since other quantities were rejected above. The process kind changes only the

@@ -246,7 +246,7 @@ Partial Public Class frmDigitacaoItens
 
                 ' The estimated value is summed only for Desembolso expenses; for any other type
                 ' it shows 0.00.
-                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesa.Desembolso Then curValorEstimadoTotal = clsDATA.SumWhere("VL_ESTIMADO", "1=1")
+                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then curValorEstimadoTotal = clsDATA.SumWhere("VL_ESTIMADO", "1=1")
 
                 curQuantidadeItemTotal = clsDATA.SumWhere("qtdeItem", "1=1")
 

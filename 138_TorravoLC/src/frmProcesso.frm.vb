@@ -47,7 +47,7 @@ Partial Public Class frmProcessoAudesp
                                                 " WHERE DTANOPROCESSO = " & CStr(glfProcesso.DtAnoProcesso) &
                                                 "    AND CDTIPOPROCESSO = " & CStr(glfProcesso.cdTipoProcesso) &
                                                 "    AND NRPROCESSO = " & CStr(glfProcesso.NrProcesso) &
-                                                "    AND CDFASEPROCESSO = " & CStr(enuPNCP_FaseProcessoLicitatorio.pcApuracao),
+                                                "    AND CDFASEPROCESSO = " & CStr(enuFaseProcesso.CLASSIFICACAO_PROPOSTA),
                                                 0, SULibrary.glbDataBaseODBC, rs) Then Exit Sub
 
                 ' With no tally-phase row, nothing is pre-filled. The Finally block still runs.
@@ -61,7 +61,7 @@ Partial Public Class frmProcessoAudesp
                                                 " WHERE DTANOPROCESSO = " & CStr(glfProcesso.DtAnoProcesso) &
                                                 "    AND CDTIPOPROCESSO = " & CStr(glfProcesso.cdTipoProcesso) &
                                                 "    AND NRPROCESSO = " & CStr(glfProcesso.NrProcesso) &
-                                                "    AND CDFASEPROCESSO = " & CStr(enuPNCP_FaseProcessoLicitatorio.pcAdjudicacao),
+                                                "    AND CDFASEPROCESSO = " & CStr(enuFaseProcesso.ADJUDICACAO),
                                                 0, SULibrary.glbDataBaseODBC, rs) Then Exit Sub
 
                 dtAtaJulgamento = rs("dtFaseProcesso").Value
@@ -217,7 +217,7 @@ Partial Public Class frmProcessoAudesp
                                                 " WHERE DTANOPROCESSO = " & CStr(glfProcesso.DtAnoProcesso) &
                                                 "    AND CDTIPOPROCESSO = " & CStr(glfProcesso.cdTipoProcesso) &
                                                 "    AND NRPROCESSO = " & CStr(glfProcesso.NrProcesso) &
-                                                "    AND CDFASEPROCESSO = " & CStr(enuPNCP_FaseProcessoLicitatorio.pcApuracao),
+                                                "    AND CDFASEPROCESSO = " & CStr(enuFaseProcesso.CLASSIFICACAO_PROPOSTA),
                                                 0, SULibrary.glbDataBaseODBC, rs) Then Exit Sub
 
                 If rs.EOF Then Exit Sub
@@ -229,7 +229,7 @@ Partial Public Class frmProcessoAudesp
                                                 " WHERE DTANOPROCESSO = " & CStr(glfProcesso.DtAnoProcesso) &
                                                 "    AND CDTIPOPROCESSO = " & CStr(glfProcesso.cdTipoProcesso) &
                                                 "    AND NRPROCESSO = " & CStr(glfProcesso.NrProcesso) &
-                                                "    AND CDFASEPROCESSO = " & CStr(enuPNCP_FaseProcessoLicitatorio.pcAdjudicacao),
+                                                "    AND CDFASEPROCESSO = " & CStr(enuFaseProcesso.ADJUDICACAO),
                                                 0, SULibrary.glbDataBaseODBC, rs) Then Exit Sub
 
                 ' An annulled process may never have reached adjudication. In that case the

@@ -42,7 +42,7 @@ Partial Public Module modFasesProcesso
 
             ' Required only when glbUF is "RS". CStr puts the numeric value of EditalRS into the
             ' parameter string, not its name.
-            CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Publicação", enuFaseRoteiro.FaseInterna, glbUF.Value = "RS", "frmPublicacao", "mnuLeilao_FI06", "glbParametro|45|TipoTelaPublicacao|" & CStr(enuTelaPublicacao.EditalRS) & "|", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, "")
+            CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Publicação", enuFaseRoteiro.FaseInterna, glbUF.Value = "RS", "frmPublicacao", "mnuLeilao_FI06", "glbParametro|45|TipoTelaPublicacao|" & CStr(enuTipoTelaPublicacao.Processo) & "|", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, "")
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Recibo de Entrega", enuFaseRoteiro.FaseInterna, False, "frmReciboEntrega", "mnuLeilao_FI07", "glbParametro|1|", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, "")
 
             If parTipoChamada = enuTipoChamadaRoteiro.PermissoesMenu Then
@@ -115,7 +115,7 @@ Partial Public Module modFasesProcesso
             ' empty slots after the module value.
             If clsFasesProcessoService.EstadoPossuiEvento() Then
                 CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, "frmEvento", "mnuLeilao_MA15", "" _
-                                   & "Modulo|" & enuModulo.Licitacao & "||||", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, "")
+                                   & "Modulo|" & enuModuloEvento.Licitacao & "||||", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, "")
             End If
 
             ' Shown only when glbinIntegradoCP is nonzero.

@@ -160,7 +160,7 @@ Partial Module modFasesProcesso
 
             ' Added only when the state has events; the module is passed as the parameter.
             If clsFasesProcessoService.EstadoPossuiEvento Then
-                CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, "frmEvento", "mnuPregaoSRP_MA15", "Modulo|" & enuTipoModulo.Licitacao & "||||")
+                CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, "frmEvento", "mnuPregaoSRP_MA15", "Modulo|" & enuModuloEvento.Licitacao & "||||")
             End If
 
             ' Only shown when the installation is integrated, as glbinIntegradoCP indicates.

@@ -399,7 +399,7 @@ Partial Public Module modFasesProcesso
       "                      ON TP.dtAnoInstrumentoContratual = T.dtAnoInstrumentoContratual" &
       "                     AND TP.nrInstrumentoContratual = T.nrInstrumentoContratual" &
       "                     AND TP.nrTermoAditivo = T.nrTermoAditivo" &
-      "                     AND TP.cdTermoAditivoTCE = " & CStr(enuTipoAditivo.Comum_reequilibrioEconomico) &
+      "                     AND TP.cdTermoAditivoTCE = " & CStr(enuTipoAditivoTCEPR.VALOR) &
       "                   WHERE T.dtAnoInstrumentoContratual = R.dtAnoInstrumentoContratual" &
       "                     AND T.nrInstrumentoContratual = R.nrInstrumentoContratual" &
       "                     AND T.cdUnidadeGestora = R.cdUnidadeGestora" &

@@ -26,7 +26,7 @@ Partial Public Module modFasesProcesso
                               "    ON IC.dtAnoInstrumentoContratual = C.dtAnoInstrumentoContratual" & _
                               "   AND IC.nrInstrumentoContratual = C.nrInstrumentoContratual" & _
                               "   AND IC.cdUnidadeGestora = C.cdUnidadeGestora" & _
-                              "   AND IC.tpInstrumentoContratual = " & enuTipoIC.Contrato & _
+                              "   AND IC.tpInstrumentoContratual = " & enuTipoInstrumentoContratual.Contrato & _
                               " WHERE IC.dtAnoProcesso = " & parProcesso.DtAnoProcesso & _
                               "   AND IC.nrProcesso = " & parProcesso.NrProcesso & _
                               "   AND IC.cdTipoProcesso = " & parProcesso.cdTipoProcesso & _
@@ -37,7 +37,7 @@ Partial Public Module modFasesProcesso
                               "                      ON TP.dtAnoInstrumentoContratual = T.dtAnoInstrumentoContratual" & _
                               "                     AND TP.nrInstrumentoContratual = T.nrInstrumentoContratual" & _
                               "                     AND TP.nrTermoAditivo = T.nrTermoAditivo" & _
-                              "                     AND TP.cdTermoAditivoTCE = " & enuTermoAditivoTCE.Rescisao & _
+                              "                     AND TP.cdTermoAditivoTCE = " & enuTipoAditivoTCEPR.INEXECUCAO_RESCISAO & _
                               "                   WHERE T.dtAnoInstrumentoContratual = C.dtAnoInstrumentoContratual" & _
                               "                     AND T.nrInstrumentoContratual = C.nrInstrumentoContratual" & _
                               "                     AND T.cdUnidadeGestora = C.cdUnidadeGestora" & _
@@ -163,7 +163,7 @@ trata:
                                     , _defineFasePublicacaoHomologacaoObrigatoria _
                                     , "frmPublicacao" _
                                     , "mnuPubHomo" & parEnuTipoProcessoMenu _
-                                    , "glbParametro|43|TipoTelaPublicacao|" & enuTipoTela.Processo _
+                                    , "glbParametro|43|TipoTelaPublicacao|" & enuTipoTelaPublicacao.Processo _
                                     & "|TipoPublicacao|" & enuTipoPublicacao.Homologacao & "|" _
                                     , True, enuTipoExecucao.AmbienteIntegrado _
                                     , enuImagensFiltro.OpcionalDesmarcado, ModuloOrigem.Pregao _
@@ -198,7 +198,7 @@ trata:
                                     , _defineFasePublicacaoHomologacaoObrigatoria _
                                     , "frmPublicacao" _
                                     , "mnuPubHomo" & parEnuTipoProcessoMenu _
-                                    , "glbParametro|43|TipoTelaPublicacao|" & enuTipoTela.Processo _
+                                    , "glbParametro|43|TipoTelaPublicacao|" & enuTipoTelaPublicacao.Processo _
                                     & "|TipoPublicacao|" & enuTipoPublicacao.Homologacao & "|" _
                                     , True, enuTipoExecucao.AmbienteIntegrado _
                                     , enuImagensFiltro.OpcionalDesmarcado, ModuloOrigem.Pregao _

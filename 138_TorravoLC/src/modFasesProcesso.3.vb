@@ -280,7 +280,7 @@ Partial Public Module modFasesProcesso
             ' module enum is written into the parameter as its numeric value.
             If clsFasesProcessoService.EstadoPossuiEvento Then
                 CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False,
-                                         "frmEvento", "mnuConcorrencRP_MA15", "Modulo|" & enuModulo.LicitacaoContrato & "||||", True,
+                                         "frmEvento", "mnuConcorrencRP_MA15", "Modulo|" & enuModuloEvento.Licitacao & "||||", True,
                                          enuTipoExecucao.AmbienteIntegrado,
                                         enuImagensFiltro.OpcionalDesmarcado, 3)
             End If

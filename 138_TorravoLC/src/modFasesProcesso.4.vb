@@ -437,7 +437,7 @@ Partial Public Module modFasesProcesso
                                      parIcone:=enuImagensFiltro.OpcionalDesmarcado)
 
             ' The Evento entry exists only when EstadoPossuiEvento is set, and its parameter
-            ' carries the module value from clsEventoService.ProcessoLicitatorio.
+            ' carries the module value from enuModuloEvento.Licitacao.
             If clsFasesProcessoService.EstadoPossuiEvento Then
                 CriaDefinicaoFasesInclui(parRoteiro,
                                         enuTipoRoteiro.FaseProcesso,
@@ -445,7 +445,7 @@ Partial Public Module modFasesProcesso
                                         enuFaseRoteiro.MenuAuxiliar, ,
                                        "frmEvento",
                                         "mnuConcorrencCo_MA15",
-                                        "Modulo|" & clsEventoService.ProcessoLicitatorio & "||||",
+                                        "Modulo|" & enuModuloEvento.Licitacao & "||||",
                                         parVisivel:=True,
                                         parTipoExecucao:=enuTipoExecucao.AmbienteIntegrado,
                                      parIcone:=enuImagensFiltro.OpcionalDesmarcado)

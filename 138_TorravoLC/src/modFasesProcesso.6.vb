@@ -121,7 +121,7 @@ Partial Public Module modFasesProcesso
             ' The Evento entry exists only when the state has events, and it passes the Licitações
             ' e Contratos module in its parameters.
             If clsFasesProcessoService.EstadoPossuiEvento Then
-                CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, "frmEvento", "mnuTomadaPreco_MA15", "Modulo|" & enuModulo.LicitaçõesContratos & "||||", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3)
+                CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, "frmEvento", "mnuTomadaPreco_MA15", "Modulo|" & enuModuloEvento.Licitacao & "||||", True, enuTipoExecucao.AmbienteIntegrado, enuImagensFiltro.OpcionalDesmarcado, 3)
             End If
 
             ' The balance inquiry is offered only when the system is integrated with CP.

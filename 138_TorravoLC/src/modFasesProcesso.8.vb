@@ -288,7 +288,7 @@ Partial Public Module modFasesProcesso
             If clsFasesProcessoService.EstadoPossuiEvento Then
                 CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                          "Evento", enuFaseRoteiro.MenuAuxiliar, _
-                                         False, "frmEvento", "mnuConvite_MA15", "Modulo|" & enuTipoModulo.Lici & "||||", True, enuTipoExecucao.AmbienteIntegrado, _
+                                         False, "frmEvento", "mnuConvite_MA15", "Modulo|" & enuModuloEvento.Licitacao & "||||", True, enuTipoExecucao.AmbienteIntegrado, _
                                          enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, vbNullString)
             End If
 

@@ -86,7 +86,7 @@ Partial Public Module modFasesProcesso
          CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                  "Publicação", enuFaseRoteiro.FaseInterna, _defineFasePublicacaoObrigatoria(), _
                                  "frmPublicacao", "mnuConcurso_FI08", "glbParametro|44|" & _
-                                                                      "TipoTelaPublicacao|" & enuTelaPublicacao.Fase & _
+                                                                      "TipoTelaPublicacao|" & enuTipoTelaPublicacao.Processo & _
                                                                       "|", True, _
                                  enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
 
@@ -244,7 +244,7 @@ Partial Public Module modFasesProcesso
 
          If clsFasesProcessoService.EstadoPossuiEvento Then
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, "Evento", enuFaseRoteiro.MenuAuxiliar, False, _
-                                                                             "frmEvento", "mnuConcurso_MA15", "Modulo|" & enuEventoProcessoLicitatorio.Todos & "||||", True, _
+                                                                             "frmEvento", "mnuConcurso_MA15", "Modulo|" & enuModuloEvento.Licitacao & "||||", True, _
                                                                              enuTipoExecucao.AmbienteIntegrado, parIcone:=enuImagensFiltro.OpcionalDesmarcado, parNivel:=3, pardsFaseRoteiro:=Nothing)
          End If
          ' Consulta Saldo de Despesa is offered only when glbinIntegradoCP is nonzero. Any nonzero
