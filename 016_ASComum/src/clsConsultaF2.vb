@@ -138,6 +138,9 @@ Public Class clsConsultaF2
         ' Names LC's lookups give the paged grid (each sets SQL and its columns).
         Normal = GridPaginada : Sql = GridPaginada : ConsultaIntegral = GridPaginada
         EditaGrid = GridPaginada : F2CargaInicial = GridPaginada
+        Qualquer = GridPaginada : somenteConsulta = GridPaginada : enuSimples = GridPaginada
+        SomenteLeitura = GridPaginada : enuTipoConsultaF2_Lista = GridPaginada : enuTipoConsultaF2_F2 = GridPaginada
+        Form = GridPaginada : Organicas = GridPaginada : clsConsultaF2 = GridPaginada
     End Enum
 
     ''' <summary>

@@ -24,6 +24,7 @@ Public Enum enuTipoRetornoConsulta
     NaoLocalizado = NaoExiste
     Existe = ExisteUM : LocalizadoUnico = ExisteUM : achou = ExisteUM
     LocalizadoVariosRegistros = ExisteMais : achou_nvariasocorrencias = ExisteMais
+    Nao = NaoExiste
 End Enum
 
 Public Enum enuOcorrenciaINSCON As Integer

@@ -10,4 +10,18 @@ Partial Public Module modEnuProcessoLC
     contrato = 6
   End Enum
 
+  ''' <summary>
+  ''' The scenarios of a contract (clsContrato.RetornaTipoCenario): 1 an ordinary process, 3 a leilão or an
+  ''' alienation (modalities 5 to 7); a price registry gives 2 (PR, MG, SP) or 4 (other states)
+  ''' without the largest-discount table, 6 (PR, MG, SP) or 5 (other states) with it.
+  ''' </summary>
+  Public Enum enuTipoCenario As Short
+    enuCen1 = 1
+    enuCen2 = 2
+    enuCen3 = 3
+    enuCen4 = 4
+    enuCen5 = 5
+    enuCen6 = 6
+  End Enum
+
 End Module

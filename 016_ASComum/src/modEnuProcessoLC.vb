@@ -175,6 +175,9 @@ Public Module modEnuProcessoLC
     enuTpProcAlienacao = Licitatorio
     <EnumValue("Processo Licitatório")>
     enuTipoProcessoConcurso = Licitatorio
+    ' The type whose works register their lot (a bidding; the others have no lots).
+    <EnumValue("Processo Licitatório")>
+    ContratacaoTotal = Licitatorio
   End Enum
 
   ''' <summary>
@@ -485,6 +488,8 @@ Public Module modEnuProcessoLC
     CHAMADA_PUBLICA = CHAMAMENTO_PUBLICO
     <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
     enuPreQualificacao = CHAMAMENTO_PUBLICO
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    enuCredenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS
   End Enum
 
 End Module

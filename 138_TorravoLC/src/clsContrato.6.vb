@@ -272,13 +272,13 @@ trata_erro:
         Dim sInsert As String
         Dim sSQL As String = ""
         IncluiItens = False
-        Screen.MousePointer = vbHourglass
+        Screen6.MousePointer = vbHourglass
 
         ' When the contract year differs from the process year and the contract has an expense,
         ' items can only be copied after the annual turnover. Without it the function returns
         ' False, and shows a message only if parMostraMensagem is set.
         If (ano <> DtAnoProcesso) And (ContratoTemDespesa = True) AndAlso (PossuiViradaAnual = False) Then
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
             If parMostraMensagem Then
                 supSMsgBox("O processo não possui Virada Anual para o exercício de " & ano & "." & vbNewLine & "Efetue o procedimento no módulo Virada Anual.", 48)
             End If
@@ -331,7 +331,7 @@ trata_erro:
         ' message box.
         If ((Not supCreateRecordset(sInsert & sSQL, 512, glbDatabase, glbDataBaseODBC, CType(4, TipoRecordset), glbPlataforma)) = 0) Then
             Call supCommitTrans()
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
             IncluiItens = True
             Exit Function
         End If
@@ -342,7 +342,7 @@ trata_erro:
         If glbInTransacao Then
             Call supRollback()
         End If
-        Screen.MousePointer = vbDefault
+        Screen6.MousePointer = vbDefault
 
         supSMsgBox(supRetornaErroTraduzido(Err), 16)
 

@@ -283,7 +283,7 @@ Public Class clsContratoRepository
                          codigoTipoProcesso,
                          numeroProcesso,
                          codigoFornecedor,
-                         CShort(clsEnumStatusIntegracao.EnumStatusIntegracao.INTEGRADO)))
+                         CShort(clsStatusIntegracaoCPRepository.enuStatusIntegracaoCP.Integrado)))
     End Function
 
     Public Shared Function ExisteContrato(

@@ -107,7 +107,7 @@ Public Class clsContratoService
 
         Dim statusIntegracao = clsContratoComplementoRepository.RetornaStatusIntegracaoCP(idContrato)
 
-        If statusIntegracao <> clsEnumStatusIntegracao.EnumStatusIntegracao.NAO_INTEGRADO Then
+        If statusIntegracao <> clsStatusIntegracaoCPRepository.enuStatusIntegracaoCP.NaoIntegrado Then
             Exit Sub
         End If
 
@@ -135,7 +135,7 @@ Public Class clsContratoService
         Dim statusIntegracao = clsContratoComplementoRepository.RetornaStatusIntegracaoCP(idContrato)
 
         ' Every status other than INTEGRADO ends without a message.
-        If statusIntegracao <> clsEnumStatusIntegracao.EnumStatusIntegracao.INTEGRADO Then
+        If statusIntegracao <> clsStatusIntegracaoCPRepository.enuStatusIntegracaoCP.Integrado Then
             Exit Sub
         End If
 

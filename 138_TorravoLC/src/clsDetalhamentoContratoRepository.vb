@@ -838,7 +838,7 @@ Public Class clsDetalhamentoContratoRepository
     ' with adiciona 20 gives 120, then a subtraction row of 5 gives 115.
     If [Enum].IsDefined(GetType(clsTceMg.enuTipoAditivoAcrescimoDecrescimo), CType(pQry.Field("TIPO_ADITIVO").AsShort, clsTceMg.enuTipoAditivoAcrescimoDecrescimo)) Then
 
-      If pQry.Field("CODIGO_OPERACAO").AsShort = TTipoOperacaoItemDetalhamento.adiciona Then
+      If pQry.Field("CODIGO_OPERACAO").AsShort = clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Acrescimo Then
 
         pQuantidade += pQry.Field("QUANTIDADE_ADITIVO").AsDecimal
 
@@ -848,7 +848,7 @@ Public Class clsDetalhamentoContratoRepository
 
       End If
 
-    ElseIf pQry.Field("TIPO_ADITIVO").AsShort = enuLcTermoAditivoTCE.reducaoOuDuplicacao Then
+    ElseIf pQry.Field("TIPO_ADITIVO").AsShort = enuTipoAditivoTCEMG.ACRESCIMO_DE_ITEM Then
 
       pQuantidade += pQry.Field("QUANTIDADE_ADITIVO").AsDecimal
 
@@ -1048,7 +1048,7 @@ Public Class clsDetalhamentoContratoRepository
                   "    AND D.ID_TERMO_ADITIVO IS NOT NULL " &
                   String.Format("   AND I.NR_SEQUENCIA_PLANILHA = '{0}' ", pNumeroSequenciaPlanilha.ToString) &
                   String.Format("   AND (TA.cdTermoAditivoTce = {0} OR ", 10) &
-                  String.Format("       (O.ID_ITEM_DETALHAMENTO_CONTRATO IS NOT NULL AND O.CODIGO = {0}))", TTipoOperacaoItemDetalhamento.subtrai)
+                  String.Format("       (O.ID_ITEM_DETALHAMENTO_CONTRATO IS NOT NULL AND O.CODIGO = {0}))", clsTipoOperacaoItemDetalhamentoTermoAditivo.enuTipoOperacao.Decrescimo)
 
     Return clsSQL.ConsultaTemRegistros(sqlExistente)
 

@@ -758,7 +758,7 @@ Public Class clsObraRepository
             objQuery.Append("INNER JOIN CONTRATO C ON C.dtAnoInstrumentoContratual = IC.dtAnoInstrumentoContratual")
             objQuery.Append("					 AND C.nrInstrumentoContratual = IC.nrInstrumentoContratual")
             objQuery.Append("					 AND C.cdUnidadeGestora = IC.cdUnidadeGestora")
-            objQuery.Append("					 AND IC.tpInstrumentoContratual = " & enuInstrumentoContratual.Contrato)
+            objQuery.Append("					 AND IC.tpInstrumentoContratual = " & enuTipoInstrumentoContratual.Contrato)
             objQuery.Append("INNER JOIN CONTRATO_ITEM CI ON CI.ID_CONTRATO = C.PKID")
             objQuery.Append($"WHERE O.ID = {parIdObra}")
             objQuery.Open("", -1)

@@ -14,7 +14,7 @@ Public Class clsSrv_Arquivo_CADOBRAS
         Dim mclsObj_Arquivo As New clsObj_Arquivo_CADOBRAS()
 
         ' Reset before any record is checked, so this file starts with an empty occurrence list.
-        glfListaOcorrencias = New List(Of clsArquivoOcorre)
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
 
         For Each mclsObj_Sicom_Modulo_Obras In pListaRemessa
 
@@ -24,7 +24,7 @@ Public Class clsSrv_Arquivo_CADOBRAS
             For Each mclsDetalhamento10 As clsObj_Arquivo_CADOBRAS.Detalhamento10 In mclsObj_Arquivo_CADOBRAS_Registro_10
 
                 ' A record that raises an occurrence is left out of the file and is not written.
-                If Not GerouOcorrencias(mclsDetalhamento10, pOpcoesFiltro) Then
+                If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento10, pOpcoesFiltro) Then
                     mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento10)
                 End If
             Next
@@ -34,7 +34,7 @@ Public Class clsSrv_Arquivo_CADOBRAS
 
             For Each mclsDetalhamento20 As clsObj_Arquivo_CADOBRAS.Detalhamento20 In mclsObj_Arquivo_CADOBRAS_Registro_20
 
-                If Not GerouOcorrencias(mclsDetalhamento20, pOpcoesFiltro) Then
+                If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento20, pOpcoesFiltro) Then
                     mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento20)
 
                     ' Type 21 records are built only for a type 20 record that was accepted, and
@@ -45,7 +45,7 @@ Public Class clsSrv_Arquivo_CADOBRAS
 
                     For Each mclsDetalhamento21 As clsObj_Arquivo_CADOBRAS.Detalhamento21 In mclsObj_Arquivo_CADOBRAS_Registro_21
 
-                        If Not GerouOcorrencias(mclsDetalhamento21, pOpcoesFiltro) Then
+                        If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento21, pOpcoesFiltro) Then
                             mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento21)
                         End If
                     Next
@@ -58,7 +58,7 @@ Public Class clsSrv_Arquivo_CADOBRAS
 
             For Each mclsDetalhamento30 As clsObj_Arquivo_CADOBRAS.Detalhamento30 In mclsObj_Arquivo_CADOBRAS_Registro_30
 
-                If Not GerouOcorrencias(mclsDetalhamento30, pOpcoesFiltro) Then
+                If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento30, pOpcoesFiltro) Then
                     mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento30)
 
                     ' The attachment is generated only for accepted type 30 records, keyed by

@@ -13,7 +13,7 @@ Public Class clsSrv_Arquivo_EXEOBRAS
         Dim mclsObj_Arquivo As New clsObj_Arquivo_EXEOBRAS()
 
         ' Reset before any record is checked, so this file starts with an empty occurrence list.
-        glfListaOcorrencias = New List(Of clsArquivoOcorre)
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
 
         For Each mclsObj_Sicom_Modulo_Obras In pListaRemessa
 
@@ -22,7 +22,7 @@ Public Class clsSrv_Arquivo_EXEOBRAS
 
             For Each mclsDetalhamento10 As clsObj_Arquivo_EXEOBRAS.Detalhamento_10 In mclsObj_Arquivo_EXEOBRAS_Registro_10
 
-                If Not GerouOcorrencias(mclsDetalhamento10, pOpcoesFiltro) Then
+                If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento10, pOpcoesFiltro) Then
                     mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento10)
                 End If
             Next
@@ -34,7 +34,7 @@ Public Class clsSrv_Arquivo_EXEOBRAS
                 Dim mclsMontaArquivo_Detalhamento20 As New clsRep_Arquivo_EXEOBRAS.Detalhamento20()
                 For Each mclsDetalhamento20 As clsObj_Arquivo_EXEOBRAS.Detalhamento_20 In mclsMontaArquivo_Detalhamento20.GerarDetalhamento(pOpcoesFiltro, mclsObj_Sicom_Modulo_Obras)
 
-                    If Not GerouOcorrencias(mclsDetalhamento20, pOpcoesFiltro) Then
+                    If Not clsPC_BaseArquivo.GerouOcorrencias(mclsDetalhamento20, pOpcoesFiltro) Then
                         mclsObj_Arquivo.glfListaRegistros.Add(mclsDetalhamento20)
                     End If
 

@@ -12,13 +12,13 @@ Public Class clsSrv_Arquivo_IDE_Obras
 
         Dim mclsObj_Arquivo As New clsObj_Arquivo_IDE_Obras()
 
-        glfListaOcorrencias = New List(Of clsArquivoOcorre)
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
 
         Dim mclsRep_Arquivo_IDE_Obras As New clsRep_Arquivo_IDE_Obras()
         mclsRep_Arquivo_IDE_Obras.GerarDetalhamento(pOpcoesFiltro)
 
         ' If that record raises an occurrence, IDE.csv is generated with no records at all.
-        If Not GerouOcorrencias(mclsRep_Arquivo_IDE_Obras.Detalhamento, pOpcoesFiltro) Then
+        If Not clsPC_BaseArquivo.GerouOcorrencias(mclsRep_Arquivo_IDE_Obras.Detalhamento, pOpcoesFiltro) Then
             mclsObj_Arquivo.glfListaRegistros.Add(mclsRep_Arquivo_IDE_Obras.Detalhamento)
         End If
 

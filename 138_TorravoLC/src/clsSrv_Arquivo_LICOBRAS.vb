@@ -12,7 +12,7 @@ Public Class clsSrv_Arquivo_LICOBRAS
 
         Dim mclsObj_Arquivo As New clsObj_Arquivo_LICOBRAS()
 
-        glfListaOcorrencias = New List(Of clsArquivoOcorre)
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
 
         Dim mclsMontaArquivo_Detalhamento99 As New clsRep_Arquivo_LICOBRAS.Detalhamento99()
         mclsObj_Arquivo.glfListaRegistros.Add(mclsMontaArquivo_Detalhamento99.GerarDetalhamento())

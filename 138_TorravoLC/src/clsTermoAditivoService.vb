@@ -107,14 +107,14 @@ Public Class clsTermoAditivoService
 
         Dim statusIntegracaoCP As Integer = clsTermoAditivoComplementoRepository.RetornaStatusIntegracaoCP(idTermoAditivo)
 
-        If statusIntegracaoCP = clsTermoAditivoComplementoRepository.enuStatusIntegracaoCP.NaoIntegrado Then
+        If statusIntegracaoCP = clsStatusIntegracaoCPRepository.enuStatusIntegracaoCP.NaoIntegrado Then
 
             Dim motivoNaoIntegracao As Integer = clsTermoAditivoComplementoRepository.RetornaMotivoNaoIntegracao(idTermoAditivo)
 
-            If motivoNaoIntegracao = clsTermoAditivoComplementoRepository.enuMotivoNaoIntegracao.TipoInstituicaoEUnidadeGestora Then
+            If motivoNaoIntegracao = clsMotivoIntegracaoCPRepository.enuMotivoIntegracao.UGDescentralizada Then
                 Dim mensagem As String = String.Format("Integração do termo aditivo não realizada no {0}.{1}{2}A instituição é do tipo Administração Direta e a unidade gestora é do tipo Descentralizada.", "GARMETIX CP", vbCrLf, vbCrLf)
                 clsMsg.Informacao(mensagem)
-            ElseIf motivoNaoIntegracao = clsTermoAditivoComplementoRepository.enuMotivoNaoIntegracao.ContratoNaoIntegrado Then
+            ElseIf motivoNaoIntegracao = clsMotivoIntegracaoCPRepository.enuMotivoIntegracao.ContratoNaoIntegrado Then
                 Dim mensagem As String = String.Format("Integração do termo aditivo não realizada no {0}.{1}{2}O contrato não se encontra integrado no {3}.", "GARMETIX CP", vbCrLf, vbCrLf, "GARMETIX CP")
                 clsMsg.Informacao(mensagem)
             End If
@@ -134,7 +134,7 @@ Public Class clsTermoAditivoService
 
         Dim statusIntegracaoCP As Integer = clsTermoAditivoComplementoRepository.RetornaStatusIntegracaoCP(idTermoAditivo)
 
-        If statusIntegracaoCP = clsTermoAditivoComplementoRepository.enuStatusIntegracaoCP.Integrado Then
+        If statusIntegracaoCP = clsStatusIntegracaoCPRepository.enuStatusIntegracaoCP.Integrado Then
             clsMsg.Informacao("Integração do termo aditivo realizada com sucesso.")
 
         End If
