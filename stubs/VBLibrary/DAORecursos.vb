@@ -79,8 +79,16 @@ End Class
 
 Partial Public Class DAORecordset
 
-    ''' <summary>The field of that name (as rs(name)).</summary>
+    ''' <summary>The field of that name (as rs(name)); datum and RDField are the same, as callers name it.</summary>
     Public Function dbItem(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function datum(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function RDField(ByVal Name As Object) As DAOField
         Return Item(Name)
     End Function
 
@@ -289,6 +297,28 @@ Partial Public Class DAOField
     Public Shared Operator >=(ByVal a As DAOField, ByVal b As Object) As Object
         Return Operators.CompareObjectGreaterEqual(a.Value, ValorDe(b), False)
     End Operator
+
+    ''' <summary>DAO Size: characters of a text column, bytes of a number's type.</summary>
+    Public ReadOnly Property Size As Integer
+        Get
+            If _coluna.DataType Is GetType(String) Then Return If(_coluna.MaxLength > 0, _coluna.MaxLength, 0)
+            Select Case System.Type.GetTypeCode(_coluna.DataType)
+                Case TypeCode.Boolean, TypeCode.Byte : Return 1
+                Case TypeCode.Int16 : Return 2
+                Case TypeCode.Int32, TypeCode.Single : Return 4
+                Case TypeCode.Int64, TypeCode.Double, TypeCode.DateTime : Return 8
+                Case TypeCode.Decimal : Return 16
+            End Select
+            Return 0
+        End Get
+    End Property
+
+    ''' <summary>The field's place in the recordset (from 0).</summary>
+    Public ReadOnly Property OrdinalPosition As Integer
+        Get
+            Return _coluna.Ordinal
+        End Get
+    End Property
 
     ''' <summary>DAO's type of the field, from the column's.</summary>
     Public ReadOnly Property Type As DAODataTypeEnum
