@@ -144,6 +144,7 @@ End Enum
 Public Enum enuBotaoFocoAlertaGrid
     OKSim
     Nao
+    Sim = OKSim
 End Enum
 
 Public Enum enuTipoAlertaGrid
@@ -179,6 +180,9 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     ENU_Pedido = Empenho
     ENU_PedidoRegistroPreco = Requisicao
     PreEmpenho = 4
+    ' The names the contract timeline gives the commitment request and its complement.
+    PedidoEmpenho = Empenho
+    PedidoEmpenhoComplementar = Complementar
 End Enum
 
 ''' <summary>

@@ -25,6 +25,7 @@ Public Enum enuTipoRetornoConsulta
     Existe = ExisteUM : LocalizadoUnico = ExisteUM : achou = ExisteUM
     LocalizadoVariosRegistros = ExisteMais : achou_nvariasocorrencias = ExisteMais
     Nao = NaoExiste
+    Sim = ExisteUM
 End Enum
 
 Public Enum enuOcorrenciaINSCON As Integer

@@ -42,6 +42,11 @@ Public Module modEnuInscon
   Public Enum enumReservaRecurso_Acao
     ReservarSaldo
     EstornarSaldo
+    ' The names the reserve's document printing gives the two actions: asking for the reserve, and
+    ' waiving it (the document of the release).
+    Reservar = ReservarSaldo
+    SolicitarReserva = ReservarSaldo
+    DispensarReserva = EstornarSaldo
   End Enum
 
   Public Enum enumReservaRecurso_Tipo

@@ -378,7 +378,7 @@ Partial Public Module modXLIB
     ''' strings it picks single-quoted text or a double-quoted literal. For integers it turns zero
     ''' and negative values into NULL. It is ignored for doubles.
     ''' </summary>
-    Public Function fugAjustaCampoSQL(ByVal parCampo As String, ByVal parTipo As SULibrary.enuContainerDataType,
+    Public Function fugAjustaCampoSQL(ByVal parCampo As String, Optional ByVal parTipo As SULibrary.enuContainerDataType = SULibrary.enuContainerDataType.cmString,
                                       Optional ByVal parEspecifico As Boolean = False) As String
         '*******************************************************************************************
         '* Objetivos: Ajusta os campos do aplicativo ( ICON ) para os campos compatíveis com o *

@@ -251,7 +251,7 @@ trata_erro:
         sSQL = sSQL + "    And I.tpInstrumentoContratual = 1"
 
         '10.13226.2020 - Filtrar a Origem Empenho apenas para Pedido Normal
-        sSQL = sSQL & "    AND PETI.CODIGO = " & Telas.frmTelaProcessoLicitatorio.eOrigemPedidoEmpenho.PedidoNormal
+        sSQL = sSQL & "    AND PETI.CODIGO = " & enuTipoPedidoEmpenhoNovo.Empenho
 
         If (RetornaTipoCenario(Me.cDados.FieldByName("cdTipoModalidade").AsInteger, Me.cDados.FieldByName("inRegistroPreco").AsInteger, Me.cDados.FieldByName("inMaiordescontoTabela").AsInteger) = CLng(TipoCenarioContrato.RPSemTabela)) Then
             sSQL = sSQL + "    AND PEI.QUANTIDADE > 0 "

@@ -182,7 +182,7 @@ Public Class clsContratoObraRepository
     ''' Amendment details are ignored.
     ''' </summary>
     Public Shared Function ContratoTemDetalhamentoCadastrado(parIdContrato As Integer) As Boolean
-        Return ConsultaTemRegistros("SELECT 1 FROM DETALHAMENTO_CONTRATO WHERE ID_CONTRATO = " & parIdContrato & " AND ID_TERMO_ADITIVO IS NULL")
+        Return clsSQL.ConsultaTemRegistros("SELECT 1 FROM DETALHAMENTO_CONTRATO WHERE ID_CONTRATO = " & parIdContrato & " AND ID_TERMO_ADITIVO IS NULL")
     End Function
 
     ''' <summary>
@@ -199,7 +199,7 @@ Public Class clsContratoObraRepository
     ''' instrument of the process.
     ''' </summary>
     Public Shared Function TemDetalhamentoContratoCadastradoParaProcesso(parIdProcesso As Integer) As Boolean
-        Return ConsultaTemRegistros("SELECT 1 " &
+        Return clsSQL.ConsultaTemRegistros("SELECT 1 " &
                                     "  FROM INSTRUMENTOCONTRATUAL IC " &
                                     " INNER JOIN CONTRATO C ON C.ID_INSTRUMENTOCONTRATUAL = IC.ID " &
                                     " INNER JOIN DETALHAMENTO_CONTRATO D ON D.ID_CONTRATO = C.PKID " &

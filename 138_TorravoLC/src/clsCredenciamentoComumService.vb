@@ -2,7 +2,7 @@ Imports [AS].Comum
 Imports SULibrary
 
 Public Class clsCredenciamentoComumService
-	Public Shared Sub GravarLog(pMenu As Object, processo As clsProcessoLicitatorio, ByVal pComando As String, pInfos() As String)
+	Public Shared Sub GravarLog(pMenu As Object, processo As clsProcessoLicitatorio, ByVal pComando As String, ParamArray pInfos() As String)
 		processo.GravarLog(pMenu, pComando, pInfos)
 	End Sub
 

@@ -18,7 +18,7 @@ Public Class clsDigitacaoLotes
     End Property
 
 
-    Public Sub Inicializa(ByVal parSgUF As String, ByVal parInMaiorDescTabela As Boolean, _
+    Public Sub Inicializa(ByVal parSgUF As String, Optional ByVal parInMaiorDescTabela As Boolean = False, _
                            Optional ByVal parRequisicoes As clsContainer = Nothing, _
                            Optional ByVal parProcesso As clsProcessoLicitatorio = Nothing, _
                            Optional ByVal parLotes As clsContainer = Nothing)

@@ -221,13 +221,13 @@ Public Class clsFinalidadeProcessoRepository
                     Return Nothing
                 End If
 
-                retorno = New clsFinaldiade With {.IdFinalidade = .Field("IdFinalidade").AsInteger,
-                                                .CodigoFinalidade = .Field("CodigoFinalidade").AsInteger,
-                                                .DescricaoFinalidade = .Field("DescricaoFinalidade").AsString,
-                                                .IdCategoriaProcessoPNCP = .Field("IdCategoriaProcessoPNCP").AsInteger,
-                                                .CodigoTipoContratacaoCP = .Field("CodigoTipoContratacaoCP").AsInteger,
-                                                .IdFinalidadeTCE = .Field("IdFinalidadeTCE").AsInteger,
-                                                .StatusFinalidade = .Field("StatusFinalidade").AsBoolean}
+                retorno = New clsFinaldiade With {.IdFinalidade = qFinalidade.Field("IdFinalidade").AsInteger,
+                                                .CodigoFinalidade = qFinalidade.Field("CodigoFinalidade").AsInteger,
+                                                .DescricaoFinalidade = qFinalidade.Field("DescricaoFinalidade").AsString,
+                                                .IdCategoriaProcessoPNCP = qFinalidade.Field("IdCategoriaProcessoPNCP").AsInteger,
+                                                .CodigoTipoContratacaoCP = qFinalidade.Field("CodigoTipoContratacaoCP").AsInteger,
+                                                .IdFinalidadeTCE = qFinalidade.Field("IdFinalidadeTCE").AsInteger,
+                                                .StatusFinalidade = qFinalidade.Field("StatusFinalidade").AsBoolean}
             End With
 
             Return retorno

@@ -501,7 +501,7 @@ Public Class clsPregaoParadigmaXMLRetorno
         ' Example: proposals of 100 and 250 on two items give 350.
         ObterValorGlobalFornecedor = 0
         For Each item In glfDados.lstpregaoeletronicoitemdto
-            ObterValorGlobalFornecedor += (From prop As clsProposta In item.lstpregaoeletronicopropostadto Where prop.scdempresa = CStr(cdFornecedor)).Sum(Function(x) x.dvlproposta)
+            ObterValorGlobalFornecedor += (From prop As clsSerializadorXMLPregaoParadigma.clsProposta In item.lstpregaoeletronicopropostadto Where prop.scdempresa = CStr(cdFornecedor)).Sum(Function(x) x.dvlproposta)
         Next
     End Function
 

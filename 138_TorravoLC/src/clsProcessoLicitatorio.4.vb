@@ -255,7 +255,7 @@ Partial Public Class clsProcessoLicitatorio
         strSQL = "SELECT nrProcesso FROM ProcessoLicitatorio where dtAnoProcesso = " & parAnoProcesso
         ' When this general parameter is on, process type codes 1 and 2 are searched together
         ' instead of parcdTipoProcesso alone.
-        If glbParametrosGerais.DispensasLimiteJustificativaMesmaSequencia(DirectCast(parcdTipoProcesso, enuTipoProcesso), parAnoProcesso) Then
+        If glbParametrosGerais.DispensasLimiteJustificativaMesmaSequencia(CType(parcdTipoProcesso, enuTipoProcesso), parAnoProcesso) Then
             strSQL = strSQL & " and cdTipoProcesso IN (" & 1 & "," & 2 & ")"
         Else
             strSQL = strSQL & " and cdTipoProcesso = " & parcdTipoProcesso

@@ -30,4 +30,23 @@ Partial Public Class clsProcessoLicitatorio
         End Get
     End Property
 
+    ''' <summary>
+    ''' Writes the change log line of an operation on this process: the command, the process's keys,
+    ''' then the given "name = value" pairs, separated as the other process logs are.
+    ''' </summary>
+    Public Sub GravarLog(pMenu As Object, pComando As String, ParamArray pInfos() As String)
+
+        Dim texto As String = pComando & " - ID_PROCESSO = " & Me.PKID & "; " &
+                              "dtAnoProcesso = " & Me.DtAnoProcesso & "; " &
+                              "nrProcesso = " & Me.NrProcesso & "; " &
+                              "cdTipoProcesso = " & CShort(Me.cdTipoProcesso)
+
+        For Each info As String In pInfos
+            texto &= "; " & info
+        Next
+
+        supLogAtualizacao(pMenu, texto)
+
+    End Sub
+
 End Class

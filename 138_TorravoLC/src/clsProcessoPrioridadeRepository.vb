@@ -71,7 +71,7 @@ Public Class clsProcessoPrioridadeRepository
         Using query As New clsQuery
             query.Append("SELECT CODIGO, DESCRICAO FROM TIPO_PRIORIDADE_FORNECEDOR ORDER BY CODIGO")
             query.Open()
-            query.Iterate(Sub() data.Add(VB6.Array(query.Field("CODIGO").AsInteger, query.Field("DESCRICAO").AsString)))
+            query.Iterate(Sub() data.Add(VB6Methods.Array6(query.Field("CODIGO").AsInteger, query.Field("DESCRICAO").AsString)))
         End Using
 
         Return data.ToArray()

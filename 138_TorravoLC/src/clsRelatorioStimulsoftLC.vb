@@ -12,7 +12,7 @@ Public Class clsRelatorioStimulsoftLC
     Public Sub New(pNome As String, pRelatorio() As Byte)
         MyBase.New(pNome, pRelatorio)
     End Sub
-    Public Sub MontaXmlProcessoPorSql(pNrProcesso As Integer, pdtAnoProcesso As Short, pSomenteHomologado As Boolean, pEhRegistroPreco As Boolean)
+    Public Sub MontaXmlProcessoPorSql(pNrProcesso As Integer, pdtAnoProcesso As Short, Optional pSomenteHomologado As Boolean = False, Optional pEhRegistroPreco As Boolean = False)
 
         Dim vlcProc As SULibrary.clsContainer = New SULibrary.clsContainer
         Dim vlsSQL As String = ""

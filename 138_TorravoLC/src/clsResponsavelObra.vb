@@ -175,7 +175,7 @@ Public Class clsResponsavelObra
         Dim itemLinhaTempo As clsItemLinhaTempo
         Dim lista As New List(Of clsItemLinhaTempo)
         Dim listaResponsavelObra As List(Of clsResponsavelObra)
-        listaResponsavelObra = Lista(idObra)
+        listaResponsavelObra = clsResponsavelObra.Lista(idObra)
         For Each item In listaResponsavelObra
             itemLinhaTempo = New clsItemLinhaTempo
             itemLinhaTempo.Data = item.DtInicio

@@ -6,4 +6,6 @@ Public Enum enuSituacaoEncerramentoTransmissao
     TransmissaoEncerrada = 1
     Todos = 2
     NaoSeAplica = 3
+    ' The name the Licitacon remittance gives the pending one.
+    TransmissaoPendente = Pendente
 End Enum

@@ -224,7 +224,7 @@ Partial Public Class frmDigitacaoItens
                     ' the lot field after this handler returns. The item number is written back
                     ' after subLimpaCampos so it survives the clearing. Exit Sub also skips the
                     ' portal notice.
-                    SendKeys("{TAB}", False)
+                    modRotinas.SendKeys("{TAB}", False)
                     msknrItem.Text = lngNrItem
                     Exit Sub
                 End If

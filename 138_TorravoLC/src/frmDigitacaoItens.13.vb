@@ -421,14 +421,14 @@ PROC_ERR:
 
                 ' TAB runs each field's own leave logic as if the user had typed the value.
                 ' DoEvents lets the first TAB be processed before focus moves to the item number.
-                SendKeys("{TAB}", False)
+                modRotinas.SendKeys("{TAB}", False)
                 VBLibrary.VB6Methods.DoEvents6()
 
                 If glfTipoTela = enuTela.enuItens Then
                     supVoltaCampo(msknrItem)
                     msknrItem.Text = NrItem
 
-                    SendKeys("{TAB}", False)
+                    modRotinas.SendKeys("{TAB}", False)
                 End If
 
             Case enuTela.enuDespesa

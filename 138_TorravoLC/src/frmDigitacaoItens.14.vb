@@ -49,7 +49,7 @@ Partial Public Class frmDigitacaoItens
                     vlqtNaoSeAplica = txtqtItemObjeto.Text
 
                     If supFMsgBox("Deseja estabelecer cota de consumo específica para ME e EPP neste Item?", vbYesNo + vbQuestion) = vbYes Then
-                        If New frmCotaMeEpp().ShowForm(vlqtNaoSeAplica, vlqtMinimaCotaMEEPP, vlPercentualCota) = vbOK Then
+                        If New frmCotaMeEpp().ShowForm(vlqtNaoSeAplica, vlqtNaoSeAplica, vlqtMinimaCotaMEEPP, vlPercentualCota) = vbOK Then
 
                             txtqtItemObjeto.Text = vlqtNaoSeAplica
                             txtqtItemObjeto.Tag = vlqtMinimaCotaMEEPP

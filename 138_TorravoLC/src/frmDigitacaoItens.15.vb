@@ -118,6 +118,9 @@ Partial Public Class frmDigitacaoItens
         enuItens = 1
         enuItensXDespesa = 2
         enuDespesa = 3
+        ' The names two of the screen's checks give the items and the items x expenses screens.
+        enuInclusao = enuItens
+        enuDespesaXItem = enuItensXDespesa
     End Enum
 
     Friend Enum enuTipoExecucao

@@ -230,7 +230,7 @@ Partial Public Class frmDigitacaoItens
 
                 Do While Not lcntDestino.EOF
 
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then
                         If lcntDestino.FieldByName("Lote").AsInteger = glfCloneItemDespesa.FieldByName("Lote").AsInteger And _
                              lcntDestino.FieldByName("nrItem").AsInteger = glfCloneItemDespesa.FieldByName("nrItem").AsInteger And _
                              lcntDestino.FieldByName("cdDespesa").AsInteger = glfCloneItemDespesa.FieldByName("cdDespesa").AsInteger And _
@@ -285,7 +285,7 @@ Partial Public Class frmDigitacaoItens
 
                     glfDigItemDespesa.Insert()
 
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then
 
                         glfDigItemDespesa.FieldByName("dtAnoExercicio").Value = glfCloneItemDespesa.FieldByName("dtAnoExercicio").Value
                         glfDigItemDespesa.FieldByName("cdDespesa").Value = glfCloneItemDespesa.FieldByName("cdDespesa").Value
@@ -381,7 +381,7 @@ Partial Public Class frmDigitacaoItens
                             optValorFixo.Value = False
                             Call subOptionTag("")
                         End If
-                        Call AjustaMascaraCampoVlCotacaoItem(glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoDespesaVlVariavel)
+                        Call AjustaMascaraCampoVlCotacaoItem(glfDigItem.FieldByName("CODIGO_TIPO_EXECUCAO").AsInteger = enuTipoExecucaoItem.Quantidade)
                     Else
                         Exit Sub
                     End If
@@ -398,7 +398,7 @@ Partial Public Class frmDigitacaoItens
             ' An item with no expense links yet is offered every account of the process as a
             ' candidate row, budget or extra-budget by the process type.
             If lcntItensDespesas.Count <= 0 Then
-                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
+                If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then
                     lcntItensDespesas.LoadFromContainer(glfIProcesso.ProcessoDespesas.ProcessoDespesa, "", False)
                 Else
                     lcntItensDespesas.LoadFromContainer(glfIProcesso.ProcessoDespesas.ProcessoExtraOrcamentario, "", False)
@@ -530,7 +530,7 @@ Partial Public Class frmDigitacaoItens
 
             Select Case glfTipoTela
                 Case enuTela.enuItens, enuTela.enuDespesa
-                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoExtraOrcamentario Then
+                    If glfIProcesso.ProcessoDespesas.TipoDespesa = enuTipoDespesaProcesso.tdpProcessoDespesa Then
                         If optQuantidade.Value Then
                             lblTotalQuantidade.Visible = True
                             lblTotalQuantidade.Left = 7000

@@ -202,12 +202,12 @@ Partial Public Class frmDigitacaoItens
 
     Private Function ExisteRateioLoteExclusico(lote As Short) As Boolean
         ' True when this lot is the original side of a split with an exclusive ME/EPP lot.
-        Return glfListaRateioLoteExclusivo.Exists(Function(rateio) rateio.lote = lote)
+        Return glfListaRateioLoteExclusivo.Exists(Function(rateio) rateio.LoteOriginal = lote)
     End Function
     Private Sub ExcluiRelacionamentoLoteExclusivoMeEpp(lote As Short)
         ' Removes entries where the lot is on either side of the relationship.
-        glfListaRateioLoteExclusivo.RemoveWhere(Function(r) r.lote = lote)
-        glfListaRateioLoteExclusivo.RemoveWhere(Function(r) r.loteRefencia = lote)
+        glfListaRateioLoteExclusivo.RemoveWhere(Function(r) r.LoteOriginal = lote)
+        glfListaRateioLoteExclusivo.RemoveWhere(Function(r) r.LoteExclusivo = lote)
     End Sub
     ''' <summary>
     ''' Closes the work/service type panel, turns the frames that cmdObraServico_Click disabled back

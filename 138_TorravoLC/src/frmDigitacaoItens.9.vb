@@ -395,7 +395,7 @@ Partial Public Class frmDigitacaoItens
                         objFR = clsFonteReferenciaTCERepository.RecuperaFonteReferencia(codigoFR)
 
                         'cria objeto Material para verificar
-                        Dim objMaterial As clsMaterial
+                        Dim objMaterial As clsMaterialFonteReferenciaTCE
                         objMaterial = clsFonteReferenciaTCERepository.RecuperaMaterial(objFR, mskCD_FONTE_REFERENCIA.Text)
 
                         If IsNothing(objMaterial) Then

@@ -95,7 +95,7 @@ Partial Public Module modFasesProcesso
             ' at build time, and the screen type is appended to the parameter string.
             CriaDefinicaoFasesInclui(parRoteiro, enuTipoRoteiro.FaseProcesso, _
                                      "Publicação", enuFaseRoteiro.FaseInterna, _
-                                     _defineFasePublicacaoObrigatoria(), "frmPublicacao", "mnuConvite_FI09", "glbParametro|43|TipoTelaPublicacao|" & TipoTelaPublicacao.ComboBox & "|", True, enuTipoExecucao.AmbienteIntegrado, _
+                                     _defineFasePublicacaoObrigatoria(), "frmPublicacao", "mnuConvite_FI09", "glbParametro|43|TipoTelaPublicacao|" & enuTipoTelaPublicacao.Processo & "|", True, enuTipoExecucao.AmbienteIntegrado, _
                                      enuImagensFiltro.OpcionalDesmarcado, 3, Nothing, Nothing, vbNullString)
 
             ' Both branches add the same entry with the same tag and differ only in the third
