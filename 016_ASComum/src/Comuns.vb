@@ -69,6 +69,9 @@ Public Module modEnuTipoFundamentacao
         <EnumValue("Outra")> OUTD
         <EnumValue("Outra")> OUTC
         <EnumValue("Outra")> OUTI
+        <EnumValue("Outra")> Outra = OUTD
+        <EnumValue("Outra")> OutrosAlienacao = OUTC
+        <EnumValue("Outra")> OutrosLicitacao = OUTI
 
         'Art. 14 da Lei Federal 11.947/2009 - Chamada Pública
         <EnumValue("Chamada Publica - Lei Federal 11.947/2009")> A14I11947

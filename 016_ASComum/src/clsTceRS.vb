@@ -78,6 +78,13 @@ Public Class clsTceRS
         PARCERIA_PUBLICO_PRIVADA = 9
         <EnumValue("PRI", "")>
         PRIVATIZACAO = 10
+        ' The names LC's RS purpose and regime services give the works purpose and the services one.
+        <EnumValue("OSE", "")>
+        ContrauEngenharia = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OSE", "")>
+        NovaContratacao = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OUS", "")>
+        Realinhamento = OUTROS_SERVICOS
     End Enum
 
     Public Enum enuModoDisputa

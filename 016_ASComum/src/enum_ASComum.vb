@@ -159,6 +159,9 @@ Public Enum enuTipoListagemTipoProcesso
     Afastamentos
     Processos
     NovaLei
+    ' The names LC's process lookups give the full list with its "Todos" entry.
+    Consulta = TodosCom
+    TipoProcessoAgrupadosPorDetalhe = TodosCom
 End Enum
 
 ''' <summary>

@@ -51,6 +51,16 @@ Public Enum enuOcorrenciaINSCON As Integer
     ''' This is set explicitly to 20, so no member takes 19.
     ''' </summary>
     RateioItemAdicionado = 20
+    ' The names the contract's commitment records give its occurrences: those of the contract's year
+    ' as homologated, those of another year as the annual turn.
+    Item = ItemHomologado
+    Reserva = ReservaRecursoFaseInstrumentoContratual
+    Orgao = OrgaoHomologado
+    OrgaoEmendaImpositiva = OrgaoViradaAnual
+    Despesa = DespesaHomologada
+    DespesaAnoAnterior = DespesaViradaAnual
+    RateioItemDespesa = RateioHomologado
+    RateioItemDespesaAnoAnterior = RateioViradaAnual
 
 End Enum
 

@@ -178,6 +178,8 @@ Public Module modEnuProcessoLC
     ' The type whose works register their lot (a bidding; the others have no lots).
     <EnumValue("Processo Licitatório")>
     ContratacaoTotal = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    Lote = Licitatorio
   End Enum
 
   ''' <summary>

@@ -221,7 +221,7 @@ TrataErro:
             End If
             Return True
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
             Return False
         End Try
     End Function

@@ -105,7 +105,7 @@ Public Class clsContratoObraRepository
     ''' </summary>
     Private Shared Function RecuperaIdObraVinculadaContrato(parCodigoUG As Integer, parAnoContrato As Int16,
                                                             parNumeroContrato As Integer) As Integer
-        Return LerValorAsInteger("SELECT TOP 1 O.ID " &
+        Return clsSQL.LerValorAsInteger("SELECT TOP 1 O.ID " &
                "  FROM INSTRUMENTOCONTRATUAL IC " &
                  " INNER JOIN CONTRATO C ON C.ID_INSTRUMENTOCONTRATUAL = IC.ID " &
                  " INNER JOIN CONTRATO_ITEM CI ON CI.ID_CONTRATO = C.PKID " &
@@ -190,7 +190,7 @@ Public Class clsContratoObraRepository
     ''' differently per state.
     ''' </summary>
     Public Shared Function RecuperaTipoTermoAditivoTCE(parIdTipoTermoTCE As Int16) As String
-        Return LerValorAsString("SELECT dsTermoAditivo FROM TERMOADITIVOTCE WHERE cdUf = " & glbPrefeitura.cdUF &
+        Return clsSQL.LerValorAsString("SELECT dsTermoAditivo FROM TERMOADITIVOTCE WHERE cdUf = " & glbPrefeitura.cdUF &
                                 " AND cdTermoAditivoTCE = " & parIdTipoTermoTCE)
     End Function
 

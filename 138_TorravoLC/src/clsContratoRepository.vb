@@ -196,7 +196,7 @@ Public Class clsContratoRepository
 
     Public Shared Function ExisteContratoProcesso(pIdProcesso As Integer) As Boolean
         ' Only instruments of type ContratosAdministrativos count.
-        Return clsSQL.ConsultaTemRegistros(String.Format("SELECT ID FROM INSTRUMENTOCONTRATUAL WHERE ID_PROCESSOLICITATORIO = {0} AND tpInstrumentoContratual = {1}", pIdProcesso, CShort(clstpInstrumentoContratual.enuInstrumentoContratual.ContratosAdministrativos)))
+        Return clsSQL.ConsultaTemRegistros(String.Format("SELECT ID FROM INSTRUMENTOCONTRATUAL WHERE ID_PROCESSOLICITATORIO = {0} AND tpInstrumentoContratual = {1}", pIdProcesso, CShort(enuTipoInstrumentoContratual.Contrato)))
     End Function
 
 #End Region

@@ -78,7 +78,7 @@ Public Class clsItemEditalRepository
             oQuery.Append("inner join Contrato C on C.ID_InstrumentoContratual = IC.ID")
             oQuery.Append("inner join Contrato_Item Item on Item.ID_Contrato = C.PKID")
             oQuery.Append("where IC.ID_ProcessoLicitatorio = " & idProcesso)
-            oQuery.Append(" and IC.tpInstrumentoContratual = " & InstrumentoContratoTipo.Contrato)
+            oQuery.Append(" and IC.tpInstrumentoContratual = " & enuTipoInstrumentoContratual.Contrato)
             oQuery.Append(" and Item.Nr_Lote = " & lote)
             oQuery.Append(" and Item.Nr_Item = " & item)
             oQuery.Open()

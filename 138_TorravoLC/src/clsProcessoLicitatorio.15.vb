@@ -47,7 +47,7 @@ Partial Public Class clsProcessoLicitatorio
         sSql += " INNER JOIN DESPESA D ON D.ID = ID.ID_DESPESA  "
         sSql += " WHERE PL.DTANOPROCESSO = " & DtAnoProcesso
         sSql += "     AND PL.NRPROCESSO = " & NrProcesso
-        sSql += "     AND IC.CODIGO = " & modEnuProcesso.enuOcorrenciaManutDespesa.RateioNaoPrevisto
+        sSql += "     AND IC.CODIGO = " & enuOcorrenciaINSCON.InclusaoRateioNaoPrevistaEdital
 
         ' Zero means no year filter, so any exercise counts. The process is matched by year
         ' and number, not by PKID.
@@ -126,7 +126,7 @@ Partial Public Class clsProcessoLicitatorio
             ' Every item is queried, with no early exit once a partial rollover is found.
             rItem.Iterate(
                 Sub()
-                    If clsSQL.ConsultaTemRegistros(Me._montaSqlRegistrosViradaDespesaPorItem(pAnoExercicio, rItem.FieldByName("ID").AsInteger), Nothing) Then
+                    If clsSQL.ConsultaTemRegistros(Me._montaSqlRegistrosViradaDespesaPorItem(pAnoExercicio, rItem.Field("ID").AsInteger), Nothing) Then
                         lTemViradaParcial = True
                     End If
                 End Sub)

@@ -232,7 +232,7 @@ Partial Public Class clsProcessoLicitatorio
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FRUSTRADA WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Frustrada,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM PROCESSOPESQUISA WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Requisicao,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM Recurso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS RecursoAdm,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND tpInstrumentoContratual = " & CInt(TipoInstrumentoContratual.CONTRATO) & "), 0) AS Contrato,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND tpInstrumentoContratual = " & CInt(enuTipoInstrumentoContratual.Contrato) & "), 0) AS Contrato,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS InstrumentoContratual,"
             ' Rows with Ordem or nrClassificacao equal to 9999 do not count as a
             ' classification.

@@ -676,7 +676,7 @@ Partial Public Class clsProcessoLicitatorio
         Get
             Dim bReturn As Boolean = False
 
-            If Me.stProcesso = modEnuProcessoLC.enuSituacaoProcesso.HOMOLOGADO Then
+            If Me.stProcesso = enuSituacaoProcesso.Homologado Then
                 bReturn = True
             End If
 

@@ -49,4 +49,18 @@ Partial Public Class clsProcessoLicitatorio
 
     End Sub
 
+    ''' <summary>
+    ''' Loads the process by the year, number and type already set on it.
+    ''' </summary>
+    Public Function InicializaContainer() As Boolean
+        Return InicializaContainer(Me.DtAnoProcesso, Me.NrProcesso, Me.cdTipoProcesso)
+    End Function
+
+    ''' <summary>
+    ''' Reloads the process's data by its ID before an edital save, keeping the phases already built.
+    ''' </summary>
+    Public Sub CarregaSemID(ByVal parID As Integer)
+        funInicializa("P.PKID = " & parID, False)
+    End Sub
+
 End Class

@@ -143,8 +143,8 @@ Public Class clsProponenteOcorrenciaService
                                      End If
                                  End Sub
 
-        AvaliarInstrumento(clsCredenciamentoInstrumentoContratualRepository.GetContratoMaiorData(idProcesso, cdFornecedor, Nothing, isDtExpiracao:=True))
-        AvaliarInstrumento(clsCredenciamentoInstrumentoContratualRepository.GetTermoAditivoMaiorData(idProcesso, cdFornecedor, Nothing, isDtExpiracao:=True))
+        AvaliarInstrumento(clsCredenciamentoInstrumentoContratualRepository.GetContratoMaiorData(idProcesso, cdFornecedor, Nothing, expiracao:=True))
+        AvaliarInstrumento(clsCredenciamentoInstrumentoContratualRepository.GetTermoAditivoMaiorData(idProcesso, cdFornecedor, Nothing, expiracao:=True))
 
         If sbMsgDataExpiracaoMaior.Length > 0 Then
             ' All warnings are shown in one question. Declining aborts silently, with no error

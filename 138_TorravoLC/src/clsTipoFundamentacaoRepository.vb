@@ -46,6 +46,17 @@ Public Class clsTipoFundamentacaoRepository
 
     End Function
 
+    ''' <summary>
+    ''' The TCE/RS rule: a legal basis may be used only when it is linked to the TCE modality of the
+    ''' process's modality (TIPO_FUNDAMENTACAO_X_MODALIDADE_TCE).
+    ''' </summary>
+    Public Shared Function TipoFundamentacaoLegalEhValido(ByVal processo As clsProcessoLicitatorio, ByVal idTipoFundamentacaoLegal As Integer) As Boolean
+        Return CInt(If(supValorSQLParametros("SELECT COUNT(*) FROM TIPO_FUNDAMENTACAO_X_MODALIDADE_TCE TM" &
+                                             " INNER JOIN MODALIDADE M ON M.FK_MODALIDADE_TCE = TM.ID_MODALIDADE_TCE" &
+                                             " WHERE M.CD_TIPO_PROCESSO = ? AND M.CD_TIPO_MODALIDADE = ? AND TM.ID_TIPO_FUNDAMENTACAO = ?", Nothing,
+                                             CShort(processo.cdTipoProcesso), CShort(processo.cdTipoModalidade), idTipoFundamentacaoLegal), 0)) > 0
+    End Function
+
     Public Shared Function VerificaRelacionamentoModalidadeTceTipoFundamentacaoLegalProcesso(ByVal idModalidadeTCE As Integer,
                                                                                              ByVal idTipoFundamentacaoLegal As Integer) As Boolean
         ' True only when a link row exists with an ID above zero.

@@ -26,7 +26,7 @@ Friend Class clsTipoLicitacaoSCService
             ' Only when pConcessao is set and the purpose is Concessao are the listed types
             ' offered. In every other case the same types are excluded.
             If pConcessao Then
-                If pCodigoFinalidadeProcesso = enuFinalidadeProcessoLC.Concessao Then
+                If pCodigoFinalidadeProcesso = enuFinalidadeProcesso.Concessao Then
                     stbSQL.AppendLine(" WHERE TL.cdTipoLicitacaoTCE IN")
                 Else
                     stbSQL.AppendLine(" WHERE TL.cdTipoLicitacaoTCE NOT IN")

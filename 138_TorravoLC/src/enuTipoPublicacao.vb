@@ -10,4 +10,6 @@ Public Enum enuTipoPublicacao
     Homologacao = 8
     ' A contract's extract, as the publications of contracts are read.
     Extrato = Contrato
+    ' The first publication of a registration, as the Licitacon remittance reads it.
+    CadastroInicial = Processo
 End Enum
