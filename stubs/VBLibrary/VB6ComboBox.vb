@@ -52,7 +52,7 @@ Public Class VB6ComboBox
         MyBase.OnKeyUp(e)
     End Sub
 
-    Private Shared Function ShiftVB6(ByVal e As KeyEventArgs) As Short
+    Friend Shared Function ShiftVB6(ByVal e As KeyEventArgs) As Short
         Return CShort(If(e.Shift, 1, 0) + If(e.Control, 2, 0) + If(e.Alt, 4, 0))
     End Function
 

@@ -17,6 +17,14 @@ Friend Module modTwips
     Friend Function HeightTw(ByVal c As Control) As Single
         Return VB6Support.PixelsToTwipsY(c.Height)
     End Function
+
+    ''' <summary>VB6 Move: Left, and Top, Width and Height when given, in twips.</summary>
+    Friend Sub MoveTw(ByVal c As Control, ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single)
+        c.SetBounds(VB6Support.TwipsToPixelsX(Left),
+                    If(Single.IsNaN(Top), c.Top, VB6Support.TwipsToPixelsY(Top)),
+                    If(Single.IsNaN(Width), c.Width, VB6Support.TwipsToPixelsX(Width)),
+                    If(Single.IsNaN(Height), c.Height, VB6Support.TwipsToPixelsY(Height)))
+    End Sub
 End Module
 
 ''' <summary>VB6 Label: Caption, transparent back style, positions in twips.</summary>
@@ -88,6 +96,10 @@ Public Class VB6Label
         End Set
     End Property
 
+    Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
+        MoveTw(Me, Left, Top, Width, Height)
+    End Sub
+
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Shadows Property Left As Single
         Get
@@ -134,6 +146,16 @@ End Class
 <VB6Object("VB.CheckBox")>
 Public Class VB6CheckBox
     Inherits CheckBox
+
+    ''' <summary>VB6 KeyDown: KeyCode set to 0 swallows the key; Shift is 1 Shift, 2 Ctrl, 4 Alt.</summary>
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        Dim codigo = CShort(e.KeyCode), shift = VB6ComboBox.ShiftVB6(e)
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+        MyBase.OnKeyDown(e)
+    End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Value As Integer
@@ -272,10 +294,27 @@ Public Class VB6CommandButton
     End Property
 End Class
 
-''' <summary>VB6 TextBox: SelStart, SetFocus.</summary>
+''' <summary>VB6 TextBox: SelStart, SetFocus; Change when the text changes (typed or set by code)
+''' and KeyDown with VB6's arguments.</summary>
 <VB6Object("VB.TextBox")>
 Public Class VB6TextBox
     Inherits TextBox
+
+    Public Event Change()
+    ''' <summary>VB6 KeyDown: KeyCode set to 0 swallows the key; Shift is 1 Shift, 2 Ctrl, 4 Alt.</summary>
+    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+
+    Protected Overrides Sub OnTextChanged(e As EventArgs)
+        MyBase.OnTextChanged(e)
+        RaiseEvent Change()
+    End Sub
+
+    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        Dim codigo = CShort(e.KeyCode), shift = VB6ComboBox.ShiftVB6(e)
+        RaiseEvent KeyDown(codigo, shift)
+        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
+        MyBase.OnKeyDown(e)
+    End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property SelStart As Integer
@@ -295,6 +334,22 @@ End Class
 ''' <summary>The 3D check box (SSCheck): a VB6 check box.</summary>
 Public Class VB6SSCheck
     Inherits VB6CheckBox
+End Class
+
+''' <summary>The 3D command button (SSCommand): a VB6 command button that always shows its Picture.</summary>
+<VB6Object("Threed.SSCommand")>
+Public Class VB6SSCommand
+    Inherits VB6CommandButton
+
+    Public Sub New()
+        Style = VBRUN.ButtonConstants.vbButtonGraphical
+    End Sub
+End Class
+
+''' <summary>Stands where the migration put no control in place of a VB6 one: an empty area of the
+''' size the form gave it.</summary>
+Public Class VB6Placeholder
+    Inherits Panel
 End Class
 
 ''' <summary>A frame without border (a plain container); positions in twips.</summary>
@@ -621,5 +676,58 @@ Public Class VB6Shape
                 g.DrawPath(p, figura)
             End Using
         End Using
+    End Sub
+End Class
+
+''' <summary>VB6 Timer: raises Timer every Interval milliseconds while Enabled; an Interval of 0
+''' (as a new one has) keeps it from running, Enabled or not.</summary>
+Public Class VB6Timer
+    Inherits Component
+
+    Private WithEvents _relogio As New Timer()
+    Private _enabled As Boolean = True
+    Private _interval As Integer
+
+    Public Event Timer As EventHandler
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal container As IContainer)
+        If container IsNot Nothing Then container.Add(Me)
+    End Sub
+
+    Public Property Enabled As Boolean
+        Get
+            Return _enabled
+        End Get
+        Set(value As Boolean)
+            _enabled = value
+            Acerta()
+        End Set
+    End Property
+
+    Public Property Interval As Integer
+        Get
+            Return _interval
+        End Get
+        Set(value As Integer)
+            _interval = value
+            Acerta()
+        End Set
+    End Property
+
+    Private Sub Acerta()
+        If _interval > 0 Then _relogio.Interval = _interval
+        _relogio.Enabled = _enabled AndAlso _interval > 0
+    End Sub
+
+    Private Sub Passou(sender As Object, e As EventArgs) Handles _relogio.Tick
+        RaiseEvent Timer(Me, EventArgs.Empty)
+    End Sub
+
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing Then _relogio.Dispose()
+        MyBase.Dispose(disposing)
     End Sub
 End Class

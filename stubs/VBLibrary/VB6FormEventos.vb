@@ -188,6 +188,17 @@ Partial Public Class VB6Form
         End Get
     End Property
 
+    Private _componentes As Container
+
+    ''' <summary>The form's own container of components (timers made by code): they go with the form.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public ReadOnly Property ComponentsNET As IContainer
+        Get
+            If _componentes Is Nothing Then _componentes = New Container()
+            Return _componentes
+        End Get
+    End Property
+
     Private Sub Termina()
         If _terminado Then Exit Sub
         _terminado = True
@@ -195,7 +206,10 @@ Partial Public Class VB6Form
     End Sub
 
     Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then Termina()
+        If disposing Then
+            Termina()
+            If _componentes IsNot Nothing Then _componentes.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

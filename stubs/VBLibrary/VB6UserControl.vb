@@ -476,8 +476,9 @@ Partial Public Class VB6Form
 End Class
 
 ''' <summary>VB6 control array: element 0 comes from the designer; Load(i) creates element i as
-''' a copy of element 0 in the same container (hidden, as VB6 does).</summary>
-Public Class VB6ControlArray(Of T As Control)
+''' a copy of element 0 in the same container (hidden, as VB6 does). Its elements may also be the
+''' windowless graphics (lines, shapes), which raise no events.</summary>
+Public Class VB6ControlArray(Of T As Class)
     Implements IEnumerable(Of T), IVB6ControlArray
 
     Private ReadOnly _items As New SortedDictionary(Of Integer, T)
@@ -487,7 +488,7 @@ Public Class VB6ControlArray(Of T As Control)
     Private Sub AoCarregar(ByVal acao As Action(Of Integer, Control)) Implements IVB6ControlArray.AoCarregar
         _aoCarregar.Add(acao)
         For Each par In _items.ToList()
-            acao(par.Key, par.Value)
+            If TypeOf par.Value Is Control Then acao(par.Key, CType(CObj(par.Value), Control))
         Next
     End Sub
 
@@ -525,8 +526,8 @@ Public Class VB6ControlArray(Of T As Control)
 
     Public Sub Load(ByVal Index As Integer)
         If _items.ContainsKey(Index) Then Throw New InvalidOperationException("Object already loaded")
-        Dim modelo As T = _items(_items.Keys.Min())
-        Dim novo As T = CType(Activator.CreateInstance(modelo.GetType()), T)
+        Dim modelo = CType(CObj(_items(_items.Keys.Min())), Control)
+        Dim novo = CType(Activator.CreateInstance(modelo.GetType()), Control)
         novo.Name = modelo.Name.Split("_"c)(0) & "_" & Index.ToString("000")
         novo.Size = modelo.Size
         novo.Location = modelo.Location
@@ -535,16 +536,17 @@ Public Class VB6ControlArray(Of T As Control)
         novo.ForeColor = modelo.ForeColor
         novo.Visible = False
         If modelo.Parent IsNot Nothing Then modelo.Parent.Controls.Add(novo)
-        _items(Index) = novo
+        _items(Index) = CType(CObj(novo), T)
         For Each acao In _aoCarregar
             acao(Index, novo)
         Next
     End Sub
 
     Public Sub Unload(ByVal Index As Integer)
-        Dim c As T = Nothing
-        If _items.TryGetValue(Index, c) Then
+        Dim elemento As T = Nothing
+        If _items.TryGetValue(Index, elemento) Then
             _items.Remove(Index)
+            Dim c = CType(CObj(elemento), Control)
             If c.Parent IsNot Nothing Then c.Parent.Controls.Remove(c)
             c.Dispose()
         End If
