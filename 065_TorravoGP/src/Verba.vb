@@ -291,10 +291,10 @@ Partial Public Module Verba
                               parCdFormula As Integer,
                               parDsFormula As String,
                               parDsComposicaoFormula As String,
-                              parnrEtapaBaseCalculo As Integer,
-                              parnrEtapaComplemento As Integer,
-                              parinRetificacaoMovtoCompl As Integer,
-                              parinRetificacaoMovto As Integer)
+                              Optional parnrEtapaBaseCalculo As Integer = 0,
+                              Optional parnrEtapaComplemento As Integer = 0,
+                              Optional parinRetificacaoMovtoCompl As Integer = 0,
+                              Optional parinRetificacaoMovto As Integer = 0)
 
         modRotinasComExcessao.funExecutaSQLEx(String.Format("INSERT INTO Formula(nrEtapaBaseCalculoR,
                                            nrEtapaComplementoR,
@@ -339,7 +339,7 @@ Partial Public Module Verba
                                   parTpLancamento As String,
                                   parCdConteudo As Integer,
                                   parTpOperacao As String,
-                                  parInMesReferencia As Integer)
+                                  Optional parInMesReferencia As Integer = 0)
 
         modRotinasComExcessao.funExecutaSQLEx(String.Format("INSERT INTO BaseFormula(CdFormula,
                                                CdEtapa,

@@ -14,7 +14,7 @@ Partial Public Module modCALCULO
 	''' Refreshes FiltroResultado for every filter used by a formula posting of type 'FI'. Each
 	''' employee contract in LocNomeTabelaValida is evaluated against each filter in turn.
 	''' </summary>
-	Sub AtualizaFiltroCalculo(ByVal PForm As VB6Form, ByVal dadosSelecaoFuncionario As Seleciona, ByVal ehCalculoRetroativo As Boolean)
+	Sub AtualizaFiltroCalculo(ByVal PForm As Object, ByVal dadosSelecaoFuncionario As Seleciona, ByVal ehCalculoRetroativo As Boolean)
 		Dim rsFiltro As DAORecordset
 		Dim I As Short
 		Dim arrFiltro() As typQualquer

@@ -24,7 +24,7 @@ Partial Public Module modCALCULO
     ''' quantity in the calendar verba. Returns 0 when the user cancels and -1 on every other exit,
     ''' including a failed query.
     ''' </summary>
-    Function AtualizaMovimentoRateio(ByVal PForm As VB6Form, ByVal PData As String, ByVal ehCalculoRetroativo As Boolean) As Short
+    Function AtualizaMovimentoRateio(ByVal PForm As Object, ByVal PData As String, ByVal ehCalculoRetroativo As Boolean) As Short
 
         Dim I, J As Short
         Dim snpWork As DAORecordset

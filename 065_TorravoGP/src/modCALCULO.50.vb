@@ -36,7 +36,7 @@ Partial Module modCALCULO
         ' Calculation option 5 for item 1004 takes the value from the pay sheet complement. The
         ' same number fills both halves, and Val turns a non-numeric complement into 0.
         If GlcOpcaoCalculo = 5 And parcdVerba = 1004 Then
-            Result = Val(arrayVerbaFicha(arrayVerbaApontador.Item(1004).Apontador).vlComplemento.Value) & "@" & Val(arrayVerbaFicha(arrayVerbaApontador.Item(1004).Apontador).vlComplemento.Value)
+            Result = Val(arrayVerbaFicha(arrayVerbaApontador(1004).Apontador).vlComplemento.Value) & "@" & Val(arrayVerbaFicha(arrayVerbaApontador(1004).Apontador).vlComplemento.Value)
 
         ElseIf glbPlataforma = 2 And sncFuncionario("TemDepProporcional").Value = 0 Then
             glbSQL = "EXEC sp_DependenteVerba "

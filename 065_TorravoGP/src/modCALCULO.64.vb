@@ -153,14 +153,14 @@ Partial Public Module modCALCULO
                     ' quantities, values, auxiliary value and the "11 Dias" text of the
                     ' contract-expired item.
                     locDifDia = CShort(DateDiff6("d", glcDtRescisao, sncFuncionario.Item("dtFimContrato").Value, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1)
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).qtIntegral = locDifDia
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).QtMensal = locDifDia
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlIntegral = locDifDia
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlMensal = locDifDia
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlComplemento.Value = CStr(locDifDia) & " Dias"
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlAuxiliar = locDifDia
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).inGravaFicha.Value = "S"
-                    arrayVerbaFicha(arrayVerbaApontador.Item(vbc1132_DIASCONTRATOEXPIRADO).Apontador).InHabilitadoMovto.Value = "I"
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).qtIntegral = locDifDia
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).QtMensal = locDifDia
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlIntegral = locDifDia
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlMensal = locDifDia
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlComplemento.Value = CStr(locDifDia) & " Dias"
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).vlAuxiliar = locDifDia
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).inGravaFicha.Value = "S"
+                    arrayVerbaFicha(arrayVerbaApontador(vbc1132_DIASCONTRATOEXPIRADO).Apontador).InHabilitadoMovto.Value = "I"
                 End If
 
             End If

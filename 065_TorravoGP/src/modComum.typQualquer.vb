@@ -35,6 +35,7 @@ Partial Public Module modComum
         Dim campo28 As String
         Dim campo29 As String
         Dim campo30 As String
+        Dim campo31 As String
     End Structure
 
 End Module

@@ -195,7 +195,7 @@ Partial Public Module modGPLIB
         Return Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Name = "frmConsultaTabela")
     End Function
 
-    Public Sub Objeto_cmdBotaoConsultaContrato(ByVal PForm As VB6Form)
+    Public Sub Objeto_cmdBotaoConsultaContrato(ByVal PForm As Object)
 
         VB6Methods.DoEvents6()
 
@@ -230,7 +230,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_cmdBotaoConsultaMatricula(ByVal PForm As VB6Form, ByVal PinDependente As Short, ByVal nmForm As String)
+    Public Sub Objeto_cmdBotaoConsultaMatricula(ByVal PForm As Object, ByVal PinDependente As Short, ByVal nmForm As String)
 
         VB6Methods.DoEvents6()
 

@@ -14,7 +14,7 @@ Partial Module modGPLIB
     ''' glbnmFuncionario, glbCdMatricula, glbSqContrato, glbPessoaDuplicada and GlbDarExitSub. When
     ''' PinDependente is true it returns before touching the form.
     ''' </summary>
-    Public Sub Objeto_cmdBotaoConsultaPessoa(ByVal PForm As VB6Form, ByVal PinDependente As Object, ByVal PexecConsulta As Short, ByVal nmForm As String)
+    Public Sub Objeto_cmdBotaoConsultaPessoa(ByVal PForm As Object, ByVal PinDependente As Object, ByVal PexecConsulta As Short, ByVal nmForm As String)
         Dim CdWork As Short
         Dim SQLSELECT As String
         DoEvents6()

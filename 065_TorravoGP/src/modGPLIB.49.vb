@@ -17,7 +17,7 @@ Partial Public Module modGPLIB
     '** INICIO MODULO DO CADASTRO DE PESSOA  ( Register de Pessoa ou Contrato ou Dependente ***
 
 
-    Public Sub Objeto_cmdPessoaAnterior(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdPessoaAnterior(ByVal PForm As Object, ByVal PinDependente As Short)
         If PForm.ActiveControl6 Is PForm.cmdPessoaAnterior Then
             ' The button stays disabled while the query runs. Every path that ends after a
             ' successful query enables it again.
@@ -112,7 +112,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_cmdPessoaPrimeira(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdPessoaPrimeira(ByVal PForm As Object, ByVal PinDependente As Short)
         ' Proceeds only when this button holds the keyboard focus.
         If Not GetFocus() <> PForm.cmdPessoaPrimeira.hwnd Then
             PForm.cmdPessoaPrimeira.Enabled = False
@@ -173,7 +173,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_cmdPessoaProxima(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdPessoaProxima(ByVal PForm As Object, ByVal PinDependente As Short)
         If Not GetFocus() <> PForm.cmdPessoaProxima.hwnd Then
             PForm.cmdPessoaProxima.Enabled = False
             glbnmFuncionario = PForm.txtNmFuncionario.Text
@@ -240,7 +240,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_cmdPessoaUltima(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdPessoaUltima(ByVal PForm As Object, ByVal PinDependente As Short)
         If Not GetFocus() <> PForm.cmdPessoaUltima.hwnd Then
             PForm.cmdPessoaUltima.Enabled = False
             glbnmFuncionario = PForm.txtNmFuncionario.Text

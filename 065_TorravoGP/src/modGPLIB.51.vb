@@ -28,7 +28,7 @@ Public Module modGPLIB
     ''' glbHabiltaConsultaDemAtivos. Results go to glbCdPessoa, glbnmFuncionario,
     ''' glbPessoaDuplicada and GlbDarExitSub.
     ''' </summary>
-    Public Sub Objeto_Todas_Pessoas(ByVal PForm As VB6Form)
+    Public Sub Objeto_Todas_Pessoas(ByVal PForm As Object)
         Screen6.MousePointer = ERROR_BAD_FORMAT
         ' Cleared on every call, so a duplicate flag from an earlier search never carries
         ' over.
@@ -214,7 +214,7 @@ Public Module modGPLIB
     ''' Runs only when Val of the text is nonzero, so empty text or text starting with a
     ''' non-digit is left alone.
     ''' </summary>
-    Public Sub Objeto_txtCdMatricula_Enter(ByVal PForm As VB6Form)
+    Public Sub Objeto_txtCdMatricula_Enter(ByVal PForm As Object)
         If Val((PForm.txtCdMatricula.Text)) <> 0 Then
             GlblocLen = InStr(1, PForm.txtCdMatricula.Text, "-")
             If GlblocLen Then
@@ -234,7 +234,7 @@ Public Module modGPLIB
         End If
     End Sub
 
-    Public Sub Objeto_txtCdMatricula_KeyDown(ByVal PForm As VB6Form, ByVal KeyCode As Short)
+    Public Sub Objeto_txtCdMatricula_KeyDown(ByVal PForm As Object, ByVal KeyCode As Short)
 
     End Sub
 

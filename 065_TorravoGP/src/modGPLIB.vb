@@ -421,7 +421,7 @@ Partial Public Module modGPLIB
         funTrocaMascaraporPonto = Vmascaraporponto
     End Function
 
-    Public Sub SegurancaVerbaCalculoVerifica(ByVal PForm As VB6Form)
+    Public Sub SegurancaVerbaCalculoVerifica(ByVal PForm As Object)
         Dim aux As Short
 
         ' Any nonzero value is True here. It means another session holds the lock, so calculation

@@ -16,7 +16,7 @@ Partial Module modGPLIB
 
 
     '************************************************************************************************
-    Public Sub Objeto_TxtNmFuncionario(ByVal PForm As VB6Form, PinDependente As Short, NomeForm As String)
+    Public Sub Objeto_TxtNmFuncionario(ByVal PForm As Object, PinDependente As Short, NomeForm As String)
         '************************************************************************************************
 
         On Error Resume Next
@@ -286,7 +286,7 @@ Partial Module modGPLIB
     End Sub
 
     '****************************************************************************************************************
-    Public Sub Objeto_txtNmFuncionario_KeyDown(ByVal PForm As VB6Form, ByVal KeyCode As Short)
+    Public Sub Objeto_txtNmFuncionario_KeyDown(ByVal PForm As Object, ByVal KeyCode As Short)
         '****************************************************************************************************************
 
     End Sub

@@ -32,6 +32,12 @@ Public Module modRotinas
         Return SULibrary.modSUSQL.supIsNull(Value)
     End Function
 
+    ''' <summary>VB's Day, which the Day enum of System.Windows.Forms (imported by the project) would
+    ''' hide from the calls Day(date).</summary>
+    Public Function Day(ByVal DateValue As Date) As Integer
+        Return DateAndTime.Day(DateValue)
+    End Function
+
     ''' <summary>VB's SendKeys, through the library's.</summary>
     Public Sub SendKeys(ByVal parString As String, Optional ByVal parWait As Boolean = False)
         SULibrary.modSULIB.supSendKeys(parString, parWait)
