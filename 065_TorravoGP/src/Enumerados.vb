@@ -14,6 +14,15 @@ Public Enum TipoCalculo
     FolhaMensal = 9
     FolhaComplementar = 10
     FolhaMensalSimulado = 11
+    ' The names the calculation's pieces give these kinds.
+    Folha = FolhaMensal
+    FolhaRescisao = Rescisao
+    FolhaRetroativa = RescisaoComplementar
+    FolhaAdiantamentoRescisao = FolhaAdiantamento
+    AvIndividualPonto = FolhaAdiantamento
+    Adiantamento13 = DecimoTerceiroSalarioAdiantamento
+    DecimoTerceiro = DecimoTerceiroSalarioAnual
+    Retroativo_mes_anterior = FolhaComplementar
 
 End Enum
 
@@ -121,6 +130,10 @@ End Enum
 Public Enum enuCalculoRetroativoEncargos
     semEncargos = 0
     comEncargos = 1
+    ' Under other names: "Sim" writes the item as "S.Encarg"; 2 takes the charges of the last sheet.
+    Sim = semEncargos
+    naoBuscar = semEncargos
+    buscaEncargosDaUltimaFichaFinanceira = 2
 End Enum
 
 

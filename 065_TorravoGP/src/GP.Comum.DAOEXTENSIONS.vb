@@ -62,4 +62,16 @@ Public Module DAORecordsetExtensions
         End If
 
     End Sub
+
+    ''' <summary>The recordset's field of that name (rs(name)), as the calculation reads it.</summary>
+    <Runtime.CompilerServices.Extension()>
+    Public Function datum(parRecordSet As DAORecordset, parCampo As Object) As DAOField
+        Return parRecordSet(parCampo)
+    End Function
+
+    ''' <summary>The recordset's field of that name (rs(name)).</summary>
+    <Runtime.CompilerServices.Extension()>
+    Public Function RDField(parRecordSet As DAORecordset, parCampo As Object) As DAOField
+        Return parRecordSet(parCampo)
+    End Function
 End Module

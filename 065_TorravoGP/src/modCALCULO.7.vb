@@ -3,13 +3,8 @@ Imports SULibrary
 
 #If Calculo = "1" Then
 Partial Public Module modCALCULO
-   ''' <summary>
-   ''' Day index shared at module level. Calendario_B1_HrsMesTrataConcomitanciaFeriasAfast reads
-   ''' MatrizCalendario(Y, 1), so the caller must set Y to the current day first.
-   ''' </summary>
-   Dim Y As Short
-
-    Public MatrizCalendario(,) As typCalendario
+    ' The day index Y (set by the caller before Calendario_B1_HrsMesTrataConcomitanciaFeriasAfast reads
+    ' MatrizCalendario(Y, 1)) and MatrizCalendario are the module's, declared in modCALCULO.vb.
 
 
     ''' <summary>

@@ -22,7 +22,7 @@ Partial Public Module modGPLIB
     ''' With nmForm "Grid" no form controls are read or written, so glbnmFuncionario must be set
     ''' beforehand.
     ''' </summary>
-    Public Sub Objeto_cmdBotaoConsultaMatriculaSituacao(ByVal PForm As VB6Form, ByVal PinDependente As Short, ByVal nmForm As String, ByVal inSituacaoFuncional As Short)
+    Public Sub Objeto_cmdBotaoConsultaMatriculaSituacao(ByVal PForm As Object, ByVal PinDependente As Short, ByVal nmForm As String, ByVal inSituacaoFuncional As Short)
         DoEvents6()
 		' Leaves before the globals are cleared, so an already open lookup keeps the previous
 		' selection.

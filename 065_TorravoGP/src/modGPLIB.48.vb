@@ -17,7 +17,7 @@ Partial Public Module modGPLIB
     ' Variaveis utilizadas exclusivamente do Nome do Funcionário para a Parte Fixa - fim
     '
     '===============================================================================================
-    Sub Objeto_cmdFuncionarioProximo(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Sub Objeto_cmdFuncionarioProximo(ByVal PForm As Object, ByVal PinDependente As Short)
 
       CObj(PForm).cmdFuncionarioProximo.Enabled = False
       glbnmFuncionario = CObj(PForm).txtNmFuncionario.Text
@@ -103,7 +103,7 @@ Partial Public Module modGPLIB
    End Sub
 '
 '===============================================================================================
-   Sub Objeto_cmdFuncionarioUltimo(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+   Sub Objeto_cmdFuncionarioUltimo(ByVal PForm As Object, ByVal PinDependente As Short)
       CObj(PForm).cmdFuncionarioUltimo.Enabled = False
       glbnmFuncionario = CObj(PForm).txtNmFuncionario.Text
       VB6Methods.Screen6.MousePointer = ERROR_BAD_FORMAT

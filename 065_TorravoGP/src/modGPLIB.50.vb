@@ -3,7 +3,7 @@ Imports SULibrary
 
 Partial Public Module modGPLIB
 
-    Public Sub Objeto_Consultar_Pelo_txtNmFuncionario(PForm As VB6Form)
+    Public Sub Objeto_Consultar_Pelo_txtNmFuncionario(PForm As Object)
 
         'Funcao:        Consultar_Pelo_txtNmFuncionario
         'Objetivo:      Verificar existencia da chave na tabela de  
@@ -102,7 +102,7 @@ Partial Public Module modGPLIB
         End If
     End Sub
 
-    Public Sub Objeto_Ler_Funcionario(PForm As VB6Form)
+    Public Sub Objeto_Ler_Funcionario(PForm As Object)
 
         ' Dashes are removed so Val reads every digit, so "123-4" becomes 1234. Text that is not
         ' numeric gives 0.
@@ -143,7 +143,7 @@ Partial Public Module modGPLIB
             End If
         End If
     End Sub
-    Public Sub Objeto_Ler_Pessoa(PForm As VB6Form)
+    Public Sub Objeto_Ler_Pessoa(PForm As Object)
 
         'Funcao:        Objeto_Ler_Pessoa
         'Objetivo:      Verificar existencia da Pessoa.
@@ -176,7 +176,7 @@ Partial Public Module modGPLIB
         End If
     End Sub
 
-    Public Sub Objeto_Matrículas_Da_Pessoa(parTela As VB6Form)
+    Public Sub Objeto_Matrículas_Da_Pessoa(parTela As Object)
 
         'Funcao:        Objeto_Matrículas_Da_Pessoa
         'Objetivo:      Selecionar todas as matriculas ligadas a uma mesma pessoa.
@@ -238,7 +238,7 @@ Partial Public Module modGPLIB
         End If
     End Sub
 
-    Public Sub Objeto_mskSqContrato_Enter(PForm As VB6Form)
+    Public Sub Objeto_mskSqContrato_Enter(PForm As Object)
 
         If CObj(PForm).txtCdMatricula.Text <> "9999990" Then
             If CObj(PForm).txtCdMatricula.Text <> "" Then
@@ -252,7 +252,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_msksqContrato_KeyDown(PForm As VB6Form, KeyCode As Short)
+    Public Sub Objeto_msksqContrato_KeyDown(PForm As Object, KeyCode As Short)
 
     End Sub
 

@@ -17,7 +17,7 @@ Imports System.Windows.Forms
 Partial Public Module modGPLIB
 
 
-    Public Sub Objeto_cmdFuncionarioAnterior(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdFuncionarioAnterior(ByVal PForm As Object, ByVal PinDependente As Short)
 
         '*****************************************************************************
         'Objetivo: Rotina chamada para procurar a matricula do Funcionario
@@ -135,7 +135,7 @@ Partial Public Module modGPLIB
 
     End Sub
 
-    Public Sub Objeto_cmdFuncionarioPrimeiro(ByVal PForm As VB6Form, ByVal PinDependente As Short)
+    Public Sub Objeto_cmdFuncionarioPrimeiro(ByVal PForm As Object, ByVal PinDependente As Short)
         '*****************************************************************************
         'Objetivo: Rotina chamada para procurar pela matricula mais baixa do contrato
         'Parametros:
