@@ -54,6 +54,9 @@ Public Enum frmWaitProgressImage
     wpiNone = 2
     wpieSocial = 3
     wpiFenreTec = 4
+    ' The warning of the TCE tables' state change: the window's image list holds no warning
+    ' picture, so it shows none.
+    Alerta = wpiNone
 End Enum
 
 ''' <summary>

@@ -381,6 +381,13 @@ Partial Public Module Enums
         Ferias
         Salario13
         FolhaMensal
+        ' The payroll statement's other groups (the menus that open it): the complementary payroll
+        ' and all calculations have no module of their own; termination is Rescisao, the monthly
+        ' calculations FolhaMensal.
+        Complementar
+        Todos
+        Desligamento = Rescisao
+        CALCULOS_MENSAIS = FolhaMensal
     End Enum
 
     ''' <summary>
@@ -460,6 +467,17 @@ Partial Public Module Enums
         OrigemTempoDeServicoTipoDeEmpresa
         TipoDeMeioDeComunicacaoTipoDePublicacao
         Escolaridade
+        ' The mappings of the Santa Catarina court's system (064's CSC menus).
+        CSC_DeParaTipoEvento
+        CSC_DeParaRMAuxilioCreche
+        CSC_DeParaTipoCargo
+        CSC_DeParaTipoRegPreviden
+        CSC_DeParaEscolaridade
+        CSC_DeParaNomeCargo
+        CSC_DeParaTipoAfastamento
+        CSC_DeParaCategoria
+        CSC_DeParaMotivoAjuste
+        de_para_sc
     End Enum
 
     ''' <summary>

@@ -160,8 +160,8 @@ Public Module modAUDITADB
     ''' letter PTipo, plus size pTamanho for A. Otherwise returns 0, including when a query fails.
     ''' PBanco "GPG" checks glbDatabase; any other value checks the company database.
     ''' </summary>
-    Function AuditaBaseDados_AuditaDB(PBanco As String, PTabela As String, PCampo As String, PTipo As String,
-                                      pTamanho As Short) As Short
+    Function AuditaBaseDados_AuditaDB(PBanco As String, PTabela As String, Optional PCampo As String = " ", Optional PTipo As String = " ",
+                                      Optional pTamanho As Short = 0) As Short
         Dim i As Short
         Dim Ok As Short
 

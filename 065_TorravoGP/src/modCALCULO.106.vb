@@ -10,7 +10,7 @@ Imports VBLibrary.VB6ArrayMethods
 
 Partial Public Module modCALCULO
 
-    Sub MovtoTemVariavel(ByVal PTipoCalculo As Short, ByVal PHabilitaProcesso As String, ByVal PZeraComplementar As Short)
+    Sub MovtoTemVariavel(ByVal PTipoCalculo As Short, ByVal PHabilitaProcesso As String, Optional ByVal PZeraComplementar As Short = 0)
         Dim sAtualizaTransitaRescisaoRotCalcCompet As Short
         Dim locDtCompet13 As String
         Dim locDtCompetAte As String

@@ -80,7 +80,7 @@ Partial Public Module modComum
         UltimoDiaMes = Day(PData)
     End Function
 
-    Function TruncaDecimal(ByVal PValor As Object, ByVal PDecimais As Object) As Double
+    Function TruncaDecimal(ByVal PValor As Object, Optional ByVal PDecimais As Object = 2) As Double
 
         'a conversao para string eh feita para preservar todas as casas
         'decimais, pois o CDBL faz o arredondamento para duas casas

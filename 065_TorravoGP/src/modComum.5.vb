@@ -171,8 +171,8 @@ pulaCarregaNomeDoArquivo:
     ''' does not match. "GPG" checks the global database; any other PBanco checks the company
     ''' database.
     ''' </summary>
-    Public Function AuditaBaseDados(PBanco As String, PTabela As String, PCampo As String, _
-                                    PTipo As String, pTamanho As Int16) As Int16 'USADO NO MÓD 19
+    Public Function AuditaBaseDados(PBanco As String, PTabela As String, Optional PCampo As String = " ", _
+                                    Optional PTipo As String = " ", Optional pTamanho As Int16 = 0) As Int16 'USADO NO MÓD 19
         Dim mySQL As String
         Dim mySnapShot As DAORecordset
         Dim wAchouTabela As Boolean

@@ -218,7 +218,7 @@ TrataErro:
     End Sub
 
     'inicio-Spinner
-    Public Sub InstanciaProgressoCria(parTitulo As String, parImagem As Short, parBotaCancela As Boolean, parMsg1 As String, parMsg2 As String, parMsg3 As String, parMsg4 As String, Optional parMostraBarra As Boolean = False)
+    Public Sub InstanciaProgressoCria(parTitulo As String, parImagem As Short, Optional parBotaCancela As Boolean = False, Optional parMsg1 As String = "", Optional parMsg2 As String = "", Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parMostraBarra As Boolean = False)
 
         Dim msg As String
 
@@ -261,7 +261,7 @@ TrataErro:
         End If
     End Sub
 
-    Public Sub InstanciaProgressoAtualiza(parMsg1 As String, parMsg2 As String, parMsg3 As String, parMsg4 As String, Optional parValor As Double = 0)
+    Public Sub InstanciaProgressoAtualiza(parMsg1 As String, parMsg2 As String, Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parValor As Double = 0)
         Dim msg As String
 
         If glbInstanciaProgresso_lazy IsNot Nothing AndAlso glbInstanciaProgresso_lazy.CreatedByLazy Then glbInstanciaProgresso_lazy = Nothing

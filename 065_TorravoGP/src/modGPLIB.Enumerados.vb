@@ -34,6 +34,14 @@ Partial Public Module modGPLIB
     Public Const paNao As Short = 0
     Public Const paSumetido As Short = 1
 
+    ''' <summary>Where a lotação is used (funIntegridadeLocal's parLocalUtilizaEm), as LocalUtilizadoEm.</summary>
+    Public Const LOCAL_FUNCIONARIO As Short = LocalUtilizadoEm.Funcionario
+    Public Const LOCAL_FICHAFINANCEIRA As Short = LocalUtilizadoEm.FichaFinanceiraHeader
+    Public Const LOCAL_ENTIDADEEXTERNAPAGAMENTO As Short = LocalUtilizadoEm.EntidadeExterna
+
+    ''' <summary>No base pay item.</summary>
+    Public Const VERBA_ZERO As Short = 0
+
     ''' <summary>VB6's True and False as the Short functions return them.</summary>
     Public Const verdadeiro As Short = -1
     Public Const falso As Short = 0
