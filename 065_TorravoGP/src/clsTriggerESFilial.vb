@@ -140,7 +140,7 @@ Sair:
             Exit Sub
         End If
 
-        clsTriggerTCE_LimparForm()
+        ITriggerTCE_LimparForm()
 
         ' A branch with no row leaves the field as it was after the clear above.
         If Not rsDados.EOF Then
@@ -162,7 +162,7 @@ Sair:
         ' Val gives 0 for an empty or non-numeric field, so clearing the field removes the
         ' branch's code instead of saving 0.
         If Val(mskcdEmpresabanestes.Text) = 0 Then 'Não tem valor, excluir
-            If Not clsTriggerTCE_Excluir(parParametros) Then Exit Function
+            If Not ITriggerTCE_Excluir(parParametros) Then Exit Function
             Return True
         End If
 

@@ -655,7 +655,7 @@ Partial Public Class clsTriggerTCEESCargo
         End If
 
         'limpar form 
-        clsTriggerTCE_LimparForm()
+        LimparForm()
 
         If Not glbSnapShot.EOF Then
             '------------------------------------------------------------

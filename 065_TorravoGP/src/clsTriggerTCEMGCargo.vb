@@ -413,7 +413,7 @@ Partial Public Class clsTriggerTCEMGCargo
 
         ' Clears first, so an empty result leaves the tab blank instead of showing the previous
         ' position's data; when the query fails the form is left untouched.
-        clsTriggerTCE_LimparForm()
+        LimparForm()
 
         If Not glbSnapShot.EOF Then
 

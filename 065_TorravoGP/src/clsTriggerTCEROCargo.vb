@@ -163,7 +163,7 @@ Partial Public Class clsTriggerTCEROCargo
             Exit Sub
         End If
 
-        clsTriggerTCE_LimparForm()
+        LimparForm()
         'Valoriza os seus campos com o Registro posicionado
         If Not glbSnapShot.EOF Then
             glfclseSocialValida.DefinirComboBoxIndexPorItemData(cboRegimeJuricidoCargo, glbSnapShot("CdRegimeJuridicoCargoTC").Value)

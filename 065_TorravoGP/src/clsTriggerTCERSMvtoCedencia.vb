@@ -134,7 +134,7 @@ Partial Public Class clsTriggerTCERSMvtoCedencia
 
     ' The combo is reset before reading, so a contract with no saved record shows "Não se
     ' aplica" (0).
-    clsTriggerTCE_LimparForm()
+    ITriggerTCE_LimparForm()
 
     If Not (glbSnapShot.EOF) Then
       cboRessarcimentoSELLEBEX.ListIndex = glbSnapShot("IN_RESSARCIMENTO").Value

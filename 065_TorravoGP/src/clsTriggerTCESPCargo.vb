@@ -219,7 +219,7 @@ Partial Public Class clsTriggerTCESPCargo
             Exit Sub
         End If
 
-        clsTriggerTCE_LimparForm()
+        ITriggerTCE_LimparForm()
 
         ' If there is no row, every field stays blank or unticked, the same as a new position.
         If Not (glbSnapShot.EOF()) Then
