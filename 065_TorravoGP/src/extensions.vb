@@ -1,6 +1,6 @@
 Public Module Extensions
 
-    Private Declare Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal Msg As Int32, ByVal wParam As Boolean, ByVal lParam As IntPtr) As Int32
+    Public Declare Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal hWnd As IntPtr, ByVal Msg As Int32, ByVal wParam As Boolean, ByVal lParam As IntPtr) As Int32
 
     Private Const WM_SETREDRAW As Int32 = 11
 
