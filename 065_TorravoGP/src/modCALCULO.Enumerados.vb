@@ -106,6 +106,11 @@ Partial Public Module modCALCULO
         Decimo_Terceiro = 2
     End Enum
 
+    ''' <summary>GRPMVerbas.cdTipo of the discounts: 2 the legal ones (IRRF, social security...), 5 the
+    ''' worker's settlements (transport voucher, medical care...).</summary>
+    Public Const TVP_DESCONTO_LEGAL As Short = 2
+    Public Const TVP_DESCONTO_ACERTOS_TRABALHADOR As Short = 5
+
     ''' <summary>GRPMVerbas.cdTipo of the funds.</summary>
     Public Enum eTipoGrpmVerbas
         FundoPrevidencia = 2
