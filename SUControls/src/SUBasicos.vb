@@ -106,93 +106,47 @@ Partial Public Class SUFrame
     End Property
 End Class
 
-''' <summary>VB6 Timer: raises Timer every Interval milliseconds while Enabled.</summary>
+''' <summary>The framework's timer: VB6Timer's (Timer every Interval milliseconds while Enabled).</summary>
 Public Class SUTimer
-    Inherits Component
-
-    Private WithEvents _timer As Timer
-    Public Event Timer As EventHandler
+    Inherits VB6Timer
 
     Public Sub New()
-        _timer = New Timer()
+        MyBase.New()
     End Sub
 
     Public Sub New(ByVal container As IContainer)
-        Me.New()
-        If container IsNot Nothing Then container.Add(Me)
+        MyBase.New(container)
     End Sub
 
     Public Property Name6 As String
     Public Property ParentForm As Control
-
-    Public Property Enabled As Boolean
-        Get
-            Return _timer.Enabled
-        End Get
-        Set(value As Boolean)
-            _timer.Enabled = value AndAlso _timer.Interval > 0
-        End Set
-    End Property
-
-    Public Property Interval As Integer
-        Get
-            Return _timer.Interval
-        End Get
-        Set(value As Integer)
-            If value > 0 Then _timer.Interval = value Else _timer.Enabled = False
-        End Set
-    End Property
-
-    Private Sub _timer_Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-        RaiseEvent Timer(Me, EventArgs.Empty)
-    End Sub
-
-    Protected Overrides Sub Dispose(disposing As Boolean)
-        If disposing Then _timer.Dispose()
-        MyBase.Dispose(disposing)
-    End Sub
 End Class
 
-''' <summary>A progress bar with VB6's Min/Max/Value (Single) and Align.</summary>
+''' <summary>A progress bar: VB6ProgressBar's Min/Max (Single), its own Align, and a Value that keeps
+''' its fraction (steps of 0.83 add up as in VB6) and stays within Min..Max.</summary>
 Public Class SUProgressBar
-    Inherits ProgressBar
+    Inherits VB6ProgressBar
+
+    Private _valor As Single
 
     Public Property Align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignNone
 
-    Public Property Min As Single
-        Get
-            Return Minimum
-        End Get
-        Set(value As Single)
-            Minimum = CInt(value)
-        End Set
-    End Property
-
-    Public Property Max As Single
-        Get
-            Return Maximum
-        End Get
-        Set(value As Single)
-            Maximum = CInt(value)
-        End Set
-    End Property
-
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Shadows Property Value As Single
         Get
-            Return MyBase.Value
+            Return If(CInt(_valor) = MyBase.Value, _valor, MyBase.Value)
         End Get
         Set(value As Single)
-            MyBase.Value = Math.Max(Minimum, Math.Min(Maximum, CInt(value)))
+            _valor = Math.Max(Min, Math.Min(Max, value))
+            MyBase.Value = _valor
         End Set
     End Property
 End Class
 
-''' <summary>A VB6 ImageList over a Windows Forms ImageList: ListImages(i) is 1-based.</summary>
+''' <summary>A VB6 ImageList: VB6ImageList's (ListImages(i) 1-based over a Windows Forms ImageList).</summary>
 Public Class SUImageList
-    Inherits Component
+    Inherits VB6ImageList
     Implements ISupportInitialize
-
-    Private _imageList As ImageList
 
     Public Property Name As String
     Public Property Name6 As String
@@ -201,62 +155,10 @@ Public Class SUImageList
     ''' <summary>VB6 BackColor of the list: the colour the pictures are drawn on.</summary>
     Public Property BackColor As Color = SystemColors.Window
 
-    Public Property ImageList As ImageList
-        Get
-            If _imageList Is Nothing Then _imageList = New ImageList()
-            Return _imageList
-        End Get
-        Set(value As ImageList)
-            _imageList = value
-        End Set
-    End Property
-
-    Public ReadOnly Property ListImages As SUListImages
-        Get
-            Return New SUListImages(ImageList)
-        End Get
-    End Property
-
     Public Sub BeginInit() Implements ISupportInitialize.BeginInit
     End Sub
 
     Public Sub EndInit() Implements ISupportInitialize.EndInit
-    End Sub
-End Class
-
-''' <summary>The images of an SUImageList, 1-based, by index or key.</summary>
-Public Class SUListImages
-    Private ReadOnly _lista As ImageList
-
-    Friend Sub New(ByVal lista As ImageList)
-        _lista = lista
-    End Sub
-
-    Default Public ReadOnly Property Item(ByVal Index As Object) As VB6ListImage
-        Get
-            If TypeOf Index Is String Then
-                Dim k = CStr(Index)
-                Return New VB6ListImage(_lista.Images(k), k, _lista.Images.IndexOfKey(k) + 1)
-            End If
-            Return New VB6ListImage(_lista.Images(CInt(Index) - 1), _lista.Images.Keys(CInt(Index) - 1), CInt(Index))
-        End Get
-    End Property
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _lista.Images.Count
-        End Get
-    End Property
-
-    ''' <summary>Adds a picture (Index -1 or missing: at the end) and returns it as stored.</summary>
-    Public Function Add(Optional ByVal Index As Object = Nothing, Optional ByVal Key As Object = Nothing, Optional ByVal Picture As Image = Nothing) As VB6ListImage
-        Dim k = If(Key Is Nothing, "", CStr(Key))
-        If k <> "" Then _lista.Images.Add(k, Picture) Else _lista.Images.Add(Picture)
-        Return Item(_lista.Images.Count)
-    End Function
-
-    Public Sub Clear()
-        _lista.Images.Clear()
     End Sub
 End Class
 
