@@ -51,7 +51,6 @@ namespace GARMETIX.eSocial.Extrator.Atualizador.DBScripts.CodeBased
                 sbRetorno.AppendLine(ObterScriptAtualizacaoEsocialParametros("DataInicioNaoPeriodicos_Producao", "22/11/2021", connString));
                 sbRetorno.AppendLine(ObterScriptAtualizacaoEsocialParametros("DataInicioPeriodicos_Restrito", "01/05/2017", connString));
                 sbRetorno.AppendLine(ObterScriptAtualizacaoEsocialParametros("DataInicioPeriodicos_Producao", "22/04/2022", connString));
-                sbRetorno.AppendLine(ObterScriptAtualizacaoEsocialParametros("AutoCompleteURLComunicador", "", connString));
                 sbRetorno.AppendLine(ObterScriptAtualizacaoEsocialParametros("IntervaloProcessamentoFila", "60", connString));
                 // This value is stored in normalized bracket form, so PrecisaMigrarBancoGP treats
                 // a fresh install as already migrated.
