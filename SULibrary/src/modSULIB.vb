@@ -168,11 +168,6 @@ Partial Public Module modSULIB
         Return If(parTexto, "").Replace("""", """""")
     End Function
 
-    ''' <summary>Turns a number into SQL's form: point as decimal separator, no grouping.</summary>
-    Public Function supConverteNumeroFormatoAmericano(ByVal parValor As Object) As String
-        Return Convert.ToDecimal(If(parValor, 0)).ToString(Globalization.CultureInfo.InvariantCulture)
-    End Function
-
     ''' <summary>Turns a special mode of the program on or off (by name). Without a value it
     ''' asks whether the mode may run: False only when it was turned off ("False" or "0").</summary>
     Public Function supModoEspecial(ByVal parModo As String, ByVal parValor As String) As Boolean
@@ -198,14 +193,6 @@ Partial Public Module modSULIB
     Public Sub supVoltaCampo(ByVal parCampo As Object)
         Dim c = TryCast(parCampo, Control)
         If c IsNot Nothing AndAlso c.CanFocus Then c.Focus()
-    End Sub
-
-    ''' <summary>Puts the value chosen in a look-up (glbItemSelect) in the grid's current cell
-    ''' and clears it.</summary>
-    Public Sub supTGItemSelect(ByVal parGrid As Object)
-        If glbItemSelect = "" Then Exit Sub
-        parGrid.Text = glbItemSelect
-        glbItemSelect = ""
     End Sub
 
     ''' <summary>Version of the database: the highest nrVersao in the Versao table.</summary>

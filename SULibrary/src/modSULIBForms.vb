@@ -247,6 +247,16 @@ Public Module modSUFORMS
         End Get
     End Property
 
+    Private _frmConfiguracoesRelatorio As Formularios.frmConfiguracoesRelatorio
+
+    ''' <summary>The report settings window (VB6's default instance).</summary>
+    Public ReadOnly Property frmConfiguracoesRelatorio As Formularios.frmConfiguracoesRelatorio
+        Get
+            If _frmConfiguracoesRelatorio Is Nothing OrElse _frmConfiguracoesRelatorio.IsDisposed Then _frmConfiguracoesRelatorio = New Formularios.frmConfiguracoesRelatorio()
+            Return _frmConfiguracoesRelatorio
+        End Get
+    End Property
+
     Private _frmCaminhoArquivo As Formularios.frmCaminhoArquivo
 
     ''' <summary>The file picker (one open at a time, as VB6's default instance).</summary>

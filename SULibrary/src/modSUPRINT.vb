@@ -1,5 +1,5 @@
 ''' <summary>The framework's printing state shared by the programs.</summary>
-Public Module modSUPRINT
+Partial Public Module modSUPRINT
 
     ''' <summary>The file on disk the last report was printed to (set by the program that prints it).</summary>
     Public glbNomeArquivoDisco As String = ""
@@ -18,3 +18,65 @@ Public Structure typDEVMODE
     Public dmPaperLength As Short
     Public dmPaperWidth As Short
 End Structure
+
+Partial Public Module modSUPRINT
+
+    ''' <summary>The settings in force for each printer, as the programs change them to print and
+    ''' put them back (the system's own until changed).</summary>
+    Private ReadOnly _configuracoesImpressoras As New Dictionary(Of String, typDEVMODE)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>The system's default printer; False, the user told, when there is none.</summary>
+    Public Function supNomeImpressoraPadrao(ByRef parNome As String) As Boolean
+        Dim configuracao As New Drawing.Printing.PrinterSettings()
+        If String.IsNullOrEmpty(configuracao.PrinterName) OrElse Not configuracao.IsValid Then
+            supSMsgBox("Não há impressora padrão instalada.", MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        parNome = configuracao.PrinterName
+        Return True
+    End Function
+
+    ''' <summary>The printer's settings in force, to put back later.</summary>
+    Public Function supSalvaParametrosImpressora(ByVal parNome As String, ByRef parParametros As typDEVMODE) As Boolean
+        parParametros = ConfiguracaoImpressora(parNome)
+        Return True
+    End Function
+
+    ''' <summary>Puts back settings kept by supSalvaParametrosImpressora.</summary>
+    Public Function supRestauraParametrosImpressora(ByVal parNome As String, ByVal parParametros As typDEVMODE) As Boolean
+        _configuracoesImpressoras(parNome) = parParametros
+        Return True
+    End Function
+
+    ''' <summary>Sets one of the printer's settings, named by its DEVMODE field (1 orientation,
+    ''' 2 paper size, 4 paper length, 8 paper width, in tenths of a millimetre); False for another.</summary>
+    Public Function supGravaUnicoAtributoImpressora(ByVal parNome As String, ByVal parCampo As Integer, ByVal parValor As Integer) As Boolean
+        Dim configuracao = ConfiguracaoImpressora(parNome)
+        Select Case parCampo
+            Case 1 : configuracao.dmOrientation = CShort(parValor)
+            Case 2 : configuracao.dmPaperSize = CShort(parValor)
+            Case 4 : configuracao.dmPaperLength = CShort(parValor)
+            Case 8 : configuracao.dmPaperWidth = CShort(parValor)
+            Case Else : Return False
+        End Select
+        configuracao.dmFields = configuracao.dmFields Or parCampo
+        _configuracoesImpressoras(parNome) = configuracao
+        Return True
+    End Function
+
+    Private Function ConfiguracaoImpressora(ByVal parNome As String) As typDEVMODE
+        Dim configuracao As typDEVMODE
+        If _configuracoesImpressoras.TryGetValue(If(parNome, ""), configuracao) Then Return configuracao
+        configuracao.dmDeviceName = parNome
+        Try
+            Dim pagina = New Drawing.Printing.PrinterSettings With {.PrinterName = parNome}.DefaultPageSettings
+            configuracao.dmOrientation = If(pagina.Landscape, 2S, 1S)
+            configuracao.dmPaperSize = CShort(pagina.PaperSize.RawKind)
+            configuracao.dmPaperLength = CShort(pagina.PaperSize.Height * 0.254)
+            configuracao.dmPaperWidth = CShort(pagina.PaperSize.Width * 0.254)
+        Catch ex As Exception
+            ' A printer the system does not know keeps no settings of its own.
+        End Try
+        Return configuracao
+    End Function
+End Module

@@ -152,13 +152,26 @@ Partial Public Module modSUSQL
         End Using
     End Function
 
+    ''' <summary>Turns a number into SQL's form: point as decimal separator, no grouping.</summary>
+    Public Function supConverteNumeroFormatoAmericano(ByVal parValor As Object) As String
+        Return Convert.ToDecimal(If(parValor, 0)).ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     Public Function supIsNull(ByVal parValor As Object) As Boolean
         Return parValor Is Nothing OrElse IsDBNull(parValor)
     End Function
 
-    ''' <summary>Opens the program's transaction, unless one is open already.</summary>
+    ''' <summary>Set by a program that opens transactions inside others on purpose: the nested
+    ''' supBeginTrans is then joined to the open one without telling the user.</summary>
+    Public glbIgnoraMensagemTransacoesAninhadas As Boolean
+
+    ''' <summary>Opens the program's transaction; inside one already open it joins it (the user
+    ''' told, unless glbIgnoraMensagemTransacoesAninhadas).</summary>
     Public Sub supBeginTrans()
-        If glbInTransacao Then Exit Sub
+        If glbInTransacao Then
+            If Not glbIgnoraMensagemTransacoesAninhadas Then supSMsgBox("Já existe uma transação aberta: a nova faz parte dela.", MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.BeginTrans() Else BancoOuPadrao(Nothing).BeginTrans()
         glbInTransacao = True
     End Sub

@@ -121,6 +121,39 @@ Namespace Testes.SULib
             End Try
         End Sub
 
+        ''' <summary>A text report: the header's values and the columns' titles open each page, the
+        ''' columns' texts are laid out in their widths and alignments, a full page is turned (the
+        ''' program told by glbSaltouPagina), and the report asked to a file stays there.</summary>
+        <Fact>
+        Public Sub RelatorioEmArquivoComPaginas()
+            AbreBanco()
+            Try
+                supExecutaSQL("DROP TABLE IF EXISTS ParametrosRelatorio; CREATE TABLE ParametrosRelatorio (cdRelatorio INT, nmRelatorio VARCHAR(40), dsTituloPrincipal VARCHAR(80), dsCabecalho1 VARCHAR(80), dsCabecalho2 VARCHAR(80), nrLinhasPagina INT, inSaidaPadrao INT, inImprimeRodape VARCHAR(1), dsTextoFinal VARCHAR(80))")
+                supExecutaSQL("DROP TABLE IF EXISTS ColunasRelatorio; CREATE TABLE ColunasRelatorio (cdRelatorio INT, nrColuna INT, inColunaVisivel VARCHAR(1), dsTituloColuna VARCHAR(30), inAlinhamentoTitulo INT, tmColuna INT, inAlinhamentoDados INT)")
+                supExecutaSQL("INSERT INTO ParametrosRelatorio VALUES (179, 'Geral', '@', 'Referência: @', ' ', 10, 2, 'N', 'Fim.')")
+                supExecutaSQL("INSERT INTO ColunasRelatorio VALUES (179, 1, 'S', 'Nome', 0, 10, 0), (179, 2, 'S', 'Valor', 1, 8, 1)")
+                supParametrosConfiguracaoRelatorio("C", 0, "TESTE@@@.rel", -1, -1, 1)
+                Assert.True(supInicializaRelatorio(179, "<@Prefeitura@><@03/2024@><SR>", Nothing))
+                Dim saltos = 0
+                For i = 1 To 5
+                    glbColunas(1).dsTexto = "Item " & i
+                    glbColunas(2).dsTexto = (i * 10).ToString("0.00")
+                    supMontaImprimeLinhaDetalhe()
+                    If glbSaltouPagina Then saltos += 1
+                Next
+                supFinalizaRelatorio(Nothing)
+                Dim paginas = IO.File.ReadAllText(glbNomeArquivoDisco, Text.Encoding.GetEncoding(1252)).Split(vbFormFeed(0))
+                Assert.Equal(1, saltos)
+                Assert.Equal({"Prefeitura" & Space(58) & "Página: 0001", "Referência: 03/2024", New String("-"c, 80), "Nome          Valor", New String("-"c, 80), "Item 1        10,00"},
+                             paginas(0).Split({vbCrLf}, StringSplitOptions.None).Take(6).ToArray())
+                Assert.Equal("Item 5        50,00", paginas(0).Split({vbCrLf}, StringSplitOptions.None)(9))
+                Assert.Equal({"Prefeitura" & Space(58) & "Página: 0002", "", "Fim."}, paginas(1).Split({vbCrLf}, StringSplitOptions.None).Where(Function(l, i) i = 0 OrElse i >= 5).Take(3).ToArray())
+            Finally
+                glbDataBaseODBC.Close()
+                glbDataBaseODBC = Nothing
+            End Try
+        End Sub
+
         ''' <summary>The constraints on a column are listed (function 1) as the callers drop them.</summary>
         <Fact>
         Public Sub DependenciasDaColunaListadas()
