@@ -1,5 +1,6 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 Imports System.Data.Common
+Imports Microsoft.VisualBasic.CompilerServices
 
 ''' <summary>DAO-style database over an ADO.NET connection (ODBC in the programs).</summary>
 Partial Public Class DAODatabase
@@ -64,7 +65,9 @@ Partial Public Class DAODatabase
                 tabela.Load(leitor)
             End Using
         End Using
-        Return New DAORecordset(tabela)
+        Dim rs As New DAORecordset(tabela)
+        rs.DefineOrigem(Me, sql)
+        Return rs
     End Function
 
     Public Sub BeginTrans()
@@ -151,6 +154,13 @@ Public Class DAODBEngine
         Return _padrao.OpenDatabase(Name, Options, [ReadOnly], If(Connect, ""))
     End Function
 
+    ''' <summary>DAO CompactDatabase: the database file copied to the new name (without Jet nothing
+    ''' is compacted); the new name must not be taken (DAO's 3204).</summary>
+    Public Sub CompactDatabase(ByVal SrcName As String, ByVal DstName As String, Optional ByVal DstLocale As Object = Nothing, Optional ByVal Options As Object = Nothing, Optional ByVal SrcLocale As Object = Nothing)
+        If IO.File.Exists(DstName) Then Err.Raise(3204, , "O banco de dados já existe.")
+        IO.File.Copy(SrcName, DstName)
+    End Sub
+
     ''' <summary>DAO Idle: lets the engine finish its background work; with no Jet there is none.</summary>
     Public Sub Idle(Optional ByVal Action As Object = Nothing)
     End Sub
@@ -220,9 +230,11 @@ Partial Public Class DAORecordset
         End Get
     End Property
 
-    ''' <summary>The row the cursor is on (an error when there is none, as DAO's 3021).</summary>
+    ''' <summary>The row the cursor is on, or the one being added (an error when there is none, as
+    ''' DAO's 3021).</summary>
     Friend ReadOnly Property LinhaCorrente As DataRow
         Get
+            If _linhaNova IsNot Nothing Then Return _linhaNova
             If EOF OrElse BOF Then Throw New InvalidOperationException("Nenhum registro corrente.")
             Return _tabela.Rows(_posicao)
         End Get
@@ -255,11 +267,22 @@ Partial Public Class DAOField
         End Get
     End Property
 
-    ''' <summary>The value on the current row; a database null is DAONull.Value.</summary>
-    Public ReadOnly Property Value As Object
+    ''' <summary>The value on the current row; a database null is DAONull.Value. Set (between the
+    ''' recordset's Edit or AddNew and its Update), it takes the value as the column's type (Null,
+    ''' Nothing or DAONull as the database's null).</summary>
+    Public Property Value As Object
         Get
             Dim v = Linha(_coluna)
             Return If(TypeOf v Is DBNull, DAONull.Value, v)
         End Get
+        Set(value As Object)
+            _rs.ExigeEdicao()
+            If TypeOf value Is DAOField Then value = CType(value, DAOField).Value
+            If value Is Nothing OrElse TypeOf value Is DBNull OrElse TypeOf value Is DAONull Then
+                Linha(_coluna) = DBNull.Value
+            Else
+                Linha(_coluna) = Conversions.ChangeType(value, _coluna.DataType)
+            End If
+        End Set
     End Property
 End Class

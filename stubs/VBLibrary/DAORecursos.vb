@@ -497,3 +497,170 @@ Public Class DAOIndex
     Public Property Unique As Boolean
     Public Property Primary As Boolean
 End Class
+
+Partial Public Class DAORecordset
+    Private _banco As DAODatabase
+    Private _fonte As String
+    Private _emEdicao As Boolean
+    Private _linhaNova As DataRow
+    Private _originais As Object()
+    Private ReadOnly _pedacos As New HashSet(Of DataColumn)
+
+    ''' <summary>Where the rows came from: Update writes back to the one table the source reads.</summary>
+    Friend Sub DefineOrigem(ByVal banco As DAODatabase, ByVal fonte As String)
+        _banco = banco
+        _fonte = fonte
+    End Sub
+
+    ''' <summary>DAO Edit: the current row's values may be set, until Update writes them.</summary>
+    Public Sub Edit()
+        _originais = CType(LinhaCorrente.ItemArray.Clone(), Object())
+        _emEdicao = True
+        _pedacos.Clear()
+    End Sub
+
+    ''' <summary>DAO AddNew: a new row (every value Null) whose values may be set, until Update adds it.</summary>
+    Public Sub AddNew()
+        _linhaNova = _tabela.NewRow()
+        _emEdicao = True
+        _pedacos.Clear()
+    End Sub
+
+    ''' <summary>Setting a value is only allowed between Edit/AddNew and Update (DAO's 3020).</summary>
+    Friend Sub ExigeEdicao()
+        If Not _emEdicao Then Err.Raise(3020, , "Update ou CancelUpdate sem AddNew ou Edit.")
+    End Sub
+
+    ''' <summary>Whether AppendChunk already wrote to the column in this edit (the first one replaces
+    ''' the value, the next ones add to it).</summary>
+    Friend Function PrimeiroPedaco(ByVal coluna As DataColumn) As Boolean
+        Return _pedacos.Add(coluna)
+    End Function
+
+    ''' <summary>DAO Update: writes the edit to the table the recordset reads (the values changed, on
+    ''' the row found by its primary key, or by all its former values when the table has none), or
+    ''' inserts the new row and adds it to the recordset's rows. The options are DAO's and change
+    ''' nothing here.</summary>
+    Public Sub Update(Optional ByVal UpdateType As Integer = 1, Optional ByVal Force As Boolean = False)
+        ExigeEdicao()
+        Dim tabela = TabelaDaFonte()
+        If _linhaNova IsNot Nothing Then
+            Dim colunas = _tabela.Columns.Cast(Of DataColumn)().Where(Function(c) Not IsDBNull(_linhaNova(c))).ToList()
+            Dim sql = "INSERT INTO " & tabela & " (" & String.Join(", ", colunas.Select(Function(c) c.ColumnName)) & ") VALUES (" &
+                      String.Join(", ", colunas.Select(Function(c, i) _banco.Marcador(i))) & ")"
+            _banco.ExecutaComValores(sql, colunas.Select(Function(c) _linhaNova(c)).ToArray())
+            _tabela.Rows.Add(_linhaNova)
+            _linhaNova.AcceptChanges()
+            _linhaNova = Nothing
+        Else
+            Dim linha = _tabela.Rows(_posicao)
+            Dim mudadas = _tabela.Columns.Cast(Of DataColumn)().Where(Function(c) Not Object.Equals(_originais(c.Ordinal), linha(c))).ToList()
+            If mudadas.Count > 0 Then
+                Dim valores As New List(Of Object)
+                Dim sets As New List(Of String)
+                For Each c In mudadas
+                    sets.Add(c.ColumnName & " = " & _banco.Marcador(valores.Count))
+                    valores.Add(linha(c))
+                Next
+                Dim criterios As New List(Of String)
+                For Each c In ColunasQueAcham(tabela)
+                    If IsDBNull(_originais(c.Ordinal)) Then
+                        criterios.Add(c.ColumnName & " IS NULL")
+                    Else
+                        criterios.Add(c.ColumnName & " = " & _banco.Marcador(valores.Count))
+                        valores.Add(_originais(c.Ordinal))
+                    End If
+                Next
+                If criterios.Count = 0 Then Err.Raise(3027, , "Não é possível atualizar: o registro não se distingue na tabela " & tabela & ".")
+                Dim n = _banco.ExecutaComValores("UPDATE " & tabela & " SET " & String.Join(", ", sets) & " WHERE " & String.Join(" AND ", criterios), valores.ToArray())
+                If n = 0 Then Err.Raise(3197, , "Os dados foram alterados por outro usuário; a operação foi interrompida.")
+            End If
+            linha.AcceptChanges()
+        End If
+        _emEdicao = False
+        _originais = Nothing
+    End Sub
+
+    ''' <summary>The one table the source reads: a table's name, or the FROM of a query on one table
+    ''' (DAO's 3027 for one it cannot update).</summary>
+    Private Function TabelaDaFonte() As String
+        If _banco Is Nothing OrElse String.IsNullOrWhiteSpace(_fonte) Then Err.Raise(3027, , "Não é possível atualizar: o recordset não vem de uma tabela.")
+        Dim fonte = _fonte.Trim()
+        Dim m = Text.RegularExpressions.Regex.Match(fonte, "^SELECT\s.+?\sFROM\s+([^\s,()]+)(?:\s+(?:AS\s+)?\w+)?\s*(?:$|WHERE\s|ORDER\s)", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
+        If m.Success AndAlso Not Text.RegularExpressions.Regex.IsMatch(fonte, "\sJOIN\s", Text.RegularExpressions.RegexOptions.IgnoreCase) Then Return m.Groups(1).Value
+        If Not fonte.Contains(" ") Then Return fonte
+        Err.Raise(3027, , "Não é possível atualizar: a consulta não lê uma só tabela.")
+        Return Nothing
+    End Function
+
+    ''' <summary>The columns that find the row: the table's primary key when the recordset has all of
+    ''' it, else every column whose value compares (not binary, not long text).</summary>
+    Private Function ColunasQueAcham(ByVal tabela As String) As List(Of DataColumn)
+        Dim chave = _banco.ChavePrimaria(tabela)
+        If chave.Count > 0 AndAlso chave.All(Function(n) _tabela.Columns.Contains(n)) Then
+            Return chave.Select(Function(n) _tabela.Columns(n)).ToList()
+        End If
+        Return _tabela.Columns.Cast(Of DataColumn)().Where(Function(c) c.DataType IsNot GetType(Byte()) AndAlso
+                                                                 Not (c.DataType Is GetType(String) AndAlso (c.MaxLength < 0 OrElse c.MaxLength > 8000))).ToList()
+    End Function
+End Class
+
+Partial Public Class DAOField
+    ''' <summary>DAO AppendChunk: adds bytes (or text) to a binary or memo value being edited; the
+    ''' first piece after Edit or AddNew replaces what the field held.</summary>
+    Public Sub AppendChunk(ByVal Val As Object)
+        _rs.ExigeEdicao()
+        Dim pedaco = If(TypeOf Val Is Byte(), CType(Val, Byte()), Text.Encoding.Default.GetBytes(CStr(Val)))
+        Dim atual = Linha(_coluna)
+        If _rs.PrimeiroPedaco(_coluna) OrElse IsDBNull(atual) Then
+            Linha(_coluna) = If(_coluna.DataType Is GetType(String), CObj(Text.Encoding.Default.GetString(pedaco)), pedaco)
+        ElseIf TypeOf atual Is Byte() Then
+            Linha(_coluna) = CType(atual, Byte()).Concat(pedaco).ToArray()
+        Else
+            Linha(_coluna) = CStr(atual) & Text.Encoding.Default.GetString(pedaco)
+        End If
+    End Sub
+End Class
+
+Partial Public Class DAODatabase
+    ''' <summary>The placeholder of the n-th value of a statement (ODBC's ?, else @pN).</summary>
+    Friend Function Marcador(ByVal n As Integer) As String
+        Return If(TypeOf Connection Is Odbc.OdbcConnection OrElse TypeOf Connection Is OleDb.OleDbConnection, "?", "@p" & n)
+    End Function
+
+    ''' <summary>Runs a statement with its values bound in order; the rows it touched.</summary>
+    Friend Function ExecutaComValores(ByVal sql As String, ByVal valores As Object()) As Integer
+        Using cmd = CreateCommand(sql)
+            For i = 0 To valores.Length - 1
+                Dim p = cmd.CreateParameter()
+                p.ParameterName = "@p" & i
+                p.Value = If(valores(i), DBNull.Value)
+                cmd.Parameters.Add(p)
+            Next
+            RecordsAffected = cmd.ExecuteNonQuery()
+            Return RecordsAffected
+        End Using
+    End Function
+
+    ''' <summary>The columns of the table's primary key (none when the database does not tell).</summary>
+    Friend Function ChavePrimaria(ByVal tabela As String) As List(Of String)
+        Dim nome = tabela.Split("."c).Last().Trim("["c, "]"c)
+        Dim colunas As New List(Of String)
+        Try
+            Using cmd = CreateCommand("SELECT ccu.COLUMN_NAME FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS tc INNER JOIN INFORMATION_SCHEMA.CONSTRAINT_COLUMN_USAGE ccu ON ccu.CONSTRAINT_NAME = tc.CONSTRAINT_NAME AND ccu.TABLE_NAME = tc.TABLE_NAME WHERE tc.CONSTRAINT_TYPE = 'PRIMARY KEY' AND tc.TABLE_NAME = " & Marcador(0))
+                Dim p = cmd.CreateParameter()
+                p.ParameterName = "@p0"
+                p.Value = nome
+                cmd.Parameters.Add(p)
+                Using leitor = cmd.ExecuteReader()
+                    While leitor.Read()
+                        colunas.Add(leitor.GetString(0))
+                    End While
+                End Using
+            End Using
+        Catch ex As DbException
+            colunas.Clear()
+        End Try
+        Return colunas
+    End Function
+End Class

@@ -1,10 +1,12 @@
 ' Stand-in for the outside VB6-migration runtime (VBLibrary), which is not to be had here.
 Imports System.Drawing
 
-''' <summary>VB6's global key-code constants.</summary>
+''' <summary>VB6's global constants: key codes, Show's styles, colours.</summary>
 Public Module VB6Constants
     ''' <summary>Show's style: modal.</summary>
     Public Const vbModal As Short = 1
+    ''' <summary>Show's style: modeless.</summary>
+    Public Const vbModeless As Short = 0
     ''' <summary>MousePointer: the hourglass.</summary>
     Public Const vbHourglass As Short = VBRUN.MousePointerConstants.vbHourglass
     Public Const vbKeyBack As Short = 8
@@ -20,15 +22,37 @@ Public Module VB6Constants
     Public Const vbKeyRight As Short = 39
     Public Const vbKeyDown As Short = 40
     Public Const vbKeyDelete As Short = 46
+    Public Const vbKey0 As Short = 48
+    Public Const vbKey9 As Short = 57
+    Public Const vbKeyP As Short = 80
+    Public Const vbKeyF2 As Short = 113
     Public Const vbShiftMask As Short = 1
     Public Const vbCtrlMask As Short = 2
     Public Const vbAltMask As Short = 4
+    ''' <summary>A label's alignment: to the left.</summary>
+    Public Const vbLeftJustify As Short = VBRUN.AlignmentConstants.vbLeftJustify
+    ''' <summary>A back style or border: transparent (none).</summary>
+    Public Const vbTransparent As Short = 0
+    ''' <summary>Colours as VB6 gives them (OLE colours: &amp;HBBGGRR, system colours with the top bit set).</summary>
+    Public Const vbBlack As Integer = &H0
+    Public Const vbRed As Integer = &HFF
+    Public Const vbWhite As Integer = &HFFFFFF
+    Public Const vbWindowBackground As Integer = &H80000005
+    Public Const vbWindowFrame As Integer = &H80000006
 End Module
 
 ''' <summary>VBA's functions under their VB6 names.</summary>
 Public NotInheritable Class VBA
     Private Sub New()
     End Sub
+
+    ''' <summary>StrConv's conversions.</summary>
+    Public Enum VbStrConv
+        vbUpperCase = 1
+        vbLowerCase = 2
+        vbProperCase = 3
+        vbUnicode = 64
+    End Enum
 
     Public Shared Function Format6(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
         Return VB6Methods.Format6(Expression, Style, FirstDayOfWeek, FirstWeekOfYear)

@@ -96,6 +96,11 @@ Public Class VB6Label
         End Set
     End Property
 
+    ''' <summary>VB6 Drag: vbBeginDrag drags the label (see VB6Support.Drag6).</summary>
+    Public Sub Drag(Optional ByVal Action As Integer = VBRUN.DragConstants.vbBeginDrag)
+        VB6Support.Drag6(Me, Action)
+    End Sub
+
     Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
         MoveTw(Me, Left, Top, Width, Height)
     End Sub
@@ -146,6 +151,29 @@ End Class
 <VB6Object("VB.CheckBox")>
 Public Class VB6CheckBox
     Inherits CheckBox
+
+    Public Property HelpContextID As Integer
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
+    ''' <summary>VB6 Alignment: the box left of the caption (vbLeftJustify) or right of it (vbRightJustify).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Alignment As VBRUN.AlignmentConstants
+        Get
+            Return If(CheckAlign = ContentAlignment.MiddleRight, VBRUN.AlignmentConstants.vbRightJustify, VBRUN.AlignmentConstants.vbLeftJustify)
+        End Get
+        Set(value As VBRUN.AlignmentConstants)
+            CheckAlign = If(value = VBRUN.AlignmentConstants.vbRightJustify, ContentAlignment.MiddleRight, ContentAlignment.MiddleLeft)
+        End Set
+    End Property
 
     ''' <summary>VB6 KeyDown: KeyCode set to 0 swallows the key; Shift is 1 Shift, 2 Ctrl, 4 Alt.</summary>
     Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)

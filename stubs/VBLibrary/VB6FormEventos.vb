@@ -143,28 +143,117 @@ Partial Public Class VB6Form
         End Set
     End Property
 
-    ''' <summary>VB6 ActiveControl: the control that has the focus (a framework control as a whole).</summary>
+    ''' <summary>VB6 ActiveControl: the control that has the focus (a framework control as a whole),
+    ''' late-bound as VB6's (its Value, hWnd, ... are those of the control it is).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property ActiveControl6 As Control
+    Public ReadOnly Property ActiveControl6 As Object
         Get
             Return ActiveControl
         End Get
     End Property
 
-    ''' <summary>Width of the form's inner area, in twips.</summary>
-    <Browsable(False)>
-    Public ReadOnly Property ScaleWidth As Single
+    ''' <summary>VB6 MousePointer (vbHourglass shows the wait cursor; vbCustom keeps the form's own).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property MousePointer As Integer
         Get
-            Return VB6Support.PixelsToTwipsX(ClientSize.Width)
+            Return VB6Support.MousePointer6(Cursor)
         End Get
+        Set(value As Integer)
+            Dim c = VB6Support.Cursor6(value)
+            If c IsNot Nothing Then Cursor = c
+        End Set
     End Property
 
-    ''' <summary>Height of the form's inner area, in twips.</summary>
-    <Browsable(False)>
-    Public ReadOnly Property ScaleHeight As Single
+    ''' <summary>VB6 SetFocus of a form: makes it the active form.</summary>
+    Public Sub SetFocus()
+        MyBase.Activate()
+    End Sub
+
+    ''' <summary>VB6 PopupMenu: shows the menu's items at the mouse and returns when it is closed
+    ''' (after the Click of the item chosen).</summary>
+    Public Sub PopupMenu(ByVal Menu As VB6Menu)
+        Dim lista = Menu.DropDown
+        lista.Show(MousePosition)
+        While lista.Visible
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>The settings of the VB6 form's drawing methods (kept for them).</summary>
+    Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
+    Public Property DrawStyle As VBRUN.DrawStyleConstants = VBRUN.DrawStyleConstants.vbSolid
+
+    Private _scaleMode As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbTwips
+    Private _scaleWidth, _scaleHeight As Single
+
+    ''' <summary>VB6 ScaleMode: the unit of ScaleWidth/ScaleHeight and ScaleX/ScaleY (twips unless set);
+    ''' setting ScaleWidth or ScaleHeight makes it the user's scale (vbUser), the inner area then
+    ''' measuring what was set however the form is sized.</summary>
+    Public Property ScaleMode As VBRUN.ScaleModeConstants
         Get
-            Return VB6Support.PixelsToTwipsY(ClientSize.Height)
+            Return _scaleMode
         End Get
+        Set(value As VBRUN.ScaleModeConstants)
+            If value = VBRUN.ScaleModeConstants.VbUser AndAlso _scaleMode <> VBRUN.ScaleModeConstants.VbUser Then
+                _scaleWidth = ScaleWidth
+                _scaleHeight = ScaleHeight
+            End If
+            _scaleMode = value
+        End Set
+    End Property
+
+    ''' <summary>Twips in one unit of the scale, across (horizontal) or down.</summary>
+    Private Function TwipsPorUnidade(ByVal escala As VBRUN.ScaleModeConstants, ByVal horizontal As Boolean) As Double
+        Select Case escala
+            Case VBRUN.ScaleModeConstants.VbUser
+                Dim tamanho = If(horizontal, _scaleWidth, _scaleHeight)
+                Dim twips = If(horizontal, VB6Support.PixelsToTwipsX(ClientSize.Width), VB6Support.PixelsToTwipsY(ClientSize.Height))
+                Return If(tamanho = 0, 1, twips / tamanho)
+            Case VBRUN.ScaleModeConstants.vbPoints : Return 20
+            Case VBRUN.ScaleModeConstants.vbPixels : Return If(horizontal, VB6Support.TwipsPerPixelX, VB6Support.TwipsPerPixelY)
+            Case VBRUN.ScaleModeConstants.vbCharacters : Return If(horizontal, 120, 240)
+            Case VBRUN.ScaleModeConstants.vbInches : Return 1440
+            Case VBRUN.ScaleModeConstants.vbMillimeters : Return 1440 / 25.4
+            Case VBRUN.ScaleModeConstants.vbCentimeters : Return 1440 / 2.54
+            Case VBRUN.ScaleModeConstants.vbHimetric : Return 1440 / 2540
+            Case Else : Return 1
+        End Select
+    End Function
+
+    ''' <summary>VB6 ScaleX: a width from one scale into another (from HiMetric into the form's own
+    ''' scale unless told).</summary>
+    Public Function ScaleX(ByVal Width As Single, Optional ByVal FromScale As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbHimetric, Optional ByVal ToScale As Object = Nothing) As Single
+        Return CSng(Width * TwipsPorUnidade(FromScale, True) / TwipsPorUnidade(If(ToScale Is Nothing, _scaleMode, CType(ToScale, VBRUN.ScaleModeConstants)), True))
+    End Function
+
+    ''' <summary>VB6 ScaleY: a height from one scale into another.</summary>
+    Public Function ScaleY(ByVal Height As Single, Optional ByVal FromScale As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbHimetric, Optional ByVal ToScale As Object = Nothing) As Single
+        Return CSng(Height * TwipsPorUnidade(FromScale, False) / TwipsPorUnidade(If(ToScale Is Nothing, _scaleMode, CType(ToScale, VBRUN.ScaleModeConstants)), False))
+    End Function
+
+    ''' <summary>Width of the form's inner area, in its scale (twips unless set).</summary>
+    <Browsable(False)>
+    Public Property ScaleWidth As Single
+        Get
+            Return CSng(VB6Support.PixelsToTwipsX(ClientSize.Width) / TwipsPorUnidade(_scaleMode, True))
+        End Get
+        Set(value As Single)
+            ScaleMode = VBRUN.ScaleModeConstants.VbUser
+            _scaleWidth = value
+        End Set
+    End Property
+
+    ''' <summary>Height of the form's inner area, in its scale (twips unless set).</summary>
+    <Browsable(False)>
+    Public Property ScaleHeight As Single
+        Get
+            Return CSng(VB6Support.PixelsToTwipsY(ClientSize.Height) / TwipsPorUnidade(_scaleMode, False))
+        End Get
+        Set(value As Single)
+            ScaleMode = VBRUN.ScaleModeConstants.VbUser
+            _scaleHeight = value
+        End Set
     End Property
 
     ''' <summary>Width of the text in the form's font, in twips.</summary>

@@ -6,19 +6,91 @@ Imports VB = Microsoft.VisualBasic
 
 Partial Public Module VB6Methods
 
-    ''' <summary>VB6 Dir: the first file (or folder, with vbDirectory) that matches the path's
-    ''' pattern, "" when none.</summary>
-    Public Function Dir6(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
-        Dim caminho = If(PathName, "")
-        If (Attributes And FileAttribute.Directory) = FileAttribute.Directory AndAlso Directory.Exists(caminho) Then
-            Return Path.GetFileName(caminho.TrimEnd("\"c, "/"c))
+    Private _dirAchados As List(Of String)
+    Private _dirProximo As Integer
+
+    ''' <summary>VB6 Dir: the first entry that matches the path's pattern (files; folders too, "." and
+    ''' ".." first, with vbDirectory; a path ending in a separator lists the whole folder), "" when
+    ''' none. Without a path, the next entry of the last search ("" at its end).</summary>
+    Public Function Dir6(Optional ByVal PathName As String = Nothing, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
+        If PathName Is Nothing Then
+            If _dirAchados Is Nothing Then Err.Raise(5, , "Invalid procedure call or argument")
+            If _dirProximo >= _dirAchados.Count Then
+                _dirAchados = Nothing
+                Return ""
+            End If
+            _dirProximo += 1
+            Return _dirAchados(_dirProximo - 1)
         End If
-        Dim pasta = Path.GetDirectoryName(caminho)
-        If String.IsNullOrEmpty(pasta) Then pasta = Directory.GetCurrentDirectory()
-        Dim padrao = Path.GetFileName(caminho)
-        If padrao = "" OrElse Not Directory.Exists(pasta) Then Return ""
-        Dim achado = Directory.GetFiles(pasta, padrao).OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).FirstOrDefault()
-        Return If(achado Is Nothing, "", Path.GetFileName(achado))
+        Dim caminho = If(Path.DirectorySeparatorChar = "/"c, PathName.Replace("\"c, "/"c), PathName)
+        Dim pastas = (Attributes And FileAttribute.Directory) = FileAttribute.Directory
+        _dirAchados = New List(Of String)
+        _dirProximo = 0
+        If pastas AndAlso Not caminho.EndsWith(Path.DirectorySeparatorChar) AndAlso Directory.Exists(caminho) Then
+            _dirAchados.Add(Path.GetFileName(caminho))
+        Else
+            Dim pasta = Path.GetDirectoryName(caminho)
+            If String.IsNullOrEmpty(pasta) Then pasta = Directory.GetCurrentDirectory()
+            Dim padrao = Path.GetFileName(caminho)
+            If padrao = "" Then padrao = "*"
+            If Directory.Exists(pasta) Then
+                If pastas Then
+                    If padrao = "*" OrElse padrao = "*.*" Then _dirAchados.AddRange({".", ".."})
+                    _dirAchados.AddRange(Directory.GetDirectories(pasta, padrao).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d, StringComparer.OrdinalIgnoreCase))
+                End If
+                _dirAchados.AddRange(Directory.GetFiles(pasta, padrao).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase))
+            End If
+        End If
+        Return Dir6()
+    End Function
+
+    ''' <summary>VB6 FileDateTime: when the file was last written.</summary>
+    Public Function FileDateTime6(ByVal PathName As String) As Date
+        Return File.GetLastWriteTime(If(Path.DirectorySeparatorChar = "/"c, PathName.Replace("\"c, "/"c), PathName))
+    End Function
+
+    ''' <summary>VB6 Error: the message of the current error (or of the error number given).</summary>
+    Public Function Error6(Optional ByVal ErrorNumber As Object = Nothing) As String
+        If ErrorNumber Is Nothing Then Return Err.Description
+        Return VB.Conversion.ErrorToString(CInt(ErrorNumber))
+    End Function
+
+    ''' <summary>VB6 Mid: the text from Start (1-based), Length characters or to the end.</summary>
+    Public Function Mid6(ByVal Str As String, ByVal Start As Integer, Optional ByVal Length As Object = Nothing) As String
+        If Length Is Nothing Then Return VB.Strings.Mid(Str, Start)
+        Return VB.Strings.Mid(Str, Start, CInt(Length))
+    End Function
+
+    ''' <summary>VB6 Round: to that many decimal places, a half to the even digit (banker's rounding).</summary>
+    Public Function Round6(ByVal Number As Double, Optional ByVal NumDigitsAfterDecimal As Integer = 0) As Double
+        Return Math.Round(Number, NumDigitsAfterDecimal, MidpointRounding.ToEven)
+    End Function
+
+    Public Function Round6(ByVal Number As Decimal, Optional ByVal NumDigitsAfterDecimal As Integer = 0) As Decimal
+        Return Math.Round(Number, NumDigitsAfterDecimal, MidpointRounding.ToEven)
+    End Function
+
+    ''' <summary>Round of a value of any kind: a Decimal stays Decimal, anything else is a Double.</summary>
+    Public Function Round6(ByVal Number As Object, Optional ByVal NumDigitsAfterDecimal As Integer = 0) As Object
+        If TypeOf Number Is Decimal Then Return Round6(CDec(Number), NumDigitsAfterDecimal)
+        Return Round6(CDbl(Number), NumDigitsAfterDecimal)
+    End Function
+
+    ''' <summary>VB6 StrConv: upper, lower or proper case (each word's first letter upper case, the
+    ''' rest lower), or the bytes of a Windows-1252 text as a string (vbUnicode).</summary>
+    Public Function StrConv6(ByVal Str As Object, ByVal Conversion As VBA.VbStrConv, Optional ByVal LocaleID As Integer = 0) As Object
+        If Conversion = VBA.VbStrConv.vbUnicode Then
+            Dim bytes = TryCast(Str, Byte())
+            Return If(bytes IsNot Nothing, Text.Encoding.GetEncoding(1252).GetString(bytes), CStr(Str))
+        End If
+        Dim texto = If(Str Is Nothing OrElse TypeOf Str Is DBNull, "", CStr(Str))
+        Select Case Conversion
+            Case VBA.VbStrConv.vbUpperCase : Return texto.ToUpper()
+            Case VBA.VbStrConv.vbLowerCase : Return texto.ToLower()
+            Case VBA.VbStrConv.vbProperCase : Return CultureInfo.CurrentCulture.TextInfo.ToTitleCase(texto.ToLower())
+            Case Else : Err.Raise(5, , "Invalid procedure call or argument")
+        End Select
+        Return texto
     End Function
 
     ''' <summary>VB6 Load: creates the form's window (and runs its Load) without showing it.</summary>
@@ -169,7 +241,6 @@ Public NotInheritable Class VB6FileMethods
         VB.FileSystem.FileGet(FileNumber, Value, RecordNumber, ArrayIsDynamic, StringIsFixedLength)
     End Sub
 
-    ''' <summary>VB6 Print #: the values on one line.</summary>
     ''' <summary>VB6 Line Input #: the next line of the file (without its line break).</summary>
     Public Shared Function FileLineInput6(ByVal FileNumber As Integer) As String
         Return FileSystem.LineInput(FileNumber)
@@ -180,8 +251,14 @@ Public NotInheritable Class VB6FileMethods
         Return FileSystem.EOF(FileNumber)
     End Function
 
+    ''' <summary>VB6 Print #: the values on one line.</summary>
     Public Shared Sub FilePrintLine6(ByVal FileNumber As Integer, ParamArray Output As Object())
         VB.FileSystem.PrintLine(FileNumber, Output)
+    End Sub
+
+    ''' <summary>VB6 Print # ending in ";": the values with no line break after them.</summary>
+    Public Shared Sub FilePrint6(ByVal FileNumber As Integer, ParamArray Output As Object())
+        VB.FileSystem.Print(FileNumber, Output)
     End Sub
 
     ''' <summary>VB6 Put #: the value written in binary (a byte array as its bytes).</summary>

@@ -162,6 +162,8 @@ Public Class VB6UserControl
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
+    Public Property HelpContextID As Integer
+
     ''' <summary>VB6 Align: an alignable control docked at the top, bottom, left or right of its
     ''' form (vbAlignNone: where it was put).</summary>
     Public Property Align As VBRUN.AlignConstants
@@ -492,7 +494,7 @@ Public Class VB6ControlArray(Of T As Class)
         Next
     End Sub
 
-    Public Sub New(ByVal controls As T())
+    Public Sub New(ParamArray controls As T())
         For i = 0 To controls.Length - 1
             If controls(i) IsNot Nothing Then _items(i) = controls(i)
         Next

@@ -30,6 +30,23 @@ Public Enum VB6BackStyleConstants
     ovTransparente = 0
     fvbTransparent = 0
     vb6TransparentBackStyle = 0
+    VB6BS_Transparent = 0
+    VB6NoBackStyle = 0
+    vb6None = 0
+    Public_vb6transparent = 0
+    VB6vbBSTransparent = 0
+    VB6BackStyleTransparent = 0
+    VB6_Transparent = 0
+    Transparente = 0
+    VbBackStyleTransparent = 0
+    Trans = 0
+    SUTransparent = 0
+    vbdTransparent = 0
+    vb6StyleTransparent = 0
+    _Transparent = 0
+    TransparentBackStyle = 0
+    System_BackStyle_Transparent = 0
+    BKGND_TRANSPARENT = 0
 End Enum
 
 Public Enum VB6BorderStyleConstants
@@ -46,6 +63,27 @@ Public Enum VB6BorderStyleConstants
     cc1Fixed_Single = 1
     VB6_FixedSingle = 1
     vb6BorderStyleNone = 0
+    VB6NoBorder = 0
+    Public_vb6FixedSingle = 1
+    vb6BSNone = 0
+    vb6BorderStyleFixedSingle = 1
+    VB6Fixed = 1
+    NoBorder = 0
+    vb1FixedSingle = 1
+    vb0None = 0
+    cc0None = 0
+    VB6FixedNone = 0
+    vbdStatic = 1
+    vb6Fixed_Single = 1
+    vb6BorderFixedSingle = 1
+    ovFixedSingle = 1
+    fvbBorderNone = 0
+    _Fixed3D = 1
+    VB6vbFixedSingle = 1
+    System_BorderStyle_Fixed_Single = 1
+    FixedNone = 0
+    BorderStyleFixedSingle = 1
+    Transparent = 0
 End Enum
 
 Public Enum VB6AppearanceConstants
@@ -55,6 +93,16 @@ Public Enum VB6AppearanceConstants
     vb3D = 1
     vbFlat = 0
     ccFlat = 0
+    ssAPPEARANCE_FLAT = 0
+    vbAppearFlat = 0
+    vb6ButtonStandard = 1
+    VB6_Flat = 0
+    VB6FlatAppearance = 0
+    VB6_Appearance_Flat = 0
+    VB6_2D = 0
+    v2D = 0
+    cbFlat = 0
+    VB6_OCX_SUCOMCTL_FLATAPPEARANCE = 0
 End Enum
 
 Namespace VBRUN
@@ -62,6 +110,16 @@ Namespace VBRUN
     Public Enum ButtonConstants
         vbButtonStandard = 0
         vbButtonGraphical = 1
+        vbGraphical = vbButtonGraphical
+        vbbsGraphical = vbButtonGraphical
+        Graphical = vbButtonGraphical
+        cc3ButtonGraphical = vbButtonGraphical
+        VB6_ButtonPicture = vbButtonGraphical
+        vbCBS_Graphical = vbButtonGraphical
+        VBPicture = vbButtonGraphical
+        vbFlat = vbButtonStandard
+        vbCBThreeD = vbButtonStandard
+        vb6ccFlat = vbButtonStandard
     End Enum
 
     ''' <summary>VB6 FillStyle; the designer files name the values under several spellings (aliases).</summary>
@@ -99,6 +157,13 @@ Namespace VBRUN
         vbComboDropdown = 0
         vbComboSimple = 1
         vbComboDropdownList = 2
+        DropDownList = vbComboDropdownList
+        vbComboList = vbComboDropdownList
+        VB6_CBS_DropDownList = vbComboDropdownList
+        cboDropList = vbComboDropdownList
+        vb6cboList = vbComboDropdownList
+        cc2DropdownList = vbComboDropdownList
+        VB6CBSimpleCombo = vbComboSimple
     End Enum
 
     Public Enum AlignConstants
@@ -107,6 +172,14 @@ Namespace VBRUN
         vbAlignBottom = 2
         vbAlignLeft = 3
         vbAlignRight = 4
+        Align_VbAlignTop = vbAlignTop
+        Top = vbAlignTop
+        AlignTop = vbAlignTop
+        vb6AlignTop = vbAlignTop
+        cc1AlignTop = vbAlignTop
+        VB6_Top = vbAlignTop
+        ALIGN_TOP = vbAlignTop
+        VB6PicVScroll = vbAlignTop
     End Enum
 
     Public Enum DrawModeConstants
@@ -128,6 +201,18 @@ Namespace VBRUN
         vbFixedToolWindow = FixedToolWindow
         vbSizableToolWindow = SizableToolWindow
             vbFixedDialog = FixedDialog
+        vbBSDialog = FixedDialog
+        fbsFixedDialog = FixedDialog
+        vbBSFixedSingle = FixedSingle
+        vbThinBorder = FixedSingle
+        Fixed_Single = FixedSingle
+        fsSingle = FixedSingle
+        vbSingle = FixedSingle
+        [Single] = FixedSingle
+        cc1FixedSingle = FixedSingle
+        VB6_FixedSingle = FixedSingle
+        FormFixedSingle = FixedSingle
+        VbFixedNone = None
 End Enum
 
     ''' <summary>Where a VB6 form first appears.</summary>
@@ -136,8 +221,8 @@ End Enum
         vbStartUpOwner = 1
         vbStartUpScreen = 2
         vbStartUpWindowsDefault = 3
-            Manual = vbStartUpManual
-End Enum
+        Manual = vbStartUpManual
+    End Enum
 
     ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
     ''' <summary>Line's B and BF: a box, a filled box.</summary>
@@ -147,12 +232,16 @@ End Enum
         BoxFilled = 2
         B = Box
         BF = BoxFilled
+        Line = None
+        vbCbox = Box
     End Enum
 
     Public Enum VbMsgBoxStyle
         vbOKOnly = 0
         vbOKCancel = 1
         vbYesNo = 4
+        YesNo = vbYesNo
+        Question = vbQuestion
         vbCritical = 16
         vbQuestion = 32
         vbExclamation = 48
@@ -173,10 +262,59 @@ End Enum
         [Default] = vbDefault
     End Enum
 
+    ''' <summary>The unit of an object's own scale: the user's (ScaleWidth/ScaleHeight set by hand),
+    ''' twips, points, pixels, characters (120 twips wide, 240 high), inches, millimetres, centimetres.</summary>
     Public Enum ScaleModeConstants
         VbUser = 0
         vbTwips = 1
+        vbPoints = 2
         vbPixels = 3
+        vbCharacters = 4
+        vbInches = 5
+        vbMillimeters = 6
+        vbCentimeters = 7
+        vbHimetric = 8
+        Custom = VbUser
+        vb6Pixels = vbPixels
+    End Enum
+
+    ''' <summary>A picture box's border: none or a single line.</summary>
+    Public Enum BorderStyleConstants
+        vbBSNone = 0
+        vbFixedSingle = 1
+    End Enum
+
+    ''' <summary>A grid column's value list (VList): none, or its own (typed, edited or shown as pictures).</summary>
+    Public Enum VListStyleConstants
+        vbVLNone = 0
+        vbVLSTypedList = 0
+        vbVLEdit = 0
+        vbVLPicture = 1
+    End Enum
+
+    ''' <summary>How a form is shown: modeless or modal.</summary>
+    Public Enum FormShowConstants
+        vbModeless = 0
+        vbModal = 1
+        Modal = vbModal
+    End Enum
+
+    ''' <summary>Whether a control accepts OLE drops.</summary>
+    Public Enum OLEDropConstants
+        vbOLEDropNone = 0
+    End Enum
+
+    ''' <summary>The answers of a message box.</summary>
+    Public Enum vbMsgBoxResult
+        vbOK = 1
+        vbCancel = 2
+        vbAbort = 3
+        vbRetry = 4
+        vbIgnore = 5
+        vbYes = 6
+        vbNo = 7
+        Yes = vbYes
+        No = vbNo
     End Enum
 
     ''' <summary>Key codes: the Windows virtual-key codes.</summary>
