@@ -85,7 +85,7 @@ Module modPrincipal
             ' convertida em classe, pois assim, o sistema carrega automaticamente.
             CriarCamposVersaoBancoTodasEmpresas()
 
-            Homologacao.VerificarNomeProjetoHomologacaoDefinido(True)
+            modGlobal.Homologacao.VerificarNomeProjetoHomologacaoDefinido(True)
 
             'verifica nos arquivos com o piloto de projeto de homologacao se existe arquivo posterior ao ultimo executado do BD
             If New clsAtualizacao().UltimaSequenciaHomologacao() > 0 Then
@@ -257,7 +257,7 @@ UPDATE VERSAOBANCO SET
             Dim numeroSequenciaHomologacao As Integer = 0
             Dim msgAtualizar As String = $"Existe empresa com versão da Base de Dados diferente da versão ({Format6("5220100015", "###\.##\.##\-###", 0, 0)})."
 
-            If numeroSequenciaHomologacao > 0 Then msgAtualizar += Environment.NewLine + Environment.NewLine + $"Piloto do Projeto {Homologacao.NomeProjetoDeHomologacao}: Sequência {numeroSequenciaHomologacao}"
+            If numeroSequenciaHomologacao > 0 Then msgAtualizar += Environment.NewLine + Environment.NewLine + $"Piloto do Projeto {modGlobal.Homologacao.NomeProjetoDeHomologacao}: Sequência {numeroSequenciaHomologacao}"
             If Not String.IsNullOrWhiteSpace(projetoHomologacao) Then msgAtualizar += Environment.NewLine + Environment.NewLine + $"O sistema estava em processo piloto do projeto '{projetoHomologacao}'. Ao continuar com a atualização o projeto piloto será encerrado e não será permitindo retomar o piloto do mesmo projeto."
 
             msgAtualizar += Environment.NewLine + Environment.NewLine + "Deseja executar o processo de atualização?"
@@ -320,7 +320,7 @@ UPDATE VERSAOBANCO SET
         ' A pilot project recorded in the base blocks this build unless this run performed the
         ' version update.
         If Not String.IsNullOrEmpty(projetoHomologacao) And Not locAtualizouVersao Then
-            supSMsgBox($"O sistema está no projeto piloto {Homologacao.NomeProjetoDeHomologacao} que ainda não foi finalizado. {vbCrLf}{vbCrLf}Não é possível executar esta versão.", vbExclamation)
+            supSMsgBox($"O sistema está no projeto piloto {modGlobal.Homologacao.NomeProjetoDeHomologacao} que ainda não foi finalizado. {vbCrLf}{vbCrLf}Não é possível executar esta versão.", vbExclamation)
             Return False
         End If
 
@@ -356,7 +356,7 @@ UPDATE VERSAOBANCO SET
     Private Function VerificaProjetoHomologacaoFinalizado(nomeBase As String) As Boolean
         Dim sqlHomolFinalizada As String = $"
 SELECT TOP 1 1 FROM Paralelo_GPV
-WHERE LOWER(nmProjetoHomologacao) = '{Homologacao.NomeProjetoDeHomologacao.ToLower()}'
+WHERE LOWER(nmProjetoHomologacao) = '{modGlobal.Homologacao.NomeProjetoDeHomologacao.ToLower()}'
 "
         If supExisteSQL(sqlHomolFinalizada, 512, glbDatabaseEmpresaODBC) Then
             Return String.IsNullOrEmpty(LerEmpresaVersaoNomeProjetoHomologacao(nomeBase))
