@@ -66,7 +66,7 @@ Trata_Erro: supTrataErro(Err, Nothing)
             'vínculo com a tabela Pessoal, E EstCivSysalia com cdEstadoCivil
             glbSQL = "DELETE from SysaliaEstadoCivilAtuarial"
 
-            If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpTable, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpTable, glbPlataforma) Then
                 supRollback()
             Else
                 supCommitTrans()
@@ -118,7 +118,7 @@ Trata_Erro: Select Case supVerificaErro(Err)
        'vínculo com a tabela Pessoal, E EstCivSysalia com cdEstadoCivil
         glbSQL = "DELETE from SysaliaEstadoCivilAtuarial"
 
-        If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpTable, glbPlataforma) Then
+        If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpTable, glbPlataforma) Then
             GoTo Trata_Erro
         End If
 
@@ -129,7 +129,7 @@ Trata_Erro: Select Case supVerificaErro(Err)
 				' 4. This only works while every list label starts with a one-digit code.
 				glbSQL = glbSQL & "Values (" & locEstadoCivil(i).campo1 & "," & Mid(locEstadoCivil(i).campo3, 1, 1) & ")"
 
-                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpTable, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpTable, glbPlataforma) Then
                     GoTo Trata_Erro
                 End If
 			End If
@@ -215,7 +215,7 @@ Trata_Erro: supTrataErro(Err, Nothing)
         ' database.
         glbSQL = "Select * from EstadoCivil order by cdEstadoCivil"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, Constantes.snpForward_Only, glbPlataforma, snpEstadoCivil) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpForward_Only, glbPlataforma, snpEstadoCivil) Then
             Exit Sub
         End If
 
@@ -234,7 +234,7 @@ Trata_Erro: supTrataErro(Err, Nothing)
 
                 ' A failed lookup or a missing pairing leaves the row blank, which makes the user
                 ' pick a code before saving.
-                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpForward_Only, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpForward_Only, glbPlataforma) Then
                     locEstadoCivil(UBound6(locEstadoCivil, 1)).campo3 = ""
                 Else
                     If SULibrary.modSUSQL.glbSnapShot.EOF Then
@@ -301,7 +301,7 @@ Trata_Erro: supTrataErro(Err, Nothing)
 
 		glbSQL = "Select cdEstadoCivil, dsEstadoCivil from EstadoCivil"
 
-        If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpForward_Only, glbPlataforma, snpEstadoCivil) Then
+        If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpForward_Only, glbPlataforma, snpEstadoCivil) Then
             Exit Sub
         End If
 
@@ -441,7 +441,7 @@ Trata_Erro: supTrataErro(Err, Nothing)
 
                 ' Exclui is enabled only if at least one pairing is already stored.
                 glbSQL = "Select top 1 * from SysaliaEstadoCivilAtuarial "
-                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, Constantes.snpForward_Only, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, TipoRecordset.snpForward_Only, glbPlataforma) Then
                 End If
 
 				If Not SULibrary.modSUSQL.glbSnapShot.EOF Then

@@ -4,6 +4,9 @@ Imports SULibrary
 Partial Friend Class frmActRppsGera
 	Inherits frmBase
 	
+    ' The double quote that encloses a text value in funBuscaNmLotacao's query (supDuplicaAspas doubles it inside).
+    Private Const aspaDupla As String = """"
+
     Private Function funBuscaNmLotacao(parCdLotacao As String) As String
         Dim lclstrSQL As String
         Dim lclsnpLotacao As DAORecordset

@@ -1502,13 +1502,13 @@ TrataErro:
          strIfTrans = strIfTrans & "Values (" & Val(Me.mskcdIndicador.Text) & ","
          ' The description goes inside double quotes after supDuplicaAspas. The type is stored as
          ' the first letter of the combo text, "D" or "M".
-         strIfTrans = strIfTrans & "" & Chr$(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr$(34) & ",'"
+         strIfTrans = strIfTrans & "" & Chr(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr(34) & ",'"
          strIfTrans = strIfTrans & Mid(Me.cboIndicador.Text, 1, 1)
          strIfTrans = strIfTrans & "')"
          Call eSocial_LogParametrosCalculo_GPG_Grava("Indicador Econômico", "INC IndicadorEconomico-cdIndicador:" & Me.mskcdIndicador.Text)
       Else
          strIfTrans = "Update IndicadorEconomico Set DsIndicador = "
-         strIfTrans = strIfTrans & "" & Chr$(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr$(34) & ","
+         strIfTrans = strIfTrans & "" & Chr(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr(34) & ","
          strIfTrans = strIfTrans & "TpIndicador = '" & Mid(Me.cboIndicador.Text, 1, 1) & "' "
          strIfTrans = strIfTrans & "Where CdIndicador = " & Val(Me.mskcdIndicador.Text)
          Call eSocial_LogParametrosCalculo_GPG_Grava("Indicador Econômico", "ALT IndicadorEconomico-cdIndicador:" & Me.mskcdIndicador.Text)
@@ -1536,7 +1536,7 @@ TrataErro:
          If supFMsgBox("Este registro foi excluído, deseja recadastrar?", vbYesNo + vbQuestion) = vbYes Then
             strIfTrans = "Insert into IndicadorEconomico (CdIndicador,DsIndicador,TpIndicador) "
             strIfTrans = strIfTrans & "Values (" & Val(Me.mskcdIndicador.Text) & ","
-            strIfTrans = strIfTrans & "" & Chr$(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr$(34) & ",'"
+            strIfTrans = strIfTrans & "" & Chr(34) & supDuplicaAspas(Me.txtdsIndicador.Text) & Chr(34) & ",'"
             strIfTrans = strIfTrans & Mid(Me.cboIndicador.Text, 1, 1)
             strIfTrans = strIfTrans & "')"
             If Not supCreateRecordset(strIfTrans, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.CTN_EDITABLE_RECORDSET, glbPlataforma) Then

@@ -1,4 +1,3 @@
-Imports VS = VBLibrary.VB6Methods.Screen6
 Imports VBLibrary
 Imports GPExeHTML.modGPExeHTML
 Imports SULibrary
@@ -103,7 +102,7 @@ Friend Class frmFaixaParticipacao
     Private Sub mskcdPlano_ButtonClick() Handles mskcdPlano.ButtonClick
         Try
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             glbTituloConsulta = "Planos de Convênio"
             glbNomeTabela = "OperadoraConvenio"
@@ -143,7 +142,7 @@ Friend Class frmFaixaParticipacao
                 mskcdPlano.Text = glbItemSelect
             Else
                 supVoltaCampo(mskcdPlano)
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
 
@@ -155,7 +154,7 @@ Friend Class frmFaixaParticipacao
                 supVoltaCampo(mskcdPlano)
             End If
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Catch ex As Exception
             supTrataErro(Err, Nothing)
@@ -167,7 +166,7 @@ Friend Class frmFaixaParticipacao
 
         On Error GoTo Erro
 
-        VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         supBeginTrans()
 
@@ -186,7 +185,7 @@ Friend Class frmFaixaParticipacao
 
             supLimpaForm(Me)
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
             Exit Sub
         End If
@@ -194,7 +193,7 @@ Friend Class frmFaixaParticipacao
 
 Erro:
 
-        VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err())
             Case 1
@@ -213,7 +212,7 @@ Erro:
             ' normal exit turns it back on.
             cmdFaixaCalculoAnterior.Enabled = False
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             locCdPlano = Val(mskcdPlano.Text)
 
@@ -231,14 +230,14 @@ Erro:
                                   TipoRecordset.tpSomenteLeitura, glbPlataforma, _
                                   snpFaixaCalculo) Then
             Else
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdFaixaCalculoAnterior.Enabled = True
                 Exit Sub
             End If
 
             If snpFaixaCalculo.EOF Then
                 cmdFaixaCalculoAnterior.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Else
                 If mskcdPlano.Text = "" Then
@@ -259,7 +258,7 @@ Erro:
                 mskcdPlano.Enabled = False
                 supVoltaCampo(grdFaixa)
                 cmdFaixaCalculoAnterior.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             End If
 
         Catch ex As Exception
@@ -272,7 +271,7 @@ Erro:
 
         On Error GoTo TrataErro
 
-        VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
         glbSQL = "Select * from FaixaParticipacaoEmpresaFaixa " & _
             "where cdPlano = " & Val(mskcdPlano.Text)
@@ -339,21 +338,21 @@ Erro:
 
         supLimpaForm(Me)
 
-        VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
 ' A save step that returns False jumps here. supVerificaErro decides whether to retry the failed
 ' statement with Resume, clear the form, or just stop.
 Erro:
 
-        VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Select Case supVerificaErro(Err())
             Case 1
                 Resume
             Case 2
                 supLimpaForm(Me)
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Case Else
                 Exit Sub
@@ -386,7 +385,7 @@ TrataErro:
         Try
             cmdPrimeiroFaixaCalculo.Enabled = False
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             glbSQL = "Select top 1 * from FaixaParticipacaoEmpresaFaixa " & _
                         "WHERE CDOPERADORA = " & Val(glfcdOperadora)
@@ -399,14 +398,14 @@ TrataErro:
                                   TipoRecordset.tpSomenteLeitura, glbPlataforma, _
                                   snpFaixaCalculo) Then
             Else
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdPrimeiroFaixaCalculo.Enabled = True
                 Exit Sub
             End If
 
             If snpFaixaCalculo.EOF Then
                 cmdPrimeiroFaixaCalculo.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Else
                 ' Clearing comes before the plan code is set, because Limpa_Form empties
@@ -421,7 +420,7 @@ TrataErro:
                 mskcdPlano.Enabled = False
                 supVoltaCampo(grdFaixa)
                 cmdPrimeiroFaixaCalculo.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             End If
 
         Catch ex As Exception
@@ -436,7 +435,7 @@ TrataErro:
             cmdProximoFaixaCalculo.Enabled = False
             locCdPlano = Val(mskcdPlano.Text)
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             ' When the field is empty, Val gives 0, so this filter leaves out plan 0 ("Geral").
             glbSQL = "Select * from FaixaParticipacaoEmpresaFaixa " & _
@@ -449,7 +448,7 @@ TrataErro:
                                   TipoRecordset.tpSomenteLeitura, glbPlataforma, _
                                   snpFaixaCalculo) Then
             Else
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdProximoFaixaCalculo.Enabled = True
                 Exit Sub
             End If
@@ -457,7 +456,7 @@ TrataErro:
             If snpFaixaCalculo.EOF Then
                 cmdProximoFaixaCalculo.Enabled = True
                 snpFaixaCalculo.Close()
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Else
                 If mskcdPlano.Text = "" Then
@@ -478,7 +477,7 @@ TrataErro:
                 mskcdPlano.Enabled = False
                 supVoltaCampo(grdFaixa)
                 cmdProximoFaixaCalculo.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             End If
 
         Catch ex As Exception
@@ -493,7 +492,7 @@ TrataErro:
             ' The form is cleared before the query, so if the operator and month have no plans,
             ' the form stays empty.
             Limpa_Form()
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             glbSQL = "Select top 1 * from FaixaParticipacaoEmpresaFaixa " & _
                         "WHERE CDOPERADORA = " & Val(glfcdOperadora) & _
@@ -505,7 +504,7 @@ TrataErro:
                                   TipoRecordset.tpSomenteLeitura, glbPlataforma, _
                                   snpFaixaCalculo) Then
             Else
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdUltimoFaixaCalculo.Enabled = True
                 Exit Sub
             End If
@@ -513,7 +512,7 @@ TrataErro:
             If snpFaixaCalculo.EOF Then
                 cmdUltimoFaixaCalculo.Enabled = True
                 snpFaixaCalculo.Close()
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             Else
                 mskcdPlano.Text = snpFaixaCalculo("cdPlano").Value
@@ -524,7 +523,7 @@ TrataErro:
                 mskcdPlano.Enabled = False
                 supVoltaCampo(grdFaixa)
                 cmdUltimoFaixaCalculo.Enabled = True
-                VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             End If
 
         Catch ex As Exception
@@ -539,7 +538,7 @@ TrataErro:
 
             ajustaPropriedadesPadrao(Me)
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             locSelecionou = 0
 
@@ -550,7 +549,7 @@ TrataErro:
             ' The buffer starts with only the unused slot 0, which is zero band rows.
             ReDim locTabFaixa(0)
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Catch ex As Exception
             supTrataErro(Err, Nothing)
@@ -572,7 +571,7 @@ TrataErro:
     Private Sub Le_RegFaixaCalculo()
         Try
 
-            VS.MousePointer = VBRUN.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             locNrsegmento = 0
             ' The buffer is reset to the unused slot only, which means zero rows, before the loop
@@ -610,7 +609,7 @@ TrataErro:
 
             ' Once bands are loaded, the plan code is locked until the form is cleared.
             mskcdPlano.Enabled = False
-            VS.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Catch ex As Exception
             supTrataErro(Err, Nothing)

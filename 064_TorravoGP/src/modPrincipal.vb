@@ -676,7 +676,7 @@ WHERE HOST COLLATE DATABASE_DEFAULT = (SELECT hostname COLLATE DATABASE_DEFAULT 
     Private Function ExecutarVerificacoes(parProgresso As clsJanelaProgresso, locAtualizouVersao As Boolean) As Boolean
 
         ' Seven progress steps when tables are attached, otherwise five.
-        parProgresso.Show(mdiPrincipal, "Verificações", "Executando procedimentos necessários para o sistema.", , frmWaitProgressType.BarraProcessos, , , If(glbNecessitaAnexarTabelas, 7, 5))
+        parProgresso.Show(mdiPrincipal, "Verificações", "Executando procedimentos necessários para o sistema.", , frmWaitProgressType.wptWithSubProcess, , , If(glbNecessitaAnexarTabelas, 7, 5))
 
         If glbNecessitaAnexarTabelas Then
             parProgresso.SetProcessMessage("Tabelas anexadas. Verificando...")
@@ -1058,7 +1058,7 @@ WHERE HOST COLLATE DATABASE_DEFAULT = (SELECT hostname COLLATE DATABASE_DEFAULT 
             If UF = "ES" OrElse UF = "MS" Then
                 .DropDownItems.Clear()
                 ' // Para deixar o menu ainda com a opção TCMG, o evento click é substituido. 
-                AddHandler .Click, AddressOf mdiPrincipal.menuTribunalContas_Click
+                AddHandler .Click, AddressOf My.Forms.mdiPrincipal.menuTribunalContas_Click
             Else
                 Dim TCDefault As ToolStripMenuItem
                 TCDefault = .DropDownItems.OfType(Of ToolStripMenuItem).Where(Function(x As ToolStripMenuItem) x.Text.Replace("&", String.Empty).ToUpper() = UF).FirstOrDefault()
