@@ -249,7 +249,7 @@ Partial Public Class clrGeracaoEmpresa
         VB6FileMethods.FileOpen6(ArquivoFoto, locArquivo, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
 
         Dim snpAux As DAORecordset
-        Dim locBuffer As String = ""
+        Dim locBuffer As Byte()
         Dim locContador_deon As Double = Nothing
         If supCreateRecordset("Select * from Foto where cdPessoa = " & PcdPessoa, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.snpCursorLeitura, glbPlataforma, snpAux) Then
             VB6FileMethods.FileClose6(ArquivoFoto)

@@ -145,7 +145,7 @@ L1:
 		End If
 		' intInc is 0 for an insert and -1 for an update, which selects "INC" or "ALT" for the
 		' log entry.
-		supLogAtualizacao(sbbButtonBar.Menu, Switch(intInc = 0, "INC", intInc = -1, "ALT") & " Texto-cdTexto:" & mskcdTexto.Text)
+		supLogAtualizacao(sbbButtonBar.Menu, Interaction.Switch(intInc = 0, "INC", intInc = -1, "ALT") & " Texto-cdTexto:" & mskcdTexto.Text)
 		supCommitTrans()
 L0:
 		supLimpaForm(Form)

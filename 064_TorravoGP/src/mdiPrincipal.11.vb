@@ -415,11 +415,11 @@ Partial Friend Class mdiPrincipal
 			supLePermissoesFuncao(mnuRelatoriosMC)
 			supLog(mnuRelatoriosMC, "")
 
-			' The demonstrativo screen is also opened from menuRelatoriosDEFO with Desligamento.
+			' The demonstrativo screen is also opened from menuRelatoriosDEFO with Ferias.
 			' Each entry point sets the calculation group itself, right before Show, so the screen
 			' opens with the group for this menu item rather than whatever the other item last
 			' assigned.
-			GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Complementar
+			GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Salario13
 			GPForms.frmDemonstrativoFolha.Show(0, Nothing)
 
 		Catch ex As Exception
@@ -563,10 +563,10 @@ Partial Friend Class mdiPrincipal
             supLePermissoesFuncao(menuRelatoriosDEFO)
             supLog(menuRelatoriosDEFO, "")
 
-            ' This sets the Desligamento group for the same screen that mnuRelatoriosMC opens as
-            ' Complementar. The assignment must stay ahead of Show and must not be dropped, or the
+            ' This sets the Ferias group for the same screen that mnuRelatoriosMC opens as
+            ' Salario13. The assignment must stay ahead of Show and must not be dropped, or the
             ' group last set by the other item would still be there.
-            GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Desligamento
+            GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Ferias
             GPForms.frmDemonstrativoFolha.Show(0, Nothing)
 
         Catch ex As Exception

@@ -405,7 +405,7 @@ Partial Friend Class mdiPrincipal
             ' The controller belongs to a shared form instance, so the group is set on every
             ' opening. Otherwise the report would keep whatever calculation group the last caller
             ' put there. It must stay before Show.
-            GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Todos
+            GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.Rescisao
             GPForms.frmDemonstrativoFolha.Show()
         Catch ex As Exception
             supTrataErro(Err)

@@ -258,7 +258,7 @@ Partial Friend Class mdiPrincipal
 			' This sets the calculation group on the shared default instance of
 			' frmDemonstrativoFolha before it is shown, so the form opens configured for monthly
 			' calculations. The setting stays on that instance after this handler ends.
-			GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.CALCULOS_MENSAIS
+			GPForms.frmDemonstrativoFolha.Controlador.glfGrupoTipoCalculo = Enums.GrupoTipoCalculo.FolhaMensal
 			
 			
 			GPForms.frmDemonstrativoFolha.Show(0, Nothing)
