@@ -12,9 +12,6 @@ Imports GP.Global
 Public Class clrProgramaEspecifico
     Inherits SULibrary.SUControlador
 
-    ' The window with that title, to activate the program when it is already running (0 when none).
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-
     Private snpProgramaEspecifico As DAORecordset
 
     Private locNumeroArquivo As Short
