@@ -148,9 +148,9 @@ Public Class clsQueryField
         End Get
     End Property
 
-    Public ReadOnly Property AsDateNullable As Date?
+    Public ReadOnly Property AsDateNullable(Optional ByVal parPadrao As Date? = Nothing) As Date?
         Get
-            Dim valor As Object = ValueOrDef(Nothing)
+            Dim valor As Object = ValueOrDef(parPadrao)
             If IsNothing(valor) Then
                 Return Nothing
             Else

@@ -64,6 +64,10 @@ Public Enum enuUF As Short
     ' The names LC's callers give four of the states.
     <EnumValue("RJ", "Rio de Janeiro")> UF_RJ = RJ : <EnumValue("SP", "São Paulo")> São_Paulo = SP
     <EnumValue("SC", "Santa Catarina")> Santa_Catarina = SC : <EnumValue("RS", "Rio Grande do Sul")> Rio_Grande_Do_Sul = RS
+    ' The names the audit-court exports give the four states with a court layout (RS as RioGrandeOeste in its file layout).
+    <EnumValue("MG", "Minas Gerais")> MinasGerais = MG : <EnumValue("MG", "Minas Gerais")> MINAS_GERAIS = MG
+    <EnumValue("RS", "Rio Grande do Sul")> RioGrandeSul = RS : <EnumValue("RS", "Rio Grande do Sul")> RIO_GRANDE_SUL = RS : <EnumValue("RS", "Rio Grande do Sul")> RioGrandeOeste = RS
+    <EnumValue("SC", "Santa Catarina")> SantaCatarina = SC : <EnumValue("SP", "São Paulo")> SaoPaulo = SP
 End Enum
 
 ''' <summary>
@@ -175,6 +179,12 @@ Public Enum enuLeiLicitacao
     ''' <summary>14.133 - Licitações e Contratos Administrativos</summary>
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> LEI_14133 = 2
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133_21 = LEI_14133
+    ' More names LC gives the two laws; the concession law is none of them (no row of LEI_LICITACAO).
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei8666 = LEI_8666
+    <EnumValue("8.666", "Lei 8.666/93 - Normas Gerais para Licitações e Contratos")> Lei8666_1993 = LEI_8666
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133 = LEI_14133
+    <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei14133_2021 = LEI_14133
+    LeiConcessao = 3
 End Enum
 
 ''' <summary>

@@ -55,6 +55,91 @@ Public Module modEnuProcessoLC
     ServicoComumEngenharia
     <EnumValue("Serviço Especial de Engenharia")>
     ServicoEspecialEngenharia
+    ' The names LC's fixed tables give these purposes: the RS table lists them in this enum's order (its MG-only row is the 14th, as here); the SC table and the older RS one by their court codes.
+    <EnumValue("Compra")>
+    PROCESSO_ADMINISTRATIVO = Compra
+    <EnumValue("Serviço")>
+    DECLARACAO_BENEFICIOS_DECLARADOS = Servico
+    <EnumValue("Obra")>
+    DECLARACAO_BENEFICIOS_RESTITUIDOS = Obra
+    <EnumValue("Serviço de Engenharia")>
+    PROCESSO_JUDICIAL = ServicoEngenharia
+    <EnumValue("Concessão")>
+    TELA_ASSEMBLEIA = Concessao
+    <EnumValue("Locação de imóvel")>
+    TELA_SEFAZ = LocacaoImovel
+    <EnumValue("Permissão")>
+    MINISTERIO_PUBLICO = Permissao
+    <EnumValue("Trabalho Técnico")>
+    TELA_INVESTIGADOS = TrabalhoTecnico
+    <EnumValue("Trabalho Científico")>
+    CADASTRO = TrabalhoCientifico
+    <EnumValue("Trabalho Artístico")>
+    SEPARADOR_PLOTAGEM = TrabalhoArtistico
+    <EnumValue("Alienação de Bens")>
+    FISCALIZACAO_COOPERATIVA = AlienacaoBens
+    <EnumValue("Compras de TI")>
+    PROCESSO_LICITACAO = ComprasTI
+    <EnumValue("Serviços de TI")>
+    CONTRATO = ServicosTI
+    <EnumValue("Compras para Obras e/ou Serviços de Engenharia")>
+    TELA_COMUNICACAO_COMCOM_CASCAR = CompraObraServicoEngenharia_SomenteMG
+    <EnumValue("Concessão e Permissão de Uso de Bem Público")>
+    TELA_COMUNICACAO_TREINAMENTO = ConcessaoPermissaoUsoBemPublico
+    <EnumValue("Concessão e Permissão de Serviço Público")>
+    TELA_COMUNICACAO_GERENCIAL = ConcessaoPermissaoServicoPublico
+    <EnumValue("Compra e outros Serviços")>
+    TELA_COMUNICACAO_VISITAS_TECNICAS = CompraOutroServico
+    <EnumValue("Alienação de Bem Móvel")>
+    TELA_COMUNICACAO_ORIENTACOES_ESCRITAS_A_VONTADE_AO_ESCLARECIMENTO = AlienacaoBemMovel
+    <EnumValue("Alienação de Bem Imóvel")>
+    TELA_COMUNICACAO_ORIENTACOES_ESCRTAS_A_CONVENIENCIA_DA_FISCALIZACAO = AlienacaoBemImovel
+    <EnumValue("Serviço de Saúde")>
+    TELA_COMUNICACAO_PLANEJAMENTO = ServicoSaude
+    <EnumValue("Serviço de Manutenação de Veículos")>
+    TELA_COMUNICACAO_FISCALIZACAO = ServicoManutencaoVeiculo
+    <EnumValue("Contratação de Profissional do Setor Artístico")>
+    TELA_COMUNICACAO_DIVULGACAO = ContratacaoProfissionalArtistico
+    <EnumValue("Aquisição de imóvel")>
+    TELA_COMUNICACAO_AUTO_REGULARIZACAO = AquisicaoImovel
+    <EnumValue("Serviço Comum de engenharia")>
+    TELA_COMUNICACAO_APOIO_TECNICO = ServicoComumEngenharia
+    <EnumValue("Serviço Especial de Engenharia")>
+    PROCESSO_TRANSITO_JULGAGO = ServicoEspecialEngenharia
+    <EnumValue("Compra")>
+    AquisicaoMateriais = Compra
+    <EnumValue("Concessão e Permissão de Serviço Público")>
+    AlienacaoMoveis = ConcessaoPermissaoServicoPublico
+    <EnumValue("Locação de imóvel")>
+    Locacao = LocacaoImovel
+    <EnumValue("Trabalho Científico")>
+    Leilao = TrabalhoCientifico
+    <EnumValue("Trabalho Técnico")>
+    Concurso = TrabalhoTecnico
+    <EnumValue("Alienação de Bens")>
+    Convenios = AlienacaoBens
+    <EnumValue("Concessão e Permissão de Uso de Bem Público")>
+    Adesao = ConcessaoPermissaoUsoBemPublico
+    <EnumValue("Serviço de Engenharia")>
+    Infraestrutura = ServicoEngenharia
+    <EnumValue("Serviço de Manutenação de Veículos")>
+    Locacao_Veiculos = ServicoManutencaoVeiculo
+    <EnumValue("Obra")>
+    Obras_Edificacoes = Obra
+    <EnumValue("Serviço Comum de engenharia")>
+    Obras_Rodovias = ServicoComumEngenharia
+    <EnumValue("Serviço")>
+    Servicos_Exceto_Limpeza = Servico
+    <EnumValue("Compra e outros Serviços")>
+    Servicos_De_Alimentacao = CompraOutroServico
+    <EnumValue("Compra")>
+    Material_De_Escritorio = Compra
+    <EnumValue("Compras de TI")>
+    Material_De_Tecnologia_Da_Informacao = ComprasTI
+    <EnumValue("Compras para Obras e/ou Serviços de Engenharia")>
+    Materiais_De_Construcao = CompraObraServicoEngenharia_SomenteMG
+    <EnumValue("Serviço de Saúde")>
+    Medicamentos = ServicoSaude
   End Enum
 
   ''' <summary>
@@ -81,6 +166,34 @@ Public Module modEnuProcessoLC
     ServicosEngenharia = 9
     <EnumValue("Serviços de Saúde")>
     ServicosSaude = 10
+    ' The names LC gives these categories: its PNCP category table lists the ten in this order; its purposes table names them by the purposes each takes. Desconhecido is a purpose with no category (no row of PNCP_CATEGORIA_PROCESSO).
+    <EnumValue("Informática (TIC)")>
+    ConcessaoDireitoUso = Informatica_TIC
+    <EnumValue("Internacional")>
+    InternoAdministrativo = Internacional
+    <EnumValue("Locação Imóveis")>
+    IrLicitacao = LocacaoImoveis
+    <EnumValue("Mão de Obra")>
+    PermissaoUso = MaoDeObra
+    <EnumValue("Serviços de Saúde")>
+    DesapropriacaoAlienacao = ServicosSaude
+    <EnumValue("Compras")>
+    Administrativo = Compras
+    <EnumValue("Serviços")>
+    Cadastral = Servicos
+    <EnumValue("Obras")>
+    Precatorio = Obras
+    <EnumValue("Serviços de Engenharia")>
+    Judicial = ServicosEngenharia
+    <EnumValue("Locação Imóveis")>
+    Orçamentário = LocacaoImoveis
+    <EnumValue("Serviços de Saúde")>
+    Tributário = ServicosSaude
+    <EnumValue("Mão de Obra")>
+    Restituição = MaoDeObra
+    <EnumValue("Informática (TIC)")>
+    Procedimentos_Administrativos_Fiscais = Informatica_TIC
+    Desconhecido = 0
   End Enum
 
 
@@ -99,6 +212,46 @@ Public Module modEnuProcessoLC
     TODOS = 999
     <EnumValue("Nenhum")>
     NENHUM = 0
+    ' Names the audit-court exports (SP, RS, MG, SC) give these types: the bidding kinds are type 4, the two waivers 1 (CompraDireta: MG's and SC's court codes tell type 1 by its electronic flag) and 2 (Dispensa; Convite in the modality table's row 2), credentialing, public call and carona 3; ContratacoesDiversas is the filter for every type; the contract kinds (ContratoConvenio, Aditivo, Apostilamento) are no process type (-1).
+    <EnumValue("Processo Licitatório")>
+    Concorrencia = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    ConcorrênciaEletrônica = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    Concurso = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    Leilão = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    TomadaPreco = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    LicitacaoConcorrencia = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    LicitacaoTomadaPreco = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    LicitacaoLeilao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    LicitacaoCadastroPreQualificacao = Licitatorio
+    <EnumValue("Processo Licitatório")>
+    ProcessoLicitatorio = Licitatorio
+    <EnumValue("Dispensa por Justificativa")>
+    Dispensa = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Dispensa por Limite")>
+    CompraDireta = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    Convite = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Inexigibilidade")>
+    inexigibilidadeDispensa = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    CredenciamentoOriginario = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    chamadaPublica = inexigibilidade
+    <EnumValue("Inexigibilidade")>
+    tpCarona = inexigibilidade
+    <EnumValue("Todos")>
+    ContratacoesDiversas = TODOS
+    ContratoConvenio = -1
+    Aditivo = -1
+    Apostilamento = -1
     ' The names the process-type services use for the two kinds of waiver.
     <EnumValue("Dispensa por Limite")>
     DispensaPorLimite = DISPENSA_POR_LIMITE
@@ -289,6 +442,34 @@ Public Module modEnuProcessoLC
     ''' 999 lies outside the 0–8 range of the other members.
     ''' </summary>
     TODOS = 999
+    ' Names the audit-court exports give these modalities: the fixed table's rows 2, 6 and 7 (Tomada_de_Precos, DispensaLicitacao, Certame_de_Franquia) and its public call (Chamada_Publica, type 3 modality 1); the pregão (PR, tpmPregao); the invited bidders' convite (TP_TOMADA_PRECOS); the leilão kinds of SP; the waivers' modality 0; ContratacoesDiversas the filter for every modality; modalities no process has here (PreQualificacao, AdesaoRegistroPreco, Outras_RDC) are -1.
+    <EnumValue("Tomada de Preço")>
+    Tomada_de_Precos = TOMADA_PRECO
+    <EnumValue("Concorrência - Alienação de Bens")>
+    DispensaLicitacao = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    Certame_de_Franquia = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Chamamento Público/Credenciamento")>
+    Chamada_Publica = CHAMAMENTO_CREDENCIAMENTO
+    <EnumValue("Chamamento Público/Credenciamento")>
+    Credenciamento = CHAMAMENTO_CREDENCIAMENTO
+    <EnumValue("Pregão")>
+    PR = PREGAO
+    <EnumValue("Pregão")>
+    tpmPregao = PREGAO
+    <EnumValue("Convite")>
+    TP_TOMADA_PRECOS = CONVITE
+    <EnumValue("Concorrência - Alienação de Bens")>
+    Brasil_AlienacaoImoveis = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Leilão")>
+    Brasil_BensApreendidosDepositario = LEILAO
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    Brasil_ImoveisAdemanutencao = ALIENACAO_BENS_TOMADA_PRECO
+    DispensaII18666 = NENHUMA
+    ContratacoesDiversas = TODOS
+    PreQualificacao = -1
+    AdesaoRegistroPreco = -1
+    Outras_RDC = -1
     ' The names the process-type services use for the same modalities.
     Nenhum = NENHUMA
     <EnumValue("Chamamento Público/Credenciamento")>
@@ -345,6 +526,29 @@ Public Module modEnuProcessoLC
     CHAMAMENTO_PUBLICO = 3
     <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
     CARONA = 4
+    ' Names LC's tables and exports give these kinds (FL_CREDENCIAMENTO 0 none, -1 both, 1 works, 2 eventual, 3 services or purchases, 4 rural producer, as the modality table states); MG's three credentialing kinds share one court code.
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Nenhum = NAO_CREDENCIAMENTO
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento PR)")>
+    Ambos_Obra_ServicosOuCompras = CREDENCIAMENTO_PR
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    Obra = CREDENCIAMENTO_DEMAIS_ESTADOS
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    Eventual = CREDENCIAMENTO_MG
+    <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
+    ServicosOuCompras = CHAMAMENTO_PUBLICO
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    Produtor_Rural = CARONA
+    <EnumValue("Chamamento Público", "Inexigibilidade (Chamamento Público)")>
+    ChamadaPublica = CHAMAMENTO_PUBLICO
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    CredenciamentoChamadaPublica = CREDENCIAMENTO_MG
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    CredenciamentoInexigSemDisputa = CREDENCIAMENTO_DEMAIS_ESTADOS
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    InexigibilidadeTipo4 = CARONA
+    <EnumValue("Carona", "Inexigibilidade (Processo de Carona)")>
+    CONTRATO_CARONA_CREDENCIAMENTO = CARONA
     ' LC's names for the credentialing kinds that carry the "Chamamento Público/Credenciamento" label.
     <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
     Credenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS

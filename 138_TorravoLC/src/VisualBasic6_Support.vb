@@ -13,6 +13,14 @@ Friend Module VisualBasic6_Support
         End Get
     End Property
 
+    ''' <summary>VB6's Screen object, as the controllers set Screen.MousePointer (LC names no
+    ''' other member of System.Windows.Forms.Screen).</summary>
+    Public ReadOnly Property Screen As VBLibrary.VB6Screen
+        Get
+            Return VBLibrary.VB6Methods.Screen6
+        End Get
+    End Property
+
     Public ReadOnly Property App6 As VBLibrary.VB6App
         Get
             Return _app

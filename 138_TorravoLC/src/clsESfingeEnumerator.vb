@@ -158,6 +158,10 @@ Public Class clsESfingeEnumerator
         NOVA_PUBLICACAO_CONTRATO = 7
         MEDICAO_CONTRATO = 8
         SITUACAO_OBRA_SERV_ENG = 9
+        ' The subjects a republication or the homologation query also matches.
+        TCE_OCORRE_HOM = HOMOLOGACAO_LICITACAO
+        TCE_OCORRE_CONTR = CONTRATOS
+        FISCALIZACAOPROCESSOLICITATORIO = HOMOLOGACAO_LICITACAO
     End Enum
 
 
@@ -188,6 +192,12 @@ Public Class clsESfingeEnumerator
         PROCESSANDO = 2
         SUCESSO = 3
         ERRO = 4
+        ' Other names the queries give these states (the situation-of-works query writes the pending ones as 1, 4 and 2).
+        AGUARDANDO_REGISTRO_INFO = PROCESSANDO
+        A_TRANSMITIR = PENDENTE
+        OK = SUCESSO
+        TRANSMITIDO_SUCESSO = SUCESSO
+        Processado = SUCESSO
     End Enum
 
     Enum enuSituacaoTransmissaoConsulta As Byte
@@ -205,6 +215,8 @@ Public Class clsESfingeEnumerator
         ALTERAR = 3
         CANCELARALTERACAO = 4
         NENHUMA = 5
+        ' The sending of a record, as the queries name it (their literal 1).
+        INCLUSAO = ENVIAR
     End Enum
 
     Enum enuAbas
@@ -261,6 +273,13 @@ Public Class clsESfingeEnumerator
         <EnumValue("05", "Concessão e permissão de uso de bem público")> CONCESSAO_E_PERMISSAO_USO_BEM_PUBLICO = 5
         <EnumValue("06", "Aquisição de Bens")> AQUISICAO_BENS = 6
         <EnumValue("07", "Contratação de serviços")> CONTRATACAO_SERVICOS = 7
+        ' Names the pre-publication gives these objects: a waiver's object (code 4, as RetornaFinalidadeProcesso returns) and the kinds of work, supply and service.
+        <EnumValue("04", "Alienação de bens")> TipoDispensa = ALIENACAO_BENS
+        <EnumValue("02", "Obras e Serviços de Engenharia")> ObraPublica = OBRAS_E_SERVICOS_ENGENHARIA
+        <EnumValue("02", "Obras e Serviços de Engenharia")> ServicoEngenharia = OBRAS_E_SERVICOS_ENGENHARIA
+        <EnumValue("06", "Aquisição de Bens")> FornecimentoComMontagem = AQUISICAO_BENS
+        <EnumValue("07", "Contratação de serviços")> Servico = CONTRATACAO_SERVICOS
+        <EnumValue("07", "Contratação de serviços")> ServicoDeManutencao = CONTRATACAO_SERVICOS
     End Enum
 
     Enum enuTab35TipoPartProcesso
@@ -362,5 +381,22 @@ Public Class clsESfingeEnumerator
         REVOGACAO_SUSPENSAO = 11
         PUBLICACAO_ERRADA_REPUBLICACAO = 20
         CORRECAO_HOMOLOGACAO = 21
+        ' Names the cancellation services and queries give these occurrences; NENHUM is no occurrence (no filter on it).
+        NENHUM = 0
+        REVOGACAO = REVOGADA
+        ANULACAO = ANULADO
+        FRUSTRADA = FRACASSADA
+        SUSPENSAO = SUSPENSA
+        RETOMADA = REVOGACAO_SUSPENSAO
     End Enum
+    ''' <summary>
+    ''' The direct-contract process types (cdTipoProcesso 1 to 3) the SC queries leave out or keep
+    ''' below the 4,000 threshold.
+    ''' </summary>
+    Enum enuModalidades As Short
+        DISPENSA = 1
+        INEXIGIBILIDADE_CONC_PUBL = 2
+        INEXIGIBILIDADE = 3
+    End Enum
+
 End Class

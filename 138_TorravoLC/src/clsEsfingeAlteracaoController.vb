@@ -108,7 +108,7 @@ Public Class clsEsfingeAlteracaoController
         ' Set before Unload, so CancelaGravacaoTCE and CancelaGravacao then return True without
         ' asking.
         _gravou = True
-        Unload(Form)
+        Unload6(Form)
     End Sub
 
     ''' <summary>
@@ -136,7 +136,7 @@ Public Class clsEsfingeAlteracaoController
         ' second time.
         _gravou = True
         Form.CancelaGravacao = True
-        Unload(Form)
+        Unload6(Form)
         Return True
     End Function
 

@@ -59,7 +59,7 @@ Public MustInherit Class clsFENRETEC_ArquivoBase
     ''' </summary>
     Protected Function PossuiDiferencaComum(ByVal assunto As clsESfingeEnumerator.enuAssuntoTCE, ByVal arquivo As clsESfingeEnumerator.enuTabelaTCE, _
                                             ByVal nomeCampo As String, ByVal campoOriginal As Object, ByVal campoComparacao As Object, _
-                                            ByVal RetornaDescDetalhada As Func(Of Object, String)) As Boolean
+                                            Optional ByVal RetornaDescDetalhada As Func(Of Object, String) = Nothing) As Boolean
 
         Dim tamanhoCasasDecimais As Integer
 

@@ -194,7 +194,7 @@ Public Class clsFENRETEC_ArquivoContratoFactory
             .AppendLine("   AND IC.CDUNIDADEGESTORA = C.CDUNIDADEGESTORA")
             ' Only instruments of the Contrato type match, so an id whose instrument has another
             ' type returns no row.
-            .AppendLine(String.Format("   AND IC.TPINSTRUMENTOCONTRATUAL = {0}", CShort(clsTipoInstrumentoContratual.Contrato)))
+            .AppendLine(String.Format("   AND IC.TPINSTRUMENTOCONTRATUAL = {0}", CShort(enuTipoInstrumentoContratual.Contrato)))
             .AppendLine(" INNER JOIN PROCESSOLICITATORIO")
             .AppendLine("    ON IC.NRPROCESSO = PROCESSOLICITATORIO.NRPROCESSO")
             .AppendLine("   And IC.CDTIPOPROCESSO = PROCESSOLICITATORIO.CDTIPOPROCESSO")

@@ -237,7 +237,7 @@ Public Class clsFENRETEC_ArquivoContratoRepository
         sql.AppendLine("   AND IC.CDUNIDADEGESTORA = C.CDUNIDADEGESTORA")
         ' Restricts the join to instruments of the contract type. The composite key alone could
         ' match other instrument types.
-        sql.AppendLine($"   AND IC.TPINSTRUMENTOCONTRATUAL = {CShort(clsCNTInstrumentoContratual.enuTipoInstrumentoContratual.Contrato)}")
+        sql.AppendLine($"   AND IC.TPINSTRUMENTOCONTRATUAL = {CShort(enuTipoInstrumentoContratual.Contrato)}")
         sql.AppendLine(" INNER JOIN PROCESSOLICITATORIO")
         sql.AppendLine("    ON IC.NRPROCESSO = PROCESSOLICITATORIO.NRPROCESSO")
         sql.AppendLine("   And IC.CDTIPOPROCESSO = PROCESSOLICITATORIO.CDTIPOPROCESSO")

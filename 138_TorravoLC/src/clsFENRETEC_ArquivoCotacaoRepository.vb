@@ -53,7 +53,7 @@ Public Class clsFENRETEC_ArquivoCotacaoRepository
         ' For discount processes the total is either the bid percentage itself (table-discount
         ' type) or the estimated value less the discount, rounded to 2 places. Example: 150.00
         ' with 12.5% gives 150.00 - 18.75 = 131.25.
-        strSQL.AppendLine($" WHEN PL.INMAIORDESCONTOTABELA  = -1 THEN CASE WHEN TL.cdTipoLicitacaoTCE = {CShort(Global.[AS].Comum.modEnuProcessoLC.enuTipoLicitacaoTCE.DESCONTO_TABELA)} THEN PROPOSTA.VL_PERCENTUAL_PROPOSTA ELSE (I.VLCOTACAOITEM  - (round(I.VLCOTACAOITEM * PROPOSTA.VL_PERCENTUAL_PROPOSTA / 100, 2))) END ")
+        strSQL.AppendLine($" WHEN PL.INMAIORDESCONTOTABELA  = -1 THEN CASE WHEN TL.cdTipoLicitacaoTCE = {CShort(clsESfingeEnumerator.enuTab49TipoLicitacao.ALL_MAIOR_DESCONTO)} THEN PROPOSTA.VL_PERCENTUAL_PROPOSTA ELSE (I.VLCOTACAOITEM  - (round(I.VLCOTACAOITEM * PROPOSTA.VL_PERCENTUAL_PROPOSTA / 100, 2))) END ")
         strSQL.AppendLine(" ELSE (PROPOSTA.VLCOTACAOPROPOSTA * PROPOSTA.QTITEMPROPOSTA)	  ")
         strSQL.AppendLine(" END  VLTOTALPROPOSTA")
         strSQL.AppendLine(", Proposta.inVencedor ")

@@ -82,7 +82,7 @@ Public Class clsFENRETEC_ArquivoDocumentoContratoRepository
         sql.AppendLine("    ON TD.PKID = D.FK_TIPO_DOCUMENTO")
         sql.AppendLine("  LEFT JOIN TIPO_DOCUMENTO_ANEXO_TCE TDT")
         sql.AppendLine("    ON TDT.PKID = TD.FK_TIPO_DOCUMENTO_ANEXO_TCE")
-        sql.AppendLine($" WHERE D.TP_INSTRUMENTO_CONTRATUAL = {CShort(modEnuContrato.TipoInstrumentoContratual.CONTRATO)}")
+        sql.AppendLine($" WHERE D.TP_INSTRUMENTO_CONTRATUAL = {CShort(enuTipoInstrumentoContratual.Contrato)}")
         sql.AppendLine("   AND D.FL_ENVIAR_TCE = 1 ")
 
         ' An amendment id selects that amendment's documents only.

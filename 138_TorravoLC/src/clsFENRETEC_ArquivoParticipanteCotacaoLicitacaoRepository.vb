@@ -20,7 +20,7 @@ Public Class clsFENRETEC_ArquivoParticipanteCotacaoLicitacaoRepository
                     Dim participante As New clsFENRETEC_ArquivoParticipanteCotacaoLicitacao With {
                         .nomeParticipante = qry.Field("nmFornecedor").AsString,
                         .tipoPessoa = qry.Field("inPessoaFisicaJuridica").AsByte,
-                        .tipoParticipacao = If(qry.Field("CD_DETALHAMENTO_PESSOA").AsByte = 0, enuTipoParticipacao.Fornecedor, enuTipoParticipacao.Consorcio)
+                        .tipoParticipacao = If(qry.Field("CD_DETALHAMENTO_PESSOA").AsByte = 0, clsESfingeEnumerator.enuTab35TipoPartProcesso.PARTICIPANTE_ISOLADO, clsESfingeEnumerator.enuTab35TipoPartProcesso.CONSORCIO)
                     }
 
                     participante.codigoCfpCnpjParticipanteConsorcioEmpresaLider =

@@ -210,6 +210,31 @@ Public Class clsFENRETEC_ArquivoPrePublicacaoRepository
     End Function
 
     ''' <summary>
+    ''' The court's modality code (MODALIDADE_TCE) of the process, through the MODALIDADE row that
+    ''' matches all its modality flags, as MontaSql joins them; 0 when no row matches.
+    ''' </summary>
+    Public Shared Function RetornaModalidadeFENRETEC(processo As clsProcessoLicitatorio) As Byte
+        Dim sql As New StringBuilder
+
+        sql.AppendLine("SELECT MT.CD_MODALIDADE_TCE")
+        sql.AppendLine("  FROM ProcessoLicitatorio PL")
+        sql.AppendLine("  LEFT JOIN PROCESSOLICITATORIO_COMPLEMENTO PC ON PC.FK_PROCESSOLICITATORIO = PL.PKID")
+        sql.AppendLine(" INNER JOIN MODALIDADE M On M.CD_TIPO_PROCESSO = PL.cdTipoProcesso")
+        sql.AppendLine("                        And M.CD_TIPO_MODALIDADE = PL.cdTipoModalidade")
+        sql.AppendLine("                        And M.FL_REGISTRO_PRECO = PL.inRegistroPreco")
+        sql.AppendLine("                        And M.FL_CREDENCIAMENTO = PL.inCredenciamento")
+        sql.AppendLine("                        And M.FL_PREGAO_ELETRONICO = PL.inPregaoEletronico")
+        sql.AppendLine("                        And M.FL_CONCESSAO = PL.idConcessao")
+        sql.AppendLine("                        And M.FL_ELETRONICA = COALESCE(PC.IN_ELETRONICA, 0) ")
+        sql.AppendLine("                        And M.ID_LEI_LICITACAO = PL.ID_LEI_LICITACAO ")
+        sql.AppendLine(" INNER JOIN MODALIDADE_TCE MT On MT.PKID = M.FK_MODALIDADE_TCE")
+        sql.AppendLine(" WHERE PL.PKID = ?")
+
+        Dim codigo As Object = SULibrary.modSUSQL.supValorSQLParametros(sql.ToString, Nothing, processo.PKID)
+        Return If(codigo Is Nothing, CByte(0), CByte(codigo))
+    End Function
+
+    ''' <summary>
     ''' Translates the internal bidding type into the court's code for SC. The conversion to Byte
     ''' overflows above 255.
     ''' </summary>

@@ -113,11 +113,11 @@ Public Class clsFENRETEC_ArquivoService
     ''' non-blank numeroContratoEsfinge replaces only the "15/21" part and keeps the amendment
     ''' suffix.
     ''' </summary>
-    Public Shared Function FormataNumeroContratoAditivoGeracao(ByVal numeroContrato As Integer, ByVal ano As Short, ByVal numeroAditivo As Integer, ByVal numeroContratoEsfinge As String) As String
+    Public Shared Function FormataNumeroContratoAditivoGeracao(ByVal numeroContrato As Integer, ByVal ano As Short, Optional ByVal numeroAditivo As Integer = 0, Optional ByVal esfingeContrato As String = Nothing) As String
         Dim contrato As String = String.Format("{0}/{1}", numeroContrato, ano)
 
-        If Not String.IsNullOrWhiteSpace(numeroContratoEsfinge) Then
-            contrato = numeroContratoEsfinge
+        If Not String.IsNullOrWhiteSpace(esfingeContrato) Then
+            contrato = esfingeContrato
         End If
 
         If numeroAditivo = 0 Then
@@ -133,9 +133,9 @@ Public Class clsFENRETEC_ArquivoService
     ''' </summary>
     Public Shared Function FormataDocumento(ByVal inPessoaFisicaJuridica As Short, ByVal nrCNPJCPF As Long, ByVal nrDocumentoEstrangeiro As String) As String
 
-        If inPessoaFisicaJuridica = clsFENRETEC_ArquivoBase.enuTipoPessoaFisicaJuridica.PessoaFisica _
-            OrElse inPessoaFisicaJuridica = clsFENRETEC_ArquivoBase.enuTipoPessoaFisicaJuridica.PessoaJuridica Then
-            Return clsString.FillStrLeftZero(CStr(nrCNPJCPF), If(inPessoaFisicaJuridica = clsFENRETEC_ArquivoBase.enuTipoPessoaFisicaJuridica.PessoaFisica, 11, 14), False)
+        If inPessoaFisicaJuridica = enuTipoPessoa.PessoaFisica _
+            OrElse inPessoaFisicaJuridica = enuTipoPessoa.PessoaJuridica Then
+            Return clsString.FillStrLeftZero(CStr(nrCNPJCPF), If(inPessoaFisicaJuridica = enuTipoPessoa.PessoaFisica, 11, 14), False)
         Else
             Return nrDocumentoEstrangeiro
         End If

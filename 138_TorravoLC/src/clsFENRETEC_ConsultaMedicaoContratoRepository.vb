@@ -88,7 +88,7 @@ Public Class clsFENRETEC_ConsultaMedicaoContratoRepository
         sql.Append($" 						   		    AND FP.CD_UF = {dadosPrefeitura.cdUF}")
         sql.Append(" 								        AND FP.CD_FINALIDADE_PROCESSO = PL.tpCompra")
         sql.Append(" INNER JOIN FINALIDADE_PROCESSO_TCE FPT ON FPT.PKID = FP.FK_FINALIDADE_PROCESSO_TCE")
-        sql.Append($" AND FPT.CD_FINALIDADE_PROCESSO_TCE = {CInt(clsESfingeEnumerator.enuFinalidadeProcessoTCE.SERVICOS_ENGENHARIA_E_PARCERIA_PUBLICO_PRIVADA)}")
+        sql.Append($" AND FPT.CD_FINALIDADE_PROCESSO_TCE = {CInt(clsESfingeEnumerator.enuTab33TipoObjetoLicitacao.OBRAS_E_SERVICOS_ENGENHARIA)}")
 
         ' Extends the same ON clause: a quotation of exactly 330000 is included, anything below is
         ' excluded.

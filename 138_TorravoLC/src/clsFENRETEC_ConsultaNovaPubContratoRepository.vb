@@ -123,7 +123,7 @@ Public Class clsFENRETEC_ConsultaNovaPubContratoRepository
         ' PL is an alias that appears only in the text from RetornaSQLComumEventos, so this
         ' join must follow it.
         sql.AppendLine(" INNER JOIN INSTRUMENTOCONTRATUAL I ON I.ID_PROCESSOLICITATORIO = PL.PKID")
-        sql.AppendLine(String.Format(" 	AND I.TPINSTRUMENTOCONTRATUAL = {0}", CShort(enuTipoProcesso.CONTRATO)))
+        sql.AppendLine(String.Format(" 	AND I.TPINSTRUMENTOCONTRATUAL = {0}", CShort(enuTipoInstrumentoContratual.Contrato)))
         sql.AppendLine(" INNER JOIN CONTRATO C ON C.ID_INSTRUMENTOCONTRATUAL = I.ID")
         sql.AppendLine("  LEFT JOIN CONTRATO_COMPLEMENTO CC ON CC.ID_CONTRATO = C.PKID")
 

@@ -75,7 +75,7 @@ Public Class clsFENRETEC_ConsultaPublicacaoProcessoLicRepository
         ' These defaults cover null codes in a view row. When the view has no row, the COALESCEs
         ' below apply the same defaults, so an unsent organ publication counts as an inclusion
         ' with error.
-        sb.AppendLine($" 	OUTER APPLY (SELECT COALESCE(CODIGO_TIPO_OPERACAO,{CInt(enuTipoOcorrencia.Inclusao)}) AS TIPO_OPERACAO, ")
+        sb.AppendLine($" 	OUTER APPLY (SELECT COALESCE(CODIGO_TIPO_OPERACAO,{CInt(enuESFingeTipoOperacao.Inclusao)}) AS TIPO_OPERACAO, ")
         sb.AppendLine($" 						COALESCE(CODIGO_SITUACAO_TRANSMISSAO,{CInt(enuSitTransmissao.ERRO)}) AS SIT_TRANSMISSAO")
         sb.AppendLine(" 				   FROM VW_FENRETEC_REGESFINGE_ULT_OCORRE ")
         sb.AppendLine(" 				  WHERE ID_PUBLICACAO_ORGAO = PO.ID) AS PUB_ORGAO_ESFINGE 	")
@@ -90,9 +90,9 @@ Public Class clsFENRETEC_ConsultaPublicacaoProcessoLicRepository
         sb.AppendLine("  							 INNER JOIN PUBLICACAO_ORGAO PO3 ON PO3.ID = O3.ID_PUBLICACAO_ORGAO")
         sb.AppendLine("  							 INNER JOIN PUBLICACAO P3 ON P3.ID = PO3.ID_PUBLICACAO")
         sb.AppendLine("  							 WHERE P3.ID = MAX_SEQ.ID_PUBLICACAO")
-        sb.AppendLine($"  							   AND O3.CODIGO_TIPO_OPERACAO = {CInt(enuTipoOcorrencia.Inclusao)}")
+        sb.AppendLine($"  							   AND O3.CODIGO_TIPO_OPERACAO = {CInt(enuESFingeTipoOperacao.Inclusao)}")
         sb.AppendLine($"  							   AND O3.CODIGO_SITUACAO_TRANSMISSAO = {CInt(enuSitTransmissao.OK)})) ")
-        sb.AppendLine($" 			OR (NOT (COALESCE(PUB_ORGAO_ESFINGE.TIPO_OPERACAO,{CInt(enuTipoOcorrencia.Inclusao)}) = {CInt(enuTipoOcorrencia.Inclusao)}")
+        sb.AppendLine($" 			OR (NOT (COALESCE(PUB_ORGAO_ESFINGE.TIPO_OPERACAO,{CInt(enuESFingeTipoOperacao.Inclusao)}) = {CInt(enuESFingeTipoOperacao.Inclusao)}")
         sb.AppendLine($" 			     AND COALESCE(PUB_ORGAO_ESFINGE.SIT_TRANSMISSAO,{CInt(enuSitTransmissao.ERRO)}) = {CInt(enuSitTransmissao.ERRO)}))))")
         sb.AppendLine(" 	) AS P ON P.ID_PROCESSO_LICITATORIO = PL.PKID")
 

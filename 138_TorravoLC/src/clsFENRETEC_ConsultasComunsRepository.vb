@@ -142,7 +142,7 @@ Public Class clsFENRETEC_ConsultasComunsRepository
         sql.AppendLine("				INNER JOIN CONTRATO C ON C.ID_INSTRUMENTOCONTRATUAL = IC.ID")
         sql.AppendLine("				INNER JOIN CONTRATO_COMPLEMENTO CC ON CC.ID_CONTRATO = C.PKID")
         sql.AppendLine("			    WHERE IC.ID_PROCESSOLICITATORIO = PL.PKID")
-        sql.AppendLine(String.Format("			      AND IC.tpInstrumentoContratual = {0}) AS CONTRATO", CShort(clsESfingeEnumerator.enuTiposContratos.Contrato)))
+        sql.AppendLine(String.Format("			      AND IC.tpInstrumentoContratual = {0}) AS CONTRATO", CShort(enuTipoInstrumentoContratual.Contrato)))
 
         ' Before homologation, the process value is the quoted amount. Afterwards it is the
         ' adjudicated quantity times the first-ranked proposal price, rounded per item and then

@@ -25,6 +25,7 @@ Public Class clsFiltroEsfinge
     ''' <summary>
     ''' 999 goes through an implicit Integer-to-enum conversion whether or not the enum declares it.
     ''' </summary>
+    Public Const INDEFINIDO As Integer = 999
     Public Property CodigoTipoProcesso As enuTipoProcesso = 999
     Public Property CodigoTipoModalidade As enuTipoModalidade = 999
     Public Property AnoContrato As Int16 = 0

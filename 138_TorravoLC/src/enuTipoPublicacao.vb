@@ -10,4 +10,8 @@ Public Enum enuTipoPublicacao
     Homologacao = 8
     ' A contract's extract, as the publications of contracts are read.
     Extrato = Contrato
+    ' The names the e-Sfinge queries give the process's publication (edital) and the addendum's.
+    Editais = Processo
+    PublicacaodeProcesso = Processo
+    TERMO_ADITIVO = TermoAditivo
 End Enum
