@@ -252,6 +252,8 @@ Public Module modEnuProcessoLC
     ContratoConvenio = -1
     Aditivo = -1
     Apostilamento = -1
+    <EnumValue("Processo Licitatório")>
+    ConcorrenciaPublica_ConvitePregaoRDC = Licitatorio
     ' The names the process-type services use for the two kinds of waiver.
     <EnumValue("Dispensa por Limite")>
     DispensaPorLimite = DISPENSA_POR_LIMITE
@@ -470,6 +472,19 @@ Public Module modEnuProcessoLC
     PreQualificacao = -1
     AdesaoRegistroPreco = -1
     Outras_RDC = -1
+    ' TCE-MG's names for the modalities (enuModalidadeLicitatorio): its codes 2 and 3 take tomada de preço and concorrência with their alienação kinds, as SC's codes do; 7 the leilão.
+    <EnumValue("Concorrência")>
+    ConcorrenciaNacional = CONCORRENCIA
+    <EnumValue("Concorrência - Alienação de Bens")>
+    LeilaoNacional = ALIENACAO_BENS_CONCORRENCIA
+    <EnumValue("Tomada da Preço - Alienação de Bens")>
+    ChamadaPublicaLC101 = ALIENACAO_BENS_TOMADA_PRECO
+    <EnumValue("Concurso")>
+    ConcursoNacional = CONCURSO
+    <EnumValue("Pregão")>
+    PregaoNacional = PREGAO
+    <EnumValue("Leilão")>
+    LeilaoEstadual = LEILAO
     ' The names the process-type services use for the same modalities.
     Nenhum = NENHUMA
     <EnumValue("Chamamento Público/Credenciamento")>

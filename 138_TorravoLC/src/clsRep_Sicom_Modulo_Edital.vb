@@ -21,7 +21,7 @@ Public Class clsRep_Sicom_Modulo_Edital
         sb.AppendLine(" SELECT COALESCE(SHME.ID, 0) AS IdRemessa,")
         ' The flags use -1 for true so that CBool and the If tests in RetornaLista read them
         ' directly.
-        sb.AppendLine($" case Acao.Codigo when {CShort(clsTceMg.enuSicomAcaoModuloEdital.Homologado)} then -1 else 0 end as TransmitidoTce,")
+        sb.AppendLine($" case Acao.Codigo when {CShort(clsTceMg.enuAcao.TRANSMITIDO_TCE)} then -1 else 0 end as TransmitidoTce,")
         sb.AppendLine(" PL.cdUnidadeGestora AS CodigoUnidadeGestora, PL.PKID AS  ")
         sb.AppendLine("        IdProcessoLicitatorio, PL.dtAnoProcesso AS AnoProcesso, PL.cdTipoProcesso AS CodigoTipoProcesso, PL.cdTipoModalidade AS CodigoTipoModalidade, PL.nrProcesso ")
         sb.AppendLine("        AS NumeroProcesso, PL.nrModalidade AS NumeroModalidade, PL.inRegistroPreco AS EhRegistroPreco, MT.DS_MODALIDADE_TCE AS DescricaoModalidadeTce, ")
@@ -42,7 +42,7 @@ Public Class clsRep_Sicom_Modulo_Edital
         sb.AppendLine("  		   FROM PUBLICACAO_ORGAO PO1 ")
         ' The publication-type filter sits in the ON clause. Publications of any other type
         ' therefore leave PRO null and never match a process.
-        sb.AppendLine($"  		   LEFT JOIN PUBLICACAO P1 ON(P1.ID = PO1.ID_PUBLICACAO AND P1.ID_TIPO_PUBLICACAO = {CShort(clsTceMg.enuTipoPublicacao.TCE_MG)}) ")
+        sb.AppendLine($"  		   LEFT JOIN PUBLICACAO P1 ON(P1.ID = PO1.ID_PUBLICACAO AND P1.ID_TIPO_PUBLICACAO = {CShort(enuTipoPublicacao.Processo)}) ")
         sb.AppendLine("  		   LEFT JOIN PROCESSOLICITATORIO PRO ON(PRO.PKID = P1.ID_PROCESSO_LICITATORIO) ")
         ' Takes the earliest dated publication record, with ID breaking ties. That first
         ' publication is what fixes the reference month for an inexigibility.
@@ -123,9 +123,9 @@ Public Class clsRep_Sicom_Modulo_Edital
         sb.AppendLine($" WHERE PL.cdUnidadeGestora = {pOpcoesFiltro.CodigoUnidadeGestora} ")
         ' Credenciamento counts only when its own kind is not an inexigibility. Such processes go
         ' through the inexigibility type instead.
-        sb.AppendLine($"   AND ((PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.ConcorrenciaPublica_ConvitePregaoRDC)}) ")
-        sb.AppendLine($"     OR (PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.Credenciamento)} AND PL.inCredenciamento <> {CShort(clsTceMg.enuTipoProcessoCredenciamento.Inexigibilidade)}) ")
-        sb.AppendLine($"     OR (PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.Inexigibilidade)})) ")
+        sb.AppendLine($"   AND ((PL.cdTipoProcesso = {CShort(enuTipoProcesso.ConcorrenciaPublica_ConvitePregaoRDC)}) ")
+        sb.AppendLine($"     OR (PL.cdTipoProcesso = {CShort(enuTipoProcesso.Credenciamento)} AND PL.inCredenciamento <> {CShort(enuTipoCredenciamento.NAO_CREDENCIAMENTO)}) ")
+        sb.AppendLine($"     OR (PL.cdTipoProcesso = {CShort(enuTipoProcesso.Inexigibilidade)})) ")
         If pOpcoesFiltro.IdModalidadeTce > 0 Then
             sb.AppendLine($"   AND MT.PKID = {pOpcoesFiltro.IdModalidadeTce} ")
         End If
@@ -154,9 +154,9 @@ Public Class clsRep_Sicom_Modulo_Edital
                 End If
             End If
             If pOpcoesFiltro.SituacaoTransmissao = clsTceMg.enuSituacaoTransmissao.Pendente Then
-                sb.AppendLine($"   AND COALESCE(Acao.Codigo, 0)<>{CShort(clsTceMg.enuSicomAcaoModuloEdital.Homologado)}")
+                sb.AppendLine($"   AND COALESCE(Acao.Codigo, 0)<>{CShort(clsTceMg.enuAcao.TRANSMITIDO_TCE)}")
             ElseIf pOpcoesFiltro.SituacaoTransmissao = clsTceMg.enuSituacaoTransmissao.Transmitido Then
-                sb.AppendLine($"   AND COALESCE(Acao.Codigo, 0)={CShort(clsTceMg.enuSicomAcaoModuloEdital.Homologado)}")
+                sb.AppendLine($"   AND COALESCE(Acao.Codigo, 0)={CShort(clsTceMg.enuAcao.TRANSMITIDO_TCE)}")
             End If
             ' An empty FinalidadeTce list means no purpose filter. The list itself must not be
             ' Nothing.
@@ -179,18 +179,18 @@ Public Class clsRep_Sicom_Modulo_Edital
     Private Shared Function _retornaSqlPadraoCondicaoWhere(pOpcoesFiltro As clsObj_Sicom_Opcoes_Filtro) As String
         Dim sb As New Text.StringBuilder(String.Empty)
 
-        sb.AppendLine($" (PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.Inexigibilidade)} " &
-                      $"AND PL.cdTipoModalidade <> {CShort(clsTceMg.enuTipoModalidade.Concurso)} " &
+        sb.AppendLine($" (PL.cdTipoProcesso = {CShort(enuTipoProcesso.Inexigibilidade)} " &
+                      $"AND PL.cdTipoModalidade <> {CShort(enuTipoModalidade.Concurso)} " &
                       $"AND YEAR(PU.DATA_PUBLICACAO) = {pOpcoesFiltro.AnoReferencia} " &
                       $"AND MONTH(PU.DATA_PUBLICACAO) = {pOpcoesFiltro.MesReferencia}) ")
         ' An inexigibility expedited from 2020 onward with no publication yet is listed regardless
         ' of month. RetornaLista never marks it pending.
-        sb.AppendLine($" OR (PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.Inexigibilidade)} AND PL.cdTipoModalidade <> {CShort(clsTceMg.enuTipoModalidade.Concurso)} AND YEAR(PL.dtExpedicao) >= 2020 AND PU.DATA_PUBLICACAO IS NULL) ")
-        sb.AppendLine($" OR (PL.cdTipoProcesso = {CShort(clsTceMg.enuTipoProcesso.Inexigibilidade)} " &
-                      $"AND PL.cdTipoModalidade = {CShort(clsTceMg.enuTipoModalidade.Concurso)} " &
+        sb.AppendLine($" OR (PL.cdTipoProcesso = {CShort(enuTipoProcesso.Inexigibilidade)} AND PL.cdTipoModalidade <> {CShort(enuTipoModalidade.Concurso)} AND YEAR(PL.dtExpedicao) >= 2020 AND PU.DATA_PUBLICACAO IS NULL) ")
+        sb.AppendLine($" OR (PL.cdTipoProcesso = {CShort(enuTipoProcesso.Inexigibilidade)} " &
+                      $"AND PL.cdTipoModalidade = {CShort(enuTipoModalidade.Concurso)} " &
                       $"AND YEAR(PL.dtExpedicao) = {pOpcoesFiltro.AnoReferencia} " &
                       $"AND MONTH(PL.dtExpedicao) = {pOpcoesFiltro.MesReferencia}) ")
-        sb.AppendLine($" OR (PL.cdTipoProcesso IN({CShort(clsTceMg.enuTipoProcesso.ConcorrenciaPublica_ConvitePregaoRDC)}, {CShort(clsTceMg.enuTipoProcesso.Credenciamento)}) AND YEAR(PL.dtExpedicao) = {pOpcoesFiltro.AnoReferencia} AND MONTH(PL.dtExpedicao) = {pOpcoesFiltro.MesReferencia}) ")
+        sb.AppendLine($" OR (PL.cdTipoProcesso IN({CShort(enuTipoProcesso.ConcorrenciaPublica_ConvitePregaoRDC)}, {CShort(enuTipoProcesso.Credenciamento)}) AND YEAR(PL.dtExpedicao) = {pOpcoesFiltro.AnoReferencia} AND MONTH(PL.dtExpedicao) = {pOpcoesFiltro.MesReferencia}) ")
         ' Processes from before 2020 are listed only when explicitly flagged to generate the
         ' module.
         sb.AppendLine(" OR ((YEAR(PL.dtExpedicao) < 2020 OR YEAR(PU.DATA_PUBLICACAO) < 2020) AND PC_TCE.GERAR_MODULO_EDITAL = -1) ")
@@ -339,7 +339,7 @@ Public Class clsRep_Sicom_Modulo_Edital
                 End If
             Else
                 'Retorna Data de Expedição
-                If CShort(rst("CodigoTipoProcesso").Value) = clsTceMg.enuTipoProcesso.Inexigibilidade And Not CShort(rst("CodigoTipoModalidade").Value) = clsTceMg.enuTipoModalidade.Concurso Then
+                If CShort(rst("CodigoTipoProcesso").Value) = enuTipoProcesso.Inexigibilidade And Not CShort(rst("CodigoTipoModalidade").Value) = enuTipoModalidade.Concurso Then
                     If CStr(rst("DataPublicacao").Value) <> String.Empty Then
                         dataReferencia = rst("DataPublicacao").Value
                     End If
@@ -382,7 +382,7 @@ Public Class clsRep_Sicom_Modulo_Edital
 
             ' An unpublished inexigibility that is not a Concurso has no reference date yet, so it
             ' is never marked as pending.
-            If CShort(rst("CodigoTipoProcesso").Value) = clsTceMg.enuTipoProcesso.Inexigibilidade And Not CShort(rst("CodigoTipoModalidade").Value) = clsTceMg.enuTipoModalidade.Concurso And CStr(rst("DataPublicacao").Value) = String.Empty Then
+            If CShort(rst("CodigoTipoProcesso").Value) = enuTipoProcesso.Inexigibilidade And Not CShort(rst("CodigoTipoModalidade").Value) = enuTipoModalidade.Concurso And CStr(rst("DataPublicacao").Value) = String.Empty Then
                 incluirRemessaPendente = False
             Else
                 incluirRemessaPendente = Not CBool(rst("TransmitidoTce").Value)

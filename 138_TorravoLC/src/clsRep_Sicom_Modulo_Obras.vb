@@ -224,7 +224,7 @@ Public Class clsRep_Sicom_Modulo_Obras
                       ' Requires the generation month to equal the reference month and the
                       ' associated type code. And evaluates all three fields. The two branches
                       ' without a contract return zeros for these columns.
-                      Dim vPossuiEnvioNoMesAtual As Boolean = vQuery.Field("AnoGeracao").AsInteger = pOpcoesFiltro.AnoReferencia And vQuery.Field("MesGeracao").AsInteger = pOpcoesFiltro.MesReferencia And vQuery.Field("CodigoTipoEnvioTce").AsInteger = CShort(TipoCadastroLicitacaoTce.Associado)
+                      Dim vPossuiEnvioNoMesAtual As Boolean = vQuery.Field("AnoGeracao").AsInteger = pOpcoesFiltro.AnoReferencia And vQuery.Field("MesGeracao").AsInteger = pOpcoesFiltro.MesReferencia And vQuery.Field("CodigoTipoEnvioTce").AsInteger = CShort(clsTceMg.enuTipoCadastroLicitacao.CadastroInicial)
                       ' The unidade gestora comes from the filter, not the row. Only the first
                       ' branch filtered on it.
                       Dim vItem As New clsObj_Sicom_Modulo_Obras(vQuery.Field("AnoProcesso").AsShort,

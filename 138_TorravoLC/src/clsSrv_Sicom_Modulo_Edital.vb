@@ -271,7 +271,7 @@ Public Class clsSrv_Sicom_Modulo_Edital
         If clsRep_Sicom_Historico_Modulo_Edital.IsUltimoHistoricoTransmitido(pIdProcessoLicitatorio) Then
             Dim objEventoFuncionalidade As New clsEventoFuncionalidade(eventoFuncionalidade)
             Dim objFuncionalidade As New clsFuncionalidade(funcionalidade)
-            Dim Id As Integer = clsDAO_Sicom_Acao_Modulo_Edital.GetIDbyCodigo(enuSicomAcaoModuloEdital.Retificar)
+            Dim Id As Integer = clsDAO_Sicom_Acao_Modulo_Edital.GetIDbyCodigo(clsTceMg.enuAcao.PROCESSO_ALTERADO)
             objDAOSicomHistoricoModuloEdital = New clsDAO_Sicom_Historico_Modulo_Edital(Nothing, pIdProcessoLicitatorio, Nothing,
                                                                                         Id,
                                                                                         objEventoFuncionalidade.ID,

@@ -160,6 +160,8 @@ Public Class clsTceMg
         CadastroInicial
         Retificacao
         AnulacaoRevogacao
+        ' The first send, as the edital module names it.
+        Inclusao = CadastroInicial
     End Enum
 
     ''' <summary>
