@@ -78,6 +78,35 @@ Public Class clsTceRS
         PARCERIA_PUBLICO_PRIVADA = 9
         <EnumValue("PRI", "")>
         PRIVATIZACAO = 10
+        ' The names LC's RS tables give the finalities of the modality/type pairs (each name one finality, by the modalities and types it goes with) and of the documents (Nenhum: no finality of its own), and the purchase finalities the supply-type field asks.
+        <EnumValue("OSE", "")>
+        FaseDaInversaoComHabilitacao = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OUS", "")>
+        FaseRecursalDasAnteriores = OUTROS_SERVICOS
+        <EnumValue("ALB", "")>
+        JulgamentoDaPropostaDeLanceDeLeilao = ALIENACAO_BENS
+        <EnumValue("COM", "")>
+        TodasOpcoesAplicaveis = COMPRAS
+        <EnumValue("CON", "")>
+        FaseIsoladaDeAberturaComHabilitacao = CONCESSAO
+        <EnumValue("CSE", "")>
+        FaseIsoladaDaVenceComHabilitacao = COMPRAS_OUTROS_SERVICOS
+        <EnumValue("LOC", "")>
+        FaseDeJulgamento = LOCACOES
+        <EnumValue("PER", "")>
+        FaseIsoladaDeAberturaDeEnvelope = PERMISSAO
+        <EnumValue("COL", "")>
+        JulgamentoDaPropostaDeLance = CONCESSAO_LEI8987
+        <EnumValue("PPP", "")>
+        JulgamentoTecnicaPonderadaPelasDemais = PARCERIA_PUBLICO_PRIVADA
+        <EnumValue("PRI", "")>
+        FaseDePropostaOuLance = PRIVATIZACAO
+        <EnumValue("OUS", "")>
+        Nenhum = OUTROS_SERVICOS
+        <EnumValue("CSE", "")>
+        FINALIDADE_TCE_53_COMPRA_DE_MATERIAIS_E_OU_SERVICOS = COMPRAS_OUTROS_SERVICOS
+        <EnumValue("COM", "")>
+        FINALIDADE_TCE_82_COMPRA_UNICA_DE_MATERIAIS_ENGENHARIA = COMPRAS
     End Enum
 
     Public Enum enuModoDisputa
@@ -87,6 +116,9 @@ Public Class clsTceRS
         Combinado = 1
         <EnumValue("F", "Fechado")>
         Fechado = 2
+        ' LC's RS table's name for the combined mode.
+        <EnumValue("C", "Combinado")>
+        Mista = Combinado
     End Enum
 
     Public Enum enuPreQualificacaoLicitante
@@ -96,6 +128,13 @@ Public Class clsTceRS
         Geral = 1
         <EnumValue("N", "Não Realizada")>
         NaoRealizada = 2
+        ' The names LC's RS table gives them, in this order.
+        <EnumValue("E", "Específica")>
+        Exigida = Especifica
+        <EnumValue("G", "Geral")>
+        NaoExigida = Geral
+        <EnumValue("N", "Não Realizada")>
+        NaoSeAplica = NaoRealizada
     End Enum
 
     ''' <summary>
@@ -361,6 +400,191 @@ Public Class clsTceRS
         A74V = 90
         <EnumValue("Art. 24, inc. XXI, da Lei nº 8.666/93", "")>
         A24XXI = 91
+        ' The names LC's RS table links to modalities, one per legal basis: the public call's (CHP) to Lei 13.019's, the unenforceability's (PRI) to Art. 25/74 and then 13.019's, the waivers' (PRD, PDE) to Art. 24/75 and then the rest, each group in this enum's order. The stored code is the member's name, as the table's links read it.
+        <EnumValue("Lei Federal n° 13.019/14", "")>
+        CH_Artigo_29 = LF13019
+        <EnumValue("Art. 28, § 3º, inc. I, da Lei n° 13.303/2016", "")>
+        CH_Artigo_29_Outros = A28I
+        <EnumValue("Art. 28, § 3º, inc. II, da Lei n° 13.303/2016", "")>
+        CH_Art_29_CE = A28II
+        <EnumValue("Art. 25, 'caput', da Lei nº 8.666/93", "")>
+        IU_Duplicidade_Valores_Apropriados = A25CAPT
+        <EnumValue("Art. 25, inc. I, da Lei nº 8.666/93", "")>
+        BC_Conv_Dados_Inconsistentes = A25I
+        <EnumValue("Art. 25, inc. II, da Lei nº 8.666/93", "")>
+        BC_Conv_Monitoramento_Fora_Prazo_Legal = A25II
+        <EnumValue("Art. 25, inc. III, da Lei nº 8.666/93", "")>
+        BC_Conv_Projeto_Executivo = A25III
+        <EnumValue("Art. 74, ""caput"", da Lei nº 14.133/21", "")>
+        BC_Conv_Fiscalizacao_Obra_Nao_Apresentou_Dados_Conclusivos = A74CAPT
+        <EnumValue("Art. 74, inc. I, da Lei nº 14.133/21", "")>
+        BC_Conv_Deficiencias_Fiscalizacao = A74I
+        <EnumValue("Art. 74, inc. II, da Lei nº 14.133/21", "")>
+        BC_Conv_Falta_Identificacao_Material = A74II
+        <EnumValue("Art. 74, inc. III, alínea ""a"" da Lei n° 14.133/21", "")>
+        BC_Conv_Procedimento_Licitatorio = A74IIIA
+        <EnumValue("Art. 74, inc. III, alínea ""b"" da Lei n° 14.133/21", "")>
+        BC_Conv_Qualificacao_Tecnica_Empresas = A74IIIB
+        <EnumValue("Art. 74, inc. III, alínea ""c"" da Lei n° 14.133/21", "")>
+        BC_Conv_Indicios_Superfaturamento = A74IIIC
+        <EnumValue("Art. 74, inc. III, alínea ""d"" da Lei n° 14.133/21", "")>
+        BC_Conv_Vistoria_FUNDEB = A74IIID
+        <EnumValue("Art. 74, inc. III, alínea ""e"" da Lei n° 14.133/21", "")>
+        BC_Conv_Indicio_Grave_Prejuizo_Dano_Patrimonio = A74IIIE
+        <EnumValue("Art. 74, inc. III, alínea ""f"" da Lei n° 14.133/21", "")>
+        BC_Conv_Obras_Paralisadas = A74IIIF
+        <EnumValue("Art. 74, inc. III, alínea ""g"" da Lei n° 14.133/21", "")>
+        BC_Conv_Obras_Paralisadas_AreaSaude = A74IIIG
+        <EnumValue("Art. 74, inc. III, alínea ""h"" da Lei n° 14.133/21", "")>
+        BC_Conv_Obras_Paralisadas_FUNDEB = A74IIIH
+        <EnumValue("Art. 74, inc. IV, da Lei nº 14.133/21", "")>
+        BC_Conv_Obras_Paralisadas_Omisso = A74IV
+        <EnumValue("Art. 74, inc. V, da Lei nº 14.133/21", "")>
+        BC_Conv_Obras_Nao_Licitadas = A74V
+        <EnumValue("Art. 29, inc. I, da Lei n° 13.303/2016", "")>
+        BC_Conv_Omissao_Fiscalizacao_Obras = A29I
+        <EnumValue("Art. 29, inc. II, da Lei n° 13.303/2016", "")>
+        BC_Conv_Ausencia_Parecer_Tecnico = A29II
+        <EnumValue("Art. 29, inc. III, da Lei n° 13.303/2016", "")>
+        BC_Conv_Projetos_Deficientes = A29III
+        <EnumValue("Art. 29, inc. IV, da Lei n° 13.303/2016", "")>
+        BC_Conv_TARC_falha_Obras_Estrada = A29IV
+        <EnumValue("Art. 29, inc. IX, da Lei n° 13.303/2016", "")>
+        BC_Conv_TARC_falha_Sem_Visto_SAFU = A29IX
+        <EnumValue("Art. 29, inc. V, da Lei n° 13.303/2016", "")>
+        BC_Projeto_Executado_Defeituosamente = A29V
+        <EnumValue("Art. 29, inc. VI, da Lei n° 13.303/2016", "")>
+        BC_Conv_Qualificacao_Tecnica_Servidor = A29VI
+        <EnumValue("Art. 29, inc. VII, da Lei n° 13.303/2016", "")>
+        BC_Conv_FUNDEB_Aprovacao_Projeto = A29VII
+        <EnumValue("Art. 29, inc. VIII, da Lei n° 13.303/2016", "")>
+        BC_Conv_FUNDEB_Recursos_FUNDEB_Sem_Autorizacao = A29VIII
+        <EnumValue("Art. 29, inc. X, da Lei n° 13.303/2016", "")>
+        BC_Conv_Prejuizo_Direcao_Diversa_Interesse_Publico = A29X
+        <EnumValue("Art. 29, inc. XI, da Lei n° 13.303/2016", "")>
+        BC_Conv_Relatorio_Conclusivo_NAO_ANEXOU = A29XI
+        <EnumValue("Art. 24, inc. I, da Lei n° 8.666/93", "")>
+        BC_Convenio_Repasse = A24I
+        <EnumValue("Art. 24, inc. II, da Lei n° 8.666/93", "")>
+        CG_Metas = A24II
+        <EnumValue("Art. 24, inc. III, da Lei n° 8.666/93", "")>
+        ES_outrasVerbasRetidasXadolescente = A24III
+        <EnumValue("Art. 24, inc. IV, da Lei nº 8.666/93", "")>
+        ES_outrasVerbadePubliXadolescente = A24IV
+        <EnumValue("Art. 24, inc. V, da Lei nº 8.666/93", "")>
+        FC_Servidor_Publico = A24V
+        <EnumValue("Art. 24, inc. VII, da Lei nº 8.666/93", "")>
+        FC_Pessoas_Naturais = A24VII
+        <EnumValue("Art. 24, inc. VIII, da Lei nº 8.666/93", "")>
+        OS_Emprego_Publico_Art37 = A24VIII
+        <EnumValue("Art. 24, inc. X, da Lei nº 8.666/93", "")>
+        RP_Aplicacao_Estatal = A24X
+        <EnumValue("Art. 24, inc. XI, da Lei nº 8.666/93", "")>
+        PA_Terceirizados = A24XI
+        <EnumValue("Art. 24, inc. XII, da Lei nº 8.666/93", "")>
+        RP_impostosContrArtigo57ctn = A24XII
+        <EnumValue("Art. 24, inc. XIII, da Lei nº 8.666/93", "")>
+        DC_Imposto_Prejuizo = A24XIII
+        <EnumValue("Art. 24, inc. XVI, da Lei nº 8.666/93", "")>
+        PR_Transfer_Vinculadas = A24XVI
+        <EnumValue("Art. 24, inc. XVII, da Lei nº 8.666/93", "")>
+        PR_Transferencias_Voluntarias = A24XVII
+        <EnumValue("Art. 24, inc. XXIII, da Lei nº 8.666/93", "")>
+        DC_Transfer_Voluntarias = A24XXIII
+        <EnumValue("Art. 24, inc. XXIV, da Lei nº 8.666/93", "")>
+        DC_Reserves_Financ_Res_2150 = A24XXIV
+        <EnumValue("Art. 24, inc. XXVI, da Lei nº 8.666/93", "")>
+        PR_Destinos_Receitas = A24XXVI
+        <EnumValue("Art. 24, inc. XXVII, da Lei nº 8.666/93", "")>
+        ES_Funcoes_Essenciais_Justica = A24XXVII
+        <EnumValue("Art. 24, inc. XX, da Lei nº 8.666/93", "")>
+        ES_Repasse_Recursos = A24XX
+        <EnumValue("Art. 24, inc. XXII, da Lei nº 8.666/93", "")>
+        ES_Restos_Pagar = A24XXII
+        <EnumValue("Art. 24, inc. XXX, da Lei nº 8.666/93", "")>
+        DC_Restos_Pagar_Insuficiencia = A24XXX
+        <EnumValue("Art. 24, inc. XXXIV, da Lei nº 8.666/93", "")>
+        DC_Restos_Pagar_Vedacao = A24XXXIV
+        <EnumValue("Art. 75, inc. I, da Lei nº 14.133/21", "")>
+        PR_Destino_Receitas = A75I
+        <EnumValue("Art. 75, inc. II, da Lei nº 14.133/21", "")>
+        PR_Contabil_Vacancia = A75II
+        <EnumValue("Art. 75, inc. III, alínea ""a"" da Lei n° 14.133/21", "")>
+        BC_Capta_Recursos = A75IIIA
+        <EnumValue("Art. 75, inc. III, alínea ""b"" da Lei n° 14.133/21", "")>
+        BC_Crescto_Salarial = A75IIIB
+        <EnumValue("Art. 75, inc. IV, alínea ""a"" da Lei n° 14.133/21", "")>
+        BC_Metas_Fiscais = A75IVA
+        <EnumValue("Art. 75, inc. IV, alínea ""e"" da Lei n° 14.133/21", "")>
+        ES_Fundeb_Magisterio = A75IVE
+        <EnumValue("Art. 75, inc. IV, alínea ""j"" da Lei n° 14.133/21", "")>
+        DC_Fundeb = A75IVJ
+        <EnumValue("Art. 75, inc. IV, alínea ""k"" da Lei n° 14.133/21", "")>
+        ES_Parcela_Emenda_Bancada = A75IVK
+        <EnumValue("Art. 75, inc. IV, alínea ""l"" da Lei n° 14.133/21", "")>
+        PR_Parcelamento = A75IVL
+        <EnumValue("Art. 75, inc. IV, alínea ""m"" da Lei n° 14.133/21", "")>
+        PR_Contas_Judiciais = A75IVM
+        <EnumValue("Art. 75, inc. IX, da Lei nº 14.133/21", "")>
+        PR_Transferencia_Estados = A75IX
+        <EnumValue("Art. 75, inc. VII, da Lei nº 14.133/21", "")>
+        CD_Confiscos = A75VII
+        <EnumValue("Art. 75, inc. VIII, da Lei nº 14.133/21", "")>
+        PA_Publicidade_Oficial = A75VIII
+        <EnumValue("Art. 75, inc. XI, da Lei nº 14.133/21", "")>
+        PA_Universidades = A75XI
+        <EnumValue("Art. 75, inc. XIII, da Lei nº 14.133/21", "")>
+        FC_Cargos_Comissionados = A75XIII
+        <EnumValue("Art. 75, inc. XIV, da Lei nº 14.133/21", "")>
+        FC_Estimativa_IMPACTO_ORCAMENTARIO_FINANCEIRO = A75XIV
+        <EnumValue("Art. 75, inc. XV, da Lei nº 14.133/21", "")>
+        PA_Revisão_Geral = A75XV
+        <EnumValue("Art. 75, inc. XVI, da Lei nº 14.133/21", "")>
+        ES_Emendas_Individuais_Ministros = A75XVI
+        <EnumValue("Art. 24, inc. XXI, da Lei nº 8.666/93", "")>
+        ES_Emenda_Bancada_Parlamentares = A24XXI
+        <EnumValue("Art. 29, inc. XII, da Lei n° 13.303/2016", "")>
+        DC_Destinacao_Cultura = A29XII
+        <EnumValue("Art. 29, inc. XIII, da Lei n° 13.303/2016", "")>
+        PA_Tratamento_Diferenciado_Pequenas_Empresas = A29XIII
+        <EnumValue("Art. 29, inc. XIV, da Lei n° 13.303/2016", "")>
+        DC_Diversos = A29XIV
+        <EnumValue("Art. 29, inc. XV, da Lei n° 13.303/2016", "")>
+        RP_Desbloqueio_Judicial = A29XV
+        <EnumValue("Art. 29, inc. XVI, da Lei n° 13.303/2016", "")>
+        PA_Emendas_Parlamentares = A29XVI
+        <EnumValue("Art. 29, inc. XVII, da Lei n° 13.303/2016", "")>
+        PA_JuridicaObras = A29XVII
+        <EnumValue("Art. 29, inc. XVIII, da Lei n° 13.303/2016", "")>
+        RP_Convenio = A29XVIII
+        <EnumValue("Art. 30 da Lei nº 13.019/14", "")>
+        PA_ObraPublica = A30
+        <EnumValue("Art. 30, inc. I da Lei n° 13.303/2016", "")>
+        PA_Serv_Publico = A30I
+        <EnumValue("Art. 30, inc. II, alínea ""a"" da Lei n° 13.303/2016", "")>
+        PA_Cargos_Funcao = A30IIA
+        <EnumValue("Art. 30, inc. II, alínea ""b"" da Lei n° 13.303/2016", "")>
+        PR_Dív_Fundos_PREV = A30IIB
+        <EnumValue("Art. 30, inc. II, alínea ""c"" da Lei n° 13.303/2016", "")>
+        ES_Dív_Fundos_PREV = A30IIC
+        <EnumValue("Art. 30, inc. II, alínea ""d"" da Lei n° 13.303/2016", "")>
+        ES_Pessoal_Consignacoes = A30IID
+        <EnumValue("Art. 30, inc. II, alínea ""e"" da Lei n° 13.303/2016", "")>
+        BC_Legislação_Citada = A30IIE
+        <EnumValue("Art. 30, inc. II, alínea ""f"" da Lei n° 13.303/2016", "")>
+        IU_supressão_valores = A30IIF
+        <EnumValue("Art. 30, inc. II, alínea ""g"" da Lei n° 13.303/2016", "")>
+        IU_Acrescimo_Valores = A30IIG
+        <EnumValue("Art. 31 da Lei nº 13.019/14", "")>
+        IU_Alteracao_Valores = A31
+        <EnumValue("Outra", "")>
+        IU_Estorno_Valores = OUTI
+        <EnumValue("Outra", "")>
+        IU_Reclassificacao_Valores = OUTC
+        <EnumValue("Outra", "")>
+        ES_Transfer_Vinculadas = OUTD
+        <EnumValue("Art. 30, ""caput"", da Lei n° 13.303/2016", "")>
+        ES_Transfer_Voluntarias = A30CAPT
     End Enum
 
     ''' <summary>
@@ -412,6 +636,17 @@ Public Class clsTceRS
         RHP = 3
         <EnumValue("Recurso da proposta/projeto", "")>
         RPP = 4
+        ' The names LC's RS table gives the five recourses (by the modalities each goes with: leilão's the bids', concurso's the project's, pregão's the joint one).
+        <EnumValue("Recurso de Habilitação", "")>
+        Pedido_de_Reexame = RHA
+        <EnumValue("Recurso de Proposta", "")>
+        Embargos_de_Declaracao = RPR
+        <EnumValue("Recurso de Credenciamento/Lances", "")>
+        Embargos_de_Declaracao_LEI = RCL
+        <EnumValue("Recurso de Habilitação/Proposta", "")>
+        Requerimento_de_Desrespeito = RHP
+        <EnumValue("Recurso da proposta/projeto", "")>
+        Embargos_de_Nulidade = RPP
     End Enum
 
 #End Region

@@ -358,6 +358,29 @@ Public Module modEnuProcessoLC
     PRE_QUALIFICACAO = 11
     <EnumValue("Credenciamento")>
     CREDENCIAMENTO = 12
+    ' The PNCP's two leilão codes (1 and 13), which LC's PNCP table lists, and the names LC gives
+    ' the others.
+    <EnumValue("Leilão - Eletrônico")>
+    Leilao_Eletronico = 1
+    <EnumValue("Leilão - Presencial")>
+    Leilao_Presencial = 13
+    <EnumValue("Dispensa de Licitação")>
+    Dispensa_Eletronica = DISPENSA_LICITACAO
+    <EnumValue("Concorrência - Presencial")>
+    CONCORRENCIA = CONCORRENCIA_PRESENCIAL
+    <EnumValue("Leilão - Presencial")>
+    LEILAO = Leilao_Presencial
+    <EnumValue("Credenciamento")>
+    CHAMADA_PUBLICA = CREDENCIAMENTO
+    Nenhum = NENHUMA
+    <EnumValue("Pregão - Eletrônico")>
+    Pregão_Eletronico = PREGAO_ELETRONICO
+    <EnumValue("Pregão - Presencial")>
+    Pregão_Presencial = PREGAO_PRESENCIAL
+    <EnumValue("Manifestação de Interesse")>
+    Manifestação_de_Interesse = MANIFESTACAO_INTERESSE
+    <EnumValue("Pré-qualificação")>
+    Pre_Qualificação = PRE_QUALIFICACAO
   End Enum
 
   Public Enum enuPncpTipoDocumentoAnexo
@@ -406,6 +429,11 @@ Public Module modEnuProcessoLC
     DispensaComDisputa = 4
     <EnumValue(" Não se Aplica")>
     NaoSeAplica = 5
+    ' The names LC's PNCP table gives codes 4 and 5.
+    <EnumValue("Dispensa Com Disputa")>
+    Fechado_Aberto = DispensaComDisputa
+    <EnumValue(" Não se Aplica")>
+    Nao_se_Aplica_Leilao = NaoSeAplica
     <EnumValue("Aberto/Fechado")>
     Aberto_Fechado = AbertoFechado
   End Enum

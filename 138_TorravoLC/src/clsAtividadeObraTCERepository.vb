@@ -45,7 +45,7 @@ Public Class clsAtividadeObraTCERepository
 
     Public Shared Function RecuperaDescricaoAtividade(parIdAtividadeObra As Int16) As String
 
-        Return RetornaValorSqlString("SELECT DS_SUBTIPO_FAMILIA As DESCRICAO_ATIVIDADE " &
+        Return clsSQL.RetornaValorSqlString("SELECT DS_SUBTIPO_FAMILIA As DESCRICAO_ATIVIDADE " &
                                      "  FROM TIPO_SUBFAMILIA_TCE " &
                                      " WHERE PKID = " & parIdAtividadeObra, "DESCRICAO_ATIVIDADE")
 

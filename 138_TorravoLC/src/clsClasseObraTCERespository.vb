@@ -6,7 +6,7 @@ Public Class clsClasseObraTCERespository
     ''' </summary>
     Public Shared Function RecuperaIDClasseObraTCE(parCdClasseObra As Int16, parCdPais As Int32, parCdUF As Int32) As Int16
 
-        Return RetornaValorSqlInteiro("SELECT PKID As ID " &
+        Return clsSQL.RetornaValorSqlInteiro("SELECT PKID As ID " &
                                       "  FROM TIPO_FAMILIA_TCE " &
                                       " WHERE CD_PAIS = " & parCdPais &
                                       "   AND CD_UF = " & parCdUF &

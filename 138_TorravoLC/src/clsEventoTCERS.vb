@@ -1241,7 +1241,7 @@ Err_Trap:
         cSQL = cSQL & vbCr & "  AND CD_UF  = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
         cSQL = cSQL & vbCr & "  AND CD_FASE_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_FASE_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
 
-        If supCreateRecordset(cSQL, , glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsFaseTCERS) = True Then
+        If supCreateRecordset(cSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsFaseTCERS) = True Then
 
             If rsFaseTCERS.EOF = False Then
                 cDescricao = rsFaseTCERS("DS_FASE_TCE").Value
@@ -1274,7 +1274,7 @@ Err_Trap:
         cSQL = cSQL & vbCr & "  AND CD_UF  = " & Global.[AS].Comum.modXLIB.glbPrefeitura.cdUF
         cSQL = cSQL & vbCr & "  AND CD_TIPO_EVENTO_TCE = " & Global.[AS].Comum.modXLIB.fugAjustaCampoSQL(parCD_TIPO_EVENTO_TCE, SULibrary.enuContainerDataType.DATATYPE_STRING)
 
-        If supCreateRecordset(cSQL, , glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsTipoEventoTCERS) = True Then
+        If supCreateRecordset(cSQL, 0, glbDatabase, glbDataBaseODBC, 2, glbPlataforma, rsTipoEventoTCERS) = True Then
 
             If rsTipoEventoTCERS.EOF = False Then
                 cDescricao = rsTipoEventoTCERS("DS_TIPO_EVENTO_TCE").Value

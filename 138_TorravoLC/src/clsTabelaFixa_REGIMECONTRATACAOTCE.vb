@@ -50,7 +50,7 @@ Public Class clsTabelaFixa_REGIMECONTRATACAOTCE
 
         ' Every member of the enum becomes a row, so adding a member adds a row; the boxed value
         ' converts to Short, and a value beyond Short range would throw.
-        For Each val In System.Enum.GetValues(GetType(clsTceRS.enuRegimeContratacaoTceRS))
+        For Each val As Object In System.Enum.GetValues(GetType(clsTceRS.enuRegimeContratacaoTceRS))
             Dados.Add(Item(cd_uf, val, clsEnumValueUtils.BuscaDescricao(val)))
         Next
     End Sub
@@ -76,7 +76,7 @@ Public Class clsTabelaFixa_REGIMECONTRATACAOTCE
         Dim cd_uf = RetornaCodigoUF(modXLIB.glbPrefeitura.cdPais, "PR")
         If cd_uf = 0 Then Exit Sub
 
-        For Each val In System.Enum.GetValues(GetType(clsTCEPR.enuRegimeContratacaoTCE))
+        For Each val As Object In System.Enum.GetValues(GetType(clsTCEPR.enuRegimeContratacaoTCE))
             Dados.Add(Item(cd_uf, val, clsEnumValueUtils.BuscaDescricao(val)))
         Next
     End Sub

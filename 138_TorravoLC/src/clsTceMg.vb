@@ -323,6 +323,9 @@ Public Class clsTceMg
     Public Enum enuOrigemCadastroFontesReferencia As Short
         CadastroPadraoDoSistema = 1
         CadastroEspecificoFontesReferencia = 2
+        ' The names the reference-source repository gives them: the materials of the system's own registry (PRODUTO) or of the source's own table.
+        SistemaLiqui_Compras = CadastroPadraoDoSistema
+        SistemaLiqui_RH = CadastroEspecificoFontesReferencia
     End Enum
 
     ''' <summary>
