@@ -108,6 +108,7 @@ Public Enum enuTipoObjetoBanco As Integer
     View
     Todos
     Funcao
+    btSqlFunction = Funcao
 End Enum
 
 Public Enum enuTipoCritica As Integer
@@ -180,6 +181,8 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     ENU_Pedido = Empenho
     ENU_PedidoRegistroPreco = Requisicao
     PreEmpenho = 4
+    ' A reinforcement of a commitment is its complement.
+    Reforco = Complementar
 End Enum
 
 ''' <summary>

@@ -1,5 +1,5 @@
-Public Class frmMsgBoxGrid
-    Public Shared Function ShowForm(parDescricao As String, parTituloGrid As String, parDadosGrid As SULibrary.clsContainer, parQuestionamento As Boolean, Optional parExportaTXT As Boolean = False, Optional parCentralizaForm As Boolean = True, Optional parAjustarTamanhoColunaPeloConteudo As Boolean = False, Optional parAjustarTamanhoFormularioPelasColunas As Boolean = False, Optional parConfiguracoesColuna As SULibrary.clsContainer = Nothing, Optional parInformacao As Boolean = False) As Boolean
+Partial Public Class frmMsgBoxGrid
+    Public Shared Function ShowForm(parDescricao As String, Optional parTituloGrid As String = "", Optional parDadosGrid As SULibrary.clsContainer = Nothing, Optional parQuestionamento As Boolean = False, Optional parExportaTXT As Boolean = False, Optional parCentralizaForm As Boolean = True, Optional parAjustarTamanhoColunaPeloConteudo As Boolean = False, Optional parAjustarTamanhoFormularioPelasColunas As Boolean = False, Optional parConfiguracoesColuna As SULibrary.clsContainer = Nothing, Optional parInformacao As Boolean = False) As Boolean
         If SULibrary.modSULIB.supAmbienteConsole() Then
             ' parDadosGrid must not be Nothing here; the console text shows the table only
             ' through its ToString.

@@ -144,6 +144,9 @@ Public Module modEnuProcessoLC
     ' other services.
     <EnumValue("Compra e outros Serviços")>
     RegistroPrecos = CompraOutroServico
+    ' The labour services the Audesp execution asks the technical staff of (the purpose whose PNCP category is labour).
+    <EnumValue("Serviço de Manutenação de Veículos")>
+    MaoObra = ServicoManutencaoVeiculo
   End Enum
 
   ''' <summary>

@@ -742,7 +742,7 @@ TratErro:
                     ' Each row gets its own vehicle, commitment and licence lists, loaded with
                     ' that row's keys and PKID. Grava and the delete methods act through these
                     ' objects, so they depend on this loop having run.
-                    vlstrAjusteAudespui_Veiculos.Inicializa(DT_ANO_INSTRUMENTO_CONTRATUAL, NR_INSTRUMENTO_CONTRATUAL, enuTipoAliasTabelaAudespui.Contrato, CD_UNIDADE_GESTORA, NR_TERMO_ADITIVO, PKID)
+                    vlstrAjusteAudespui_Veiculos.Inicializa(DT_ANO_INSTRUMENTO_CONTRATUAL, NR_INSTRUMENTO_CONTRATUAL, enuTipoInstrumentoContratual.Contrato, CD_UNIDADE_GESTORA, NR_TERMO_ADITIVO, PKID)
 
                     glfDados.FieldByName("AJUSTEAUDESP_VEICULOS").AsObject = vlstrAjusteAudespui_Veiculos
                     vlstrAjusteAudespui_Veiculos = Nothing

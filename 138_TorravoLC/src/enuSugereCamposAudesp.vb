@@ -5,4 +5,5 @@ Public Enum enuSugereCamposAudesp
     Nao_sugerir = 0
     Sugerir = 1
     Confirmar = 2
+    Nao = Nao_sugerir
 End Enum

@@ -13,4 +13,9 @@ Public Enum enuTipoDocumento As Short
     FISICA_EST = 3
     JURIDICA_EST = 4
 
+    ' The documents they carry, as the Audesp adjustments name them.
+    CPF = FISICA
+    CNPJ = JURIDICA
+    DocEstrangeiroCPF = FISICA_EST
+    DocEstrangeiroCNPJ = JURIDICA_EST
 End Enum

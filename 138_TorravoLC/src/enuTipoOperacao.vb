@@ -5,4 +5,6 @@ Public Enum enuTipoOperacao
     Inclusao = 0
     Alteracao = 1
     Exclusao = 2
+    tpInsert = Inclusao
+    tpUpdate = Alteracao
 End Enum

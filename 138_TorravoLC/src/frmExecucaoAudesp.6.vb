@@ -105,7 +105,7 @@ Partial Public Class frmExecucaoAudesp
 
                 ' Tabbing out fires mskNR_AJUSTE_Leave, so a picked number is validated exactly
                 ' like a typed one.
-                SendKeys("{TAB}", False)
+                System.Windows.Forms.SendKeys.Send("{TAB}")
 
                 supVoltaCampo(mskNR_AJUSTE)
 
@@ -367,7 +367,7 @@ Trata_Erro:
                 mskPKID.Text = glbItemSelect
                 glbItemSelect = VBLibrary.VB6VariantMethods.Null6
 
-                SendKeys("{TAB}", False)
+                System.Windows.Forms.SendKeys.Send("{TAB}")
 
                 supVoltaCampo(mskPKID)
 

@@ -101,7 +101,7 @@ Partial Public Class frmProcessoAudesp
                 Call supTGItemSelect(trgAtestadoDesempenho)
                 ' The pick is sent as keystrokes followed by Tab, as if typed, so it passes
                 ' through CellValidate like any other input.
-                Call SendKeys(glbItemSelect & "{Tab}", False)
+                Call System.Windows.Forms.SendKeys.Send(glbItemSelect & "{Tab}")
 
                 ' Reset so a later event does not send the same pick again.
                 glbItemSelect = VB6VariantMethods.Null6

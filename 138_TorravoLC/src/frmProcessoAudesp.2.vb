@@ -84,14 +84,14 @@ Partial Public Class frmProcessoAudesp
                                 " WHERE DTANOPROCESSO = " & glfProcesso.DtAnoProcesso &
                                 "    AND CDTIPOPROCESSO = " & glfProcesso.cdTipoProcesso &
                                 "    AND NRPROCESSO = " & glfProcesso.NrProcesso &
-                                "    AND CDFASEPROCESSO = " & enuFasesProcesso.AnulacaoDoProcessoLicitatorio &
+                                "    AND CDFASEPROCESSO = " & enuFaseProcesso.ANULACAO_DESCARTE &
                                 " UNION ALL" &
                                 " SELECT TOP 1 DTFASEPROCESSO " &
                                 " FROM FASEPROCESSO" &
                                 " WHERE DTANOPROCESSO = " & glfProcesso.DtAnoProcesso &
                                 "    AND CDTIPOPROCESSO = " & glfProcesso.cdTipoProcesso &
                                 "    AND NRPROCESSO = " & glfProcesso.NrProcesso &
-                                "    AND CDFASEPROCESSO = " & enuFasesProcesso.RevogacaoDoProcessoLicitatorio
+                                "    AND CDFASEPROCESSO = " & enuFaseProcesso.REVOGACAO
     End Function
 
     Private Function funRetDtAnulacaoClassificacao() As Date
@@ -128,7 +128,7 @@ Partial Public Class frmProcessoAudesp
                                 " WHERE DTANOPROCESSO = " & glfProcesso.DtAnoProcesso &
                                 "    AND CDTIPOPROCESSO = " & glfProcesso.cdTipoProcesso &
                                 "    AND NRPROCESSO = " & glfProcesso.NrProcesso &
-                                "    AND CDFASEPROCESSO = " & enuFasesProcesso.Classificacao
+                                "    AND CDFASEPROCESSO = " & enuFaseProcesso.CLASSIFICACAO_PROPOSTA
     End Function
 
     Private Function funRetornaDataAberturaLicitacao() As Date
@@ -166,7 +166,7 @@ Partial Public Class frmProcessoAudesp
                 "    WHERE DTANOPROCESSO = " & glfProcesso.DtAnoProcesso &
                 "       AND CDTIPOPROCESSO = " & glfProcesso.cdTipoProcesso &
                 "       AND NRPROCESSO = " & glfProcesso.NrProcesso &
-                "       AND CDFASEPROCESSO = " & enuFasesProcesso.AberturaDoProcessoLicitatorio &
+                "       AND CDFASEPROCESSO = " & enuFaseProcesso.PROPOSTA &
                 "    UNION ALL" &
                 "    SELECT TOP 1 DTLISTA AS DATA" &
                 "    FROM LISTAPRESENCA" &
@@ -311,7 +311,7 @@ Partial Public Class frmProcessoAudesp
             ' inLancePorLote takes -1 for lot and 0 otherwise.
             If clsFormaService.MostraCampo(glfProcesso.cdTipoModalidade) Then
                 glfProcesso.idForma = clsFormaService.RetornaIdForma(cboForma, glfProcesso.IsMaiorDescontoTabela)
-                glfProcesso.inLancePorLote = If(glfProcesso.idForma = Enumeracoes.Lando.Lote, -1, 0)
+                glfProcesso.inLancePorLote = If(glfProcesso.idForma = enum_Id_Forma_Classificacao.Lote, -1, 0)
             End If
 
             glfProcesso.ProcessoComplemento.FK_TP_PRIORIDADE = ucPrioridadeProc.IdTipoPrioridade

@@ -240,7 +240,7 @@ Partial Public Class frmProcessoAudesp
         Try
             ' Advancing happens only when the given field is the active control, so leaving it by
             ' mouse does not move tabs.
-            If Me.ActiveControl6.hWnd <> parCampo.hWnd Then
+            If Me.ActiveControl6.Handle <> parCampo.Handle Then
                 Exit Sub
             End If
 

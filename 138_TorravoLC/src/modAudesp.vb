@@ -3,6 +3,8 @@ Imports VBLibrary
 Imports [AS].Comum
 
 Public Module modAudesp
+    ' The empty start of the statements built here.
+    Private Const nulo As String = vbNullString
 
 #Region "Layout Audesp"
     Public Const CNT_ESPACAMENTO_PADRAOXML As String = "   "
@@ -1103,17 +1105,17 @@ RotinaSaida:
 
                 Select Case parTipoSenha
                     Case enuTipoSenhaAudesp.tpProcesso
-                        If StrComp(Int(((parAno + parNumero + Day(Now) + Year(Now)) * Month(Now) / 2)), lclszStrSenha) Then
+                        If StrComp(Int(((parAno + parNumero + DateAndTime.Day(Now) + Year(Now)) * Month(Now) / 2)), lclszStrSenha) Then
                             supSMsgBox("Senha inválida.", 48)
                             Exit Function
                         End If
                     Case enuTipoSenhaAudesp.tpAjuste
-                        If StrComp(Int(((parAno + parNumero + Day(Now) + Year(Now)) * Month(Now) / 2) + 10), lclszStrSenha) Then
+                        If StrComp(Int(((parAno + parNumero + DateAndTime.Day(Now) + Year(Now)) * Month(Now) / 2) + 10), lclszStrSenha) Then
                             supSMsgBox("Senha inválida.", 48)
                             Exit Function
                         End If
                     Case enuTipoSenhaAudesp.tpTermoAditivo
-                        If StrComp(Int(((parAno + parNumero + parNumeroTA + Day(Now) + Year(Now)) * Month(Now) / 2) + 20), lclszStrSenha) Then
+                        If StrComp(Int(((parAno + parNumero + parNumeroTA + DateAndTime.Day(Now) + Year(Now)) * Month(Now) / 2) + 20), lclszStrSenha) Then
                             supSMsgBox("Senha inválida.", 48)
                             Exit Function
                         End If
