@@ -146,6 +146,7 @@ End Enum
 Public Enum enuBotaoFocoAlertaGrid
     OKSim
     Nao
+    Sim = OKSim
 End Enum
 
 Public Enum enuTipoAlertaGrid
@@ -183,6 +184,9 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     PreEmpenho = 4
     ' A reinforcement of a commitment is its complement.
     Reforco = Complementar
+    ' The names the contract timeline gives the commitment request and its complement.
+    PedidoEmpenho = Empenho
+    PedidoEmpenhoComplementar = Complementar
 End Enum
 
 ''' <summary>

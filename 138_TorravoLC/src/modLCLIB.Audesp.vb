@@ -31,14 +31,6 @@ Partial Public Module modLCLIB
     End Function
 
     ''' <summary>
-    ''' The name of the expense authoriser (OrdenadorDespesa) with that code; "" when there is none.
-    ''' </summary>
-    Public Function ProcuraOrdenador(ByVal parCodigo As String) As String
-        Dim nome As Object = supValorSQLParametros("SELECT nmOrdenador FROM OrdenadorDespesa WHERE cdOrdenador = ?", Nothing, CInt(Val(parCodigo)))
-        Return If(nome Is Nothing, "", CStr(nome))
-    End Function
-
-    ''' <summary>
     ''' The index of the last visible page of a tab control (-1 when none is visible).
     ''' </summary>
     Public Function fugRetornaIndiceUltimaAbaVisivel(ByVal parTab As Object) As Short
