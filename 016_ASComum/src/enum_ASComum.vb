@@ -70,6 +70,7 @@ Public Enum enuUF As Short
     <EnumValue("MG", "Minas Gerais")> MINAS_GERAIS = MG : <EnumValue("SC", "Santa Catarina")> SantaCatarina = SC
     <EnumValue("GO", "Goiás")> GO = GO_ : <EnumValue("GO", "Goiás")> Goias = GO_
     <EnumValue("CE", "Ceará")> enuCE = CE
+    <EnumValue("RS", "Rio Grande do Sul")> RioGrandeOeste = RS
 End Enum
 
 ''' <summary>
@@ -107,6 +108,7 @@ Public Enum enuTipoObjetoBanco As Integer
     View
     Todos
     Funcao
+    btSqlFunction = Funcao
 End Enum
 
 Public Enum enuTipoCritica As Integer
@@ -183,6 +185,8 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     ENU_Pedido = Empenho
     ENU_PedidoRegistroPreco = Requisicao
     PreEmpenho = 4
+    ' A reinforcement of a commitment is its complement.
+    Reforco = Complementar
     ' The names the contract timeline gives the commitment request and its complement.
     PedidoEmpenho = Empenho
     PedidoEmpenhoComplementar = Complementar
@@ -219,6 +223,8 @@ Public Enum enuLeiLicitacao
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Lei_14133_2021 = LEI_14133
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> enuLeiLicitacao14133 = LEI_14133
     <EnumValue("14.133", "Lei 14.133/21 - Licitações e Contratos Administrativos")> Licitacao1433 = LEI_14133
+    ' The concession law is none of the two (no row of LEI_LICITACAO).
+    LeiConcessao = 3
 End Enum
 
 ''' <summary>

@@ -160,6 +160,8 @@ Public Class clsTceMg
         CadastroInicial
         Retificacao
         AnulacaoRevogacao
+        ' The first send, as the edital module names it.
+        Inclusao = CadastroInicial
     End Enum
 
     ''' <summary>
@@ -321,6 +323,9 @@ Public Class clsTceMg
     Public Enum enuOrigemCadastroFontesReferencia As Short
         CadastroPadraoDoSistema = 1
         CadastroEspecificoFontesReferencia = 2
+        ' The names the reference-source repository gives them: the materials of the system's own registry (PRODUTO) or of the source's own table.
+        SistemaLiqui_Compras = CadastroPadraoDoSistema
+        SistemaLiqui_RH = CadastroEspecificoFontesReferencia
     End Enum
 
     ''' <summary>

@@ -12,4 +12,8 @@ Public Enum enuTipoPublicacao
     Extrato = Contrato
     ' The first publication of a registration, as the Licitacon remittance reads it.
     CadastroInicial = Processo
+    ' The names the e-Sfinge queries give the process's publication (edital) and the addendum's.
+    Editais = Processo
+    PublicacaodeProcesso = Processo
+    TERMO_ADITIVO = TermoAditivo
 End Enum
