@@ -182,6 +182,18 @@ Partial Public Module modSULIB
         Return False
     End Function
 
+    ''' <summary>The second licence check: like supVerificaLicencaUso it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
+    Public Function supVerificaLicencaUso2(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>The licence of module parModulo: it always refuses (no module is licensed here), telling the user when parMensagem.</summary>
+    Public Function supLeLicencaModulos(ByVal parModulo As Integer, Optional ByVal parMensagem As Boolean = True) As Boolean
+        If parMensagem Then supSMsgBox("Não há licença de uso para o módulo " & parModulo & ".", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
     ''' <summary>Records, for sending to the maker, what the program reports under parOpcao: the
     ''' container's rows (as JSON) go to LogRemoto with the user and the time. False when the row
     ''' could not be written.</summary>

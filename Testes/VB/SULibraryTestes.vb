@@ -8,7 +8,7 @@ Namespace Testes.SULib
     <Collection("SULibrary.glbDataBaseODBC")>
     Public Class LicencaTestes
 
-        ''' <summary>The licence check refuses whatever the database holds (here a licence date far ahead).</summary>
+        ''' <summary>The licence checks refuse whatever the database holds (here a licence date far ahead).</summary>
         <Fact>
         Public Sub VerificaLicencaUsoSempreRecusa()
             Dim banco As New DAODatabase(New SqliteConnection("Data Source=:memory:"))
@@ -18,6 +18,8 @@ Namespace Testes.SULib
             Try
                 Assert.False(supVerificaLicencaUso(True, True))
                 Assert.False(supVerificaLicencaUso(True, False))
+                Assert.False(supVerificaLicencaUso2(True, False))
+                Assert.False(supLeLicencaModulos(5, False))
             Finally
                 modSUSQL.glbDataBaseODBC = Nothing
                 banco.Close()
