@@ -20,4 +20,19 @@ Namespace CetilInfra
         Inherits JalbeniaInfra.IComando2
     End Interface
 
+    ''' <summary>A database of a service's environment (JalbeniaInfra's).</summary>
+    Public Interface IBancoDados
+        Inherits JalbeniaInfra.IBancoDados
+    End Interface
+
+    ''' <summary>A collection of a service's objects (JalbeniaInfra's).</summary>
+    Public Interface IColecao
+        Inherits JalbeniaInfra.IColecao
+    End Interface
+
+    ''' <summary>JalbeniaInfra's collection under this name.</summary>
+    Public Class Colecao
+        Inherits JalbeniaInfra.Colecao
+    End Class
+
 End Namespace

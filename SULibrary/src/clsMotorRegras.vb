@@ -14,6 +14,17 @@ Public Class clsMotorRegras
 
     Private _modulo As String = ""
 
+    ' What the engine asks of the program while it works (the handlers fill the ByRef arguments):
+    ' a service's path, its rules editor opened, a rule about to be deleted, a field's value, a
+    ' look-up, a value's description, a value checked. This stand-in runs no rule, so none is raised.
+    Public Event ConectarServico(ByVal Servico As String, ByRef Caminho As String)
+    Public Event EditorLoad(ByVal Editor As Object)
+    Public Event ExcluiRegra(ByVal Regra As String, ByRef Cancela As Boolean)
+    Public Event ValorCampo(ByVal Campo As String, ByRef Valor As String)
+    Public Event ConsultaTabela(ByVal Consulta As String, ByRef Retorno As String)
+    Public Event DescricaoCampo(ByVal Campo As String, ByVal Valor As String, ByRef Descricao As String)
+    Public Event ValidaCampo(ByVal Campo As String, ByVal Valor As String, ByRef Cancela As Boolean)
+
     ''' <summary>Connects to the rules of the module (its settings in parCaminho), inside the
     ''' program's transaction.</summary>
     Public Function Conecta(ByVal parModulo As String, ByVal parCaminho As String, Optional ByVal parTransacao As Object = Nothing) As Boolean

@@ -4,6 +4,8 @@ Public Module modSUConstantes
     ' Return values.
     Public Const SUPRetornoOK As Boolean = True
     Public Const FAILURE As Boolean = False
+    Public Const VERDADEIRO As Boolean = True
+    Public Const FALSO As Boolean = False
     ' Options (none).
     Public Const RS0 As Integer = 0
     Public Const SUPDAOTodosRegistros As Integer = 0

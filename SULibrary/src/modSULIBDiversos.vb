@@ -144,7 +144,7 @@ End Class
 Partial Public Module modSULIB
 
     ''' <summary>Shows a message (as supSMsgBox).</summary>
-    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "") As MsgBoxResult
+    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal parTitulo As String = "") As MsgBoxResult
         Return supSMsgBox(parMensagem, parEstilo, parTitulo)
     End Function
 
