@@ -16,7 +16,6 @@ Partial Public Class SUButtonBar
 
     Private ReadOnly _buttons As SUButtonBarButtons
     Private ReadOnly _faixa As FlowLayoutPanel
-    Private _align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignTop
     Private _active As SUButtonBarButton
     Private _inicializando As Boolean
 
@@ -94,24 +93,6 @@ Partial Public Class SUButtonBar
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Menu As Object Implements ISUButtonBar.Menu
-
-    Public Property HelpContextID As Integer
-
-    Public Property Align As VBRUN.AlignConstants
-        Get
-            Return _align
-        End Get
-        Set(value As VBRUN.AlignConstants)
-            _align = value
-            Select Case value
-                Case VBRUN.AlignConstants.vbAlignBottom : Dock = DockStyle.Bottom
-                Case VBRUN.AlignConstants.vbAlignLeft : Dock = DockStyle.Left
-                Case VBRUN.AlignConstants.vbAlignRight : Dock = DockStyle.Right
-                Case VBRUN.AlignConstants.vbAlignNone : Dock = DockStyle.None
-                Case Else : Dock = DockStyle.Top
-            End Select
-        End Set
-    End Property
 
     ''' <summary>Enabled state of the button with that text (or 1-based position).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>

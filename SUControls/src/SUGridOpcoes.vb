@@ -80,7 +80,6 @@ Partial Public Class SUGrid
     Private _primeiraColuna As Integer = 1
     Private _referenceRow As Integer
     Private _menu As ContextMenuStrip
-    Private _align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignNone
 
     Public Property InactiveBackColor As Color = Color.Empty
     Public Property InactiveForeColor As Color = Color.Empty
@@ -109,22 +108,6 @@ Partial Public Class SUGrid
         Set(value As Color)
             _headerFore = value
             Redesenha()
-        End Set
-    End Property
-
-    Public Property Align As VBRUN.AlignConstants
-        Get
-            Return _align
-        End Get
-        Set(value As VBRUN.AlignConstants)
-            _align = value
-            Select Case value
-                Case VBRUN.AlignConstants.vbAlignTop : Dock = DockStyle.Top
-                Case VBRUN.AlignConstants.vbAlignBottom : Dock = DockStyle.Bottom
-                Case VBRUN.AlignConstants.vbAlignLeft : Dock = DockStyle.Left
-                Case VBRUN.AlignConstants.vbAlignRight : Dock = DockStyle.Right
-                Case Else : Dock = DockStyle.None
-            End Select
         End Set
     End Property
 
