@@ -258,6 +258,7 @@ Public Enum SUGridNumberFormat
     BR = 0
     US = 1
     ''' <summary>The names the forms' designers give these values.</summary>
+    [Default] = BR
     DefaultFormat = BR
     English = US
     enuNumberFormatDecimalBr = BR

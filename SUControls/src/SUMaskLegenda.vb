@@ -183,6 +183,8 @@ Public Enum SUMaskAlignment
     vbCenterAlignment = Center
     [TRUE] = Right
     [Default] = Right
+    [Single] = Right
+    ConstantLeft = Left
 End Enum
 
 ''' <summary>The scroll bars of a multi-line SUMask.</summary>
@@ -470,6 +472,7 @@ Public Enum SUMaskScrollbars
     Z = Automatic
     [Nothing] = Automatic
     [False] = Automatic
+    SUAdd = Automatic
 End Enum
 
 ''' <summary>What an SUMask selects when it gets the focus.</summary>
