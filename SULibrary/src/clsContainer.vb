@@ -149,7 +149,7 @@ Partial Public Class clsContainer
     Public Sub Insert()
         Dim linha = _tabela.NewRow()
         For i = 0 To _tabela.Columns.Count - 1
-            linha(i) = ValorPadrao(_tipos(i))
+            If _tabela.Columns(i).Expression = "" Then linha(i) = ValorPadrao(_tipos(i))
         Next
         _tabela.Rows.Add(linha)
         _indice = _tabela.Rows.Count

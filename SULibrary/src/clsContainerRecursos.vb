@@ -163,11 +163,15 @@ Partial Public Class clsContainerField
         Return String.Join(parSeparador, _container.ValoresCampo(Name).Select(Function(v) If(clsContainer.EhNulo(v) OrElse (TypeOf v Is Date AndAlso CDate(v) = Date.MinValue), "", CStr(v))))
     End Function
 
-    ''' <summary>True for a field the program added only in memory (not read from the database).</summary>
-    Public ReadOnly Property MemoryField As Boolean
+    ''' <summary>True for a field the program added only in memory (not read from the database);
+    ''' set, the field is marked so.</summary>
+    Public Property MemoryField As Boolean
         Get
             Return Not _container.CampoDoBanco(Name)
         End Get
+        Set(value As Boolean)
+            _container.DefineCampoMemoria(Name, value)
+        End Set
     End Property
 
     ''' <summary>The value as a SQL date literal ('yyyy-mm-dd hh:mm:ss'), NULL when empty.</summary>

@@ -99,6 +99,20 @@ Public Class clsGenericas
     Private Shared ReadOnly _centenas As String() = {"", "cento", "duzentos", "trezentos", "quatrocentos", "quinhentos", "seiscentos", "setecentos", "oitocentos", "novecentos"}
     Private Shared ReadOnly _grupos As String()() = {New String() {"", ""}, New String() {"mil", "mil"}, New String() {"milhão", "milhões"}, New String() {"bilhão", "bilhões"}, New String() {"trilhão", "trilhões"}}
 
+    ''' <summary>The text of the Windows registry's value parValor under parChave of the root parRaiz
+    ''' (HKEY_CURRENT_USER &H80000001, HKEY_LOCAL_MACHINE &H80000002); parPadrao when there is none.</summary>
+    Public Function LeEntradaRegistry(ByVal parRaiz As Integer, ByVal parChave As String, ByVal parValor As String, ByVal parPadrao As String) As String
+        Dim raiz = If(parRaiz = &H80000002, Microsoft.Win32.Registry.LocalMachine, Microsoft.Win32.Registry.CurrentUser)
+        Try
+            Using chave = raiz.OpenSubKey(parChave)
+                Dim valor = If(chave Is Nothing, Nothing, chave.GetValue(parValor))
+                Return If(valor Is Nothing, parPadrao, Convert.ToString(valor))
+            End Using
+        Catch ex As Security.SecurityException
+            Return parPadrao
+        End Try
+    End Function
+
     ''' <summary>A number in words, in lower case ("mil duzentos e trinta e quatro"); with parMoeda
     ''' an amount in reais and centavos ("cem reais e cinquenta centavos", "um milhão de reais").
     ''' Without parMoeda the decimals are left out.</summary>

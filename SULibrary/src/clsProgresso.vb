@@ -8,6 +8,7 @@ Public Enum enuImagemProgresso
     Ampulheta = enuAguarde
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1
+    integraImagem = Progresso
     ExpressoMP = 2
     AS_img_preto_branco = 3
 End Enum

@@ -27,4 +27,6 @@ Public Enum TipoPlataforma
     Access = enuPlataforma.Access
     SQLServer = enuPlataforma.SQLServer
     Oracle = enuPlataforma.Oracle
+    ''' <summary>PostgreSQL, which no database here is.</summary>
+    POSTGRES = 4
 End Enum

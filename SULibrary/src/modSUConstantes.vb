@@ -32,7 +32,6 @@ Public Module modSUConstantes
     Public Const XACCESS As TipoRecordset = TipoRecordset.ActionQuery
     ' More names of the kinds of recordset.
     Public Const TpRsPadrao As TipoRecordset = TipoRecordset.dbOpenSnapshot
-    Public Const tpSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const dbSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const adLockReadOnly As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const fgTypeReadOptimistic As TipoRecordset = TipoRecordset.dbOpenSnapshot
@@ -470,7 +469,6 @@ Public Module modSUConstantes
     Public Const TIPO_RECORDSET_FORWARD_ONLY As TipoRecordset = TipoRecordset.ForwardOnly
     Public Const TIPO_RECORDSET_PAGINACAO As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_READ_ONLY As TipoRecordset = TipoRecordset.dbOpenSnapshot
-    Public Const TIPO_RECORDSET_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_SOMENTE_LEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_SQL_SERVER As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_STATIC As TipoRecordset = TipoRecordset.dbOpenSnapshot
@@ -668,6 +666,60 @@ Public Module modSUConstantes
     Public Const TStatic As Integer = 0
     Public Const vbUseDefaultCursorType As Integer = 0
     Public Const wpeNenhuma As Integer = 0
+    ' More names GP gives (gp-065-01): kinds of recordset by what they say.
+    Public Const RSSQL As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const SomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpSomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const Leitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const CTDAOOpenSnapShot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const enuUpdate As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const CTDAOOpenDynaset As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const optExecuteSQL As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const snpExec As TipoRecordset = TipoRecordset.ActionQuery
+    ' Options: none.
+    Public Const Normal As Integer = 0
+    Public Const SelecionarStatement As Integer = 0
+    Public Const MODULA_COMUM As Integer = 0
+    Public Const mrcConsulta As Integer = 0
+    Public Const CTDataBaseEmpresa As Integer = 0
+    ' supCreateRecordset's (and the like) success and failure.
+    Public Const SQL_SUCCESS As Boolean = True
+    Public Const SS_SUCCESS As Boolean = True
+    Public Const SQLrcNoError As Boolean = True
+    Public Const RETORNO_SUCESSO As Boolean = True
+    Public Const SU_OK As Boolean = True
+    Public Const SUCESSO As Boolean = True
+    Public Const RC_SUCESSO As Boolean = True
+    Public Const CF_OK As Boolean = True
+    Public Const CF_SIM As Boolean = True
+    Public Const vbRetOK As Boolean = True
+    Public Const WR_NoError As Boolean = True
+    Public Const DAOERROR_NOERROR As Boolean = True
+    Public Const ERRO_SUCESSO As Boolean = True
+    Public Const SQLrcError As Boolean = False
+    Public Const vbRetErro As Boolean = False
+    Public Const CF_ERRO As Boolean = False
+    Public Const SU_ERRO_GERAL As Boolean = False
+    Public Const RETORNO_ERRO As Boolean = False
+    ' supVerificaErro's answers: retry the statement, or give up.
+    Public Const INDICADOR_RESUME As Integer = SULError.suBloqueio
+    Public Const INDICADOR_CANCELAR As Integer = SULError.suErroGeral
+    ' Message box styles (VB6 MsgBox's numbers).
+    Public Const MB_ICONEXCLAMATION As Integer = MsgBoxStyle.Exclamation
+    Public Const MB_EXCLAMATION As Integer = MsgBoxStyle.Exclamation
+    Public Const MB_ICONINFORMATION As Integer = MsgBoxStyle.Information
+    Public Const MB_ICONQUESTION As Integer = MsgBoxStyle.Question
+    Public Const MB_DEFBUTTON1 As Integer = MsgBoxStyle.DefaultButton1
+    Public Const MB_YESNO As Integer = MsgBoxStyle.YesNo
+    ' Container field types passed bare.
+    Public Const tnpString200 As enuContainerDataType = enuContainerDataType.ctnString
+    Public Const tnpObject As enuContainerDataType = enuContainerDataType.ctnObject
+    ' The SU mask's data type, alignment and scroll bars passed bare.
+    Public Const SUDATA_NUMERIC_INTEGER As SUControls.SUMaskDataType = SUControls.SUMaskDataType.uscNumeric
+    Public Const SUDATA_NUMERIC_FLOAT As SUControls.SUMaskDataType = SUControls.SUMaskDataType.uscNumeric
+    Public Const SUALIGN_LEFT_JUSTIFY As SUControls.SUMaskAlignment = SUControls.SUMaskAlignment.Left
+    Public Const SUSCROLL_NONE As SUControls.SUMaskScrollbars = SUControls.SUMaskScrollbars.None
 End Module
 
 Namespace Aplicacao
@@ -735,4 +787,94 @@ End Enum
 
 Public Enum enuMsgBox
     ENU_vbCritical = MsgBoxStyle.Critical
+End Enum
+
+''' <summary>Options (parOpcoes) under the names of GP's callers: none.</summary>
+Public Enum gldbcRetorno
+    gdbcEfetuaRollBack = 0
+    gdbcRetornoNomal = 0
+End Enum
+
+Public Enum ecTipoRecordset
+    snpAtualizacao = 0
+    snpForward = 0
+End Enum
+
+Public Enum enumSUCreateRecordsetOptions
+    sucro_Default = 0
+End Enum
+
+Public Enum SUStoredProcTypes
+    SULib_NoStoredProc = 0
+End Enum
+
+Public Enum ucRecordSet
+    Abrir = 0
+End Enum
+
+Public Enum DataBaseNames
+    ActiveDB = 0
+End Enum
+
+Public Enum CampoSolicitante
+    SubSistema = 0
+End Enum
+
+Public Enum eNextTipoCursor
+    ForwardOnly = 0
+End Enum
+
+Public Enum EnumTpRs
+    snpDynamic = 0
+End Enum
+
+''' <summary>Kinds of recordset under the names of GP's callers.</summary>
+Public Enum RS_ABERTURA
+    RS_DinamicoSomenteLeitura = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum RecordsetTypeEnum
+    Dynaset = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum clsSQLRecordsetTipo
+    snpForwardOnly = TipoRecordset.ForwardOnly
+    snpAddNew = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum gqryTipoRecordsetConst
+    gqryDynamic = TipoRecordset.dbOpenDynaset
+    gqryForwardOnly = TipoRecordset.ForwardOnly
+End Enum
+
+''' <summary>The platforms under other names.</summary>
+Public Enum PlataformaBD
+    Access = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+    ORACLE = enuPlataforma.Oracle
+End Enum
+
+Public Enum ePlataforma
+    Access = enuPlataforma.Access
+    AccessWindowsADO = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+End Enum
+
+Namespace ModGlobalEnum
+    Public Enum glbPlataforma
+        plaACCESS = enuPlataforma.Access
+        plaSQLSERVER = enuPlataforma.SQLServer
+        plaORACLE = enuPlataforma.Oracle
+    End Enum
+End Namespace
+
+''' <summary>VB6 MsgBox's constants under that name.</summary>
+Public Enum MsgConstants
+    vbExclamation = MsgBoxStyle.Exclamation
+End Enum
+
+''' <summary>Container field types under the name GP gives them (AddField's type).</summary>
+Public Enum DAODBContainer
+    typContainerInteger = enuContainerDataType.ctnInteger
+    typContainerDate = enuContainerDataType.ctnDate
 End Enum

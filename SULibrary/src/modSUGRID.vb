@@ -64,6 +64,26 @@ Partial Public Module modSUGRID
         Return 1
     End Function
 
+    ''' <summary>The grid's last visible editable column (its last column when none is).</summary>
+    Public Function supTGRetornaUltimaColunaEditavel(ByVal parGrid As Object) As Integer
+        Dim grade = TryCast(parGrid, SUGrid)
+        If grade Is Nothing Then Return 1
+        For c = grade.Columns To 1 Step -1
+            If grade.Column(c).Visible AndAlso grade.Column(c).Editable Then Return c
+        Next
+        Return grade.Columns
+    End Function
+
+    ''' <summary>The visible editable column before the current one (the current one when none is).</summary>
+    Public Function supTGRetornaPreviaColunaEditavel(ByVal parGrid As Object) As Integer
+        Dim grade = TryCast(parGrid, SUGrid)
+        If grade Is Nothing Then Return 1
+        For c = grade.ColumnIndex - 1 To 1 Step -1
+            If grade.Column(c).Visible AndAlso grade.Column(c).Editable Then Return c
+        Next
+        Return grade.ColumnIndex
+    End Function
+
     ''' <summary>Makes the last row current, at its first editable column.</summary>
     Public Sub supTGPosicionaUltimaLinha(ByVal parGrid As Object)
         Dim grade = TryCast(parGrid, SUGrid)

@@ -71,6 +71,13 @@ Partial Public Module modSUPRINT
     ''' <summary>Lines left on the current page.</summary>
     Public glbLinhasRestantes As Integer
 
+    ''' <summary>The line of the current page last printed (0 at a page's start).</summary>
+    Public ReadOnly Property glbNumeroLinha As Integer
+        Get
+            Return _linhaAtual
+        End Get
+    End Property
+
     Private Const SAIDA_ARQUIVO As Integer = 3
 
     Private _arquivo As StreamWriter

@@ -22,6 +22,12 @@ Partial Public Module modSUSQL
     Public Const tpQuery As TipoRecordset = TipoRecordset.dbOpenSnapshot
     ''' <summary>supCreateRecordset's kind for creating or filling a stored procedure: run as an action.</summary>
     Public Const tpSPInsertUpdate As TipoRecordset = TipoRecordset.ActionQuery
+    ''' <summary>Kinds of recordset the callers name through modSUSQL: read-only, editable, forward-only.</summary>
+    Public Const tpSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TIPO_RECORDSET_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TIPO_RECORDSET_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const ADTABERTO_SOMENTELEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const ADTABERTO_APENASLEITURAFORWARD As TipoRecordset = TipoRecordset.ForwardOnly
     ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
     Public glbMensagemErroODBC As String = ""
 

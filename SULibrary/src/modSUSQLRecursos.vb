@@ -25,10 +25,13 @@ Partial Public Module modSUSQL
     Public glbMatrizSnapShot As DAORecordset() = New DAORecordset(0) {}
 
     ''' <summary>The highest number of glbMatrizSnapShot in use.</summary>
-    Public ReadOnly Property UBoundGlbMatrizSnapShot As Integer
+    Public Property UBoundGlbMatrizSnapShot As Integer
         Get
             Return glbMatrizSnapShot.Length - 1
         End Get
+        Set(value As Integer)
+            ReDim Preserve glbMatrizSnapShot(value)
+        End Set
     End Property
 
     ''' <summary>A statement that returns no rows: it is executed, not opened.</summary>
@@ -59,17 +62,23 @@ Partial Public Module modSUSQL
         End Try
     End Function
 
-    ''' <summary>The same, with the recordset left in glbSnapShot.</summary>
-    Public Function supCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer) As Boolean
-        Dim rs As DAORecordset = Nothing
-        Dim ok = supCreateRecordset(parSQL, parOpcoes, parBancoDAO, parBanco, parTipo, parPlataforma, rs)
-        If ok AndAlso rs IsNot Nothing Then glbSnapShot = rs
-        Return ok
-    End Function
+    ' What supCreateRecordset's recordset argument holds when the caller leaves it out.
+    Private Const SEM_RECORDSET As String = "<glbSnapShot>"
 
-    ''' <summary>The query on the program's database (read-only rows), left in glbSnapShot.</summary>
-    Public Function supCreateRecordset(ByVal parSQL As String) As Boolean
-        Return supCreateRecordset(parSQL, 0, Nothing, Nothing, TipoRecordset.dbOpenSnapshot, glbPlataforma)
+    ''' <summary>The same with any argument left out: no options, the program's database,
+    ''' read-only rows (the platform is the database's own); without parRecordset the recordset
+    ''' is left in glbSnapShot. (Its arguments are Object so that a call with all seven, whose
+    ''' values need converting, still finds one form.)</summary>
+    Public Function supCreateRecordset(ByVal parSQL As String, Optional ByVal parOpcoes As Object = 0, Optional ByVal parBancoDAO As Object = Nothing, Optional ByVal parBanco As Object = Nothing,
+                                       Optional ByVal parTipo As Object = TipoRecordset.dbOpenSnapshot, Optional ByVal parPlataforma As Object = 0, Optional ByRef parRecordset As Object = SEM_RECORDSET) As Boolean
+        Dim rs As DAORecordset = Nothing
+        Dim ok = supCreateRecordset(parSQL, CInt(If(parOpcoes, 0)), parBancoDAO, TryCast(parBanco, DAODatabase), CType(If(parTipo, TipoRecordset.dbOpenSnapshot), TipoRecordset), CInt(If(parPlataforma, 0)), rs)
+        If TypeOf parRecordset Is String AndAlso CStr(parRecordset) = SEM_RECORDSET Then
+            If ok AndAlso rs IsNot Nothing Then glbSnapShot = rs
+        Else
+            parRecordset = rs
+        End If
+        Return ok
     End Function
 
     ''' <summary>True when the query gives at least one row; False when it gives none, or when it

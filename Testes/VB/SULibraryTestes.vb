@@ -190,6 +190,27 @@ Namespace Testes.SULib
             Assert.Equal(New enuContainerDataType() {enuContainerDataType.ctnInteger, enuContainerDataType.ctnCurrency, enuContainerDataType.ctnDate, enuContainerDataType.ctnBoolean},
                          {"ID", "vlTermo", "DT_DE", "inDescontou"}.Select(Function(n) c.FieldByName(n).DataType).ToArray())
         End Sub
+
+        ''' <summary>A filter keeps the matching rows (the query's aliases dropped, AND adding to the
+        ''' filter before); GroupBy keeps one row per distinct lot; a formula computes a field.</summary>
+        <Fact>
+        Public Sub FiltroAgrupamentoEFormula()
+            Dim c As New clsContainer
+            c.AddField("NR_LOTE", 4) : c.AddField("CD_TABELA", 4) : c.AddField("VL", 2) : c.AddField("QT", 2) : c.AddField("TOTAL", 2)
+            For Each l In {({1, 10}), ({1, 11}), ({2, 10}), ({2, 12})}
+                c.Insert() : c.FieldByName("NR_LOTE").AsInteger = l(0) : c.FieldByName("CD_TABELA").AsInteger = l(1) : c.FieldByName("VL").AsCurrency = 2.5D : c.FieldByName("QT").AsCurrency = l(1)
+            Next
+            c.FieldByName("TOTAL").Formula = "VL * QT"
+            Assert.Equal(107.5D, c.FieldByName("TOTAL").Sum)
+            c.FilterApplyWhere(" TPP.NR_LOTE = 2")
+            c.FilterApplyWhere(" AND TP.CD_TABELA = 12")
+            Assert.Equal(1, c.Count)
+            c.FilterApplyWhere("CD_TABELA = 10")
+            Assert.Equal(2, c.Count)
+            c.FilterApplyWhere("")
+            c.GroupBy("NR_LOTE", False)
+            Assert.Equal("1,2", c.FieldByName("NR_LOTE").Join(","))
+        End Sub
     End Class
 
     Public Class RotinasTestes
