@@ -115,3 +115,13 @@ Partial Public Class clsContainerField
         End Set
     End Property
 End Class
+
+''' <summary>A container whose fields are made as they are named: FieldByName adds a text field
+''' the first time a name is used.</summary>
+Public Class clsContainerDinamico
+    Inherits clsContainer
+
+    Public Shadows Function FieldByName(ByVal parNome As String) As clsContainerField
+        Return Fields(parNome)
+    End Function
+End Class

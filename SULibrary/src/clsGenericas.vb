@@ -99,6 +99,22 @@ Public Class clsGenericas
     Private Shared ReadOnly _centenas As String() = {"", "cento", "duzentos", "trezentos", "quatrocentos", "quinhentos", "seiscentos", "setecentos", "oitocentos", "novecentos"}
     Private Shared ReadOnly _grupos As String()() = {New String() {"", ""}, New String() {"mil", "mil"}, New String() {"milhão", "milhões"}, New String() {"bilhão", "bilhões"}, New String() {"trilhão", "trilhões"}}
 
+    ''' <summary>Completes the text typed in the combo with its first item that starts with it,
+    ''' the completed part selected (so typing on replaces it).</summary>
+    Public Sub CompletaComboBox(ByVal parCombo As Windows.Forms.ComboBox)
+        Dim digitado = parCombo.Text
+        If digitado = "" Then Exit Sub
+        For Each item In parCombo.Items
+            Dim texto = parCombo.GetItemText(item)
+            If texto.Length > digitado.Length AndAlso texto.StartsWith(digitado, StringComparison.CurrentCultureIgnoreCase) Then
+                parCombo.Text = texto
+                parCombo.SelectionStart = digitado.Length
+                parCombo.SelectionLength = texto.Length - digitado.Length
+                Exit Sub
+            End If
+        Next
+    End Sub
+
     ''' <summary>The text of the Windows registry's value parValor under parChave of the root parRaiz
     ''' (HKEY_CURRENT_USER &H80000001, HKEY_LOCAL_MACHINE &H80000002); parPadrao when there is none.</summary>
     Public Function LeEntradaRegistry(ByVal parRaiz As Integer, ByVal parChave As String, ByVal parValor As String, ByVal parPadrao As String) As String

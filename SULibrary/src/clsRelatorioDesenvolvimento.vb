@@ -49,6 +49,25 @@ Public Class clsRelatorioDesenvolvimento
         End Using
     End Sub
 
+    ''' <summary>Writes the report to parArquivo (the layout's renderer is not here, so whatever
+    ''' parFormato asks it is the report's text: its variables, then each container's rows).</summary>
+    Public Sub GeraRelatorio(ByVal parArquivo As String, ByVal parFormato As String)
+        Using saida As New StreamWriter(parArquivo, False, Text.Encoding.UTF8)
+            For Each v In _variaveis
+                saida.WriteLine(v.Key & ": " & If(v.Value Is Nothing, "", Convert.ToString(v.Value)))
+            Next
+            For Each c In _containers
+                Dim tabela = c.Value.ComoTabela()
+                saida.WriteLine()
+                saida.WriteLine(c.Key)
+                saida.WriteLine(String.Join(vbTab, tabela.Columns.Cast(Of DataColumn)().Select(Function(col) col.ColumnName)))
+                For Each linha As DataRow In tabela.Rows
+                    saida.WriteLine(String.Join(vbTab, linha.ItemArray.Select(Function(x) Convert.ToString(x))))
+                Next
+            Next
+        End Using
+    End Sub
+
     ''' <summary>The preview: a page with the variables and one page per container's rows.</summary>
     Friend Function CriaJanela() As Form
         Dim f As New Form With {.Text = If(CaminhoRelatorio = "", "Relatório", Path.GetFileNameWithoutExtension(CaminhoRelatorio)),

@@ -2506,4 +2506,5 @@ Public Enum TipoRecordset
     [WorkArea_ForwardOnly] = ForwardOnly
     [WorkTable] = RS_ABRIR_TABELA
     [Write] = dbOpenSnapshot
+    snpForward_Only = ForwardOnly
 End Enum

@@ -66,7 +66,7 @@ Partial Public Module modSULIB
     ''' <summary>Opens the query window, parLargura twips wide (0: the default width), over a
     ''' query (or table name) of the database (the program's by default); True when the user
     ''' picked a row (its values in glbItemSelect).</summary>
-    Public Function supConsultaTabela2(ByVal parNome As String, ByVal parSQL As String, Optional ByVal parLargura As Single = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
+    Public Function supConsultaTabela2(Optional ByVal parNome As String = "", Optional ByVal parSQL As String = "", Optional ByVal parLargura As Single = 0, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
         glbItemSelect = ""
         Dim sql = parSQL
         If String.IsNullOrEmpty(sql) Then sql = "SELECT * FROM " & glbNomeTabela

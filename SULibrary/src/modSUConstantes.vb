@@ -706,7 +706,6 @@ Public Module modSUConstantes
     Public Const INDICADOR_RESUME As Integer = SULError.suBloqueio
     Public Const INDICADOR_CANCELAR As Integer = SULError.suErroGeral
     ' Message box styles (VB6 MsgBox's numbers).
-    Public Const MB_ICONEXCLAMATION As Integer = MsgBoxStyle.Exclamation
     Public Const MB_EXCLAMATION As Integer = MsgBoxStyle.Exclamation
     Public Const MB_ICONINFORMATION As Integer = MsgBoxStyle.Information
     Public Const MB_ICONQUESTION As Integer = MsgBoxStyle.Question
@@ -720,6 +719,22 @@ Public Module modSUConstantes
     Public Const SUDATA_NUMERIC_FLOAT As SUControls.SUMaskDataType = SUControls.SUMaskDataType.uscNumeric
     Public Const SUALIGN_LEFT_JUSTIFY As SUControls.SUMaskAlignment = SUControls.SUMaskAlignment.Left
     Public Const SUSCROLL_NONE As SUControls.SUMaskScrollbars = SUControls.SUMaskScrollbars.None
+    ' Names GP's start, main window and small parts give (gp-064-02/-04) and LC's (lc-b, lc-c).
+    Public Const Cliente As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const ADORecordset As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const supConERRO_NAOEXISTE As Integer = 0
+    Public Const PLT_SBD As Integer = enuPlataforma.SQLServer
+    Public Const sdtInteger As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const sdtString As enuContainerDataType = enuContainerDataType.ctnString
+    ' supVerificaErro's answers: retry (1), give up (2); 3 (skip) it never gives.
+    Public Const CTN_RESUME As Integer = SULError.suBloqueio
+    Public Const CTN_EXIT As Integer = SULError.suErroGeral
+    Public Const CTN_PULAR As Integer = 3
+    Public Const CTN_ZERO As Integer = 0
+    ' DAO's errors of a save: a duplicate key, the row deleted, the row changed or deleted by another user.
+    Public Const CTN_ERR_DUPLICATE As Integer = 3022
+    Public Const CTN_ERR_DELETED_RECORD As Integer = 3167
+    Public Const CTN_ERR_DELETED_OTHER_USER As Integer = 3197
 End Module
 
 Namespace Aplicacao
@@ -733,6 +748,8 @@ End Namespace
 ''' <summary>The database platform of glbPlataforma.</summary>
 Public Enum enuPlataforma
     Access = 1
+    ''' <summary>The program's own local database (no ODBC connect string): Access.</summary>
+    Proprias = Access
     SQLServer = 2
     SQLServer2005 = SQLServer
     Oracle = 3
@@ -877,4 +894,46 @@ End Enum
 Public Enum DAODBContainer
     typContainerInteger = enuContainerDataType.ctnInteger
     typContainerDate = enuContainerDataType.ctnDate
+End Enum
+
+''' <summary>supVerificaErro's answers under other names: retry the statement, clear the form.</summary>
+Public Enum enuTrataErro
+    trtReInicia = SULError.suBloqueio
+    trtLimpaTela = SULError.suErroGeral
+End Enum
+
+Public Enum Retorno
+    [Resume] = SULError.suBloqueio
+    Limpa_Form = SULError.suErroGeral
+End Enum
+
+''' <summary>The platform under another name.</summary>
+Public Enum TipoBanco
+    SQLServer = enuPlataforma.SQLServer
+End Enum
+
+''' <summary>Kinds of recordset under other names.</summary>
+Public Enum supTipodeCursor
+    supSnapShot = TipoRecordset.dbOpenSnapshot
+End Enum
+
+''' <summary>Options of a query under other names: none.</summary>
+Public Enum enuSQLOptions
+    sqlNone = 0
+End Enum
+
+''' <summary>A query that returns rows (supConsultaSQL's option): none needed.</summary>
+Public Enum enuTipoConsultaSQL
+    Retorno = 0
+End Enum
+
+''' <summary>How a query's rows come into a container (LoadFromSQL's option): in the query's order.</summary>
+Public Enum enuSQLOrderByFields
+    OrderByIDASC = 0
+End Enum
+
+''' <summary>How a contract item is executed (TIPO_EXECUCAO_ITEM): by quantity or at a fixed value.</summary>
+Public Enum TipoExecucaoItem
+    teiQuantidade = 1
+    teiValorFixo = 2
 End Enum

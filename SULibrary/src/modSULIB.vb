@@ -8,6 +8,8 @@ Partial Public Module modSULIB
     ''' <summary>The date the licence ends. No licence is had here: it stays at its least value,
     ''' already past.</summary>
     Public glbDtExpiracao As Date
+    ''' <summary>supSMsgBox's exclamation style (VB6 MsgBox's 48).</summary>
+    Public Const MB_ICONEXCLAMATION As Integer = MsgBoxStyle.Exclamation
     ''' <summary>Code of the user signed in.</summary>
     Public glbCdUsuario As Integer
     ''' <summary>SQL text shared by the routines that build a statement in steps.</summary>
@@ -36,6 +38,19 @@ Partial Public Module modSULIB
         If String.IsNullOrEmpty(parTitulo) Then parTitulo = If(glbnmSistema <> "", glbnmSistema, "Atenção")
         Return MsgBox(parMensagem, CType(parEstilo, MsgBoxStyle), parTitulo)
     End Function
+
+    ''' <summary>The exception as the user reads it (as the error's: the message, with its kind
+    ''' and source when parDetalhado).</summary>
+    Public Function supRetornaErroTraduzido(ByVal parErro As Exception, Optional ByVal parDetalhado As Boolean = False) As String
+        If parErro Is Nothing Then Return ""
+        If parDetalhado Then Return parErro.GetType().Name & " - " & parErro.Message & If(String.IsNullOrEmpty(parErro.Source), "", vbCrLf & "Origem: " & parErro.Source)
+        Return parErro.Message
+    End Function
+
+    ''' <summary>Shows the current error (Err, as a Catch block leaves it) as the user reads it.</summary>
+    Public Sub ExibeErroTraduzido()
+        supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical)
+    End Sub
 
     ''' <summary>The error as the user reads it: its description, with the number and the source
     ''' when parDetalhado.</summary>

@@ -107,10 +107,17 @@ Partial Public Module modSULIB
         Return False
     End Function
 
-    ''' <summary>Turns the tab to the page and puts the focus on the field.</summary>
-    Public Sub supVoltaCampoComSSTab(ByVal parTab As Object, ByVal parCampo As Object, ByVal parPagina As Short)
+    ''' <summary>Turns the tab to the page (without parPagina, to the page that holds the field)
+    ''' and puts the focus on the field.</summary>
+    Public Sub supVoltaCampoComSSTab(ByVal parTab As Object, ByVal parCampo As Object, Optional ByVal parPagina As Short = -1)
         Dim guia = TryCast(parTab, SUTab)
-        If guia IsNot Nothing Then
+        If parPagina < 0 Then
+            Dim c = TryCast(parCampo, Control)
+            Do While c IsNot Nothing AndAlso Not (TypeOf c Is TabPage AndAlso c.Parent Is parTab)
+                c = c.Parent
+            Loop
+            If c IsNot Nothing Then CType(parTab, TabControl).SelectedTab = CType(c, TabPage)
+        ElseIf guia IsNot Nothing Then
             guia.Tab = parPagina
         ElseIf TypeOf parTab Is TabControl Then
             CType(parTab, TabControl).SelectedIndex = parPagina
@@ -149,13 +156,13 @@ Partial Public Module modSULIB
         Return False
     End Function
 
-    ''' <summary>A valid date from parAnoMinimo on; an empty field passes when parVazioValido has
-    ''' the text the field shows empty.</summary>
-    Public Function supValidaDataEx(ByVal parCampo As Object, Optional ByVal parVazioValido As String = "", Optional ByVal parAnoMinimo As Integer = 1753) As Boolean
+    ''' <summary>A valid date from the year parAnoMinimo on (a number or its text; "" for any); an
+    ''' empty field passes when parVazioValido has the text the field shows empty.</summary>
+    Public Function supValidaDataEx(ByVal parCampo As Object, Optional ByVal parVazioValido As String = "", Optional ByVal parAnoMinimo As Object = 1753) As Boolean
         Dim t = TextoDe(parCampo).Trim()
         If t = "" Then Return True
         Dim d As Date
-        If Date.TryParse(t, CultureInfo.GetCultureInfo("pt-BR"), DateTimeStyles.None, d) AndAlso d.Year >= parAnoMinimo Then Return True
+        If Date.TryParse(t, CultureInfo.GetCultureInfo("pt-BR"), DateTimeStyles.None, d) AndAlso d.Year >= Val(Convert.ToString(parAnoMinimo)) Then Return True
         supSMsgBox("Data inválida.", MsgBoxStyle.Exclamation)
         supVoltaCampo(parCampo)
         Return False

@@ -122,6 +122,21 @@ Public Class clsSeguranca
             Return String.Concat(md5.ComputeHash(Encoding.UTF8.GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
         End Using
     End Function
+
+    ''' <summary>Raised before a user is deleted (the program removes its rows; Cancela keeps the user).</summary>
+    Public Event ExcluiUsuario(ByVal parUsuario As Short, ByRef parCancela As Boolean)
+
+    ''' <summary>The users and groups window: the users are the maker's sign-in, a plain stand-in
+    ''' here, so there are none to administer (the user is told).</summary>
+    Public Sub AdministraGruposeUsuarios()
+        supSMsgBox("A administração de usuários e grupos não está disponível nesta instalação.", MsgBoxStyle.Information)
+    End Sub
+
+    ''' <summary>Registering a licence key: no key is registered here and every licence check keeps
+    ''' refusing; the user is told unless parSilencioso.</summary>
+    Public Sub ConfiguraLicencaUsoChavePublica(ByVal parSilencioso As Boolean, ByVal parForm As Object)
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+    End Sub
 End Class
 
 ''' <summary>The program's "about" window and its release notes.</summary>
@@ -138,6 +153,11 @@ Public Class clsSobre
         End If
         Dim impressao As New clsImpressao With {.NomeArquivo = arquivo}
         impressao.ApresentaVisualizacaoRelatorio()
+    End Sub
+
+    ''' <summary>The "about" window: the system, its release and the client.</summary>
+    Public Sub MostraJanelaSobre()
+        supSMsgBox(glbnmSistema & vbCrLf & "Versão " & glbVersaoRelease, MsgBoxStyle.Information, "Sobre")
     End Sub
 End Class
 

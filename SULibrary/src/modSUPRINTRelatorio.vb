@@ -38,6 +38,14 @@ Public Class clsColunasRelatorio
         _colunas.Add(parColuna)
     End Sub
 
+    ''' <summary>Leaves parTotal columns (empty ones added, the last ones dropped).</summary>
+    Friend Sub Redimensiona(ByVal parTotal As Integer)
+        Do While _colunas.Count < parTotal
+            _colunas.Add(New clsColunaRelatorio With {.nrColuna = _colunas.Count + 1})
+        Loop
+        If _colunas.Count > parTotal Then _colunas.RemoveRange(Math.Max(parTotal, 0), _colunas.Count - Math.Max(parTotal, 0))
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator(Of clsColunaRelatorio) Implements IEnumerable(Of clsColunaRelatorio).GetEnumerator
         Return _colunas.GetEnumerator()
     End Function
@@ -70,6 +78,18 @@ Partial Public Module modSUPRINT
     Public glbSaltouPagina As Boolean
     ''' <summary>Lines left on the current page.</summary>
     Public glbLinhasRestantes As Integer
+
+    ''' <summary>Resizes glbColunas to parTotal columns (0 empties it; supInicializaRelatorio fills it).</summary>
+    Public Sub ReDimGlbColunas(ByVal parTotal As Integer)
+        glbColunas.Redimensiona(parTotal)
+    End Sub
+
+    ''' <summary>The number of the last of glbColunas (its count: they are numbered from 1).</summary>
+    Public ReadOnly Property UBoundGlbColunas As Integer
+        Get
+            Return glbColunas.Count
+        End Get
+    End Property
 
     ''' <summary>The line of the current page last printed (0 at a page's start).</summary>
     Public ReadOnly Property glbNumeroLinha As Integer

@@ -26,6 +26,8 @@ Partial Public Module modSUSQL
     Public Const tpSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
+    ''' <summary>supCreateRecordset's success.</summary>
+    Public Const CREATE_RECORDSET_OK As Boolean = True
     Public Const ADTABERTO_SOMENTELEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const ADTABERTO_APENASLEITURAFORWARD As TipoRecordset = TipoRecordset.ForwardOnly
     ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
