@@ -285,6 +285,20 @@ Partial Public Class DAOField
     Public Shared Operator <>(ByVal a As DAOField, ByVal b As DAOField) As Object
         Return Operators.CompareObjectNotEqual(a.Value, b.Value, False)
     End Operator
+    ' Beside a String, VB would also take String's own = and <> (the field widens to String):
+    ' these settle it, comparing as the two above.
+    Public Shared Operator =(ByVal a As DAOField, ByVal b As String) As Object
+        Return Operators.CompareObjectEqual(a.Value, b, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As DAOField, ByVal b As String) As Object
+        Return Operators.CompareObjectNotEqual(a.Value, b, False)
+    End Operator
+    Public Shared Operator =(ByVal a As String, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectEqual(a, b.Value, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As String, ByVal b As DAOField) As Object
+        Return Operators.CompareObjectNotEqual(a, b.Value, False)
+    End Operator
     Public Shared Operator <(ByVal a As DAOField, ByVal b As Object) As Object
         Return Operators.CompareObjectLess(a.Value, ValorDe(b), False)
     End Operator
@@ -539,13 +553,13 @@ Partial Public Class DAORecordset
 
     ''' <summary>DAO Update: writes the edit to the table the recordset reads (the values changed, on
     ''' the row found by its primary key, or by all its former values when the table has none), or
-    ''' inserts the new row and adds it to the recordset's rows. The options are DAO's and change
+    ''' inserts the new row (its values set, the database numbering its identity column) and adds it to the recordset's rows. The options are DAO's and change
     ''' nothing here.</summary>
     Public Sub Update(Optional ByVal UpdateType As Integer = 1, Optional ByVal Force As Boolean = False)
         ExigeEdicao()
         Dim tabela = TabelaDaFonte()
         If _linhaNova IsNot Nothing Then
-            Dim colunas = _tabela.Columns.Cast(Of DataColumn)().Where(Function(c) Not IsDBNull(_linhaNova(c))).ToList()
+            Dim colunas = _tabela.Columns.Cast(Of DataColumn)().Where(Function(c) Not c.AutoIncrement AndAlso Not c.ReadOnly AndAlso Not IsDBNull(_linhaNova(c))).ToList()
             Dim sql = "INSERT INTO " & tabela & " (" & String.Join(", ", colunas.Select(Function(c) c.ColumnName)) & ") VALUES (" &
                       String.Join(", ", colunas.Select(Function(c, i) _banco.Marcador(i))) & ")"
             _banco.ExecutaComValores(sql, colunas.Select(Function(c) _linhaNova(c)).ToArray())

@@ -63,6 +63,14 @@ Partial Public Class VB6Form
 
     Private _ativado As Boolean
 
+    ''' <summary>Whether the form has been activated (shown as the active form) at least once.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property HasBeenActivated As Boolean
+        Get
+            Return _ativado
+        End Get
+    End Property
+
     Protected Overrides Sub OnActivated(e As EventArgs)
         MyBase.OnActivated(e)
         _ativado = True

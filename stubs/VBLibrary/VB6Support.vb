@@ -112,3 +112,19 @@ Public NotInheritable Class VB6Support
         Control.DoDragDrop(dados, System.Windows.Forms.DragDropEffects.Move Or System.Windows.Forms.DragDropEffects.Copy)
     End Sub
 End Class
+
+''' <summary>VB6Support's date and colour functions under their bare names, for the projects that
+''' do not import VB6Support (where it is imported, its own are taken first).</summary>
+Public Module VB6SupportMethods
+    Public Function Weekday6(ByVal value As Date, Optional ByVal FirstDayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday) As Integer
+        Return VB6Support.Weekday6(value, FirstDayOfWeek)
+    End Function
+
+    Public Function FromOleColor6(ByVal oleColor As Integer) As Color
+        Return VB6Support.FromOleColor6(oleColor)
+    End Function
+
+    Public Function ToOleColor6(ByVal value As Color) As Integer
+        Return VB6Support.ToOleColor6(value)
+    End Function
+End Module
