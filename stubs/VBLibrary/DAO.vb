@@ -9,7 +9,12 @@ Partial Public Class DAODatabase
 
     Public Sub New(ByVal conexao As DbConnection)
         _conexao = conexao
-        If _conexao.State <> ConnectionState.Open Then _conexao.Open()
+        Try
+            If _conexao.State <> ConnectionState.Open Then _conexao.Open()
+        Catch ex As DbException
+            DAODBEngine.Instancia.Errors.Registra(ex)
+            Throw
+        End Try
     End Sub
 
     Public ReadOnly Property Connection As DbConnection
@@ -52,7 +57,12 @@ Partial Public Class DAODatabase
 
     Public Sub Execute(ByVal Query As String, Optional ByVal Options As Integer = 0)
         Using cmd = CreateCommand(Query)
-            RecordsAffected = cmd.ExecuteNonQuery()
+            Try
+                RecordsAffected = cmd.ExecuteNonQuery()
+            Catch ex As DbException
+                DAODBEngine.Instancia.Errors.Registra(ex)
+                Throw
+            End Try
         End Using
     End Sub
 
@@ -61,9 +71,14 @@ Partial Public Class DAODatabase
         If Not sql.TrimStart().Contains(" ") Then sql = "SELECT * FROM " & sql
         Dim tabela As New DataTable
         Using cmd = CreateCommand(sql)
-            Using leitor = cmd.ExecuteReader()
-                tabela.Load(leitor)
-            End Using
+            Try
+                Using leitor = cmd.ExecuteReader()
+                    tabela.Load(leitor)
+                End Using
+            Catch ex As DbException
+                DAODBEngine.Instancia.Errors.Registra(ex)
+                Throw
+            End Try
         End Using
         Dim rs As New DAORecordset(tabela)
         rs.DefineOrigem(Me, sql)
@@ -160,6 +175,9 @@ Public Class DAODBEngine
         If IO.File.Exists(DstName) Then Err.Raise(3204, , "O banco de dados já existe.")
         IO.File.Copy(SrcName, DstName)
     End Sub
+
+    ''' <summary>DAO Errors: the errors of the last database operation that failed.</summary>
+    Public ReadOnly Property Errors As New DAOErrors()
 
     ''' <summary>DAO Idle: lets the engine finish its background work; with no Jet there is none.</summary>
     Public Sub Idle(Optional ByVal Action As Object = Nothing)

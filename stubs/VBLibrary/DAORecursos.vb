@@ -402,22 +402,56 @@ Public Enum dbAppLibrary
 End Enum
 
 Public Class DAOTableDefs
+    Inherits DAOCollection(Of DAOTableDef)
+
     Private ReadOnly _banco As DAODatabase
+    Private _nomes As List(Of String)
 
     Friend Sub New(ByVal banco As DAODatabase)
         _banco = banco
     End Sub
 
-    Default Public ReadOnly Property Item(ByVal Name As String) As DAOTableDef
+    Default Public Overloads ReadOnly Property Item(ByVal Name As String) As DAOTableDef
         Get
             Return New DAOTableDef(_banco, Name)
         End Get
     End Property
 
-    ''' <summary>DAO Refresh: the tables are read from the database each time they are asked for,
-    ''' so they always show its present state.</summary>
-    Public Sub Refresh()
+    ''' <summary>The database's tables (not its views), by name, as the connection's schema lists them.</summary>
+    Private Function Nomes() As List(Of String)
+        If _nomes Is Nothing Then
+            _nomes = New List(Of String)
+            For Each linha As DataRow In _banco.Connection.GetSchema("Tables").Rows
+                Dim tipo = If(linha.Table.Columns.Contains("TABLE_TYPE"), Convert.ToString(linha("TABLE_TYPE")), "TABLE")
+                If tipo.IndexOf("VIEW", StringComparison.OrdinalIgnoreCase) < 0 Then _nomes.Add(Convert.ToString(linha("TABLE_NAME")))
+            Next
+        End If
+        Return _nomes
+    End Function
+
+    Public Overrides ReadOnly Property Count As Integer
+        Get
+            Return Nomes().Count
+        End Get
+    End Property
+
+    Default Public Overrides ReadOnly Property Item(ByVal Index As Integer) As DAOTableDef
+        Get
+            Return New DAOTableDef(_banco, Nomes()(Index))
+        End Get
+    End Property
+
+    ''' <summary>DAO Refresh: the list of tables is read again from the database.</summary>
+    Public Overrides Sub Refresh()
+        _nomes = Nothing
     End Sub
+End Class
+
+''' <summary>What DAO's collections share: their count, their items by position (from 0) and Refresh.</summary>
+Public MustInherit Class DAOCollection(Of T)
+    Public MustOverride ReadOnly Property Count As Integer
+    Default Public MustOverride ReadOnly Property Item(ByVal Index As Integer) As T
+    Public MustOverride Sub Refresh()
 End Class
 
 ''' <summary>A query kept under a name (DAO QueryDef): its SQL.</summary>
@@ -440,7 +474,26 @@ Public Class DAOTableDef
         Name = nome
     End Sub
 
-    Public ReadOnly Property Name As String
+    ''' <summary>A new TableDef, not yet in a database (its Fields empty).</summary>
+    Public Sub New()
+    End Sub
+
+    Public Property Name As String
+    ''' <summary>DAO Attributes: 0 for the database's own tables (none is a system or linked one here).</summary>
+    Public Property Attributes As Integer
+    ''' <summary>DAO Connect: "" for a table of the database itself; a linked table's source.</summary>
+    Public Property Connect As String = ""
+    ''' <summary>DAO SourceTableName: the linked table's name in its source ("" for the database's own).</summary>
+    Public Property SourceTableName As String = ""
+
+    ''' <summary>DAO Fields: the table's columns (their Name, Type, Size); a table that is not there
+    ''' is the database's error.</summary>
+    Public ReadOnly Property Fields As DAOFields
+        Get
+            If _banco Is Nothing Then Return New DAORecordset(New DataTable()).Fields
+            Return _banco.OpenRecordset("SELECT * FROM " & Name & " WHERE 1 = 0").Fields
+        End Get
+    End Property
 
     Public ReadOnly Property Indexes As DAOIndexes
         Get
@@ -677,4 +730,60 @@ Partial Public Class DAODatabase
         End Try
         Return colunas
     End Function
+End Class
+
+''' <summary>DAO's Errors collection: the errors of the last failed database operation, the
+''' driver's own first (for ODBC, each of its records), then DAO's 3146 ("ODBC--call failed").</summary>
+Public Class DAOErrors
+    Implements IEnumerable(Of DAOError)
+
+    Private ReadOnly _lista As New List(Of DAOError)
+
+    Friend Sub Registra(ByVal ex As DbException)
+        SyncLock _lista
+            _lista.Clear()
+            Dim odbc = TryCast(ex, Odbc.OdbcException)
+            If odbc IsNot Nothing AndAlso odbc.Errors.Count > 0 Then
+                For Each e As Odbc.OdbcError In odbc.Errors
+                    _lista.Add(New DAOError(e.NativeError, e.Message, e.Source))
+                Next
+            Else
+                _lista.Add(New DAOError(ex.ErrorCode, ex.Message, ex.Source))
+            End If
+            _lista.Add(New DAOError(3146, "ODBC--call failed.", "DAO.Database"))
+        End SyncLock
+    End Sub
+
+    Public ReadOnly Property Count As Integer
+        Get
+            Return _lista.Count
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As DAOError
+        Get
+            Return _lista(Index)
+        End Get
+    End Property
+
+    Public Function GetEnumerator() As IEnumerator(Of DAOError) Implements IEnumerable(Of DAOError).GetEnumerator
+        Return _lista.ToList().GetEnumerator()
+    End Function
+
+    Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+        Return GetEnumerator()
+    End Function
+End Class
+
+''' <summary>One error of DAO's Errors collection.</summary>
+Public Class DAOError
+    Friend Sub New(ByVal numero As Integer, ByVal descricao As String, ByVal origem As String)
+        Number = numero
+        Description = descricao
+        Source = origem
+    End Sub
+
+    Public ReadOnly Property Number As Integer
+    Public ReadOnly Property Description As String
+    Public ReadOnly Property Source As String
 End Class

@@ -11,6 +11,42 @@ Public Class VB6App
         _assembly = If(programa, If(Assembly.GetEntryAssembly(), Assembly.GetCallingAssembly()))
     End Sub
 
+    Private _anterior As Boolean?
+
+    ''' <summary>VB6 PrevInstance: whether another copy of this program was already running when this
+    ''' one first asked (each running copy notes its process in a file of the program's name in the
+    ''' temporary folder).</summary>
+    Public ReadOnly Property PrevInstance As Boolean
+        Get
+            If _anterior.HasValue Then Return _anterior.Value
+            Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "VB6App." & EXEName & ".pids")
+            Dim meu = Process.GetCurrentProcess().Id
+            Dim vivos As New List(Of Integer)
+            Using trava As New IO.FileStream(arquivo, IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite, IO.FileShare.None)
+                Dim leitor As New IO.StreamReader(trava)
+                For Each linha In leitor.ReadToEnd().Split({vbLf, vbCr}, StringSplitOptions.RemoveEmptyEntries)
+                    Dim pid As Integer
+                    If Integer.TryParse(linha, pid) AndAlso pid <> meu AndAlso EstaVivo(pid) Then vivos.Add(pid)
+                Next
+                _anterior = vivos.Count > 0
+                vivos.Add(meu)
+                trava.SetLength(0)
+                Dim escritor As New IO.StreamWriter(trava)
+                escritor.Write(String.Join(vbLf, vivos))
+                escritor.Flush()
+            End Using
+            Return _anterior.Value
+        End Get
+    End Property
+
+    Private Shared Function EstaVivo(ByVal pid As Integer) As Boolean
+        Try
+            Return Not Process.GetProcessById(pid).HasExited
+        Catch ex As ArgumentException
+            Return False
+        End Try
+    End Function
+
     ''' <summary>The program's file name without extension.</summary>
     Public ReadOnly Property EXEName As String
         Get

@@ -9,6 +9,10 @@ Public Module VB6Constants
     Public Const vbModeless As Short = 0
     ''' <summary>MousePointer: the hourglass.</summary>
     Public Const vbHourglass As Short = VBRUN.MousePointerConstants.vbHourglass
+    ''' <summary>The mouse buttons and Alt as GetKeyState takes them.</summary>
+    Public Const vbKeyLButton As Short = 1
+    Public Const vbKeyRButton As Short = 2
+    Public Const vbKeyMenu As Short = 18
     Public Const vbKeyBack As Short = 8
     Public Const vbKeyTab As Short = 9
     Public Const vbKeyReturn As Short = 13

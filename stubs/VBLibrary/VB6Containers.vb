@@ -11,10 +11,10 @@ Public Class VB6SSTab
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property Tab As Integer
         Get
-            Return SelectedIndex
+            Return If(_paginas Is Nothing, SelectedIndex, _paginas.IndexOf(SelectedTab))
         End Get
         Set(value As Integer)
-            SelectedIndex = value
+            If _paginas Is Nothing Then SelectedIndex = value Else SelectedTab = _paginas(value)
         End Set
     End Property
 
@@ -36,10 +36,35 @@ Public Class VB6SSTab
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property TabCaption(ByVal Index As Integer) As String
         Get
-            Return TabPages(Index).Text
+            Return Pagina(Index).Text
         End Get
         Set(value As String)
-            TabPages(Index).Text = value
+            Pagina(Index).Text = value
+        End Set
+    End Property
+
+    ''' <summary>Every page in its VB6 place, hidden ones too (Nothing while none was hidden).</summary>
+    Private _paginas As List(Of TabPage)
+
+    Private Function Pagina(ByVal Index As Integer) As TabPage
+        Return If(_paginas Is Nothing, TabPages(Index), _paginas(Index))
+    End Function
+
+    ''' <summary>VB6 TabVisible: a hidden tab leaves the strip; the others keep their numbers.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property TabVisible(ByVal Index As Integer) As Boolean
+        Get
+            Return TabPages.Contains(Pagina(Index))
+        End Get
+        Set(value As Boolean)
+            If _paginas Is Nothing Then _paginas = TabPages.Cast(Of TabPage)().ToList()
+            Dim p = _paginas(Index)
+            If value = TabPages.Contains(p) Then Exit Property
+            If value Then
+                TabPages.Insert(_paginas.Take(Index).Count(Function(o) TabPages.Contains(o)), p)
+            Else
+                TabPages.Remove(p)
+            End If
         End Set
     End Property
 End Class
@@ -62,7 +87,48 @@ Public Class VB6PictureBox
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property CurrentY As Single
 
+    Private _dc As Graphics
+
+    ''' <summary>VB6 Picture: the picture shown (setting it replaces what was drawn).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Picture As Image
+        Get
+            LiberaDC()
+            Return Image
+        End Get
+        Set(value As Image)
+            LiberaDC()
+            _desenho = Nothing
+            Image = value
+        End Set
+    End Property
+
+    ''' <summary>VB6 hDC: a device context on the picture being drawn, for the Windows drawing
+    ''' calls; it is given back when the picture is next drawn, read or painted.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property hDC As Integer
+        Get
+            Tela().Dispose()
+            _dc = Graphics.FromImage(_desenho)
+            Return _dc.GetHdc().ToInt32()
+        End Get
+    End Property
+
+    Private Sub LiberaDC()
+        If _dc Is Nothing Then Exit Sub
+        _dc.ReleaseHdc()
+        _dc.Dispose()
+        _dc = Nothing
+        Invalidate()
+    End Sub
+
+    Protected Overrides Sub OnPaint(pe As PaintEventArgs)
+        LiberaDC()
+        MyBase.OnPaint(pe)
+    End Sub
+
     Private Function Tela() As Graphics
+        LiberaDC()
         Dim largura = Math.Max(1, ClientSize.Width), altura = Math.Max(1, ClientSize.Height)
         If _desenho Is Nothing OrElse _desenho.Width < largura OrElse _desenho.Height < altura Then
             Dim novo As New Bitmap(largura, altura)

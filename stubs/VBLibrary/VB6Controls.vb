@@ -324,6 +324,37 @@ End Class
 
 ''' <summary>VB6 TextBox: SelStart, SetFocus; Change when the text changes (typed or set by code)
 ''' and KeyDown with VB6's arguments.</summary>
+''' <summary>VB6 MaskEdBox (MSMask): a masked text box whose Mask is written as VB6's ("#" a digit,
+''' "?" a letter, "A" a letter or digit, "&amp;" any character; the rest literals).</summary>
+<VB6Object("MSMask.MaskEdBox")>
+Public Class VB6MaskEdBox
+    Inherits MaskedTextBox
+
+    Private _mascara As String = ""
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property Mask As String
+        Get
+            Return _mascara
+        End Get
+        Set(value As String)
+            _mascara = If(value, "")
+            Dim m As New System.Text.StringBuilder
+            For Each c In _mascara
+                Select Case c
+                    Case "#"c : m.Append("0"c)
+                    Case "?"c : m.Append("L"c)
+                    Case "A"c : m.Append("A"c)
+                    Case "&"c : m.Append("&"c)
+                    Case "0"c, "9"c, "L"c, "a"c, "C"c, "<"c, ">"c, "|"c, "\"c : m.Append("\"c).Append(c)
+                    Case Else : m.Append(c)
+                End Select
+            Next
+            MyBase.Mask = m.ToString()
+        End Set
+    End Property
+End Class
+
 <VB6Object("VB.TextBox")>
 Public Class VB6TextBox
     Inherits TextBox

@@ -8,7 +8,21 @@ Imports System.Collections.Specialized
 Public Class VB6Dictionary
     Implements IEnumerable
 
-    Private ReadOnly _itens As New OrderedDictionary()
+    Private _itens As New OrderedDictionary()
+    Private _modo As Scripting.CompareMethod = Scripting.CompareMethod.BinaryCompare
+
+    ''' <summary>Scripting CompareMode: TextCompare finds text keys whatever their case; it can
+    ''' change only while the dictionary is empty (error 5 otherwise).</summary>
+    Public Property CompareMode As Scripting.CompareMethod
+        Get
+            Return _modo
+        End Get
+        Set(value As Scripting.CompareMethod)
+            If _itens.Count > 0 Then Err.Raise(5, , "Invalid procedure call or argument")
+            _modo = value
+            _itens = New OrderedDictionary(If(value = Scripting.CompareMethod.BinaryCompare, Nothing, StringComparer.CurrentCultureIgnoreCase))
+        End Set
+    End Property
 
     ''' <summary>Adds an item; a key already there is an error.</summary>
     Public Sub Add(ByVal Key As Object, ByVal Item As Object)
@@ -54,3 +68,12 @@ Public Class VB6Dictionary
         Return _itens.Keys.GetEnumerator()
     End Function
 End Class
+
+Namespace Scripting
+    ''' <summary>How a Scripting.Dictionary compares its keys.</summary>
+    Public Enum CompareMethod
+        BinaryCompare = 0
+        TextCompare = 1
+        DatabaseCompare = 2
+    End Enum
+End Namespace

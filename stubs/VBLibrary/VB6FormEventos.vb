@@ -191,6 +191,9 @@ Partial Public Class VB6Form
     ''' <summary>The settings of the VB6 form's drawing methods (kept for them).</summary>
     Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
     Public Property DrawStyle As VBRUN.DrawStyleConstants = VBRUN.DrawStyleConstants.vbSolid
+    Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen
+    ''' <summary>VB6 OLEDropMode: whether the form takes OLE drops (kept; none are taken here).</summary>
+    Public Property OLEDropMode As VBRUN.OLEDropConstants = VBRUN.OLEDropConstants.vbOLEDropNone
 
     Private _scaleMode As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbTwips
     Private _scaleWidth, _scaleHeight As Single

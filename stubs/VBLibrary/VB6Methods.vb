@@ -276,6 +276,16 @@ Public Class VB6Screen
             Return Form.ActiveForm
         End Get
     End Property
+
+    ''' <summary>VB6 Screen.ActiveControl: the control with the focus on the active form (on the
+    ''' active MDI child when the MDI window is active), late-bound as VB6's; Nothing when none.</summary>
+    Public ReadOnly Property ActiveControl As Object
+        Get
+            Dim f = Form.ActiveForm
+            If f IsNot Nothing AndAlso f.IsMdiContainer AndAlso f.ActiveMdiChild IsNot Nothing Then f = f.ActiveMdiChild
+            Return If(f Is Nothing, Nothing, f.ActiveControl)
+        End Get
+    End Property
 End Class
 
 ''' <summary>VB6's Clipboard object over the Windows Forms clipboard.</summary>

@@ -310,6 +310,10 @@ Public Module DAOConstantes
     Public Const dbOpenSnapshot As Integer = 4
     Public Const dbOpenForwardOnly As Integer = 8
     Public Const dbSQLPassThrough As Integer = 64
+    ''' <summary>A recordset that fails when another user changed the row being edited.</summary>
+    Public Const dbSeeChanges As Integer = 512
+    ''' <summary>A TableDef's attribute: a system table of the database.</summary>
+    Public Const dbSystemObject As Integer = &H80000002
     Public Const dbExecuteSQL As Integer = 64
     Public Const dbDriverNoPrompt As Integer = 1
     Public Const adOpenDynamic As Integer = 2
@@ -388,6 +392,13 @@ Namespace DAO
         None = 0
         ''' <summary>The statement is not written to the database's log.</summary>
         cdbQFO_NoLog = 1
+    End Enum
+
+    ''' <summary>Options of a DAO query: dbSQLPassThrough sends it to the server as it is written.</summary>
+    <Flags>
+    Public Enum DAOQueryFlags
+        None = 0
+        dbSQLPassThrough = 64
     End Enum
 
     Public Module DAOConstantes

@@ -183,6 +183,7 @@ Namespace VBRUN
     End Enum
 
     Public Enum DrawModeConstants
+        vbInvert = 6
         VbXorPen = 7
         VbCopyPen = 13
     End Enum
