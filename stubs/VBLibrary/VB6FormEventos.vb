@@ -63,6 +63,14 @@ Partial Public Class VB6Form
 
     Private _ativado As Boolean
 
+    ''' <summary>Whether the form has been activated (shown as the active form) at least once.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property HasBeenActivated As Boolean
+        Get
+            Return _ativado
+        End Get
+    End Property
+
     Protected Overrides Sub OnActivated(e As EventArgs)
         MyBase.OnActivated(e)
         _ativado = True
@@ -183,6 +191,9 @@ Partial Public Class VB6Form
     ''' <summary>The settings of the VB6 form's drawing methods (kept for them).</summary>
     Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
     Public Property DrawStyle As VBRUN.DrawStyleConstants = VBRUN.DrawStyleConstants.vbSolid
+    Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen
+    ''' <summary>VB6 OLEDropMode: whether the form takes OLE drops (kept; none are taken here).</summary>
+    Public Property OLEDropMode As VBRUN.OLEDropConstants = VBRUN.OLEDropConstants.vbOLEDropNone
 
     Private _scaleMode As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbTwips
     Private _scaleWidth, _scaleHeight As Single
