@@ -22,19 +22,6 @@ Partial Public Class SUCheckBox
         MyBase.OnValidating(e)
     End Sub
 
-    Public Property HelpContextID As Integer
-
-    ''' <summary>VB6 Caption: the text.</summary>
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Caption As String
-        Get
-            Return Text
-        End Get
-        Set(value As String)
-            Text = value
-        End Set
-    End Property
-
     Private Property ISU_Value As Short Implements ISUCheckBox.Value
         Get
             Return CShort(Value)

@@ -559,7 +559,6 @@ Public Class SUMask
     End Property
 
     Public Property ConsiderNullAsZero As Boolean
-    Public Property Align As VBRUN.AlignConstants = VBRUN.AlignConstants.vbAlignNone
 
     Public Property MaxLength As Integer
         Get

@@ -524,7 +524,6 @@ Partial Public Class SUMask
 
     Public Event ButtonClick As VBLibrary.Events.VB6EventHandler Implements ISUMask.ButtonClick
 
-    Public Property HelpContextID As Integer
     ''' <summary>Write a numeric value with thousands separators when leaving.</summary>
     Public Property ThousandDelimiter As Boolean Implements ISUMask.ThousandDelimiter
     ''' <summary>A numeric mask whose text is a code: kept as typed (leading zeros too).</summary>
