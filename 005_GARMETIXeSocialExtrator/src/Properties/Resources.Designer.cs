@@ -56,5 +56,15 @@ namespace GARMETIX.eSocial.Extrator.Properties {
                 return ((System.Drawing.Bitmap)(obj));
             }
         }
+        
+        /// <summary>
+        ///   Pesquisa um recurso localizado do tipo System.Drawing.Bitmap.
+        /// </summary>
+        internal static System.Drawing.Bitmap xmlFile16 {
+            get {
+                object obj = ResourceManager.GetObject("xmlFile16", resourceCulture);
+                return ((System.Drawing.Bitmap)(obj));
+            }
+        }
     }
 }
