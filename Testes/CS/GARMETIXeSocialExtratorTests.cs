@@ -1,5 +1,8 @@
 using System;
+using System.Diagnostics;
+using System.IO;
 using System.Linq;
+using Dapper;
 using GARMETIX.eSocial.APIComunicacaoEletronica.Models;
 using GARMETIX.eSocial.eSocialFila;
 using GARMETIX.eSocial.eSocialFila.Operacoes.Fila;
@@ -75,6 +78,65 @@ namespace Testes.ExtratorESocial
             finally
             {
                 comunicador.Parar();
+            }
+        }
+
+        // The program itself (Program.Main, under Xvfb), given its database (made by the versioner) and the GP's INI on the
+        // command line: it passes its checks and opens its main window, whose load processes the queue, sending the
+        // pending event to the communicator stand-in.
+        [Fact]
+        public void Programa_AbreAJanelaPrincipal_QueProcessaAFila()
+        {
+            string conexao = "Server=127.0.0.1;Database=EXTRP" + DateTime.Now.Ticks + ";User ID=sa;Password=abc";
+            Assert.EndsWith("Success!", Testes.Versionador.VersionadorExtratorTests.Executar(conexao).Trim());
+            var banco = new BancoExtrator(conexao);
+            int porta = new Random().Next(20000, 40000);
+            using (var cn = new System.Data.SqlClient.SqlConnection(conexao))
+            {
+                foreach (var p in new[] { "URLEndpointComunicador=http://127.0.0.1:" + porta, "ComunicadorEmNuvem=0", "UsuarioComunicador=admin",
+                                          "SenhaComunicador=" + SULibrary.modSUCRYPTO.supCriptografaXOR("senha", "admin"), "IntervaloProcessamentoFila=60" })
+                    cn.Execute("DELETE FROM eSocial_Parametros_Extrator WHERE Chave = @c; INSERT INTO eSocial_Parametros_Extrator (Chave, Valor) VALUES (@c, @v)",
+                               new { c = p.Split('=')[0], v = p.Substring(p.IndexOf('=') + 1) });
+            }
+            using (var cn = new System.Data.SqlClient.SqlConnection("Server=127.0.0.1;Database=EXTRATORGP;User ID=sa;Password=abc"))
+                cn.Execute("DROP TABLE IF EXISTS ROLEMPRESAS; CREATE TABLE ROLEMPRESAS (CdEmpresa INT, nmFisicoDB VARCHAR(50))");
+            var pasta = Path.Combine(Path.GetTempPath(), "extrator" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(pasta);
+            var ini = Path.Combine(pasta, "GPCETIL.INI");
+            File.WriteAllText(ini, "[ODBC]\r\nDSN=EXTRATORGP\r\nDATABASE=EXTRATORGP\r\nUID=sa\r\nPWD=115112113\r\n");
+            using (var dsn = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@"SOFTWARE\ODBC\ODBC.INI\EXTRATORGP"))
+                dsn.SetValue("Server", "127.0.0.1");
+            var fila = new DAOFila(banco);
+            var xml = Xml("evtInfoEmpregador", "ID1765432100000020240301120000000009", "", "<infoEmpregador><inclusao/></infoEmpregador>");
+            var evento = new EventoNaFila { Nm_Evento = "S1000", Dt_Inclusao = DateTime.Now, Dt_Competencia = DateTime.Today, Tp_Inscricao = 1, Nr_Inscricao = "76543210000191",
+                                            Xml_Evento = xml, Chave_Evento = "{}", Id_xml_evento = XMLHelperId(xml), Status = StatusEventoFilaESocial.ProcessamentoPendente,
+                                            VERSAO_LAYOUT = (int)EnumVersaoLayout.v_S_01_00_00 };
+            evento.ID = fila.Insert(evento);
+
+            var bin = Path.GetDirectoryName(typeof(GARMETIX.eSocial.Extrator.Program).Assembly.Location);
+            var exe = Path.Combine(pasta, "Extrator eSocial.exe");
+            File.Copy(Path.Combine(bin, "Extrator eSocial.exe"), exe);
+            File.Copy(Path.Combine(bin, "Extrator eSocial.exe.config"), exe + ".config");
+            var inicio = new ProcessStartInfo("mono", "\"" + exe + "\" NOSPLASH \"" + conexao + "\" \"" + ini + "\"") { UseShellExecute = false };
+            inicio.EnvironmentVariables["MONO_PATH"] = bin;
+            var comunicador = new ComunicadorESocial.Comunicador(porta);
+            comunicador.Iniciar();
+            var programa = Process.Start(inicio);
+            try
+            {
+                for (int i = 0; i < 120 && !programa.HasExited && !comunicador.Eventos.Any(e => e.idEsocial == evento.Id_xml_evento); i++)
+                    System.Threading.Thread.Sleep(1000);
+                Assert.False(programa.HasExited);
+                Assert.False(string.IsNullOrEmpty(comunicador.Eventos.Single(e => e.idEsocial == evento.Id_xml_evento).receipt));
+            }
+            finally
+            {
+                if (!programa.HasExited)
+                    programa.Kill();
+                programa.WaitForExit();
+                comunicador.Parar();
+                Directory.Delete(pasta, true);
+                Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(@"SOFTWARE\ODBC\ODBC.INI\EXTRATORGP");
             }
         }
 
