@@ -144,7 +144,7 @@ End Class
 Partial Public Module modSULIB
 
     ''' <summary>Shows a message (as supSMsgBox).</summary>
-    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "") As MsgBoxResult
+    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal parTitulo As String = "") As MsgBoxResult
         Return supSMsgBox(parMensagem, parEstilo, parTitulo)
     End Function
 
@@ -179,6 +179,18 @@ Partial Public Module modSULIB
     ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
     Public Function supVerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
         If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>The second licence check: like supVerificaLicencaUso it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
+    Public Function supVerificaLicencaUso2(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>The licence of module parModulo: it always refuses (no module is licensed here), telling the user when parMensagem.</summary>
+    Public Function supLeLicencaModulos(ByVal parModulo As Integer, Optional ByVal parMensagem As Boolean = True) As Boolean
+        If parMensagem Then supSMsgBox("Não há licença de uso para o módulo " & parModulo & ".", MsgBoxStyle.Critical)
         Return False
     End Function
 
