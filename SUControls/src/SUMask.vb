@@ -533,6 +533,9 @@ Public Class SUMask
         End Get
         Set(value As String)
             If _caixa Is Nothing Then Exit Property
+            ' A date mask holds the date as it shows it (dd/mm/yyyy), not the time a Date's text carries.
+            Dim data As Date
+            If _dataType = SUMaskDataType.uscDate AndAlso Len(value) > 10 AndAlso Date.TryParse(value, data) Then value = data.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
             _caixa.Text = If(value, "")
         End Set
     End Property
