@@ -140,6 +140,32 @@ namespace Testes.ExtratorESocial
             }
         }
 
+        // The events window (FrmEventosExtrator) lists the queue's events of the current month (its filter on opening).
+        [Fact]
+        public void JanelaDeEventos_ListaAFilaDoMes()
+        {
+            string conexao = "Server=127.0.0.1;Database=EXTRJ" + DateTime.Now.Ticks + ";User ID=sa;Password=abc";
+            Assert.EndsWith("Success!", Testes.Versionador.VersionadorExtratorTests.Executar(conexao).Trim());
+            var conexoes = new ConexoesExtrator();
+            typeof(ConexoesExtrator).GetProperty("BancoExtrator").SetValue(conexoes, new BancoExtrator(conexao));
+            ConnectionFactory.ConexoesExtrator = conexoes;
+            ParametrosESocialExtrator.AdicionarOuAlterar("URLEndpointComunicador", "http://127.0.0.1:1");
+            ParametrosESocialExtrator.AdicionarOuAlterar("ComunicadorEmNuvem", "0");
+            var xml = Xml("evtInfoEmpregador", "ID1765432100000020240301120000000010", "", "<infoEmpregador><inclusao/></infoEmpregador>");
+            var fila = new DAOFila(conexoes.BancoExtrator);
+            foreach (var inclusao in new[] { DateTime.Now, DateTime.Today.AddMonths(-2) })
+                fila.Insert(new EventoNaFila { Nm_Evento = "S1000", Dt_Inclusao = inclusao, Dt_Competencia = DateTime.Today, Tp_Inscricao = 1, Nr_Inscricao = "76543210000191",
+                                               Xml_Evento = xml, Chave_Evento = "{}", Id_xml_evento = XMLHelperId(xml), Status = StatusEventoFilaESocial.ProcessamentoPendente });
+
+            using (var janela = new GARMETIX.eSocial.Extrator.Forms.FrmEventosExtrator())
+            {
+                janela.Show();
+                janela.AtualizarGrid();
+                var eventos = (System.Collections.Generic.List<EventoNaFila>)((System.Windows.Forms.DataGridView)janela.Controls.Find("gridEventos", true)[0]).DataSource;
+                Assert.Equal(DateTime.Today, Assert.Single(eventos).Dt_Inclusao.Date);
+            }
+        }
+
         static string XMLHelperId(string xml)
         {
             return System.Xml.Linq.XDocument.Parse(xml).Root.Elements().First().Attribute("Id").Value;
