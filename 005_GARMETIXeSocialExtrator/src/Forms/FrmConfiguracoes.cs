@@ -199,7 +199,6 @@ namespace GARMETIX.eSocial.Extrator.Forms
                 tabConfiguracoes.SelectedTab = tabConfiguracoes.TabPages["tabBanco"];
                 return false;
             }
-            appConfigManager.AddOrUpdateAppSettings(GARMETIX.GP.Utils.Constantes.ConstantesExtrator.SenhaExtratorCriptografada, "true");
 
             bool iniConfigurado = false;
             foreach (var caminhoINI in new[] { txtIniGP.Text, txtIniCP.Text })
