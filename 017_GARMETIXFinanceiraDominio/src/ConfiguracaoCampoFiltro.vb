@@ -142,15 +142,15 @@ Public Class ConfiguracaoCampoFiltro
                    parNomeFormatado As String,
                    parDescricao As String,
                    parIdentificadorArgumento As String,
-                   parIdentificadorInicioArgumento As String,
-                   parIdentificadorFimArgumento As String,
-                   parMascara As String,
-                   parTipoDado As enuTipoDadoCampo,
-                   parFormataComZerosDireita As Boolean,
-                   parRetiraNivelAnaliticoZerado As Boolean,
-                   parPrefixoCampo As String,
-                   parTamanho As Short,
-                   parPossuiTelaConsulta As Boolean)
+                   Optional parIdentificadorInicioArgumento As String = "",
+                   Optional parIdentificadorFimArgumento As String = "",
+                   Optional parMascara As String = "",
+                   Optional parTipoDado As enuTipoDadoCampo = enuTipoDadoCampo.Texto,
+                   Optional parFormataComZerosDireita As Boolean = False,
+                   Optional parRetiraNivelAnaliticoZerado As Boolean = False,
+                   Optional parPrefixoCampo As String = "",
+                   Optional parTamanho As Short = 0,
+                   Optional parPossuiTelaConsulta As Boolean = True)
 
         ' The fields are assigned directly because the properties have no setters.
         _Id = parId

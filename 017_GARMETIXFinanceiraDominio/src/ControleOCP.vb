@@ -12,4 +12,12 @@ Public Enum ControleOCP
     'utiliza a regra de ocp, e obriga que se informe uma justificativa opcional para a inclusao da ordem de pagamento
     UTILIZA_PERMITE_JUSTIFICATIVA_OPCIONAL = 4
 
+    ' Names used by the FM application's chronological order (029): by history the rule is not applied;
+    ' the strict control refuses the payment; the flexible ones ask a justification.
+    PorHistorico = NAO_UTILIZA
+    ControleRestrito = UTILIZA_BLOQUEIA_PAGAMENTO
+    ControleFlexivelVinculacao = UTILIZA_PERMITE_JUSTIFICATIVA_OBRIGATORIA
+    ControleFlexivel = UTILIZA_PERMITE_JUSTIFICATIVA_OPCIONAL
+    Sim = UTILIZA_BLOQUEIA_PAGAMENTO
+
 End Enum

@@ -22,4 +22,14 @@ Public Enum TipoConsultaFiltro
     ' The plain lookup by code, the default of CP's filter SQL (clsFiltro.fugRetornaSQLFiltro).
     Codigo = NaoInformado
 
+    ' The plain lookup under the name of the FM application's chronological order (029).
+    Consulta = NaoInformado
+
+    ' Kinds of query the FM application's filter fields (029) tell apart, continuing from 8.
+    Saldos = 8
+
+    DetalhamentoFonte = 9
+
+    ConsultaAcompanhamento = 10
+
 End Enum

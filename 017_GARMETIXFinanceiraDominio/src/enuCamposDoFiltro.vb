@@ -224,4 +224,26 @@ Public Enum enuCamposDoFiltro
     ' Nothing to leave out of the filter grid: the default of the fields-to-exclude masks.
     sqlexcluiCampoTipoDetalhe = NaoExcluiNada
     stcClasseFuncional = NaoExcluiNada
+  ' Names used by the FM application's filter fields and chronological order (029), each the field
+  ' above that its service builds (an order's stored sort fields carry these codes).
+  StatusBloqueioPagamentoEmpenho = BloqueioPagamentoEmpenho
+  DataLiquidacao = enuCamposDoFiltro_DataLiquidacao
+  DataVencimento = enuCamposDoFiltro_DataVencimento
+  TipoLicitacao = enuCamposDoFiltro_TipoLicitacao
+  TipoDocumento = enuCamposDoFiltro_TipoDocumento
+  NaturezaDespesa = enuCamposDoFiltro_NaturezaDespesa
+  NaturezaDespesaDesconsiderar = enuCamposDoFiltro_NaturezaDespesaDesconsiderar
+  NaturezaDespesaTodaSituacao = enuCamposDoFiltro_NaturezaDespesaTodaSituacao
+  NaturezaDespesaPPA = enuCamposDoFiltro_NaturezaDespesaTodaSituacao
+  NaturezaDespesaTodaSituacaoDesconsiderar = enuCamposDoFiltro_NaturezaDespesaTodaSituacaoDesconsiderar
+  DetalheFonteRecurso = DetalhamentoFonte
+  CodigoAplicacao = DetalhamentoFonte
+  ElencoPadrao = CodigoElencoPadrao
+  ElencoPadraoOrdemTributacao = CodigoElencoPadrao
+  IndisponiblidadeFinanceira = InscritocomDisponibilidadeFinanceira
+  IdDispFinanceira = InscritocomDisponibilidadeFinanceira
+  DTA_APAGVENC_ORDCPAGT_OPBCA = enuCamposDoFiltro_DataVencimento
+  DTA_LIQ_ORDCPAGT_OPBCA = enuCamposDoFiltro_DataLiquidacao
+  COD_TPDCTOPGT_ORDCPAGT_OPBCA = enuCamposDoFiltro_TipoDocumento
+  DTA_EMSTD_LIQ_ORDCPAGT_OPBCA = DataEmissaoDocumentoLiquidacao
 End Enum

@@ -133,4 +133,13 @@ Public Enum enuCodigoGruposAssuntoPlano
     enuCGA_ProdutoFinanceiroOutrasAplicacoesFinanceiras = 100
     ' Name used by the COVID parameter services.
     COVID19 = enuCGA_NaturezaReceitaCOVID19
+  ' Names used by the FM application's financial products (029): the group of each product type, as
+  ' ProdutoFinanceiroServico pairs them (bank movement, cash, and the five product groups above).
+  Caixa_Moeda_Corrente = enuCGA_BancosContaMovimento
+  CaixaCodigoDeAcesso = enuCGA_Caixa
+  ConvenioPagamento_PoupancaPessoaJuridica = enuCGA_ProdutoFinanceiroPoupanca
+  AplicacaoFinanceira_CDB_Conta_Investimento = enuCGA_ProdutoFinanceiroCDB
+  DepositoCaixaEconomicaFederal_LCI = enuCGA_ProdutoFinanceiroTitulosPublicos
+  ConvenioPagamento_PoupancaPessoaFisica = enuCGA_ProdutoFinanceiroFundosInvestimento
+  ConvenioPagamento_Poupanca = enuCGA_ProdutoFinanceiroOutrasAplicacoesFinanceiras
 End Enum

@@ -271,4 +271,13 @@ Public Enum enuFormulario
   AtualizacaoCotacaoMoeda = 9276
   ' No screen given, the default of CP's filter SQL (clsFiltro).
   none = enuFormulario_NaoInformado
+  ' Names used by the FM application's services (029) for the bank screens above.
+  ConciliaMesAnterior = CopiaConciliacaoAnterior
+  ConciliaSaldoBancario = SaldoExtratoBancario
+  ConciliaManual = ConciliacaoManual
+  ConciliaMovimento = ConciliacaoMovimento
+  BloqueioProdutosAplicacaoFinanceira = BloqueioConciliacao
+  fmMovimentacaoExtratoBancario = ExtratoBancarioImportado
+  Conciliacao_Extrato = ImportaExtratoBancario
+  ProdutoFinanceiro = enuFormulario_ProdutoFinanceiro
 End Enum

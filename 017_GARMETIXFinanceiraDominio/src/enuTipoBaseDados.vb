@@ -48,4 +48,6 @@ Public Enum enuTipoBaseDados
     ' administration's units, each unit (UG) keeping its own phases in it.
     Administracao = enuBaseCentralizada
     UG = enuBaseCentralizada
+    ' The single base under the name of the FM application's test parameters (029).
+    SQLServer = enuBaseAutonoma
 End Enum

@@ -7,4 +7,6 @@ Public Enum enuidAplicacao
   enuUtilizaDetalhamentoFonteRecursos = 2
   ' Application codes stored already masked; no setting above selects it.
   Com_Mascara = 3
+  ' Neither option, under the name of the FM application's test parameters (029).
+  Nenhuma = enuNaoUtiliza
 End Enum

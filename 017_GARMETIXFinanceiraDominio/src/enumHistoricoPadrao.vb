@@ -275,4 +275,11 @@ Public Enum enumHistoricoPadrao
     ' liquidation for lack of funds, with no history above, continues from 889.
     LiquidacaoEmExecucao = enuHistoricoPadrao_EmLiquidacao
     LiquidacaoInsuficienciaFinanceira = 889
+  ' Names used by the FM application's bank reconciliation (029): the statement balance, and the four
+  ' manual reconciliation entries (501 to 504), in the order the service lists them.
+  Saldo_Bancario_Contabilizado = enuHistoricoPadrao_SaldoExtrato
+  DevParcialAquisAcoesCobrancas = enuHistoricoPadrao_EntradaNaoConsideraBanco
+  RenovacaoRemuneracao = enuHistoricoPadrao_SaidaNaoConsideradaBanco
+  ReapresentacaoCancPagto = enuHistoricoPadrao_EntradaNaoContabilizada
+  ReapresentacaoCancPerdaPagto = enuHistoricoPadrao_SaidaNaoContabilizada
 End Enum

@@ -337,7 +337,7 @@ Public Class ConciliacaoExtratoBancarioServico
         If (dto Is Nothing = False AndAlso dto.Count > 0) Then
             vm = New List(Of ConciliacaoExtratoBancarioViewModel)
 
-            For Each dados In dto
+            For Each dados As ConciliacaoExtratoBancario In dto
                 vm.Add(Mapper.Map(Of ConciliacaoExtratoBancario, ConciliacaoExtratoBancarioViewModel)(dados))
             Next
         End If

@@ -72,9 +72,9 @@ Public Class ConversorProdutoFinanceiro
                 lTipoProdutoFinanceiro = glfProdutoFinanceiroServico.ObterTipoProdutoFinanceiroContaContabil(CStr(lExecutante.cdGrupoAssunto))
                 ' Negative types fall back to Outros, so every account carries a valid type
                 ' from here on.
-                If lTipoProdutoFinanceiro < 0 Then lTipoProdutoFinanceiro = TipoProdutoFinanceiro.Outros
+                If lTipoProdutoFinanceiro < 0 Then lTipoProdutoFinanceiro = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras
                 ' Se for do tipo bancária verifica se já existe 
-                If lExecutante.Ativada AndAlso lTipoProdutoFinanceiro = TipoProdutoFinanceiro.Bancaria AndAlso ValidarDadosBancarios(lExecutante) Then
+                If lExecutante.Ativada AndAlso lTipoProdutoFinanceiro = TipoProdutoFinanceiro.ContaMovimento AndAlso ValidarDadosBancarios(lExecutante) Then
                     ' Only active bank-type accounts with valid bank data look for an existing
                     ' product by bank, agency and account, so accounts sharing one bank
                     ' account reuse one product. All others keep code 0 and always get a new
@@ -132,7 +132,7 @@ Public Class ConversorProdutoFinanceiro
         Dim lContaBancaria As New ContaBancariaViewModel
         Try
             ' 1. Trata e insere os dados bancários, caso o produto seja de conta bancária e os dados bancários sejam válidos
-            If ValidarDadosBancarios(parDTO) OrElse parTipoProdutoFinanceiro = TipoProdutoFinanceiro.Aplicacao Then
+            If ValidarDadosBancarios(parDTO) OrElse parTipoProdutoFinanceiro = TipoProdutoFinanceiro.Caixa Then
                 ' This branch runs when the bank data is valid or the type is Aplicacao, so an
                 ' Aplicacao product can be created with no bank data. The bank opening date is
                 ' used only when valid; an opening date after the conversion start falls back

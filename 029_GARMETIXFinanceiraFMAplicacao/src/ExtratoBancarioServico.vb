@@ -243,9 +243,9 @@ Public Class ExtratoBancarioServico
     Public Function ObterExtensaoPermitidaArquivo(parCodigoBanco As Integer) As String Implements IExtratoBancarioServico.ObterExtensaoPermitidaArquivo
         Dim extensao As String
 
-        If parCodigoBanco = enumBanco.CAIXA_ECONOMICA_FEDERAL Then
+        If parCodigoBanco = RelacaoBancos.Caixa Then
             extensao = "*.ofx;*.ofc"
-        ElseIf parCodigoBanco = enumBanco.BRASIL Then
+        ElseIf parCodigoBanco = RelacaoBancos.BancoBrasil Then
             extensao = "*.ofx;*.txt"
         Else
             extensao = "*.ofx"

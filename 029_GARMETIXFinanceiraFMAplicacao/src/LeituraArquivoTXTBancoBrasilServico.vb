@@ -23,7 +23,7 @@ Public Class LeituraArquivoTXTBancoBrasilServico
     Public ReadOnly Property CodigoBanco As Integer Implements ILeituraArquivoOFXServico.CodigoBanco
         Get
             ' Always Banco do Brasil; this reader handles no other bank.
-            Return TipoBancoEnum.BancoDoBrasil
+            Return GARMETIX.Financeira.Dominio.RelacaoBancos.BancoBrasil
         End Get
     End Property
 
@@ -271,13 +271,13 @@ Public Class LeituraArquivoTXTBancoBrasilServico
         Try
             linha = streamLeitor.ReadLine
 
-            parCodigoBanco = TipoBancoEnum.BancoDoBrasil
+            parCodigoBanco = GARMETIX.Financeira.Dominio.RelacaoBancos.BancoBrasil
 
-            If (parExtratoBancario.TipoProdutoFinanceiro = TipoProdutoFinanceiro.FundoDeInvestimentoRendaFixa) _
-            OrElse (parExtratoBancario.TipoProdutoFinanceiro = TipoProdutoFinanceiro.ContasBancarias) Then
+            If (parExtratoBancario.TipoProdutoFinanceiro = TipoProdutoFinanceiro.FundoInvestimento) _
+            OrElse (parExtratoBancario.TipoProdutoFinanceiro = TipoProdutoFinanceiro.ContaMovimento) Then
                 'OK
             Else
-                TratamentoExcecoes.sugRepassaMensagemExcecao($"Importação no formato TXT permitido apenas para os Produtos Financeiros do Tipo: {EnumHelper.GetEnumDescription(TipoProdutoFinanceiro.FundoDeInvestimentoRendaFixa)} e {EnumHelper.GetEnumDescription(TipoProdutoFinanceiro.ContasBancarias)} .")
+                TratamentoExcecoes.sugRepassaMensagemExcecao($"Importação no formato TXT permitido apenas para os Produtos Financeiros do Tipo: {EnumHelper.GetEnumDescription(TipoProdutoFinanceiro.FundoInvestimento)} e {EnumHelper.GetEnumDescription(TipoProdutoFinanceiro.ContaMovimento)} .")
             End If
 
             'PESQUISA EXTRATO DO CODIGO SELECIONADO

@@ -197,12 +197,12 @@ Public Class PainelDisponibilidadeFinanceiraServico
                     ' Only the six product types below enter SaldoTotal, and rows of any other
                     ' type for the account are left out. Example: Movimento 1000, Poupanca 250,
                     ' CDB -50 and the rest 0 give SaldoTotal 1200.
-                    item2.TotalTipoMovimento = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.Movimento Select x.SaldoContabil).Sum
-                    item2.TotalTipoPoupanca = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.Poupanca Select x.SaldoContabil).Sum
-                    item2.TotalTipoCDB = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.CDB Select x.SaldoContabil).Sum
-                    item2.TotalTipoTitulosPublico = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.TitulosPublicos Select x.SaldoContabil).Sum
-                    item2.TotalTipoFundosInvestimento = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.FI Select x.SaldoContabil).Sum
-                    item2.TotalTipoOutrasAplicacoes = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.OutrasAplicacoes Select x.SaldoContabil).Sum
+                    item2.TotalTipoMovimento = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.ContaMovimento Select x.SaldoContabil).Sum
+                    item2.TotalTipoPoupanca = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.Poupanca Select x.SaldoContabil).Sum
+                    item2.TotalTipoCDB = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.CertificadoDepositoBancario Select x.SaldoContabil).Sum
+                    item2.TotalTipoTitulosPublico = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.TituloPublico Select x.SaldoContabil).Sum
+                    item2.TotalTipoFundosInvestimento = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.FundoInvestimento Select x.SaldoContabil).Sum
+                    item2.TotalTipoOutrasAplicacoes = (From x In parListaSaldoContabil Where x.IdContaBancaria = itemRetorno.IdContaBancaria AndAlso x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras Select x.SaldoContabil).Sum
                     item2.SaldoTotal = item2.TotalTipoMovimento + item2.TotalTipoPoupanca + item2.TotalTipoCDB + item2.TotalTipoTitulosPublico + item2.TotalTipoFundosInvestimento + item2.TotalTipoOutrasAplicacoes
 
                     ' The zero-balance filter here tests SaldoTotal, the sum over product types.
@@ -300,7 +300,7 @@ Public Class PainelDisponibilidadeFinanceiraServico
         Else
             ' One Aplicacao row is enough to switch the whole list to the restricted filter rules
             ' below.
-            If (From x In parListaDisponibilidadeFinanceira Where x.CodigoTipoProdutoFinanceiro = EnumTipoProdutoFinanceiro.Aplicacao).Count > 0 Then
+            If (From x In parListaDisponibilidadeFinanceira Where x.CodigoTipoProdutoFinanceiro = TipoProdutoFinanceiro.Caixa).Count > 0 Then
                 operacaoAplicacao = True
             End If
 

@@ -442,10 +442,10 @@ Partial Public Class ProdutoFinanceiroServico
     ''' </summary>
     Public Function UtilizarContaBancaria(
         ByVal parTipo As TipoProdutoFinanceiro) As Boolean Implements IProdutoFinanceiroServico.UtilizarContaBancaria
-        Return parTipo = TipoProdutoFinanceiro.ContaBancaria _
-                Or parTipo = TipoProdutoFinanceiro.Poupanca Or parTipo = TipoProdutoFinanceiro.PoupancaPessoaJuridica _
-                Or parTipo = TipoProdutoFinanceiro.PoupancaCreditoImobiliario Or parTipo = TipoProdutoFinanceiro.ContaCaixaFacil _
-                Or parTipo = TipoProdutoFinanceiro.ContaInvestimento
+        Return parTipo = TipoProdutoFinanceiro.ContaMovimento _
+                Or parTipo = TipoProdutoFinanceiro.Poupanca Or parTipo = TipoProdutoFinanceiro.FundoInvestimento _
+                Or parTipo = TipoProdutoFinanceiro.TituloPublico Or parTipo = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras _
+                Or parTipo = TipoProdutoFinanceiro.CertificadoDepositoBancario
 
     End Function
 
@@ -463,10 +463,10 @@ Partial Public Class ProdutoFinanceiroServico
 
     Public Function UtilizarTipoConta(
         ByVal parTipo As TipoProdutoFinanceiro) As Boolean Implements IProdutoFinanceiroServico.UtilizarTipoConta
-        Return parTipo = TipoProdutoFinanceiro.ContaBancaria _
-                Or parTipo = TipoProdutoFinanceiro.Poupanca Or parTipo = TipoProdutoFinanceiro.PoupancaPessoaJuridica _
-                Or parTipo = TipoProdutoFinanceiro.PoupancaCreditoImobiliario Or parTipo = TipoProdutoFinanceiro.ContaCaixaFacil _
-                Or parTipo = TipoProdutoFinanceiro.ContaInvestimento
+        Return parTipo = TipoProdutoFinanceiro.ContaMovimento _
+                Or parTipo = TipoProdutoFinanceiro.Poupanca Or parTipo = TipoProdutoFinanceiro.FundoInvestimento _
+                Or parTipo = TipoProdutoFinanceiro.TituloPublico Or parTipo = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras _
+                Or parTipo = TipoProdutoFinanceiro.CertificadoDepositoBancario
     End Function
 
     ''' <summary>
@@ -495,7 +495,7 @@ Partial Public Class ProdutoFinanceiroServico
     ''' or SC. In PR and SC every other type does. Elsewhere only ContaBancaria does.
     ''' </summary>
     Public Function UtilizarSaldoAplicado(ByVal parTipo As TipoProdutoFinanceiro) As Boolean Implements IProdutoFinanceiroServico.UtilizarSaldoAplicado
-        If parTipo = TipoProdutoFinanceiro.CodigoFonteRecursoOrdinario Then
+        If parTipo = TipoProdutoFinanceiro.Caixa Then
             Return False
         End If
 
@@ -504,7 +504,7 @@ Partial Public Class ProdutoFinanceiroServico
             Return True
         End If
 
-        Return parTipo = TipoProdutoFinanceiro.ContaBancaria
+        Return parTipo = TipoProdutoFinanceiro.ContaMovimento
     End Function
 
     Public Function UtilizarComplementoBancario(parUF As String, parExercicio As Integer, parTipo As TipoProdutoFinanceiro, parCodigoBanco As Integer) As Boolean Implements IProdutoFinanceiroServico.UtilizarComplementoBancario
@@ -514,11 +514,11 @@ Partial Public Class ProdutoFinanceiroServico
         ' always False.
         If parUF = "ES" AndAlso
           parExercicio >= 2019 AndAlso
-          (parTipo = TipoProdutoFinanceiro.PoupancaPessoaJuridica OrElse
-          parTipo = TipoProdutoFinanceiro.ContaInvestimento OrElse
+          (parTipo = TipoProdutoFinanceiro.FundoInvestimento OrElse
+          parTipo = TipoProdutoFinanceiro.CertificadoDepositoBancario OrElse
           parTipo = TipoProdutoFinanceiro.Poupanca OrElse
-          parTipo = TipoProdutoFinanceiro.PoupancaCreditoImobiliario OrElse
-          parTipo = TipoProdutoFinanceiro.ContaCaixaFacil) Then
+          parTipo = TipoProdutoFinanceiro.TituloPublico OrElse
+          parTipo = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras) Then
 
             Return (parCodigoBanco = 21)
 
@@ -533,11 +533,11 @@ Partial Public Class ProdutoFinanceiroServico
         ' False.
         If parUF = "ES" AndAlso
           parExercicio >= 2017 AndAlso
-          (parTipo = TipoProdutoFinanceiro.PoupancaPessoaJuridica OrElse
-          parTipo = TipoProdutoFinanceiro.ContaInvestimento OrElse
+          (parTipo = TipoProdutoFinanceiro.FundoInvestimento OrElse
+          parTipo = TipoProdutoFinanceiro.CertificadoDepositoBancario OrElse
           parTipo = TipoProdutoFinanceiro.Poupanca OrElse
-          parTipo = TipoProdutoFinanceiro.PoupancaCreditoImobiliario OrElse
-          parTipo = TipoProdutoFinanceiro.ContaCaixaFacil) Then
+          parTipo = TipoProdutoFinanceiro.TituloPublico OrElse
+          parTipo = TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras) Then
             Dim ug = New aplica.UnidadeGestoraServico().Obter(parUG, parDatabaseMvtoODBC, False, False)
             If ug IsNot Nothing Then
                 Return (ug.idRPPS = "S")
@@ -556,13 +556,32 @@ Partial Public Class ProdutoFinanceiroServico
             parUF = "PE" Or
             parUF = "SP") _
         AndAlso
-        parTipo <> TipoProdutoFinanceiro.CodigoFonteRecursoOrdinario
+        parTipo <> TipoProdutoFinanceiro.Caixa
 
     End Function
 
     Public Function UtilizarTipoContaTC(
         parUF As String) As Boolean Implements IProdutoFinanceiroServico.UtilizarTipoContaTC
         Return parUF = "RS"
+    End Function
+
+    ''' <summary>
+    ''' As verificações do produto antes de gravá-lo, as de AdicionarMigracao e as do TCE: a conta
+    ''' bancária (zerada nos tipos que não a usam, obrigatória nos outros, inalterável depois de
+    ''' vinculada a conta contábil, com banco e agência ativos), o complemento bancário e a aplicação
+    ''' financeira.
+    ''' </summary>
+    Private Function Validar(ByVal parProdutoFinanceiroViewModel As ProdutoFinanceiroViewModel, ByVal parUF As String, ByVal parExercicio As Integer, ByVal parUGCriacao As String, ByVal parDatabasePPA As DAODatabase) As Boolean
+        If Not UtilizarContaBancaria(parProdutoFinanceiroViewModel.Tipo) Then
+            parProdutoFinanceiroViewModel.IdContaBancaria = 0
+        ElseIf parProdutoFinanceiroViewModel.IdContaBancaria = 0 Then
+            TratamentoExcecoes.sugRepassaMensagemExcecao("Conta bancária não informada.")
+        End If
+        Call VerificarAlteracaoContaBancariaVinculadaContaContabil(parProdutoFinanceiroViewModel.Codigo, parProdutoFinanceiroViewModel.IdContaBancaria, parDatabasePPA)
+        Call ValidarBancoAgenciaDaContaBancaria(parProdutoFinanceiroViewModel, parDatabasePPA)
+        Call ValidarPreenchimentoComplementoBancario(parProdutoFinanceiroViewModel, parUF, parExercicio)
+        Call ValidarPreenchimentoAplicacaoFinanceira(parProdutoFinanceiroViewModel, parUF, parExercicio, parUGCriacao, parDatabasePPA)
+        Return True
     End Function
 
     Private Function ValidarPreenchimentoComplementoBancario(ByVal parProdutoFinanceiroViewModel As ProdutoFinanceiroViewModel, ByVal parUF As String, ByVal parExercicio As Integer) As Boolean
@@ -605,7 +624,7 @@ Partial Public Class ProdutoFinanceiroServico
                                                              parIdContaBancaria As Integer,
                                                              parTipo As Short,
                                                              parDataBasePPA As DAODatabase) As ProdutoFinanceiroViewModel
-        If parTipo = TipoProdutoFinanceiro.ContaBancaria Then
+        If parTipo = TipoProdutoFinanceiro.ContaMovimento Then
             Dim retorno = produtoFinanceiroDao.VerificarSePossuiContaBancariaComTipoContaMovimento(parCodigo, parIdContaBancaria, parDataBasePPA)
             Return AutoMapper.Mapper.Map(Of ProdutoFinanceiro, ProdutoFinanceiroViewModel)(retorno)
         End If
@@ -743,15 +762,15 @@ Partial Public Class ProdutoFinanceiroServico
             ' ObterNivelContabilTipoProdutoFinanceiro. Changing one side without the other
             ' breaks the type check for linked accounts.
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.Caixa_Moeda_Corrente Then
-                Return TipoProdutoFinanceiro.ContaBancaria
+                Return TipoProdutoFinanceiro.ContaMovimento
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.CaixaCodigoDeAcesso Then
-                Return TipoProdutoFinanceiro.CodigoFonteRecursoOrdinario
+                Return TipoProdutoFinanceiro.Caixa
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.ConvenioPagamento_Poupanca Then
-                Return TipoProdutoFinanceiro.ContaCaixaFacil
+                Return TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.ConvenioPagamento_PoupancaPessoaJuridica Then
@@ -759,15 +778,15 @@ Partial Public Class ProdutoFinanceiroServico
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.AplicacaoFinanceira_CDB_Conta_Investimento Then
-                Return TipoProdutoFinanceiro.ContaInvestimento
+                Return TipoProdutoFinanceiro.CertificadoDepositoBancario
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.ConvenioPagamento_PoupancaPessoaFisica Then
-                Return TipoProdutoFinanceiro.PoupancaPessoaJuridica
+                Return TipoProdutoFinanceiro.FundoInvestimento
             End If
 
             If grupoAssuntoContaContabil = enuCodigoGruposAssuntoPlano.DepositoCaixaEconomicaFederal_LCI Then
-                Return TipoProdutoFinanceiro.PoupancaCreditoImobiliario
+                Return TipoProdutoFinanceiro.TituloPublico
             End If
         Next
         Return -1
@@ -782,19 +801,19 @@ Partial Public Class ProdutoFinanceiroServico
         ByRef parGrupoAssunto As enuCodigoGruposAssuntoPlano) As Boolean Implements IProdutoFinanceiroServico.ObterNivelContabilTipoProdutoFinanceiro
         parGrupoAssunto = 0
         Select Case parTipoProdutoFinanceiro
-            Case TipoProdutoFinanceiro.ContaBancaria
+            Case TipoProdutoFinanceiro.ContaMovimento
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.Caixa_Moeda_Corrente
-            Case TipoProdutoFinanceiro.CodigoFonteRecursoOrdinario
+            Case TipoProdutoFinanceiro.Caixa
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.CaixaCodigoDeAcesso
-            Case TipoProdutoFinanceiro.ContaCaixaFacil
+            Case TipoProdutoFinanceiro.OutrasAplicacoesFinanceiras
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.ConvenioPagamento_Poupanca
             Case TipoProdutoFinanceiro.Poupanca
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.ConvenioPagamento_PoupancaPessoaJuridica
-            Case TipoProdutoFinanceiro.ContaInvestimento
+            Case TipoProdutoFinanceiro.CertificadoDepositoBancario
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.AplicacaoFinanceira_CDB_Conta_Investimento
-            Case TipoProdutoFinanceiro.PoupancaPessoaJuridica
+            Case TipoProdutoFinanceiro.FundoInvestimento
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.ConvenioPagamento_PoupancaPessoaFisica
-            Case TipoProdutoFinanceiro.PoupancaCreditoImobiliario
+            Case TipoProdutoFinanceiro.TituloPublico
                 parGrupoAssunto = enuCodigoGruposAssuntoPlano.DepositoCaixaEconomicaFederal_LCI
             Case Else
                 Return False
@@ -850,7 +869,7 @@ Partial Public Class ProdutoFinanceiroServico
                     ' The check is skipped only when both hold: the state allows a product
                     ' from another movement account, and the product is ContaBancaria. Every
                     ' other type is always checked.
-                    If Not EhPermitidoVincularProdutoFinanceiroDeOutraContaMovimento() OrElse parProdutoFinanceiroViewModel.Tipo <> TipoProdutoFinanceiro.ContaBancaria Then
+                    If Not EhPermitidoVincularProdutoFinanceiroDeOutraContaMovimento() OrElse parProdutoFinanceiroViewModel.Tipo <> TipoProdutoFinanceiro.ContaMovimento Then
                         VerificarProdutoFinanceiroJaRelacionadoOutraContaContabil(parProdutoFinanceiroViewModel.Id, parCdContaContabil, parDataBasePPA)
                     End If
                 End If
@@ -1119,7 +1138,7 @@ Partial Public Class ProdutoFinanceiroServico
     ''' Only ContaBancaria counts as a movement type.
     ''' </summary>
     Public Function EhTipoMovimento(parTipo As TipoProdutoFinanceiro) As Boolean Implements IProdutoFinanceiroServico.EhTipoMovimento
-        Return (parTipo = TipoProdutoFinanceiro.ContaBancaria)
+        Return (parTipo = TipoProdutoFinanceiro.ContaMovimento)
     End Function
 
 

@@ -19,6 +19,11 @@ Public Enum SituacaoConciliacaoExtratoBancario
     <System.ComponentModel.Description("Multi Vinculo")> MultiVinculo = 3
     <System.ComponentModel.Description("Pendente")> Pendente = 4
     <System.ComponentModel.Description("Conciliado parcial")> ConciliadoParcial = 5
+    ' Names used by the FM application's services (029); an unbalanced date continues from 6.
+    ParcialmenteConciliado = ConciliadoParcial
+    ConciliadoParcialmente = ConciliadoParcial
+    ConciliadoIntegral = Conciliado
+    <System.ComponentModel.Description("Desbalanceada")> Desbalanceada = 6
 End Enum
 
 Public Enum SituacaoConciliacaoBancaria
@@ -26,6 +31,10 @@ Public Enum SituacaoConciliacaoBancaria
     <System.ComponentModel.Description("CONCILIADO EXTRATO")> ConciliadoExtrato = 1
     <System.ComponentModel.Description("BLOQUEADO")> BloqueadoExtrato = 2
     <System.ComponentModel.Description("BLOQUEADO EXTRATO")> Bloqueado = 3
+    ' Names used by the FM application's reconciliation (029); an unblocked movement continues from 4.
+    MovimentoLiberado = Liberado
+    MovimentoBloqueado = Bloqueado
+    <System.ComponentModel.Description("DESBLOQUEADO")> MovimentoDesbloqueado = 4
 End Enum
 
 ''' <summary>
@@ -50,6 +59,10 @@ Public Enum TipoConciliacaoBancaria
     <System.ComponentModel.Description("Manual")> Manual = 1
     <System.ComponentModel.Description("Movimento")> Movimento = 2
     <System.ComponentModel.Description("Todos")> Todos = 3
+    ' Names used by the FM application's reconciliation (029): the manual entries, and the system's
+    ' movements.
+    Conciliacao = Manual
+    ManuaisSiafi = Movimento
 End Enum
 
 ''' <summary>
