@@ -406,6 +406,7 @@ Public Enum enuContainerDataType
     [DattX08] = ctnDate
     [dbcdInteiro] = ctnInteger
     [dbDate] = ctnDate
+    [dbInteger] = ctnInteger
     [dbdsString32] = ctnString
     [dctCurrency] = ctnCurrency
     [dctStr] = ctnString
