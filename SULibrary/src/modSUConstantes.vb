@@ -735,6 +735,10 @@ Public Module modSUConstantes
     Public Const CTN_ERR_DUPLICATE As Integer = 3022
     Public Const CTN_ERR_DELETED_RECORD As Integer = 3167
     Public Const CTN_ERR_DELETED_OTHER_USER As Integer = 3197
+    ' Kinds CP names: read-only rows (the smallest recordset) and the snapshot.
+    Public Const supMenorRS As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const supTIPORECORDSETLEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const SupRecordsetTypeSnaphot As TipoRecordset = TipoRecordset.dbOpenSnapshot
 End Module
 
 Namespace Aplicacao

@@ -10,6 +10,8 @@ Partial Public Module modSULIB
     Public glbDtExpiracao As Date
     ''' <summary>supSMsgBox's exclamation style (VB6 MsgBox's 48).</summary>
     Public Const MB_ICONEXCLAMATION As Integer = MsgBoxStyle.Exclamation
+    ''' <summary>supSMsgBox's OK button alone (VB6 MsgBox's 0).</summary>
+    Public Const MB_OK As Integer = MsgBoxStyle.OkOnly
     ''' <summary>Code of the user signed in.</summary>
     Public glbCdUsuario As Integer
     ''' <summary>SQL text shared by the routines that build a statement in steps.</summary>

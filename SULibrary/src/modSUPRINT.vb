@@ -25,8 +25,25 @@ Partial Public Module modSUPRINT
     ''' put them back (the system's own until changed).</summary>
     Private ReadOnly _configuracoesImpressoras As New Dictionary(Of String, typDEVMODE)(StringComparer.OrdinalIgnoreCase)
 
-    ''' <summary>The system's default printer; False, the user told, when there is none.</summary>
+    ' The printer the program made its default (supTornaImpressoraPadrao).
+    Private _impressoraPadrao As String = ""
+
+    ''' <summary>Makes the installed printer of that name the program's default (what
+    ''' supNomeImpressoraPadrao answers from then on); False, the user told, when it is not installed.</summary>
+    Public Function supTornaImpressoraPadrao(ByVal parNome As String) As Boolean
+        Dim nome = Drawing.Printing.PrinterSettings.InstalledPrinters.Cast(Of String)().FirstOrDefault(Function(n) String.Equals(n, parNome, StringComparison.OrdinalIgnoreCase))
+        If nome Is Nothing Then
+            supSMsgBox("A impressora " & parNome & " não está instalada.", MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        _impressoraPadrao = nome
+        Return True
+    End Function
+
+    ''' <summary>The default printer (the one the program made its default, else the system's); False,
+    ''' the user told, when there is none.</summary>
     Public Function supNomeImpressoraPadrao(ByRef parNome As String) As Boolean
+        If _impressoraPadrao <> "" Then parNome = _impressoraPadrao : Return True
         Dim configuracao As New Drawing.Printing.PrinterSettings()
         If String.IsNullOrEmpty(configuracao.PrinterName) OrElse Not configuracao.IsValid Then
             supSMsgBox("Não há impressora padrão instalada.", MsgBoxStyle.Exclamation)

@@ -281,9 +281,9 @@ Partial Public Module modSUPRINT
     End Sub
 
     ''' <summary>Puts parTexto in the line at column parPosicao (1-based), in parTamanho
-    ''' characters, aligned "E" left, "D" right or "C" centre (cut when longer); the line grows as
-    ''' needed.</summary>
-    Public Sub supMontaLinha(ByRef parLinha As String, ByVal parTexto As Object, ByVal parTamanho As Integer, ByVal parAlinhamento As String, ByVal parPosicao As Integer)
+    ''' characters (the text's own length when left out), aligned "E" left (the default), "D" right
+    ''' or "C" centre (cut when longer); the line grows as needed.</summary>
+    Public Sub supMontaLinha(ByRef parLinha As String, ByVal parTexto As Object, Optional ByVal parTamanho As Integer = 0, Optional ByVal parAlinhamento As String = "E", Optional ByVal parPosicao As Integer = 1)
         Dim texto = If(clsContainer.EhNulo(parTexto), "", CStr(parTexto))
         If parTamanho <= 0 Then parTamanho = texto.Length
         If texto.Length > parTamanho Then texto = texto.Substring(0, parTamanho)
@@ -295,6 +295,15 @@ Partial Public Module modSUPRINT
         Dim inicio = Math.Max(0, parPosicao - 1)
         Dim linha = If(parLinha, "").PadRight(inicio + parTamanho)
         parLinha = linha.Substring(0, inicio) & texto & linha.Substring(inicio + parTamanho)
+    End Sub
+
+    ''' <summary>supMontaLinha on a VB6 fixed-length line ("String * n"): the line keeps its size
+    ''' (one not made yet is made as long as the text put in it).</summary>
+    Public Sub supMontaLinha(ByRef parLinha As VBLibrary.VB6FixedString, ByVal parTexto As Object, Optional ByVal parTamanho As Integer = 0, Optional ByVal parAlinhamento As String = "E", Optional ByVal parPosicao As Integer = 1)
+        Dim linha As String = If(parLinha Is Nothing, "", parLinha.Value)
+        supMontaLinha(linha, parTexto, parTamanho, parAlinhamento, parPosicao)
+        If parLinha Is Nothing Then parLinha = New VBLibrary.VB6FixedString(linha.Length)
+        parLinha.Value = linha
     End Sub
 
     ''' <summary>Prints the line made of the columns' texts (glbColunas, the visible ones, each in

@@ -213,6 +213,35 @@ Namespace Testes.SULib
         End Sub
     End Class
 
+    Public Class ExcelTestes
+
+        ''' <summary>An Excel report: the cells with their format, a merge, borders and fill end in the
+        ''' workbook file, the handler's footer with the page codes.</summary>
+        <Fact>
+        Public Sub PlanilhaGravadaComFormatosEBordas()
+            Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "xlsteste.xml")
+            Assert.True(supXLSInicializaRelatorio(1, arquivo, False))
+            supXLSImprimeCelula("TOTAL", 2, 1, "C", 8, XL_NEGRITO, , , , , XL_GERAL)
+            supXLSImprimeCelula(1234.5D, 2, 3, XL_ALINHA_DIR, 8, , , , XL_CINZA, , XL_FORMATO.XL_FORMATO_NUMERO_MILHAR)
+            supXLSAgrupaCelulas(2, 1, 2, 2)
+            supXLSPoeBordas(2, 1, 2, 3, XL_BORDAEXTERNA.xlBordaSuperior, -4138, 0, XL_BORDAINTERNA.Vertical)
+            supXLSGravaParametros("<RODAPEDIREITO=(<@PaginaAtual@>/<@PaginaFinal@>)>")
+            supXLSFinalizaRelatorio(False, "", "", False, False)
+            Dim xml = XDocument.Load(arquivo)
+            Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+            Dim celulas = xml.Descendants(ss + "Cell").ToList()
+            Assert.Equal({"1", "3"}, celulas.Select(Function(c) CStr(c.Attribute(ss + "Index"))).ToArray())
+            Assert.Equal("1", CStr(celulas(0).Attribute(ss + "MergeAcross")))
+            Assert.Equal("1234.5", celulas(1).Value)
+            Dim estilo = xml.Descendants(ss + "Style").First(Function(e) CStr(e.Attribute(ss + "ID")) = CStr(celulas(1).Attribute(ss + "StyleID")))
+            Assert.Equal("#,##0.00", CStr(estilo.Element(ss + "NumberFormat").Attribute(ss + "Format")))
+            Assert.Equal("#C0C0C0", CStr(estilo.Element(ss + "Interior").Attribute(ss + "Color")))
+            Assert.Equal({"Top|2"}, estilo.Descendants(ss + "Border").Select(Function(b) CStr(b.Attribute(ss + "Position")) & "|" & CStr(b.Attribute(ss + "Weight"))).ToArray())
+            Dim x As XNamespace = "urn:schemas-microsoft-com:office:excel"
+            Assert.Equal("&R(&P/&N)", CStr(xml.Descendants(x + "Footer").Single().Attribute(x + "Data")))
+        End Sub
+    End Class
+
     Public Class RotinasTestes
 
         ''' <summary>Amounts in words as the documents print them: "e" before a last group under a
