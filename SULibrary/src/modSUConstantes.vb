@@ -4,6 +4,8 @@ Public Module modSUConstantes
     ' Return values.
     Public Const SUPRetornoOK As Boolean = True
     Public Const FAILURE As Boolean = False
+    Public Const VERDADEIRO As Boolean = True
+    Public Const FALSO As Boolean = False
     ' Options (none).
     Public Const RS0 As Integer = 0
     Public Const SUPDAOTodosRegistros As Integer = 0
@@ -30,7 +32,6 @@ Public Module modSUConstantes
     Public Const XACCESS As TipoRecordset = TipoRecordset.ActionQuery
     ' More names of the kinds of recordset.
     Public Const TpRsPadrao As TipoRecordset = TipoRecordset.dbOpenSnapshot
-    Public Const tpSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const dbSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const adLockReadOnly As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const fgTypeReadOptimistic As TipoRecordset = TipoRecordset.dbOpenSnapshot
@@ -468,7 +469,6 @@ Public Module modSUConstantes
     Public Const TIPO_RECORDSET_FORWARD_ONLY As TipoRecordset = TipoRecordset.ForwardOnly
     Public Const TIPO_RECORDSET_PAGINACAO As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_READ_ONLY As TipoRecordset = TipoRecordset.dbOpenSnapshot
-    Public Const TIPO_RECORDSET_SNAPSHOT As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_SOMENTE_LEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_SQL_SERVER As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const TIPO_RECORDSET_STATIC As TipoRecordset = TipoRecordset.dbOpenSnapshot
@@ -666,6 +666,79 @@ Public Module modSUConstantes
     Public Const TStatic As Integer = 0
     Public Const vbUseDefaultCursorType As Integer = 0
     Public Const wpeNenhuma As Integer = 0
+    ' More names GP gives (gp-065-01): kinds of recordset by what they say.
+    Public Const RSSQL As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const SomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpSomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const Leitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const CTDAOOpenSnapShot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const tpForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const enuUpdate As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const CTDAOOpenDynaset As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const optExecuteSQL As TipoRecordset = TipoRecordset.ActionQuery
+    Public Const snpExec As TipoRecordset = TipoRecordset.ActionQuery
+    ' Options: none.
+    Public Const Normal As Integer = 0
+    Public Const SelecionarStatement As Integer = 0
+    Public Const MODULA_COMUM As Integer = 0
+    Public Const mrcConsulta As Integer = 0
+    Public Const CTDataBaseEmpresa As Integer = 0
+    ' supCreateRecordset's (and the like) success and failure.
+    Public Const SQL_SUCCESS As Boolean = True
+    Public Const SS_SUCCESS As Boolean = True
+    Public Const SQLrcNoError As Boolean = True
+    Public Const RETORNO_SUCESSO As Boolean = True
+    Public Const SU_OK As Boolean = True
+    Public Const SUCESSO As Boolean = True
+    Public Const RC_SUCESSO As Boolean = True
+    Public Const CF_OK As Boolean = True
+    Public Const CF_SIM As Boolean = True
+    Public Const vbRetOK As Boolean = True
+    Public Const WR_NoError As Boolean = True
+    Public Const DAOERROR_NOERROR As Boolean = True
+    Public Const ERRO_SUCESSO As Boolean = True
+    Public Const SQLrcError As Boolean = False
+    Public Const vbRetErro As Boolean = False
+    Public Const CF_ERRO As Boolean = False
+    Public Const SU_ERRO_GERAL As Boolean = False
+    Public Const RETORNO_ERRO As Boolean = False
+    ' supVerificaErro's answers: retry the statement, or give up.
+    Public Const INDICADOR_RESUME As Integer = SULError.suBloqueio
+    Public Const INDICADOR_CANCELAR As Integer = SULError.suErroGeral
+    ' Message box styles (VB6 MsgBox's numbers).
+    Public Const MB_EXCLAMATION As Integer = MsgBoxStyle.Exclamation
+    Public Const MB_ICONINFORMATION As Integer = MsgBoxStyle.Information
+    Public Const MB_ICONQUESTION As Integer = MsgBoxStyle.Question
+    Public Const MB_DEFBUTTON1 As Integer = MsgBoxStyle.DefaultButton1
+    Public Const MB_YESNO As Integer = MsgBoxStyle.YesNo
+    ' Container field types passed bare.
+    Public Const tnpString200 As enuContainerDataType = enuContainerDataType.ctnString
+    Public Const tnpObject As enuContainerDataType = enuContainerDataType.ctnObject
+    ' The SU mask's data type, alignment and scroll bars passed bare.
+    Public Const SUDATA_NUMERIC_INTEGER As SUControls.SUMaskDataType = SUControls.SUMaskDataType.uscNumeric
+    Public Const SUDATA_NUMERIC_FLOAT As SUControls.SUMaskDataType = SUControls.SUMaskDataType.uscNumeric
+    Public Const SUALIGN_LEFT_JUSTIFY As SUControls.SUMaskAlignment = SUControls.SUMaskAlignment.Left
+    Public Const SUSCROLL_NONE As SUControls.SUMaskScrollbars = SUControls.SUMaskScrollbars.None
+    ' Names GP's start, main window and small parts give (gp-064-02/-04) and LC's (lc-b, lc-c).
+    Public Const Cliente As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const ADORecordset As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const supConERRO_NAOEXISTE As Integer = 0
+    Public Const PLT_SBD As Integer = enuPlataforma.SQLServer
+    Public Const sdtInteger As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const sdtString As enuContainerDataType = enuContainerDataType.ctnString
+    ' supVerificaErro's answers: retry (1), give up (2); 3 (skip) it never gives.
+    Public Const CTN_RESUME As Integer = SULError.suBloqueio
+    Public Const CTN_EXIT As Integer = SULError.suErroGeral
+    Public Const CTN_PULAR As Integer = 3
+    Public Const CTN_ZERO As Integer = 0
+    ' DAO's errors of a save: a duplicate key, the row deleted, the row changed or deleted by another user.
+    Public Const CTN_ERR_DUPLICATE As Integer = 3022
+    Public Const CTN_ERR_DELETED_RECORD As Integer = 3167
+    Public Const CTN_ERR_DELETED_OTHER_USER As Integer = 3197
+    ' Kinds CP names: read-only rows (the smallest recordset) and the snapshot.
+    Public Const supMenorRS As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const supTIPORECORDSETLEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const SupRecordsetTypeSnaphot As TipoRecordset = TipoRecordset.dbOpenSnapshot
 End Module
 
 Namespace Aplicacao
@@ -679,6 +752,8 @@ End Namespace
 ''' <summary>The database platform of glbPlataforma.</summary>
 Public Enum enuPlataforma
     Access = 1
+    ''' <summary>The program's own local database (no ODBC connect string): Access.</summary>
+    Proprias = Access
     SQLServer = 2
     SQLServer2005 = SQLServer
     Oracle = 3
@@ -733,4 +808,136 @@ End Enum
 
 Public Enum enuMsgBox
     ENU_vbCritical = MsgBoxStyle.Critical
+End Enum
+
+''' <summary>Options (parOpcoes) under the names of GP's callers: none.</summary>
+Public Enum gldbcRetorno
+    gdbcEfetuaRollBack = 0
+    gdbcRetornoNomal = 0
+End Enum
+
+Public Enum ecTipoRecordset
+    snpAtualizacao = 0
+    snpForward = 0
+End Enum
+
+Public Enum enumSUCreateRecordsetOptions
+    sucro_Default = 0
+End Enum
+
+Public Enum SUStoredProcTypes
+    SULib_NoStoredProc = 0
+End Enum
+
+Public Enum ucRecordSet
+    Abrir = 0
+End Enum
+
+Public Enum DataBaseNames
+    ActiveDB = 0
+End Enum
+
+Public Enum CampoSolicitante
+    SubSistema = 0
+End Enum
+
+Public Enum eNextTipoCursor
+    ForwardOnly = 0
+End Enum
+
+Public Enum EnumTpRs
+    snpDynamic = 0
+End Enum
+
+''' <summary>Kinds of recordset under the names of GP's callers.</summary>
+Public Enum RS_ABERTURA
+    RS_DinamicoSomenteLeitura = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum RecordsetTypeEnum
+    Dynaset = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum clsSQLRecordsetTipo
+    snpForwardOnly = TipoRecordset.ForwardOnly
+    snpAddNew = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum gqryTipoRecordsetConst
+    gqryDynamic = TipoRecordset.dbOpenDynaset
+    gqryForwardOnly = TipoRecordset.ForwardOnly
+End Enum
+
+''' <summary>The platforms under other names.</summary>
+Public Enum PlataformaBD
+    Access = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+    ORACLE = enuPlataforma.Oracle
+End Enum
+
+Public Enum ePlataforma
+    Access = enuPlataforma.Access
+    AccessWindowsADO = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+End Enum
+
+Namespace ModGlobalEnum
+    Public Enum glbPlataforma
+        plaACCESS = enuPlataforma.Access
+        plaSQLSERVER = enuPlataforma.SQLServer
+        plaORACLE = enuPlataforma.Oracle
+    End Enum
+End Namespace
+
+''' <summary>VB6 MsgBox's constants under that name.</summary>
+Public Enum MsgConstants
+    vbExclamation = MsgBoxStyle.Exclamation
+End Enum
+
+''' <summary>Container field types under the name GP gives them (AddField's type).</summary>
+Public Enum DAODBContainer
+    typContainerInteger = enuContainerDataType.ctnInteger
+    typContainerDate = enuContainerDataType.ctnDate
+End Enum
+
+''' <summary>supVerificaErro's answers under other names: retry the statement, clear the form.</summary>
+Public Enum enuTrataErro
+    trtReInicia = SULError.suBloqueio
+    trtLimpaTela = SULError.suErroGeral
+End Enum
+
+Public Enum Retorno
+    [Resume] = SULError.suBloqueio
+    Limpa_Form = SULError.suErroGeral
+End Enum
+
+''' <summary>The platform under another name.</summary>
+Public Enum TipoBanco
+    SQLServer = enuPlataforma.SQLServer
+End Enum
+
+''' <summary>Kinds of recordset under other names.</summary>
+Public Enum supTipodeCursor
+    supSnapShot = TipoRecordset.dbOpenSnapshot
+End Enum
+
+''' <summary>Options of a query under other names: none.</summary>
+Public Enum enuSQLOptions
+    sqlNone = 0
+End Enum
+
+''' <summary>A query that returns rows (supConsultaSQL's option): none needed.</summary>
+Public Enum enuTipoConsultaSQL
+    Retorno = 0
+End Enum
+
+''' <summary>How a query's rows come into a container (LoadFromSQL's option): in the query's order.</summary>
+Public Enum enuSQLOrderByFields
+    OrderByIDASC = 0
+End Enum
+
+''' <summary>How a contract item is executed (TIPO_EXECUCAO_ITEM): by quantity or at a fixed value.</summary>
+Public Enum TipoExecucaoItem
+    teiQuantidade = 1
+    teiValorFixo = 2
 End Enum

@@ -38,6 +38,14 @@ Public Class clsColunasRelatorio
         _colunas.Add(parColuna)
     End Sub
 
+    ''' <summary>Leaves parTotal columns (empty ones added, the last ones dropped).</summary>
+    Friend Sub Redimensiona(ByVal parTotal As Integer)
+        Do While _colunas.Count < parTotal
+            _colunas.Add(New clsColunaRelatorio With {.nrColuna = _colunas.Count + 1})
+        Loop
+        If _colunas.Count > parTotal Then _colunas.RemoveRange(Math.Max(parTotal, 0), _colunas.Count - Math.Max(parTotal, 0))
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator(Of clsColunaRelatorio) Implements IEnumerable(Of clsColunaRelatorio).GetEnumerator
         Return _colunas.GetEnumerator()
     End Function
@@ -70,6 +78,25 @@ Partial Public Module modSUPRINT
     Public glbSaltouPagina As Boolean
     ''' <summary>Lines left on the current page.</summary>
     Public glbLinhasRestantes As Integer
+
+    ''' <summary>Resizes glbColunas to parTotal columns (0 empties it; supInicializaRelatorio fills it).</summary>
+    Public Sub ReDimGlbColunas(ByVal parTotal As Integer)
+        glbColunas.Redimensiona(parTotal)
+    End Sub
+
+    ''' <summary>The number of the last of glbColunas (its count: they are numbered from 1).</summary>
+    Public ReadOnly Property UBoundGlbColunas As Integer
+        Get
+            Return glbColunas.Count
+        End Get
+    End Property
+
+    ''' <summary>The line of the current page last printed (0 at a page's start).</summary>
+    Public ReadOnly Property glbNumeroLinha As Integer
+        Get
+            Return _linhaAtual
+        End Get
+    End Property
 
     Private Const SAIDA_ARQUIVO As Integer = 3
 
@@ -254,9 +281,9 @@ Partial Public Module modSUPRINT
     End Sub
 
     ''' <summary>Puts parTexto in the line at column parPosicao (1-based), in parTamanho
-    ''' characters, aligned "E" left, "D" right or "C" centre (cut when longer); the line grows as
-    ''' needed.</summary>
-    Public Sub supMontaLinha(ByRef parLinha As String, ByVal parTexto As Object, ByVal parTamanho As Integer, ByVal parAlinhamento As String, ByVal parPosicao As Integer)
+    ''' characters (the text's own length when left out), aligned "E" left (the default), "D" right
+    ''' or "C" centre (cut when longer); the line grows as needed.</summary>
+    Public Sub supMontaLinha(ByRef parLinha As String, ByVal parTexto As Object, Optional ByVal parTamanho As Integer = 0, Optional ByVal parAlinhamento As String = "E", Optional ByVal parPosicao As Integer = 1)
         Dim texto = If(clsContainer.EhNulo(parTexto), "", CStr(parTexto))
         If parTamanho <= 0 Then parTamanho = texto.Length
         If texto.Length > parTamanho Then texto = texto.Substring(0, parTamanho)
@@ -268,6 +295,15 @@ Partial Public Module modSUPRINT
         Dim inicio = Math.Max(0, parPosicao - 1)
         Dim linha = If(parLinha, "").PadRight(inicio + parTamanho)
         parLinha = linha.Substring(0, inicio) & texto & linha.Substring(inicio + parTamanho)
+    End Sub
+
+    ''' <summary>supMontaLinha on a VB6 fixed-length line ("String * n"): the line keeps its size
+    ''' (one not made yet is made as long as the text put in it).</summary>
+    Public Sub supMontaLinha(ByRef parLinha As VBLibrary.VB6FixedString, ByVal parTexto As Object, Optional ByVal parTamanho As Integer = 0, Optional ByVal parAlinhamento As String = "E", Optional ByVal parPosicao As Integer = 1)
+        Dim linha As String = If(parLinha Is Nothing, "", parLinha.Value)
+        supMontaLinha(linha, parTexto, parTamanho, parAlinhamento, parPosicao)
+        If parLinha Is Nothing Then parLinha = New VBLibrary.VB6FixedString(linha.Length)
+        parLinha.Value = linha
     End Sub
 
     ''' <summary>Prints the line made of the columns' texts (glbColunas, the visible ones, each in
