@@ -79,7 +79,8 @@ End Class
 
 Partial Public Class DAORecordset
 
-    ''' <summary>The field of that name (as rs(name)); datum and RDField are the same, as callers name it.</summary>
+    ''' <summary>The field of that name (as rs(name)); datum, RDField, NField, FieldsDAO and Campos are
+    ''' the same, as callers name it.</summary>
     Public Function dbItem(ByVal Name As Object) As DAOField
         Return Item(Name)
     End Function
@@ -89,6 +90,18 @@ Partial Public Class DAORecordset
     End Function
 
     Public Function RDField(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function NField(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function FieldsDAO(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    Public Function Campos(ByVal Name As Object) As DAOField
         Return Item(Name)
     End Function
 

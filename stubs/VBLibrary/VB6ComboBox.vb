@@ -9,6 +9,21 @@ Imports System.Windows.Forms
 Public Class VB6ComboBox
     Inherits ComboBox
 
+    Private _toolTip As ToolTip
+    Private _toolTipText As String = ""
+
+    ''' <summary>VB6 ToolTipText: the hint shown over the box.</summary>
+    Public Property ToolTipText As String
+        Get
+            Return _toolTipText
+        End Get
+        Set(value As String)
+            _toolTipText = If(value, "")
+            If _toolTip Is Nothing Then _toolTip = New ToolTip()
+            _toolTip.SetToolTip(Me, _toolTipText)
+        End Set
+    End Property
+
     Private ReadOnly _itemData As New List(Of Integer)
     Private _newIndex As Integer = -1
 

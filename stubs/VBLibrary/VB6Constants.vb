@@ -41,6 +41,14 @@ Public Module VB6Constants
     Public Const vbBlack As Integer = &H0
     Public Const vbRed As Integer = &HFF
     Public Const vbWhite As Integer = &HFFFFFF
+    Public Const vbYellow As Integer = &HFFFF
+    Public Const vbKeySpace As Short = 32
+    ''' <summary>TreeView Nodes.Add's relationship to the relative node.</summary>
+    Public Const tvwFirst As Short = 0
+    Public Const tvwLast As Short = 1
+    Public Const tvwNext As Short = 2
+    Public Const tvwPrevious As Short = 3
+    Public Const tvwChild As Short = 4
     Public Const vbWindowBackground As Integer = &H80000005
     Public Const vbWindowFrame As Integer = &H80000006
 End Module

@@ -43,6 +43,20 @@ Public Class VB6SSTab
         End Set
     End Property
 
+    Private _tabsPorLinha As Integer
+
+    ''' <summary>VB6 TabsPerRow: how many tabs a row holds; fewer than the tabs puts them in rows.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property TabsPerRow As Integer
+        Get
+            Return If(_tabsPorLinha = 0, TabPages.Count, _tabsPorLinha)
+        End Get
+        Set(value As Integer)
+            _tabsPorLinha = value
+            Multiline = value < TabPages.Count
+        End Set
+    End Property
+
     ''' <summary>Every page in its VB6 place, hidden ones too (Nothing while none was hidden).</summary>
     Private _paginas As List(Of TabPage)
 
@@ -189,6 +203,11 @@ Public Class VB6PictureBox
     ''' <summary>Width of the text in the box's font, in twips.</summary>
     Public Function TextWidth(ByVal Str As String) As Single
         Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
+    End Function
+
+    ''' <summary>VB6 TextHeight: the height of the text in the box's font, in twips.</summary>
+    Public Function TextHeight(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsY(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Height)
     End Function
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>

@@ -322,8 +322,6 @@ Public Class VB6CommandButton
     End Property
 End Class
 
-''' <summary>VB6 TextBox: SelStart, SetFocus; Change when the text changes (typed or set by code)
-''' and KeyDown with VB6's arguments.</summary>
 ''' <summary>VB6 MaskEdBox (MSMask): a masked text box whose Mask is written as VB6's ("#" a digit,
 ''' "?" a letter, "A" a letter or digit, "&amp;" any character; the rest literals).</summary>
 <VB6Object("MSMask.MaskEdBox")>
@@ -355,6 +353,8 @@ Public Class VB6MaskEdBox
     End Property
 End Class
 
+''' <summary>VB6 TextBox: SelStart, SetFocus; Change when the text changes (typed or set by code)
+''' and KeyDown with VB6's arguments.</summary>
 <VB6Object("VB.TextBox")>
 Public Class VB6TextBox
     Inherits TextBox
@@ -382,6 +382,27 @@ Public Class VB6TextBox
         End Get
         Set(value As Integer)
             SelectionStart = value
+        End Set
+    End Property
+
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property SelLength As Integer
+        Get
+            Return SelectionLength
+        End Get
+        Set(value As Integer)
+            SelectionLength = value
+        End Set
+    End Property
+
+    ''' <summary>VB6 SelText: the selected text; set, it replaces the selection.</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property SelText As String
+        Get
+            Return SelectedText
+        End Get
+        Set(value As String)
+            SelectedText = value
         End Set
     End Property
 

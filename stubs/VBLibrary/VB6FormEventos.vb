@@ -292,7 +292,7 @@ Partial Public Class VB6Form
 
     ''' <summary>The form's own container of components (timers made by code): they go with the form.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property ComponentsNET As IContainer
+    Public ReadOnly Property ComponentsNET As IContainer Implements IVB6ComponentContainer.ComponentsNET
         Get
             If _componentes Is Nothing Then _componentes = New Container()
             Return _componentes

@@ -68,6 +68,18 @@ Partial Public Module VB6Methods
         End Get
     End Property
 
+    ''' <summary>VB6's App under its own name: the same object as App6.</summary>
+    Public ReadOnly Property App As VB6App
+        Get
+            Return App6
+        End Get
+    End Property
+
+    ''' <summary>VB6 SavePicture: the picture written to the file as a bitmap (as VB6 saves one).</summary>
+    Public Sub SavePicture6(ByVal Picture As Drawing.Image, ByVal FileName As String)
+        Picture.Save(FileName.Replace("\"c, IO.Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Bmp)
+    End Sub
+
     ''' <summary>VB6 CreateObject: an object of the class that carries the ProgID (VB6Object
     ''' attribute) among the loaded assemblies; else COM's CreateObject (an error where there is no COM).</summary>
     Public Function CreateObject6(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
@@ -112,6 +124,17 @@ Partial Public Module VB6Methods
 
     Public Function Str6(ByVal Number As Object) As String
         Return VB.Conversion.Str(Number)
+    End Function
+
+    ''' <summary>VB6 Environ: the value of the environment variable ("" when it is not set).</summary>
+    Public Function VB6Environ(ByVal Expression As String) As String
+        Return If(Environment.GetEnvironmentVariable(Expression), "")
+    End Function
+
+    ''' <summary>VB6 CInt: the value as an Integer, a half rounded to the even number ("" an error,
+    ''' Nothing 0, as CInt's).</summary>
+    Public Function CInt6(ByVal Expression As Object) As Integer
+        Return CInt(Expression)
     End Function
 
     ''' <summary>VB6 Abs: the absolute value, of the value's own type (Null stays Null, Empty is 0).</summary>

@@ -310,6 +310,13 @@ Public Module DAOConstantes
     Public Const dbOpenSnapshot As Integer = 4
     Public Const dbOpenForwardOnly As Integer = 8
     Public Const dbSQLPassThrough As Integer = 64
+    ''' <summary>Field types as DAO's bare constants (DAODataTypeEnum's values).</summary>
+    Public Const dbByte As Integer = DAODataTypeEnum.dbByte
+    Public Const dbFloat As Integer = DAODataTypeEnum.dbFloat
+    Public Const dbTimeStamp As Integer = DAODataTypeEnum.dbTimeStamp
+    ''' <summary>CreateWorkspace's kinds: an ODBC (ODBCDirect) workspace, a Jet one.</summary>
+    Public Const dbUseODBC As Integer = 1
+    Public Const dbUseJet As Integer = 2
     ''' <summary>A recordset that fails when another user changed the row being edited.</summary>
     Public Const dbSeeChanges As Integer = 512
     ''' <summary>A TableDef's attribute: a system table of the database.</summary>
@@ -342,6 +349,7 @@ Public Enum DAODataTypeEnum
     dbGUID = 15
     dbBigInt = 16
     dbDecimal = 20
+    dbFloat = 21
     dbTimeStamp = 23
 End Enum
 
@@ -385,6 +393,13 @@ Namespace Enumeradores
     End Enum
 End Namespace
 
+''' <summary>Options of a DAO query: dbSQLPassThrough sends it to the server as it is written.</summary>
+<Flags>
+Public Enum DAOQueryFlags
+    None = 0
+    dbSQLPassThrough = 64
+End Enum
+
 Namespace DAO
     ''' <summary>Flags of a DAO query.</summary>
     <Flags>
@@ -394,15 +409,90 @@ Namespace DAO
         cdbQFO_NoLog = 1
     End Enum
 
-    ''' <summary>Options of a DAO query: dbSQLPassThrough sends it to the server as it is written.</summary>
-    <Flags>
-    Public Enum DAOQueryFlags
-        None = 0
-        dbSQLPassThrough = 64
-    End Enum
-
     Public Module DAOConstantes
         ''' <summary>DAO's default cursor driver, given as a query's options: nothing asked.</summary>
         Public Const dbUseDefaultCursor As Integer = -1
     End Module
 End Namespace
+
+''' <summary>VB6's Variant where the code names it as a type: it holds any value (Value), is text
+''' where text is wanted, converts to numbers, dates and Booleans as VB converts the value, and
+''' compares and joins as its value does.</summary>
+Public Class VB6Variant
+    Public Sub New(Optional ByVal valor As Object = Nothing)
+        Value = valor
+    End Sub
+
+    Public Property Value As Object
+
+    Public Overrides Function ToString() As String
+        Return If(Value Is Nothing OrElse TypeOf Value Is DBNull, "", CStr(Value))
+    End Function
+
+    Private Shared Function ValorDe(ByVal operando As Object) As Object
+        Dim v = TryCast(operando, VB6Variant)
+        Return If(v Is Nothing, operando, v.Value)
+    End Function
+
+    Public Shared Widening Operator CType(ByVal s As String) As VB6Variant
+        Return New VB6Variant(s)
+    End Operator
+    Public Shared Widening Operator CType(ByVal v As VB6Variant) As String
+        Return If(v Is Nothing, Nothing, CStr(v.Value))
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Integer
+        Return CInt(v.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Long
+        Return CLng(v.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Double
+        Return CDbl(v.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Decimal
+        Return CDec(v.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Date
+        Return CDate(v.Value)
+    End Operator
+    Public Shared Narrowing Operator CType(ByVal v As VB6Variant) As Boolean
+        Return CBool(v.Value)
+    End Operator
+
+    Public Shared Operator =(ByVal a As VB6Variant, ByVal b As Object) As Object
+        Return CompilerServices.Operators.CompareObjectEqual(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator <>(ByVal a As VB6Variant, ByVal b As Object) As Object
+        Return CompilerServices.Operators.CompareObjectNotEqual(a.Value, ValorDe(b), False)
+    End Operator
+    Public Shared Operator =(ByVal a As VB6Variant, ByVal b As String) As Object
+        Return CompilerServices.Operators.CompareObjectEqual(a.Value, b, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As VB6Variant, ByVal b As String) As Object
+        Return CompilerServices.Operators.CompareObjectNotEqual(a.Value, b, False)
+    End Operator
+    Public Shared Operator =(ByVal a As String, ByVal b As VB6Variant) As Object
+        Return CompilerServices.Operators.CompareObjectEqual(a, b.Value, False)
+    End Operator
+    Public Shared Operator <>(ByVal a As String, ByVal b As VB6Variant) As Object
+        Return CompilerServices.Operators.CompareObjectNotEqual(a, b.Value, False)
+    End Operator
+    Public Shared Operator &(ByVal a As VB6Variant, ByVal b As String) As String
+        Return CStr(CompilerServices.Operators.ConcatenateObject(a.Value, b))
+    End Operator
+    Public Shared Operator &(ByVal a As String, ByVal b As VB6Variant) As String
+        Return CStr(CompilerServices.Operators.ConcatenateObject(a, b.Value))
+    End Operator
+    Public Shared Operator &(ByVal a As VB6Variant, ByVal b As Object) As String
+        Return CStr(CompilerServices.Operators.ConcatenateObject(a.Value, ValorDe(b)))
+    End Operator
+    Public Shared Operator &(ByVal a As Object, ByVal b As VB6Variant) As String
+        Return CStr(CompilerServices.Operators.ConcatenateObject(ValorDe(a), b.Value))
+    End Operator
+End Class
+
+''' <summary>A VB6 form or user control that holds components (a CommonDialog, a Timer) for them to
+''' find their window: its ComponentsNET.</summary>
+Public Interface IVB6ComponentContainer
+    ReadOnly Property ComponentsNET As System.ComponentModel.IContainer
+End Interface

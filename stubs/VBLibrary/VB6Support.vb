@@ -102,6 +102,33 @@ Public NotInheritable Class VB6Support
         Return CType(source.Clone(), T())
     End Function
 
+    ''' <summary>A copy of a two-dimensional array, of the same bounds.</summary>
+    Public Shared Function CloneArray6(Of T)(ByVal source As T(,), Optional ByVal deep As Boolean = False) As T(,)
+        If source Is Nothing Then Return Nothing
+        Return CType(source.Clone(), T(,))
+    End Function
+
+    ''' <summary>A byte array (a recordset's Bookmark) kept in a String, one character per byte;
+    ''' StringToByteArray6 gives the same bytes back.</summary>
+    Public Shared Function ByteArrayToString6(ByVal bytes As Byte()) As String
+        If bytes Is Nothing Then Return ""
+        Return New String(bytes.Select(Function(b) ChrW(b)).ToArray())
+    End Function
+
+    Public Shared Function StringToByteArray6(ByVal text As String) As Byte()
+        Return If(text, "").Select(Function(c) CByte(AscW(c) And &HFF)).ToArray()
+    End Function
+
+    ''' <summary>VB6's Font.Bold = value: the font in bold or not (a new Font, given back in place).</summary>
+    Public Shared Sub FontChangeBold6(ByRef font As Font, ByVal bold As Boolean)
+        font = New Font(font, If(bold, font.Style Or FontStyle.Bold, font.Style And Not FontStyle.Bold))
+    End Sub
+
+    ''' <summary>The parts joined as text (Nothing and Null as "").</summary>
+    Public Shared Function Concat6(ByVal ParamArray parts As Object()) As String
+        Return String.Concat(parts.Select(Function(p) If(p Is Nothing OrElse TypeOf p Is DBNull, "", CStr(p))))
+    End Function
+
     ''' <summary>VB6 Drag: vbBeginDrag (1) drags the control (the drop reads it as the data of
     ''' format Control) until it is dropped or let go; vbCancel (0) and vbEndDrag (2) have nothing
     ''' left to end, as the drag is over when Drag 1 returns.</summary>
@@ -113,9 +140,17 @@ Public NotInheritable Class VB6Support
     End Sub
 End Class
 
-''' <summary>VB6Support's date and colour functions under their bare names, for the projects that
-''' do not import VB6Support (where it is imported, its own are taken first).</summary>
+''' <summary>VB6Support's date, colour and array functions under their bare names, for the projects
+''' that do not import VB6Support (where it is imported, its own are taken first).</summary>
 Public Module VB6SupportMethods
+    Public Function CloneArray6(Of T)(ByVal source As T(), Optional ByVal deep As Boolean = False) As T()
+        Return VB6Support.CloneArray6(source, deep)
+    End Function
+
+    Public Function CloneArray6(Of T)(ByVal source As T(,), Optional ByVal deep As Boolean = False) As T(,)
+        Return VB6Support.CloneArray6(source, deep)
+    End Function
+
     Public Function Weekday6(ByVal value As Date, Optional ByVal FirstDayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday) As Integer
         Return VB6Support.Weekday6(value, FirstDayOfWeek)
     End Function

@@ -310,6 +310,7 @@ End Class
 ''' arrays' Name_Event(Index, ...) procedures, and Show(1) shows it modal.</summary>
 Partial Public Class VB6Form
     Inherits Form
+    Implements IVB6ComponentContainer
 
     Private _inicializando As Boolean
     Private _montaMatrizes As Boolean

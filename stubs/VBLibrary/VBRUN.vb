@@ -102,6 +102,7 @@ Public Enum VB6AppearanceConstants
     VB6_2D = 0
     v2D = 0
     cbFlat = 0
+    Flat = 0
     VB6_OCX_SUCOMCTL_FLATAPPEARANCE = 0
 End Enum
 
@@ -223,6 +224,8 @@ End Enum
         vbStartUpScreen = 2
         vbStartUpWindowsDefault = 3
         Manual = vbStartUpManual
+        vbManual = vbStartUpManual
+        _Inherit = vbStartUpWindowsDefault
     End Enum
 
     ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
