@@ -57,7 +57,7 @@ Partial Public Class clsContainer
     ''' <summary>Adds (parAcrescentar) or puts in place of its rows the other container's rows
     ''' that meet parFiltro (a WHERE-like condition; "" for all), field by field where the names
     ''' match; the other container's fields that are missing here are added.</summary>
-    Public Sub LoadFromContainer(ByVal parOrigem As clsContainer, ByVal parFiltro As String, Optional ByVal parAcrescentar As Boolean = False)
+    Public Sub LoadFromContainer(ByVal parOrigem As clsContainer, Optional ByVal parFiltro As String = "", Optional ByVal parAcrescentar As Boolean = False)
         LoadFieldsFromContainer(parOrigem)
         If Not parAcrescentar Then DeleteAll()
         Dim linhas = If(String.IsNullOrEmpty(parFiltro), parOrigem._tabela.Rows.Cast(Of DataRow)().ToArray(), parOrigem._tabela.Select(parFiltro))

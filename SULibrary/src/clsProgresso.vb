@@ -9,6 +9,8 @@ Public Enum enuImagemProgresso
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1
     integraImagem = Progresso
+    ''' <summary>The personnel system's picture, large (the work's progress shown).</summary>
+    enuGESTAOPESSOAGrande = Progresso
     ExpressoMP = 2
     AS_img_preto_branco = 3
 End Enum

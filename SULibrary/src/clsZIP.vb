@@ -7,6 +7,8 @@ Public Enum enuModoAberturaZip
     enuAlterar = 1
     ZipLeitura = enuLeitura
     ZipGrava = enuAlterar
+    ''' <summary>A new file to write (one there is written over).</summary>
+    supCreate = 2
 End Enum
 
 ''' <summary>The framework's zip file: open it, list its entries, extract one into a folder, close.</summary>
@@ -15,7 +17,8 @@ Public Class clsZIP
 
     Public Sub Abre(ByVal parArquivo As String, Optional ByVal parModo As enuModoAberturaZip = enuModoAberturaZip.enuLeitura)
         Fecha()
-        _zip = ZipFile.Open(parArquivo, If(parModo = enuModoAberturaZip.enuAlterar, ZipArchiveMode.Update, ZipArchiveMode.Read))
+        If parModo = enuModoAberturaZip.supCreate AndAlso IO.File.Exists(parArquivo) Then IO.File.Delete(parArquivo)
+        _zip = ZipFile.Open(parArquivo, If(parModo = enuModoAberturaZip.enuLeitura, ZipArchiveMode.Read, ZipArchiveMode.Update))
     End Sub
 
     ''' <summary>The names of the files in the zip (folders left out).</summary>

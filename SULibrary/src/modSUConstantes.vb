@@ -739,6 +739,43 @@ Public Module modSUConstantes
     Public Const supMenorRS As TipoRecordset = TipoRecordset.ForwardOnly
     Public Const supTIPORECORDSETLEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const SupRecordsetTypeSnaphot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    ' Names GP's parts 080-089 give (gp-b-01/-02): options, kinds, results, platforms, supVerificaErro's
+    ' answers, message styles and answers, the grid's keys (supTGKeyDown's answers), grid column kinds.
+    Public Const ModoCriacaoPadrao As Integer = 0
+    Public Const ModoCriacaoForcado As Integer = 0
+    Public Const dbUseClientBatchCursor As Integer = 0
+    Public Const dbSeeChanges As Integer = 512
+    Public Const REdeDINAMICO As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const snpNothing As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const sucOK As Boolean = True
+    Public Const SU_ERRO As Boolean = False
+    Public Const NO_ERROR As Boolean = True
+    Public Const ModoEnginePadrao As Integer = enuPlataforma.SQLServer
+    Public Const epODBC As Integer = enuPlataforma.SQLServer
+    Public Const supODBCSQL As Integer = enuPlataforma.SQLServer
+    Public Const ERROR_RESUME As Integer = SULError.suBloqueio
+    Public Const ERROR_EXIT_SUB As Integer = SULError.suErroGeral
+    ''' <summary>Go on after the statement: supVerificaErro never gives it.</summary>
+    Public Const ERROR_RESUME_NEXT As Integer = 3
+    Public Const MB_ICONERROR As Integer = MsgBoxStyle.Critical
+    Public Const MB_ICONSTOP As Integer = MsgBoxStyle.Critical
+    Public Const MB_IDNO As Integer = MsgBoxResult.No
+    Public Const SU_CONTROL_INS As Integer = 1000
+    Public Const SU_CONTROL_DEL As Integer = 1100
+    Public Const SU_CONTROL_ENTER As Integer = 1200
+    ''' <summary>Up and down arrows: supTGKeyDown leaves them to the grid (it answers 0 for them).</summary>
+    Public Const SU_KEY_UP As Integer = -1
+    Public Const SU_KEY_DOWN As Integer = -2
+    Public Const enuGridInteiro As enuGridColumnType = enuGridColumnType.Number
+    Public Const enuGridNumero As enuGridColumnType = enuGridColumnType.Number
+    Public Const enuGridData As enuGridColumnType = enuGridColumnType.Date
+    Public Const enuGridTexto As enuGridColumnType = enuGridColumnType.Text
+    ' LC's (lc-c-03): the Access platform and container types for its SQL values.
+    Public Const plAccess As Integer = enuPlataforma.Access
+    Public Const fgCTypeValue As enuContainerDataType = enuContainerDataType.Numeric
+    Public Const ACE_Numeric As enuContainerDataType = enuContainerDataType.Numeric
+    Public Const enuTipoCampoSQL_Inteiro As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const enuTipoCampoSQL_Texto As enuContainerDataType = enuContainerDataType.ctnString
 End Module
 
 Namespace Aplicacao
@@ -941,3 +978,77 @@ Public Enum TipoExecucaoItem
     teiQuantidade = 1
     teiValorFixo = 2
 End Enum
+
+''' <summary>Options, kinds and platforms under the names of GP's parts 080-089.</summary>
+Public Enum DataBaseAccess
+    dbFailOnError = 128
+End Enum
+
+Public Enum RecordsetTypeConstants
+    dbOpenDynaset = 0
+End Enum
+
+Public Enum SUCursor
+    supForwardOnly = 0
+End Enum
+
+Public Enum TipoConstante
+    taBloqueioCompativel = TipoRecordset.dbOpenDynaset
+End Enum
+
+Namespace SUConstantes
+    Public Enum LockTypeConstants
+        dbPessimistic = TipoRecordset.dbOpenDynaset
+    End Enum
+End Namespace
+
+Public Enum ModoConexao
+    tpConnectionString = enuPlataforma.SQLServer
+End Enum
+
+Public Enum TP_PLATAFORMA
+    tpAccess = enuPlataforma.Access
+End Enum
+
+Public Enum TipoPlataformaGP
+    TipoOracle = enuPlataforma.Oracle
+End Enum
+
+''' <summary>supConverteSQL's kinds of SQL: the classic one (as written).</summary>
+Public Enum TipoSQL
+    Classico = 0
+End Enum
+
+''' <summary>supVerificaErro's answers under other names.</summary>
+Public Enum ENUM_ERRO
+    ENUM_ERRO_RESUME = SULError.suBloqueio
+End Enum
+
+Public Enum daErros
+    ''' <summary>Go on (supVerificaErro never gives it).</summary>
+    daIgnora = 3
+End Enum
+
+''' <summary>An attachment row's ASSINALADO: 2 marked (to add), 1 unmarked (to remove), 0 no file.</summary>
+Public Enum enuAnexadoDesanexado
+    Remover = 1
+    Adicionar = 2
+End Enum
+
+''' <summary>Yes/no flags in VB's convention (-1 yes, 0 no).</summary>
+Public Enum enuCompactacao
+    Nao = 0
+    Sim = -1
+End Enum
+
+Public Enum enuIndicadores
+    Negativo = 0
+    Positivo = -1
+End Enum
+
+''' <summary>supEnumeraSQL's options under the name LC's files import (no option).</summary>
+Public Module moderdata
+    Public Enum Serial
+        NaoFazNada = 0
+    End Enum
+End Module

@@ -83,8 +83,9 @@ Partial Public Module modSULIB
         Return False
     End Function
 
-    ''' <summary>The same for a field on a page of a tab: the page is shown before the focus goes back.</summary>
-    Public Function supCampoPreenchidoTab(ByVal parCampo As Object, ByVal parTab As Object, ByVal parPagina As Short) As Boolean
+    ''' <summary>The same for a field on a page of a tab: the page (without parPagina, the one
+    ''' holding the field) is shown before the focus goes back.</summary>
+    Public Function supCampoPreenchidoTab(ByVal parCampo As Object, ByVal parTab As Object, Optional ByVal parPagina As Short = -1) As Boolean
         If TextoDe(parCampo).Trim() <> "" Then Return True
         supSMsgBox("Este campo tem conteúdo obrigatório.", MsgBoxStyle.Exclamation)
         supVoltaCampoComSSTab(parTab, parCampo, parPagina)

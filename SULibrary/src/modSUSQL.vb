@@ -28,6 +28,10 @@ Partial Public Module modSUSQL
     Public Const TIPO_RECORDSET_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
     ''' <summary>supCreateRecordset's success.</summary>
     Public Const CREATE_RECORDSET_OK As Boolean = True
+    ''' <summary>supConsultaSQL's options under another name: a plain query.</summary>
+    Public Enum enTipoParametroConsultaSQL
+        pcsConsulta = 0
+    End Enum
     Public Const ADTABERTO_SOMENTELEITURA As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const ADTABERTO_APENASLEITURAFORWARD As TipoRecordset = TipoRecordset.ForwardOnly
     ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
