@@ -770,6 +770,7 @@ Public Module modSUConstantes
     Public Const enuGridNumero As enuGridColumnType = enuGridColumnType.Number
     Public Const enuGridData As enuGridColumnType = enuGridColumnType.Date
     Public Const enuGridTexto As enuGridColumnType = enuGridColumnType.Text
+    Public Const enuGESTAOPESSOAGrande As enuImagemProgresso = enuImagemProgresso.Progresso
     ' LC's (lc-c-03): the Access platform and container types for its SQL values.
     Public Const plAccess As Integer = enuPlataforma.Access
     Public Const fgCTypeValue As enuContainerDataType = enuContainerDataType.Numeric

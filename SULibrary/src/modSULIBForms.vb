@@ -213,7 +213,7 @@ Partial Public Module modSULIB
 End Module
 
 ''' <summary>The framework's forms that the programs reach as VB6 default instances.</summary>
-Public Module modSUFORMS
+Partial Public Module modSUFORMS
 
     Private _frmConsultaTabela As Formularios.frmConsultaTabela
 

@@ -134,32 +134,9 @@ Partial Public Module modSUPRINT
         glbRelatorioCancelado = False
         glbColunas = New clsColunasRelatorio
         Try
-            Dim definicao = modSUSQL.supLeTabela("SELECT * FROM ParametrosRelatorio WHERE cdRelatorio = ?", Nothing, parCdRelatorio)
-            If definicao.Rows.Count = 0 Then
-                supSMsgBox("Relatório " & parCdRelatorio & " não cadastrado (ParametrosRelatorio).", MsgBoxStyle.Exclamation)
-                Return False
-            End If
-            Dim r = definicao.Rows(0)
+            Dim r = AplicaDefinicao(parCdRelatorio, parParametros)
+            If r Is Nothing Then Return False
             Dim texto = Function(c As String) If(r.Table.Columns.Contains(c) AndAlso Not IsDBNull(r(c)), CStr(r(c)).Trim(), "")
-            Dim numero = Function(c As String, padrao As Integer) If(r.Table.Columns.Contains(c) AndAlso Not IsDBNull(r(c)), CInt(r(c)), padrao)
-            For Each c As DataRow In modSUSQL.supLeTabela("SELECT * FROM ColunasRelatorio WHERE cdRelatorio = ? ORDER BY nrColuna", Nothing, parCdRelatorio).Rows
-                glbColunas.Adiciona(New clsColunaRelatorio With {.nrColuna = CInt(c("nrColuna")),
-                    .inColunaVisivel = Not String.Equals(Convert.ToString(c("inColunaVisivel")).Trim(), "N", StringComparison.OrdinalIgnoreCase),
-                    .dsTituloColuna = If(IsDBNull(c("dsTituloColuna")), "", CStr(c("dsTituloColuna")).Trim()), .tmColuna = If(IsDBNull(c("tmColuna")), 0, CInt(c("tmColuna"))),
-                    .inAlinhamentoTitulo = If(IsDBNull(c("inAlinhamentoTitulo")), 0, CInt(c("inAlinhamentoTitulo"))), .inAlinhamentoDados = If(IsDBNull(c("inAlinhamentoDados")), 0, CInt(c("inAlinhamentoDados")))})
-            Next
-            Dim parametros = If(parParametros, "")
-            Dim valores = Regex.Matches(parametros, "<@(.*?)@>").Cast(Of Match)().Select(Function(m) m.Groups(1).Value.Trim()).ToList()
-            Dim opcao = Function(sigla As String) Regex.Match(parametros, "<" & sigla & ":(\d+)>", RegexOptions.IgnoreCase)
-            _margemSuperior = If(opcao("MS").Success, CInt(opcao("MS").Groups(1).Value), 0)
-            _margemEsquerda = Space(If(opcao("ME").Success, CInt(opcao("ME").Groups(1).Value), 0))
-            _imprimeRodape = parametros.IndexOf("<SR>", StringComparison.OrdinalIgnoreCase) < 0 AndAlso Not {"N", "0", "FALSE"}.Contains(texto("inImprimeRodape").ToUpperInvariant())
-            _linhasPagina = If(_linhasPedidas > 0, _linhasPedidas, numero("nrLinhasPagina", 66))
-            If _linhasPagina < 10 Then _linhasPagina = 66
-            _saida = If(_arquivoPedido IsNot Nothing AndAlso _arquivoPedido <> "", SAIDA_ARQUIVO, modSUFORMS.frmConfiguracoesRelatorio.Saida(numero("inSaidaPadrao", 2)))
-            _textoFinal = texto("dsTextoFinal")
-            _largura = Math.Max(80, glbColunas.Where(Function(c) c.inColunaVisivel).Sum(Function(c) c.tmColuna + 1))
-            MontaCabecalho(texto("nmRelatorio"), {texto("dsTituloPrincipal"), texto("dsCabecalho1"), texto("dsCabecalho2")}, valores)
             Dim nome = If(_saida = SAIDA_ARQUIVO, If(_arquivoPedido <> "", _arquivoPedido, texto("dsNomeArquivo")), "")
             If nome = "" Then nome = "REL" & parCdRelatorio & "_" & glbCdUsuario & ".rel"
             nome = nome.Replace("@@@", glbCdUsuario.ToString("000")).Replace("\"c, Path.DirectorySeparatorChar)
@@ -181,6 +158,55 @@ Partial Public Module modSUPRINT
             Return False
         End Try
     End Function
+
+    ''' <summary>Takes the definition of report parCdRelatorio (ParametrosRelatorio, its columns
+    ''' into glbColunas) with the header's values and options of parParametros; Nothing, the user
+    ''' told, when it is not defined.</summary>
+    Private Function AplicaDefinicao(ByVal parCdRelatorio As Integer, ByVal parParametros As String) As DataRow
+        Dim definicao = modSUSQL.supLeTabela("SELECT * FROM ParametrosRelatorio WHERE cdRelatorio = ?", Nothing, parCdRelatorio)
+        If definicao.Rows.Count = 0 Then
+            supSMsgBox("Relatório " & parCdRelatorio & " não cadastrado (ParametrosRelatorio).", MsgBoxStyle.Exclamation)
+            Return Nothing
+        End If
+        Dim r = definicao.Rows(0)
+        Dim texto = Function(c As String) If(r.Table.Columns.Contains(c) AndAlso Not IsDBNull(r(c)), CStr(r(c)).Trim(), "")
+        Dim numero = Function(c As String, padrao As Integer) If(r.Table.Columns.Contains(c) AndAlso Not IsDBNull(r(c)), CInt(r(c)), padrao)
+        glbColunas = New clsColunasRelatorio
+        For Each c As DataRow In modSUSQL.supLeTabela("SELECT * FROM ColunasRelatorio WHERE cdRelatorio = ? ORDER BY nrColuna", Nothing, parCdRelatorio).Rows
+            glbColunas.Adiciona(New clsColunaRelatorio With {.nrColuna = CInt(c("nrColuna")),
+                .inColunaVisivel = Not String.Equals(Convert.ToString(c("inColunaVisivel")).Trim(), "N", StringComparison.OrdinalIgnoreCase),
+                .dsTituloColuna = If(IsDBNull(c("dsTituloColuna")), "", CStr(c("dsTituloColuna")).Trim()), .tmColuna = If(IsDBNull(c("tmColuna")), 0, CInt(c("tmColuna"))),
+                .inAlinhamentoTitulo = If(IsDBNull(c("inAlinhamentoTitulo")), 0, CInt(c("inAlinhamentoTitulo"))), .inAlinhamentoDados = If(IsDBNull(c("inAlinhamentoDados")), 0, CInt(c("inAlinhamentoDados")))})
+        Next
+        Dim parametros = If(parParametros, "")
+        Dim valores = Regex.Matches(parametros, "<@(.*?)@>").Cast(Of Match)().Select(Function(m) m.Groups(1).Value.Trim()).ToList()
+        Dim opcao = Function(sigla As String) Regex.Match(parametros, "<" & sigla & ":(\d+)>", RegexOptions.IgnoreCase)
+        _margemSuperior = If(opcao("MS").Success, CInt(opcao("MS").Groups(1).Value), 0)
+        _margemEsquerda = Space(If(opcao("ME").Success, CInt(opcao("ME").Groups(1).Value), 0))
+        _imprimeRodape = parametros.IndexOf("<SR>", StringComparison.OrdinalIgnoreCase) < 0 AndAlso Not {"N", "0", "FALSE"}.Contains(texto("inImprimeRodape").ToUpperInvariant())
+        _linhasPagina = If(_linhasPedidas > 0, _linhasPedidas, numero("nrLinhasPagina", 66))
+        If _linhasPagina < 10 Then _linhasPagina = 66
+        _saida = If(_arquivoPedido IsNot Nothing AndAlso _arquivoPedido <> "", SAIDA_ARQUIVO, modSUFORMS.frmConfiguracoesRelatorio.Saida(numero("inSaidaPadrao", 2)))
+        _textoFinal = texto("dsTextoFinal")
+        _largura = Math.Max(80, glbColunas.Where(Function(c) c.inColunaVisivel).Sum(Function(c) c.tmColuna + 1))
+        MontaCabecalho(texto("nmRelatorio"), {texto("dsTituloPrincipal"), texto("dsCabecalho1"), texto("dsCabecalho2")}, valores)
+        Return r
+    End Function
+
+    ''' <summary>Reads report parCdRelatorio's columns into glbColunas (without starting it).</summary>
+    Public Sub supParametrosColunas(ByVal parCdRelatorio As Integer)
+        AplicaDefinicao(parCdRelatorio, "")
+    End Sub
+
+    ''' <summary>Goes on with the report being printed under report parCdRelatorio's layout: its
+    ''' columns, header (with parParametros' values) and options; the same output goes on.</summary>
+    Public Sub supAlteraLayOutRelatorio(ByVal parCdRelatorio As Integer, ByVal parParametros As String)
+        Try
+            AplicaDefinicao(parCdRelatorio, parParametros)
+        Catch ex As Exception
+            supSMsgBox("Não foi possível mudar o relatório para " & parCdRelatorio & ": " & ex.Message, MsgBoxStyle.Critical)
+        End Try
+    End Sub
 
     ''' <summary>The header's lines: the titles with their "@" marks taking the values in order,
     ''' or, when they have none, the values; then the columns' titles.</summary>
