@@ -44,6 +44,11 @@ Public Class clsGestaoDocumentos
         Return Recusa(parRetorno)
     End Function
 
+    ''' <summary>The protocol of the document searched by the fields of parDados (ano, num, id_documento).</summary>
+    Public Function Obtem(ByVal parDados As clsContainer, ByRef parRetorno As clsContainer) As Boolean
+        Return Recusa(parRetorno)
+    End Function
+
     Public Function Status(ByVal parChave As String, ByRef parRetorno As clsContainer) As Boolean
         Return Recusa(parRetorno)
     End Function
@@ -58,6 +63,14 @@ Public Class clsGestaoDocumentos
         setores.AddField("id_setor", enuContainerDataType.ctnInteger)
         setores.AddField("setor", enuContainerDataType.ctnString)
         Return setores
+    End Function
+
+    ''' <summary>The service's modules (id_modulo, modulo): none without a service.</summary>
+    Public Function ListaModulos() As clsContainer
+        Dim modulos As New clsContainer
+        modulos.AddField("id_modulo", enuContainerDataType.ctnInteger)
+        modulos.AddField("modulo", enuContainerDataType.ctnString)
+        Return modulos
     End Function
 
     ''' <summary>The answer of a call that reaches no service: False, with why in "Erro".</summary>

@@ -5,6 +5,7 @@ Imports System.Windows.Forms
 Public Enum enuImagemProgresso
     enuAguarde = 0
     enuAmpulheta = enuAguarde
+    Relogio = enuAguarde
     Ampulheta = enuAguarde
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1

@@ -916,7 +916,21 @@ End Enum
 Public Enum ePlataforma
     Access = enuPlataforma.Access
     AccessWindowsADO = enuPlataforma.Access
+    AccessWindows = enuPlataforma.Access
+    Windows = enuPlataforma.Access
+    Local = enuPlataforma.Access
+    Desktop = enuPlataforma.Access
     SQLServer = enuPlataforma.SQLServer
+    Sql = enuPlataforma.SQLServer
+    Oracle = enuPlataforma.Oracle
+    ''' <summary>No platform (112's name).</summary>
+    Opjetivo = 0
+End Enum
+
+''' <summary>A VB yes/no in a flag column (-1 yes, 0 no).</summary>
+Public Enum TipoLogico
+    Nao = 0
+    Sim = -1
 End Enum
 
 Namespace ModGlobalEnum
