@@ -83,9 +83,10 @@ Public Class clsIntegrador
         End Try
     End Function
 
-    ''' <summary>Runs a command of the connected service: parPedido carries the request, parResposta
-    ''' gets the reply. False (with DescricaoErro) when not connected or the command fails.</summary>
-    Public Function Executa2(ByVal parComando As String, ByVal parPedido As clsContainer, ByVal parResposta As clsContainer) As Boolean
+    ''' <summary>Runs a command of the connected service: parPedido carries the request (a container or
+    ''' any object the command reads), parResposta gets the reply. False (with DescricaoErro) when
+    ''' not connected or the command fails.</summary>
+    Public Function Executa2(ByVal parComando As String, ByVal parPedido As Object, ByVal parResposta As clsContainer) As Boolean
         DescricaoErro = ""
         NumeroErro = 0
         If _servico Is Nothing Then
