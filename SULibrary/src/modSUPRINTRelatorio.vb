@@ -198,6 +198,28 @@ Partial Public Module modSUPRINT
         AplicaDefinicao(parCdRelatorio, "")
     End Sub
 
+    ''' <summary>The output of the report being printed as text: "Saida=n;Arquivo=...;Linhas=n" (1
+    ''' printer, 2 screen, 3 file), for supAplicaConfiguracaoRelatorio to repeat it.</summary>
+    Public Function supRetornaConfiguracaoRelatorio() As String
+        Return "Saida=" & _saida & ";Arquivo=" & _nomeArquivo & ";Linhas=" & _linhasPagina
+    End Function
+
+    ''' <summary>Asks for the next report the output of a configuration text (as
+    ''' supRetornaConfiguracaoRelatorio gives it, changed by supGravaParametro): its Saida (a file
+    ''' to Arquivo), its Linhas a page.</summary>
+    Public Sub supAplicaConfiguracaoRelatorio(ByVal parConfiguracao As String)
+        Dim saida = CInt(Val(modSUSQL.supRetornaParametro(parConfiguracao, "Saida", "0")))
+        Dim arquivo = modSUSQL.supRetornaParametro(parConfiguracao, "Arquivo")
+        If saida = SAIDA_ARQUIVO AndAlso arquivo <> "" Then
+            _arquivoPedido = arquivo
+        ElseIf saida >= 1 AndAlso saida <= 3 Then
+            _arquivoPedido = Nothing
+            modSUFORMS.frmConfiguracoesRelatorio.optSaida(saida - 1).Checked = True
+        End If
+        Dim linhas = CInt(Val(modSUSQL.supRetornaParametro(parConfiguracao, "Linhas", "0")))
+        If linhas > 0 Then _linhasPedidas = linhas
+    End Sub
+
     ''' <summary>Goes on with the report being printed under report parCdRelatorio's layout: its
     ''' columns, header (with parParametros' values) and options; the same output goes on.</summary>
     Public Sub supAlteraLayOutRelatorio(ByVal parCdRelatorio As Integer, ByVal parParametros As String)
