@@ -83,7 +83,7 @@ Public Class ConsultaTipoFundamentoLegalCM
         parResposta.LoadFromContainer(TextoLegalServico.LeTipos())
         If _silencioso Then Return True
         Dim escolhido = ""
-        Using janela As New frmFundamentoLegal(parResposta, Nothing, "")
+        Using janela As New frmFundamentoLegal(parResposta, Nothing, Nothing)
             If janela.EscolheTipo() Then escolhido = janela.CodigoTipo.ToString()
         End Using
         If Not parResposta.FieldExists("glbItemSelect") Then parResposta.AddField("glbItemSelect", enuContainerDataType.ctnString)

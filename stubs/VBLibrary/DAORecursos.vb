@@ -800,3 +800,61 @@ Public Class DAOError
     Public ReadOnly Property Description As String
     Public ReadOnly Property Source As String
 End Class
+
+Partial Public Class DAORecordset
+    ''' <summary>The kinds of recordset under the recordset's own name (DAO's RecordsetTypeEnum values).</summary>
+    Public Enum CursorTypeConstants
+        dbOpenTable = 1
+        dbOpenDynaset = 2
+        dbOpenSnapshot = 4
+        dbOpenForwardOnly = 8
+    End Enum
+
+    ''' <summary>DAO NoMatch: whether the last Find found no row (the cursor then stays where it was).</summary>
+    Public ReadOnly Property NoMatch As Boolean
+
+    ''' <summary>DAO FindFirst/FindNext/FindPrevious/FindLast: moves to the first, next, previous or last
+    ''' row meeting the condition (a WHERE as Filter takes it); NoMatch tells whether one was found.</summary>
+    Public Sub FindFirst(ByVal Criteria As String)
+        Procura(Criteria, 0, 1)
+    End Sub
+
+    Public Sub FindNext(ByVal Criteria As String)
+        Procura(Criteria, _posicao + 1, 1)
+    End Sub
+
+    Public Sub FindPrevious(ByVal Criteria As String)
+        Procura(Criteria, _posicao - 1, -1)
+    End Sub
+
+    Public Sub FindLast(ByVal Criteria As String)
+        Procura(Criteria, _tabela.Rows.Count - 1, -1)
+    End Sub
+
+    Private Sub Procura(ByVal criterio As String, ByVal inicio As Integer, ByVal passo As Integer)
+        Dim achadas = New HashSet(Of DataRow)(_tabela.Select(criterio))
+        Dim i = inicio
+        While i >= 0 AndAlso i < _tabela.Rows.Count
+            If achadas.Contains(_tabela.Rows(i)) Then
+                _posicao = i
+                _NoMatch = False
+                Exit Sub
+            End If
+            i += passo
+        End While
+        _NoMatch = True
+    End Sub
+
+    ''' <summary>DAO PercentPosition: where the current row stands among the rows, from 0 to 100;
+    ''' set, it moves to the row at that share.</summary>
+    Public Property PercentPosition As Single
+        Get
+            If _tabela.Rows.Count = 0 OrElse EOF OrElse BOF Then Return 0
+            Return CSng(100.0 * (_posicao + 1) / _tabela.Rows.Count)
+        End Get
+        Set(value As Single)
+            If _tabela.Rows.Count = 0 Then Exit Property
+            _posicao = Math.Max(0, Math.Min(_tabela.Rows.Count - 1, CInt(Math.Ceiling(value * _tabela.Rows.Count / 100.0)) - 1))
+        End Set
+    End Property
+End Class

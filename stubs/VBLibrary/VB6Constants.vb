@@ -78,6 +78,19 @@ Public NotInheritable Class VBA
     Public Shared Function CDate6(ByVal Expression As Object) As Date
         Return CDate(Expression)
     End Function
+
+    ''' <summary>VBA.Format, VBA.Mid and VBA.String as the code qualifies them: Format6, Mid and String6.</summary>
+    Public Shared Function Format(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
+        Return VB6Methods.Format6(Expression, Style, FirstDayOfWeek, FirstWeekOfYear)
+    End Function
+
+    Public Shared Function Mid(ByVal Str As String, ByVal Start As Integer, Optional ByVal Length As Object = Nothing) As String
+        Return VB6Methods.Mid6(Str, Start, Length)
+    End Function
+
+    Public Shared Function [String](ByVal Number As Integer, ByVal Character As Object) As String
+        Return VB6Methods.String6(Number, Character)
+    End Function
 End Class
 
 Partial Public Module VB6VariantMethods

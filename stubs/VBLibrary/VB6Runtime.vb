@@ -310,13 +310,24 @@ Public Module DAOConstantes
     Public Const dbOpenSnapshot As Integer = 4
     Public Const dbOpenForwardOnly As Integer = 8
     Public Const dbSQLPassThrough As Integer = 64
-    ''' <summary>Field types as DAO's bare constants (DAODataTypeEnum's values).</summary>
+    ''' <summary>Field types as DAO's bare constants (DAODataTypeEnum's values; dbLong and dbText are SULibrary's).</summary>
+    Public Const dbBoolean As Integer = DAODataTypeEnum.dbBoolean
     Public Const dbByte As Integer = DAODataTypeEnum.dbByte
+    Public Const dbInteger As Integer = DAODataTypeEnum.dbInteger
+    Public Const dbCurrency As Integer = DAODataTypeEnum.dbCurrency
+    Public Const dbSingle As Integer = DAODataTypeEnum.dbSingle
+    Public Const dbDouble As Integer = DAODataTypeEnum.dbDouble
+    Public Const dbDate As Integer = DAODataTypeEnum.dbDate
+    Public Const dbBinary As Integer = DAODataTypeEnum.dbBinary
+    Public Const dbLongBinary As Integer = DAODataTypeEnum.dbLongBinary
+    Public Const dbMemo As Integer = DAODataTypeEnum.dbMemo
+    Public Const dbGUID As Integer = DAODataTypeEnum.dbGUID
+    Public Const dbBigInt As Integer = DAODataTypeEnum.dbBigInt
+    Public Const dbDecimal As Integer = DAODataTypeEnum.dbDecimal
     Public Const dbFloat As Integer = DAODataTypeEnum.dbFloat
     Public Const dbTimeStamp As Integer = DAODataTypeEnum.dbTimeStamp
-    ''' <summary>CreateWorkspace's kinds: an ODBC (ODBCDirect) workspace, a Jet one.</summary>
+    ''' <summary>CreateWorkspace's kind: an ODBC (ODBCDirect) workspace (dbUseJet is SULibrary's).</summary>
     Public Const dbUseODBC As Integer = 1
-    Public Const dbUseJet As Integer = 2
     ''' <summary>A recordset that fails when another user changed the row being edited.</summary>
     Public Const dbSeeChanges As Integer = 512
     ''' <summary>A TableDef's attribute: a system table of the database.</summary>

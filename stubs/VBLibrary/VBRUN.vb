@@ -264,6 +264,7 @@ End Enum
         vbArrowHourglass = 13
         vbCustom = 99
         [Default] = vbDefault
+        VB6_OCX_SUCOMCTL_DEFAULT = vbDefault
     End Enum
 
     ''' <summary>The unit of an object's own scale: the user's (ScaleWidth/ScaleHeight set by hand),
