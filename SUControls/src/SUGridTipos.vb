@@ -1143,6 +1143,7 @@ Public Module modSUInformacoes
     ''' <summary>A column's value-list type and scroll bar under the names the programs give them.</summary>
     Public Const sutgrVListTypeCombo As SUGridVListType = SUGridVListType.Combo
     Public Const sugScrollbarNone As SUGridScrollBar = SUGridScrollBar.None
+    Public Const csNone As SUGridScrollBar = SUGridScrollBar.None
 
     ''' <summary>The mask's settings under the names the programs give them.</summary>
     Public Const SUALIGN_LEFT_JUSTIFY As SUMaskAlignment = SUMaskAlignment.Left
