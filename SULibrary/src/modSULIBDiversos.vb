@@ -122,6 +122,21 @@ Public Class clsSeguranca
             Return String.Concat(md5.ComputeHash(Encoding.UTF8.GetBytes(If(parTexto, ""))).Select(Function(b) b.ToString("X2")))
         End Using
     End Function
+
+    ''' <summary>Raised before a user is deleted (the program removes its rows; Cancela keeps the user).</summary>
+    Public Event ExcluiUsuario(ByVal parUsuario As Short, ByRef parCancela As Boolean)
+
+    ''' <summary>The users and groups window: the users are the maker's sign-in, a plain stand-in
+    ''' here, so there are none to administer (the user is told).</summary>
+    Public Sub AdministraGruposeUsuarios()
+        supSMsgBox("A administração de usuários e grupos não está disponível nesta instalação.", MsgBoxStyle.Information)
+    End Sub
+
+    ''' <summary>Registering a licence key: no key is registered here and every licence check keeps
+    ''' refusing; the user is told unless parSilencioso.</summary>
+    Public Sub ConfiguraLicencaUsoChavePublica(ByVal parSilencioso As Boolean, ByVal parForm As Object)
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+    End Sub
 End Class
 
 ''' <summary>The program's "about" window and its release notes.</summary>
@@ -139,12 +154,17 @@ Public Class clsSobre
         Dim impressao As New clsImpressao With {.NomeArquivo = arquivo}
         impressao.ApresentaVisualizacaoRelatorio()
     End Sub
+
+    ''' <summary>The "about" window: the system, its release and the client.</summary>
+    Public Sub MostraJanelaSobre()
+        supSMsgBox(glbnmSistema & vbCrLf & "Versão " & glbVersaoRelease, MsgBoxStyle.Information, "Sobre")
+    End Sub
 End Class
 
 Partial Public Module modSULIB
 
     ''' <summary>Shows a message (as supSMsgBox).</summary>
-    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "") As MsgBoxResult
+    Public Function supMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal parTitulo As String = "") As MsgBoxResult
         Return supSMsgBox(parMensagem, parEstilo, parTitulo)
     End Function
 
@@ -179,6 +199,18 @@ Partial Public Module modSULIB
     ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
     Public Function supVerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
         If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>The second licence check: like supVerificaLicencaUso it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
+    Public Function supVerificaLicencaUso2(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>The licence of module parModulo: it always refuses (no module is licensed here), telling the user when parMensagem.</summary>
+    Public Function supLeLicencaModulos(ByVal parModulo As Integer, Optional ByVal parMensagem As Boolean = True) As Boolean
+        If parMensagem Then supSMsgBox("Não há licença de uso para o módulo " & parModulo & ".", MsgBoxStyle.Critical)
         Return False
     End Function
 

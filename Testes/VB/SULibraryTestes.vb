@@ -8,7 +8,7 @@ Namespace Testes.SULib
     <Collection("SULibrary.glbDataBaseODBC")>
     Public Class LicencaTestes
 
-        ''' <summary>The licence check refuses whatever the database holds (here a licence date far ahead).</summary>
+        ''' <summary>The licence checks refuse whatever the database holds (here a licence date far ahead).</summary>
         <Fact>
         Public Sub VerificaLicencaUsoSempreRecusa()
             Dim banco As New DAODatabase(New SqliteConnection("Data Source=:memory:"))
@@ -18,6 +18,8 @@ Namespace Testes.SULib
             Try
                 Assert.False(supVerificaLicencaUso(True, True))
                 Assert.False(supVerificaLicencaUso(True, False))
+                Assert.False(supVerificaLicencaUso2(True, False))
+                Assert.False(supLeLicencaModulos(5, False))
             Finally
                 modSUSQL.glbDataBaseODBC = Nothing
                 banco.Close()
@@ -187,6 +189,56 @@ Namespace Testes.SULib
             Assert.Equal("12345678000195", c.FieldByName("ID").AsString)
             Assert.Equal(New enuContainerDataType() {enuContainerDataType.ctnInteger, enuContainerDataType.ctnCurrency, enuContainerDataType.ctnDate, enuContainerDataType.ctnBoolean},
                          {"ID", "vlTermo", "DT_DE", "inDescontou"}.Select(Function(n) c.FieldByName(n).DataType).ToArray())
+        End Sub
+
+        ''' <summary>A filter keeps the matching rows (the query's aliases dropped, AND adding to the
+        ''' filter before); GroupBy keeps one row per distinct lot; a formula computes a field.</summary>
+        <Fact>
+        Public Sub FiltroAgrupamentoEFormula()
+            Dim c As New clsContainer
+            c.AddField("NR_LOTE", 4) : c.AddField("CD_TABELA", 4) : c.AddField("VL", 2) : c.AddField("QT", 2) : c.AddField("TOTAL", 2)
+            For Each l In {({1, 10}), ({1, 11}), ({2, 10}), ({2, 12})}
+                c.Insert() : c.FieldByName("NR_LOTE").AsInteger = l(0) : c.FieldByName("CD_TABELA").AsInteger = l(1) : c.FieldByName("VL").AsCurrency = 2.5D : c.FieldByName("QT").AsCurrency = l(1)
+            Next
+            c.FieldByName("TOTAL").Formula = "VL * QT"
+            Assert.Equal(107.5D, c.FieldByName("TOTAL").Sum)
+            c.FilterApplyWhere(" TPP.NR_LOTE = 2")
+            c.FilterApplyWhere(" AND TP.CD_TABELA = 12")
+            Assert.Equal(1, c.Count)
+            c.FilterApplyWhere("CD_TABELA = 10")
+            Assert.Equal(2, c.Count)
+            c.FilterApplyWhere("")
+            c.GroupBy("NR_LOTE", False)
+            Assert.Equal("1,2", c.FieldByName("NR_LOTE").Join(","))
+        End Sub
+    End Class
+
+    Public Class ExcelTestes
+
+        ''' <summary>An Excel report: the cells with their format, a merge, borders and fill end in the
+        ''' workbook file, the handler's footer with the page codes.</summary>
+        <Fact>
+        Public Sub PlanilhaGravadaComFormatosEBordas()
+            Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "xlsteste.xml")
+            Assert.True(supXLSInicializaRelatorio(1, arquivo, False))
+            supXLSImprimeCelula("TOTAL", 2, 1, "C", 8, XL_NEGRITO, , , , , XL_GERAL)
+            supXLSImprimeCelula(1234.5D, 2, 3, XL_ALINHA_DIR, 8, , , , XL_CINZA, , XL_FORMATO.XL_FORMATO_NUMERO_MILHAR)
+            supXLSAgrupaCelulas(2, 1, 2, 2)
+            supXLSPoeBordas(2, 1, 2, 3, XL_BORDAEXTERNA.xlBordaSuperior, -4138, 0, XL_BORDAINTERNA.Vertical)
+            supXLSGravaParametros("<RODAPEDIREITO=(<@PaginaAtual@>/<@PaginaFinal@>)>")
+            supXLSFinalizaRelatorio(False, "", "", False, False)
+            Dim xml = XDocument.Load(arquivo)
+            Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+            Dim celulas = xml.Descendants(ss + "Cell").ToList()
+            Assert.Equal({"1", "3"}, celulas.Select(Function(c) CStr(c.Attribute(ss + "Index"))).ToArray())
+            Assert.Equal("1", CStr(celulas(0).Attribute(ss + "MergeAcross")))
+            Assert.Equal("1234.5", celulas(1).Value)
+            Dim estilo = xml.Descendants(ss + "Style").First(Function(e) CStr(e.Attribute(ss + "ID")) = CStr(celulas(1).Attribute(ss + "StyleID")))
+            Assert.Equal("#,##0.00", CStr(estilo.Element(ss + "NumberFormat").Attribute(ss + "Format")))
+            Assert.Equal("#C0C0C0", CStr(estilo.Element(ss + "Interior").Attribute(ss + "Color")))
+            Assert.Equal({"Top|2"}, estilo.Descendants(ss + "Border").Select(Function(b) CStr(b.Attribute(ss + "Position")) & "|" & CStr(b.Attribute(ss + "Weight"))).ToArray())
+            Dim x As XNamespace = "urn:schemas-microsoft-com:office:excel"
+            Assert.Equal("&R(&P/&N)", CStr(xml.Descendants(x + "Footer").Single().Attribute(x + "Data")))
         End Sub
     End Class
 
