@@ -64,15 +64,17 @@ Partial Public Module modSULIB
     End Function
 
     ''' <summary>Closes every open window but the main one and the one named parExceto (asking the
-    ''' user first when parPergunta).</summary>
-    Public Sub supFechaTodosForms(ByVal parExceto As String, ByVal parPergunta As Boolean)
+    ''' user first when parPergunta); False when the user said no or a window would not close.</summary>
+    Public Function supFechaTodosForms(ByVal parExceto As String, Optional ByVal parPergunta As Boolean = False) As Boolean
         Dim janelas = Application.OpenForms.Cast(Of Form)().Where(Function(f) Not f.IsMdiContainer AndAlso Not String.Equals(f.Name, parExceto, StringComparison.OrdinalIgnoreCase)).ToList()
-        If janelas.Count = 0 Then Exit Sub
-        If parPergunta AndAlso supFMsgBox("Fechar todas as janelas abertas?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Exit Sub
+        If janelas.Count = 0 Then Return True
+        If parPergunta AndAlso supFMsgBox("Fechar todas as janelas abertas?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Return False
         For Each f In janelas
             f.Close()
+            If Not f.IsDisposed AndAlso f.Visible Then Return False
         Next
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>Opens the function of a menu entry: the user's authorization, the permissions read,
     ''' the log, then parAbre (the form's opening).</summary>
