@@ -730,6 +730,8 @@ Public Module modSUConstantes
     Public Const CTN_RESUME As Integer = SULError.suBloqueio
     Public Const CTN_EXIT As Integer = SULError.suErroGeral
     Public Const CTN_PULAR As Integer = 3
+    Public Const enuErrResume As Integer = SULError.suBloqueio
+    Public Const enuErrCancel As Integer = SULError.suErroGeral
     Public Const CTN_ZERO As Integer = 0
     ' DAO's errors of a save: a duplicate key, the row deleted, the row changed or deleted by another user.
     Public Const CTN_ERR_DUPLICATE As Integer = 3022
