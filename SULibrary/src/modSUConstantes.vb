@@ -746,7 +746,6 @@ Public Module modSUConstantes
     Public Const ModoCriacaoPadrao As Integer = 0
     Public Const ModoCriacaoForcado As Integer = 0
     Public Const dbUseClientBatchCursor As Integer = 0
-    Public Const dbSeeChanges As Integer = 512
     Public Const REdeDINAMICO As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const snpNothing As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const sucOK As Boolean = True
@@ -927,6 +926,13 @@ Public Enum ePlataforma
     Oracle = enuPlataforma.Oracle
     ''' <summary>No platform (112's name).</summary>
     Opjetivo = 0
+End Enum
+
+''' <summary>The platforms under LC's names.</summary>
+Public Enum enuDBPlataforma
+    supAccess = enuPlataforma.Access
+    supSQLServer = enuPlataforma.SQLServer
+    supOracle = enuPlataforma.Oracle
 End Enum
 
 ''' <summary>A VB yes/no in a flag column (-1 yes, 0 no).</summary>
