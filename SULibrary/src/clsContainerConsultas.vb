@@ -94,6 +94,23 @@ Partial Public Class clsContainer
         Return True
     End Function
 
+    ''' <summary>Writes the container's fields and rows (its XML) to the file.</summary>
+    Public Sub SaveXML(ByVal parArquivo As String)
+        IO.File.WriteAllText(parArquivo, XML, Text.Encoding.UTF8)
+    End Sub
+
+    ''' <summary>The container becomes the fields and rows of the file SaveXML wrote; False when the
+    ''' file is missing or unreadable. The second argument (the callers pass False) changes nothing.</summary>
+    Public Function LoadXML(ByVal parArquivo As String, Optional ByVal parOpcao As Boolean = False) As Boolean
+        Try
+            If Not IO.File.Exists(parArquivo) Then Return False
+            XML = IO.File.ReadAllText(parArquivo, Text.Encoding.UTF8)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
     ''' <summary>Makes the field computed on every row from an expression over the row's fields.</summary>
     Friend Sub DefineFormula(ByVal parNome As String, ByVal parExpressao As String)
         _tabela.Columns(parNome).Expression = parExpressao

@@ -6,6 +6,8 @@ Public Enum enuImagemProgresso
     enuAguarde = 0
     enuAmpulheta = enuAguarde
     Relogio = enuAguarde
+    siAmpulheta = enuAguarde
+    siTrocaDisco = enuAguarde
     Ampulheta = enuAguarde
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1
@@ -14,6 +16,8 @@ Public Enum enuImagemProgresso
     enuGESTAOPESSOAGrande = Progresso
     ExpressoMP = 2
     AS_img_preto_branco = 3
+    ''' <summary>No picture.</summary>
+    siSemImagem = 4
 End Enum
 
 ''' <summary>

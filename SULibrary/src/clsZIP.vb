@@ -6,6 +6,7 @@ Public Enum enuModoAberturaZip
     enuLeitura = 0
     enuAlterar = 1
     ZipLeitura = enuLeitura
+    ForLeituraZipada = enuLeitura
     ZipGrava = enuAlterar
     ''' <summary>A new file to write (one there is written over).</summary>
     supCreate = 2

@@ -2508,4 +2508,7 @@ Public Enum TipoRecordset
     [WorkTable] = RS_ABRIR_TABELA
     [Write] = dbOpenSnapshot
     snpForward_Only = ForwardOnly
+    enuExecuteSQL = ActionQuery
+    DaoForwardOnly = ForwardOnly
+    BDR = dbOpenSnapshot
 End Enum

@@ -745,6 +745,9 @@ Public Enum TipoParametro
     ParSQLAllFieldsGravacao = 0
     enu_TableSO = 0
     Inclusao = 0
+    GravaLog = 0
+    RetornaArray = 0
+    coRetornaArray = 0
 End Enum
 
 ''' <summary>A report's page orientation.</summary>

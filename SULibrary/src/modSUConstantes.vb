@@ -778,6 +778,14 @@ Public Module modSUConstantes
     Public Const ACE_Numeric As enuContainerDataType = enuContainerDataType.Numeric
     Public Const enuTipoCampoSQL_Inteiro As enuContainerDataType = enuContainerDataType.ctnInteger
     Public Const enuTipoCampoSQL_Texto As enuContainerDataType = enuContainerDataType.ctnString
+    ' CP's names (cp-core2-01): options (none), kinds of recordset.
+    Public Const dbRSVisualizar As Integer = 0
+    Public Const tpPadrao As Integer = 0
+    Public Const tpNoData As Integer = 0
+    Public Const tpParamODBC As Integer = 0
+    Public Const TIPO_ODBC As Integer = 0
+    Public Const tpRead As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AbrirRegistros As TipoRecordset = TipoRecordset.dbOpenDynaset
 End Module
 
 Namespace Aplicacao
@@ -1075,3 +1083,20 @@ Public Module moderdata
         NaoFazNada = 0
     End Enum
 End Module
+
+''' <summary>Kinds of recordset and supCreateRecordset's success under CP's names.</summary>
+Public Enum enuTypeRecordset
+    supDynaset = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum enuReturn
+    ''' <summary>True's value (supCreateRecordset's success compares equal to it).</summary>
+    supOK = -1
+End Enum
+
+''' <summary>A table column's type as CP reads it from the database: the container's types.</summary>
+Public Enum enuFieldType
+    enuFieldInteger = enuContainerDataType.ctnInteger
+    enuFieldSingle = enuContainerDataType.ctnCurrency
+    enuFieldString = enuContainerDataType.ctnString
+End Enum

@@ -132,6 +132,16 @@ Public Class clsSeguranca
         supSMsgBox("A administração de usuários e grupos não está disponível nesta instalação.", MsgBoxStyle.Information)
     End Sub
 
+    ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
+    Public Function VerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False) As Boolean
+        Return supVerificaLicencaUso(parSilencioso)
+    End Function
+
+    ''' <summary>Configuring the licence: nothing is registered here and every licence check keeps refusing; the user is told unless parSilencioso.</summary>
+    Public Sub ConfiguraLicencaUso(Optional ByVal parSilencioso As Boolean = False)
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
+    End Sub
+
     ''' <summary>Registering a licence key: no key is registered here and every licence check keeps
     ''' refusing; the user is told unless parSilencioso.</summary>
     Public Sub ConfiguraLicencaUsoChavePublica(ByVal parSilencioso As Boolean, ByVal parForm As Object)
