@@ -186,6 +186,8 @@ End Class
 
 ''' <summary>DAO-style snapshot recordset: a cursor over the rows read.</summary>
 Partial Public Class DAORecordset
+    Implements IDisposable
+
     Private ReadOnly _tabela As DataTable
     Private _posicao As Integer
 
@@ -259,6 +261,11 @@ Partial Public Class DAORecordset
     End Property
 
     Public Sub Close()
+    End Sub
+
+    ''' <summary>A recordset in a Using block is closed at its end.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Close()
     End Sub
 End Class
 

@@ -30,6 +30,7 @@ Public Module VB6Constants
     Public Const vbKey9 As Short = 57
     Public Const vbKeyP As Short = 80
     Public Const vbKeyF2 As Short = 113
+    Public Const vbKeyF5 As Short = 116
     Public Const vbShiftMask As Short = 1
     Public Const vbCtrlMask As Short = 2
     Public Const vbAltMask As Short = 4
@@ -42,6 +43,7 @@ Public Module VB6Constants
     Public Const vbRed As Integer = &HFF
     Public Const vbWhite As Integer = &HFFFFFF
     Public Const vbYellow As Integer = &HFFFF
+    Public Const vbBlue As Integer = &HFF0000
     Public Const vbKeySpace As Short = 32
     ''' <summary>TreeView Nodes.Add's relationship to the relative node.</summary>
     Public Const tvwFirst As Short = 0

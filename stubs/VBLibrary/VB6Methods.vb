@@ -200,6 +200,13 @@ Partial Public Module VB6Methods
         End Get
     End Property
 
+    ''' <summary>VB6's DBEngine under its own name: the same object as DBEngine6.</summary>
+    Public ReadOnly Property DBEngine As DAODBEngine
+        Get
+            Return DAODBEngine.Instancia
+        End Get
+    End Property
+
     ''' <summary>VB6 Array: a new Object array of the values, from index 0.</summary>
     Public Function Array6(ParamArray valores() As Object) As Object()
         Return CType(valores.Clone(), Object())

@@ -241,6 +241,13 @@ Public NotInheritable Class VB6FileMethods
         VB.FileSystem.FileGet(FileNumber, Value, RecordNumber, ArrayIsDynamic, StringIsFixedLength)
     End Sub
 
+    ''' <summary>VB6 Get # into a fixed-length string: as many characters as it holds.</summary>
+    Public Shared Sub FileGet6(ByVal FileNumber As Integer, ByVal Value As VB6FixedString, Optional ByVal RecordNumber As Long = -1, Optional ByVal ArrayIsDynamic As Boolean = False, Optional ByVal StringIsFixedLength As Boolean = False)
+        Dim texto = Value.Value
+        VB.FileSystem.FileGet(FileNumber, texto, RecordNumber, True)
+        Value.Value = texto
+    End Sub
+
     ''' <summary>VB6 Line Input #: the next line of the file (without its line break).</summary>
     Public Shared Function FileLineInput6(ByVal FileNumber As Integer) As String
         Return FileSystem.LineInput(FileNumber)

@@ -329,6 +329,7 @@ End Enum
         vbKeyReturn = 13
         vbKeyShift = 16
         vbKeyControl = 17
+        vbKeyMenu = 18
         vbKeyEscape = 27
         vbKeySpace = 32
         vbKeyPageUp = 33
@@ -340,6 +341,8 @@ End Enum
         vbKeyRight = 39
         vbKeyDown = 40
         vbKeyDelete = 46
+        vbKey0 = 48
+        vbKey9 = 57
         vbKeyA = 65
         vbKeyC = 67
         vbKeyE = 69
