@@ -86,8 +86,34 @@ Public Class VB6Forms
 
     Friend Shared ReadOnly Abertos As New VB6Forms()
 
+    Private ReadOnly _programa As Assembly
+
     Public Sub New(Optional ByVal programa As Assembly = Nothing)
+        _programa = programa
     End Sub
+
+    ''' <summary>VB6 Forms.Add: loads a new form of the program's class of that name (case ignored; the
+    ''' collection's program first, then the program that runs, then any loaded) and returns it; an
+    ''' unknown name is error 5.</summary>
+    Public Function Add(ByVal FormName As String) As Object
+        Dim programas = {_programa, Assembly.GetEntryAssembly()}.Where(Function(a) a IsNot Nothing).Concat(AppDomain.CurrentDomain.GetAssemblies())
+        For Each programa In programas.Distinct()
+            Dim tipos As Type()
+            Try
+                tipos = programa.GetTypes()
+            Catch ex As ReflectionTypeLoadException
+                tipos = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+            End Try
+            Dim tipo = tipos.FirstOrDefault(Function(t) GetType(Form).IsAssignableFrom(t) AndAlso Not t.IsAbstract AndAlso String.Equals(t.Name, FormName, StringComparison.OrdinalIgnoreCase) AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            If tipo IsNot Nothing Then
+                Dim novo = CType(Activator.CreateInstance(tipo), Form)
+                VB6Methods.Load6(novo)
+                Return novo
+            End If
+        Next
+        Err.Raise(5, , "Invalid procedure call or argument")
+        Return Nothing
+    End Function
 
     Public ReadOnly Property Count As Integer
         Get

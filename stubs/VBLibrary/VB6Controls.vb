@@ -395,6 +395,14 @@ Public Class VB6TextBox
         End Set
     End Property
 
+    ''' <summary>VB6 hWnd: the text box's window handle.</summary>
+    <Browsable(False)>
+    Public ReadOnly Property hWnd As Integer
+        Get
+            Return Handle.ToInt32()
+        End Get
+    End Property
+
     ''' <summary>VB6 SelText: the selected text; set, it replaces the selection.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property SelText As String

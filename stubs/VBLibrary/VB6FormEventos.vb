@@ -360,6 +360,16 @@ Public Class VB6FormControls
         Next
     End Sub
 
+    ''' <summary>VB6 Controls.Remove: takes the control of that name (one Controls.Add made) off the form
+    ''' and discards it.</summary>
+    Public Sub Remove(ByVal Name As String)
+        Dim achado = _lista.FirstOrDefault(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
+        If achado Is Nothing Then Throw New ArgumentException("Controle não encontrado: " & Name)
+        If achado.Parent IsNot Nothing Then achado.Parent.Controls.Remove(achado)
+        _lista.Remove(achado)
+        achado.Dispose()
+    End Sub
+
     Public ReadOnly Property Count As Integer
         Get
             Return _lista.Count

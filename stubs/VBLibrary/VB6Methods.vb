@@ -438,6 +438,13 @@ Public NotInheritable Class VB6SpecialMethods
         Return Instancia
     End Function
 
+    ''' <summary>VB6's auto-instantiating object variable (As New): the object it holds, or a new one
+    ''' when it holds none.</summary>
+    Public Shared Function AutoNew6(Of T As {Class, New})(ByRef Instancia As T) As T
+        If Instancia Is Nothing Then Instancia = New T()
+        Return Instancia
+    End Function
+
     ''' <summary>Passes a copy, so a ByRef parameter cannot write back to the caller's value.</summary>
     Public Shared Function ByVal6(Of T)(ByVal Value As T) As T
         Return Value
