@@ -205,6 +205,11 @@ Public Class VB6PictureBox
         Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
     End Function
 
+    ''' <summary>VB6 Move: Left, and Top, Width and Height when given, in twips.</summary>
+    Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
+        MoveTw(Me, Left, Top, Width, Height)
+    End Sub
+
     ''' <summary>VB6 TextHeight: the height of the text in the box's font, in twips.</summary>
     Public Function TextHeight(ByVal Str As String) As Single
         Return VB6Support.PixelsToTwipsY(TextRenderer.MeasureText(If(Str, ""), Font, New Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Height)
