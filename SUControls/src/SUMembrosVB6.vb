@@ -179,9 +179,6 @@ Partial Public Class SUTextBox
 End Class
 
 Partial Public Class SUComboBox
-    Private _toolTip As ToolTip
-    Private _toolTipText As String = ""
-
     Public Property FontBold As Boolean Implements ISUComboBox.FontBold
         Get
             Return Font.Bold
@@ -204,16 +201,6 @@ Partial Public Class SUComboBox
         End Get
         Set(value As Integer)
             SelectionStart = value
-        End Set
-    End Property
-
-    Public Property ToolTipText As String
-        Get
-            Return _toolTipText
-        End Get
-        Set(value As String)
-            _toolTipText = If(value, "")
-            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 
