@@ -241,6 +241,13 @@ Public NotInheritable Class VB6FileMethods
         VB.FileSystem.FileGet(FileNumber, Value, RecordNumber, ArrayIsDynamic, StringIsFixedLength)
     End Sub
 
+    ''' <summary>VB6 Get # into a fixed-length string: as many characters as it holds.</summary>
+    Public Shared Sub FileGet6(ByVal FileNumber As Integer, ByVal Value As VB6FixedString, Optional ByVal RecordNumber As Long = -1, Optional ByVal ArrayIsDynamic As Boolean = False, Optional ByVal StringIsFixedLength As Boolean = False)
+        Dim texto = Value.Value
+        VB.FileSystem.FileGet(FileNumber, texto, RecordNumber, True)
+        Value.Value = texto
+    End Sub
+
     ''' <summary>VB6 Line Input #: the next line of the file (without its line break).</summary>
     Public Shared Function FileLineInput6(ByVal FileNumber As Integer) As String
         Return FileSystem.LineInput(FileNumber)
@@ -310,13 +317,24 @@ Public Module DAOConstantes
     Public Const dbOpenSnapshot As Integer = 4
     Public Const dbOpenForwardOnly As Integer = 8
     Public Const dbSQLPassThrough As Integer = 64
-    ''' <summary>Field types as DAO's bare constants (DAODataTypeEnum's values).</summary>
+    ''' <summary>Field types as DAO's bare constants (DAODataTypeEnum's values; dbLong and dbText are SULibrary's).</summary>
+    Public Const dbBoolean As Integer = DAODataTypeEnum.dbBoolean
     Public Const dbByte As Integer = DAODataTypeEnum.dbByte
+    Public Const dbInteger As Integer = DAODataTypeEnum.dbInteger
+    Public Const dbCurrency As Integer = DAODataTypeEnum.dbCurrency
+    Public Const dbSingle As Integer = DAODataTypeEnum.dbSingle
+    Public Const dbDouble As Integer = DAODataTypeEnum.dbDouble
+    Public Const dbDate As Integer = DAODataTypeEnum.dbDate
+    Public Const dbBinary As Integer = DAODataTypeEnum.dbBinary
+    Public Const dbLongBinary As Integer = DAODataTypeEnum.dbLongBinary
+    Public Const dbMemo As Integer = DAODataTypeEnum.dbMemo
+    Public Const dbGUID As Integer = DAODataTypeEnum.dbGUID
+    Public Const dbBigInt As Integer = DAODataTypeEnum.dbBigInt
+    Public Const dbDecimal As Integer = DAODataTypeEnum.dbDecimal
     Public Const dbFloat As Integer = DAODataTypeEnum.dbFloat
     Public Const dbTimeStamp As Integer = DAODataTypeEnum.dbTimeStamp
-    ''' <summary>CreateWorkspace's kinds: an ODBC (ODBCDirect) workspace, a Jet one.</summary>
+    ''' <summary>CreateWorkspace's kind: an ODBC (ODBCDirect) workspace (dbUseJet is SULibrary's).</summary>
     Public Const dbUseODBC As Integer = 1
-    Public Const dbUseJet As Integer = 2
     ''' <summary>A recordset that fails when another user changed the row being edited.</summary>
     Public Const dbSeeChanges As Integer = 512
     ''' <summary>A TableDef's attribute: a system table of the database.</summary>
