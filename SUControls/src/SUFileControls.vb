@@ -52,15 +52,12 @@ Partial Public Class SUDriveListBox
     End Sub
 End Class
 
-''' <summary>VB6 DirListBox: the folders of Path, one per line; double-clicking one opens it
-''' (Path changes and Change is raised).</summary>
+''' <summary>VB6 DirListBox: VBLibrary's VB6DirListBox (Path, Change, the open folder and its
+''' folders, List/ListIndex/ListCount as VB6 numbers them), with KeyPress and a help topic.</summary>
 Partial Public Class SUDirListBox
-    Inherits ListBox
+    Inherits VB6DirListBox
     Implements ISupportInitialize
 
-    Private _path As String = ""
-
-    Public Event Change()
     ''' <summary>VB6 KeyPress: KeyAscii set to 0 drops the key, another value types that one.</summary>
     Public Shadows Event KeyPress(ByRef KeyAscii As Short)
     Public Property HelpContextID As Integer
@@ -70,44 +67,6 @@ Partial Public Class SUDirListBox
         RaiseEvent KeyPress(tecla)
         SUFontes.AplicaTecla(e, tecla)
         MyBase.OnKeyPress(e)
-    End Sub
-
-    Public Sub New()
-        MyBase.New()
-        _path = Directory.GetCurrentDirectory()
-        Lista()
-    End Sub
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property Path As String
-        Get
-            Return _path
-        End Get
-        Set(value As String)
-            If Not Directory.Exists(value) Then Err.Raise(76, , "Path not found")
-            If String.Equals(_path, value, StringComparison.Ordinal) Then Exit Property
-            _path = value
-            Lista()
-            RaiseEvent Change()
-        End Set
-    End Property
-
-    Private Sub Lista()
-        BeginUpdate()
-        Items.Clear()
-        Items.Add(_path)
-        Try
-            For Each d In Directory.GetDirectories(_path).OrderBy(Function(x) x, StringComparer.OrdinalIgnoreCase)
-                Items.Add(d)
-            Next
-        Catch ex As UnauthorizedAccessException
-        End Try
-        EndUpdate()
-    End Sub
-
-    Protected Overrides Sub OnDoubleClick(e As EventArgs)
-        MyBase.OnDoubleClick(e)
-        If SelectedItem IsNot Nothing Then Path = CStr(SelectedItem)
     End Sub
 
     Public Sub BeginInit() Implements ISupportInitialize.BeginInit

@@ -318,26 +318,6 @@ Partial Public Class SUDriveListBox
     End Property
 End Class
 
-Partial Public Class SUDirListBox
-    ''' <summary>The folder at a 0-based position: 0 is Path itself, the ones after it its folders.</summary>
-    <Browsable(False)>
-    Public ReadOnly Property List(ByVal Index As Integer) As String
-        Get
-            Return If(Index >= 0 AndAlso Index < Items.Count, CStr(Items(Index)), "")
-        End Get
-    End Property
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property ListIndex As Integer
-        Get
-            Return SelectedIndex
-        End Get
-        Set(value As Integer)
-            SelectedIndex = value
-        End Set
-    End Property
-End Class
-
 Partial Public Class SUFileListBox
     Public Property HelpContextID As Integer
     Public Property Appearance As VB6AppearanceConstants = VB6AppearanceConstants.vb3D
