@@ -10,7 +10,6 @@ Partial Public Class SUCheckBox
     Implements ISUCheckBox, ISUControl
 
     Public Shadows Event Click() Implements ISUCheckBox.Click
-    Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
     Public Shadows Event MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef y As Single)
     ''' <summary>VB6 Validate: raised before the focus leaves the box; Cancel keeps it here.</summary>
     Public Shadows Event Validate(ByRef Cancel As Boolean)
@@ -34,13 +33,6 @@ Partial Public Class SUCheckBox
     Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
         MyBase.OnCheckStateChanged(e)
         RaiseEvent Click()
-    End Sub
-
-    Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
-        Dim codigo As Short = CShort(e.KeyCode), shift = SUCommandButton.Shift6()
-        RaiseEvent KeyDown(codigo, shift)
-        If codigo = 0 Then e.Handled = True : e.SuppressKeyPress = True
-        MyBase.OnKeyDown(e)
     End Sub
 
     Protected Overrides Sub OnMouseUp(e As MouseEventArgs)

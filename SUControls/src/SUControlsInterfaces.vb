@@ -282,26 +282,6 @@ Partial Public Class SUPictureBox
     End Property
 End Class
 
-Partial Public Class SULabel
-    ''' <summary>VB6 Alignment of the caption (left, right, centred), on the label's top line.</summary>
-    Public Property Alignment As VBRUN.AlignmentConstants
-        Get
-            Select Case TextAlign
-                Case Drawing.ContentAlignment.TopRight, Drawing.ContentAlignment.MiddleRight, Drawing.ContentAlignment.BottomRight : Return VBRUN.AlignmentConstants.vbRightJustify
-                Case Drawing.ContentAlignment.TopCenter, Drawing.ContentAlignment.MiddleCenter, Drawing.ContentAlignment.BottomCenter : Return VBRUN.AlignmentConstants.vbCenter
-                Case Else : Return VBRUN.AlignmentConstants.vbLeftJustify
-            End Select
-        End Get
-        Set(value As VBRUN.AlignmentConstants)
-            Select Case value
-                Case VBRUN.AlignmentConstants.vbRightJustify : TextAlign = Drawing.ContentAlignment.TopRight
-                Case VBRUN.AlignmentConstants.vbCenter : TextAlign = Drawing.ContentAlignment.TopCenter
-                Case Else : TextAlign = Drawing.ContentAlignment.TopLeft
-            End Select
-        End Set
-    End Property
-End Class
-
 Partial Public Class SUGrid
     ''' <summary>True while a key (Tab, arrows) moves the current cell after editing: the cell's
     ''' CellChange then needs no move of its own.</summary>

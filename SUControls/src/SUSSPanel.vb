@@ -33,19 +33,6 @@ Public Class SUSSPanel
         End Get
     End Property
 
-    ''' <summary>VB6 Move: Left, Top, Width, Height in twips; one left out (or Single.MinValue) stays.</summary>
-    Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.MinValue, Optional ByVal Width As Single = Single.MinValue, Optional ByVal Height As Single = Single.MinValue)
-        Me.Left = Left
-        If Top <> Single.MinValue Then Me.Top = Top
-        If Width <> Single.MinValue Then Me.Width = Width
-        If Height <> Single.MinValue Then Me.Height = Height
-    End Sub
-
-    ''' <summary>VB6 Drag: 1 (vbBeginDrag) drags the panel until the mouse is let go.</summary>
-    Public Sub Drag(Optional ByVal Action As Integer = VBRUN.DragConstants.vbBeginDrag)
-        VB6Support.Drag6(Me, Action)
-    End Sub
-
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
         MyBase.OnMouseDown(e)
         If DragMode = VBRUN.DragModeConstants.vbAutomatic AndAlso e.Button = MouseButtons.Left Then Drag()
