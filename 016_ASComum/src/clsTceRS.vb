@@ -78,6 +78,42 @@ Public Class clsTceRS
         PARCERIA_PUBLICO_PRIVADA = 9
         <EnumValue("PRI", "")>
         PRIVATIZACAO = 10
+        ' The names LC's RS purpose and regime services give the works purpose and the services one.
+        <EnumValue("OSE", "")>
+        ContrauEngenharia = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OSE", "")>
+        NovaContratacao = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OUS", "")>
+        Realinhamento = OUTROS_SERVICOS
+        ' The names LC's RS tables give the finalities of the modality/type pairs (each name one finality, by the modalities and types it goes with) and of the documents (Nenhum: no finality of its own), and the purchase finalities the supply-type field asks.
+        <EnumValue("OSE", "")>
+        FaseDaInversaoComHabilitacao = OBRA_SERVICO_ENGENHARIA
+        <EnumValue("OUS", "")>
+        FaseRecursalDasAnteriores = OUTROS_SERVICOS
+        <EnumValue("ALB", "")>
+        JulgamentoDaPropostaDeLanceDeLeilao = ALIENACAO_BENS
+        <EnumValue("COM", "")>
+        TodasOpcoesAplicaveis = COMPRAS
+        <EnumValue("CON", "")>
+        FaseIsoladaDeAberturaComHabilitacao = CONCESSAO
+        <EnumValue("CSE", "")>
+        FaseIsoladaDaVenceComHabilitacao = COMPRAS_OUTROS_SERVICOS
+        <EnumValue("LOC", "")>
+        FaseDeJulgamento = LOCACOES
+        <EnumValue("PER", "")>
+        FaseIsoladaDeAberturaDeEnvelope = PERMISSAO
+        <EnumValue("COL", "")>
+        JulgamentoDaPropostaDeLance = CONCESSAO_LEI8987
+        <EnumValue("PPP", "")>
+        JulgamentoTecnicaPonderadaPelasDemais = PARCERIA_PUBLICO_PRIVADA
+        <EnumValue("PRI", "")>
+        FaseDePropostaOuLance = PRIVATIZACAO
+        <EnumValue("OUS", "")>
+        Nenhum = OUTROS_SERVICOS
+        <EnumValue("CSE", "")>
+        FINALIDADE_TCE_53_COMPRA_DE_MATERIAIS_E_OU_SERVICOS = COMPRAS_OUTROS_SERVICOS
+        <EnumValue("COM", "")>
+        FINALIDADE_TCE_82_COMPRA_UNICA_DE_MATERIAIS_ENGENHARIA = COMPRAS
     End Enum
 
     Public Enum enuModoDisputa
@@ -87,6 +123,9 @@ Public Class clsTceRS
         Combinado = 1
         <EnumValue("F", "Fechado")>
         Fechado = 2
+        ' LC's RS table's name for the combined mode.
+        <EnumValue("C", "Combinado")>
+        Mista = Combinado
     End Enum
 
     Public Enum enuPreQualificacaoLicitante
@@ -96,6 +135,13 @@ Public Class clsTceRS
         Geral = 1
         <EnumValue("N", "Não Realizada")>
         NaoRealizada = 2
+        ' The names LC's RS table gives them, in this order.
+        <EnumValue("E", "Específica")>
+        Exigida = Especifica
+        <EnumValue("G", "Geral")>
+        NaoExigida = Geral
+        <EnumValue("N", "Não Realizada")>
+        NaoSeAplica = NaoRealizada
     End Enum
 
     ''' <summary>
@@ -412,6 +458,17 @@ Public Class clsTceRS
         RHP = 3
         <EnumValue("Recurso da proposta/projeto", "")>
         RPP = 4
+        ' The names LC's RS table gives the five recourses (by the modalities each goes with: leilão's the bids', concurso's the project's, pregão's the joint one).
+        <EnumValue("Recurso de Habilitação", "")>
+        Pedido_de_Reexame = RHA
+        <EnumValue("Recurso de Proposta", "")>
+        Embargos_de_Declaracao = RPR
+        <EnumValue("Recurso de Credenciamento/Lances", "")>
+        Embargos_de_Declaracao_LEI = RCL
+        <EnumValue("Recurso de Habilitação/Proposta", "")>
+        Requerimento_de_Desrespeito = RHP
+        <EnumValue("Recurso da proposta/projeto", "")>
+        Embargos_de_Nulidade = RPP
     End Enum
 
 #End Region

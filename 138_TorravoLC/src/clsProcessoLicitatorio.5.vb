@@ -145,8 +145,8 @@ Partial Public Class clsProcessoLicitatorio
             parSQL += "        WHEN (SELECT dtAnoProcesso FROM FRUSTRADA FR WHERE FR.dtAnoProcesso = P.dtAnoProcesso AND FR.nrProcesso = P.nrProcesso AND FR.cdTipoProcesso = P.cdTipoProcesso) IS NOT NULL THEN 'Frustrada'"
             ' A homologation phase counts as Concluída only while stProcesso is 7 or 8. A
             ' CANCELA phase counts whatever the status is.
-            parSQL += "        WHEN (SELECT dtAnoProcesso FROM FaseProcesso FP WHERE (P.stProcesso in (7,8)) AND FP.dtAnoProcesso = P.dtAnoProcesso AND FP.nrProcesso = P.nrProcesso AND FP.cdTipoProcesso = P.cdTipoProcesso AND FP.cdFaseProcesso = " & FasesProcesso.HOMOLOGACAO & ") IS NOT NULL THEN 'Concluída'"
-            parSQL += "        WHEN (SELECT dtAnoProcesso FROM FaseProcesso FP WHERE FP.dtAnoProcesso = P.dtAnoProcesso AND FP.nrProcesso = P.nrProcesso AND FP.cdTipoProcesso = P.cdTipoProcesso AND FP.cdFaseProcesso = " & FasesProcesso.CANCELA & ") IS NOT NULL THEN 'Concluída'"
+            parSQL += "        WHEN (SELECT dtAnoProcesso FROM FaseProcesso FP WHERE (P.stProcesso in (7,8)) AND FP.dtAnoProcesso = P.dtAnoProcesso AND FP.nrProcesso = P.nrProcesso AND FP.cdTipoProcesso = P.cdTipoProcesso AND FP.cdFaseProcesso = " & enuFaseProcesso.HOMOLOGACAO & ") IS NOT NULL THEN 'Concluída'"
+            parSQL += "        WHEN (SELECT dtAnoProcesso FROM FaseProcesso FP WHERE FP.dtAnoProcesso = P.dtAnoProcesso AND FP.nrProcesso = P.nrProcesso AND FP.cdTipoProcesso = P.cdTipoProcesso AND FP.cdFaseProcesso = " & enuFaseProcesso.ANULACAO_DESCARTE & ") IS NOT NULL THEN 'Concluída'"
             parSQL += " Else 'Aberta'"
             parSQL += " END as dsSituacao"
             ' The returned text is appended right after dsSituacao, so any columns it adds
@@ -232,18 +232,18 @@ Partial Public Class clsProcessoLicitatorio
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FRUSTRADA WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Frustrada,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM PROCESSOPESQUISA WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Requisicao,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM Recurso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS RecursoAdm,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND tpInstrumentoContratual = " & CInt(TipoInstrumentoContratual.CONTRATO) & "), 0) AS Contrato,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND tpInstrumentoContratual = " & CInt(enuTipoInstrumentoContratual.Contrato) & "), 0) AS Contrato,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM InstrumentoContratual WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS InstrumentoContratual,"
             ' Rows with Ordem or nrClassificacao equal to 9999 do not count as a
             ' classification.
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM ClassificacaoProposta WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND Ordem <> 9999 AND nrClassificacao <> 9999), 0) AS ClassificacaoProposta,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM DESEMPATE WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Desempate,"
             parSQL += "        COALESCE((SELECT TOP 1 dtanoProcesso FROM PregaoLancesTemp WHERE dtanoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS Lances,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso = " & FasesProcesso.ADJUDICACAO & "), 0) AS Adjudicado,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = p.nrProcesso AND cdFaseProcesso = " & FasesProcesso.HABILITACAO & "), 0) AS Habilitacao,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso = " & enuFaseProcesso.ADJUDICACAO & "), 0) AS Adjudicado,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = p.nrProcesso AND cdFaseProcesso = " & enuFaseProcesso.EXTRATO_HABILITACAO & "), 0) AS Habilitacao,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FASENEGOCIACAO WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = p.nrProcesso), 0) AS Negociacao,"
-            parSQL += "       COALESCE((SELECT TOP 1 dtAnoProcesso FROM Desclassificacao WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdTipoDesclassificacao = " & TipoDesclassificacao.FORNECEDOR_INABILITADO & "), 0) AS FornecedorInabilitado,"
-            parSQL += "       COALESCE((SELECT TOP 1 dtAnoProcesso FROM Desclassificacao WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdTipoDesclassificacao = " & TipoDesclassificacao.FORNECEDOR_DESCLASSIFICADO & "), 0) AS FornecedorDesclassificado,"
+            parSQL += "       COALESCE((SELECT TOP 1 dtAnoProcesso FROM Desclassificacao WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdTipoDesclassificacao = " & modEnuProcesso.enuTipoDesclassificacao.HABILITACAO & "), 0) AS FornecedorInabilitado,"
+            parSQL += "       COALESCE((SELECT TOP 1 dtAnoProcesso FROM Desclassificacao WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso AND cdTipoDesclassificacao = " & modEnuProcesso.enuTipoDesclassificacao.PROPOSTA & "), 0) AS FornecedorDesclassificado,"
             ' This column is text and defaults to '', not 0.
             parSQL += "        COALESCE((SELECT TOP 1 dsJustificativa FROM DispensaInexigibilidade WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), '') AS dsJustificativa,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM RegistroDesclassificado WHERE dtAnoProcesso = P.dtAnoProcesso AND nrProcesso = P.nrProcesso), 0) AS RegistroDesclassificado,"
@@ -257,9 +257,9 @@ Partial Public Class clsProcessoLicitatorio
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM PARECER WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND tpparecer =3), 0) AS ParecerJuridico,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM PARECER WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND tpparecer =2), 0) AS ParecerTecnico,"
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM PARECER WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND tpparecer =1), 0) AS LaudoAnaliseJuridica,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & FasesProcesso.RECIBO_ENTREGA & "), 0) AS ReciboDeEntrega,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & FasesProcesso.COMISSAO_LICITACAO & "), 0) AS ComissaoDeLicitacao,"
-            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & FasesProcesso.DISPENSA_COM_RECURSO & "), 0) AS TemDispensaReservaRecurso,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & enuFaseProcesso.RECIBO_ENTREGA & "), 0) AS ReciboDeEntrega,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & enuFaseProcesso.COMISSAO_LICITACAO & "), 0) AS ComissaoDeLicitacao,"
+            parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM FaseProcesso WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND cdFaseProcesso= " & enuFaseProcesso.DISPENSA_RESERVA_RECURSO & "), 0) AS TemDispensaReservaRecurso,"
             ' Only active requests (inStatus 1) of the current exercise glbExercicio count, so
             ' the same process can read differently in another exercise.
             parSQL += "        COALESCE((SELECT TOP 1 dtAnoProcesso FROM SOLICITACAO WHERE dtAnoProcesso = P.dtAnoProcesso AND cdtipoprocesso = p.cdtipoprocesso AND nrProcesso = P.nrProcesso AND inStatus =1 AND dtAnoExercicio = " & glbExercicio & "), 0) AS ReservaDeRecurso,"

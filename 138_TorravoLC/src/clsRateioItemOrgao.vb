@@ -410,7 +410,7 @@ Public Class clsRateioItemOrgao
         End If
 
         MontaSQLItens &= "             LEFT JOIN RATEIO_IO_MOVIMENTO_EMPRPITEM EM ON(EM.ID_PEDIDO_EMPENHO_ITEM = PEI.ID) "
-        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoMovimentoEmpenho.EmpenhoOriginal
+        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoPedidoEmpenhoNovo.Empenho
         MontaSQLItens &= "               AND PL.PKID = " & glfProcesso.PKID
         MontaSQLItens &= "               AND PE.ANO = " & glfAnoExercicio
         MontaSQLItens &= "               AND EM.ID IS NULL"
@@ -446,7 +446,7 @@ Public Class clsRateioItemOrgao
             MontaSQLItens &= "        INNER JOIN ITEMOBJETO IO ON(IO.ID = PEI.ID_ITEM_OBJETO) "
         End If
 
-        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoMovimentoEmpenho.EmpenhoOriginal
+        MontaSQLItens &= "             WHERE PETI.CODIGO = " & enuTipoPedidoEmpenhoNovo.Empenho
         MontaSQLItens &= "               And PL.PKID = " & glfProcesso.PKID
         MontaSQLItens &= "               And PE.ANO < " & glfAnoExercicio
         MontaSQLItens &= "             GROUP BY "
@@ -709,7 +709,7 @@ Public Class clsRateioItemOrgao
 
             Grava = True
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -737,7 +737,7 @@ Public Class clsRateioItemOrgao
             Exclui = True
             glfIdRateio = 0
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -780,7 +780,7 @@ Public Class clsRateioItemOrgao
             rel.AdicionaContainer("XML_ORGAOS", parConOrgaos)
             rel.MostraRelatorio()
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -885,7 +885,7 @@ Public Class clsRateioItemOrgao
             ExisteRateioPorItem = supValorSQL(sql, , , "ID") > 0
 
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
@@ -918,7 +918,7 @@ Public Class clsRateioItemOrgao
             End If
             r.Close()
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            Global.[AS].Comum.modRotinas.supTrataErro(Err, Nothing)
         End Try
     End Function
 
