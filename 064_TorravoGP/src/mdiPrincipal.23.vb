@@ -130,7 +130,7 @@ Partial Friend Class mdiPrincipal
 
         ' These RS commands read permissions and log without calling supVerificaAutorizacao first,
         ' so the authorization step done elsewhere in this file does not run here.
-        TceRSForms.frmtcrsConcurso.Show()
+        TceRSForms.frmSELLEBEXConcurso.Show()
 
     End Sub
 

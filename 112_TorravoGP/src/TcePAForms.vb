@@ -77,4 +77,58 @@ Friend Class TcePAForms
         End Set
     End Property
 
+    Public Shared Property frmTORSATECOrgaoTCM As frmTORSATECOrgaoTCM
+        Get
+            Return My.Forms.frmTORSATECOrgaoTCM
+        End Get
+        Set(ByVal value As frmTORSATECOrgaoTCM)
+            My.Forms.frmTORSATECOrgaoTCM = value
+        End Set
+    End Property
+
+    Public Shared Property frmTORSATECTipoCargoTC As frmTORSATECTipoCargoTC
+        Get
+            Return My.Forms.frmTORSATECTipoCargoTC
+        End Get
+        Set(ByVal value As frmTORSATECTipoCargoTC)
+            My.Forms.frmTORSATECTipoCargoTC = value
+        End Set
+    End Property
+
+    Public Shared Property frmTORSATECTipoGratificacaoFuncao As frmTORSATECTipoGratificacaoFuncao
+        Get
+            Return My.Forms.frmTORSATECTipoGratificacaoFuncao
+        End Get
+        Set(ByVal value As frmTORSATECTipoGratificacaoFuncao)
+            My.Forms.frmTORSATECTipoGratificacaoFuncao = value
+        End Set
+    End Property
+
+    Public Shared Property frmTORSATECTipoOutrasRemuneracoes As frmTORSATECTipoOutrasRemuneracoes
+        Get
+            Return My.Forms.frmTORSATECTipoOutrasRemuneracoes
+        End Get
+        Set(ByVal value As frmTORSATECTipoOutrasRemuneracoes)
+            My.Forms.frmTORSATECTipoOutrasRemuneracoes = value
+        End Set
+    End Property
+
+    Public Shared Property frmTORSATECTipoSituacaoFuncional As frmTORSATECTipoSituacaoFuncional
+        Get
+            Return My.Forms.frmTORSATECTipoSituacaoFuncional
+        End Get
+        Set(ByVal value As frmTORSATECTipoSituacaoFuncional)
+            My.Forms.frmTORSATECTipoSituacaoFuncional = value
+        End Set
+    End Property
+
+    Public Shared Property frmTORSATECTipoUG As frmTORSATECTipoUG
+        Get
+            Return My.Forms.frmTORSATECTipoUG
+        End Get
+        Set(ByVal value As frmTORSATECTipoUG)
+            My.Forms.frmTORSATECTipoUG = value
+        End Set
+    End Property
+
 End Class

@@ -86,4 +86,22 @@ Friend Class TceRSForms
         End Set
     End Property
 
+    Public Shared Property frmSELLEBEXConcurso As frmSELLEBEXConcurso
+        Get
+            Return My.Forms.frmSELLEBEXConcurso
+        End Get
+        Set(ByVal value As frmSELLEBEXConcurso)
+            My.Forms.frmSELLEBEXConcurso = value
+        End Set
+    End Property
+
+    Public Shared Property frmSELLEBEXTipoCargoTC As frmSELLEBEXTipoCargoTC
+        Get
+            Return My.Forms.frmSELLEBEXTipoCargoTC
+        End Get
+        Set(ByVal value As frmSELLEBEXTipoCargoTC)
+            My.Forms.frmSELLEBEXTipoCargoTC = value
+        End Set
+    End Property
+
 End Class
