@@ -104,4 +104,13 @@ Friend Class AtoLegalForms
         End Set
     End Property
 
+    Public Shared Property frmNaturezaAtoLegal As frmNaturezaAtoLegal
+        Get
+            Return My.Forms.frmNaturezaAtoLegal
+        End Get
+        Set(ByVal value As frmNaturezaAtoLegal)
+            My.Forms.frmNaturezaAtoLegal = value
+        End Set
+    End Property
+
 End Class

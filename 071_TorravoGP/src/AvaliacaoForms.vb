@@ -131,4 +131,13 @@ Friend Class AvaliacaoForms
         End Set
     End Property
 
+    Public Shared Property frmAvaliacaoSituacaoAvaliacao As frmAvaliacaoSituacaoAvaliacao
+        Get
+            Return My.Forms.frmAvaliacaoSituacaoAvaliacao
+        End Get
+        Set(ByVal value As frmAvaliacaoSituacaoAvaliacao)
+            My.Forms.frmAvaliacaoSituacaoAvaliacao = value
+        End Set
+    End Property
+
 End Class

@@ -86,4 +86,13 @@ Friend Class PPPForms
         End Set
     End Property
 
+    Public Shared Property frmNaturezaExames As frmNaturezaExames
+        Get
+            Return My.Forms.frmNaturezaExames
+        End Get
+        Set(ByVal value As frmNaturezaExames)
+            My.Forms.frmNaturezaExames = value
+        End Set
+    End Property
+
 End Class

@@ -86,4 +86,13 @@ Friend Class TceROForms
         End Set
     End Property
 
+    Public Shared Property frmGrauInstrucaoSistemaTCERO As frmGrauInstrucaoSistemaTCERO
+        Get
+            Return My.Forms.frmGrauInstrucaoSistemaTCERO
+        End Get
+        Set(ByVal value As frmGrauInstrucaoSistemaTCERO)
+            My.Forms.frmGrauInstrucaoSistemaTCERO = value
+        End Set
+    End Property
+
 End Class

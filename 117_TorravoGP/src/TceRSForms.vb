@@ -104,4 +104,13 @@ Friend Class TceRSForms
         End Set
     End Property
 
+    Public Shared Property frmEmpresasAgrupadasSIAPC As frmEmpresasAgrupadasSIAPC
+        Get
+            Return My.Forms.frmEmpresasAgrupadasSIAPC
+        End Get
+        Set(ByVal value As frmEmpresasAgrupadasSIAPC)
+            My.Forms.frmEmpresasAgrupadasSIAPC = value
+        End Set
+    End Property
+
 End Class

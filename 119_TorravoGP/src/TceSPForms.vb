@@ -158,4 +158,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmTCSPAgentesPoliticos As frmTCSPAgentesPoliticos
+        Get
+            Return My.Forms.frmTCSPAgentesPoliticos
+        End Get
+        Set(ByVal value As frmTCSPAgentesPoliticos)
+            My.Forms.frmTCSPAgentesPoliticos = value
+        End Set
+    End Property
+
 End Class
