@@ -218,7 +218,7 @@ Trata_Erro_Exclusao:
                 ' or S-2300 events has been sent.
                 If Not vInclusao Then
 
-                    If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S_2200, 0) Or (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S_2300, 0))) Then
+                    If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0))) Then
                         EnviaeSocial(mskcdTipoLogradouro.Text)
                     End If
 

@@ -24,7 +24,7 @@ E0:
             locPrimeiraVez = False
         End If
 
-        menuContratosHDA.Visible = Not modeSocial.eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2200, 0)
+        menuContratosHDA.Visible = Not modeSocial.eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0)
         menuAvisoPrevio.Visible = True
 
         mnueSocialRubricas.Visible = True

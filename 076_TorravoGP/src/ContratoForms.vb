@@ -248,4 +248,13 @@ Friend Class ContratoForms
         End Set
     End Property
 
+    Public Shared Property frmTermoResponsabilidade As frmTermoResponsabilidade
+        Get
+            Return My.Forms.frmTermoResponsabilidade
+        End Get
+        Set(ByVal value As frmTermoResponsabilidade)
+            My.Forms.frmTermoResponsabilidade = value
+        End Set
+    End Property
+
 End Class
