@@ -356,4 +356,22 @@ Friend Class TceRJForms
         End Set
     End Property
 
+    Public Shared Property frmLANVILIX_293_Cargo As frmLANVILIX_293_Cargo
+        Get
+            Return My.Forms.frmLANVILIX_293_Cargo
+        End Get
+        Set(ByVal value As frmLANVILIX_293_Cargo)
+            My.Forms.frmLANVILIX_293_Cargo = value
+        End Set
+    End Property
+
+    Public Shared Property frmLANVILIX_293_Verba As frmLANVILIX_293_Verba
+        Get
+            Return My.Forms.frmLANVILIX_293_Verba
+        End Get
+        Set(ByVal value As frmLANVILIX_293_Verba)
+            My.Forms.frmLANVILIX_293_Verba = value
+        End Set
+    End Property
+
 End Class
