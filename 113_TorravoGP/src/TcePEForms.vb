@@ -203,4 +203,13 @@ Friend Class TcePEForms
         End Set
     End Property
 
+    Public Shared Property frmTCEPEEstadoCivilDePara As frmTCEPEEstadoCivilDePara
+        Get
+            Return My.Forms.frmTCEPEEstadoCivilDePara
+        End Get
+        Set(ByVal value As frmTCEPEEstadoCivilDePara)
+            My.Forms.frmTCEPEEstadoCivilDePara = value
+        End Set
+    End Property
+
 End Class

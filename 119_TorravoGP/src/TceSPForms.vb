@@ -167,4 +167,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmTCSPEscolaridadeAudesp As frmTCSPEscolaridadeAudesp
+        Get
+            Return My.Forms.frmTCSPEscolaridadeAudesp
+        End Get
+        Set(ByVal value As frmTCSPEscolaridadeAudesp)
+            My.Forms.frmTCSPEscolaridadeAudesp = value
+        End Set
+    End Property
+
 End Class
