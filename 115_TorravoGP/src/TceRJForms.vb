@@ -374,4 +374,13 @@ Friend Class TceRJForms
         End Set
     End Property
 
+    Public Shared Property frmSigfisCargoResponsaveis As frmSigfisCargoResponsaveis
+        Get
+            Return My.Forms.frmSigfisCargoResponsaveis
+        End Get
+        Set(ByVal value As frmSigfisCargoResponsaveis)
+            My.Forms.frmSigfisCargoResponsaveis = value
+        End Set
+    End Property
+
 End Class

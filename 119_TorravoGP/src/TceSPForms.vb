@@ -176,4 +176,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmTCSPLotacaoPorFuncaodeGovernoAudesp As frmTCSPLotacaoPorFuncaodeGovernoAudesp
+        Get
+            Return My.Forms.frmTCSPLotacaoPorFuncaodeGovernoAudesp
+        End Get
+        Set(ByVal value As frmTCSPLotacaoPorFuncaodeGovernoAudesp)
+            My.Forms.frmTCSPLotacaoPorFuncaodeGovernoAudesp = value
+        End Set
+    End Property
+
 End Class
