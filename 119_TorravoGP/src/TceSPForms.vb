@@ -185,4 +185,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmGeraTCESPSISCAA As frmGeraTCESPSISCAA
+        Get
+            Return My.Forms.frmGeraTCESPSISCAA
+        End Get
+        Set(ByVal value As frmGeraTCESPSISCAA)
+            My.Forms.frmGeraTCESPSISCAA = value
+        End Set
+    End Property
+
 End Class
