@@ -194,4 +194,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmGeraTCESPXML As frmGeraTCESPXML
+        Get
+            Return My.Forms.frmGeraTCESPXML
+        End Get
+        Set(ByVal value As frmGeraTCESPXML)
+            My.Forms.frmGeraTCESPXML = value
+        End Set
+    End Property
+
 End Class
