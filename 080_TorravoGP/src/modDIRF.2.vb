@@ -31,7 +31,7 @@ Partial Module modDIRF
 
         Call zzz_AtualizaTabelaPrametroCompLaser()
 
-        Call zzz_AtualizaCamposCLELIO()
+        Call zzz_AtualizaCamposOBSATIX()
 
         Call zzz_AtualizaCamposCLELIO1()
 

@@ -26,79 +26,79 @@ Partial Public Class clrConcessaoFerias
         'Processada
         'Fechada
         'Cancelada
-        If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "P" Or GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "F" Or GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "C" Then
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "F" Then
+        If GlbProgramacaoFerias(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "P" Or GlbProgramacaoFerias(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "F" Or GlbProgramacaoFerias(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "C" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).InSituacaoConcessao.Value = "F" Then
                 glfClrReciboConcessao.chkInFechaPeriodo.Value = 1
             Else
                 glfClrReciboConcessao.chkInFechaPeriodo.Value = 0
             End If
-            glfClrReciboConcessao.txtVlPercTercoFerias.Text = GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).VlPercTercoFerias
-            glfClrReciboConcessao.txtVlPercTercoAbono.Text = GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).vlPercTercoAbono
-            glfClrReciboConcessao.txtVlPercTercoMedia.Text = GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).vlPercTercoMedia
-            glfClrReciboConcessao.txtVlPerc13Salario.Text = GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).VlPerc13Salario
+            glfClrReciboConcessao.txtVlPercTercoFerias.Text = GlbProgramacaoFerias(trgDataFerias.RowIndex).VlPercTercoFerias
+            glfClrReciboConcessao.txtVlPercTercoAbono.Text = GlbProgramacaoFerias(trgDataFerias.RowIndex).vlPercTercoAbono
+            glfClrReciboConcessao.txtVlPercTercoMedia.Text = GlbProgramacaoFerias(trgDataFerias.RowIndex).vlPercTercoMedia
+            glfClrReciboConcessao.txtVlPerc13Salario.Text = GlbProgramacaoFerias(trgDataFerias.RowIndex).VlPerc13Salario
             ' Only "S" and "N" change the checkbox. Any other value leaves the state set for the
             ' previously shown row.
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoFerias.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoFerias.Value = "S" Then
                 glfClrReciboConcessao.chkInPgtoFerias.Value = 1
                 ' When flVerbasIntRecProFolha is MARCADO, the proportional option stays disabled.
                 ' The proportional checks further down are then not set, even if the grant was
                 ' stored as proportional.
-                If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
+                If (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
                     glfClrReciboConcessao.chkinFeriasProporcional.Enabled = True
                 Else
                     glfClrReciboConcessao.chkinFeriasProporcional.Enabled = False
                 End If
-            ElseIf GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoFerias.Value = "N" Then
+            ElseIf GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoFerias.Value = "N" Then
                 glfClrReciboConcessao.chkInPgtoFerias.Value = 0
                 glfClrReciboConcessao.chkinFeriasProporcional.Enabled = False
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbono.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbono.Value = "S" Then
                 glfClrReciboConcessao.chkInPgtoAbono.Value = 1
-            ElseIf GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbono.Value = "N" Then
+            ElseIf GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbono.Value = "N" Then
                 glfClrReciboConcessao.chkInPgtoAbono.Value = 0
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S" Then
                 glfClrReciboConcessao.chkInPgtoMediaFerias.Value = 1
-                If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
+                If (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
                     glfClrReciboConcessao.chkinMediaProporcional.Enabled = True
                 End If
-            ElseIf GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "N" Then
+            ElseIf GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "N" Then
                 glfClrReciboConcessao.chkInPgtoMediaFerias.Value = 0
                 glfClrReciboConcessao.chkinMediaProporcional.Enabled = False
             End If
             'Pagto Ferias Dobro 15/12/2016
-            If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagtoFeriasDobro = MARCADO) Then
+            If (GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagtoFeriasDobro = MARCADO) Then
                 glfClrReciboConcessao.chkInPagtoFeriasDobro.Value = 1
-            ElseIf (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagtoFeriasDobro = DESMARCADO) Then
+            ElseIf (GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagtoFeriasDobro = DESMARCADO) Then
                 glfClrReciboConcessao.chkInPagtoFeriasDobro.Value = 0
             End If
-            If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha = MARCADO) Then
+            If (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha = MARCADO) Then
                 glfClrReciboConcessao.chkinPgtoVerbasFerias.Value = 1
-            ElseIf (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha = DESMARCADO) Then
+            ElseIf (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha = DESMARCADO) Then
                 glfClrReciboConcessao.chkinPgtoVerbasFerias.Value = 0
             End If
 
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgto13Salario.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgto13Salario.Value = "S" Then
                 glfClrReciboConcessao.chkInPgto13Salario.Value = 1
-            ElseIf GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgto13Salario.Value = "N" Then
+            ElseIf GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgto13Salario.Value = "N" Then
                 glfClrReciboConcessao.chkInPgto13Salario.Value = 0
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "S" Then
                 glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Value = 1
-            ElseIf GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "N" Then
+            ElseIf GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "N" Then
                 glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Value = 0
             End If
             ' A non-zero value with flVerbasIntRecProFolha MARCADO leaves the checkbox Value
             ' untouched, not cleared.
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inFeriasProporcional <> 0 Then
-                If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inFeriasProporcional <> 0 Then
+                If (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
                     glfClrReciboConcessao.chkinFeriasProporcional.Value = 1
                 End If
             Else
                 glfClrReciboConcessao.chkinFeriasProporcional.Value = 0
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inMediaProporcional <> 0 Then
-                If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inMediaProporcional <> 0 Then
+                If (GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha <> MARCADO) Then
                     glfClrReciboConcessao.chkinMediaProporcional.Value = 1
                 End If
             Else
@@ -108,7 +108,7 @@ Partial Public Class clrConcessaoFerias
             ' Pay through payroll makes column 6 read-only (8208) and column 5 the other style
             ' (16). Pay on a separate date swaps them. The option caption names the date the
             ' amounts post on. The settings branch repeats this exact pairing.
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InPagtoFolha = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).InPagtoFolha = "S" Then
                 glfClrReciboConcessao.chkInPagtoFolha.Value = 1
                 trgDataFerias.ColumnStyle(6) = 8208
                 trgDataFerias.ColumnStyle(5) = 16
@@ -119,12 +119,12 @@ Partial Public Class clrConcessaoFerias
                 trgDataFerias.ColumnStyle(6) = 16
                 glfClrReciboConcessao.optTransitaVerbasPgto.Text = "Transita Verbas Data de Pgto"
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagarComoAdto <> 0 Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagarComoAdto <> 0 Then
                 glfClrReciboConcessao.chkinPagarComoAdto.Value = 1
             Else
                 glfClrReciboConcessao.chkinPagarComoAdto.Value = 0
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagaAdtoAnalitico <> 0 Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagaAdtoAnalitico <> 0 Then
                 glfClrReciboConcessao.chkinPagaAdtoAnalitico.Value = 1
             Else
                 glfClrReciboConcessao.chkinPagaAdtoAnalitico.Value = 0
@@ -132,21 +132,21 @@ Partial Public Class clrConcessaoFerias
                 ' Enabled state is left as it was.
                 glfClrReciboConcessao.chkinPagaAdtoAnalitico.Enabled = False
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaAbono <> 0 Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaAbono <> 0 Then
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Value = 1
             Else
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Value = 0
             End If
             ' The separate-average options are enabled only when both abono and average are "S".
             ' Their stored values are still loaded while disabled.
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbono.Value = "S" And GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S" Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbono.Value = "S" And GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S" Then
                 glfClrReciboConcessao.chkinMediaAbonoSeparado.Enabled = True
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Enabled = True
             Else
                 glfClrReciboConcessao.chkinMediaAbonoSeparado.Enabled = False
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Enabled = False
             End If
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inMediaAbonoSeparado <> 0 Then
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inMediaAbonoSeparado <> 0 Then
                 glfClrReciboConcessao.chkinMediaAbonoSeparado.Value = 1
             Else
                 glfClrReciboConcessao.chkinMediaAbonoSeparado.Value = 0
@@ -161,17 +161,17 @@ Partial Public Class clrConcessaoFerias
             ' verbas de integração de folha - 10/01/2017
             'ativa a opção de transitar verbas conforme já esta salvo no banco de dados
             RegraHabilitaTransitaFerias(glfClrReciboConcessao)
-            If Trim(GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inAlterado) = "" Then
+            If Trim(GlbProgramacaoFerias(trgDataFerias.RowIndex).inAlterado) = "" Then
                 glfClrReciboConcessao.cboinAlterado.ListIndex = 0
-            ElseIf (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inAlterado = "C") Then
+            ElseIf (GlbProgramacaoFerias(trgDataFerias.RowIndex).inAlterado = "C") Then
                 glfClrReciboConcessao.cboinAlterado.ListIndex = 1
             Else
                 glfClrReciboConcessao.cboinAlterado.ListIndex = 2
             End If
-            glfClrReciboConcessao.chkInVerbasProcesso20.Value = IIf(GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InVerbasProcesso20 = MARCADO, 1, 0)
-            glfClrReciboConcessao.chkInVerbasProcesso38.Value = IIf(GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InVerbasProcesso38 = MARCADO, 1, 0)
-            glfClrReciboConcessao.chkPgtoAdiantamento.Value = GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoLiquido
-            If GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTransitarIntegMesInicio <> 0 Then
+            glfClrReciboConcessao.chkInVerbasProcesso20.Value = IIf(GlbProgramacaoFerias(trgDataFerias.RowIndex).InVerbasProcesso20 = MARCADO, 1, 0)
+            glfClrReciboConcessao.chkInVerbasProcesso38.Value = IIf(GlbProgramacaoFerias(trgDataFerias.RowIndex).InVerbasProcesso38 = MARCADO, 1, 0)
+            glfClrReciboConcessao.chkPgtoAdiantamento.Value = GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoLiquido
+            If GlbProgramacaoFerias(trgDataFerias.RowIndex).inTransitarIntegMesInicio <> 0 Then
                 glfClrReciboConcessao.chkinTransitarIntegMesInicio.Value = 1
             Else
                 glfClrReciboConcessao.chkinTransitarIntegMesInicio.Value = 0
@@ -185,35 +185,35 @@ Partial Public Class clrConcessaoFerias
                 '    coloca no grid de programação
                 If snpInstalacaoFerias.Item("inPgtoFerias").Value = "S" Then
                     glfClrReciboConcessao.chkInPgtoFerias.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoFerias.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoFerias.Value = "S"
                     ' Compared with True. The proportional flag is written to the row only when
                     ' vacation pay is "S", and left as is otherwise.
                     If snpInstalacaoFerias.Item("inFeriasProporcional").Value = True Then
                         glfClrReciboConcessao.chkinFeriasProporcional.Value = 1
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inFeriasProporcional = MARCADO
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inFeriasProporcional = MARCADO
                     Else
                         glfClrReciboConcessao.chkinFeriasProporcional.Value = 0
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inFeriasProporcional = DESMARCADO
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inFeriasProporcional = DESMARCADO
                     End If
                 Else
                     glfClrReciboConcessao.chkInPgtoFerias.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoFerias.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoFerias.Value = "N"
                 End If
                 glfClrReciboConcessao.txtVlPercTercoFerias.Text = snpInstalacaoFerias.Item("VlPercTercoFerias").Value
-                GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).VlPercTercoFerias = snpInstalacaoFerias.Item("VlPercTercoFerias").Value
+                GlbProgramacaoFerias(trgDataFerias.RowIndex).VlPercTercoFerias = snpInstalacaoFerias.Item("VlPercTercoFerias").Value
                 If snpInstalacaoFerias.Item("inPgtoAbono").Value = "S" Then
                     glfClrReciboConcessao.chkInPgtoAbono.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbono.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbono.Value = "S"
                     ' A fresh default sets the previous-abono flag equal to the current one.
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbonoAnt.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbonoAnt.Value = "S"
                 Else
                     glfClrReciboConcessao.chkInPgtoAbono.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbono.Value = "N"
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoAbonoAnt.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbono.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoAbonoAnt.Value = "N"
                 End If
                 glfClrReciboConcessao.txtVlPercTercoAbono.Text = snpInstalacaoFerias.Item("vlPercTercoAbono").Value
-                GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).vlPercTercoAbono = snpInstalacaoFerias.Item("vlPercTercoAbono").Value
-                GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).vlPercTercoMedia = snpInstalacaoFerias.Item("vlPercTercoMedia").Value
+                GlbProgramacaoFerias(trgDataFerias.RowIndex).vlPercTercoAbono = snpInstalacaoFerias.Item("vlPercTercoAbono").Value
+                GlbProgramacaoFerias(trgDataFerias.RowIndex).vlPercTercoMedia = snpInstalacaoFerias.Item("vlPercTercoMedia").Value
                 ' When average is "N", only the row is updated; the panel controls keep their
                 ' current visibility and value.
                 If snpInstalacaoFerias.Item("inPgtoMediaFerias").Value = "S" Then
@@ -221,35 +221,35 @@ Partial Public Class clrConcessaoFerias
                     glfClrReciboConcessao.txtVlPercTercoMedia.Visible = True
                     glfClrReciboConcessao.chkInPgtoMediaFerias.Value = 1
                     glfClrReciboConcessao.txtVlPercTercoMedia.Text = snpInstalacaoFerias.Item("vlPercTercoMedia").Value
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "S"
                     If snpInstalacaoFerias.Item("inMediaProporcional").Value = True Then
                         glfClrReciboConcessao.chkinMediaProporcional.Value = 1
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inMediaProporcional = MARCADO
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inMediaProporcional = MARCADO
                     Else
                         glfClrReciboConcessao.chkinMediaProporcional.Value = 0
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inMediaProporcional = DESMARCADO
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inMediaProporcional = DESMARCADO
                     End If
                 Else
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoMediaFerias.Value = "N"
                 End If
                 ' The double-pay checkbox is shown and checked only when set, and never hidden
                 ' here.
                 If snpInstalacaoFerias.Item("inPagtoFeriasDobro").Value = MARCADO Then
                     glfClrReciboConcessao.chkInPagtoFeriasDobro.Visible = True
                     glfClrReciboConcessao.chkInPagtoFeriasDobro.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagtoFeriasDobro = MARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagtoFeriasDobro = MARCADO
                 Else
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagtoFeriasDobro = DESMARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagtoFeriasDobro = DESMARCADO
                 End If
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Enabled = snpInstalacaoFerias.Item("inPgtoMediaFerias").Value = "S" And snpInstalacaoFerias.Item("inPgtoAbono").Value = "S"
                 glfClrReciboConcessao.chkinPgtoMediaAbono.Enabled = snpInstalacaoFerias.Item("inPgtoMediaFerias").Value = "S" And snpInstalacaoFerias.Item("inPgtoAbono").Value = "S"
                 If (snpInstalacaoFerias.Item("FL_VERBAS_INTEGRAL_RECIBO_PROP_FOLHA").Value = MARCADO) Then
                     glfClrReciboConcessao.chkinPgtoVerbasFerias.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha = MARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha = MARCADO
 
                 Else
                     glfClrReciboConcessao.chkinPgtoVerbasFerias.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).flVerbasIntRecProFolha = DESMARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).flVerbasIntRecProFolha = DESMARCADO
                 End If
                 If snpInstalacaoFerias.Item("inPgto13Salario").Value = "S" Then
                     glfClrReciboConcessao.chkInPgto13Salario.Visible = True
@@ -258,55 +258,55 @@ Partial Public Class clrConcessaoFerias
                     ' The 13th percentage comes from SnpInstalacao13Salario.PcLimite, not from the
                     ' vacation settings. It expects that recordset to be on a row.
                     glfClrReciboConcessao.txtVlPerc13Salario.Text = SnpInstalacao13Salario.Item("PcLimite").Value
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgto13Salario.Value = "S"
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).VlPerc13Salario = SnpInstalacao13Salario.Item("PcLimite").Value
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgto13Salario.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).VlPerc13Salario = SnpInstalacao13Salario.Item("PcLimite").Value
                 Else
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgto13Salario.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgto13Salario.Value = "N"
                     ' With no 13th salary payment, the row percentage is forced to 0.
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).VlPerc13Salario = 0
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).VlPerc13Salario = 0
                 End If
                 If snpInstalacaoFerias.Item("inPgtoSalarioMesFerias").Value = "S" Then
                     glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Visible = True
                     glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "S"
                 Else
                     glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Visible = False
                     glfClrReciboConcessao.chkInPgtoSalarioMesFerias.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPgtoSalarioMesFerias.Value = "N"
                 End If
-                GlbProgramacaoFerias.Item(VBLibrary.VB6ArrayMethods.UBound6(GlbProgramacaoFerias, 1)).InSituacaoConcessao.Value = "P"
+                GlbProgramacaoFerias(VBLibrary.VB6ArrayMethods.UBound6(GlbProgramacaoFerias, 1)).InSituacaoConcessao.Value = "P"
                 If snpInstalacaoFerias.Item("InPagtoFolha").Value = "S" Then
                     glfClrReciboConcessao.chkInPagtoFolha.Value = 1
                     glfClrReciboConcessao.optTransitaVerbasPgto.Text = "Transita Verbas Data da Folha"
                     trgDataFerias.ColumnStyle(6) = 8208 'READONLY
                     trgDataFerias.ColumnStyle(5) = 16
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InPagtoFolha = "S"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).InPagtoFolha = "S"
                 Else
                     glfClrReciboConcessao.chkInPagtoFolha.Value = 0
                     glfClrReciboConcessao.optTransitaVerbasPgto.Text = "Transita Verbas Data de Pgto"
                     trgDataFerias.ColumnStyle(5) = 8208 'READONLY
                     trgDataFerias.ColumnStyle(6) = 16
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InPagtoFolha = "N"
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).InPagtoFolha = "N"
                 End If
                 If snpInstalacaoFerias.Item("inPagarComoAdto").Value = True Then
                     glfClrReciboConcessao.chkinPagarComoAdto.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagarComoAdto = MARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagarComoAdto = MARCADO
                 Else
                     glfClrReciboConcessao.chkinPagarComoAdto.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagarComoAdto = DESMARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagarComoAdto = DESMARCADO
                 End If
                 If snpInstalacaoFerias.Item("inPagaAdtoAnalitico").Value = True Then
                     glfClrReciboConcessao.chkinPagaAdtoAnalitico.Value = 1
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagaAdtoAnalitico = MARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagaAdtoAnalitico = MARCADO
                 Else
                     glfClrReciboConcessao.chkinPagaAdtoAnalitico.Value = 0
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inPagaAdtoAnalitico = DESMARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inPagaAdtoAnalitico = DESMARCADO
                 End If
                 ' The field value is used directly as a Boolean.
                 If snpInstalacaoFerias.Item("inTransitarIntegMesInicio").Value Then
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTransitarIntegMesInicio = MARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inTransitarIntegMesInicio = MARCADO
                 Else
-                    GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTransitarIntegMesInicio = DESMARCADO
+                    GlbProgramacaoFerias(trgDataFerias.RowIndex).inTransitarIntegMesInicio = DESMARCADO
                 End If
 
                 'verifica se exite tipo de processo 19,20 e 38
@@ -320,10 +320,10 @@ Partial Public Class clrConcessaoFerias
                 If supCreateRecordset(glbSQL, SUCursor.supForwardOnly, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, SULibrary.TipoRecordset.supDynaset, glbPlataforma) Then
                     If glbSnapShot.EOF Then
                         glfClrReciboConcessao.chkInVerbasProcesso20.Value = 0
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTemVerbaTipoProcesso20 = 0
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inTemVerbaTipoProcesso20 = 0
                     Else
                         glfClrReciboConcessao.chkInVerbasProcesso20.Value = 1
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTemVerbaTipoProcesso20 = -1
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).inTemVerbaTipoProcesso20 = -1
                     End If
                     ' The next query is read through the same glbSnapShot, so this one is closed
                     ' before it is reused.
@@ -334,14 +334,14 @@ Partial Public Class clrConcessaoFerias
                     If supCreateRecordset(glbSQL, SUCursor.supForwardOnly, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, SULibrary.TipoRecordset.supDynaset, glbPlataforma) Then
                         If glbSnapShot.EOF Then
                             glfClrReciboConcessao.chkInVerbasProcesso38.Value = 0
-                            GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTemVerbaTipoProcesso38 = 0
+                            GlbProgramacaoFerias(trgDataFerias.RowIndex).inTemVerbaTipoProcesso38 = 0
                         Else
                             glfClrReciboConcessao.chkInVerbasProcesso38.Value = 1
-                            GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).inTemVerbaTipoProcesso38 = -1
+                            GlbProgramacaoFerias(trgDataFerias.RowIndex).inTemVerbaTipoProcesso38 = -1
                         End If
                         glbSnapShot.Close()
                         ' Copied to the row before RegraHabilitaTransitaFerias runs.
-                        GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).InTransicaoVerbas = snpInstalacaoFerias.Item("InTransicaoVerbas").Value
+                        GlbProgramacaoFerias(trgDataFerias.RowIndex).InTransicaoVerbas = snpInstalacaoFerias.Item("InTransicaoVerbas").Value
 
                         RegraHabilitaTransitaFerias(glfClrReciboConcessao)
 
@@ -355,7 +355,7 @@ Partial Public Class clrConcessaoFerias
 
         ' The balance is recomputed only when the row has no vacation days and no abono days
         ' granted. glfAplicouPerdeAfastamento is reset just before that recalculation.
-        If (GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).NrDiasFeriasConcedidas = 0 And GlbProgramacaoFerias.Item(trgDataFerias.RowIndex).NrDiasAbonoConcedidas = 0) Then
+        If (GlbProgramacaoFerias(trgDataFerias.RowIndex).NrDiasFeriasConcedidas = 0 And GlbProgramacaoFerias(trgDataFerias.RowIndex).NrDiasAbonoConcedidas = 0) Then
             glfAplicouPerdeAfastamento = False
             AtualizaSaldoFeriasAbono()
         End If

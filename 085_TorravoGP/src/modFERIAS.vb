@@ -13,6 +13,11 @@ Module modFERIAS
     Public glfAlterouProgramacao_Original As Boolean
     Public GlbProgramacaoFerias() As typProgramacaoFerias
 
+    ' The vacation schedule's flags as the table keeps them (inFeriasProporcional = -1 or 0, as
+    ' clrInstalacaoFerias writes them).
+    Public Const MARCADO As Short = -1
+    Public Const DESMARCADO As Short = 0
+
     Public Sub DesabilitaCamposparaFeriasIntegFolha(ByVal PClrReciboConcessao As clrReciboConcessao)
         Dim vlbHabilita As Boolean
 

@@ -1,6 +1,6 @@
 Imports Torravo.Comum
 Imports VB = Microsoft.VisualBasic
-Imports VBLIB = Torravo.VBLibrary
+Imports VBLIB = VBLibrary
 Imports Torravo.SULibrary
 Partial Public Class frmDemonstrativoFolhaAnual
     Inherits frmBase

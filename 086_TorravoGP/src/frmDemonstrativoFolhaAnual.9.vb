@@ -277,7 +277,7 @@ Fim:
 	End Function
 	
 	
-	Private Sub ImprimeLinhaDetalhe(ByRef pLinha As String, ByVal PParametro As String)
+	Private Sub ImprimeLinhaDetalhe(ByRef pLinha As String, Optional ByVal PParametro As String = "")
 		
 		supImprimeLinha(pLinha, PParametro)
 		
