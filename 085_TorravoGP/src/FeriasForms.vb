@@ -122,4 +122,24 @@ Friend Class FeriasForms
         End Set
     End Property
 
+    Public Shared Property frmObservacoesFerias As frmObservacoesFerias
+        Get
+            Return My.Forms.frmObservacoesFerias
+        End Get
+        Set(ByVal value As frmObservacoesFerias)
+            My.Forms.frmObservacoesFerias = value
+        End Set
+    End Property
+
+    ''' <summary>The one-third vacation payment schedule, under the name the main window's menu
+    ''' gives it.</summary>
+    Public Shared Property frmProgamacaoPagamentoUmTersoFerias As frmProgamacaoPagamentoUmTercoFerias
+        Get
+            Return My.Forms.frmProgamacaoPagamentoUmTercoFerias
+        End Get
+        Set(ByVal value As frmProgamacaoPagamentoUmTercoFerias)
+            My.Forms.frmProgamacaoPagamentoUmTercoFerias = value
+        End Set
+    End Property
+
 End Class

@@ -259,7 +259,7 @@ Partial Public Class frmDemonstrativoRPPS
 
         On Error GoTo L2
 
-        glfTipoRelatorio = If(dadosSelecaoFuncionario.inAnalitico, TipoRelatorioRPPS.Analitico, TipoRelatorioRPPS.Sintetico)
+        glfTipoRelatorio = If(dadosSelecaoFuncionario.inAnalitico, TipoRelatorioRPPS.enutiporelatorioanalitico, TipoRelatorioRPPS.enuTipoRelatorioSintetico)
 
         ' With none of the three situations selected there is nothing to print, so the selection
         ' screen is opened for the user to pick one.
