@@ -25,7 +25,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 ReDim Preserve locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1) + 1)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo1 = locVerbasQuebraD(lnIndice).cdverba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo2 = "PROV"
-                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
+                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Strings.Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo4 = locVerbasQuebraD(lnIndice).vlVerba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo5 = locVerbasQuebraD(lnIndice).vlComplementoNr
             End If
@@ -40,7 +40,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1) + 1)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo1 = locVerbasAux(lnIndice).campo1
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo2 = "PROV"
-            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Left(locVerbasAux(lnIndice).campo3, 22)
+            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Strings.Left(locVerbasAux(lnIndice).campo3, 22)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo4 = locVerbasAux(lnIndice).campo4
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo5 = locVerbasAux(lnIndice).campo5
         Next
@@ -52,7 +52,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 ReDim Preserve locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1) + 1)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo1 = locVerbasQuebraD(lnIndice).cdverba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo2 = "VANT"
-                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
+                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Strings.Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo4 = locVerbasQuebraD(lnIndice).vlVerba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo5 = locVerbasQuebraD(lnIndice).vlComplementoNr
             End If
@@ -63,7 +63,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1) + 1)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo1 = locVerbasAux(lnIndice).campo1
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo2 = "VANT"
-            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Left(locVerbasAux(lnIndice).campo3, 22)
+            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Strings.Left(locVerbasAux(lnIndice).campo3, 22)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo4 = locVerbasAux(lnIndice).campo4
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo5 = locVerbasAux(lnIndice).campo5
         Next
@@ -75,7 +75,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 ReDim Preserve locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1) + 1)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo1 = locVerbasQuebraD(lnIndice).cdverba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo2 = "DESC"
-                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
+                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Strings.Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo4 = locVerbasQuebraD(lnIndice).vlVerba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo5 = locVerbasQuebraD(lnIndice).vlComplementoNr
             End If
@@ -86,7 +86,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1) + 1)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo1 = locVerbasAux(lnIndice).campo1
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo2 = "DESC"
-            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Left(locVerbasAux(lnIndice).campo3, 22)
+            locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo3 = Strings.Left(locVerbasAux(lnIndice).campo3, 22)
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo4 = locVerbasAux(lnIndice).campo4
             locVerbasQuebraBD(VB6ArrayMethods.UBound6(locVerbasQuebraBD, 1)).campo5 = locVerbasAux(lnIndice).campo5
         Next
@@ -181,7 +181,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 ReDim Preserve locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1) + 1)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo1 = locVerbasQuebraD(lnIndice).cdverba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo2 = "FORM"
-                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
+                locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo3 = Strings.Left(locVerbasQuebraD(lnIndice).dsVerba, 22)
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo4 = locVerbasQuebraD(lnIndice).vlVerba
                 locVerbasAux(VB6ArrayMethods.UBound6(locVerbasAux, 1)).campo5 = locVerbasQuebraD(lnIndice).vlComplementoNr
             End If

@@ -32,7 +32,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo1 = CStr(LocVerbasNivel(i, Nivel).cdverba)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo2 = LocVerbasNivel(i, Nivel).tpVerba
                 ' Descriptions are cut to 22 characters to fit the report column.
-                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
+                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Strings.Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo4 = LocVerbasNivel(i, Nivel).vlVerba
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo5 = " "
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo6 = LocVerbasNivel(i, Nivel).vlComplementoNr
@@ -49,7 +49,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 Else
                     LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo2 = "D"
                 End If
-                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
+                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Strings.Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo4 = LocVerbasNivel(i, Nivel).vlRetificacao(1)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo5 = "D"
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo6 = LocVerbasNivel(i, Nivel).vlComplementoNr
@@ -63,7 +63,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
                 Else
                     LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo2 = "P"
                 End If
-                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
+                LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo3 = Strings.Left(LocVerbasNivel(i, Nivel).dsVerba, 22)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo4 = LocVerbasNivel(i, Nivel).vlRetificacao(2)
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo5 = "C"
                 LocVerbasTemp(VB6ArrayMethods.UBound6(LocVerbasTemp, 1)).campo6 = LocVerbasNivel(i, Nivel).vlComplementoNr
@@ -100,7 +100,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1) + 1)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo1 = locVerbasAux(i).campo1
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo2 = "PROV"
-            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Left(locVerbasAux(i).campo3, 22)
+            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Strings.Left(locVerbasAux(i).campo3, 22)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo4 = locVerbasAux(i).campo4
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo5 = locVerbasAux(i).campo5
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo6 = locVerbasAux(i).campo6
@@ -130,7 +130,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1) + 1)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo1 = locVerbasAux(i).campo1
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo2 = "VANT"
-            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Left(locVerbasAux(i).campo3, 22)
+            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Strings.Left(locVerbasAux(i).campo3, 22)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo4 = locVerbasAux(i).campo4
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo5 = locVerbasAux(i).campo5
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo6 = locVerbasAux(i).campo6
@@ -160,7 +160,7 @@ Partial Public Class frmDemonstrativoFolhaAnual
             ReDim Preserve LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1) + 1)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo1 = locVerbasAux(i).campo1
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo2 = "DESC"
-            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Left(locVerbasAux(i).campo3, 22)
+            LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo3 = Strings.Left(locVerbasAux(i).campo3, 22)
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo4 = locVerbasAux(i).campo4
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo5 = locVerbasAux(i).campo5
             LocVerbas(VB6ArrayMethods.UBound6(LocVerbas, 1)).campo6 = locVerbasAux(i).campo6

@@ -303,7 +303,7 @@ Trata_Erro:
                 ' ",6,9", giving "in ((subquery),6,9)". The subquery yields 3 only for an employee
                 ' who has a type 3 row of verba 1245 valued zero in the same month, so other type
                 ' 3 rows are left out. This relies on the list starting with a one-digit 3.
-                If Left$(glfTiposCalculoSelecionados, 1) = "3" Then
+                If Strings.Left(glfTiposCalculoSelecionados, 1) = "3" Then
                     stSQL = stSQL & " FichaFinanceira.tpCalculo in  ("
                     stSQL = stSQL & " (select coalesce(ff.tpCalculo,0) as tpCalculo from fichafinanceira ff "
                     stSQL = stSQL & " where ff.cdMatricula = FICHAFINANCEIRA.cdMatricula and ff.sqContrato = FICHAFINANCEIRA.sqContrato and ff.dtCompetencia = FICHAFINANCEIRA.dtCompetencia "
@@ -356,7 +356,7 @@ Trata_Erro:
 
             ' Drops the trailing ", " left after the last list. If no branch above added codes,
             ' the length becomes negative, Left$ raises, and the Catch reports it.
-            glbItemSelect = Left$(glbItemSelect, Len(glbItemSelect) - 2)
+            glbItemSelect = Strings.Left(glbItemSelect, Len(glbItemSelect) - 2)
             stSQL = stSQL & glbItemSelect
             ' Incidence rows with cdTipomedia 3 do not cause a verba to be excluded.
             stSQL = stSQL & ") " & " and cdTipomedia <> 3" & " "

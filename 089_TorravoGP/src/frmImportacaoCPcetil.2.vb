@@ -581,9 +581,9 @@ ProximaLotacao2:
                 locFonteRecurso = 0
                 Select Case LocLotacao(locLI).NrNivel
                     Case 1
-                        If Trim(Left(LocLotacao(locLI).cdLotacao, 4)) <> "0000" Then
+                        If Trim(Strings.Left(LocLotacao(locLI).cdLotacao, 4)) <> "0000" Then
                             For locContador = 1 To UBound6(locArquivoUnidade, 1)
-                                If Trim(Left(LocLotacao(locLI).cdLotacao, 4)) = Trim(Mid(locArquivoUnidade(locContador), 7, 4)) Then
+                                If Trim(Strings.Left(LocLotacao(locLI).cdLotacao, 4)) = Trim(Mid(locArquivoUnidade(locContador), 7, 4)) Then
                                     locDescricao = Mid(locArquivoUnidade(locContador), 13, 40)
                                     Exit For
                                 End If
@@ -591,7 +591,7 @@ ProximaLotacao2:
                         End If
                         If locDescricao = "" Then
                             For locContador = 1 To UBound6(locArquivoOrgao, 1)
-                                If Trim(Right(LocLotacao(locLI).cdLotacao, 2)) = Trim(Mid(locArquivoOrgao(locContador), 1, 12)) Then
+                                If Trim(Strings.Right(LocLotacao(locLI).cdLotacao, 2)) = Trim(Mid(locArquivoOrgao(locContador), 1, 12)) Then
                                     locDescricao = Mid(locArquivoOrgao(locContador), 13, 60)
                                     Exit For
                                 End If
@@ -626,7 +626,7 @@ ProximaLotacao2:
                         glbSQL = glbSQL & """" & supDuplicaAspas(Mid(locDescricao, 1, 50)) & ""","
                     Case 4
                         For locContador = 1 To UBound6(locArquivoFuncao, 1)
-                            If Right(LocLotacao(locLI).cdLotacao, 2) = Trim(Mid(locArquivoFuncao(locContador), 1, 2)) Then
+                            If Strings.Right(LocLotacao(locLI).cdLotacao, 2) = Trim(Mid(locArquivoFuncao(locContador), 1, 2)) Then
                                 locDescricao = Mid(locArquivoFuncao(locContador), 5, 40)
                                 Exit For
                             End If
@@ -637,7 +637,7 @@ ProximaLotacao2:
                         glbSQL = glbSQL & """" & supDuplicaAspas(Mid(locDescricao, 1, 50)) & ""","
                     Case 5
                         For locContador = 1 To UBound6(locArquivoSubfuncao, 1)
-                            If Right(LocLotacao(locLI).cdLotacao, 3) = Trim(Mid(locArquivoSubfuncao(locContador), 1, 3)) Then
+                            If Strings.Right(LocLotacao(locLI).cdLotacao, 3) = Trim(Mid(locArquivoSubfuncao(locContador), 1, 3)) Then
                                 locDescricao = Mid(locArquivoSubfuncao(locContador), 6, 40)
                                 locDescricao = Mid(locArquivoSubfuncao(locContador), 6, Len6(locDescricao) - 5)
                                 Exit For
@@ -649,7 +649,7 @@ ProximaLotacao2:
                         glbSQL = glbSQL & """" & supDuplicaAspas(Mid(locDescricao, 1, 50)) & ""","
                     Case 6
                         For locContador = 1 To UBound6(locArquivoAplicacao, 1)
-                            If Right(LocLotacao(locLI).cdLotacao, 4) = Trim(Mid(locArquivoAplicacao(locContador), 1, 4)) Then
+                            If Strings.Right(LocLotacao(locLI).cdLotacao, 4) = Trim(Mid(locArquivoAplicacao(locContador), 1, 4)) Then
                                 locDescricao = Mid(locArquivoAplicacao(locContador), 7, 40)
                                 Exit For
                             End If
@@ -671,7 +671,7 @@ ProximaLotacao2:
                             locDescricao = LocLotacao(locLI).NrNivel & "º Sem Ativ.+SubAtiv."
                         End If
                         For locContador = 1 To UBound6(locArquivoFonteRecurso, 1)
-                            If Right(LocLotacao(locLI).cdLotacao, 6) = Trim(Mid(locArquivoFonteRecurso(locContador), 1, 6)) Then
+                            If Strings.Right(LocLotacao(locLI).cdLotacao, 6) = Trim(Mid(locArquivoFonteRecurso(locContador), 1, 6)) Then
                                 locDescricao = Trim(locDescricao) & " / " & Mid(locArquivoFonteRecurso(locContador), 8, 40)
                                 Exit For
                             End If
@@ -683,7 +683,7 @@ ProximaLotacao2:
                     Case 8
                         For locContador = 1 To UBound6(locArquivoLotacaoElem, 1)
                             locArrElemento = Split6(locArquivoLotacaoElem(locContador), "\&", -1, vbBinaryCompare)
-                            If Right(LocLotacao(locLI).cdLotacao, Len6(locCategEcon)) = Trim(locArrElemento(0)) Then
+                            If Strings.Right(LocLotacao(locLI).cdLotacao, Len6(locCategEcon)) = Trim(locArrElemento(0)) Then
                                 locDescricao = Mid(locArrElemento(1), 1, 100)
                                 Exit For
                             End If
