@@ -102,7 +102,7 @@ Public Class clsGeraLogRemoto
         Dim viRetorno As Integer
         Dim vmtGuid As Guid
 
-        vmtGuid = Guid.NewGuid()
+        vmtGuid = System.Guid.NewGuid()
 
         ' The interval is always written as 3 days. The date is written month first with a 24-hour
         ' time.

@@ -1665,7 +1665,7 @@ Trata_Erro:
         Call supCreateRecordset(parSelect, 0, glbDatabase, glbDataBaseODBC, TipoRecordset.snpSomenteLeitura, glbPlataforma, snpWork)
 
 
-        Call zzzSupExcluiTableWork(CampoTabela)
+        Call ExcluiTabelaWork(CampoTabela)
     End Sub
     ''' <summary>
     ''' Returns parCod as text when parColuna is True, else "0". (True, 12) gives "12" and (False,
