@@ -406,6 +406,7 @@ Public Enum enuContainerDataType
     [DattX08] = ctnDate
     [dbcdInteiro] = ctnInteger
     [dbDate] = ctnDate
+    [dbInteger] = ctnInteger
     [dbdsString32] = ctnString
     [dctCurrency] = ctnCurrency
     [dctStr] = ctnString
@@ -2506,4 +2507,5 @@ Public Enum TipoRecordset
     [WorkArea_ForwardOnly] = ForwardOnly
     [WorkTable] = RS_ABRIR_TABELA
     [Write] = dbOpenSnapshot
+    snpForward_Only = ForwardOnly
 End Enum
