@@ -36,7 +36,7 @@ namespace Torravo.GP
             // nothing is checked or shown.
             if (exibirMsg && !string.IsNullOrEmpty(GP.modGlobal.Homologacao.NomeProjetoDeHomologacao))
             {
-                SULibrary.modSULIB.supMsgBox("Nome do projeto piloto não deve ser definido para este tipo de compilação. O sistema será finalizado.", (int)MsgBoxStyle.Exclamation, "");
+                SULibrary.modSULIB.supMsgBox("Nome do projeto piloto não deve ser definido para este tipo de compilação. O sistema será finalizado.", MsgBoxStyle.Exclamation, "");
                 // The warning is shown before exit, so the user sees it before the application
                 // closes.
                 VBLibrary.VB6Methods.ApplicationExit6();
