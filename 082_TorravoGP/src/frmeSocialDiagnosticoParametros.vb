@@ -18,10 +18,10 @@ Public Class frmeSocialDiagnosticoParametros
         MyBase.OnFormClosed(e)
         If glfEhEmpregador Then
             modeSocial.glbDiagnosticoEmpregadorFinalizado = True
-            If SubDestruirFormEmpregador IsNot Nothing Then SubDestruirFormEmpregador()
+            If SubDestruirFormEmpregador IsNot Nothing Then SubDestruirFormEmpregador.Invoke()
         Else
             modeSocial.glbDiagnosticoEmpregadoFinalizado = True
-            If SubDestruirFormEmpregado IsNot Nothing Then SubDestruirFormEmpregado()
+            If SubDestruirFormEmpregado IsNot Nothing Then SubDestruirFormEmpregado.Invoke()
         End If
     End Sub
 

@@ -155,7 +155,7 @@ Public Module ModCalculoSalarialRetroativo
             Where(Function(e) e.dataFaixa.DataCalulo = e.dataVerba.DataCalulo).
             Select(Function(e) e.dataVerba).
             ToList
-        For Each data In datasInicioCalculoFiltrado
+        For Each data As DataCalculoRetroativo In datasInicioCalculoFiltrado
             datasCalculoDasVerbas.Remove(data)
         Next
         todasDatasCalculo.AddRange(datasCalculoDasFaixas)

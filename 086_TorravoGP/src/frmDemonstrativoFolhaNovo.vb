@@ -1082,7 +1082,7 @@ TrataErro:
 		' Sets how many levels MontarNiveisDescricaoLotacao builds for each employee.
 		nivelParaTotalizacao = dadosSelecaoFuncionario.nrNivelTotalizacao
 
-		Screen.MousePointer = VBRUN.MousePointerConstants.vbDefault
+		Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
 		Exit Sub
 

@@ -40,7 +40,7 @@ Partial Public Class frmDemonstrativoRPPS
         On Error GoTo Trata_Erro
         ' The work table name is unique per user and per whole second of the day. For example,
         ' Timer() near 45296.4 formats to "045296".
-        strTabela = "WorkRPPS" & glbCdUsuario & Format(Timer(), "000000")
+        strTabela = "WorkRPPS" & glbCdUsuario & Format(DateAndTime.Timer, "000000")
         ' Inclusão 
         stSQL = "Select * into " & strTabela & " From ("
 
