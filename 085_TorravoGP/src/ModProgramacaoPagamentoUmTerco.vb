@@ -36,8 +36,8 @@ Public Module ModProgramacaoPagamentoUmTerco
             Return True
         End If
 
-        Dim dataInicio As DateTime = FormatarDataPorCultura(dtInicio, IndicardorFormatoData.br)
-        Dim datafim As DateTime = FormatarDataPorCultura(dtFim, IndicardorFormatoData.br)
+        Dim dataInicio As DateTime = FormatarDataPorCultura(dtInicio, IndicardorFormatoData.PT_BR)
+        Dim datafim As DateTime = FormatarDataPorCultura(dtFim, IndicardorFormatoData.PT_BR)
 
         If dataInicio > datafim Then
             mensagemErro = mensagemRetornoValidacao
@@ -61,7 +61,7 @@ Public Module ModProgramacaoPagamentoUmTerco
         Dim indexDia As Integer
         Dim indexMes As Integer
 
-        If cultura = IndicardorFormatoData.us Then
+        If cultura = IndicardorFormatoData.EN_US Then
             indexDia = 1
             indexMes = 0
         Else
@@ -84,9 +84,9 @@ Public Module ModProgramacaoPagamentoUmTerco
     Public Function ConsultarParametrizacao(programacaoDAO As DAO.ProgamacaoPagamentoUmTercoFeriasDAO, dtInicio As String, dtFim As String, dtFolha As String, cdMatricula As String, sqContrato As String) As List(Of ProgamacaoPagamentoUmTercoFeriasViewModel)
         Dim programacaoLista As List(Of ProgamacaoPagamentoUmTercoFeriasViewModel) = New List(Of ProgamacaoPagamentoUmTercoFeriasViewModel)()
 
-        Dim periodoDataInicio As DateTime = FormatarDataPorCultura(dtInicio, IndicardorFormatoData.br)
-        Dim periodoDataFim As DateTime = FormatarDataPorCultura(dtFim, IndicardorFormatoData.br)
-        Dim cultureDataFolha As DateTime = FormatarDataPorCultura(dtFolha, IndicardorFormatoData.br)
+        Dim periodoDataInicio As DateTime = FormatarDataPorCultura(dtInicio, IndicardorFormatoData.PT_BR)
+        Dim periodoDataFim As DateTime = FormatarDataPorCultura(dtFim, IndicardorFormatoData.PT_BR)
+        Dim cultureDataFolha As DateTime = FormatarDataPorCultura(dtFolha, IndicardorFormatoData.PT_BR)
         ' Blank matricula or contract is passed to the DAO as 0.
         Dim matricula As Integer = If(String.IsNullOrEmpty(cdMatricula), 0, ObterMatricula(cdMatricula))
         Dim contrato As Short = If(String.IsNullOrEmpty(sqContrato), 0, CType(sqContrato, Short))

@@ -16,7 +16,7 @@ Public Class PainelFormGeradorBarraCampos
     ''' Read at construction and again in Show, so insertions go to whichever control glbControl
     ''' named when the panel was last shown.
     ''' </summary>
-    Dim locControl As Object = Torravo.GP.Comum.modGPLIB.glbControl
+    Dim locControl As Object = modGPLIB.glbControl
     ''' <summary>
     ''' True while the grid shows an expanded linked table or variable list instead of the base
     ''' list.
@@ -32,7 +32,7 @@ Public Class PainelFormGeradorBarraCampos
     Dim snpCampoBoletim As DAORecordset
 
     Public Sub New(parentForm As VB6Form)
-        MyBase.New(parentForm, "Campos de Parametrização", True, Enums.PosicaoPainelForm.Direita, 343, 608)
+        MyBase.New(parentForm, "Campos de Parametrização", True, Enums.PosicaoPainelForm.LadoDireitoAbaixoButtonBar, 343, 608)
 
         Dim i As Int16
 
@@ -55,7 +55,7 @@ Public Class PainelFormGeradorBarraCampos
 
         ' Clears the shared field array before reloading it, since MoveCampoBaseDadosGerador only
         ' appends.
-        ReDim Comum.modComum.TabBoletim(0)
+        ReDim modComum.TabBoletim(0)
 
         'Ler a estrutura dos dados gerador
         Call MoveCampoBaseDadosGerador()
@@ -73,7 +73,7 @@ Public Class PainelFormGeradorBarraCampos
     Public Sub Show()
         ' Picks up the current target control so insertions go to the field that was active when
         ' the panel was opened.
-        locControl = Comum.modGPLIB.glbControl
+        locControl = modGPLIB.glbControl
         Me.Visible = True
 
     End Sub
@@ -142,7 +142,7 @@ Public Class PainelFormGeradorBarraCampos
             ' row's reference has already been appended above, so leaving the list also inserts
             ' the field.
             If locEstrangeira And modComum.TabBoletim(Me.trgCampoBoletim.RowIndex).nrChaveEstrangeira = 0 Then
-                ReDim Comum.modComum.TabBoletim(0)
+                ReDim modComum.TabBoletim(0)
                 Call MoveCampoBaseDadosGerador()
                 ' MoveCampoBaseDadosGerador has just selected row 1, so the saved base-list row is
                 ' restored after it, not before.
@@ -206,7 +206,7 @@ Public Class PainelFormGeradorBarraCampos
 
                             ' The array is cleared only when the linked table was found, because
                             ' the list is rebuilt from that table.
-                            ReDim Comum.modComum.TabBoletim(0)
+                            ReDim modComum.TabBoletim(0)
 
                         End If
 
@@ -231,7 +231,7 @@ Public Class PainelFormGeradorBarraCampos
                                 locPosicao = Me.trgCampoBoletim.RowIndex
                             End If
 
-                            ReDim Comum.modComum.TabBoletim(0)
+                            ReDim modComum.TabBoletim(0)
 
                             Do While Not snpCampoBoletim.EOF
 
@@ -612,6 +612,76 @@ Public Class PainelFormGeradorBarraCampos
         ' without reaching it.
         snpCampoBoletim.Close()
 
+    End Sub
+
+    ' The panel's controls, which PainelFormBase asks of every panel (AdicionarControles) and no
+    ' piece of this one held: as the report fields' panel of 065 (PainelFormBarraCampos) builds
+    ' them, the search box and the fields' grid, here with the six columns gridCampos_Fetch reads
+    ' (label, type, size, decimals, and the table and foreign key, hidden by the constructor), each
+    ' cell's attributes asked (FetchAttributes marks the expandable rows).
+    Protected Overrides Sub AdicionarControles()
+        Me.nmPesquisaCampo = New SUMask()
+        Me.nmPesquisaCampo.Caption = "Pesquisa:"
+        Me.nmPesquisaCampo.ConsiderNullAsZero = False
+        Me.nmPesquisaCampo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.nmPesquisaCampo.Size = New System.Drawing.Size(PainelDeObjetos.Width - 2, 19)
+        Me.nmPesquisaCampo.Location = New System.Drawing.Point(0, 5)
+        Me.nmPesquisaCampo.Name = "nmPesquisaCampo"
+        Me.nmPesquisaCampo.TabIndex = 0
+        Me.nmPesquisaCampo.BackgroundColor = PainelDeObjetos.BackColor
+        Me.nmPesquisaCampo.Text = ""
+        AddHandler Me.nmPesquisaCampo.Change, AddressOf nmPesquisaCampo_Change
+        Me.PainelDeObjetos.Controls.Add(Me.nmPesquisaCampo)
+
+        Dim Layout0 As New SUGridLayout()
+        Dim locColunas = {New With {.Campo = "dsLabelTela", .Titulo = "Nome", .Largura = 34, .Alinhamento = SUGridAlignment.LeftCenter},
+                          New With {.Campo = "tpCampo", .Titulo = "Tipo", .Largura = 6, .Alinhamento = SUGridAlignment.CenterCenter},
+                          New With {.Campo = "vlTamanhoCampo", .Titulo = "Tam", .Largura = 5, .Alinhamento = SUGridAlignment.RightCenter},
+                          New With {.Campo = "vlDecimaisCampo", .Titulo = "Dec", .Largura = 4, .Alinhamento = SUGridAlignment.RightCenter},
+                          New With {.Campo = "nmTabela", .Titulo = "Tabela", .Largura = 10, .Alinhamento = SUGridAlignment.LeftCenter},
+                          New With {.Campo = "nrChaveEstrangeira", .Titulo = "Chave", .Largura = 4, .Alinhamento = SUGridAlignment.RightCenter}}
+        For Each locColuna In locColunas
+            Dim Column As New SUGridColumn()
+            Column.Alignment = locColuna.Alinhamento
+            Column.ColumnType = SUGridColumnType.Text
+            Column.DataType = SUGridColumnDataType.String
+            Column.Editable = False
+            Column.FetchAttributes = True
+            Column.Field = locColuna.Campo
+            Column.FontStyle = SUGridFontStyle.Regular
+            Column.Header = locColuna.Titulo
+            Column.HeaderAlign = SUGridAlignment.LeftCenter
+            Column.HeaderFontStyle = SUGridFontStyle.Regular
+            Column.VListType = SUGridVListType.None
+            Column.Visible = True
+            Column.Width = locColuna.Largura
+            Layout0.Columns.Add(Column)
+        Next
+
+        gridCampos = New SUGrid()
+        CType(gridCampos, System.ComponentModel.ISupportInitialize).BeginInit()
+        gridCampos.DragIcon = My.Resources.DragIcon
+        gridCampos.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        gridCampos.HeaderBackColor = System.Drawing.SystemColors.Control
+        gridCampos.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        gridCampos.HorzScrollBar = SUGridScrollBar.Automatic
+        gridCampos.LineInsertType = SUGridLineInsertType.AllowBlank
+        gridCampos.Location = New System.Drawing.Point(1, nmPesquisaCampo.Location.X + nmPesquisaCampo.Size.Height + 11)
+        gridCampos.Size = New System.Drawing.Size(PainelDeObjetos.Size.Width - 2, (PainelDeObjetos.Size.Height) - (nmPesquisaCampo.Location.X + nmPesquisaCampo.Size.Height + 8))
+        gridCampos.MarqueeStyle = SUGridMarqueeStyle.SolidCellBorder
+        gridCampos.Name = "trgCampos"
+        gridCampos.RemoveEmptyRowOnExit = True
+        gridCampos.TabIndex = 1
+        gridCampos.Layouts.Add(Layout0)
+        gridCampos.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        CType(gridCampos, System.ComponentModel.ISupportInitialize).EndInit()
+        AddHandler gridCampos.DblClick, AddressOf gridCampos_DblClick
+        AddHandler gridCampos.CellDrag, AddressOf gridCampos_CellDrag
+        AddHandler gridCampos.Fetch, AddressOf gridCampos_Fetch
+        AddHandler gridCampos.FetchAttributes, AddressOf gridCampos_FetchAttributes
+        AddHandler gridCampos.MouseMove, AddressOf gridCampos_MouseMove
+
+        PainelDeObjetos.Controls.Add(gridCampos)
     End Sub
 
 End Class
