@@ -266,7 +266,7 @@ Partial Public Class clrConcessaoFerias
                     End If
 
                     'Pagamento no mês de vencimentos
-                    If VBLibrary.VB6VariantMethods.Right6(GlbProgramacaoFerias(Row).SqHabilitacaoFicha, 2) = "01" Then
+                    If VBLibrary.VB6Methods.Right6(GlbProgramacaoFerias(Row).SqHabilitacaoFicha, 2) = "01" Then
                         If GlbProgramacaoFerias(Row - 1).inPgtoSalarioMesFerias = "S" Then
                             Call supSMsgBox("A programação anterior esta com  a opção de pagamento de Vencimentos no mês. Não existe dias de escala disponível para a concessão do segundo período de férias no mês. Programação não é permitida.",
                                            vbExclamation + vbOKOnly)

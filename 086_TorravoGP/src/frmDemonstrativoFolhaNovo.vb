@@ -48,7 +48,7 @@ Public Class frmDemonstrativoFolhaNovo
 		' The default is three levels until the selection screen supplies its own.
 		nivelParaTotalizacao = 3
 
-		mskDtCompetencia.Text = VB6.Format(VB6.CDate(glbDtRef), "mmyyyy")
+		mskDtCompetencia.Text = VB6.Format6(CDate(glbDtRef), "mmyyyy")
 
 		Exit Sub
 
@@ -165,7 +165,7 @@ TrataErro:
 				gblLocVerbas.Fields("sqcontrato").AsString = locFolhaWork.Fields("sqcontrato").AsString
 				' Padding to four digits makes text order follow numeric order, for example "12"
 				' becomes "0012".
-				gblLocVerbas.Fields("cdVerbaOrdenacao").AsString = VB6.Format(locFolhaWork.Fields("cdVerba").AsString, "0000")
+				gblLocVerbas.Fields("cdVerbaOrdenacao").AsString = VB6.Format6(locFolhaWork.Fields("cdVerba").AsString, "0000")
 				gblLocVerbas.Fields("cdVerba").AsString = locFolhaWork.Fields("cdVerba").AsString
 				gblLocVerbas.Fields("dsVerba").AsString = locFolhaWork.Fields("dsVerba").AsString
 				gblLocVerbas.Fields("cdLotacao").AsString = Replace(Trim(locFolhaWork.Fields("cdLotacao").AsString), " ", "")
@@ -278,7 +278,7 @@ TrataErro:
 				locTotal.Fields("cdMatricula").AsString = locTotalFeriasFolha.Fields("cdMatricula").AsString
 				locTotal.Fields("sqcontrato").AsString = locTotalFeriasFolha.Fields("sqcontrato").AsString
 				locTotal.Fields("cdVerba").AsInteger = locTotalFeriasFolha.Fields("cdVerba").AsInteger
-				locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format(locTotalFeriasFolha.Fields("cdVerba").AsString, "0000")
+				locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format6(locTotalFeriasFolha.Fields("cdVerba").AsString, "0000")
 				locTotal.Fields("dsVerba").AsString = locTotalFeriasFolha.Fields("dsVerba").AsString
 				locTotal.Fields("cdLotacao").AsString = Replace(Trim(locTotalFeriasFolha.Fields("cdLotacao").AsString), " ", "")
 				locTotal.Fields("nmLotacao").AsString = Trim(locTotalFeriasFolha.Fields("nmLotacao").AsString)
@@ -486,7 +486,7 @@ TrataErro:
 
                 locTotal.Fields("cdMatricula").AsString = locFolha.Fields("cdMatricula").AsString
                 locTotal.Fields("sqcontrato").AsString = locFolha.Fields("sqcontrato").AsString
-                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format(locFolha.Fields("cdVerba").AsString, "0000")
+                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format6(locFolha.Fields("cdVerba").AsString, "0000")
                 locTotal.Fields("cdVerba").AsString = locFolha.Fields("cdVerba").AsString
                 locTotal.Fields("dsVerba").AsString = locFolha.Fields("dsVerba").AsString
                 locTotal.Fields("cdLotacao").AsString = Replace(Trim(locFolha.Fields("cdLotacao").AsString), " ", "")
@@ -513,7 +513,7 @@ TrataErro:
 
                 locTotal.Fields("cdMatricula").AsString = gblLocVerbas.Fields("cdMatricula").AsString
                 locTotal.Fields("sqcontrato").AsString = gblLocVerbas.Fields("sqcontrato").AsString
-                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format(gblLocVerbas.Fields("cdVerba").AsString, "0000")
+                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format6(gblLocVerbas.Fields("cdVerba").AsString, "0000")
                 locTotal.Fields("cdVerba").AsString = gblLocVerbas.Fields("cdVerba").AsString
                 locTotal.Fields("dsVerba").AsString = gblLocVerbas.Fields("dsVerba").AsString
                 locTotal.Fields("cdLotacao").AsString = Replace(Trim(gblLocVerbas.Fields("cdLotacao").AsString), " ", "")
@@ -556,7 +556,7 @@ TrataErro:
                 locTotal.Fields("cdMatricula").AsString = locFolha.Fields("cdMatricula").AsString
                 locTotal.Fields("sqcontrato").AsString = locFolha.Fields("sqcontrato").AsString
                 locTotal.Fields("cdVerba").AsString = locFolha.Fields("cdVerba").AsString
-                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format(locFolha.Fields("cdVerba").AsString, "0000")
+                locTotal.Fields("cdVerbaOrdenacao").AsString = VB6.Format6(locFolha.Fields("cdVerba").AsString, "0000")
                 locTotal.Fields("dsVerba").AsString = locFolha.Fields("dsVerba").AsString
                 locTotal.Fields("cdLotacao").AsString = Replace(Trim(locFolha.Fields("cdLotacao").AsString), " ", "")
                 locTotal.Fields("nmLotacao").AsString = Trim(locFolha.Fields("nmLotacao").AsString)
@@ -842,15 +842,15 @@ TrataErro:
         ' The organogram break option stays locked while the report query is built.
         dadosSelecaoFuncionario.inBloqueiaOrganogramaQuebra = True
 
-        LocTabWorkFuncionario = "WorkFuncion" & VB6.Format(VB6.Timer(), "000000")
+        LocTabWorkFuncionario = "WorkFuncion" & VB6.Format6(VB6.Timer6(), "000000")
         locTabelaWork = "Funcionario"
 
         ' A separate work table is built only when the competence differs from the reference date
         ' or cedência/função is selected. Otherwise the query runs against Funcionario itself.
-        If VB6.Format(dataCompetencia, "mm/yyyy") <> VB6.Format(glbDtRef, "mm/yyyy") Or dadosSelecaoFuncionario.inCedencia Or dadosSelecaoFuncionario.inFuncao Then
+        If VB6.Format6(dataCompetencia, "mm/yyyy") <> VB6.Format6(glbDtRef, "mm/yyyy") Or dadosSelecaoFuncionario.inCedencia Or dadosSelecaoFuncionario.inFuncao Then
 
             ' The name takes the seconds since midnight as six digits, for example "Work049696".
-            locTabelaWork = "Work" & VB6.Format(VB6.Timer(), "000000")
+            locTabelaWork = "Work" & VB6.Format6(VB6.Timer6(), "000000")
             subTabWorkFuncionarioCriacao(locTabelaWork, dadosSelecaoFuncionario, False, False, False)
 
         End If
@@ -1070,7 +1070,7 @@ TrataErro:
 
         frmSeleciona.Show(dadosSelecaoFuncionario)
 
-        mskDtCompetencia.Text = VB6.Format(dadosSelecaoFuncionario.dtAte, "mmyyyy")
+        mskDtCompetencia.Text = VB6.Format6(dadosSelecaoFuncionario.dtAte, "mmyyyy")
 
         dadosSelecaoFuncionario.inMostraOpcaoNovaPagina = 0
 
@@ -1409,22 +1409,22 @@ TrataErro:
 
 		' Competences before 01/1753 are rejected, checked on both the combined value and the year
 		' alone.
-		If VB6.Format("01/" & VB6.Format(Me.mskDtCompetencia.Text, "00/0000"), "yyyymm") < 175301 Then
-			supSMsgBox("Data de Referência não pode ser menor que 01/1753 (" & VB6.Format(Me.mskDtCompetencia.Text, "00/0000") & ").", vbExclamation)
+		If VB6.Format6("01/" & VB6.Format6(Me.mskDtCompetencia.Text, "00/0000"), "yyyymm") < 175301 Then
+			supSMsgBox("Data de Referência não pode ser menor que 01/1753 (" & VB6.Format6(Me.mskDtCompetencia.Text, "00/0000") & ").", vbExclamation)
 			supVoltaCampo(mskDtCompetencia)
 			Exit Sub
 		End If
 
-		If Mid(VB6.Format(Me.mskDtCompetencia.Text, "00/0000"), 4) < 1753 Then
-			supSMsgBox("Data de Referência não pode ser menor que 01/1753 (" & VB6.Format(Me.mskDtCompetencia.Text, "00/0000") & ").", vbExclamation)
+		If Mid(VB6.Format6(Me.mskDtCompetencia.Text, "00/0000"), 4) < 1753 Then
+			supSMsgBox("Data de Referência não pode ser menor que 01/1753 (" & VB6.Format6(Me.mskDtCompetencia.Text, "00/0000") & ").", vbExclamation)
 			supVoltaCampo(mskDtCompetencia)
 			Exit Sub
 		End If
 
 		' Start and end of the selection are both set to the first day of the month, so the
 		' selection covers a single competence.
-		dadosSelecaoFuncionario.dtAte = "01/" & VB6.Format(Me.mskDtCompetencia.FormattedText, "mm/yyyy")
-		dadosSelecaoFuncionario.dtDe = "01/" & VB6.Format(Me.mskDtCompetencia.FormattedText, "mm/yyyy")
+		dadosSelecaoFuncionario.dtAte = "01/" & VB6.Format6(Me.mskDtCompetencia.FormattedText, "mm/yyyy")
+		dadosSelecaoFuncionario.dtDe = "01/" & VB6.Format6(Me.mskDtCompetencia.FormattedText, "mm/yyyy")
 
 		SetaConfiguracaoFiltro()
 

@@ -1635,7 +1635,7 @@ TrataErro:
 
     Private Sub txtPercentual_MouseUp(ByRef Button As Short, ByRef Shift As Short, ByRef x As Single, ByRef Y As Single) Handles txtPercentual.MouseUp
         Try
-            txtPercentual.TextBox.SelLength = 0
+            txtPercentual.TextBox.SelectionLength = 0
         Catch ex As Exception
             supTrataErro(Err, Nothing)
         End Try
