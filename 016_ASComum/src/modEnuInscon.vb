@@ -34,6 +34,19 @@ Public Module modEnuInscon
     BloqueadoUsuarioSemPermissaoUg = 3
     BloqueadoUsuarioSemPermissaoOrgao = 4
     BloqueadoReservaSemSaldo = 5
+    ' The names LC's reserve screens give these states: a row selected (by agency, by source, from
+    ' a search or from SIAFE-Rio), unselected, and the three blocked ones.
+    SelecionadoPorOrgao = Selecionado
+    Selecao_pela_Fonte = Selecionado
+    OrigemPesquisa = Selecionado
+    OrigemSiafeRio = Selecionado
+    SemSelecao = Desmarcado
+    UsuarioSemPermissaoUG = BloqueadoUsuarioSemPermissaoUg
+    SemPermissaoUnidadeGestora = BloqueadoUsuarioSemPermissaoUg
+    UsuarioSemPermissaoOrgao = BloqueadoUsuarioSemPermissaoOrgao
+    SemPermissaoOrgao = BloqueadoUsuarioSemPermissaoOrgao
+    SemSaldo = BloqueadoReservaSemSaldo
+    ValorIndisponivel = BloqueadoReservaSemSaldo
   End Enum
 
   ''' <summary>
@@ -47,6 +60,11 @@ Public Module modEnuInscon
     Reservar = ReservarSaldo
     SolicitarReserva = ReservarSaldo
     DispensarReserva = EstornarSaldo
+    ' LC's reserve objects: making the reserve, reversing it, and tying an existing CP reserve to
+    ' the process (a third action, tested apart from making one).
+    EfetivarReservaRecurso = ReservarSaldo
+    Estornar = EstornarSaldo
+    AssociarReservaRecurso = 2
   End Enum
 
   Public Enum enumReservaRecurso_Tipo
@@ -62,6 +80,14 @@ Public Module modEnuInscon
     ReservadoComSaldo
     Estornado
     ReservadoSemSaldo
+    ' LC's names: a reserve still to be made, reversed (ReservaEstornada), made with or without
+    ' balance left (Realizada: made, with balance).
+    Efetivar = Pendente
+    Estornar = Estornado
+    ReservaEstornada = Estornado
+    ReservaRecursoComSaldo = ReservadoComSaldo
+    Realizada = ReservadoComSaldo
+    ReservaRecursoSemSaldo = ReservadoSemSaldo
   End Enum
 
   ''' <summary>
@@ -75,6 +101,13 @@ Public Module modEnuInscon
     EstornoENovaReserva = 3
     BloqueadaPermissaoOrgao = 4
     BloqueadaPermissaoUG = 5
+    ' LC's names for the upkeep actions (a value update reverses and reserves anew).
+    Nenhuma = Nenhum
+    Inclusao = NovaReserva
+    Cancelamento = Estorno
+    AtualizacaoValor = EstornoENovaReserva
+    BloqueioOrgao = BloqueadaPermissaoOrgao
+    BloqueioUG = BloqueadaPermissaoUG
   End Enum
 
   Public Enum enuColunaDespesaConsulta

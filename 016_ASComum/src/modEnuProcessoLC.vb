@@ -334,6 +334,9 @@ Public Module modEnuProcessoLC
     ContratacaoTotal = Licitatorio
     <EnumValue("Processo Licitatório")>
     Lote = Licitatorio
+    ' LC's CP integration names the credentialing/public-call type (3) after its module (modCredenciamento).
+    <EnumValue("Inexigibilidade")>
+    CHAMAMENTO_PUBLICO = inexigibilidade
   End Enum
 
   ''' <summary>
@@ -734,6 +737,13 @@ Public Module modEnuProcessoLC
     enuPreQualificacao = CHAMAMENTO_PUBLICO
     <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
     enuCredenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS
+    ' The names LC's CP integration gives the kinds of a public call (RN's contract kinds).
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Inexibilidade = NAO_CREDENCIAMENTO
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    Credenciamento_Publico = CREDENCIAMENTO_DEMAIS_ESTADOS
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    CredenciamentoContinuo = CREDENCIAMENTO_MG
   End Enum
 
 End Module

@@ -32,7 +32,7 @@ Public Class clsIntegracaoContratoCPService
         integraContratoCPOcorre.Grava()
 
         If clsIntegracaoInstrumentoContratualCPService.ConfirmaIntegracaoContrato Then
-            IntegraContratoCP(integraContratoCP, integraContratoCPOcorre, glbExercicio, funcionalidade, contrato)
+            clsIntegracaoContratoCPService.IntegraContratoCP(integraContratoCP, integraContratoCPOcorre, glbExercicio, funcionalidade, contrato)
         End If
 
         ' Only inclusion and alteration update the complement status. Other events leave it as it
@@ -302,7 +302,7 @@ Public Class clsIntegracaoTermoAditivoCPService
         ' As with contracts, the amendment occurrence is stored first, and the send happens only
         ' when integration is confirmed.
         If clsIntegracaoInstrumentoContratualCPService.ConfirmaIntegracaoTermoAditivo Then
-            IntegraTermoAditivoCP(integraTermoAditivoCP, integraTermoAditivoCPOcorre, glbExercicio, funcionalidade, termoAditivo)
+            clsIntegracaoTermoAditivoCPService.IntegraTermoAditivoCP(integraTermoAditivoCP, integraTermoAditivoCPOcorre, glbExercicio, funcionalidade, termoAditivo)
         End If
 
         If eventoFuncionalidade = enuEventoFuncionalidade.Inclusao OrElse eventoFuncionalidade = enuEventoFuncionalidade.Alteracao Then

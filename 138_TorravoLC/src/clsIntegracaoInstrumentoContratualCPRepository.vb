@@ -115,7 +115,7 @@ Public Class clsIntegracaoInstrumentoContratualCPRepository
     ''' is recorded. For example, with the system not integrated and the parameter off, only
     ''' LCNaoIntegrado is returned.
     ''' </summary>
-    Public Shared Function RetornaMotivoNaoIntegrado(contrato As clsContrato, termoAditivo As clsTermoAditivoViewModel) As Short?
+    Public Shared Function RetornaMotivoNaoIntegrado(contrato As clsContrato, Optional termoAditivo As clsTermoAditivoViewModel = Nothing) As Short?
 
         If Not clsIntegracaoInstrumentoContratualCPService.LCIntegradoCP Then
             Return clsMotivoIntegracaoCPRepository.RetornaId(clsMotivoIntegracaoCPRepository.enuMotivoIntegracao.LCNaoIntegrado)
@@ -213,6 +213,20 @@ Public Class clsIntegracaoInstrumentoContratualCPRepository
         End If
 
         Return clsIntegracaoContratoCPRepository.RetornaTipoContratacaoCP(finalidadeProcesso)
+    End Function
+
+    ''' <summary>
+    ''' The CP contracting kind of a contract: the one CP already holds for it (its cdTipoContratacao)
+    ''' when it was integrated before, else the one its process's purpose, type, credentialing and
+    ''' modality give.
+    ''' </summary>
+    Public Shared Function RetornaTipoContratacaoCP(contrato As clsContrato, contratoCP As clsContainer) As Short
+        If contratoCP IsNot Nothing AndAlso contratoCP.Count > 0 AndAlso contratoCP.FieldExists(clsIntegracaoContratoCPRepository.CNT_cdTipoContratacao) Then
+            If contratoCP.FieldByName(clsIntegracaoContratoCPRepository.CNT_cdTipoContratacao).AsInteger > 0 Then
+                Return CShort(contratoCP.FieldByName(clsIntegracaoContratoCPRepository.CNT_cdTipoContratacao).AsInteger)
+            End If
+        End If
+        Return RetornaTipoContratacaoCP(CType(contrato.tpCompra, modEnuProcessoLC.enuFinalidadeProcesso), contrato.cdTipoProcesso, CShort(contrato.TipoCredenciamento), contrato.cdTipoModalidade)
     End Function
 
 End Class

@@ -10,6 +10,13 @@ Public Class clsMotivoIntegracaoCPRepository
         OptouseNaoIntegrar = 5
         ContratoNaoIntegrado = 6
         CadastradoAnteriormente = 7
+        ' The names RetornaMotivoNaoIntegrado gives these reasons.
+        LCNaoIntegrado = IntegracaoCPDesativada
+        ParametroIntegracaoContratoCPNaoAtivo = ParametroIntegracaoContratoDesativado
+        UnidadeGestoraResponsavelNaoAdotaLC = UGDescentralizada
+        ContratoNaoFoiIntegrado = ContratoNaoIntegrado
+        NaoPermiteIntegrarContrato = NumeroContratoUtilizadoCP
+        UsuarioNaoConfirmaIntegracao = OptouseNaoIntegrar
     End Enum
 
     ''' <summary>

@@ -39,6 +39,9 @@ Partial Public Module modCPLIBINT
         CONCORRENCIA_LEI_14133_ELETRONICA = 28
         PREGAO_LEI_14133_PRESENCIAL = 29
         PREGAO_LEI_14133_ELETRONICA = 30
+        ' RS groups its bidding codes: a pregão (Prego) with the concorrência.
+        Prego = PREGAO
+        ConcorrenciaRS = CONCORRENCIA
     End Enum
 
 	Friend Enum enumSistemaOrigem
