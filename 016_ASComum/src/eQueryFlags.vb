@@ -14,3 +14,11 @@ Public Enum QueryFlagsEnum
     Client = eQueryFlags.Client
     ServerForwardOnly = eQueryFlags.ServerForwardOnly
 End Enum
+
+''' <summary>
+''' The options LC's works-document DAO passes to clsSQL.Consulta/Executa: Executa, a statement run
+''' as the program runs its SQL (no pass-through, 0).
+''' </summary>
+Public Enum eExecFlag
+    Executa = eQueryFlags.Client
+End Enum

@@ -71,6 +71,9 @@ Public Enum enuUF As Short
     <EnumValue("GO", "Goiás")> GO = GO_ : <EnumValue("GO", "Goiás")> Goias = GO_
     <EnumValue("CE", "Ceará")> enuCE = CE
     <EnumValue("RS", "Rio Grande do Sul")> RioGrandeOeste = RS
+    ' The names LC's attachment screens give the states as audit-court entities.
+    <EnumValue("MG", "Minas Gerais")> EnteMG = MG : <EnumValue("SC", "Santa Catarina")> EnteSC = SC
+    <EnumValue("RS", "Rio Grande do Sul")> EnteRS = RS
 End Enum
 
 ''' <summary>

@@ -334,6 +334,9 @@ Public Module modEnuProcessoLC
     ContratacaoTotal = Licitatorio
     <EnumValue("Processo Licitatório")>
     Lote = Licitatorio
+    ' The bidding type (4) as LC's expense-link rule names it beside its modalities.
+    <EnumValue("Processo Licitatório")>
+    Afastamento = Licitatorio
     ' LC's CP integration names the credentialing/public-call type (3) after its module (modCredenciamento).
     <EnumValue("Inexigibilidade")>
     CHAMAMENTO_PUBLICO = inexigibilidade

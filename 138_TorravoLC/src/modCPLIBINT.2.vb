@@ -37,7 +37,7 @@ Partial Module modCPLIBINT
         ' 2024, and a missing parameter falls back to "2000". A connection for another year is
         ' closed first.
         If Not glbDatabaseMvtoODBC Is Nothing Then
-            If CShort(VBLibrary.VB6VariantMethods.Right6(supRetornaParametro(glbDatabaseMvtoODBC.Connect, "DATABASE", "2000"), 4)) = parAnoMovimento Then
+            If CShort(VBLibrary.VB6Methods.Right6(supRetornaParametro(glbDatabaseMvtoODBC.Connect, "DATABASE", "2000"), 4)) = parAnoMovimento Then
                 funAbreBancoDadosCP = True
                 Exit Function
             Else

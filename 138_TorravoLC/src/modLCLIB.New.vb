@@ -66,4 +66,19 @@ Partial Public Module modLCLIB
         If locNatureza IsNot Nothing Then ProcuradsCategoriaEconomica = locNatureza.Descricao
     End Function
 
+    ''' <summary>
+    ''' Whether a window with this caption is already open: it is then brought to the front (and True),
+    ''' so the caller does not open a second one.
+    ''' </summary>
+    Public Function VerificaFormularioAberto(ByVal parCaption As String) As Boolean
+        For Each formulario As Form In Application.OpenForms
+            If formulario.Text = parCaption Then
+                If formulario.WindowState = FormWindowState.Minimized Then formulario.WindowState = FormWindowState.Normal
+                formulario.Activate()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
 End Module
