@@ -15,6 +15,11 @@ Public Enum enuSistemas
     PP = 5
     SP = 6
     MELVIREN = 7
+    ' The names LC's integration gives the modules: materials control, fleet management,
+    ' procurement and contracts.
+    ControleMateria = CM
+    GestaoDeFrotas = AF
+    LicitacaoContrato = LC
 End Enum
 
 ''' <summary>

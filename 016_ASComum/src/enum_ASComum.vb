@@ -156,6 +156,9 @@ Public Enum enuTipoAlertaGrid
     Advertencia
     Informacao
     Questionamento
+    ' LC's e-Sfinge screen shows its alerts and errors as warnings (the dialog has no other icon).
+    Alerta = Advertencia
+    Erro = Advertencia
 End Enum
 
 Public Enum enuTipoListagemTipoProcesso

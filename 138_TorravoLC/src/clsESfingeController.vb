@@ -132,7 +132,7 @@ Public Class clsESfingeController
 	Friend Function PermiteCancelarAlteracao() As Boolean
 		' An alteration can be cancelled only while it has not been transmitted or is not still
 		' processing.
-		Return (Me.AssuntoSelecionado.Operacao.Codigo = enuTipoOperacao.CANCELARALTERACAO) And
+		Return (Me.AssuntoSelecionado.Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.CANCELARALTERACAO) And
 				(Not (Me.AssuntoSelecionado.Status = enuStatusAssunto.TRANSMISSAO_OK) And
 				Not (Me.AssuntoSelecionado.Status = enuStatusAssunto.TRANSMISSAO_PROCESSANDO))
 	End Function
@@ -141,8 +141,8 @@ Public Class clsESfingeController
 		' Retransmission cancels the registered record, so it needs a successful send or
 		' alteration that has a register code.
 		If Me.AssuntoSelecionado.Status = enuStatusAssunto.TRANSMISSAO_OK Then
-			If Me.AssuntoSelecionado.Operacao.Codigo = enuTipoOperacao.ENVIAR OrElse
-					Me.AssuntoSelecionado.Operacao.Codigo = enuTipoOperacao.ALTERAR Then
+			If Me.AssuntoSelecionado.Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.ENVIAR OrElse
+					Me.AssuntoSelecionado.Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.ALTERAR Then
 				Return Not String.IsNullOrEmpty(Me.AssuntoSelecionado.CodigoRegistroInformacao)
 			End If
 		End If
@@ -155,7 +155,7 @@ Public Class clsESfingeController
 		' flows handle.
 		Return (Me.AssuntoSelecionado.Status = enuStatusAssunto.TRANSMISSAO_OK) _
 				AndAlso
-					(Me.AssuntoSelecionado.Operacao.Codigo = enuTipoOperacao.ENVIAR) _
+					(Me.AssuntoSelecionado.Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.ENVIAR) _
 				AndAlso String.IsNullOrEmpty(Me.AssuntoSelecionado.CodigoRegistroInformacao)
 	End Function
 
@@ -365,10 +365,10 @@ Public Class clsESfingeController
 		' The justification tab is shown only for cancellation operations. Other operations leave
 		' before the field is focused or filled.
 		Select Case Me.AssuntoSelecionado.Operacao.Codigo
-			Case enuTipoOperacao.CANCELARALTERACAO
+			Case clsESfingeEnumerator.enuTipoOperacao.CANCELARALTERACAO
 				Me.Form.tabAuxiliar.TabVisible(clsESfingeController.enuTabAuxiliar.Justificativa) = True
 				Me.Form.tabJustificativa.Text = "Justificativa da Alteração"
-			Case enuTipoOperacao.CANCELAR
+			Case clsESfingeEnumerator.enuTipoOperacao.CANCELAR
 				Me.Form.tabAuxiliar.TabVisible(clsESfingeController.enuTabAuxiliar.Justificativa) = True
 				Me.Form.tabJustificativa.Text = "Justificativa do Cancelamento"
 			Case Else
@@ -600,7 +600,7 @@ Public Class clsESfingeController
 																										.CodigoRegistroInfo = Replace(codigoRegistroInfo, " ", ""),
 																										.CodigoSituacaoTransmissao = enuSituacaoTransmissao.SUCESSO,
 																										.CodigoFenretecEvento = Me.AssuntoSelecionado.Assunto.Codigo,
-																										.CodigoTipoOperacao = enuTipoOperacao.ENVIAR,
+																										.CodigoTipoOperacao = clsESfingeEnumerator.enuTipoOperacao.ENVIAR,
 																										.IDTCESCRegistroEsfinge = Me.AssuntoSelecionado.Assunto.IdRegistroESfinge,
 																										.JsonEnvio = Me.AssuntoSelecionado.JsonEnvio.Texto,
 																										.DataHoraGeracao = data,
@@ -678,7 +678,7 @@ Public Class clsESfingeController
 			' SUCESSO always maps to TRANSMISSAO_OK; the history is then reloaded from the
 			' database to include the manual occurrence.
 			.Status = RetornaStatusAssunto(enuSituacaoTransmissao.SUCESSO, enuStatusAssunto.TRANSMISSAO_OK)
-			.ListaHistorico = clsESfingeService.ConverteListaHistorico(clsFENRETEC_ConsultasComunsRepository.RetornaHistoricoEvento(.Assunto.IdRegistroESfinge, .Operacao.Codigo = enuTipoOperacao.CANCELAR))
+			.ListaHistorico = clsESfingeService.ConverteListaHistorico(clsFENRETEC_ConsultasComunsRepository.RetornaHistoricoEvento(.Assunto.IdRegistroESfinge, .Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.CANCELAR))
 		End With
 	End Sub
 
@@ -931,7 +931,7 @@ Public Class clsESfingeController
 
 		If assunto.AptoParaTransmissao Then
 			Select Case assunto.Operacao.Codigo
-				Case enuTipoOperacao.ENVIAR, enuTipoOperacao.ALTERAR
+				Case clsESfingeEnumerator.enuTipoOperacao.ENVIAR, clsESfingeEnumerator.enuTipoOperacao.ALTERAR
 					Dim assuntoEsfinge As clsFENRETEC_RegistroEsfingeRepository.clsAssuntoEsfinge = RetornaAssuntoEsfinge(assunto, False)
 					Select Case assuntoEsfinge.CodigoFenretecEvento
 						Case enuAssuntoTCE.PRE_PUBLICACAO_EDITAL
@@ -955,7 +955,7 @@ Public Class clsESfingeController
 					assunto.Assunto.IdRegistroESfinge = assuntoEsfinge.IDTCESCRegistroEsfinge
 
 					Call AtualizaRetornoTransmissao(assunto, assuntoEsfinge)
-				Case enuTipoOperacao.CANCELAR, enuTipoOperacao.CANCELARALTERACAO
+				Case clsESfingeEnumerator.enuTipoOperacao.CANCELAR, clsESfingeEnumerator.enuTipoOperacao.CANCELARALTERACAO
 					' Cancela builds its payload from JsonEnvio.Texto when buscarJsonEnvio is
 					' False, so it must be set before the call. It is cleared again afterwards, as
 					' Gera also does.
@@ -998,7 +998,7 @@ Public Class clsESfingeController
 			.CodigoControleRetorno = assuntoEsfinge.CodigoControleRetorno
 			.DataHoraTransmissao = assuntoEsfinge.DataHoraTransmissao
 			.Status = RetornaStatusAssunto(assuntoEsfinge.CodigoSituacaoTransmissao, .Status)
-			.ListaHistorico = clsESfingeService.ConverteListaHistorico(clsFENRETEC_ConsultasComunsRepository.RetornaHistoricoEvento(assunto.Assunto.IdRegistroESfinge, .Operacao.Codigo = enuTipoOperacao.CANCELAR))
+			.ListaHistorico = clsESfingeService.ConverteListaHistorico(clsFENRETEC_ConsultasComunsRepository.RetornaHistoricoEvento(assunto.Assunto.IdRegistroESfinge, .Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.CANCELAR))
 		End With
 	End Sub
 
@@ -1363,8 +1363,8 @@ Public Class clsESfingeController
 
 		' A successful cancellation of an alteration sends the subject back to pending as a new
 		' ENVIAR with no register code, so it can be sent again as an original record.
-		If assunto.Operacao.Codigo = enuTipoOperacao.CANCELARALTERACAO AndAlso assunto.Status = enuStatusAssunto.TRANSMISSAO_OK Then
-			Dim operacao As clsFENRETEC_OperacaoRepository.clsOperacao = clsFENRETEC_OperacaoRepository.RetornaOperacaoPeloCodigo(enuTipoOperacao.ENVIAR)
+		If assunto.Operacao.Codigo = clsESfingeEnumerator.enuTipoOperacao.CANCELARALTERACAO AndAlso assunto.Status = enuStatusAssunto.TRANSMISSAO_OK Then
+			Dim operacao As clsFENRETEC_OperacaoRepository.clsOperacao = clsFENRETEC_OperacaoRepository.RetornaOperacaoPeloCodigo(clsESfingeEnumerator.enuTipoOperacao.ENVIAR)
 
 			Call AtualizaStatusPendenteAssunto(assunto, operacao)
 			assunto.CodigoRegistroInformacao = String.Empty

@@ -222,6 +222,8 @@ Public Class clsESfingeEnumerator
     Enum enuAbas
         FILTRO = 0
         RESULTADO = 1
+        ' The result page lists the subjects (as the controller names it).
+        ASSUNTOS = RESULTADO
     End Enum
 
     'CONSTANTES QUE ARMAZIAM OS VALORES CONTIDOS NAS TABELAS DO TCE PARA CONSTRUÇÃO DO LEIAXTE

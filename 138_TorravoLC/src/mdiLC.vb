@@ -28,10 +28,10 @@ Public Class mdiLC
 
     ''' <summary>Título do módulo e as entradas sob ele, aninhadas pelo nível.</summary>
     Private Sub MontaMenus()
-        Dim locTags = frmMontaMenus.lstTagMenu
+        Dim locTags = modSUFORMS.frmMontaMenus.lstTagMenu
         locTags.Clear()
-        frmMontaMenus.lstMenu.Clear()
-        frmMontaMenus.grdPermissões.Rows = 1
+        modSUFORMS.frmMontaMenus.lstMenu.Clear()
+        modSUFORMS.frmMontaMenus.grdPermissões.Rows = 1
         subIncluiMenus("Tag")
         subIncluiMenus("Menu")
 
@@ -39,7 +39,7 @@ Public Class mdiLC
         Dim locNoModulo As Boolean = False
         For i As Integer = 0 To locTags.ListCount - 1
             Dim locTag As String = locTags.List(i)
-            Dim locTexto As String = frmMontaMenus.grdPermissões.TextMatrix(i + 1, 0)
+            Dim locTexto As String = modSUFORMS.frmMontaMenus.grdPermissões.TextMatrix(i + 1, 0)
             Dim locNivel As Integer = (Len(locTexto) - Len(LTrim(locTexto))) \ 5
             If locTag.StartsWith("@mdi", StringComparison.OrdinalIgnoreCase) AndAlso locNivel = 0 Then
                 locNoModulo = String.Equals(locTag, glfModulo, StringComparison.OrdinalIgnoreCase)
@@ -54,7 +54,7 @@ Public Class mdiLC
             Dim locPai As Integer = Math.Min(Math.Max(locNivel - 1, 0), locPais.Count - 1)
             locPais(locPai).Add(locItem)
             If locPais.Count > locPai + 1 Then locPais.RemoveRange(locPai + 1, locPais.Count - locPai - 1)
-            If frmMontaMenus.lstMenu.List(i) = "Sim" Then
+            If modSUFORMS.frmMontaMenus.lstMenu.List(i) = "Sim" Then
                 locPais.Add(locItem.DropDownItems)
             Else
                 locItem.Enabled = RoteiroDaTag(locTag) IsNot Nothing
