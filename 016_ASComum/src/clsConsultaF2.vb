@@ -141,6 +141,7 @@ Public Class clsConsultaF2
         Qualquer = GridPaginada : somenteConsulta = GridPaginada : enuSimples = GridPaginada
         SomenteLeitura = GridPaginada : enuTipoConsultaF2_Lista = GridPaginada : enuTipoConsultaF2_F2 = GridPaginada
         Form = GridPaginada : Organicas = GridPaginada : clsConsultaF2 = GridPaginada
+        EX_F2 = GridPaginada : Tipo2Camp = GridPaginada : GRID = GridPaginada : Container = GridPaginada
     End Enum
 
     ''' <summary>

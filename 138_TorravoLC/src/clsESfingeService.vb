@@ -632,7 +632,7 @@ Public Class clsESfingeService
     ''' </summary>
     Friend Shared Function ErroRemessaInexistenteCancelamento(assunto As clsAssunto) As Boolean
 
-        If assunto.Operacao.Codigo <> enuTipoOperacao.CANCELARALTERACAO Then
+        If assunto.Operacao.Codigo <> clsESfingeEnumerator.enuTipoOperacao.CANCELARALTERACAO Then
             Return False
         End If
 

@@ -123,7 +123,7 @@ Public Class clsINSCON_RepOrgao
             Dim _Rst_Orgaos As VBLibrary.DAORecordset
 
             ' If the query call returns False, the list comes back empty.
-            If clsSQL.ConsultaSqlPadrao(SQL:=RetornaSQLOrgaosDespesasInstrumentoContratual(pID_PROCESSOLICITATORIO, pAnoExercicio), Rst:=_Rst_Orgaos) = True Then
+            If clsSQL.ConsultaSqlPadrao(pSql:=RetornaSQLOrgaosDespesasInstrumentoContratual(pID_PROCESSOLICITATORIO, pAnoExercicio), pSnapshot:=_Rst_Orgaos) = True Then
                 While Not _Rst_Orgaos.EOF
                     Dim _ObjOrgao As New clsINSCON_ObjOrgao With {.Ano = _Rst_Orgaos.Item("dtAno").Value,
                                                               .CodigoOrgao = _Rst_Orgaos.Item("cdOrgao").Value,

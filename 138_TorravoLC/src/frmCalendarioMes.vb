@@ -70,7 +70,7 @@ Partial Public Class frmCalendarioMes
         If locDataCalendario = "0" Then
             locDataCalendario = Now
         End If
-        NumDia = CType(Day(CType(locDataCalendario, DateTime)), Short)
+        NumDia = CType(DateAndTime.Day(CType(locDataCalendario, DateTime)), Short)
         NumMes = CType(Month(CType(locDataCalendario, DateTime)), Short)
         NumAno = CType(Year(CType(locDataCalendario, DateTime)), Short)
 
