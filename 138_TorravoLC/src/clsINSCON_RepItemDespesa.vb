@@ -479,7 +479,7 @@ Public Class clsINSCON_RepItemDespesa
             sql.AppendLine("	WHERE CP.FK_PROCESSO_LICITATORIO = " & pIdProcesso)
             ' The order is looked up as of the current moment, not the reference date used in
             ' _sqlFromComum.
-            sql.AppendLine("	  AND CP.Ordem = " & modLCLIB.BuscaOrdem(pIdProcesso, , Now))
+            sql.AppendLine("	  AND CP.Ordem = " & modLCLIB.BuscaOrdem(pIdProcesso, 0, Now))
             sql.AppendLine("	  AND CP.nrClassificacao = 1  ")
             sql.AppendLine("	GROUP BY CP.Lote, CP.nrItem) ")
         End If
@@ -864,7 +864,7 @@ Public Class clsINSCON_RepItemDespesa
                 pSql.AppendLine("   And CP.Lote = II.NUMERO_LOTE")
                 pSql.AppendLine("   And CP.nrItem = II.NUMERO_ITEM")
                 pSql.AppendLine("   And CP.nrClassificacao = 1")
-                pSql.AppendLine(String.Format("  And CP.Ordem = {0}", BuscaOrdem(pIdProcesso, , pDataReferencia)))
+                pSql.AppendLine(String.Format("  And CP.Ordem = {0}", BuscaOrdem(pIdProcesso, 0, pDataReferencia)))
                 pSql.AppendLine(" LEFT JOIN PROPOSTA PP ")
                 pSql.AppendLine("    On PP.FK_PROCESSO_LICITATORIO = CP.FK_PROCESSO_LICITATORIO")
                 pSql.AppendLine("   And PP.cdFornecedor = CP.cdFornecedor")

@@ -169,7 +169,7 @@ Fim:		Call Err.Raise(Err.Number)
 
 			PossuiCPF = (locCDCL <> 0)
 		Catch ex As Exception
-			Call supTrataErro(Err)
+			Call modRotinas.supTrataErro(Err)
 		End Try
 
 	End Function

@@ -84,7 +84,7 @@ Public Class clsOrdenador
             InicializaPorCodigo = (cDados.Count > 0)
 
         Catch ex As Exception
-            supTrataErro(Err, Nothing)
+            modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Function

@@ -296,7 +296,7 @@ TrataErro:
 TrataErro:
 
         ' Errors are handled here and not rethrown, unlike the other methods.
-        supTrataErro(Err)
+        modRotinas.supTrataErro(Err)
 
     End Function
     ''' <summary>

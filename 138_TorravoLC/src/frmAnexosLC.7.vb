@@ -400,7 +400,7 @@ Partial Public Class frmAnexosLC
         Catch ex As Exception
             ' Cancel is not touched here, so an exception raised before any Cancel = True lets the
             ' edit stand.
-            supTrataErro(Err, Nothing)
+            modRotinas.supTrataErro(Err, Nothing)
         End Try
 
     End Sub

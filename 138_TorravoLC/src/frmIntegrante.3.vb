@@ -39,7 +39,7 @@ Partial Public Class frmIntegrante
             glbSQL &= " ORDER BY PosicaoLogradouro.DsSegmento"
 
             glbMensagemConsulta = "Não há Descrições de Segmento cadastradas para este Logradouro!"
-            funConsultaTabela(17, "", False)
+            modXLIB.funConsultaTabela(17, "", False)
 
             If glbItemSelect <> "" Then
                 msknrSegmento.Text = glbItemSelect

@@ -161,7 +161,7 @@ Partial Public Class frmIntegrante
 
                     'se cdLogradouro e nrSegmento estiver preenchido, parte para carregar a posição baseada no segmento do logradouro
                     If Val(mskcdLogradouro.Text) > 0 And Val(msknrSegmento.Text) > 0 Then
-                        subCarregaPosicaoLogradouro()
+                        Dim locPosicaoCarregada As Boolean = subCarregaPosicaoLogradouro
                     End If
 
                     snpEnderecoIntegrante.MoveNext()
