@@ -340,6 +340,17 @@ Public Module modEnuProcessoLC
     ' LC's CP integration names the credentialing/public-call type (3) after its module (modCredenciamento).
     <EnumValue("Inexigibilidade")>
     CHAMAMENTO_PUBLICO = inexigibilidade
+    ' The names the reserve's document printing gives the types (each picks the documents
+    ' modDefsImpressao lists for it: 3/6 the waiver by limit's, 12/15 by justification's, 20/23
+    ' inexigibility's, 28-126 the bidding modalities').
+    <EnumValue("Dispensa por Limite")>
+    enuProcesso = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    enuRegistroPreco = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Inexigibilidade")>
+    enuContratacaoMaisVantagem = inexigibilidade
+    <EnumValue("Processo Licitatório")>
+    enuInexigibilidade = Licitatorio
   End Enum
 
   ''' <summary>
@@ -665,6 +676,22 @@ Public Module modEnuProcessoLC
     enuModalidadePreBanco = NENHUMA
     <EnumValue("Chamamento Público/Credenciamento")>
     CREDENCIAMENTO = CHAMAMENTO_CREDENCIAMENTO
+    ' The names the reserve's document printing gives the modalities (its documents 150/152 the
+    ' credentialing's, 20/23 the plain inexigibility's, 28, 34, 40, 47 and 126 those of
+    ' concorrência, tomada de preço, convite, concurso and pregão, as modDefsImpressao numbers them).
+    <EnumValue("Chamamento Público/Credenciamento")>
+    enuCredenciamento = CHAMAMENTO_CREDENCIAMENTO
+    enumContratacaoDireta = NENHUMA
+    <EnumValue("Concorrência")>
+    enuRegular = CONCORRENCIA
+    <EnumValue("Tomada de Preço")>
+    enuIrregular = TOMADA_PRECO
+    <EnumValue("Convite")>
+    enuExecucaoJudical = CONVITE
+    <EnumValue("Concurso")>
+    enuSancoes = CONCURSO
+    <EnumValue("Pregão")>
+    enuHospitalar = PREGAO
   End Enum
 
   ''' <summary>
