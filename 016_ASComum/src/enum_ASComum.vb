@@ -196,6 +196,8 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     ' The names the contract timeline gives the commitment request and its complement.
     PedidoEmpenho = Empenho
     PedidoEmpenhoComplementar = Complementar
+    ' The reserve repository's name for a price registry's request (it comes through a requisition).
+    RequisicaoRegistroPreco = Requisicao
 End Enum
 
 ''' <summary>

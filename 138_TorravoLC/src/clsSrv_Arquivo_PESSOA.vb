@@ -16,7 +16,7 @@ Public Class clsSrv_Arquivo_PESSOA
 
         Dim mclsObj_Arquivo_PESSOA_Registro_10 As New clsObj_Arquivo_PESSOA()
 
-        glfListaOcorrencias = New List(Of clsArquivoOcorre)
+        clsPC_BaseArquivo.glfListaOcorrencias = New List(Of clsArquivoOcorre)
 
         Dim mclsRep_Arquivo_PESSOA10 As New clsRep_Arquivo_PESSOA.Detalhamento10()
 
@@ -28,7 +28,7 @@ Public Class clsSrv_Arquivo_PESSOA
         If mclsObj_Arquivo_PESSOA_Detalhamento10.Count > 0 Then
 
             For Each mclsPESSOA10_Obras As clsObj_Arquivo_PESSOA.Detalhamento_10 In mclsObj_Arquivo_PESSOA_Detalhamento10
-                If Not GerouOcorrencias(mclsPESSOA10_Obras, pOpcoesFiltro) Then
+                If Not clsPC_BaseArquivo.GerouOcorrencias(mclsPESSOA10_Obras, pOpcoesFiltro) Then
                     mclsObj_Arquivo_PESSOA_Registro_10.glfListaRegistros.Add(mclsPESSOA10_Obras)
                 End If
             Next
