@@ -183,6 +183,8 @@ Public Enum SUMaskAlignment
     vbCenterAlignment = Center
     [TRUE] = Right
     [Default] = Right
+    [Single] = Right
+    ConstantLeft = Left
 End Enum
 
 ''' <summary>The scroll bars of a multi-line SUMask.</summary>
@@ -470,6 +472,7 @@ Public Enum SUMaskScrollbars
     Z = Automatic
     [Nothing] = Automatic
     [False] = Automatic
+    SUAdd = Automatic
 End Enum
 
 ''' <summary>What an SUMask selects when it gets the focus.</summary>
@@ -521,7 +524,6 @@ Partial Public Class SUMask
 
     Public Event ButtonClick As VBLibrary.Events.VB6EventHandler Implements ISUMask.ButtonClick
 
-    Public Property HelpContextID As Integer
     ''' <summary>Write a numeric value with thousands separators when leaving.</summary>
     Public Property ThousandDelimiter As Boolean Implements ISUMask.ThousandDelimiter
     ''' <summary>A numeric mask whose text is a code: kept as typed (leading zeros too).</summary>
