@@ -63,4 +63,15 @@ Partial Public Class clsProcessoLicitatorio
         funInicializa("P.PKID = " & parID, False)
     End Sub
 
+    ''' <summary>
+    ''' An item's kind of execution as the INSCON item repository names it through the process: by
+    ''' quantity or by (fixed) value, the codes of LC's enuTipoExecucaoItem.
+    ''' </summary>
+    Public Enum enuTipoExecucaoItem
+        Quantidade = Global.Torravo.LC.enuTipoExecucaoItem.Quantidade
+        ValorFixo = Global.Torravo.LC.enuTipoExecucaoItem.ValorFixo
+        PorQuantidade = Quantidade
+        PorValor = ValorFixo
+    End Enum
+
 End Class

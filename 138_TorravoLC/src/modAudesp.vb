@@ -1239,13 +1239,13 @@ RotinaSaida:
             lclStrSQL = lclStrSQL & ", " & supRetornaDataSQL(datremessa)
             lclStrSQL = lclStrSQL & ", " & glbCdUsuario
             lclStrSQL = lclStrSQL & ", " & Chr(34) & supDuplicaAspas(Trim(parmskDiretorioGeracao)) & Chr(34)
-            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(ByVal6(parmskdtInicial), dbDate)
-            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(ByVal6(parmskdtFinal), dbDate)
+            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(ByVal6(parmskdtInicial), enuContainerDataType.dbDate)
+            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(ByVal6(parmskdtFinal), enuContainerDataType.dbDate)
             lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(CStr(funRetornaCdUnidadeGestora(Val(parmskCdUG), CShort(Year(CDate(parmskdtInicial))))), dbLong)
             lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(parPK_PROCESSOLICITATORIO, dbLong)
             lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(parcboTipoGeracao, dbLong)
             lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(Val(parmskCdUG), dbLong)
-            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(parinUG, dbInteger)
+            lclStrSQL = lclStrSQL & ", " & fugAjustaCampoSQL(parinUG, enuContainerDataType.dbInteger)
             lclStrSQL = lclStrSQL & ", 0"
             lclStrSQL = lclStrSQL & ")"
             If Not supCreateRecordset(lclStrSQL, dbDISPLAY53, glbDatabase, glbDataBaseODBC, dbRsOpenForwardOnly, glbPlataforma) Then
