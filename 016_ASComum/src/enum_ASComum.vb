@@ -271,6 +271,8 @@ Public Enum enuModulosLC
     <EnumValue("Módulo Processos", "")> LC = PROCESSOS
     <EnumValue("Módulo LC ADM", "")> [AS] = ADM
     <EnumValue("Módulo Principal", "")> SC = PRINCIPAL
+    ' The attachments screen's name for the contracts module.
+    <EnumValue("Módulo Instrumento Contratual", "")> Contratos = INSTRUMENTO_CONTRATUAL
 End Enum
 
 ''' <summary>

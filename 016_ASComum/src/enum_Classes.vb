@@ -26,6 +26,8 @@ Public Enum enuTipoRetornoConsulta
     LocalizadoVariosRegistros = ExisteMais : achou_nvariasocorrencias = ExisteMais
     Nao = NaoExiste
     Sim = ExisteUM
+    ' The e-Sfinge web service's name for a lookup that found nothing.
+    SemValores = NaoExiste
 End Enum
 
 Public Enum enuOcorrenciaINSCON As Integer

@@ -47,7 +47,7 @@ Public Class clsINSCON_ObjReserva
     ''' action keep their enum defaults, and PedidoEmpenho stays Nothing.
     ''' </summary>
     Public Sub New(ByVal pDespesa As clsINSCON_ObjDespesa, ByVal pNumeroSolicitacao As Integer, ByVal pNumeroReservaCP As Integer, ByVal pData As Date,
-                   ByVal pValorMovimento As Decimal, ByVal pIdMovimentoIntegracao As Nullable(Of Integer))
+                   ByVal pValorMovimento As Decimal, Optional ByVal pIdMovimentoIntegracao As Nullable(Of Integer) = Nothing)
 
         MyBase.New()
         glfDespesa = pDespesa
