@@ -351,6 +351,11 @@ Public Module modEnuProcessoLC
     enuContratacaoMaisVantagem = inexigibilidade
     <EnumValue("Processo Licitatório")>
     enuInexigibilidade = Licitatorio
+    ' The two waivers whose numbers share one sequence, as clsParametrosGerais names them.
+    <EnumValue("Dispensa por Limite")>
+    pcoPLO = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    pcoPCOAnual = DISPENSA_POR_JUSTIFICATIVA
   End Enum
 
   ''' <summary>
