@@ -5,4 +5,6 @@ Public Enum enuConsultasCP
     enuConsultaPrazos = 1
     enuConsultaGeracao = 2
     enuConsultaExecucao = 3
+    ' No consultation kind chosen (the zero above), as modCPLIBINT tests it.
+    enuNenhumaSelecao = 0
 End Enum
