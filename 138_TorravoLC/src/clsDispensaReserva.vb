@@ -127,7 +127,7 @@ Public Class clsDispensaReserva
         If supFMsgBox("Atenção!" & vbLf & vbCr & vbLf & vbCr &
                                    "A reserva de recurso informada se refere ao exercício anterior (" & AnoReserva & "), e já" &
                                    String.Format(" houve o encerramento deste exercício no {0} o que impede o estorno contábil. ", "GARMETIX CP") &
-                                   String.Format("Deseja excluir a reserva de recurso somente no {0}? ", "GARMETIX LC"), vbQuestion + vbYesNo + vbDefaultButton2) <> VbMsgBoxResult.Yes Then
+                                   String.Format("Deseja excluir a reserva de recurso somente no {0}? ", "GARMETIX LC"), vbQuestion + vbYesNo + vbDefaultButton2) <> VBRUN.VbMsgBoxResult.Yes Then
             Return False
         Else
             Return True
