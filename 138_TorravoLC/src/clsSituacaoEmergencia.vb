@@ -45,7 +45,7 @@ Public Class clsSituacaoEmergencia
             .SQL = "SELECT NUMERO_LEI, TITULO , DATA_PUBLICACAO, DESCRICAO FROM SITUACAO_EMERGENCIA "
             .Largura = 9000
 
-            tRet = .ExecutaConsulta()
+            .ExecutaConsulta()
         End With
     End Sub
 

@@ -81,4 +81,24 @@ Partial Public Module modLCLIB
         Return False
     End Function
 
+    ''' <summary>
+    ''' The first free code of a register (its cd&lt;table&gt; column, from 1, as 016's representatives
+    ''' take theirs): "" when every code up to 999998 is taken, so the caller asks for a manual one.
+    ''' </summary>
+    Public Function ProcuraProximoDisponivel(ByVal parTabela As String) As String
+        Dim rsCodigos As DAORecordset = Nothing
+        Dim locCampo As String = "cd" & parTabela
+        Dim locEsperado As Integer = 1
+        If Not supCreateRecordset("SELECT " & locCampo & " FROM " & parTabela & " WHERE " & locCampo & " BETWEEN 1 AND 999998 ORDER BY " & locCampo,
+                                  0, glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, rsCodigos) Then Return ""
+        Do While Not rsCodigos.EOF
+            Dim locCodigo As Integer = CInt(rsCodigos(locCampo).Value)
+            If locCodigo > locEsperado Then Exit Do
+            If locCodigo = locEsperado Then locEsperado += 1
+            rsCodigos.MoveNext()
+        Loop
+        rsCodigos.Close()
+        Return If(locEsperado > 999998, "", CStr(locEsperado))
+    End Function
+
 End Module
