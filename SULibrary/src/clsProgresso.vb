@@ -5,10 +5,13 @@ Imports System.Windows.Forms
 Public Enum enuImagemProgresso
     enuAguarde = 0
     enuAmpulheta = enuAguarde
+    Relogio = enuAguarde
     Ampulheta = enuAguarde
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1
     integraImagem = Progresso
+    ''' <summary>The personnel system's picture, large (the work's progress shown).</summary>
+    enuGESTAOPESSOAGrande = Progresso
     ExpressoMP = 2
     AS_img_preto_branco = 3
 End Enum
