@@ -116,9 +116,9 @@ Partial Public Class clsProcessoLicitatorio
         If parLancesZerados = True Then
             ' The value is pasted into the SQL as a literal, so it is formatted with a period as
             ' the decimal separator whatever the machine's culture.
-            strValorEmpateFictoMP123 = modSULIB.supConverteNumeroFormatoAmericano(parVlProposta)
+            strValorEmpateFictoMP123 = modSUSQL.supConverteNumeroFormatoAmericano(parVlProposta)
         Else
-            strValorEmpateFictoMP123 = modSULIB.supConverteNumeroFormatoAmericano(parVlUltimoLance)
+            strValorEmpateFictoMP123 = modSUSQL.supConverteNumeroFormatoAmericano(parVlUltimoLance)
         End If
 
         strSql = "SELECT * FROM ( "
