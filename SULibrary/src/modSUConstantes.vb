@@ -730,6 +730,8 @@ Public Module modSUConstantes
     Public Const CTN_RESUME As Integer = SULError.suBloqueio
     Public Const CTN_EXIT As Integer = SULError.suErroGeral
     Public Const CTN_PULAR As Integer = 3
+    Public Const enuErrResume As Integer = SULError.suBloqueio
+    Public Const enuErrCancel As Integer = SULError.suErroGeral
     Public Const CTN_ZERO As Integer = 0
     ' DAO's errors of a save: a duplicate key, the row deleted, the row changed or deleted by another user.
     Public Const CTN_ERR_DUPLICATE As Integer = 3022
@@ -744,7 +746,6 @@ Public Module modSUConstantes
     Public Const ModoCriacaoPadrao As Integer = 0
     Public Const ModoCriacaoForcado As Integer = 0
     Public Const dbUseClientBatchCursor As Integer = 0
-    Public Const dbSeeChanges As Integer = 512
     Public Const REdeDINAMICO As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const snpNothing As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const sucOK As Boolean = True
@@ -777,6 +778,14 @@ Public Module modSUConstantes
     Public Const ACE_Numeric As enuContainerDataType = enuContainerDataType.Numeric
     Public Const enuTipoCampoSQL_Inteiro As enuContainerDataType = enuContainerDataType.ctnInteger
     Public Const enuTipoCampoSQL_Texto As enuContainerDataType = enuContainerDataType.ctnString
+    ' CP's names (cp-core2-01): options (none), kinds of recordset.
+    Public Const dbRSVisualizar As Integer = 0
+    Public Const tpPadrao As Integer = 0
+    Public Const tpNoData As Integer = 0
+    Public Const tpParamODBC As Integer = 0
+    Public Const TIPO_ODBC As Integer = 0
+    Public Const tpRead As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AbrirRegistros As TipoRecordset = TipoRecordset.dbOpenDynaset
 End Module
 
 Namespace Aplicacao
@@ -927,6 +936,13 @@ Public Enum ePlataforma
     Opjetivo = 0
 End Enum
 
+''' <summary>The platforms under LC's names.</summary>
+Public Enum enuDBPlataforma
+    supAccess = enuPlataforma.Access
+    supSQLServer = enuPlataforma.SQLServer
+    supOracle = enuPlataforma.Oracle
+End Enum
+
 ''' <summary>A VB yes/no in a flag column (-1 yes, 0 no).</summary>
 Public Enum TipoLogico
     Nao = 0
@@ -1067,3 +1083,20 @@ Public Module moderdata
         NaoFazNada = 0
     End Enum
 End Module
+
+''' <summary>Kinds of recordset and supCreateRecordset's success under CP's names.</summary>
+Public Enum enuTypeRecordset
+    supDynaset = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum enuReturn
+    ''' <summary>True's value (supCreateRecordset's success compares equal to it).</summary>
+    supOK = -1
+End Enum
+
+''' <summary>A table column's type as CP reads it from the database: the container's types.</summary>
+Public Enum enuFieldType
+    enuFieldInteger = enuContainerDataType.ctnInteger
+    enuFieldSingle = enuContainerDataType.ctnCurrency
+    enuFieldString = enuContainerDataType.ctnString
+End Enum
