@@ -200,6 +200,13 @@ Partial Public Module VB6Methods
         End Get
     End Property
 
+    ''' <summary>VB6's DBEngine under its own name: the same object as DBEngine6.</summary>
+    Public ReadOnly Property DBEngine As DAODBEngine
+        Get
+            Return DAODBEngine.Instancia
+        End Get
+    End Property
+
     ''' <summary>VB6 Array: a new Object array of the values, from index 0.</summary>
     Public Function Array6(ParamArray valores() As Object) As Object()
         Return CType(valores.Clone(), Object())
@@ -428,6 +435,13 @@ Public NotInheritable Class VB6SpecialMethods
     ''' holds none (or one already closed).</summary>
     Public Shared Function AutoNewForm6(Of T As {Form, New})(ByRef Instancia As T) As T
         If Instancia Is Nothing OrElse Instancia.IsDisposed Then Instancia = New T()
+        Return Instancia
+    End Function
+
+    ''' <summary>VB6's auto-instantiating object variable (As New): the object it holds, or a new one
+    ''' when it holds none.</summary>
+    Public Shared Function AutoNew6(Of T As {Class, New})(ByRef Instancia As T) As T
+        If Instancia Is Nothing Then Instancia = New T()
         Return Instancia
     End Function
 
