@@ -179,9 +179,6 @@ Partial Public Class SUTextBox
 End Class
 
 Partial Public Class SUComboBox
-    Private _toolTip As ToolTip
-    Private _toolTipText As String = ""
-
     Public Property FontBold As Boolean Implements ISUComboBox.FontBold
         Get
             Return Font.Bold
@@ -204,16 +201,6 @@ Partial Public Class SUComboBox
         End Get
         Set(value As Integer)
             SelectionStart = value
-        End Set
-    End Property
-
-    Public Property ToolTipText As String
-        Get
-            Return _toolTipText
-        End Get
-        Set(value As String)
-            _toolTipText = If(value, "")
-            SUFontes.MostraDica(Me, _toolTip, _toolTipText)
         End Set
     End Property
 
@@ -313,26 +300,6 @@ End Class
 
 Partial Public Class SUDriveListBox
     ''' <summary>The drive at a 0-based position ("" past the end).</summary>
-    <Browsable(False)>
-    Public ReadOnly Property List(ByVal Index As Integer) As String
-        Get
-            Return If(Index >= 0 AndAlso Index < Items.Count, CStr(Items(Index)), "")
-        End Get
-    End Property
-
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Property ListIndex As Integer
-        Get
-            Return SelectedIndex
-        End Get
-        Set(value As Integer)
-            SelectedIndex = value
-        End Set
-    End Property
-End Class
-
-Partial Public Class SUDirListBox
-    ''' <summary>The folder at a 0-based position: 0 is Path itself, the ones after it its folders.</summary>
     <Browsable(False)>
     Public ReadOnly Property List(ByVal Index As Integer) As String
         Get
