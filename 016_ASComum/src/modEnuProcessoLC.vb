@@ -334,6 +334,28 @@ Public Module modEnuProcessoLC
     ContratacaoTotal = Licitatorio
     <EnumValue("Processo Licitatório")>
     Lote = Licitatorio
+    ' The bidding type (4) as LC's expense-link rule names it beside its modalities.
+    <EnumValue("Processo Licitatório")>
+    Afastamento = Licitatorio
+    ' LC's CP integration names the credentialing/public-call type (3) after its module (modCredenciamento).
+    <EnumValue("Inexigibilidade")>
+    CHAMAMENTO_PUBLICO = inexigibilidade
+    ' The names the reserve's document printing gives the types (each picks the documents
+    ' modDefsImpressao lists for it: 3/6 the waiver by limit's, 12/15 by justification's, 20/23
+    ' inexigibility's, 28-126 the bidding modalities').
+    <EnumValue("Dispensa por Limite")>
+    enuProcesso = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    enuRegistroPreco = DISPENSA_POR_JUSTIFICATIVA
+    <EnumValue("Inexigibilidade")>
+    enuContratacaoMaisVantagem = inexigibilidade
+    <EnumValue("Processo Licitatório")>
+    enuInexigibilidade = Licitatorio
+    ' The two waivers whose numbers share one sequence, as clsParametrosGerais names them.
+    <EnumValue("Dispensa por Limite")>
+    pcoPLO = DISPENSA_POR_LIMITE
+    <EnumValue("Dispensa por Justificativa")>
+    pcoPCOAnual = DISPENSA_POR_JUSTIFICATIVA
   End Enum
 
   ''' <summary>
@@ -659,6 +681,22 @@ Public Module modEnuProcessoLC
     enuModalidadePreBanco = NENHUMA
     <EnumValue("Chamamento Público/Credenciamento")>
     CREDENCIAMENTO = CHAMAMENTO_CREDENCIAMENTO
+    ' The names the reserve's document printing gives the modalities (its documents 150/152 the
+    ' credentialing's, 20/23 the plain inexigibility's, 28, 34, 40, 47 and 126 those of
+    ' concorrência, tomada de preço, convite, concurso and pregão, as modDefsImpressao numbers them).
+    <EnumValue("Chamamento Público/Credenciamento")>
+    enuCredenciamento = CHAMAMENTO_CREDENCIAMENTO
+    enumContratacaoDireta = NENHUMA
+    <EnumValue("Concorrência")>
+    enuRegular = CONCORRENCIA
+    <EnumValue("Tomada de Preço")>
+    enuIrregular = TOMADA_PRECO
+    <EnumValue("Convite")>
+    enuExecucaoJudical = CONVITE
+    <EnumValue("Concurso")>
+    enuSancoes = CONCURSO
+    <EnumValue("Pregão")>
+    enuHospitalar = PREGAO
   End Enum
 
   ''' <summary>
@@ -734,6 +772,13 @@ Public Module modEnuProcessoLC
     enuPreQualificacao = CHAMAMENTO_PUBLICO
     <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
     enuCredenciamento = CREDENCIAMENTO_DEMAIS_ESTADOS
+    ' The names LC's CP integration gives the kinds of a public call (RN's contract kinds).
+    <EnumValue("Inexigibilidade", "Inexigibilidade")>
+    Inexibilidade = NAO_CREDENCIAMENTO
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público / Credenciamento demais estados)")>
+    Credenciamento_Publico = CREDENCIAMENTO_DEMAIS_ESTADOS
+    <EnumValue("Chamamento Público/Credenciamento", "Inexigibilidade (Chamamento Público/Credenciamento MG)")>
+    CredenciamentoContinuo = CREDENCIAMENTO_MG
   End Enum
 
 End Module
