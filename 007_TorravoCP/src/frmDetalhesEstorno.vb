@@ -125,7 +125,7 @@ Partial Public Class frmDetalhesEstorno
 #Region "Métodos públicos"
     Public Function MostraTela(ByVal parTituloTela As String,
                                ByVal parTituloFrame As String,
-                               ByVal parDadosEstornos As IColecao) As Boolean     'Retorna indicador de gravação
+                               ByVal parDadosEstornos As SULibrary.CetilInfra.IColecao) As Boolean     'Retorna indicador de gravação
 
         ' The view model and binder must exist before relationships are added, and the
         ' relationships before the view model gets its data and loads.
