@@ -46,6 +46,37 @@ Public Class clsContainerDB
         End Get
     End Property
 
+    ' The callers name the field by name under these names too.
+    Public ReadOnly Property Item(ByVal parNomeCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property Fields(ByVal parNomeCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property Field(ByVal parNomeCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property Campo(ByVal parNomeCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property Campos(ByVal parNomeCampo As String) As clsContainerField
+        Get
+            Return FieldByName(parNomeCampo)
+        End Get
+    End Property
+
     Public ReadOnly Property BarraProgresso As clsProgresso
         Get
             Return glfBarraProgresso

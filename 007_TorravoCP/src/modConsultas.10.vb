@@ -420,15 +420,15 @@ Partial Public Module modConsultas
         With clsMunicipio
 
             .Insert()
-            .FieldByName("Valor").AsInteger = enuPoder.Executivo_RPPS_Municipal
+            .FieldByName("Valor").AsInteger = enumPODERORGAO.Executivo_RPPS_Municipal
             .FieldByName("Descricao").AsString = "Executivo"
 
             .Insert()
-            .FieldByName("Valor").AsInteger = enuPoder.Legislativo
+            .FieldByName("Valor").AsInteger = enumPODERORGAO.Legislativo
             .FieldByName("Descricao").AsString = "Legislativo"
 
             .Insert()
-            .FieldByName("Valor").AsInteger = enuPoder.Executivo_Não_RPPS_Municipal
+            .FieldByName("Valor").AsInteger = enumPODERORGAO.Executivo_Não_RPPS_Municipal
             .FieldByName("Descricao").AsString = "Executivo – RPPS Municipal"
 
             ' Sorting by Valor means the insert order above does not set the display order.

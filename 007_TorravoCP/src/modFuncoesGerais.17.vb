@@ -665,9 +665,9 @@ Partial Public Module modFuncoesGerais
                     myReturn &= " CASE MovimentoCC_TCE.PODER_ORGAO"
                     ' The & operator puts the numeric value of each enumPerfil member into the
                     ' SQL. Other values give NULL.
-                    myReturn &= "    WHEN " & enumPerfil.Executivo & " THEN 'Executivo'"
-                    myReturn &= "    WHEN " & enumPerfil.Legislativo & " THEN 'Legislativo'"
-                    myReturn &= "    WHEN " & enumPerfil.ExecutivoRPPSMunicipal & " THEN 'Executivo – RPPS Municipal'"
+                    myReturn &= "    WHEN " & enumPODERORGAO.Executivo & " THEN 'Executivo'"
+                    myReturn &= "    WHEN " & enumPODERORGAO.Legislativo & " THEN 'Legislativo'"
+                    myReturn &= "    WHEN " & enumPODERORGAO.ExecutivoRPPSMunicipal & " THEN 'Executivo – RPPS Municipal'"
                     myReturn &= " END as PODER_ORGAO"
 
                 Case "idSuperavitFinanceiro"
@@ -821,9 +821,9 @@ Partial Public Module modFuncoesGerais
             'Projeto de Pensionistas gera duplo campo PODER_ORGAO no select-case acima
             If parContainerContaCorrente.FieldByName("imprimeDescr").AsInteger = 1 Then myReturn &= ","
             myReturn &= " CASE MovimentoCC_TCE.PODER_ORGAO"
-            myReturn &= "    WHEN " & enumPerfil.Executivo & " THEN '10.131'"
-            myReturn &= "    WHEN " & enumPerfil.Legislativo & " THEN '20.231'"
-            myReturn &= "    WHEN " & enumPerfil.ExecutivoRPPSMunicipal & " THEN '10.132'"
+            myReturn &= "    WHEN " & enumPODERORGAO.Executivo & " THEN '10.131'"
+            myReturn &= "    WHEN " & enumPODERORGAO.Legislativo & " THEN '20.231'"
+            myReturn &= "    WHEN " & enumPODERORGAO.ExecutivoRPPSMunicipal & " THEN '10.132'"
             ' These are the same three enumPerfil members as in the description column, so the two
             ' lists must match. Any other value gives NULL.
             myReturn &= " END as "

@@ -12,6 +12,8 @@ Public Module modRotinas
     Public glbRotinas As New clsRotinas
     Public glbErro As Integer
     Public glbInd As Short
+    ' VB6's Empty: callers compare texts with it and pass it where no value is given.
+    Public ReadOnly Empty As Object = Nothing
 
     ''' <summary>VB6's IsNull: True for a database null (or Nothing), through the library's test.</summary>
     Public Function IsNull(ByVal Value As Object) As Boolean
