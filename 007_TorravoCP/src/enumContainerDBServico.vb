@@ -10,4 +10,6 @@ Public Enum enumContainerDBServico
     enuDelete = 5
     enuUpdateInsert = 6
     enuSomenteInsert = 7
+    ' No service given: fugReplicaAlteracaoCadastroUsuario takes it as insert-only.
+    enuNULL = -1
 End Enum

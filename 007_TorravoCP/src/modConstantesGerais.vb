@@ -736,4 +736,11 @@ Public Module modConstantesGerais
 
     'AO.0409.0000258
     Public glbComplHistDivAtiva As String = ""
+
+    ' Kinds of recordset that fugCriaRecordset-style routines (modFuncoesGerais.9) take and hand on
+    ' to supCreateRecordset, and the table-type recordset they keep open.
+    Public Const VP_SNAPSHOT As Integer = TipoRecordset.Snapshot
+    Public Const VP_DYNASET As Integer = TipoRecordset.Dynaset
+    Public Const VP_FORWARD_ONLY As Integer = TipoRecordset.ForwardOnly
+    Public glbTable As DAORecordset
 End Module

@@ -9,7 +9,7 @@ Partial Public Module modConsultas
     ''' </summary>
     Public Function FugConsultaUnidadeGestoraMovimentacao(ByRef parCodigoUnidadeGestora As Integer) As Boolean
 
-        Dim servicoUnidadeGestora As UnidadeGestoraServico = New UnidadeGestoraServico(False)
+        Dim servicoUnidadeGestora As GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
 
         Dim restricao As String
         ' Even the unrestricted value 9999 never lists UG codes of 8000 or above.

@@ -157,7 +157,7 @@ Partial Module modConsultas
     ''' <remarks></remarks>
     Public Function fugConsultaCodigoEmenta(ByRef parRetorno As Integer) As Boolean
         ' A Nothing result means no amendment was chosen in the modal.
-        Dim lEmenta = New EmentaServico(False).ObterModalEmenta(glbUFPrefeitura, glbExercicio, VariaveisGlobais.glbDtMovimento, glbUsaSICOM, glbDataBasePAODBC)
+        Dim lEmenta = New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False).ObterModalEmenta(glbUFPrefeitura, glbExercicio, VariaveisGlobais.glbDtMovimento, glbUsaSICOM, glbDataBasePAODBC)
         If lEmenta IsNot Nothing Then
             parRetorno = lEmenta.CdEmenta
             fugConsultaCodigoEmenta = True
@@ -180,7 +180,7 @@ Partial Module modConsultas
         vContainer.AddField("cdEmenta", enuContainerDataType.ctdInteger)
         vContainer.AddField("dsEmenta", enuContainerDataType.ctdString)
 
-        Dim lEmenta = New EmentaServico(False).ObterPorCodigo(parValor, glbDataBasePAODBC)
+        Dim lEmenta = New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False).ObterPorCodigo(parValor, glbDataBasePAODBC)
         If lEmenta IsNot Nothing Then
             vContainer.Insert()
             vContainer.FieldByName("cdEmenta").AsInteger = lEmenta.CdEmenta

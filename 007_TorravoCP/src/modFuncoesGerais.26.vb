@@ -135,7 +135,7 @@ Partial Module modFuncoesGerais
         ByVal parFuncionalidade As enumEngrenagem) As String
 
 
-        Dim svgFonteRecurso As New FonteRecursoServico(False)
+        Dim svgFonteRecurso As New GARMETIX.Financeira.Aplicacao.FonteRecursoServico(False)
         Dim fonteRecursoViewModel As FonteRecursoViewModel
         Dim boExiste As Boolean = False
 

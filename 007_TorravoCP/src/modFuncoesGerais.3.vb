@@ -454,7 +454,7 @@ Trata_Erro:
 
         ' Fills parContaContabil with a comma-separated list of analytic accounts from the given
         ' groups. The list goes straight into the IN clause below.
-        Call fugRetornaContaContabilVariosGrupos(parTipoGrupoAssunto, pardtMovimento, parCdUnidadeGestora, 0, "", enuTipoConta.Analitica, parContaContabil, False)
+        Call fugRetornaContaContabilVariosGrupos(parTipoGrupoAssunto, pardtMovimento, parCdUnidadeGestora, 0, "", "A", parContaContabil, False)
 
         ' Keeps plan accounts that are a hierarchy parent of any listed account and are linked to
         ' UG 9999 or to a UG in parCdUnidadeGestora. That argument is inserted as text, so it may
@@ -493,14 +493,14 @@ Trata_Erro:
         ' to the given UG. It also returns every synthetic account that is a hierarchy parent of
         ' one of them, so parents appear with their children.
         subBuscaPlano("((PPAOCOR.cdContaContabil in (" & ContasVinculadasDESEMBOLSO & ")" &
-                                           " AND idTipoConta = '" & enuTipoConta.Analitica & "'" &
+                                           " AND idTipoConta = '" & "A" & "'" &
                                            " AND cdUnidadeGestora = " & Val(glbCdUgCriacao) &
                                            " AND (PPAOCOR.cdUGVinculada = 9999 OR PPAOCOR.cdUGVinculada = " & parCdUnidadeGestora & "))" &
-                                           " OR (PPAOcor.idTipoConta = '" & enuTipoConta.Sintetica & "'" &
+                                           " OR (PPAOcor.idTipoConta = '" & "S" & "'" &
                                            "    AND EXISTS (SELECT 1 from PPAHierarquiaPlanoConta DD, PPAPlanoContaOcorrencia  CC" &
                                            "                 WHERE DD.cdContaContabilPai = PPAOcor.cdContaContabil And cc.cdContaContabil = DD.cdContaContabil" &
                                            "                   AND cc.cdContaContabil in (" & ContasVinculadasDESEMBOLSO & ")" &
-                                           "                         AND idTipoConta = '" & enuTipoConta.Analitica & "'" &
+                                           "                         AND idTipoConta = '" & "A" & "'" &
                                            "                         AND cdUnidadeGestora = " & Val(glbCdUgCriacao) &
                                            "                         AND (cc.cdUGVinculada = 9999 OR cc.cdUGVinculada = " & parCdUnidadeGestora & "))))",
                       pardtMovimento, parContainerRetorno, pardtMovimento, parSelecionaSintetica, True)

@@ -301,8 +301,8 @@ Partial Public Module modFuncoesGerais
 
     vsqlFind = " SELECT xtype" & _
                " from syscolumns " & _
-                " WHERE Name = " + fugSQLAjustaString_SQLSemConversao(parnmCampo) + _
-                "  and id = (SELECT id FROM SYSOBJECTS WHERe XTYPE = 'U' AND name = " + fugSQLAjustaString_SQLSemConversao(parnmTabela) + " )"
+                " WHERE Name = " + funSQLAjustaString_SQLSemConversao(parnmCampo) + _
+                "  and id = (SELECT id FROM SYSOBJECTS WHERe XTYPE = 'U' AND name = " + funSQLAjustaString_SQLSemConversao(parnmTabela) + " )"
 
     ' On query failure the function exits before rstFind is read, so there is nothing to close.
     If Not supConsultaSQL(vsqlFind, 512, parDataBase, rstFind) Then

@@ -77,7 +77,7 @@ Partial Public Module modFuncoesGerais
         sSql = sSql & "  AND (cdTipoMovimento IN (460,461,462,463,464,465,880,881) OR "
         ' Types 501 to 504 are counted only when their conciliation month and day equal the given
         ' date. The other types are taken up to dtMovimento.
-        sSql = sSql & "      (cdTipoMovimento IN (501,502,503,504) AND dtMesConciliacao = " & Month(pardtConciliacao) & " AND dtDiaConciliacao = " & Day(pardtConciliacao)
+        sSql = sSql & "      (cdTipoMovimento IN (501,502,503,504) AND dtMesConciliacao = " & Month(pardtConciliacao) & " AND dtDiaConciliacao = " & DateAndTime.Day(pardtConciliacao)
         sSql = sSql & "      ))"
         ' 9999 covers every unit whose idFormaContabilizacao is 1, not a single unit.
         If parcdUnidadeGestora = 9999 Then
@@ -128,7 +128,7 @@ Partial Public Module modFuncoesGerais
                     ' same month and day.
                     If rsAConciliar("dtMesConciliacao").Value < Month(pardtConciliacao) _
                     OrElse (rsAConciliar("dtMesConciliacao").Value = Month(pardtConciliacao) _
-                        AndAlso rsAConciliar("dtDiaConciliacao").Value < Day(pardtConciliacao)) Then
+                        AndAlso rsAConciliar("dtDiaConciliacao").Value < DateAndTime.Day(pardtConciliacao)) Then
                         rsAConciliar.MoveNext()
                         If rsAConciliar.EOF = False Then
                             Continue Do
@@ -153,7 +153,7 @@ Partial Public Module modFuncoesGerais
                 ' Verifica valores Não Conciliados ou Não Efetuados
                 If rsAConciliar("idMovConciliado").Value = "S" _
                 AndAlso rsAConciliar("dtMesConciliacao").Value = Month(pardtConciliacao) _
-                AndAlso rsAConciliar("dtDiaConciliacao").Value <= Day(pardtConciliacao) Then
+                AndAlso rsAConciliar("dtDiaConciliacao").Value <= DateAndTime.Day(pardtConciliacao) Then
                     If InInt(cdTipoMovimento, "461,462,463,465,881") Then
                         ' Se for aplicação...
                         vlC = vlC + rsAConciliar("vlMovimento").Value

@@ -298,7 +298,7 @@ Partial Public Module modFuncoesGerais
         rstCC4.Close()
 
         'Checa se deixará ter um saldo negativo em CC4
-        If cdNatureza = constDevedora Or cdNatureza = constCredora Then
+        If cdNatureza = enuTipoNaturezaSaldo.enuTNSDevedora Or cdNatureza = enuTipoNaturezaSaldo.enuTNSCredora Then
             ' Calcula saldo através dos movimentos inseridos                       
             glbSQL = "SELECT SUM(vlDebito - vlCredito) as SaldoConta"
             glbSQL = glbSQL & " FROM SaldoIdentificadorReceita"
@@ -312,7 +312,7 @@ Partial Public Module modFuncoesGerais
             End If
 
             If Not rstTemp.EOF Then
-                If cdNatureza = constDevedora Then
+                If cdNatureza = enuTipoNaturezaSaldo.enuTNSDevedora Then
                     If rstTemp("SaldoConta").Value >= 0 Then GoTo Prossegue
                     supSMsgBox("Lançamento não permitido." & vbNewLine &
                             "Para esta Conta Contábil (" & parcdContaContabil & ") não é permitida a inversão de saldo.", vbExclamation)

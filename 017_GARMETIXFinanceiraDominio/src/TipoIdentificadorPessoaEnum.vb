@@ -66,4 +66,13 @@ Public Enum TipoIdentificadorPessoaEnum
     CPF_RESPONSAVEL_UG_REINF_COMO_GABARITO = ResponsavelPeloReinf
     <Description("Unidade Gestora")>
     UnidadeGestora = 19
+    ' The report signers' names (cdCampoGerador blocks of ModFuncoesGerais.19) for the roles above.
+    <Description("Ordenador Principal")>
+    Ordenador = OrdenadorPrincipal
+    <Description("Ordenador Secundário")>
+    OrdenadorSuplente = OrdenadorSecundario
+    <Description("Contador Principal")>
+    Contador = ContadorPrincipal
+    <Description("Controle Interno Principal")>
+    ControleInterno = ControleInternoPrincipal
 End Enum

@@ -9,4 +9,10 @@ Public Enum enuidAplicacao
   Com_Mascara = 3
   ' Neither option, under the name of the FM application's test parameters (029).
   Nenhuma = enuNaoUtiliza
+  ' Other names CP gives them.
+  NaoUtiliza = enuNaoUtiliza
+  Nao = enuNaoUtiliza
+  NaoInformado = enuNaoUtiliza
+  CodigoAplicacao = enuUtilizaCodigoAplicacao
+  DetalhamentoFR = enuUtilizaDetalhamentoFonteRecursos
 End Enum
