@@ -20,6 +20,11 @@ Public Enum enuSistemas
     ControleMateria = CM
     GestaoDeFrotas = AF
     LicitacaoContrato = LC
+    ' The names LC's supplier cross-check (Integra.funLCXRefFornecedor) gives the two sides of the LC-CM
+    ' integration: the materials module reaching LC's tables through IntegraParametrosLCCM, and LC
+    ' itself, whose tables are in its own database.
+    LS = CM
+    CS = LC
 End Enum
 
 ''' <summary>

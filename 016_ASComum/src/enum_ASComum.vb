@@ -74,6 +74,10 @@ Public Enum enuUF As Short
     ' The names LC's attachment screens give the states as audit-court entities.
     <EnumValue("MG", "Minas Gerais")> EnteMG = MG : <EnumValue("SC", "Santa Catarina")> EnteSC = SC
     <EnumValue("RS", "Rio Grande do Sul")> EnteRS = RS
+    ' The names LC's member screen (frmIntegrante) gives two states: the TCE-RS five-digit rule on the
+    ' property number (the same rule stands on enuUF.RS in its Grava and in 016's representative screen),
+    ' and the state whose Grava requires the number typed in the extra address panel (MG).
+    <EnumValue("RS", "Rio Grande do Sul")> AltoJequitiba = RS : <EnumValue("MG", "Minas Gerais")> SaoJoaquimDeBicas = MG
 End Enum
 
 ''' <summary>

@@ -43,7 +43,7 @@ Partial Public Class frmAnexosLC
             Case enuTipoFase.Contrato
               ' A contract is queried only when its UG, year and number are not already in the
               ' list. CShort raises OverflowException for values above 32767.
-              If Not listaContratos.Exists(Function(c As clsFENRETEC_AlteraCancelaViewModel.clsFENRETEC_AlteraCancelaContrato) (c.cdUnidadeGestora = CShort(Me.glfAnexos.FieldByName("ugContrato").AsInteger) AndAlso c.dtAnoInstrumentoContratual = CShort(Me.glfAnexos.FieldByName("dtAnoContrato").AsInteger) AndAlso c.nrInstrumentoContratual = CShort(Me.glfAnexos.FieldByName("nrContrato").AsInteger))) Then
+              If Not listaContratos.Exists(Function(c As clsFENRETEC_AlteraCancelaViewModel.clsFENRETEC_AlteraCancelaContrato) (c.ugContrato = CShort(Me.glfAnexos.FieldByName("ugContrato").AsInteger) AndAlso c.anoContrato = CShort(Me.glfAnexos.FieldByName("dtAnoContrato").AsInteger) AndAlso c.numeroContrato = CShort(Me.glfAnexos.FieldByName("nrContrato").AsInteger))) Then
                 Using q = clsQuery.NewRaw("")
                   q.Append("SELECT C.PKID AS ID_CONTRATO")
                   q.Append("     , C.ID_INSTRUMENTOCONTRATUAL")
@@ -60,7 +60,7 @@ Partial Public Class frmAnexosLC
                 End Using
               End If
             Case enuTipoFase.TermoAditivo
-              If Not listaTermosAditivos.Exists(Function(t As clsFENRETEC_AlteraCancelaViewModel.clsFENRETEC_AlteraCancelaTermoAditivo) (t.cdUnidadeGestora = CShort(Me.glfAnexos.FieldByName("ugContrato").AsInteger) AndAlso t.dtAnoInstrumentoContratual = CShort(Me.glfAnexos.FieldByName("dtAnoContrato").AsInteger) AndAlso t.nrInstrumentoContratual = CShort(Me.glfAnexos.FieldByName("nrContrato").AsInteger) AndAlso t.nrTermoAditivo = Me.glfAnexos.FieldByName("nrTermoAditivo").AsInteger)) Then
+              If Not listaTermosAditivos.Exists(Function(t As clsFENRETEC_AlteraCancelaViewModel.clsFENRETEC_AlteraCancelaTermoAditivo) (t.ugContrato = CShort(Me.glfAnexos.FieldByName("ugContrato").AsInteger) AndAlso t.anoContrato = CShort(Me.glfAnexos.FieldByName("dtAnoContrato").AsInteger) AndAlso t.numeroContrato = CShort(Me.glfAnexos.FieldByName("nrContrato").AsInteger) AndAlso t.numeroTermoAditivo = Me.glfAnexos.FieldByName("nrTermoAditivo").AsInteger)) Then
                 Using q = clsQuery.NewRaw("")
                   q.Append("SELECT T.PKID AS ID_TERMOADITIVO")
                   q.Append("     , T.ID_CONTRATO")
