@@ -11,6 +11,9 @@ Public Enum EnumStatusDocumentoDigital
     Arquivado
     Cancelado
 
+    ' The attachments screen's name for the signers' wait (its status text "Aguardando Assinantes").
+    AguardandoAssinantes = AguardandoSignatarios
+
 End Enum
 
 ''' <summary>
