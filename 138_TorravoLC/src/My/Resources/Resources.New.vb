@@ -9,6 +9,13 @@ Namespace My.Resources
             End Get
         End Property
 
+        '''<summary>The works contract detail report's layout for TCE-MG (LCDetalhamentoContratoTCEMG.mrt).</summary>
+        Public ReadOnly Property LCDetalhamentoContratoTCEMG() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("LCDetalhamentoContratoTCEMG", Culture), Byte())
+            End Get
+        End Property
+
     End Module
 
 End Namespace
