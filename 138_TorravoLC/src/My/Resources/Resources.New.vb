@@ -16,6 +16,13 @@ Namespace My.Resources
             End Get
         End Property
 
+        '''<summary>The e-Sfinge criticism list's layout (FENRETEC_Criticas.mrt).</summary>
+        Public ReadOnly Property FENRETEC_Criticas() As Byte()
+            Get
+                Return CType(ResourceManager.GetObject("FENRETEC_Criticas", Culture), Byte())
+            End Get
+        End Property
+
     End Module
 
 End Namespace
