@@ -73,4 +73,8 @@ Public Enum enuTipoOcorrenciaINSCON
     Orgao = 4
     Reserva = 5
     EstornoReserva = 6
+    ' The names LC's reserve join gives the occurrences of VW_INSCON_RESERVA_ULTOCORRE.CODIGO_TIPO_OCORRENCIA
+    ' that keep a reserve in force, the pair (13, 15) LC's year-turn reports read on that column.
+    Aprovacao = enuOcorrenciaINSCON.ReservaRecursoFaseProcesso
+    Reten_saldo = enuOcorrenciaINSCON.ReservaRecursoFaseInstrumentoContratual
 End Enum

@@ -1109,7 +1109,7 @@ Public Class clsINSCON_RepItemDespesa
             else
                 CP.vlCotacaoProposta 
             end
-            ", clsProcessoLicitatorio.enuTipoProcesso.Licitatorio,
+            ", enuTipoProcesso.Licitatorio,
              clsProcessoLicitatorio.enumTipoModalidade.Eletrônica,
              clsSQL.DataToSQL(dataReferencia))
     End Function
