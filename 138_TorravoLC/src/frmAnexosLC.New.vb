@@ -211,4 +211,57 @@ Partial Public Class frmAnexosLC
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Opens the current row's digital document where the signing service shows it.
+    ''' </summary>
+    Private Sub VisualizarDocumentoDigital()
+        Try
+            Dim chave = clsDocumentoDigitalRepository.RetornaChavePorDocumentoDigitalAtivo(glfAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger)
+            Controller.EventoDocumentoDigital(glfAnexos.FieldByName("NM_ARQUIVO").AsString, Sub() clsDocumentoDigital.ObterURLDocumento(chave))
+        Catch ex As Exception
+            ExibeException(Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Cancels the current row's digital document in the signing service (the caller walks the
+    ''' marked rows). A row never sent has nothing to cancel.
+    ''' </summary>
+    Private Sub CancelarDocumentoDigital(ByVal tela As frmASGenericProgress)
+        Dim chave = clsDocumentoDigitalRepository.RetornaChavePorDocumentoDigitalAtivo(glfAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger)
+        If chave = "" Then Exit Sub
+        tela.Status("Cancelando documento " & glfAnexos.FieldByName("NM_ARQUIVO").AsString)
+        Controller.EventoDocumentoDigital(glfAnexos.FieldByName("NM_ARQUIVO").AsString, Sub() clsDocumentoDigital.Cancelar(chave))
+    End Sub
+
+    ''' <summary>
+    ''' Reads the current row's document status from the signing service into DOCUMENTO_DIGITAL.
+    ''' </summary>
+    Private Sub AtualizarStatus(ByVal tela As frmASGenericProgress)
+        Dim chave = clsDocumentoDigitalRepository.RetornaChavePorDocumentoDigitalAtivo(glfAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger)
+        If chave = "" Then Exit Sub
+        tela.Status("Consultando documento " & glfAnexos.FieldByName("NM_ARQUIVO").AsString)
+        Controller.EventoDocumentoDigital(glfAnexos.FieldByName("NM_ARQUIVO").AsString, Sub() clsDocumentoDigital.ObterStatus(chave))
+    End Sub
+
+    Partial Private Class clsArquivoEnviar
+
+        ''' <summary>
+        ''' Copies the attachment row the container stands on, with its active digital document's
+        ''' key and status.
+        ''' </summary>
+        Public Sub CarregaDadosAnexo(ByVal parAnexos As clsContainer)
+            IDDocumento = parAnexos.FieldByName("PKID_Documento").AsInteger
+            NomeArquivo = parAnexos.FieldByName("NM_ARQUIVO").AsString
+            Compactado = parAnexos.FieldByName("IN_COMPACTADO").AsBoolean
+            Status = CType(parAnexos.FieldByName("STATUS").AsInteger, EnumStatusDocumentoDigital)
+            Chave = clsDocumentoDigitalRepository.RetornaChavePorDocumentoDigitalAtivo(parAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger)
+        End Sub
+
+        Public Sub CancelarDocumentoDigital()
+            clsDocumentoDigital.Cancelar(Chave)
+        End Sub
+
+    End Class
+
 End Class
