@@ -6,8 +6,9 @@ Imports VBLibrary
 ' routines handle them: the calculation kind read on leaving (TesteTpCalculo) with its sequences
 ' reloaded, the integration kind showing the layout and file fields, the calendar buttons, the
 ' selection of employees, and the cancel button raising glbRelatorioCancelado for the running
-' report. The generation itself (Grava), the closing of the month and the entry date's and the
-' end date's checks are still in no file.
+' report, the checks on leaving the dates and the monthly payroll option (as mskDtDe_Leave and the
+' other options here do). The generation itself (Grava) and the month's closing mark (chkFechaMes)
+' are still in no file.
 Partial Public Class clrIntegracaoContabilIC
 
     Public Sub cboTipoCalculo_Leave()
@@ -97,6 +98,49 @@ Partial Public Class clrIntegracaoContabilIC
             modRotinas.SendKeys("{TAB}", False)
         Catch ex As Exception
             modRotinas.supTrataErro(Err, Nothing)
+        End Try
+    End Sub
+
+    Public Sub MskDtAte_Leave()
+        Try
+            If Not supValidaCampo(mskdtAte) Then Exit Sub
+            If Not supCampoPreenchido(mskdtAte) Then Exit Sub
+            If Not VB6Methods.IsDate6(mskdtAte.FormattedText) Then
+                supSMsgBox("Data inválida.", vbExclamation)
+                supVoltaCampo(mskdtAte)
+                Exit Sub
+            End If
+            If VB6Methods.IsDate6(mskdtDe.FormattedText) AndAlso CDate(mskdtAte.FormattedText) < CDate(mskdtDe.FormattedText) Then
+                supSMsgBox("Valor final (" & mskdtAte.Text & ") não pode ser menor valor inicial (" & mskdtDe.Text & ") para o campo Data Até.", vbExclamation)
+                supVoltaCampo(mskdtAte)
+                Exit Sub
+            End If
+            If Math.Abs(VB6VariantMethods.DateDiff6("m", glbDtRef, mskdtAte.FormattedText, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)) > 1 Then
+                supSMsgBox("Data deve ser de Competência, Mês Anterior ou Mês Posterior.", vbExclamation)
+                supVoltaCampo(mskdtAte)
+            End If
+        Catch
+            Call supTrataErro(Err, Nothing)
+        End Try
+    End Sub
+
+    Public Sub ocxDataEmpenho_Leave()
+        Try
+            If Not supValidaCampo(ocxDataEmpenho) Then Exit Sub
+            If ocxDataEmpenho.Text <> "" AndAlso Not VB6Methods.IsDate6(ocxDataEmpenho.FormattedText) Then
+                supSMsgBox("Data inválida.", vbExclamation)
+                supVoltaCampo(ocxDataEmpenho)
+            End If
+        Catch
+            Call supTrataErro(Err, Nothing)
+        End Try
+    End Sub
+
+    Public Sub optFolhaMensal_Leave()
+        Try
+            If Not supValidaCampo(optFolhaMensal) Then Exit Sub
+        Catch
+            Call supTrataErro(Err, Nothing)
         End Try
     End Sub
 
