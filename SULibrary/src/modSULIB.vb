@@ -180,6 +180,20 @@ Partial Public Module modSULIB
         Return If(parTexto, "").Replace("'", "''")
     End Function
 
+    ''' <summary>The quote that opens a text in the SQL of the platform: Access's double quote, else SQL's single one.</summary>
+    Public ReadOnly Property gsAbreAspas As String
+        Get
+            Return If(modSUSQL.glbPlataforma = enuPlataforma.Access, ChrW(34), "'")
+        End Get
+    End Property
+
+    ''' <summary>The quote that closes it (the same).</summary>
+    Public ReadOnly Property gsFechaAspas As String
+        Get
+            Return gsAbreAspas
+        End Get
+    End Property
+
     ''' <summary>Doubles the double quotes so the text fits in a "..." SQL literal.</summary>
     Public Function supDuplicaAspas(ByVal parTexto As String) As String
         Return If(parTexto, "").Replace("""", """""")

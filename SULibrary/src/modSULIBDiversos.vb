@@ -32,8 +32,8 @@ Partial Public Module modSULIB
 
     ''' <summary>Opens the look-up window over the shared query (glbSQL, or glbNomeTabela's rows);
     ''' True when the user picked a row (its values in glbItemSelect).</summary>
-    Public Function supConsultaTabela(Optional ByVal parNome As Object = Nothing, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
-        Return supConsultaTabela2(If(parNome Is Nothing, "", CStr(parNome)), glbSQL, 0, parBanco)
+    Public Function supConsultaTabela(Optional ByVal parNome As Object = Nothing, Optional ByVal parBanco As Object = Nothing) As Boolean
+        Return supConsultaTabela2(If(parNome Is Nothing, "", CStr(parNome)), glbSQL, 0, TryCast(parBanco, VBLibrary.DAODatabase))
     End Function
 
     ''' <summary>Opens the look-up window over a container's rows (parLargura twips wide, 0 for the
