@@ -127,15 +127,29 @@ Partial Public Module modSUPRINT
         _linhasPedidas = parLinhas
     End Sub
 
-    ''' <summary>Starts report parCdRelatorio (see the module); False, the user told, when it is
-    ''' not defined or its file cannot be made.</summary>
+    ''' <summary>Starts report parCdRelatorio (see the module; parForm may be a clsConfiguracaoRelatorio
+    ''' giving its output, file and margins); False, the user told, when it is not defined or its file
+    ''' cannot be made.</summary>
     Public Function supInicializaRelatorio(ByVal parCdRelatorio As Integer, ByVal parParametros As String, Optional ByVal parForm As Object = Nothing) As Boolean
         FechaArquivo()
         glbRelatorioCancelado = False
         glbColunas = New clsColunasRelatorio
+        Dim configuracao = TryCast(parForm, clsConfiguracaoRelatorio)
+        If configuracao IsNot Nothing Then
+            If configuracao.SaidaPadrao >= enuTipoSaidaImpressao.Arquivo Then
+                _arquivoPedido = Path.Combine(configuracao.EnderecoArquivo, configuracao.NomeArquivo)
+            Else
+                _arquivoPedido = Nothing
+                modSUFORMS.frmConfiguracoesRelatorio.optSaida(configuracao.SaidaPadrao - 1).Checked = True
+            End If
+        End If
         Try
             Dim r = AplicaDefinicao(parCdRelatorio, parParametros)
             If r Is Nothing Then Return False
+            If configuracao IsNot Nothing Then
+                _margemEsquerda = Space(configuracao.EspacosMargemEsquerda)
+                _margemSuperior = configuracao.LinhasMargemSuperior
+            End If
             Dim texto = Function(c As String) If(r.Table.Columns.Contains(c) AndAlso Not IsDBNull(r(c)), CStr(r(c)).Trim(), "")
             Dim nome = If(_saida = SAIDA_ARQUIVO, If(_arquivoPedido <> "", _arquivoPedido, texto("dsNomeArquivo")), "")
             If nome = "" Then nome = "REL" & parCdRelatorio & "_" & glbCdUsuario & ".rel"
@@ -408,6 +422,8 @@ Partial Public Module modSUPRINT
         FechaArquivo()
         glbNomeArquivoDisco = _nomeArquivo
         If Not glbRelatorioCancelado AndAlso _saida <> SAIDA_ARQUIVO Then supVisualizacaoRelatorio(True, _nomeArquivo)
+        Dim configuracao = TryCast(parForm, clsConfiguracaoRelatorio)
+        If Not glbRelatorioCancelado AndAlso configuracao IsNot Nothing AndAlso configuracao.SaidaPadrao = enuTipoSaidaImpressao.Arquivo_PDF AndAlso configuracao.AbrirDocumentoPDFAposGerar Then supAbreArquivo(Nothing, _nomeArquivo)
     End Sub
 
     Private Sub FechaArquivo()
