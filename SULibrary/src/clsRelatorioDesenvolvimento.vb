@@ -12,6 +12,9 @@ Public Class clsRelatorioDesenvolvimento
     Private ReadOnly _variaveis As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly _containers As New List(Of KeyValuePair(Of String, clsContainer))
 
+    ''' <summary>With True the containers' rows are one list (GeraRelatorio writes them under one heading).</summary>
+    Public Property AgrupaContainers As Boolean
+
     ''' <summary>The report file (.mrt) the report is laid out by.</summary>
     Public Property CaminhoRelatorio As String = ""
 
@@ -58,9 +61,11 @@ Public Class clsRelatorioDesenvolvimento
             Next
             For Each c In _containers
                 Dim tabela = c.Value.ComoTabela()
-                saida.WriteLine()
-                saida.WriteLine(c.Key)
-                saida.WriteLine(String.Join(vbTab, tabela.Columns.Cast(Of DataColumn)().Select(Function(col) col.ColumnName)))
+                If Not AgrupaContainers OrElse c.Equals(_containers(0)) Then
+                    saida.WriteLine()
+                    saida.WriteLine(c.Key)
+                    saida.WriteLine(String.Join(vbTab, tabela.Columns.Cast(Of DataColumn)().Select(Function(col) col.ColumnName)))
+                End If
                 For Each linha As DataRow In tabela.Rows
                     saida.WriteLine(String.Join(vbTab, linha.ItemArray.Select(Function(x) Convert.ToString(x))))
                 Next

@@ -786,6 +786,8 @@ Public Module modSUConstantes
     Public Const TIPO_ODBC As Integer = 0
     Public Const tpRead As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const AbrirRegistros As TipoRecordset = TipoRecordset.dbOpenDynaset
+    ''' <summary>The framework's "no date" (VB6's zero date).</summary>
+    Public ReadOnly nulDataEspecial As Date = #12/30/1899#
 End Module
 
 Namespace Aplicacao
@@ -1025,11 +1027,13 @@ End Enum
 
 Public Enum TipoConstante
     taBloqueioCompativel = TipoRecordset.dbOpenDynaset
+    taBloqueioOtimista = TipoRecordset.dbOpenDynaset
 End Enum
 
 Namespace SUConstantes
     Public Enum LockTypeConstants
         dbPessimistic = TipoRecordset.dbOpenDynaset
+        dbReadOnly = TipoRecordset.dbOpenSnapshot
     End Enum
 End Namespace
 
@@ -1043,6 +1047,8 @@ End Enum
 
 Public Enum TipoPlataformaGP
     TipoOracle = enuPlataforma.Oracle
+    ''' <summary>Btrieve, which no database here is.</summary>
+    TipoBTRIEVE = 5
 End Enum
 
 ''' <summary>supConverteSQL's kinds of SQL: the classic one (as written).</summary>
@@ -1053,11 +1059,15 @@ End Enum
 ''' <summary>supVerificaErro's answers under other names.</summary>
 Public Enum ENUM_ERRO
     ENUM_ERRO_RESUME = SULError.suBloqueio
+    ENUM_ERRO_NORMAL = SULError.suErroGeral
 End Enum
 
 Public Enum daErros
-    ''' <summary>Go on (supVerificaErro never gives it).</summary>
-    daIgnora = 3
+    ''' <summary>Retry the statement (the callers Resume).</summary>
+    daIgnora = SULError.suBloqueio
+    daAborta = SULError.suErroGeral
+    ''' <summary>Leave the routine (supVerificaErro never gives it).</summary>
+    daAbortaSub = 3
 End Enum
 
 ''' <summary>An attachment row's ASSINALADO: 2 marked (to add), 1 unmarked (to remove), 0 no file.</summary>

@@ -178,29 +178,50 @@ Partial Public Module modSUSQL
     Public glbIgnoraMensagemTransacoesAninhadas As Boolean
 
     ''' <summary>Opens the program's transaction; inside one already open it joins it (the user
-    ''' told, unless glbIgnoraMensagemTransacoesAninhadas).</summary>
-    Public Sub supBeginTrans()
+    ''' told, unless glbIgnoraMensagemTransacoesAninhadas). False (the reason in glbMensagemErroODBC)
+    ''' when the database refuses.</summary>
+    Public Function supBeginTrans() As Boolean
         If glbInTransacao Then
             If Not glbIgnoraMensagemTransacoesAninhadas Then supSMsgBox("Já existe uma transação aberta: a nova faz parte dela.", MsgBoxStyle.Exclamation)
-            Exit Sub
+            Return True
         End If
-        If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.BeginTrans() Else BancoOuPadrao(Nothing).BeginTrans()
+        Try
+            If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.BeginTrans() Else BancoOuPadrao(Nothing).BeginTrans()
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            Return False
+        End Try
         glbInTransacao = True
-    End Sub
+        Return True
+    End Function
 
-    Public Sub supCommitTrans()
-        If Not glbInTransacao Then Exit Sub
-        If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.CommitTrans() Else BancoOuPadrao(Nothing).CommitTrans()
+    ''' <summary>Confirms the program's transaction; False (the reason in glbMensagemErroODBC, the
+    ''' transaction still open) when the database refuses.</summary>
+    Public Function supCommitTrans() As Boolean
+        If Not glbInTransacao Then Return True
+        Try
+            If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.CommitTrans() Else BancoOuPadrao(Nothing).CommitTrans()
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            Return False
+        End Try
         glbInTransacao = False
-    End Sub
+        Return True
+    End Function
 
-    Public Sub supRollback()
-        If Not glbInTransacao Then Exit Sub
+    ''' <summary>Undoes the program's transaction; False (the reason in glbMensagemErroODBC) when the
+    ''' database raised — the transaction is left closed all the same.</summary>
+    Public Function supRollback() As Boolean
+        If Not glbInTransacao Then Return True
         Try
             If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.Rollback() Else BancoOuPadrao(Nothing).Rollback()
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            Return False
         Finally
             glbInTransacao = False
         End Try
-    End Sub
+    End Function
 
 End Module
