@@ -746,7 +746,6 @@ Public Module modSUConstantes
     Public Const ModoCriacaoPadrao As Integer = 0
     Public Const ModoCriacaoForcado As Integer = 0
     Public Const dbUseClientBatchCursor As Integer = 0
-    Public Const dbSeeChanges As Integer = 512
     Public Const REdeDINAMICO As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const snpNothing As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const sucOK As Boolean = True
@@ -779,6 +778,16 @@ Public Module modSUConstantes
     Public Const ACE_Numeric As enuContainerDataType = enuContainerDataType.Numeric
     Public Const enuTipoCampoSQL_Inteiro As enuContainerDataType = enuContainerDataType.ctnInteger
     Public Const enuTipoCampoSQL_Texto As enuContainerDataType = enuContainerDataType.ctnString
+    ' CP's names (cp-core2-01): options (none), kinds of recordset.
+    Public Const dbRSVisualizar As Integer = 0
+    Public Const tpPadrao As Integer = 0
+    Public Const tpNoData As Integer = 0
+    Public Const tpParamODBC As Integer = 0
+    Public Const TIPO_ODBC As Integer = 0
+    Public Const tpRead As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AbrirRegistros As TipoRecordset = TipoRecordset.dbOpenDynaset
+    ''' <summary>The framework's "no date" (VB6's zero date).</summary>
+    Public ReadOnly nulDataEspecial As Date = #12/30/1899#
 End Module
 
 Namespace Aplicacao
@@ -929,6 +938,13 @@ Public Enum ePlataforma
     Opjetivo = 0
 End Enum
 
+''' <summary>The platforms under LC's names.</summary>
+Public Enum enuDBPlataforma
+    supAccess = enuPlataforma.Access
+    supSQLServer = enuPlataforma.SQLServer
+    supOracle = enuPlataforma.Oracle
+End Enum
+
 ''' <summary>A VB yes/no in a flag column (-1 yes, 0 no).</summary>
 Public Enum TipoLogico
     Nao = 0
@@ -1011,11 +1027,13 @@ End Enum
 
 Public Enum TipoConstante
     taBloqueioCompativel = TipoRecordset.dbOpenDynaset
+    taBloqueioOtimista = TipoRecordset.dbOpenDynaset
 End Enum
 
 Namespace SUConstantes
     Public Enum LockTypeConstants
         dbPessimistic = TipoRecordset.dbOpenDynaset
+        dbReadOnly = TipoRecordset.dbOpenSnapshot
     End Enum
 End Namespace
 
@@ -1029,6 +1047,8 @@ End Enum
 
 Public Enum TipoPlataformaGP
     TipoOracle = enuPlataforma.Oracle
+    ''' <summary>Btrieve, which no database here is.</summary>
+    TipoBTRIEVE = 5
 End Enum
 
 ''' <summary>supConverteSQL's kinds of SQL: the classic one (as written).</summary>
@@ -1039,11 +1059,15 @@ End Enum
 ''' <summary>supVerificaErro's answers under other names.</summary>
 Public Enum ENUM_ERRO
     ENUM_ERRO_RESUME = SULError.suBloqueio
+    ENUM_ERRO_NORMAL = SULError.suErroGeral
 End Enum
 
 Public Enum daErros
-    ''' <summary>Go on (supVerificaErro never gives it).</summary>
-    daIgnora = 3
+    ''' <summary>Retry the statement (the callers Resume).</summary>
+    daIgnora = SULError.suBloqueio
+    daAborta = SULError.suErroGeral
+    ''' <summary>Leave the routine (supVerificaErro never gives it).</summary>
+    daAbortaSub = 3
 End Enum
 
 ''' <summary>An attachment row's ASSINALADO: 2 marked (to add), 1 unmarked (to remove), 0 no file.</summary>
@@ -1069,3 +1093,20 @@ Public Module moderdata
         NaoFazNada = 0
     End Enum
 End Module
+
+''' <summary>Kinds of recordset and supCreateRecordset's success under CP's names.</summary>
+Public Enum enuTypeRecordset
+    supDynaset = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum enuReturn
+    ''' <summary>True's value (supCreateRecordset's success compares equal to it).</summary>
+    supOK = -1
+End Enum
+
+''' <summary>A table column's type as CP reads it from the database: the container's types.</summary>
+Public Enum enuFieldType
+    enuFieldInteger = enuContainerDataType.ctnInteger
+    enuFieldSingle = enuContainerDataType.ctnCurrency
+    enuFieldString = enuContainerDataType.ctnString
+End Enum
