@@ -172,6 +172,12 @@ Partial Public Class VB6Form
         End Set
     End Property
 
+    ''' <summary>VB6 Move: Left, and Top, Width and Height when given, in twips (an MDI child within the
+    ''' MDI window's client area).</summary>
+    Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
+        MoveTw(Me, Left, Top, Width, Height)
+    End Sub
+
     ''' <summary>VB6 SetFocus of a form: makes it the active form.</summary>
     Public Sub SetFocus()
         MyBase.Activate()
