@@ -71,6 +71,9 @@ Public Enum enuUF As Short
     <EnumValue("GO", "Goiás")> GO = GO_ : <EnumValue("GO", "Goiás")> Goias = GO_
     <EnumValue("CE", "Ceará")> enuCE = CE
     <EnumValue("RS", "Rio Grande do Sul")> RioGrandeOeste = RS
+    ' The names LC's attachment screens give the states as audit-court entities.
+    <EnumValue("MG", "Minas Gerais")> EnteMG = MG : <EnumValue("SC", "Santa Catarina")> EnteSC = SC
+    <EnumValue("RS", "Rio Grande do Sul")> EnteRS = RS
 End Enum
 
 ''' <summary>
@@ -153,6 +156,9 @@ Public Enum enuTipoAlertaGrid
     Advertencia
     Informacao
     Questionamento
+    ' LC's e-Sfinge screen shows its alerts and errors as warnings (the dialog has no other icon).
+    Alerta = Advertencia
+    Erro = Advertencia
 End Enum
 
 Public Enum enuTipoListagemTipoProcesso
@@ -190,6 +196,8 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     ' The names the contract timeline gives the commitment request and its complement.
     PedidoEmpenho = Empenho
     PedidoEmpenhoComplementar = Complementar
+    ' The reserve repository's name for a price registry's request (it comes through a requisition).
+    RequisicaoRegistroPreco = Requisicao
 End Enum
 
 ''' <summary>
@@ -263,6 +271,8 @@ Public Enum enuModulosLC
     <EnumValue("Módulo Processos", "")> LC = PROCESSOS
     <EnumValue("Módulo LC ADM", "")> [AS] = ADM
     <EnumValue("Módulo Principal", "")> SC = PRINCIPAL
+    ' The attachments screen's name for the contracts module.
+    <EnumValue("Módulo Instrumento Contratual", "")> Contratos = INSTRUMENTO_CONTRATUAL
 End Enum
 
 ''' <summary>

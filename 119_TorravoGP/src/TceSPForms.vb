@@ -158,4 +158,49 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmTCSPAgentesPoliticos As frmTCSPAgentesPoliticos
+        Get
+            Return My.Forms.frmTCSPAgentesPoliticos
+        End Get
+        Set(ByVal value As frmTCSPAgentesPoliticos)
+            My.Forms.frmTCSPAgentesPoliticos = value
+        End Set
+    End Property
+
+    Public Shared Property frmTCSPEscolaridadeAudesp As frmTCSPEscolaridadeAudesp
+        Get
+            Return My.Forms.frmTCSPEscolaridadeAudesp
+        End Get
+        Set(ByVal value As frmTCSPEscolaridadeAudesp)
+            My.Forms.frmTCSPEscolaridadeAudesp = value
+        End Set
+    End Property
+
+    Public Shared Property frmTCSPLotacaoPorFuncaodeGovernoAudesp As frmTCSPLotacaoPorFuncaodeGovernoAudesp
+        Get
+            Return My.Forms.frmTCSPLotacaoPorFuncaodeGovernoAudesp
+        End Get
+        Set(ByVal value As frmTCSPLotacaoPorFuncaodeGovernoAudesp)
+            My.Forms.frmTCSPLotacaoPorFuncaodeGovernoAudesp = value
+        End Set
+    End Property
+
+    Public Shared Property frmGeraTCESPSISCAA As frmGeraTCESPSISCAA
+        Get
+            Return My.Forms.frmGeraTCESPSISCAA
+        End Get
+        Set(ByVal value As frmGeraTCESPSISCAA)
+            My.Forms.frmGeraTCESPSISCAA = value
+        End Set
+    End Property
+
+    Public Shared Property frmGeraTCESPXML As frmGeraTCESPXML
+        Get
+            Return My.Forms.frmGeraTCESPXML
+        End Get
+        Set(ByVal value As frmGeraTCESPXML)
+            My.Forms.frmGeraTCESPXML = value
+        End Set
+    End Property
+
 End Class
