@@ -324,13 +324,11 @@ REFAZ:
 
                     If snpPeriodoConcessao.Fields("InPagtoFolha").Value = "S" Then
                         GlbProgramacaoFerias(inIndex).DtPgtoFolha = snpPeriodoConcessao.Fields("DtPgtoFolha").Value
-                        trgDataFerias.ColumnStyle(6) = TinyGrid.MSTDBGRLib.StyleDisplay.stUnRemovable + _
-                                                       TinyGrid.MSTDBGRLib.StyleDisplay.stHasFormat
+                        trgDataFerias.ColumnStyle(6) = SUControls.SUColumnStyle.csReadOnly
                         trgDataFerias.ColumnStyle(5) = 16
                     ElseIf Not IsNull(snpPeriodoConcessao.Fields("DtPagamento").Value) Then
                         GlbProgramacaoFerias(inIndex).DtPagamento = snpPeriodoConcessao.Fields("DtPagamento").Value
-                        trgDataFerias.ColumnStyle(5) = TinyGrid.MSTDBGRLib.StyleDisplay.stUnRemovable + _
-                                                       TinyGrid.MSTDBGRLib.StyleDisplay.stHasFormat
+                        trgDataFerias.ColumnStyle(5) = SUControls.SUColumnStyle.csReadOnly
                         trgDataFerias.ColumnStyle(6) = 16
                     End If
                     GlbProgramacaoFerias(inIndex).InTransicaoVerbas = snpPeriodoConcessao.Fields("InTransicaoVerbas").Value
