@@ -100,9 +100,9 @@ Partial Friend Class frmMoeda
 TrataErro:
 
         Select Case modSULIB.supVerificaErro(Err())
-            Case Retorno.Resume
+            Case SULibrary.Retorno.Resume
                 Resume
-            Case Retorno.Limpa_Form
+            Case SULibrary.Retorno.Limpa_Form
                 modSULIB.supLimpaForm(Me)
                 VB6Methods.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
@@ -163,9 +163,9 @@ TrataErro:
         ' supVerificaErro decides the outcome. Resume retries the statement that failed,
         ' Limpa_Form clears the screen, and any other result just leaves the Sub.
         Select Case modSULIB.supVerificaErro(Err())
-            Case Retorno.Resume
+            Case SULibrary.Retorno.Resume
                 Resume
-            Case Retorno.Limpa_Form
+            Case SULibrary.Retorno.Limpa_Form
                 modSULIB.supLimpaForm(Me)
                 VB6Methods.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
