@@ -7,4 +7,12 @@ Public Enum enuidAplicacao
   enuUtilizaDetalhamentoFonteRecursos = 2
   ' Application codes stored already masked; no setting above selects it.
   Com_Mascara = 3
+  ' Neither option, under the name of the FM application's test parameters (029).
+  Nenhuma = enuNaoUtiliza
+  ' Other names CP gives them.
+  NaoUtiliza = enuNaoUtiliza
+  Nao = enuNaoUtiliza
+  NaoInformado = enuNaoUtiliza
+  CodigoAplicacao = enuUtilizaCodigoAplicacao
+  DetalhamentoFR = enuUtilizaDetalhamentoFonteRecursos
 End Enum

@@ -11,6 +11,42 @@ Public Class VB6App
         _assembly = If(programa, If(Assembly.GetEntryAssembly(), Assembly.GetCallingAssembly()))
     End Sub
 
+    Private _anterior As Boolean?
+
+    ''' <summary>VB6 PrevInstance: whether another copy of this program was already running when this
+    ''' one first asked (each running copy notes its process in a file of the program's name in the
+    ''' temporary folder).</summary>
+    Public ReadOnly Property PrevInstance As Boolean
+        Get
+            If _anterior.HasValue Then Return _anterior.Value
+            Dim arquivo = IO.Path.Combine(IO.Path.GetTempPath(), "VB6App." & EXEName & ".pids")
+            Dim meu = Process.GetCurrentProcess().Id
+            Dim vivos As New List(Of Integer)
+            Using trava As New IO.FileStream(arquivo, IO.FileMode.OpenOrCreate, IO.FileAccess.ReadWrite, IO.FileShare.None)
+                Dim leitor As New IO.StreamReader(trava)
+                For Each linha In leitor.ReadToEnd().Split({vbLf, vbCr}, StringSplitOptions.RemoveEmptyEntries)
+                    Dim pid As Integer
+                    If Integer.TryParse(linha, pid) AndAlso pid <> meu AndAlso EstaVivo(pid) Then vivos.Add(pid)
+                Next
+                _anterior = vivos.Count > 0
+                vivos.Add(meu)
+                trava.SetLength(0)
+                Dim escritor As New IO.StreamWriter(trava)
+                escritor.Write(String.Join(vbLf, vivos))
+                escritor.Flush()
+            End Using
+            Return _anterior.Value
+        End Get
+    End Property
+
+    Private Shared Function EstaVivo(ByVal pid As Integer) As Boolean
+        Try
+            Return Not Process.GetProcessById(pid).HasExited
+        Catch ex As ArgumentException
+            Return False
+        End Try
+    End Function
+
     ''' <summary>The program's file name without extension.</summary>
     Public ReadOnly Property EXEName As String
         Get
@@ -50,8 +86,34 @@ Public Class VB6Forms
 
     Friend Shared ReadOnly Abertos As New VB6Forms()
 
+    Private ReadOnly _programa As Assembly
+
     Public Sub New(Optional ByVal programa As Assembly = Nothing)
+        _programa = programa
     End Sub
+
+    ''' <summary>VB6 Forms.Add: loads a new form of the program's class of that name (case ignored; the
+    ''' collection's program first, then the program that runs, then any loaded) and returns it; an
+    ''' unknown name is error 5.</summary>
+    Public Function Add(ByVal FormName As String) As Object
+        Dim programas = {_programa, Assembly.GetEntryAssembly()}.Where(Function(a) a IsNot Nothing).Concat(AppDomain.CurrentDomain.GetAssemblies())
+        For Each programa In programas.Distinct()
+            Dim tipos As Type()
+            Try
+                tipos = programa.GetTypes()
+            Catch ex As ReflectionTypeLoadException
+                tipos = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+            End Try
+            Dim tipo = tipos.FirstOrDefault(Function(t) GetType(Form).IsAssignableFrom(t) AndAlso Not t.IsAbstract AndAlso String.Equals(t.Name, FormName, StringComparison.OrdinalIgnoreCase) AndAlso t.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+            If tipo IsNot Nothing Then
+                Dim novo = CType(Activator.CreateInstance(tipo), Form)
+                VB6Methods.Load6(novo)
+                Return novo
+            End If
+        Next
+        Err.Raise(5, , "Invalid procedure call or argument")
+        Return Nothing
+    End Function
 
     Public ReadOnly Property Count As Integer
         Get

@@ -9,6 +9,10 @@ Public Module VB6Constants
     Public Const vbModeless As Short = 0
     ''' <summary>MousePointer: the hourglass.</summary>
     Public Const vbHourglass As Short = VBRUN.MousePointerConstants.vbHourglass
+    ''' <summary>The mouse buttons and Alt as GetKeyState takes them.</summary>
+    Public Const vbKeyLButton As Short = 1
+    Public Const vbKeyRButton As Short = 2
+    Public Const vbKeyMenu As Short = 18
     Public Const vbKeyBack As Short = 8
     Public Const vbKeyTab As Short = 9
     Public Const vbKeyReturn As Short = 13
@@ -26,6 +30,7 @@ Public Module VB6Constants
     Public Const vbKey9 As Short = 57
     Public Const vbKeyP As Short = 80
     Public Const vbKeyF2 As Short = 113
+    Public Const vbKeyF5 As Short = 116
     Public Const vbShiftMask As Short = 1
     Public Const vbCtrlMask As Short = 2
     Public Const vbAltMask As Short = 4
@@ -37,6 +42,15 @@ Public Module VB6Constants
     Public Const vbBlack As Integer = &H0
     Public Const vbRed As Integer = &HFF
     Public Const vbWhite As Integer = &HFFFFFF
+    Public Const vbYellow As Integer = &HFFFF
+    Public Const vbBlue As Integer = &HFF0000
+    Public Const vbKeySpace As Short = 32
+    ''' <summary>TreeView Nodes.Add's relationship to the relative node.</summary>
+    Public Const tvwFirst As Short = 0
+    Public Const tvwLast As Short = 1
+    Public Const tvwNext As Short = 2
+    Public Const tvwPrevious As Short = 3
+    Public Const tvwChild As Short = 4
     Public Const vbWindowBackground As Integer = &H80000005
     Public Const vbWindowFrame As Integer = &H80000006
 End Module
@@ -65,6 +79,19 @@ Public NotInheritable Class VBA
     ''' <summary>VB6 CDate: text as a date in the current culture (dd/mm/yyyy here).</summary>
     Public Shared Function CDate6(ByVal Expression As Object) As Date
         Return CDate(Expression)
+    End Function
+
+    ''' <summary>VBA.Format, VBA.Mid and VBA.String as the code qualifies them: Format6, Mid and String6.</summary>
+    Public Shared Function Format(ByVal Expression As Object, Optional ByVal Style As String = "", Optional ByVal FirstDayOfWeek As Integer = 0, Optional ByVal FirstWeekOfYear As Integer = 0) As String
+        Return VB6Methods.Format6(Expression, Style, FirstDayOfWeek, FirstWeekOfYear)
+    End Function
+
+    Public Shared Function Mid(ByVal Str As String, ByVal Start As Integer, Optional ByVal Length As Object = Nothing) As String
+        Return VB6Methods.Mid6(Str, Start, Length)
+    End Function
+
+    Public Shared Function [String](ByVal Number As Integer, ByVal Character As Object) As String
+        Return VB6Methods.String6(Number, Character)
     End Function
 End Class
 

@@ -191,6 +191,9 @@ Partial Public Class VB6Form
     ''' <summary>The settings of the VB6 form's drawing methods (kept for them).</summary>
     Public Property FillStyle As VBRUN.FillStyleConstants = VBRUN.FillStyleConstants.vbFSTransparent
     Public Property DrawStyle As VBRUN.DrawStyleConstants = VBRUN.DrawStyleConstants.vbSolid
+    Public Property DrawMode As VBRUN.DrawModeConstants = VBRUN.DrawModeConstants.VbCopyPen
+    ''' <summary>VB6 OLEDropMode: whether the form takes OLE drops (kept; none are taken here).</summary>
+    Public Property OLEDropMode As VBRUN.OLEDropConstants = VBRUN.OLEDropConstants.vbOLEDropNone
 
     Private _scaleMode As VBRUN.ScaleModeConstants = VBRUN.ScaleModeConstants.vbTwips
     Private _scaleWidth, _scaleHeight As Single
@@ -289,7 +292,7 @@ Partial Public Class VB6Form
 
     ''' <summary>The form's own container of components (timers made by code): they go with the form.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property ComponentsNET As IContainer
+    Public ReadOnly Property ComponentsNET As IContainer Implements IVB6ComponentContainer.ComponentsNET
         Get
             If _componentes Is Nothing Then _componentes = New Container()
             Return _componentes
@@ -355,6 +358,16 @@ Public Class VB6FormControls
             ' A user control's own parts are not the form's controls.
             If Not TypeOf c Is UserControl Then Junta(c)
         Next
+    End Sub
+
+    ''' <summary>VB6 Controls.Remove: takes the control of that name (one Controls.Add made) off the form
+    ''' and discards it.</summary>
+    Public Sub Remove(ByVal Name As String)
+        Dim achado = _lista.FirstOrDefault(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
+        If achado Is Nothing Then Throw New ArgumentException("Controle não encontrado: " & Name)
+        If achado.Parent IsNot Nothing Then achado.Parent.Controls.Remove(achado)
+        _lista.Remove(achado)
+        achado.Dispose()
     End Sub
 
     Public ReadOnly Property Count As Integer
