@@ -203,4 +203,13 @@ Friend Class TceSPForms
         End Set
     End Property
 
+    Public Shared Property frmGeraAtosPessoalAudesp As frmGeraAtosPessoalAudesp
+        Get
+            Return My.Forms.frmGeraAtosPessoalAudesp
+        End Get
+        Set(ByVal value As frmGeraAtosPessoalAudesp)
+            My.Forms.frmGeraAtosPessoalAudesp = value
+        End Set
+    End Property
+
 End Class
