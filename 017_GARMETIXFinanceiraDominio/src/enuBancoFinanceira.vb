@@ -155,4 +155,38 @@ Public Enum enuBancoFinanceira
     cpimagens = Banco_Imagens
     <Description("IMAGENS")>
     enuGeralImagens = Banco_Imagens
+    ' By the connections CP's routines open for them (modFuncoesGerais.10/.11, CriptoGlobal).
+    <Description("CPC")>
+    cpiTorravoCPA = Banco_CP
+    <Description("CPC")>
+    gDBCPODBC = Banco_CP
+    <Description("CPC")>
+    enuModuloCP = Banco_CP
+    <Description("CPE")>
+    cpiTorravoLOA = Banco_Mvto
+    <Description("CPO")>
+    cpiTorravoCPO = Banco_OR
+    <Description("CPT")>
+    cpiTorravoSAT = Banco_ST
+    <Description("CPT")>
+    enuSeguranca = Banco_ST
+    <Description("CPI")>
+    cpiTorravoCPI = Banco_TC
+    <Description("CPI")>
+    enuTotalControle = Banco_TC
+    <Description("PPA")>
+    PL = Banco_PA
+    <Description("PPA")>
+    enuModuloPA = Banco_PA
+    <Description("PPA")>
+    enuPlanodeBeneficios = Banco_PA
+    <Description("PPA")>
+    enuPlanoAposentadoria = Banco_PA
+    <Description("IACetil")>
+    enuInvestimentoAssistencial = Banco_IA
+    ' The IN database (glbDataBaseINODBC, CP's funSelecionaBancoODBC), after the numbered ones.
+    <Description("INCMS")>
+    INCMS = 10
+    <Description("INCMS")>
+    enuIN = INCMS
 End Enum
