@@ -15,5 +15,7 @@ Public Enum enumModulo
     MODULO_PLPPA = 20
     MODULO_ADM_DESPESA = 50
     MODULO_ATUALIZACAO_EXERCICIOS = 22
+    ' The CP module under the name of the module lists (modFuncoesGerais.28).
+    MODULO_CP = MODULO_CPWIN
 
 End Enum

@@ -19,5 +19,7 @@ Public Enum ControleOCP
     ControleFlexivelVinculacao = UTILIZA_PERMITE_JUSTIFICATIVA_OBRIGATORIA
     ControleFlexivel = UTILIZA_PERMITE_JUSTIFICATIVA_OPCIONAL
     Sim = UTILIZA_BLOQUEIA_PAGAMENTO
+    ' CP's name for the rule not applied.
+    NaoControla = NAO_UTILIZA
 
 End Enum

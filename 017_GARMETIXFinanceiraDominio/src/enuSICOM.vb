@@ -11,4 +11,6 @@ Public Enum enuSICOM
     ''' O SICOM é mensal: nome usado pelas ementas
     ''' </summary>
     Mensal = enuUsaSICOM
+    ' CP's name for it.
+    NaoUsaSicom = enuNaoUsaSICOM
 End Enum

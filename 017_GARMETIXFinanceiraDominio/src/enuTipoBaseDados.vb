@@ -50,4 +50,7 @@ Public Enum enuTipoBaseDados
     UG = enuBaseCentralizada
     ' The single base under the name of the FM application's test parameters (029).
     SQLServer = enuBaseAutonoma
+    ' CP's names for the centralized base (idFormaContabilizacao).
+    enuCentralizadora = enuBaseCentralizada
+    UnicoCentralizado = enuBaseCentralizada
 End Enum

@@ -23,4 +23,6 @@ Public Enum enumSistemaOrigem As Integer
     <Description("Terceiro")> STAFE = enuSistemaTerceiro
     ' The administrative system (AD), CP's default origin of a current-account check.
     <Description("GARMETIX AD")> sisAdministrativo = enuSistemaAD
+    ' CP's name for its own origin.
+    <Description("GARMETIX CP")> CP = enuSistemaCP
 End Enum
