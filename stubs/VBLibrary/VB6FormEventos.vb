@@ -292,7 +292,7 @@ Partial Public Class VB6Form
 
     ''' <summary>The form's own container of components (timers made by code): they go with the form.</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property ComponentsNET As IContainer
+    Public ReadOnly Property ComponentsNET As IContainer Implements IVB6ComponentContainer.ComponentsNET
         Get
             If _componentes Is Nothing Then _componentes = New Container()
             Return _componentes
@@ -358,6 +358,16 @@ Public Class VB6FormControls
             ' A user control's own parts are not the form's controls.
             If Not TypeOf c Is UserControl Then Junta(c)
         Next
+    End Sub
+
+    ''' <summary>VB6 Controls.Remove: takes the control of that name (one Controls.Add made) off the form
+    ''' and discards it.</summary>
+    Public Sub Remove(ByVal Name As String)
+        Dim achado = _lista.FirstOrDefault(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
+        If achado Is Nothing Then Throw New ArgumentException("Controle não encontrado: " & Name)
+        If achado.Parent IsNot Nothing Then achado.Parent.Controls.Remove(achado)
+        _lista.Remove(achado)
+        achado.Dispose()
     End Sub
 
     Public ReadOnly Property Count As Integer

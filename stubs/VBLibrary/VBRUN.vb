@@ -102,6 +102,7 @@ Public Enum VB6AppearanceConstants
     VB6_2D = 0
     v2D = 0
     cbFlat = 0
+    Flat = 0
     VB6_OCX_SUCOMCTL_FLATAPPEARANCE = 0
 End Enum
 
@@ -223,6 +224,8 @@ End Enum
         vbStartUpScreen = 2
         vbStartUpWindowsDefault = 3
         Manual = vbStartUpManual
+        vbManual = vbStartUpManual
+        _Inherit = vbStartUpWindowsDefault
     End Enum
 
     ''' <summary>What Line draws: a line, a box outline or a filled box.</summary>
@@ -261,6 +264,7 @@ End Enum
         vbArrowHourglass = 13
         vbCustom = 99
         [Default] = vbDefault
+        VB6_OCX_SUCOMCTL_DEFAULT = vbDefault
     End Enum
 
     ''' <summary>The unit of an object's own scale: the user's (ScaleWidth/ScaleHeight set by hand),
@@ -325,6 +329,7 @@ End Enum
         vbKeyReturn = 13
         vbKeyShift = 16
         vbKeyControl = 17
+        vbKeyMenu = 18
         vbKeyEscape = 27
         vbKeySpace = 32
         vbKeyPageUp = 33
@@ -336,6 +341,8 @@ End Enum
         vbKeyRight = 39
         vbKeyDown = 40
         vbKeyDelete = 46
+        vbKey0 = 48
+        vbKey9 = 57
         vbKeyA = 65
         vbKeyC = 67
         vbKeyE = 69
