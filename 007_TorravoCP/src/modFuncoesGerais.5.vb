@@ -142,7 +142,7 @@ Partial Public Module modFuncoesGerais
             glbUsaAudesp = If(clsContainerParam.FieldByName("idPlanoContasAudesp").AsInteger = 2, True, False)
 
             'SCCP0100138
-            glbUsaCronograma = If(clsContainerParam.FieldByName("idCronograma").AsInteger = enuUtilizaCronograma.enuCronogramaZerado, False, True)
+            glbUsaCronograma = If(clsContainerParam.FieldByName("idCronograma").AsInteger = enuidUtilizaCronograma.enuNaoUsaCronograma, False, True)
             glbidUtilizaCronograma = clsContainerParam.FieldByName("idCronograma").AsInteger
             glbBloqueiaCronograma = If(clsContainerParam.FieldByName("idbloqueiacronograma").AsInteger = 2, True, False)
 
