@@ -142,4 +142,9 @@ Public Enum enuCodigoGruposAssuntoPlano
   DepositoCaixaEconomicaFederal_LCI = enuCGA_ProdutoFinanceiroTitulosPublicos
   ConvenioPagamento_PoupancaPessoaFisica = enuCGA_ProdutoFinanceiroFundosInvestimento
   ConvenioPagamento_Poupanca = enuCGA_ProdutoFinanceiroOutrasAplicacoesFinanceiras
+  ' The disbursement schedule's accounts under CP's names (modFuncoesGerais.3: the available one
+  ' debited or credited against the committed or the reserved one).
+  DespesaCronogramaDesembolso = enuCGA_CronogramaDesembolsodisponivel
+  DespesaEmpenhada = enuCGA_CronogramaDesembolsoEmpenhado
+  DespesaReservada = enuCGA_CronogramaDesembolsoReservado
 End Enum
