@@ -42,6 +42,25 @@ Namespace Testes.SULib
                 banco.Close()
             End Try
         End Sub
+
+        ''' <summary>supCreateRecordset with its middle arguments left out: the rows go to the
+        ''' recordset given, or to glbSnapShot without one.</summary>
+        <Fact>
+        Public Sub ArgumentosOmitidosDoCreateRecordset()
+            Dim banco As New DAODatabase(New SqliteConnection("Data Source=:memory:"))
+            Try
+                Assert.True(supCreateRecordset("CREATE TABLE T (n INT)", , , banco))
+                Assert.True(supCreateRecordset("INSERT INTO T VALUES (7)", 0, Nothing, banco, TipoRecordset.ActionQuery, 0))
+                Dim rs As DAORecordset = Nothing
+                Assert.True(supCreateRecordset("SELECT n FROM T", , , banco, , , rs))
+                Assert.Equal(7, CInt(rs("n").Value))
+                glbSnapShot = Nothing
+                Assert.True(supCreateRecordset("SELECT n * 2 AS d FROM T", , , banco))
+                Assert.Equal(14, CInt(glbSnapShot("d").Value))
+            Finally
+                banco.Close()
+            End Try
+        End Sub
     End Class
 
     ''' <summary>modSUSQL on the program's database opened from its INI through the DSN GP (the
