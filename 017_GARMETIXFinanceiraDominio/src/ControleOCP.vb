@@ -21,5 +21,7 @@ Public Enum ControleOCP
     Sim = UTILIZA_BLOQUEIA_PAGAMENTO
     ' CP's name for the rule not applied.
     NaoControla = NAO_UTILIZA
+    ' The automatic control: a break in the order always blocks the payment (CPGeralss).
+    Automatico = UTILIZA_BLOQUEIA_PAGAMENTO
 
 End Enum

@@ -24,4 +24,7 @@ Public Enum TipoDocumentoEnumerador
     ' Names used by the chronological order of payments.
     Empenho = EmpenhoOrcamentario
     RestosAPagar = EmpenhoRestos
+    ' No type given yet (an unfilled field): CP refuses such a payment.
+    <Description("Nenhum")>
+    Nenhum = 0
 End Enum
