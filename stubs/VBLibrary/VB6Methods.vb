@@ -262,6 +262,11 @@ End Module
 Public Class VB6Screen
     Friend Shared ReadOnly Instance As New VB6Screen
 
+    ''' <summary>The screen as a program builds it (as VB6Forms, for its program): the machine's screen
+    ''' whatever the program.</summary>
+    Public Sub New(Optional ByVal programa As System.Reflection.Assembly = Nothing)
+    End Sub
+
     Public ReadOnly Property TwipsPerPixelX As Single
         Get
             Return VB6Support.TwipsPerPixelX
