@@ -19,5 +19,9 @@ Public Enum ControleOCP
     ControleFlexivelVinculacao = UTILIZA_PERMITE_JUSTIFICATIVA_OBRIGATORIA
     ControleFlexivel = UTILIZA_PERMITE_JUSTIFICATIVA_OPCIONAL
     Sim = UTILIZA_BLOQUEIA_PAGAMENTO
+    ' CP's name for the rule not applied.
+    NaoControla = NAO_UTILIZA
+    ' The automatic control: a break in the order always blocks the payment (CPGeralss).
+    Automatico = UTILIZA_BLOQUEIA_PAGAMENTO
 
 End Enum
