@@ -78,6 +78,8 @@ Public Enum enuUF As Short
     ' property number (the same rule stands on enuUF.RS in its Grava and in 016's representative screen),
     ' and the state whose Grava requires the number typed in the extra address panel (MG).
     <EnumValue("RS", "Rio Grande do Sul")> AltoJequitiba = RS : <EnumValue("MG", "Minas Gerais")> SaoJoaquimDeBicas = MG
+    ' No file gives Tapira's number (a municipality, after the 27 states).
+    <EnumValue("MG", "Minas Gerais")> Tapira = 28
 End Enum
 
 ''' <summary>
@@ -202,6 +204,10 @@ Public Enum enuTipoPedidoEmpenhoNovo As Integer
     PedidoEmpenhoComplementar = Complementar
     ' The reserve repository's name for a price registry's request (it comes through a requisition).
     RequisicaoRegistroPreco = Requisicao
+    ' No file gives the numbers of these: the two automatic requests and the creditor's compensation.
+    Automatico_NovoProgramado = 5
+    Automatico_RegistroPreco = 6
+    COMPENSACAO_CREDOR = 7
 End Enum
 
 ''' <summary>

@@ -592,6 +592,9 @@ Public Module modEnuProcessoLC
     AlienacaoBemTomadaPreco = ALIENACAO_BENS_TOMADA_PRECO
     <EnumValue("Pregão")>
     PregaoEletronico = PREGAO
+    ' The expense-link parameters' name for the leilão.
+    <EnumValue("Leilão")>
+    LeilaoOal = LEILAO
     ' More names LC's callers use. The Banco do Brasil portal's pregões are pregões; its external
     ' price registry asks the same edital fields as a concorrência.
     <EnumValue("Pregão")>

@@ -14,6 +14,10 @@ Public Enum EnumStatusDocumentoDigital
     ' The attachments screen's name for the signers' wait (its status text "Aguardando Assinantes").
     AguardandoAssinantes = AguardandoSignatarios
 
+    ' No file gives the numbers of these two: a document removed from the list, and one signed in Sigedoc.
+    Excluido = 7
+    AssinadoSigedoc = 8
+
 End Enum
 
 ''' <summary>

@@ -10,4 +10,12 @@ Partial Public Class clsFonteReferenciaTCE
         FonteReferenciaPropria = clsTceMg.enuOrigemCadastroFontesReferencia.CadastroEspecificoFontesReferencia
     End Enum
 
+    ''' <summary>
+    ''' The materials screen's source of the works' materials catalogue, after 016's enuTipoFonteReferencia (1 to 4).
+    ''' </summary>
+    Public Enum enuTipoFonteReferencia As Short
+        ' No file gives its number.
+        CatalogoMateriaisObras = 5
+    End Enum
+
 End Class

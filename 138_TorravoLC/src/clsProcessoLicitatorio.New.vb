@@ -74,4 +74,11 @@ Partial Public Class clsProcessoLicitatorio
         PorValor = ValorFixo
     End Enum
 
+    ''' <summary>
+    ''' The modality as the INSCON item repository names it through the process: the electronic one is the pregão eletrônico.
+    ''' </summary>
+    Public Enum enumTipoModalidade
+        Eletrônica = enuTipoModalidade.PregaoEletronico
+    End Enum
+
 End Class

@@ -5,4 +5,7 @@ Public Enum enuEventoFuncionalidade
     Inclusao = 1
     Alteracao = 2
     Exclusao = 3
+    ' No file gives the numbers of the rectification events.
+    Retificacao = 4
+    Retificacao_Remocao = 5
 End Enum

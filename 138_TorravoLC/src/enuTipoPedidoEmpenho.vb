@@ -9,4 +9,6 @@ Public Enum enuTipoPedidoEmpenho
     NORMAL = PedidoEmpenho
     Empenho = PedidoEmpenho
     Requisicao = 3
+    ' No file gives this number (4 to 7 are taken in enuTipoPedidoEmpenhoNovo, whose codes these share).
+    EmpenhoAdesao = 8
 End Enum
