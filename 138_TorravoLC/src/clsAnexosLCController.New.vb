@@ -5,4 +5,11 @@ Partial Public Class clsAnexosLCController
     Private Const DocumentoChecked As Integer = SULibrary.enuAnexadoDesanexado.Adicionar
     Private Const DocumentoUnchecked As Integer = SULibrary.enuAnexadoDesanexado.Remover
 
+    ''' <summary>
+    ''' Sends the current attachment of the contract for electronic signature (the form's send of one row).
+    ''' </summary>
+    Public Sub EnviarParaAssinaturaEletronicaContrato()
+        form.EnviarDocumentoCorrenteParaAssinatura()
+    End Sub
+
 End Class

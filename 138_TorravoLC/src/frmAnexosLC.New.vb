@@ -228,6 +228,10 @@ Partial Public Class frmAnexosLC
     ''' marked rows). A row never sent has nothing to cancel.
     ''' </summary>
     Private Sub CancelarDocumentoDigital(ByVal tela As frmASGenericProgress)
+        ' Only the rows the first pass listed (AdicionarDocumentoDigitalParaListaAssinatura); each is taken off the list.
+        Dim listado = glfDocumentosAssinatura.Find(Function(d) d.IDDocumento = glfAnexos.FieldByName("PKID_Documento").AsInteger)
+        If listado Is Nothing Then Exit Sub
+        glfDocumentosAssinatura.Remove(listado)
         Dim chave = clsDocumentoDigitalRepository.RetornaChavePorDocumentoDigitalAtivo(glfAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger)
         If chave = "" Then Exit Sub
         tela.Status("Cancelando documento " & glfAnexos.FieldByName("NM_ARQUIVO").AsString)
@@ -242,6 +246,67 @@ Partial Public Class frmAnexosLC
         If chave = "" Then Exit Sub
         tela.Status("Consultando documento " & glfAnexos.FieldByName("NM_ARQUIVO").AsString)
         Controller.EventoDocumentoDigital(glfAnexos.FieldByName("NM_ARQUIVO").AsString, Sub() clsDocumentoDigital.ObterStatus(chave))
+    End Sub
+
+    ' The marked rows with a digital document that a cancel's first pass lists for its second pass.
+    Private glfDocumentosAssinatura As New List(Of clsArquivoEnviar)
+
+    ''' <summary>
+    ''' Lists the current row (a copy of it) when it is marked and has a digital document.
+    ''' </summary>
+    Private Sub AdicionarDocumentoDigitalParaListaAssinatura()
+        If Not Controller.DocumentoMarcado OrElse glfAnexos.FieldByName("ID_DOCUMENTODIGITAL").AsInteger = 0 Then Exit Sub
+        Dim arq As New clsArquivoEnviar()
+        arq.CarregaDadosAnexo(glfAnexos)
+        glfDocumentosAssinatura.Add(arq)
+    End Sub
+
+    ''' <summary>
+    ''' Sends the current row's document for electronic signature, as the send of the marked rows does.
+    ''' </summary>
+    Friend Sub EnviarDocumentoCorrenteParaAssinatura()
+        Dim idDocumento = glfAnexos.FieldByName("PKID_Documento").AsInteger
+        Dim fullFileName = LeDocumentoEGravaNoDiretorio(idDocumento, glfAnexos.FieldByName("IN_COMPACTADO").AsBoolean)
+        EnviarArquivoParaAssinatura(fullFileName, "file.pdf", idDocumento)
+    End Sub
+
+    ''' <summary>
+    ''' Publishes a file of the entity's contract (cdTipo 3) or amendment (cdTipo 4) in the signing
+    ''' service with the contract's signers (clsDocumentoDigital.Publicar, which records it).
+    ''' </summary>
+    Private Sub EnviarArquivoParaAssinatura(ByVal arquivo As String, ByVal nomeArquivo As String, ByVal idDocumento As Integer)
+        Dim tipo = glfEntidade.FieldByName("cdTipo").AsInteger
+        Dim contrato As New clsContrato
+        If (tipo <> 3 And tipo <> 4) OrElse Not contrato.InicializaContainer(glfEntidade.FieldByName("ugContrato").AsShort, glfEntidade.FieldByName("dtAnoContrato").AsInteger, glfEntidade.FieldByName("nrContrato").AsInteger) Then
+            modTrataErrosCompat.LancaMsgInterrupcao("Somente documentos de contrato ou de termo aditivo são enviados para assinatura eletrônica.")
+        End If
+
+        Dim idTermoAditivo As Integer = 0
+        If tipo = 4 Then
+            Dim termoAditivo As New clsTermoAditivo()
+            If termoAditivo.Inicializa(contrato.dtAnoInstrumentoContratual, contrato.nrInstrumentoContratual, contrato.cdUnidadeGestora, glfEntidade.FieldByName("nrTermoAditivo").AsInteger) Then idTermoAditivo = termoAditivo.ID
+        End If
+
+        Dim msgValidacao As New Text.StringBuilder
+        Dim assinantes = CarregarAssinantes(contrato.PKID, idTermoAditivo, msgValidacao)
+        If assinantes.Count = 0 Then
+            modTrataErrosCompat.LancaMsgInterrupcao("Nenhum assinante válido para o documento." & Environment.NewLine & msgValidacao.ToString())
+        End If
+
+        Dim municipio As New clsMunicipio()
+        municipio.Busca(glbPrefeitura.cdMunicipio, glbPrefeitura.cdPais, glbPrefeitura.cdUF)
+
+        Dim documento As New clsEnvioDocumentoDigital With {
+            .produto = "LC",
+            .municipio = CStr(municipio.CodigoIBGE),
+            .entidade = glbPrefeitura.nmPrefeitura,
+            .cnpj_entidade = glbPrefeitura.CNPJ,
+            .nome_documento = nomeArquivo,
+            .numero_documento = CStr(contrato.nrInstrumentoContratual),
+            .exercicio = CStr(contrato.dtAnoInstrumentoContratual),
+            .assinantes = assinantes}
+
+        clsDocumentoDigital.Publicar(documento, arquivo, idDocumento)
     End Sub
 
     Partial Private Class clsArquivoEnviar

@@ -101,4 +101,19 @@ Partial Public Module modLCLIB
         Return If(locEsperado > 999998, "", CStr(locEsperado))
     End Function
 
+    ''' <summary>
+    ''' Finds a contract's readjustment (REAJUSTE) by the contract, the amendment's number and the year of
+    ''' its authorization (the year GravaReajuste numbers it in): its PKID in parPKIDReajuste (0 when there is
+    ''' none). True when found.
+    ''' </summary>
+    Public Function funVerificaReajuste(ByVal parAnoContrato As Integer, ByVal parNrContrato As Integer, ByVal parCdUnidadeGestora As Integer,
+                                        ByRef parPKIDReajuste As Integer, ByVal parNrTermoAditivo As Integer, ByVal parAnoAutorizacao As Integer,
+                                        ByVal parTpInstrumentoContratual As Short) As Boolean
+        Dim valor As Object = supValorSQLParametros("SELECT PKID FROM REAJUSTE WHERE dtAnoInstrumentoContratual = ? AND nrInstrumentoContratual = ?" &
+                                                    " AND cdUnidadeGestora = ? AND nrTermoAditivo = ? AND dtAnoAutorizacao = ? AND tpInstrumentoContratual = ?",
+                                                    Nothing, parAnoContrato, parNrContrato, parCdUnidadeGestora, parNrTermoAditivo, parAnoAutorizacao, parTpInstrumentoContratual)
+        parPKIDReajuste = If(valor Is Nothing, 0, CInt(valor))
+        Return parPKIDReajuste > 0
+    End Function
+
 End Module
