@@ -1144,12 +1144,6 @@ Public Module modSUInformacoes
     Public Const sutgrVListTypeCombo As SUGridVListType = SUGridVListType.Combo
     Public Const sugScrollbarNone As SUGridScrollBar = SUGridScrollBar.None
     Public Const csNone As SUGridScrollBar = SUGridScrollBar.None
-
-    ''' <summary>The mask's settings under the names the programs give them.</summary>
-    Public Const SUALIGN_LEFT_JUSTIFY As SUMaskAlignment = SUMaskAlignment.Left
-    Public Const SUDATA_NUMERIC_INTEGER As SUMaskDataType = SUMaskDataType.uscNumeric
-    Public Const SUDATA_NUMERIC_FLOAT As SUMaskDataType = SUMaskDataType.uscNumeric
-    Public Const SUSCROLL_NONE As SUMaskScrollbars = SUMaskScrollbars.None
 End Module
 
 ''' <summary>What a column allows while its cells are edited (SUGrid.ColumnEditAttributes):

@@ -774,4 +774,10 @@ Public Class SUMask
             MyBase.Height = VB6Support.TwipsToPixelsY(value)
         End Set
     End Property
+
+    ''' <summary>VB6 Move: Left, Top, Width, Height in twips; one left out stays.</summary>
+    Public Shadows Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
+        SetBounds(VB6Support.TwipsToPixelsX(Left), If(Single.IsNaN(Top), MyBase.Top, VB6Support.TwipsToPixelsY(Top)),
+                  If(Single.IsNaN(Width), MyBase.Width, VB6Support.TwipsToPixelsX(Width)), If(Single.IsNaN(Height), MyBase.Height, VB6Support.TwipsToPixelsY(Height)))
+    End Sub
 End Class
