@@ -5,12 +5,19 @@ Imports System.Windows.Forms
 Public Enum enuImagemProgresso
     enuAguarde = 0
     enuAmpulheta = enuAguarde
+    Relogio = enuAguarde
+    siAmpulheta = enuAguarde
+    siTrocaDisco = enuAguarde
     Ampulheta = enuAguarde
     ''' <summary>A process running (with its bar).</summary>
     Progresso = 1
     integraImagem = Progresso
+    ''' <summary>The personnel system's picture, large (the work's progress shown).</summary>
+    enuGESTAOPESSOAGrande = Progresso
     ExpressoMP = 2
     AS_img_preto_branco = 3
+    ''' <summary>No picture.</summary>
+    siSemImagem = 4
 End Enum
 
 ''' <summary>

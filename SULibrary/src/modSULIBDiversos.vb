@@ -32,8 +32,8 @@ Partial Public Module modSULIB
 
     ''' <summary>Opens the look-up window over the shared query (glbSQL, or glbNomeTabela's rows);
     ''' True when the user picked a row (its values in glbItemSelect).</summary>
-    Public Function supConsultaTabela(Optional ByVal parNome As Object = Nothing, Optional ByVal parBanco As VBLibrary.DAODatabase = Nothing) As Boolean
-        Return supConsultaTabela2(If(parNome Is Nothing, "", CStr(parNome)), glbSQL, 0, parBanco)
+    Public Function supConsultaTabela(Optional ByVal parNome As Object = Nothing, Optional ByVal parBanco As Object = Nothing) As Boolean
+        Return supConsultaTabela2(If(parNome Is Nothing, "", CStr(parNome)), glbSQL, 0, TryCast(parBanco, VBLibrary.DAODatabase))
     End Function
 
     ''' <summary>Opens the look-up window over a container's rows (parLargura twips wide, 0 for the
@@ -130,6 +130,16 @@ Public Class clsSeguranca
     ''' here, so there are none to administer (the user is told).</summary>
     Public Sub AdministraGruposeUsuarios()
         supSMsgBox("A administração de usuários e grupos não está disponível nesta instalação.", MsgBoxStyle.Information)
+    End Sub
+
+    ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
+    Public Function VerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False) As Boolean
+        Return supVerificaLicencaUso(parSilencioso)
+    End Function
+
+    ''' <summary>Configuring the licence: nothing is registered here and every licence check keeps refusing; the user is told unless parSilencioso.</summary>
+    Public Sub ConfiguraLicencaUso(Optional ByVal parSilencioso As Boolean = False)
+        If Not parSilencioso Then supSMsgBox("Não há licença de uso válida para este sistema.", MsgBoxStyle.Critical)
     End Sub
 
     ''' <summary>Registering a licence key: no key is registered here and every licence check keeps

@@ -172,6 +172,12 @@ Partial Public Class VB6Form
         End Set
     End Property
 
+    ''' <summary>VB6 Move: Left, and Top, Width and Height when given, in twips (an MDI child within the
+    ''' MDI window's client area).</summary>
+    Public Sub Move(ByVal Left As Single, Optional ByVal Top As Single = Single.NaN, Optional ByVal Width As Single = Single.NaN, Optional ByVal Height As Single = Single.NaN)
+        MoveTw(Me, Left, Top, Width, Height)
+    End Sub
+
     ''' <summary>VB6 SetFocus of a form: makes it the active form.</summary>
     Public Sub SetFocus()
         MyBase.Activate()
@@ -358,6 +364,16 @@ Public Class VB6FormControls
             ' A user control's own parts are not the form's controls.
             If Not TypeOf c Is UserControl Then Junta(c)
         Next
+    End Sub
+
+    ''' <summary>VB6 Controls.Remove: takes the control of that name (one Controls.Add made) off the form
+    ''' and discards it.</summary>
+    Public Sub Remove(ByVal Name As String)
+        Dim achado = _lista.FirstOrDefault(Function(c) String.Equals(c.Name, Name, StringComparison.OrdinalIgnoreCase))
+        If achado Is Nothing Then Throw New ArgumentException("Controle não encontrado: " & Name)
+        If achado.Parent IsNot Nothing Then achado.Parent.Controls.Remove(achado)
+        _lista.Remove(achado)
+        achado.Dispose()
     End Sub
 
     Public ReadOnly Property Count As Integer
