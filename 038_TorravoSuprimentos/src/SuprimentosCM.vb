@@ -32,19 +32,21 @@ Imports SULibrary.JalbeniaInfra
 #If COMANDOS_LC_PP Then
 				Case "PP_DemonstrativoPatrimonial"
 					clsPP_DemonstrativoPatrimonialService.Executa(cliente, retorno)
+#End If
 				Case "LC_ExclusaoIntegracaoEmpenho"
 					clsLC_ExclusaoIntegracaoEmpenhoService.Executa(cliente, retorno)
+#If COMANDOS_LC_PP Then
 				Case "LC_RetornarProcessoCarona"
 					Return clsLC_RetornarInformacoesProcessoCaronaService.Executa(cliente, retorno)
 				Case "LC_RetornarProcessoConsorcioPublico"
 					Return clsLC_RetornarInformacoesProcessoConsorcioPublicoService.Executa(cliente, retorno)
+#End If
 				Case "LC_BuscaDadosProcessoAdm1Doc"
 					clsLC_BuscaDadosProcessoAdm1Doc.Executa(cliente, retorno)
 				Case "LCRetornaNumeroEditalEsfinge"
 					Return clsLC_RetornaNumeroEditalEsfinge.Executa(cliente, retorno)
 				Case "LCRetornaNumeroContratoEsfinge"
 					Return clsLC_RetornaNumeroContratoEsfinge.Executa(cliente, retorno)
-#End If
 				Case Else
 					retorno.Fields("Retorno").AsString = String.Format("Comando {0} não encontrado.", cliente.FieldByName("Comando").AsString)
 					Return False

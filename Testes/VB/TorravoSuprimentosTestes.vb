@@ -65,6 +65,31 @@ Namespace Testes.Suprimentos
         End Sub
 
         <Fact>
+        Public Sub ComandoLCDevolveNumeroDoEditalEsfinge()
+            _banco.Execute("CREATE TABLE PROCESSOLICITATORIO (PKID INT, dtAnoProcesso INT, nrProcesso INT)")
+            _banco.Execute("CREATE TABLE PROCESSOLICITATORIO_COMPLEMENTO (FK_PROCESSOLICITATORIO INT, NUMERO_EDITAL_ESFINGE VARCHAR(20))")
+            _banco.Execute("INSERT INTO PROCESSOLICITATORIO VALUES (1, 2024, 7), (2, 2024, 8)")
+            _banco.Execute("INSERT INTO PROCESSOLICITATORIO_COMPLEMENTO VALUES (1, 'ED-07'), (2, NULL)")
+            Dim comando = CType(CType(New SuprimentosServico, IServico).CriaComando("Suprimentos"), IComando2)
+            For Each caso In {(7, "ED-07"), (8, "8/2024")}
+                Dim dados = Pedido("LCRetornaNumeroEditalEsfinge")
+                dados.Fields("ANO_PROCESSO").AsInteger = 2024
+                dados.Fields("NUMERO_PROCESSO").AsInteger = caso.Item1
+                Dim resposta As New clsContainer
+                Assert.True(comando.Executa(dados, resposta))
+                Assert.Equal(caso.Item2, resposta.FieldByName("NUMERO_EDITAL_ESFINGE").AsString)
+            Next
+            Dim busca = Pedido("LC_BuscaDadosProcessoAdm1Doc")
+            busca.Fields("dtAnoExercicio").AsShort = 2024
+            busca.Fields("dtAnoProcesso").AsShort = 2024
+            busca.Fields("nrProcesso").AsInteger = 9
+            Dim recusa As New clsContainer
+            recusa.Insert()
+            Assert.False(comando.Executa(busca, recusa))
+            Assert.Contains("processo licitatório 9/2024", recusa.FieldByName("Retorno").AsString)
+        End Sub
+
+        <Fact>
         Public Sub AmbienteServeOsQuatroBancosAteFinalizar()
             Dim ambiente As IAmbiente = New SuprimentosAmbiente
             ambiente.Inicializa("SUPRIMENTOS.INI")
