@@ -30,7 +30,7 @@ Namespace Testes.TorravoLC
             glbDataBaseODBC = Nothing : glbDatabase = Nothing
         End Sub
 
-        <Fact(Skip:="VB6MSFlexGrid.AddItem(item, -1) throws in stubs/VBLibrary: request vb/lc-test-01")>
+        <Fact>
         Public Sub SistemaInicializadoEJanelaDosProcessosComSeusMenus()
             Global.AS.Comum.clsInicializacaoSistema.Inicializa()
             Assert.True(supExecutaSQL("DROP TABLE IF EXISTS Parametros; CREATE TABLE Parametros (NrSerie VARCHAR(20))"))

@@ -123,10 +123,10 @@ Public Class VB6MSFlexGrid
         End Set
     End Property
 
-    ''' <summary>Adds a row at Index (the end when missing) with the item's tab-separated texts in
+    ''' <summary>Adds a row at Index (the end when missing or -1) with the item's tab-separated texts in
     ''' its cells from the first column.</summary>
     Public Sub AddItem(ByVal Item As String, Optional ByVal Index As Object = Nothing)
-        Dim i = If(Index Is Nothing, MyBase.Rows.Count, CInt(Index))
+        Dim i = If(Index Is Nothing OrElse CInt(Index) = -1, MyBase.Rows.Count, CInt(Index))
         If i < 0 OrElse i > MyBase.Rows.Count Then Throw New ArgumentException("Subscript out of range")
         MyBase.Rows.Insert(i, 1)
         Dim textos = If(Item, "").Split(ControlChars.Tab)
