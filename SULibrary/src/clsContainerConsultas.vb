@@ -63,6 +63,107 @@ Partial Public Class clsContainer
         Return String.Join("'", partes)
     End Function
 
+    ' The filter by field values: the fields named in FilterFields, their values in Filter's
+    ' row, each compared with its operator (equal unless set).
+    Private _filtro As clsContainer
+    Private ReadOnly _operadoresFiltro As New Dictionary(Of String, enuContainerComparisonOperator)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>The fields (comma-separated) FilterApply compares; Filter then holds one row with
+    ''' these fields for the values.</summary>
+    Public Property FilterFields As String
+        Get
+            Return If(_filtro Is Nothing, "", String.Join(",", Enumerable.Range(1, _filtro.FieldCount).Select(Function(i) _filtro.Field(i).Name)))
+        End Get
+        Set(value As String)
+            _filtro = New clsContainer
+            _operadoresFiltro.Clear()
+            For Each nome In If(value, "").Split(","c).Select(Function(c) c.Trim()).Where(Function(c) c <> "")
+                _filtro.AddField(nome, If(FieldExists(nome), TipoCampo(_tabela.Columns(nome).Ordinal), enuContainerDataType.ctnString))
+            Next
+            _filtro.Insert()
+        End Set
+    End Property
+
+    ''' <summary>The values FilterApply compares the FilterFields with (one row).</summary>
+    Public ReadOnly Property Filter As clsContainer
+        Get
+            If _filtro Is Nothing Then FilterFields = ""
+            Return _filtro
+        End Get
+    End Property
+
+    ''' <summary>How FilterApply compares the field with its value in Filter.</summary>
+    Public Property FilterComparisonOperator(ByVal parCampo As String) As enuContainerComparisonOperator
+        Get
+            Dim operador As enuContainerComparisonOperator
+            Return If(_operadoresFiltro.TryGetValue(parCampo, operador), operador, enuContainerComparisonOperator.ctnEqual)
+        End Get
+        Set(value As enuContainerComparisonOperator)
+            _operadoresFiltro(parCampo) = value
+        End Set
+    End Property
+
+    ''' <summary>Keeps only the rows whose FilterFields compare with Filter's values as their
+    ''' operators say (all of them), as FilterApplyWhere does with that condition.</summary>
+    Public Sub FilterApply()
+        Dim condicoes As New List(Of String)
+        For i = 1 To Filter.FieldCount
+            Dim campo = _filtro.Field(i)
+            Dim nome = "[" & campo.Name & "]"
+            Dim valor = campo.Value
+            Select Case FilterComparisonOperator(campo.Name)
+                Case enuContainerComparisonOperator.ctnNotEqual : condicoes.Add(nome & " <> " & LiteralFiltro(valor))
+                Case enuContainerComparisonOperator.ctnGreaterThan : condicoes.Add(nome & " > " & LiteralFiltro(valor))
+                Case enuContainerComparisonOperator.ctnLessThan : condicoes.Add(nome & " < " & LiteralFiltro(valor))
+                Case enuContainerComparisonOperator.ctnGreaterEqual : condicoes.Add(nome & " >= " & LiteralFiltro(valor))
+                Case enuContainerComparisonOperator.ctnLessEqual : condicoes.Add(nome & " <= " & LiteralFiltro(valor))
+                Case enuContainerComparisonOperator.ctnStartsLike : condicoes.Add("CONVERT(" & nome & ", 'System.String') LIKE " & LiteralFiltro(ParaLike(valor) & "*"))
+                Case enuContainerComparisonOperator.ctnLike : condicoes.Add("CONVERT(" & nome & ", 'System.String') LIKE " & LiteralFiltro("*" & ParaLike(valor) & "*"))
+                Case enuContainerComparisonOperator.ctnEndsLike : condicoes.Add("CONVERT(" & nome & ", 'System.String') LIKE " & LiteralFiltro("*" & ParaLike(valor)))
+                Case enuContainerComparisonOperator.ctnListHas, enuContainerComparisonOperator.ctnListHasNot
+                    Dim itens = Convert.ToString(valor).Split(";"c, ","c).Select(Function(x) x.Trim()).Where(Function(x) x <> "").Select(Function(x) LiteralFiltro(x, TipoCampo(_tabela.Columns(campo.Name).Ordinal))).ToArray()
+                    Dim lista = nome & " IN (" & If(itens.Length = 0, "NULL", String.Join(", ", itens)) & ")"
+                    condicoes.Add(If(FilterComparisonOperator(campo.Name) = enuContainerComparisonOperator.ctnListHas, lista, "NOT (" & lista & ")"))
+                Case Else : condicoes.Add(nome & " = " & LiteralFiltro(valor))
+            End Select
+        Next
+        FilterApplyWhere(String.Join(" AND ", condicoes))
+    End Sub
+
+    ''' <summary>Brings back the rows a filter kept out (no filter).</summary>
+    Public Sub FilterClear()
+        FilterApplyWhere("")
+    End Sub
+
+    ''' <summary>The number of rows (Count).</summary>
+    Public ReadOnly Property RecCount As Integer
+        Get
+            Return Count
+        End Get
+    End Property
+
+    ''' <summary>Ends the use of the container: its rows and filter go.</summary>
+    Public Sub Close()
+        _linhasFiltradas = Nothing
+        _condicaoFiltro = ""
+        DeleteAll()
+    End Sub
+
+    ' A value written in a DataTable expression (dates #...#, numbers invariant, texts quoted).
+    Private Shared Function LiteralFiltro(ByVal parValor As Object, Optional ByVal parTipo As enuContainerDataType = 0) As String
+        If parValor Is Nothing OrElse IsDBNull(parValor) Then Return "NULL"
+        If parTipo = enuContainerDataType.ctnInteger OrElse parTipo = enuContainerDataType.ctnCurrency Then parValor = Val(Convert.ToString(parValor).Replace(",", "."))
+        If TypeOf parValor Is Date Then Return "#" & CDate(parValor).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
+        If TypeOf parValor Is Boolean Then Return If(CBool(parValor), "True", "False")
+        If TypeOf parValor Is String Then Return "'" & CStr(parValor).Replace("'", "''") & "'"
+        Return Convert.ToString(parValor, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ' A text taken literally inside LIKE ([*], [%], []] as DataTable expressions escape them).
+    Private Shared Function ParaLike(ByVal parValor As Object) As String
+        Return Regex.Replace(Convert.ToString(parValor), "[\*%\[\]]", "[$0]")
+    End Function
+
     ''' <summary>The 1-based position of the field (for Field), 0 when there is none.</summary>
     Public Function FieldIndex(ByVal parNome As String) As Integer
         Return If(_tabela.Columns.Contains(parNome), _tabela.Columns(parNome).Ordinal + 1, 0)
@@ -130,6 +231,13 @@ Partial Public Class clsContainerField
         Set(value As String)
             _container.DefineFormula(Name, value)
         End Set
+    End Property
+
+    ''' <summary>The value as text, without the spaces around it.</summary>
+    Public ReadOnly Property TrimString As String
+        Get
+            Return AsString.Trim()
+        End Get
     End Property
 End Class
 

@@ -29,4 +29,8 @@ Public Enum TipoPlataforma
     Oracle = enuPlataforma.Oracle
     ''' <summary>PostgreSQL, which no database here is.</summary>
     POSTGRES = 4
+    ''' <summary>The local database (no connect) and the server's, under other names.</summary>
+    dsPlataformaLocal = enuPlataforma.Access
+    DataEnvironment = enuPlataforma.Access
+    dsPlataformaRemota = enuPlataforma.SQLServer
 End Enum

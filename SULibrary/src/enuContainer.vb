@@ -866,6 +866,7 @@ Public Enum enuContainerComparisonOperator
     NotContainsList = ctnListHasNot
     ComparisonO_Like = ctnLike
     constanteIgual = ctnEqual
+    coNotEqualTo = ctnNotEqual
 End Enum
 
 ''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>

@@ -59,4 +59,9 @@ Partial Public Module modSUCRYPTO
         End Using
     End Function
 
+    ''' <summary>The same hash under the name GP's callers give it.</summary>
+    Public Function supComputaSHA1(ByVal parTexto As String) As String
+        Return supComputaSHA1Hex(parTexto)
+    End Function
+
 End Module

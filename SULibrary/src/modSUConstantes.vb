@@ -786,6 +786,136 @@ Public Module modSUConstantes
     Public Const TIPO_ODBC As Integer = 0
     Public Const tpRead As TipoRecordset = TipoRecordset.dbOpenSnapshot
     Public Const AbrirRegistros As TipoRecordset = TipoRecordset.dbOpenDynaset
+    ' GP parts 068-126's names (gp-07x-01, gp-09x-01, gp-10x-01, gp-11x-01, gp-064-07): options (none), except
+    ' 128 (no message on an error, DAO's dbFailOnError).
+    Public Const cmNomeDeTabela As Integer = 0
+    Public Const cmODBCNoPrompt As Integer = 0
+    Public Const giViewSQL As Integer = 0
+    Public Const giNone As Integer = 0
+    Public Const DADOS_EXECSQL As Integer = 0
+    Public Const DADOS_NAOEXIBE_MSG_ERRO As Integer = 128
+    Public Const CONSULTASQL_READONLY As Integer = 0
+    Public Const SQL_USARONLYFORWARD As Integer = 0
+    Public Const RDO_FORWARD_ONLY As Integer = 0
+    Public Const djwOLEDB_Rápido As Integer = 0
+    Public Const tpConsultaPadrao As Integer = 0
+    Public Const snpRecordsetZERO As Integer = 0
+    ' Kinds of recordset.
+    Public Const tyRecOpenDynamic As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const tyRecOpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const tpDadosNaoTotalizados As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const AbreEstatico As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TabelaReadOnly As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TipoSomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const RECORDSET_TYPE_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
+    Public Const SQL_OPEN_FORWARD As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const OLE_BIND_PARAM As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const Recordset_DataBaseEmpresa As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const Recordset_DataBaseWork As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TipoRecordsetSNAP As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TipoRecordsetDAO As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const abErrorNoneOrAllIfMultipleFetch As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TP_SQLSERVER As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const sndOpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
+    Public Const rdOpenKeyset As TipoRecordset = TipoRecordset.dbOpenDynaset
+    ''' <summary>"Create no recordset": its callers pass Not of it, a read-only recordset.</summary>
+    Public Const snpNaoCriarRecordset As Integer = Not CInt(TipoRecordset.dbOpenSnapshot)
+    ' Platforms (glbPlataforma).
+    Public Const DB_MICROSOFT As Integer = enuPlataforma.Access
+    Public Const DB_SQLSERVER As Integer = enuPlataforma.SQLServer
+    Public Const TP_JETENGINE As Integer = enuPlataforma.Access
+    Public Const plMicrosoftAccess As Integer = enuPlataforma.Access
+    Public Const plMicrosoftSQLServer As Integer = enuPlataforma.SQLServer
+    Public Const udtSQLSERVER As Integer = enuPlataforma.SQLServer
+    Public Const ePlatAccess As Integer = enuPlataforma.Access
+    Public Const ACCESS As Integer = enuPlataforma.Access
+    Public Const SQLSERVER As Integer = enuPlataforma.SQLServer
+    Public Const ORACLE As Integer = enuPlataforma.Oracle
+    ' supVerificaErro's answers: 1 retry (Resume), 2 the error was shown (clear the form or leave);
+    ' 3 (leave the routine) is never given.
+    Public Const cmResume As Integer = SULError.suBloqueio
+    Public Const cmResumeNext As Integer = SULError.suErroGeral
+    Public Const CORRIGIDO As Integer = SULError.suBloqueio
+    Public Const CANCELADO As Integer = SULError.suErroGeral
+    Public Const RetryErr As Integer = SULError.suBloqueio
+    Public Const [RESUME] As Integer = SULError.suBloqueio
+    Public Const PASSAR As Integer = SULError.suErroGeral
+    Public Const RESUME_NEXT As Integer = 3
+    Public Const csmResume As Integer = SULError.suBloqueio
+    Public Const csmExit As Integer = SULError.suErroGeral
+    Public Const SU_RESUMIR As Integer = SULError.suBloqueio
+    Public Const SU_TERMINAR As Integer = SULError.suErroGeral
+    Public Const SUErroResume As Integer = SULError.suBloqueio
+    Public Const SUErroLimpaFormulario As Integer = SULError.suErroGeral
+    Public Const atResume As Integer = SULError.suBloqueio
+    Public Const atResumeNext As Integer = SULError.suErroGeral
+    Public Const atExit As Integer = 3
+    Public Const RETORNA_PARA_TRATAMENTO_INICIAL As Integer = SULError.suBloqueio
+    Public Const RETORNA_PARA_TRATAMENTO_FINAL As Integer = SULError.suErroGeral
+    Public Const eRetryAction As Integer = SULError.suBloqueio
+    Public Const eUnloadForm As Integer = SULError.suErroGeral
+    Public Const retorno_errotransacao As Integer = SULError.suBloqueio
+    Public Const retorno_erroinesperado As Integer = SULError.suErroGeral
+    ' Results (supCreateRecordset's True) and VB's True/False under other names.
+    Public Const RCS_SUCCESS As Boolean = True
+    Public Const SU_SUCESSO As Boolean = True
+    Public Const FUNCAO_OK As Boolean = True
+    Public Const SENHAOK As Boolean = True
+    Public Const SUC_OK As Boolean = True
+    Public Const SUFail As Boolean = False
+    Public Const FUNCAO_FALHA As Boolean = False
+    Public Const LIGADO As Boolean = True
+    Public Const DESLIGADO As Boolean = False
+    Public Const glbTrue As Boolean = True
+    Public Const glbFalse As Boolean = False
+    Public Const RetOK As Short = -1
+    Public Const USCON_TRUE As Short = -1
+    Public Const USCON_FALSE As Short = 0
+    Public Const glbVerdadeiro As Short = -1
+    Public Const glbFalso As Short = 0
+    ''' <summary>A yes/no flag column's values (1 yes, 0 no).</summary>
+    Public Const TRUE_ORACLE As Integer = 1
+    Public Const FALSE_ORACLE As Integer = 0
+    ' Message boxes: styles and answers (VB6 MsgBox's numbers).
+    Public Const MB_ICONHAND As Integer = MsgBoxStyle.Critical
+    Public Const MB_INFORMATION As Integer = MsgBoxStyle.Information
+    Public Const MB_QUESTION As Integer = MsgBoxStyle.Question
+    Public Const MSG_CRITICAL As Integer = MsgBoxStyle.Critical
+    Public Const MSG_QUESTION As Integer = MsgBoxStyle.YesNo Or MsgBoxStyle.Question
+    Public Const eOk As Integer = MsgBoxStyle.OkOnly
+    Public Const eExclamation As Integer = MsgBoxStyle.Exclamation
+    Public Const IDYES As Integer = MsgBoxResult.Yes
+    Public Const IDNO As Integer = MsgBoxResult.No
+    ''' <summary>The question asked before a form with changes not saved is left.</summary>
+    Public Const CN_CONFIRMA_ABADONO As String = "Existem alterações não gravadas. Deseja abandoná-las?"
+    ' Check box values, keys, the double quote, a window shown normally, a modal form.
+    Public Const BST_CHECKED As Integer = 1
+    Public Const BST_UNCHECKED As Integer = 0
+    Public Const STChecked As Integer = 1
+    Public Const STUnChecked As Integer = 0
+    Public Const KEY_ESCAPE As Integer = 27
+    Public Const VK_ONCELLDELETEROW As Short = 46
+    Public Const VK_UP_A_ROW As Short = 38
+    Public Const VK_DOWN_A_ROW As Short = 40
+    Public Const DQ As String = """"
+    Public Const ASP As String = """"
+    Public Const SW_SHOWNORMAL As Integer = 1
+    Public Const FORM_MODAL As Short = 1
+    ''' <summary>A panel flooded from left to right (Threed's ssLeftToRight).</summary>
+    Public Const FLOOD_TYPE_LTOR As Integer = 1
+    ' What supTGKeyDown asks of the form, under 047's names.
+    Public Const cwZOOM As Integer = 800
+    Public Const cwLimpaCampo As Integer = 900
+    Public Const cwIncluiNovaLinha As Integer = 1000
+    Public Const cwExcluiLinha As Integer = 1100
+    Public Const cwChamaTabela As Integer = 1200
+    ' The button bar's keys.
+    Public Const ACAO_GRAVA As String = "Grava"
+    Public Const ACAO_EXCLUI As String = "Exclui"
+    Public Const ACAO_LIMPA As String = "Limpa"
+    ' Container field types.
+    Public Const cnpInteger As enuContainerDataType = enuContainerDataType.ctnInteger
+    Public Const cnpString As enuContainerDataType = enuContainerDataType.ctnString
     ''' <summary>The framework's "no date" (VB6's zero date).</summary>
     Public ReadOnly nulDataEspecial As Date = #12/30/1899#
 End Module
@@ -813,6 +943,7 @@ Public Enum TpPlataforma
     Access = enuPlataforma.Access
     SQL_Server = enuPlataforma.SQLServer
     Oracle_ODBC = enuPlataforma.Oracle
+    plaDAO = enuPlataforma.Access
 End Enum
 
 Public Enum Plataforma
@@ -822,6 +953,8 @@ Public Enum Plataforma
     SQLServer = enuPlataforma.SQLServer
     SQL_SERVER = enuPlataforma.SQLServer
     Oracle = enuPlataforma.Oracle
+    ''' <summary>The local database (104's name; an empty connect).</summary>
+    V4 = enuPlataforma.Access
 End Enum
 
 ''' <summary>Where the program's database is served: the web server's is SQL Server.</summary>
@@ -868,6 +1001,7 @@ End Enum
 Public Enum ecTipoRecordset
     snpAtualizacao = 0
     snpForward = 0
+    snpLockOptimistic = 0
 End Enum
 
 Public Enum enumSUCreateRecordsetOptions
@@ -905,6 +1039,10 @@ End Enum
 
 Public Enum RecordsetTypeEnum
     Dynaset = TipoRecordset.dbOpenDynaset
+    dbOpenTable = TipoRecordset.RS_ABRIR_TABELA
+    dbOpenDynaset = TipoRecordset.dbOpenDynaset
+    dbOpenSnapshot = TipoRecordset.dbOpenSnapshot
+    dbOpenForwardOnly = TipoRecordset.ForwardOnly
 End Enum
 
 Public Enum clsSQLRecordsetTipo
@@ -984,6 +1122,13 @@ End Enum
 ''' <summary>The platform under another name.</summary>
 Public Enum TipoBanco
     SQLServer = enuPlataforma.SQLServer
+    Access = enuPlataforma.Access
+    dbTypeACCESS = enuPlataforma.Access
+    dbTypeMSSQL = enuPlataforma.SQLServer
+    dbTypeORACLE = enuPlataforma.Oracle
+    dbTypeORACLE7 = enuPlataforma.Oracle
+    ''' <summary>The company's database, given as a query's options: none.</summary>
+    Empresa = 0
 End Enum
 
 ''' <summary>Kinds of recordset under other names.</summary>
@@ -1019,6 +1164,7 @@ End Enum
 
 Public Enum RecordsetTypeConstants
     dbOpenDynaset = 0
+    dbOpenForwardOnly = 0
 End Enum
 
 Public Enum SUCursor
@@ -1110,3 +1256,373 @@ Public Enum enuFieldType
     enuFieldSingle = enuContainerDataType.ctnCurrency
     enuFieldString = enuContainerDataType.ctnString
 End Enum
+
+' GP parts 068-126's names (gp-07x-01, gp-09x-01, gp-10x-01, gp-11x-01, gp-064-07).
+''' <summary>Options (parOpcoes) under the names of GP's callers: none.</summary>
+Public Enum ModoConcorrencia
+    dsOtimista = 0
+End Enum
+
+Public Enum enuTipoConexao
+    Empresa = 0
+End Enum
+
+Public Enum enumSUSQLPrepareStmt
+    sqlNoPrepareStmt = 0
+End Enum
+
+Public Enum OpenRecordsetType
+    Dynamicforward = 0
+    Snapshot = 0
+End Enum
+
+Public Enum EModoAcesso
+    OmenteLeitura = 0
+End Enum
+
+Public Enum geOpenRecordset
+    giTable = 0
+End Enum
+
+Public Enum TipoBusca
+    SqlServer = 0
+End Enum
+
+Public Enum bd
+    dbEMPRESA = 0
+End Enum
+
+Public Enum TipoAbertura
+    dbOpenSnapshot = 0
+End Enum
+
+''' <summary>Options of a query, and the size check of AuditaBaseDados (none).</summary>
+Public Enum TipoExecucao
+    teTODOS = 0
+    teTransacaoBPR = 0
+    teTransacaoTMP = 0
+End Enum
+
+Public Enum TipoExecSQL
+    Padrao = 0
+End Enum
+
+Public Enum OpenRecordsetOPTIONS
+    mskExecDirect = 0
+End Enum
+
+Public Enum CreateRecordsetOptionEnum
+    NO_OPTION = 0
+End Enum
+
+Public Enum enuAbreFechaTransacao
+    enuNenhum = 0
+End Enum
+
+Public Enum enuOptionBoolean
+    Falso = 0
+End Enum
+
+Public Enum SU0_AbrangenciaRecordset
+    SU9_abr_Filial = 0
+End Enum
+
+Public Enum tpBanco
+    Empresa = 0
+End Enum
+
+Public Enum enuAmbiente
+    Empresa = 0
+End Enum
+
+Public Enum TipoOpenSQL
+    SQLOpenPadrao = 0
+End Enum
+
+Public Enum TipoCreateRecordset
+    DB_OPEN_CreateRecordOptions = 0
+End Enum
+
+Public Enum enuSQLConnection
+    constReadBuffered = 0
+End Enum
+
+Public Enum TipoDeConsultaSQL
+    Padrao = 0
+End Enum
+
+Public Enum ModoAbertura
+    Leitura = 0
+End Enum
+
+Public Enum enuTipoDadosSQL
+    extSQLExecute = 0
+End Enum
+
+Public Enum enuOpenRecordset
+    snpOpenForwardOnlyTypeWithReadOnlyLocking = 0
+End Enum
+
+Public Enum enuTipoCursor
+    snpSnapshot = 0
+End Enum
+
+''' <summary>DAO's "fail on error" option (no message box; the error is kept).</summary>
+Public Enum DaoFlags
+    dbFailOnError = 128
+End Enum
+
+Namespace DAOGP
+    Public Enum OpenMode
+        dbOpenSnapshot = 0
+    End Enum
+End Namespace
+
+''' <summary>Kinds of recordset under the names of GP's callers.</summary>
+Public Enum DataSets_TypeConstants
+    dbOpenDynaset = TipoRecordset.dbOpenDynaset
+    dbOpenSnapshot = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum DatabaseRecordsetConstants
+    dbOpenDynaset = TipoRecordset.dbOpenDynaset
+    dbOpenSnapshot = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum CursorTypeConstants
+    dbOpenDynaset = TipoRecordset.dbOpenDynaset
+    dbOpenSnapshot = TipoRecordset.dbOpenSnapshot
+    dbOpenForwardOnly = TipoRecordset.ForwardOnly
+End Enum
+
+Public Enum SUS
+    snpRowSet = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum CapacidadesRecordset
+    snpwAppendOnly = TipoRecordset.dbOpenDynaset
+End Enum
+
+Public Enum enumTipoRecordset
+    TRSOpenDynasetNaoExclusivo = TipoRecordset.dbOpenDynaset
+    TRSOpenSnapshot = TipoRecordset.dbOpenSnapshot
+    TRSOpenSnapshotNaoExclusivo = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum enumTipoRs
+    Snapshot = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum enuTipoLock
+    snpLockReadOnly = TipoRecordset.dbOpenSnapshot
+End Enum
+
+Public Enum TipoCursor
+    tpSomenteLeitura = TipoRecordset.dbOpenSnapshot
+End Enum
+
+''' <summary>A kind of recordset (forward-only, read-only) and its options (none).</summary>
+Public Enum RDO
+    TipoSnapShot = TipoRecordset.dbOpenSnapshot
+    TipoForwardOnly = TipoRecordset.ForwardOnly
+    forwardOnly_ReadOnly = 0
+End Enum
+
+Namespace SUConstantes
+    Public Enum RDO
+        TipoSnapShot = TipoRecordset.dbOpenSnapshot
+        TipoForwardOnly = TipoRecordset.ForwardOnly
+        forwardOnly_ReadOnly = 0
+    End Enum
+
+    ''' <summary>What supTGKeyDown asks of the form (see there).</summary>
+    Public Module modSUGridResultados
+        Public Const SUGridCellActive As Integer = 800
+        Public Const SUGridCellInactive As Integer = 900
+        Public Const SUGridAddRow As Integer = 1000
+        Public Const SUGridDeleteRow As Integer = 1100
+        Public Const SUGridResultDoubleClick As Integer = 1200
+    End Module
+End Namespace
+
+''' <summary>The platforms under other names.</summary>
+Public Enum tyPlataforma
+    Access = enuPlataforma.Access
+    SQLServer = enuPlataforma.SQLServer
+End Enum
+
+Public Enum EPlataformaSQL
+    ACCESS = enuPlataforma.Access
+    SQLSERVER = enuPlataforma.SQLServer
+    ''' <summary>PostgreSQL, which no database here is.</summary>
+    POSTGRESQL = 4
+End Enum
+
+Public Enum supPlataforma
+    DAO = enuPlataforma.Access
+End Enum
+
+Public Enum EnumTipoPlataforma
+    DAO = enuPlataforma.Access
+End Enum
+
+Public Enum EnumPlataforma
+    DAO = enuPlataforma.Access
+End Enum
+
+Public Enum eSGBD
+    ePlatAccess = enuPlataforma.Access
+End Enum
+
+''' <summary>supVerificaErro's answers under other names: retry the statement, clear the form or
+''' leave; 3 (Ignore) is never given.</summary>
+Public Enum Outcome
+    Retry = SULError.suBloqueio
+    Leave = SULError.suErroGeral
+End Enum
+
+Public Enum enumSUErros
+    ResumeOk = SULError.suBloqueio
+    Cancelado = SULError.suErroGeral
+End Enum
+
+Public Enum TratamentoErro
+    Retomar = SULError.suBloqueio
+    Cancelar = SULError.suErroGeral
+End Enum
+
+Public Enum TipoResume
+    vbResume = SULError.suBloqueio
+    vbResumeNext = SULError.suErroGeral
+End Enum
+
+Public Enum Tratamento_erro
+    supReabrir = SULError.suBloqueio
+    supLimparForm = SULError.suErroGeral
+End Enum
+
+Public Enum eErro
+    Retentativa = SULError.suBloqueio
+    CancelaUsuario = SULError.suErroGeral
+End Enum
+
+Public Enum SUTratamentoErro
+    rotResume = SULError.suBloqueio
+    rotCancela = SULError.suErroGeral
+End Enum
+
+Public Enum ResultError
+    [Resume] = SULError.suBloqueio
+    Ignore = 3
+End Enum
+
+''' <summary>supCreateRecordset's result under other names (True, False).</summary>
+Public Enum TiposErros
+    Sem_Erro = -1
+End Enum
+
+Public Enum enumRetornoPadrao
+    RETOK = -1
+End Enum
+
+Public Enum RetornoBanco
+    Falha = 0
+End Enum
+
+''' <summary>Message box styles and answers under other names (VB6 MsgBox's numbers).</summary>
+Public Enum TipoMensagem
+    smsgErro = MsgBoxStyle.Critical
+End Enum
+
+Public Enum mdiBotoesMsgBox
+    Critico = MsgBoxStyle.Critical
+    Exclamacao = MsgBoxStyle.Exclamation
+    Informacao = MsgBoxStyle.Information
+End Enum
+
+Public Enum mdiBotoesdeRespostaMsgBox
+    OK = MsgBoxStyle.OkOnly
+End Enum
+
+Public Enum SUMensagem
+    suOK = MsgBoxStyle.OkOnly
+    suParada = MsgBoxStyle.Critical
+    suExclamacao = MsgBoxStyle.Exclamation
+End Enum
+
+Public Enum TipoMsgBox
+    msgInformation = MsgBoxStyle.Information
+End Enum
+
+Public Enum MsgBoxStyleDefinitions
+    Critical = MsgBoxStyle.Critical
+    Exclamation = MsgBoxStyle.Exclamation
+End Enum
+
+Public Enum TipoBotao
+    OK = MsgBoxStyle.OkOnly
+End Enum
+
+Public Enum TipoIcone
+    Alerta = MsgBoxStyle.Exclamation
+End Enum
+
+Public Enum MensagemBotoes
+    Pergunta = MsgBoxStyle.YesNo Or MsgBoxStyle.Question
+End Enum
+
+Public Enum MensagemRetorno
+    IDYes = MsgBoxResult.Yes
+End Enum
+
+''' <summary>Keys and check box values under other names.</summary>
+Public Enum WinConst
+    vbKeyF4 = 115
+End Enum
+
+Public Enum CheckEnum
+    Unchecked = 0
+    Checked = 1
+End Enum
+
+Public Enum enumCheckBoxValue
+    Unchecked = 0
+    Checked = 1
+End Enum
+
+''' <summary>A grid column's alignment under other names.</summary>
+Public Enum enuAlinhamentoGrid
+    Esquerda = SUControls.SUGridAlignment.sugAlignLeft
+    Direita = SUControls.SUGridAlignment.sugAlignRight
+    Centro = SUControls.SUGridAlignment.sugAlignCenter
+End Enum
+
+Public Enum enuGridAlignment
+    vrgGrid_Left = SUControls.SUGridAlignment.sugAlignLeft
+    vrgGrid_Center = SUControls.SUGridAlignment.sugAlignCenter
+End Enum
+
+''' <summary>What supTGKeyDown asks of the form (see there) under other names.</summary>
+Public Enum enuAcaoEditGrid
+    supTGEnter = 0
+    supTGTab = 800
+    supTGIncluiLinha = 1000
+    supTGExcluiLinha = 1100
+    supTGButtonClick = 1200
+End Enum
+
+Public Enum toSUACTIONENUM
+    SUACTION_LINE_TO_SIGNAL = 800
+    SUACTION_PRIOR_SIGNAL = 900
+    SUACTION_NEXT_LINE = 1000
+    SUACTION_PRIOR_LINE = 1100
+    SUACTION_OPEN_VLIST = 1200
+End Enum
+
+Namespace SUGLOBAISLib
+    ''' <summary>A grid column's value list style (SUGridColumn.VListStyle) under another name.</summary>
+    Public Enum VListConstants
+        vlsNone = SUControls.SUGridVListStyle.None
+        vlsDropList = SUControls.SUGridVListStyle.vlsDropdown
+    End Enum
+End Namespace

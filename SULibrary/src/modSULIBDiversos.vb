@@ -195,16 +195,18 @@ Partial Public Module modSULIB
     End Sub
 
     ''' <summary>The keys a numeric field treats specially: the keypad's decimal point and the
-    ''' full stop type the decimal comma (once); the key is then consumed (KeyCode 0).</summary>
-    Public Sub supVerificaTeclasEspeciais(ByVal parCampo As Object, ByRef KeyCode As Short)
-        If KeyCode <> Keys.Decimal AndAlso KeyCode <> Keys.OemPeriod Then Exit Sub
+    ''' full stop type the decimal comma (once); the key is then consumed (KeyCode 0) and True
+    ''' returned. False for the other keys, left as they are.</summary>
+    Public Function supVerificaTeclasEspeciais(ByVal parCampo As Object, ByRef KeyCode As Short) As Boolean
+        If KeyCode <> Keys.Decimal AndAlso KeyCode <> Keys.OemPeriod Then Return False
         Dim caixa As TextBox = If(TypeOf parCampo Is SUControls.SUMask, CType(parCampo, SUControls.SUMask).TextBox, TryCast(parCampo, TextBox))
         KeyCode = 0
-        If caixa Is Nothing OrElse caixa.ReadOnly OrElse caixa.Text.Contains(",") Then Exit Sub
+        If caixa Is Nothing OrElse caixa.ReadOnly OrElse caixa.Text.Contains(",") Then Return True
         Dim pos = caixa.SelectionStart
         caixa.Text = caixa.Text.Remove(pos, caixa.SelectionLength).Insert(pos, ",")
         caixa.SelectionStart = pos + 1
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>The licence check: it always refuses (no licence is had here), telling the user unless parSilencioso.</summary>
     Public Function supVerificaLicencaUso(Optional ByVal parSilencioso As Boolean = False, Optional ByVal parBloqueiaVencida As Boolean = True) As Boolean

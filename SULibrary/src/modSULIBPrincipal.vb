@@ -42,6 +42,7 @@ Partial Public Module modSULIB
     ''' user signed in, the password taken as given.</summary>
     Public Function supAutenticacao() As Boolean
         If glbnmUsuario = "" Then glbnmUsuario = Environment.UserName
+        If glbnmCompletoUsuario = "" Then glbnmCompletoUsuario = glbnmUsuario
         If glbCdUsuario = 0 Then glbCdUsuario = 1
         glbInformouSenha = 1
         Return True

@@ -14,6 +14,16 @@ Partial Public Module modSULIB
     ''' <summary>The name of the user signed in.</summary>
     Public glbnmUsuario As String = ""
 
+    ''' <summary>The full name of the user signed in (written in the rows a user changes); the
+    ''' sign-in sets it to the user's name.</summary>
+    Public glbnmCompletoUsuario As String = ""
+
+    ''' <summary>The session may only read (no writing asked of the forms); set by the program.</summary>
+    Public glbSomenteLeitura As Boolean
+
+    ''' <summary>The support's release of a blocked routine, set and cleared by the program.</summary>
+    Public glbDesbloqueioSuporte As Boolean
+
     ''' <summary>The key of a function in the permission tables: its menu entry's Tag, or name.</summary>
     Friend Function ChaveOpcao(ByVal parMenu As Object) As String
         If parMenu Is Nothing Then Return ""

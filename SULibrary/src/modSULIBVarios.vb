@@ -45,4 +45,9 @@ Partial Public Module modSULIB
     Public Function NumeroPorExtenso(ByVal parValor As Decimal, ByVal parMoeda As Boolean) As String
         Return New clsGenericas().NumeroPorExtenso(parValor, parMoeda)
     End Function
+
+    ''' <summary>Compares two texts as VB's StrComp does (binary): -1, 0 (equal) or 1.</summary>
+    Public Function supCompara(ByVal parTexto1 As String, ByVal parTexto2 As String) As Integer
+        Return StrComp(parTexto1, parTexto2, CompareMethod.Binary)
+    End Function
 End Module

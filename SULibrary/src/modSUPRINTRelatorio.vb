@@ -236,12 +236,26 @@ Partial Public Module modSUPRINT
 
     ''' <summary>Goes on with the report being printed under report parCdRelatorio's layout: its
     ''' columns, header (with parParametros' values) and options; the same output goes on.</summary>
-    Public Sub supAlteraLayOutRelatorio(ByVal parCdRelatorio As Integer, ByVal parParametros As String)
+    Public Function supAlteraLayOutRelatorio(ByVal parCdRelatorio As Integer, ByVal parParametros As String) As Boolean
         Try
             AplicaDefinicao(parCdRelatorio, parParametros)
+            Return True
         Catch ex As Exception
             supSMsgBox("Não foi possível mudar o relatório para " & parCdRelatorio & ": " & ex.Message, MsgBoxStyle.Critical)
+            Return False
         End Try
+    End Function
+
+    ''' <summary>Options given to the report being printed, from here on, with the marks of
+    ''' supInicializaRelatorio's parameters: "&lt;SR&gt;" no footer, "&lt;MS:n&gt;" n lines of top
+    ''' margin, "&lt;ME:n&gt;" n columns of left margin.</summary>
+    Public Sub supTrataParametrosRelatorio(ByVal parParametros As String)
+        Dim parametros = If(parParametros, "")
+        If parametros.IndexOf("<SR>", StringComparison.OrdinalIgnoreCase) >= 0 Then _imprimeRodape = False
+        Dim superior = Regex.Match(parametros, "<MS:(\d+)>", RegexOptions.IgnoreCase)
+        If superior.Success Then _margemSuperior = CInt(superior.Groups(1).Value)
+        Dim esquerda = Regex.Match(parametros, "<ME:(\d+)>", RegexOptions.IgnoreCase)
+        If esquerda.Success Then _margemEsquerda = Space(CInt(esquerda.Groups(1).Value))
     End Sub
 
     ''' <summary>The header's lines: the titles with their "@" marks taking the values in order,

@@ -36,6 +36,24 @@ Partial Public Module modSUSQL
     Public Const ADTABERTO_APENASLEITURAFORWARD As TipoRecordset = TipoRecordset.ForwardOnly
     ''' <summary>The message of the last database error (ODBC), for the callers that report it.</summary>
     Public glbMensagemErroODBC As String = ""
+    ''' <summary>The number of the last database error: 3146 (ODBC call failed) for the database's own.</summary>
+    Public glbNrErroODBC As Integer
+
+    ''' <summary>The number kept in glbNrErroODBC for a failure.</summary>
+    Friend Function NumeroErroODBC(ByVal parErro As Exception) As Integer
+        Return If(TypeOf parErro Is System.Data.Common.DbException, 3146, If(Err.Number <> 0, Err.Number, 3146))
+    End Function
+
+    ''' <summary>supCreateRecordset's options under the name 075 qualifies (none).</summary>
+    Public Enum eLeitura
+        FORWARD_ONLY = 0
+    End Enum
+
+    ''' <summary>True when the table is locked by another user: no routine here takes a table's
+    ''' lock (the database's own locks wait), so none is ever held.</summary>
+    Public Function supVerificaBloqueioTabela(ByVal parTabela As String) As Boolean
+        Return False
+    End Function
 
     Friend Function BancoOuPadrao(ByVal parBanco As VBLibrary.DAODatabase) As VBLibrary.DAODatabase
         Dim banco = If(parBanco, glbDataBaseODBC)
@@ -125,6 +143,7 @@ Partial Public Module modSUSQL
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
+            glbNrErroODBC = NumeroErroODBC(ex)
             If MostraErroSQL(parOpcoes) Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try

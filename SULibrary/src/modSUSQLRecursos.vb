@@ -57,6 +57,7 @@ Partial Public Module modSUSQL
             Return True
         Catch ex As Exception
             glbMensagemErroODBC = ex.Message
+            glbNrErroODBC = NumeroErroODBC(ex)
             If MostraErroSQL(parOpcoes) Then supSMsgBox(ex.Message & vbCrLf & parSQL, MsgBoxStyle.Critical)
             Return False
         End Try
@@ -69,17 +70,31 @@ Partial Public Module modSUSQL
     ''' read-only rows (the platform is the database's own); without parRecordset the recordset
     ''' is left in glbSnapShot. (Its arguments are Object so that a call with all seven, whose
     ''' values need converting, still finds one form.)</summary>
-    Public Function supCreateRecordset(ByVal parSQL As String, Optional ByVal parOpcoes As Object = 0, Optional ByVal parBancoDAO As Object = Nothing, Optional ByVal parBanco As Object = Nothing,
-                                       Optional ByVal parTipo As Object = TipoRecordset.dbOpenSnapshot, Optional ByVal parPlataforma As Object = 0, Optional ByRef parRecordset As Object = SEM_RECORDSET) As Boolean
+    Public Function supCreateRecordset(ByVal SQL As String, Optional ByVal Options As Object = 0, Optional ByVal Banco As Object = Nothing, Optional ByVal BancoODBC As Object = Nothing,
+                                       Optional ByVal TipoRecordset As Object = SULibrary.TipoRecordset.dbOpenSnapshot, Optional ByVal Plataforma As Object = 0, Optional ByRef snpResult As Object = SEM_RECORDSET) As Boolean
         Dim rs As DAORecordset = Nothing
-        Dim ok = supCreateRecordset(parSQL, CInt(If(parOpcoes, 0)), parBancoDAO, TryCast(parBanco, DAODatabase), CType(If(parTipo, TipoRecordset.dbOpenSnapshot), TipoRecordset), CInt(If(parPlataforma, 0)), rs)
-        If TypeOf parRecordset Is String AndAlso CStr(parRecordset) = SEM_RECORDSET Then
+        Dim ok = supCreateRecordset(SQL, CInt(If(Options, 0)), Banco, TryCast(BancoODBC, DAODatabase), CType(If(TipoRecordset, SULibrary.TipoRecordset.dbOpenSnapshot), SULibrary.TipoRecordset), CInt(If(Plataforma, 0)), rs)
+        If TypeOf snpResult Is String AndAlso CStr(snpResult) = SEM_RECORDSET Then
             If ok AndAlso rs IsNot Nothing Then glbSnapShot = rs
         Else
-            parRecordset = rs
+            snpResult = rs
         End If
         Return ok
     End Function
+
+    ''' <summary>supCreateRecordset with an error code for its result: 0 when it worked, else the
+    ''' error's number (glbNrErroODBC).</summary>
+    Public Function SQLCreateRecordset(ByVal parSQL As String, ByVal parOpcoes As Integer, ByVal parBancoDAO As Object, ByVal parBanco As DAODatabase, ByVal parTipo As TipoRecordset, ByVal parPlataforma As Integer, ByRef parRecordset As DAORecordset) As Short
+        If supCreateRecordset(parSQL, parOpcoes, parBancoDAO, parBanco, parTipo, parPlataforma, parRecordset) Then Return 0
+        Return CShort(If(glbNrErroODBC > 0 AndAlso glbNrErroODBC <= Short.MaxValue, glbNrErroODBC, 3146))
+    End Function
+
+    ''' <summary>The platform SQLCreateRecordset's callers pass: glbPlataforma.</summary>
+    Public ReadOnly Property SQLPlataforma As Integer
+        Get
+            Return glbPlataforma
+        End Get
+    End Property
 
     ''' <summary>True when the query gives at least one row; False when it gives none, or when it
     ''' fails (then with the error in glbMensagemErroODBC, which is otherwise left empty).</summary>
@@ -95,8 +110,8 @@ Partial Public Module modSUSQL
     End Function
 
     ''' <summary>Opens a query (read-only) into parRecordset; False when it fails.</summary>
-    Public Function supConsultaSQL(ByVal parSQL As String, Optional ByVal parOpcoes As Integer = 0, Optional ByVal parBanco As DAODatabase = Nothing, Optional ByRef parRecordset As DAORecordset = Nothing) As Boolean
-        Return supCreateRecordset(parSQL, parOpcoes, Nothing, parBanco, TipoRecordset.dbOpenSnapshot, glbPlataforma, parRecordset)
+    Public Function supConsultaSQL(ByVal SQL As String, Optional ByVal Options As Integer = 0, Optional ByVal BancoODBC As DAODatabase = Nothing, Optional ByRef snpResult As DAORecordset = Nothing) As Boolean
+        Return supCreateRecordset(SQL, Options, Nothing, BancoODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpResult)
     End Function
 
     ''' <summary>The same, for a query whose ? placeholders are bound to the values, in order; on

@@ -230,6 +230,24 @@ Namespace Testes.SULib
             c.GroupBy("NR_LOTE", False)
             Assert.Equal("1,2", c.FieldByName("NR_LOTE").Join(","))
         End Sub
+
+        ''' <summary>The filter by field values (104's DIRF leaves contract 9999 out): each field
+        ''' compared by its operator; FilterClear brings the rows back.</summary>
+        <Fact>
+        Public Sub FiltroPorValoresDosCampos()
+            Dim c As New clsContainer
+            c.AddField("sqContrato", 4) : c.AddField("nmFuncionario", 5)
+            For Each l In {({1, "ANA"}), ({9999, "BIA"}), ({2, "CAIO"})}
+                c.Insert() : c.FieldByName("sqContrato").AsInteger = CInt(l(0)) : c.FieldByName("nmFuncionario").AsString = CStr(l(1))
+            Next
+            c.FilterFields = "sqContrato"
+            c.Filter.FieldByName("sqContrato").AsInteger = 9999
+            c.FilterComparisonOperator("sqContrato") = enuContainerComparisonOperator.coNotEqualTo
+            c.FilterApply()
+            Assert.Equal("ANA,CAIO", c.FieldByName("nmFuncionario").Join(","))
+            c.FilterClear()
+            Assert.Equal(3, c.RecCount)
+        End Sub
     End Class
 
     Public Class ExcelTestes

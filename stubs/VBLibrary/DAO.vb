@@ -286,10 +286,15 @@ Partial Public Class DAOField
         End Get
     End Property
 
-    Public ReadOnly Property Name As String
+    ''' <summary>The column's name; set only on a field made with New, before it is appended.</summary>
+    Public Property Name As String
         Get
-            Return _coluna.ColumnName
+            Return If(_coluna Is Nothing, _nomeNovo, _coluna.ColumnName)
         End Get
+        Set(value As String)
+            SoCampoNovo()
+            _nomeNovo = value
+        End Set
     End Property
 
     ''' <summary>The value on the current row; a database null is DAONull.Value. Set (between the

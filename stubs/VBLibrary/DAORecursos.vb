@@ -222,6 +222,12 @@ Public Class DAOFields
         End Get
     End Property
 
+    ''' <summary>DAO Append of a field made with New, to a new TableDef's fields (the table is made
+    ''' when the TableDef is appended to the database's TableDefs).</summary>
+    Public Sub Append(ByVal [Object] As DAOField)
+        _rs.Table.Columns.Add([Object].ColunaNova())
+    End Sub
+
     Public Function GetEnumerator() As IEnumerator(Of DAOField) Implements IEnumerable(Of DAOField).GetEnumerator
         Return Enumerable.Range(0, Count).Select(Function(i) _rs.Item(i)).GetEnumerator()
     End Function
@@ -325,9 +331,11 @@ Partial Public Class DAOField
         Return Operators.CompareObjectGreaterEqual(a.Value, ValorDe(b), False)
     End Operator
 
-    ''' <summary>DAO Size: characters of a text column, bytes of a number's type.</summary>
-    Public ReadOnly Property Size As Integer
+    ''' <summary>DAO Size: characters of a text column, bytes of a number's type; set only on a
+    ''' field made with New.</summary>
+    Public Property Size As Integer
         Get
+            If _coluna Is Nothing Then Return _tamanhoNovo
             If _coluna.DataType Is GetType(String) Then Return If(_coluna.MaxLength > 0, _coluna.MaxLength, 0)
             Select Case System.Type.GetTypeCode(_coluna.DataType)
                 Case TypeCode.Boolean, TypeCode.Byte : Return 1
@@ -338,6 +346,10 @@ Partial Public Class DAOField
             End Select
             Return 0
         End Get
+        Set(value As Integer)
+            SoCampoNovo()
+            _tamanhoNovo = value
+        End Set
     End Property
 
     ''' <summary>The field's place in the recordset (from 0).</summary>
@@ -347,9 +359,12 @@ Partial Public Class DAOField
         End Get
     End Property
 
-    ''' <summary>DAO's type of the field, from the column's.</summary>
-    Public ReadOnly Property Type As DAODataTypeEnum
+    ''' <summary>DAO's type of the field, from the column's (the one it was made with, for a field
+    ''' appended to a new TableDef); set only on a field made with New.</summary>
+    Public Property Type As DAODataTypeEnum
         Get
+            If _coluna Is Nothing Then Return _tipoNovo
+            If _coluna.ExtendedProperties.Contains(TIPO_DAO) Then Return CType(_coluna.ExtendedProperties(TIPO_DAO), DAODataTypeEnum)
             Select Case System.Type.GetTypeCode(_coluna.DataType)
                 Case TypeCode.Boolean : Return DAODataTypeEnum.dbBoolean
                 Case TypeCode.Byte : Return DAODataTypeEnum.dbByte
@@ -365,7 +380,50 @@ Partial Public Class DAOField
             If _coluna.DataType Is GetType(Guid) Then Return DAODataTypeEnum.dbGUID
             Return DAODataTypeEnum.dbLongBinary
         End Get
+        Set(value As DAODataTypeEnum)
+            SoCampoNovo()
+            _tipoNovo = value
+        End Set
     End Property
+
+    ' A field made with New (DAO's CreateField), not yet in a table: what was set on it.
+    Private _nomeNovo As String = ""
+    Private _tipoNovo As DAODataTypeEnum = DAODataTypeEnum.dbText
+    Private _tamanhoNovo As Integer
+    Friend Const TIPO_DAO As String = "DAOType"
+
+    ''' <summary>A new field, not yet in a table: its Name, Type and Size are set, then it is
+    ''' appended to a new TableDef's Fields.</summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>A field already in a table or recordset keeps its name, type and size (DAO's error 3219).</summary>
+    Private Sub SoCampoNovo()
+        If _coluna IsNot Nothing Then Err.Raise(3219, "DAO.Field", "Operação inválida.")
+    End Sub
+
+    ''' <summary>The column a new field stands for: the .NET type of its DAO type, its size for text.</summary>
+    Friend Function ColunaNova() As DataColumn
+        Dim tipo As System.Type
+        Select Case _tipoNovo
+            Case DAODataTypeEnum.dbBoolean : tipo = GetType(Boolean)
+            Case DAODataTypeEnum.dbByte : tipo = GetType(Byte)
+            Case DAODataTypeEnum.dbInteger : tipo = GetType(Short)
+            Case DAODataTypeEnum.dbLong : tipo = GetType(Integer)
+            Case DAODataTypeEnum.dbBigInt : tipo = GetType(Long)
+            Case DAODataTypeEnum.dbCurrency, DAODataTypeEnum.dbDecimal : tipo = GetType(Decimal)
+            Case DAODataTypeEnum.dbSingle : tipo = GetType(Single)
+            Case DAODataTypeEnum.dbDouble, DAODataTypeEnum.dbFloat : tipo = GetType(Double)
+            Case DAODataTypeEnum.dbDate, DAODataTypeEnum.dbTimeStamp : tipo = GetType(Date)
+            Case DAODataTypeEnum.dbGUID : tipo = GetType(Guid)
+            Case DAODataTypeEnum.dbBinary, DAODataTypeEnum.dbLongBinary : tipo = GetType(Byte())
+            Case Else : tipo = GetType(String)
+        End Select
+        Dim coluna As New DataColumn(_nomeNovo, tipo)
+        If tipo Is GetType(String) AndAlso _tamanhoNovo > 0 AndAlso _tipoNovo <> DAODataTypeEnum.dbMemo Then coluna.MaxLength = _tamanhoNovo
+        coluna.ExtendedProperties(TIPO_DAO) = _tipoNovo
+        Return coluna
+    End Function
 
     ''' <summary>Bytes (binary) or characters (text) of the value; 0 for Null.</summary>
     Public ReadOnly Property FieldSize As Integer
@@ -458,6 +516,45 @@ Public Class DAOTableDefs
     Public Overrides Sub Refresh()
         _nomes = Nothing
     End Sub
+
+    ''' <summary>DAO Append of a new TableDef: the table is created in the database with its
+    ''' fields (DAO's types as SQL Server's) and its primary key, then its other indexes.</summary>
+    Public Sub Append(ByVal TableDef As DAOTableDef)
+        Dim colunas As New List(Of String)
+        For Each campo In TableDef.Fields
+            colunas.Add(campo.Name & " " & TipoSQL(campo.Type, campo.Size))
+        Next
+        Dim indices = TableDef.Indexes
+        Dim primaria = Enumerable.Range(0, indices.Count).Select(Function(i) indices(i)).FirstOrDefault(Function(i) i.Primary)
+        If primaria IsNot Nothing Then colunas.Add("CONSTRAINT PK_" & TableDef.Name & " PRIMARY KEY (" & primaria.Fields.Replace(";", ", ").Replace("+", "") & ")")
+        _banco.Execute("CREATE TABLE " & TableDef.Name & " (" & String.Join(", ", colunas) & ")")
+        Dim criados = New DAOIndexes(_banco, TableDef.Name)
+        For i = 0 To indices.Count - 1
+            If Not indices(i).Primary Then criados.Append(indices(i))
+        Next
+        Refresh()
+    End Sub
+
+    ''' <summary>SQL Server's column type for DAO's.</summary>
+    Private Shared Function TipoSQL(ByVal tipo As DAODataTypeEnum, ByVal tamanho As Integer) As String
+        Select Case tipo
+            Case DAODataTypeEnum.dbBoolean : Return "BIT"
+            Case DAODataTypeEnum.dbByte : Return "TINYINT"
+            Case DAODataTypeEnum.dbInteger : Return "SMALLINT"
+            Case DAODataTypeEnum.dbLong : Return "INT"
+            Case DAODataTypeEnum.dbBigInt : Return "BIGINT"
+            Case DAODataTypeEnum.dbCurrency : Return "MONEY"
+            Case DAODataTypeEnum.dbDecimal : Return "DECIMAL(28, 8)"
+            Case DAODataTypeEnum.dbSingle : Return "REAL"
+            Case DAODataTypeEnum.dbDouble, DAODataTypeEnum.dbFloat : Return "FLOAT"
+            Case DAODataTypeEnum.dbDate, DAODataTypeEnum.dbTimeStamp : Return "DATETIME"
+            Case DAODataTypeEnum.dbGUID : Return "UNIQUEIDENTIFIER"
+            Case DAODataTypeEnum.dbBinary, DAODataTypeEnum.dbLongBinary : Return "VARBINARY(MAX)"
+            Case DAODataTypeEnum.dbMemo : Return "TEXT"
+            Case DAODataTypeEnum.dbChar : Return "CHAR(" & If(tamanho > 0, tamanho, 1) & ")"
+        End Select
+        Return "VARCHAR(" & If(tamanho > 0, tamanho, 255) & ")"
+    End Function
 End Class
 
 ''' <summary>What DAO's collections share: their count, their items by position (from 0) and Refresh.</summary>
@@ -499,17 +596,29 @@ Public Class DAOTableDef
     ''' <summary>DAO SourceTableName: the linked table's name in its source ("" for the database's own).</summary>
     Public Property SourceTableName As String = ""
 
+    ' A new TableDef's fields and indexes, as they are appended.
+    Private _camposNovos As DAORecordset
+    Private _indicesNovos As DAOIndexes
+
     ''' <summary>DAO Fields: the table's columns (their Name, Type, Size); a table that is not there
-    ''' is the database's error.</summary>
+    ''' is the database's error. A new TableDef's are the fields appended to it.</summary>
     Public ReadOnly Property Fields As DAOFields
         Get
-            If _banco Is Nothing Then Return New DAORecordset(New DataTable()).Fields
+            If _banco Is Nothing Then
+                If _camposNovos Is Nothing Then _camposNovos = New DAORecordset(New DataTable())
+                Return _camposNovos.Fields
+            End If
             Return _banco.OpenRecordset("SELECT * FROM " & Name & " WHERE 1 = 0").Fields
         End Get
     End Property
 
+    ''' <summary>The table's indexes; a new TableDef's are the ones appended to it.</summary>
     Public ReadOnly Property Indexes As DAOIndexes
         Get
+            If _banco Is Nothing Then
+                If _indicesNovos Is Nothing Then _indicesNovos = New DAOIndexes()
+                Return _indicesNovos
+            End If
             Return New DAOIndexes(_banco, Name)
         End Get
     End Property
@@ -542,6 +651,10 @@ Public Class DAOIndexes
         Next
     End Sub
 
+    ''' <summary>The indexes of a new TableDef, not yet in a database: kept as they are appended.</summary>
+    Friend Sub New()
+    End Sub
+
     Private Shared Function Valor(ByVal linha As DataRow, ByVal coluna As String) As Object
         Return If(linha.Table.Columns.Contains(coluna), linha(coluna), Nothing)
     End Function
@@ -560,6 +673,7 @@ Public Class DAOIndexes
 
     ''' <summary>Creates the index in the database (unique when asked).</summary>
     Public Sub Append(ByVal Index As DAOIndex)
+        If _banco Is Nothing Then _lista.Add(Index) : Return
         _banco.Execute("CREATE " & If(Index.Unique OrElse Index.Primary, "UNIQUE ", "") & "INDEX " & Index.Name & " ON " & _tabela & " (" & Index.Fields.Replace(";", ", ").Replace("+", "") & ")")
         _lista.Add(Index)
     End Sub

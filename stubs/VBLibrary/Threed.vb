@@ -95,6 +95,7 @@ Namespace Threed
         ssFloodDown = 3
         [Bar] = ssLeftToRight
         Constant_None = ssNone
+        sspfNone = ssNone
         FloodFull = ssLeftToRight
         FloodNone = ssNone
         Flood_None = ssNone

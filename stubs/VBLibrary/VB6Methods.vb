@@ -137,6 +137,20 @@ Partial Public Module VB6Methods
         Return CInt(Expression)
     End Function
 
+    ''' <summary>VB6 CStr ("" for Null or nothing).</summary>
+    Public Function CStr6(ByVal Expression As Object) As String
+        If Expression Is Nothing OrElse IsDBNull(Expression) OrElse TypeOf Expression Is DAONull Then Return ""
+        Return CStr(Expression)
+    End Function
+
+    Public Function CDec6(ByVal Expression As Object) As Decimal
+        Return CDec(Expression)
+    End Function
+
+    Public Function CBool6(ByVal Expression As Object) As Boolean
+        Return CBool(Expression)
+    End Function
+
     ''' <summary>VB6 Abs: the absolute value, of the value's own type (Null stays Null, Empty is 0).</summary>
     Public Function Abs6(ByVal Number As Object) As Object
         If Number Is Nothing Then Return 0
@@ -219,6 +233,11 @@ Partial Public Module VB6Methods
     Public Function DoEvents6() As Integer
         Application.DoEvents()
         Return Application.OpenForms.Count
+    End Function
+
+    ''' <summary>VB6's DoEvents under its own name: the waiting window messages are handled.</summary>
+    Public Function DoEvents() As Integer
+        Return DoEvents6()
     End Function
 
     ''' <summary>VB6 Unload: closes (UnloadMode vbFormCode) and disposes the form.</summary>
@@ -428,6 +447,11 @@ Public NotInheritable Class VB6ArrayMethods
     End Function
 
     Public Shared Sub Erase6(Of T)(ByRef Arr As T(), ParamArray Outros As Object())
+        Arr = Nothing
+    End Sub
+
+    ''' <summary>VB6 Erase of a dynamic array of any rank: it holds nothing after.</summary>
+    Public Shared Sub Erase6(ByRef Arr As Array, ParamArray Outros As Object())
         Arr = Nothing
     End Sub
 End Class

@@ -263,6 +263,21 @@ Public NotInheritable Class VB6FileMethods
         VB.FileSystem.PrintLine(FileNumber, Output)
     End Sub
 
+    ''' <summary>The same, under the name other callers give it.</summary>
+    Public Shared Sub FilePrintLine(ByVal FileNumber As Integer, ParamArray Output As Object())
+        VB.FileSystem.PrintLine(FileNumber, Output)
+    End Sub
+
+    ''' <summary>VB6 Seek # under another name: moves to the 1-based position.</summary>
+    Public Shared Sub FileSeek(ByVal FileNumber As Integer, ByVal Position As Long)
+        VB.FileSystem.Seek(FileNumber, Position)
+    End Sub
+
+    ''' <summary>VB6 Loc: the last record (or, in a sequential file, the 128-byte block) read or written.</summary>
+    Public Shared Function Loc6(ByVal FileNumber As Integer) As Long
+        Return VB.FileSystem.Loc(FileNumber)
+    End Function
+
     ''' <summary>VB6 Print # ending in ";": the values with no line break after them.</summary>
     Public Shared Sub FilePrint6(ByVal FileNumber As Integer, ParamArray Output As Object())
         VB.FileSystem.Print(FileNumber, Output)
@@ -328,6 +343,7 @@ Public Module DAOConstantes
     Public Const dbBinary As Integer = DAODataTypeEnum.dbBinary
     Public Const dbLongBinary As Integer = DAODataTypeEnum.dbLongBinary
     Public Const dbMemo As Integer = DAODataTypeEnum.dbMemo
+    Public Const dbChar As Integer = DAODataTypeEnum.dbChar
     Public Const dbGUID As Integer = DAODataTypeEnum.dbGUID
     Public Const dbBigInt As Integer = DAODataTypeEnum.dbBigInt
     Public Const dbDecimal As Integer = DAODataTypeEnum.dbDecimal
@@ -348,6 +364,13 @@ Public Module DAOConstantes
     Public Const vbDefault As Integer = 0
     Public Const vbKeyA As Short = 65
     Public Const vbKeyC As Short = 67
+    Public Const vbKeyF As Short = 70
+    Public Const vbKeyF3 As Short = 114
+    Public Const vbKeyF11 As Short = 122
+    ''' <summary>DAO Update's kind: the usual update (the only one here).</summary>
+    Public Const dbUpdateRegular As Integer = 1
+    ''' <summary>An identifier that holds nothing (0), as the callers compare keys with it.</summary>
+    Public Const vbNullValue As Integer = 0
 End Module
 
 ''' <summary>DAO's field types (DAOField.Type).</summary>
@@ -366,6 +389,7 @@ Public Enum DAODataTypeEnum
     dbMemo = 12
     dbGUID = 15
     dbBigInt = 16
+    dbChar = 18
     dbDecimal = 20
     dbFloat = 21
     dbTimeStamp = 23
@@ -408,6 +432,13 @@ Namespace Enumeradores
     ''' <summary>Options (parOpcoes) of a query: emSQLPadrao, the standard 512.</summary>
     Public Enum emConsulta
         emSQLPadrao = 512
+    End Enum
+
+    ''' <summary>The framework's supVerificaErro answers: 1 retry the statement (Resume), 2 the
+    ''' error was shown (leave).</summary>
+    Public Enum enuSUErro
+        [Resume] = 1
+        Sair = 2
     End Enum
 End Namespace
 

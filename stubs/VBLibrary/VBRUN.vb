@@ -128,6 +128,7 @@ Namespace VBRUN
         vbFSSolid = 0
         vbFSTransparent = 1
         vbHorizontalLine = 2
+        [False] = vbFSSolid
         Solid = vbFSSolid
         vbSolid = vbFSSolid
         vb6FillSolid = vbFSSolid
