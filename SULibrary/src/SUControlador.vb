@@ -29,6 +29,19 @@ Public Class SUControlador
         End Get
     End Property
 
+    ''' <summary>The control that has the focus on the form.</summary>
+    Public ReadOnly Property ActiveControl As Control
+        Get
+            Dim janela = TryCast(_form, ContainerControl)
+            Return If(janela Is Nothing, Nothing, janela.ActiveControl)
+        End Get
+    End Property
+
+    ''' <summary>VB6's Initialize of the form: what the controller does before the form loads
+    ''' (the base does nothing; a controller overrides it).</summary>
+    Public Overridable Sub Form_Initialize()
+    End Sub
+
 End Class
 
 ''' <summary>Names the web resource (page) that stands for a controller's form.</summary>

@@ -52,6 +52,12 @@ Public Class clsRelatorioDesenvolvimento
         End Using
     End Sub
 
+    ''' <summary>Opens the report to edit its layout: the layout designer is not here, so the report
+    ''' is shown as MostraRelatorio shows it.</summary>
+    Public Sub MostraEditor()
+        MostraRelatorio()
+    End Sub
+
     ''' <summary>Writes the report to parArquivo (the layout's renderer is not here, so whatever
     ''' parFormato asks it is the report's text: its variables, then each container's rows).</summary>
     Public Sub GeraRelatorio(ByVal parArquivo As String, ByVal parFormato As String)

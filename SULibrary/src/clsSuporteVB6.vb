@@ -33,4 +33,6 @@ Public Enum TipoPlataforma
     dsPlataformaLocal = enuPlataforma.Access
     DataEnvironment = enuPlataforma.Access
     dsPlataformaRemota = enuPlataforma.SQLServer
+    MSAccess = enuPlataforma.Access
+    MSSQL = enuPlataforma.SQLServer
 End Enum

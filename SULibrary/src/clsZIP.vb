@@ -8,6 +8,8 @@ Public Enum enuModoAberturaZip
     ZipLeitura = enuLeitura
     ForLeituraZipada = enuLeitura
     ZipGrava = enuAlterar
+    ZIP_WRITE = enuAlterar
+    enZIP_OUVERTURE_AJOUT = enuAlterar
     ''' <summary>A new file to write (one there is written over).</summary>
     supCreate = 2
 End Enum

@@ -921,6 +921,7 @@ Public Enum TipoRecordset
     ''' <summary>Rows read once, forwards.</summary>
     ForwardOnly = 8
     CursorTypeForwardOnly = ForwardOnly
+    ccAbreSomenteLeitura = dbOpenSnapshot
     SQLRowset = ForwardOnly
     ''' <summary>A statement that returns no rows (INSERT, UPDATE, DELETE...).</summary>
     ActionQuery = 64

@@ -887,6 +887,13 @@ Public Module modSUConstantes
     Public Const IDYES As Integer = MsgBoxResult.Yes
     Public Const IDNO As Integer = MsgBoxResult.No
     ''' <summary>The question asked before a form with changes not saved is left.</summary>
+    Public Const ERR_RESUME As Integer = SULError.suBloqueio
+    Public Const ERR_END As Integer = SULError.suErroGeral
+    Public Const vbDatasource As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const SQL_OBRIGATORIO As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    ''' <summary>A query's options: none.</summary>
+    Public Const [Select] As Integer = 0
+    Public Const Quote As String = """"
     Public Const CN_CONFIRMA_ABADONO As String = "Existem alterações não gravadas. Deseja abandoná-las?"
     ' Check box values, keys, the double quote, a window shown normally, a modal form.
     Public Const BST_CHECKED As Integer = 1
@@ -1129,6 +1136,8 @@ Public Enum TipoBanco
     dbTypeORACLE7 = enuPlataforma.Oracle
     ''' <summary>The company's database, given as a query's options: none.</summary>
     Empresa = 0
+    tpBancoDados = 0
+    tpBanco = 0
 End Enum
 
 ''' <summary>Kinds of recordset under other names.</summary>
@@ -1305,6 +1314,7 @@ End Enum
 
 Public Enum TipoExecSQL
     Padrao = 0
+    Tabela_Banco_Dados = 0
 End Enum
 
 Public Enum OpenRecordsetOPTIONS
@@ -1361,6 +1371,7 @@ End Enum
 
 Public Enum enuOpenRecordset
     snpOpenForwardOnlyTypeWithReadOnlyLocking = 0
+    snpOpenDefault = 0
 End Enum
 
 Public Enum enuTipoCursor
@@ -1575,8 +1586,43 @@ Public Enum MensagemRetorno
     IDYes = MsgBoxResult.Yes
 End Enum
 
+Public Enum MsgBoxStyleEnum
+    msgBotoesSimNao = MsgBoxStyle.YesNo
+    msgPergunta = MsgBoxStyle.Question
+    msgAtencao = MsgBoxStyle.Exclamation
+End Enum
+
+Public Enum MsgBoxResultEnum
+    msgBotaoNao = MsgBoxResult.No
+End Enum
+
+''' <summary>supVerificaErro's answers under other names: retry, clear the form (or turn the
+''' save button on again); Termina (leave) is never given.</summary>
+Public Enum TrataErro
+    Volta = SULError.suBloqueio
+    Retry = SULError.suBloqueio
+    ReativaBotaoGravar = SULError.suErroGeral
+    SegueAdiante = SULError.suErroGeral
+    Termina = 3
+End Enum
+
+''' <summary>A statement sent to the server as it is written (DAO's dbSQLPassThrough option).</summary>
+Public Enum SUTipoSQL
+    Comando = 64
+End Enum
+
+''' <summary>The application's name (message titles).</summary>
+Public Module Rotinas
+    Public Function ObtemNomeAplicativo() As String
+        Return If(glbnmSistema <> "", glbnmSistema, System.Windows.Forms.Application.ProductName)
+    End Function
+End Module
+
 ''' <summary>Keys and check box values under other names.</summary>
 Public Enum WinConst
+    vbKeyBack = 8
+    vbKey0 = 48
+    vbKey9 = 57
     vbKeyF4 = 115
 End Enum
 

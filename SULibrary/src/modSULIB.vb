@@ -36,7 +36,7 @@ Partial Public Module modSULIB
     Private ReadOnly _modosEspeciais As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
     ''' <summary>Shows a message in a VB6 MsgBox style (vbCritical = 16, vbExclamation = 48...).</summary>
-    Public Function supSMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "") As MsgBoxResult
+    Public Function supSMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = 0, Optional ByVal parTitulo As String = "", Optional ByVal parAjuda As Object = Nothing) As MsgBoxResult
         If String.IsNullOrEmpty(parTitulo) Then parTitulo = If(glbnmSistema <> "", glbnmSistema, "Atenção")
         Return MsgBox(parMensagem, CType(parEstilo, MsgBoxStyle), parTitulo)
     End Function
@@ -79,9 +79,16 @@ Partial Public Module modSULIB
         Return False
     End Function
 
-    ''' <summary>Shows a question or notice in a VB6 MsgBox style; parBotaoPadrao names the
-    ''' button (vbYes, vbNo...) that Enter answers, 0 to keep the style's own default.</summary>
-    Public Function supFMsgBox(ByVal parMensagem As String, ByVal parEstilo As Integer, Optional ByVal parBotaoPadrao As Integer = 0) As MsgBoxResult
+    ''' <summary>Reports an error given as the routine and its message.</summary>
+    Public Function supTrataErro(ByVal parRotina As String, ByVal parMensagem As String) As Boolean
+        supSMsgBox(parMensagem & If(String.IsNullOrEmpty(parRotina), "", vbCrLf & "Rotina: " & parRotina), MsgBoxStyle.Critical)
+        Return False
+    End Function
+
+    ''' <summary>Shows a question or notice in a VB6 MsgBox style (a Yes/No question when none is
+    ''' given); parBotaoPadrao names the button (vbYes, vbNo...) that Enter answers, 0 to keep the
+    ''' style's own default.</summary>
+    Public Function supFMsgBox(ByVal parMensagem As String, Optional ByVal parEstilo As Integer = MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Optional ByVal parBotaoPadrao As Integer = 0) As MsgBoxResult
         If parBotaoPadrao <> 0 Then
             Dim botoes As MsgBoxResult()
             Select Case parEstilo And &HF
@@ -108,6 +115,15 @@ Partial Public Module modSULIB
     Public Function supRetornaGUID(ByVal parSemChaves As Boolean) As String
         Return Guid.NewGuid().ToString(If(parSemChaves, "D", "B")).ToUpperInvariant()
     End Function
+
+    ''' <summary>A new GUID for a row (without braces).</summary>
+    Public Function supGeraGUID() As String
+        Return supRetornaGUID(True)
+    End Function
+
+    ''' <summary>The files a routine wrote, by file number (FreeFile), and the last number used.</summary>
+    Public glbTabela(255) As String
+    Public glbMaxTabela As Integer
 
     ''' <summary>True for an e-mail address: one @ with a name before it and a dotted domain
     ''' after it, no spaces.</summary>
@@ -229,6 +245,22 @@ Partial Public Module modSULIB
     ''' <summary>Version of the database: the highest nrVersao in the Versao table.</summary>
     Public Function supRetornaVersao() As Integer
         Return CInt(supValorSQL("SELECT MAX(nrVersao) AS nrVersao FROM Versao", 0, glbDataBaseODBC, "nrVersao", 0))
+    End Function
+
+    ''' <summary>Records that the program's database is at parVersao (a row of Versao, which
+    ''' supRetornaVersao reads) and sets parVariavelVersao to it; False (the error in
+    ''' glbMensagemErroODBC) when it fails.</summary>
+    Public Function supAtualizaVersao(ByVal parVersao As Integer, ByRef parVariavelVersao As Object) As Boolean
+        Try
+            If CInt(supValorSQLParametros("SELECT COUNT(*) FROM Versao WHERE nrVersao = ?", glbDataBaseODBC, parVersao)) = 0 Then
+                If Not supExecutaSQLParametros("INSERT INTO Versao (nrVersao) VALUES (?)", glbDataBaseODBC, parVersao) Then Return False
+            End If
+            parVariavelVersao = parVersao
+            Return True
+        Catch ex As Exception
+            glbMensagemErroODBC = ex.Message
+            Return False
+        End Try
     End Function
 
 End Module

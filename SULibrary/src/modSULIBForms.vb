@@ -284,6 +284,16 @@ Public Class frmCaminhoArquivo
     Private ReadOnly cmdOK As New Button With {.Text = "OK", .Location = New Point(254, 258), .Size = New Size(75, 24), .DialogResult = DialogResult.OK}
     Private ReadOnly cmdCancela As New Button With {.Text = "Cancela", .Location = New Point(340, 258), .Size = New Size(75, 24), .DialogResult = DialogResult.Cancel}
 
+    ''' <summary>VB6's Caption: the window's title.</summary>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
+
     Public Sub New()
         Text = "Selecione o arquivo"
         FormBorderStyle = FormBorderStyle.FixedDialog

@@ -65,6 +65,17 @@ Partial Public Module modSUPRINT
         Return True
     End Function
 
+    ''' <summary>The same with the settings in element 0 of an array (VB6's DEVMODE buffer).</summary>
+    Public Function supSalvaParametrosImpressora(ByVal parNome As String, ByRef parParametros() As typDEVMODE) As Boolean
+        If parParametros Is Nothing OrElse parParametros.Length = 0 Then ReDim parParametros(0)
+        Return supSalvaParametrosImpressora(parNome, parParametros(0))
+    End Function
+
+    Public Function supRestauraParametrosImpressora(ByVal parNome As String, ByVal parParametros() As typDEVMODE) As Boolean
+        If parParametros Is Nothing OrElse parParametros.Length = 0 Then Return False
+        Return supRestauraParametrosImpressora(parNome, parParametros(0))
+    End Function
+
     ''' <summary>Sets one of the printer's settings, named by its DEVMODE field (1 orientation,
     ''' 2 paper size, 4 paper length, 8 paper width, in tenths of a millimetre); False for another.</summary>
     Public Function supGravaUnicoAtributoImpressora(ByVal parNome As String, ByVal parCampo As Integer, ByVal parValor As Integer) As Boolean

@@ -230,7 +230,7 @@ Partial Public Module modSUSQL
 
     ''' <summary>Undoes the program's transaction; False (the reason in glbMensagemErroODBC) when the
     ''' database raised — the transaction is left closed all the same.</summary>
-    Public Function supRollback() As Boolean
+    Public Function supRollback(Optional ByVal parPlataforma As Object = Nothing) As Boolean
         If Not glbInTransacao Then Return True
         Try
             If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.Rollback() Else BancoOuPadrao(Nothing).Rollback()

@@ -71,13 +71,13 @@ Partial Public Module modSUSQL
     ''' is left in glbSnapShot. (Its arguments are Object so that a call with all seven, whose
     ''' values need converting, still finds one form.)</summary>
     Public Function supCreateRecordset(ByVal SQL As String, Optional ByVal Options As Object = 0, Optional ByVal Banco As Object = Nothing, Optional ByVal BancoODBC As Object = Nothing,
-                                       Optional ByVal TipoRecordset As Object = SULibrary.TipoRecordset.dbOpenSnapshot, Optional ByVal Plataforma As Object = 0, Optional ByRef snpResult As Object = SEM_RECORDSET) As Boolean
+                                       Optional ByVal TipoRecordset As Object = SULibrary.TipoRecordset.dbOpenSnapshot, Optional ByVal Plataforma As Object = 0, Optional ByRef Recordset As Object = SEM_RECORDSET) As Boolean
         Dim rs As DAORecordset = Nothing
         Dim ok = supCreateRecordset(SQL, CInt(If(Options, 0)), Banco, TryCast(BancoODBC, DAODatabase), CType(If(TipoRecordset, SULibrary.TipoRecordset.dbOpenSnapshot), SULibrary.TipoRecordset), CInt(If(Plataforma, 0)), rs)
-        If TypeOf snpResult Is String AndAlso CStr(snpResult) = SEM_RECORDSET Then
+        If TypeOf Recordset Is String AndAlso CStr(Recordset) = SEM_RECORDSET Then
             If ok AndAlso rs IsNot Nothing Then glbSnapShot = rs
         Else
-            snpResult = rs
+            Recordset = rs
         End If
         Return ok
     End Function

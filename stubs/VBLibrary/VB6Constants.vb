@@ -29,6 +29,7 @@ Public Module VB6Constants
     Public Const vbKey0 As Short = 48
     Public Const vbKey9 As Short = 57
     Public Const vbKeyP As Short = 80
+    Public Const vbKeyF1 As Short = 112
     Public Const vbKeyF2 As Short = 113
     Public Const vbKeyF5 As Short = 116
     Public Const vbShiftMask As Short = 1

@@ -147,7 +147,9 @@ Partial Public Module VB6Methods
         Return CDec(Expression)
     End Function
 
+    ''' <summary>VB6 CBool of a field's value: False for Null, nothing or empty text.</summary>
     Public Function CBool6(ByVal Expression As Object) As Boolean
+        If Expression Is Nothing OrElse IsDBNull(Expression) OrElse TypeOf Expression Is DAONull OrElse (TypeOf Expression Is String AndAlso CStr(Expression) = "") Then Return False
         Return CBool(Expression)
     End Function
 

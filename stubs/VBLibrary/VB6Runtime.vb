@@ -371,6 +371,9 @@ Public Module DAOConstantes
     Public Const dbUpdateRegular As Integer = 1
     ''' <summary>An identifier that holds nothing (0), as the callers compare keys with it.</summary>
     Public Const vbNullValue As Integer = 0
+    ''' <summary>The flags its callers give PictureBox.Line to paint a ruler: a box filled with the
+    ''' colour (the whole picture in BackColor, then ticks as boxes one line wide).</summary>
+    Public Const vbBSInsideLine As VBRUN.GraphicsOptions = VBRUN.GraphicsOptions.BoxFilled
 End Module
 
 ''' <summary>DAO's field types (DAOField.Type).</summary>
@@ -425,6 +428,7 @@ Namespace DAOEnums
         dbDriverNoPrompt = 1
         dbDriverPrompt = 2
         dbDriverCompleteRequired = 3
+        VB6DriverNoPrompt = dbDriverNoPrompt
     End Enum
 End Namespace
 
