@@ -887,6 +887,9 @@ Public Module modSUConstantes
     Public Const IDYES As Integer = MsgBoxResult.Yes
     Public Const IDNO As Integer = MsgBoxResult.No
     ''' <summary>The question asked before a form with changes not saved is left.</summary>
+    ''' <summary>A check's result: no loop found (0) or a warning (-1, True).</summary>
+    Public Const LOOP_OK As Short = 0
+    Public Const LOOP_AVISO As Short = -1
     Public Const ERR_RESUME As Integer = SULError.suBloqueio
     Public Const ERR_END As Integer = SULError.suErroGeral
     Public Const vbDatasource As TipoRecordset = TipoRecordset.dbOpenSnapshot

@@ -236,11 +236,12 @@ Partial Public Module modSULIB
         If parEspera Then SendKeys.SendWait(parTeclas) Else SendKeys.Send(parTeclas)
     End Sub
 
-    ''' <summary>Puts the focus back on a control (when it can take it).</summary>
-    Public Sub supVoltaCampo(ByVal parCampo As Object)
+    ''' <summary>Puts the focus back on a control (when it can take it); True when it has it.</summary>
+    Public Function supVoltaCampo(ByVal parCampo As Object) As Boolean
         Dim c = TryCast(parCampo, Control)
-        If c IsNot Nothing AndAlso c.CanFocus Then c.Focus()
-    End Sub
+        If c IsNot Nothing AndAlso c.CanFocus Then Return c.Focus()
+        Return False
+    End Function
 
     ''' <summary>Version of the database: the highest nrVersao in the Versao table.</summary>
     Public Function supRetornaVersao() As Integer

@@ -28,6 +28,24 @@ Partial Public Module modSUPRINT
     ' The printer the program made its default (supTornaImpressoraPadrao).
     Private _impressoraPadrao As String = ""
 
+    ''' <summary>The printer as VB6's Printer (texts, lines, pictures on a page; EndDoc prints it).</summary>
+    Public ReadOnly Property Impressora As New clsImpressora
+
+    ''' <summary>Prints the picture (an Image or a picture box's Picture) on Impressora's page at
+    ''' (x, y), in the width and height given, in its ScaleMode's units; False when there is no
+    ''' picture. The last argument (the callers pass False) changes nothing.</summary>
+    Public Function supImprimeFigura(ByVal parFigura As Object, ByVal parX As Single, ByVal parY As Single, ByVal parLargura As Single, ByVal parAltura As Single, Optional ByVal parOpcao As Boolean = False) As Boolean
+        If clsImpressora.ImagemDe(parFigura) Is Nothing Then Return False
+        Impressora.PaintPicture(parFigura, parX, parY, parLargura, parAltura)
+        Return True
+    End Function
+
+    ''' <summary>supImprimeFigura for a picture named parID (a report's "Foto"): -1 when printed, 0
+    ''' when there is no picture. parOpcao (the callers pass 0) changes nothing.</summary>
+    Public Function supImprimeFiguraComID(ByVal parFigura As Object, ByVal parX As Single, ByVal parY As Single, ByVal parLargura As Single, ByVal parAltura As Single, ByVal parID As String, Optional ByVal parOpcao As Integer = 0) As Integer
+        Return If(supImprimeFigura(parFigura, parX, parY, parLargura, parAltura), -1, 0)
+    End Function
+
     ''' <summary>Makes the installed printer of that name the program's default (what
     ''' supNomeImpressoraPadrao answers from then on); False, the user told, when it is not installed.</summary>
     Public Function supTornaImpressoraPadrao(ByVal parNome As String) As Boolean

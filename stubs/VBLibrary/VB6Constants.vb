@@ -39,6 +39,10 @@ Public Module VB6Constants
     Public Const vbLeftJustify As Short = VBRUN.AlignmentConstants.vbLeftJustify
     ''' <summary>A back style or border: transparent (none).</summary>
     Public Const vbTransparent As Short = 0
+    ''' <summary>A border: a single fixed line.</summary>
+    Public Const vbFixedSingle As Short = 1
+    ''' <summary>Drag's action: ends the dragging.</summary>
+    Public Const vbEndDrag As Integer = 2
     ''' <summary>Colours as VB6 gives them (OLE colours: &amp;HBBGGRR, system colours with the top bit set).</summary>
     Public Const vbBlack As Integer = &H0
     Public Const vbRed As Integer = &HFF
