@@ -349,4 +349,25 @@ Public Module modSUFDLIB
         Return documento.Declaration?.ToString() & documento.ToString(SaveOptions.DisableFormatting)
     End Function
 
+    ''' <summary>Stores a document model's file (a .DOC template) in the database: its bytes go to
+    ''' FD_FormataArquivo.sbDocumento of the document parCdTipoDocumento/parNrDocumento. False,
+    ''' the user told, when the file can't be read or no such document row is there. The last two
+    ''' arguments (the caller passes 0, 1) change nothing.</summary>
+    Public Function supGravaDocumentoBanco(ByVal parArquivo As String, ByVal parCdTipoDocumento As Short, ByVal parNrDocumento As Short,
+                                           Optional ByVal parOpcao1 As Integer = 0, Optional ByVal parOpcao2 As Integer = 0) As Boolean
+        Dim conteudo As Byte()
+        Try
+            conteudo = File.ReadAllBytes(parArquivo)
+        Catch ex As Exception
+            supSMsgBox("Não foi possível ler o arquivo " & parArquivo & ": " & ex.Message, MsgBoxStyle.Critical)
+            Return False
+        End Try
+        If Not modSUSQL.supExecutaSQLParametros("UPDATE FD_FormataArquivo SET sbDocumento = ? WHERE cdTipoDocumento = ? AND nrDocumento = ?",
+                                                modSUSQL.glbDataBaseODBC, conteudo, parCdTipoDocumento, parNrDocumento) Then Return False
+        If modSUSQL.glbRegistrosExecuteSQL = 0 Then
+            supSMsgBox("O documento " & parCdTipoDocumento & "/" & parNrDocumento & " não está cadastrado.", MsgBoxStyle.Exclamation)
+            Return False
+        End If
+        Return True
+    End Function
 End Module

@@ -154,7 +154,7 @@ Partial Public Module modSUSQL
     Public Function supExecutaSQLParametros(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, ParamArray parValores As Object()) As Boolean
         Try
             Using cmd = ComandoComParametros(parBanco, parSQL, parValores)
-                cmd.ExecuteNonQuery()
+                glbRegistrosExecuteSQL = cmd.ExecuteNonQuery()
             End Using
             Return True
         Catch ex As Exception

@@ -41,8 +41,11 @@ Public Module VB6Constants
     Public Const vbTransparent As Short = 0
     ''' <summary>A border: a single fixed line.</summary>
     Public Const vbFixedSingle As Short = 1
-    ''' <summary>Drag's action: ends the dragging.</summary>
+    ''' <summary>Drag's actions: begins, ends the dragging.</summary>
+    Public Const vbBeginDrag As Integer = 1
     Public Const vbEndDrag As Integer = 2
+    ''' <summary>MousePointer: the arrow.</summary>
+    Public Const vbArrow As Short = VBRUN.MousePointerConstants.vbArrow
     ''' <summary>Colours as VB6 gives them (OLE colours: &amp;HBBGGRR, system colours with the top bit set).</summary>
     Public Const vbBlack As Integer = &H0
     Public Const vbRed As Integer = &HFF
