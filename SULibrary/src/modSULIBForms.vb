@@ -153,15 +153,6 @@ Partial Public Module modSULIB
         Return Permite(parForm, "Exclui", parSemMensagem, parExigeBotao)
     End Function
 
-    ''' <summary>supPermiteGravacao and supPermiteExclusao under the names 104 gives them.</summary>
-    Public Function SUPermiteGravacao(ByVal parForm As Object, Optional ByVal parSemMensagem As Boolean = False, Optional ByVal parExigeBotao As Boolean = False) As Boolean
-        Return Permite(parForm, "Grava", parSemMensagem, parExigeBotao)
-    End Function
-
-    Public Function SUPermiteExclusao(ByVal parForm As Object, Optional ByVal parSemMensagem As Boolean = False, Optional ByVal parExigeBotao As Boolean = False) As Boolean
-        Return Permite(parForm, "Exclui", parSemMensagem, parExigeBotao)
-    End Function
-
     Private Function Permite(ByVal parForm As Object, ByVal parAcao As String, ByVal parSemMensagem As Boolean, ByVal parExigeBotao As Boolean) As Boolean
         Dim barra = BarraDe(FormDe(parForm))
         If barra Is Nothing Then Return True

@@ -300,7 +300,7 @@ Partial Public Module modSUPRINT
     ''' <summary>Prints a line of the report (the page's header first when a page starts).
     ''' parFormato: "&lt;N&gt;" bold (as the text is), "&lt;CR&gt;" no line feed (the next line is
     ''' printed over this one).</summary>
-    Public Sub supImprimeLinha(ByVal parLinha As String, Optional ByVal parFormato As String = "")
+    Public Sub supImprimeLinha(Optional ByVal parLinha As String = "", Optional ByVal parFormato As String = "")
         If _arquivo Is Nothing Then Exit Sub
         Dim linha = If(parLinha, "").TrimEnd()
         If _linhaSobreposta IsNot Nothing Then
