@@ -866,6 +866,7 @@ Public Enum enuContainerComparisonOperator
     NotContainsList = ctnListHasNot
     ComparisonO_Like = ctnLike
     constanteIgual = ctnEqual
+    coNotEqualTo = ctnNotEqual
 End Enum
 
 ''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>
@@ -920,6 +921,7 @@ Public Enum TipoRecordset
     ''' <summary>Rows read once, forwards.</summary>
     ForwardOnly = 8
     CursorTypeForwardOnly = ForwardOnly
+    ccAbreSomenteLeitura = dbOpenSnapshot
     SQLRowset = ForwardOnly
     ''' <summary>A statement that returns no rows (INSERT, UPDATE, DELETE...).</summary>
     ActionQuery = 64

@@ -29,6 +29,7 @@ Public Module VB6Constants
     Public Const vbKey0 As Short = 48
     Public Const vbKey9 As Short = 57
     Public Const vbKeyP As Short = 80
+    Public Const vbKeyF1 As Short = 112
     Public Const vbKeyF2 As Short = 113
     Public Const vbKeyF5 As Short = 116
     Public Const vbShiftMask As Short = 1
@@ -38,6 +39,13 @@ Public Module VB6Constants
     Public Const vbLeftJustify As Short = VBRUN.AlignmentConstants.vbLeftJustify
     ''' <summary>A back style or border: transparent (none).</summary>
     Public Const vbTransparent As Short = 0
+    ''' <summary>A border: a single fixed line.</summary>
+    Public Const vbFixedSingle As Short = 1
+    ''' <summary>Drag's actions: begins, ends the dragging.</summary>
+    Public Const vbBeginDrag As Integer = 1
+    Public Const vbEndDrag As Integer = 2
+    ''' <summary>MousePointer: the arrow.</summary>
+    Public Const vbArrow As Short = VBRUN.MousePointerConstants.vbArrow
     ''' <summary>Colours as VB6 gives them (OLE colours: &amp;HBBGGRR, system colours with the top bit set).</summary>
     Public Const vbBlack As Integer = &H0
     Public Const vbRed As Integer = &HFF
