@@ -176,3 +176,18 @@ Public Enum SymPbTrueFalse
     SymFalse = 0
     SymTrue = 1
 End Enum
+
+''' <summary>A checked box's Value under the names other forms compare it with.</summary>
+Public Enum Srchk2
+    Checked = 1
+End Enum
+
+''' <summary>An unchecked box's Value as some controllers set it.</summary>
+Public Enum RetornoPadraoCheckBox
+    chkDesligado = 0
+End Enum
+
+''' <summary>A checked box's Value (1) as some controllers compare it.</summary>
+Public Enum enuValor
+    enuSim = 1
+End Enum

@@ -796,6 +796,15 @@ Partial Public Class SUGrid
         End Set
     End Property
 
+    ''' <summary>A cell's text by row and column; the row SULIDX is the ReferenceRow, read as ColumnText reads it.</summary>
+    <Browsable(False)>
+    Default Public ReadOnly Property Item(ByVal Row As Integer, ByVal Col As Integer) As String Implements ISUGrid.Item
+        Get
+            If Row = SULIDX Then Return ColumnText(Col)
+            Return CellText(Row, Col)
+        End Get
+    End Property
+
     Private ReadOnly Property EditorAberto As Boolean
         Get
             Return Controls.OfType(Of TextBox)().Any(Function(t) t.Visible)
@@ -887,8 +896,8 @@ Partial Public Class SUGrid
             Controls.Add(_lista)
         End If
         _lista.Items.Clear()
-        For Each item In c.VList
-            _lista.Items.Add(item.Text)
+        For Each elemento In c.VList
+            _lista.Items.Add(elemento.Text)
         Next
         Dim atual = CellText(RowIndex, ColumnIndex)
         Dim pos = c.VList.FindIndex(Function(v) v.Text = atual OrElse v.Data = atual)

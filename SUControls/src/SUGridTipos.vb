@@ -1115,7 +1115,14 @@ Public Enum GridRefresh
     HeaderAndLayout = 1
 End Enum
 
+''' <summary>SUGrid.Refresh's flag under the name some controllers give it: Normal repaints what is shown.</summary>
+Public Enum Acao
+    Normal = GridRefresh.FetchFromBuffer
+End Enum
+
 Public Module modSUInformacoes
+    ''' <summary>The row index that reads the grid's ReferenceRow: grid(SULIDX, col) is ColumnText(col).</summary>
+    Public Const SULIDX As Integer = -1
     ''' <summary>Refresh flags of SUGrid.Refresh: 0 repaints what is shown; this one also
     ''' re-measures the header.</summary>
     Public Const sugGridRefreshIconHeaderDefault As Integer = 1

@@ -512,15 +512,15 @@ Public Class SUMask
     Public Shadows Event Change As VBLibrary.Events.VB6EventHandler
 
     Public Sub New()
-        _caixa = New TextBox With {.Dock = DockStyle.Fill, .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D}
+        _caixa = New VBLibrary.VB6TextBox With {.Dock = DockStyle.Fill, .BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D}
         Controls.Add(_caixa)
         Height = _caixa.PreferredHeight
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public ReadOnly Property TextBox As TextBox Implements ISUMask.TextBox
+    Public ReadOnly Property TextBox As VBLibrary.VB6TextBox Implements ISUMask.TextBox
         Get
-            Return _caixa
+            Return CType(_caixa, VBLibrary.VB6TextBox)
         End Get
     End Property
 

@@ -197,7 +197,7 @@ Partial Public Interface ISUMask
     Property ForeColor As Color
     Property BackColor As Color
     Property HelpButton As Boolean
-    ReadOnly Property TextBox As TextBox
+    ReadOnly Property TextBox As VBLibrary.VB6TextBox
     ReadOnly Property ValueMask As String
 End Interface
 

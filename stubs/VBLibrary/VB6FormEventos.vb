@@ -278,6 +278,15 @@ Partial Public Class VB6Form
         Return VB6Support.PixelsToTwipsX(TextRenderer.MeasureText(If(Str, ""), Font, New Drawing.Size(Integer.MaxValue, Integer.MaxValue), TextFormatFlags.NoPadding).Width)
     End Function
 
+    ''' <summary>Height of the text in the form's font, in twips.</summary>
+    Public Function TextHeight(ByVal Str As String) As Single
+        Return VB6Support.PixelsToTwipsY(TextRenderer.MeasureText(If(Str, ""), Font).Height)
+    End Function
+
+    ''' <summary>VB6 FillColor: the colour of the shapes drawn filled on the form (kept; nothing here draws them).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property FillColor As Drawing.Color = Drawing.Color.Black
+
     ''' <summary>VB6 ZOrder: 0 brings the form to the front, 1 sends it back.</summary>
     Public Sub ZOrder(Optional ByVal Position As Integer = 0)
         If Position = 0 Then BringToFront() Else SendToBack()
