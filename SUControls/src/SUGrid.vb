@@ -27,7 +27,19 @@ Partial Public Class SUGrid
     Private _editando As Boolean
     Private WithEvents _editor As TextBox
     Private WithEvents _barra As VScrollBar
-    Private ReadOnly _toolTip As New ToolTip()
+    Private _toolTip As New ToolTip()
+
+    ''' <summary>The tooltip the cells' tips are shown with (the form may hand its own).</summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Shadows Property ToolTip1 As ToolTip
+        Get
+            Return _toolTip
+        End Get
+        Set(value As ToolTip)
+            _toolTip = value
+        End Set
+    End Property
+
     Private _ultimaCelulaDica As Point = New Point(-1, -1)
 
     Public Event Fetch(ByRef Row As Integer, ByRef Col As Short, ByRef Value As String) Implements ISUGrid.Fetch
