@@ -67,6 +67,19 @@ Partial Public Class SUForm
     Private Function ISUC_Focus() As Boolean Implements ISUControl.Focus
         Return Focus()
     End Function
+
+    ''' <summary>VB6 PrintForm: the window's image to the default printer; with no printer, error 482 as VB6 gives.</summary>
+    Public Sub PrintForm()
+        Dim configuracao As New Drawing.Printing.PrinterSettings()
+        If Not configuracao.IsValid Then Err.Raise(482, Name, "Erro de impressora")
+        Using imagem As New Drawing.Bitmap(Bounds.Width, Bounds.Height)
+            DrawToBitmap(imagem, New Drawing.Rectangle(Drawing.Point.Empty, Bounds.Size))
+            Using documento As New Drawing.Printing.PrintDocument With {.PrinterSettings = configuracao}
+                AddHandler documento.PrintPage, Sub(s, e) e.Graphics.DrawImage(imagem, e.MarginBounds.Location)
+                documento.Print()
+            End Using
+        End Using
+    End Sub
 End Class
 
 Partial Public Class SULabel

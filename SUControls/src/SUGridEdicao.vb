@@ -798,7 +798,7 @@ Partial Public Class SUGrid
 
     ''' <summary>A cell's text by row and column; the row SULIDX is the ReferenceRow, read as ColumnText reads it.</summary>
     <Browsable(False)>
-    Default Public ReadOnly Property Item(ByVal Row As Integer, ByVal Col As Integer) As String Implements ISUGrid.Item
+    Default Public ReadOnly Property Celula(ByVal Row As Integer, ByVal Col As Integer) As String Implements ISUGrid.Celula
         Get
             If Row = SULIDX Then Return ColumnText(Col)
             Return CellText(Row, Col)

@@ -275,6 +275,8 @@ End Enum
 Public Enum SUColumnStyle
     csEditable = 0
     csReadOnly = 8192
+    ''' <summary>The column's cells show a button (ButtonClick).</summary>
+    csButton = 64
 End Enum
 
 ''' <summary>A grid's value-list style (SUGridVListStyle) under the name some forms give it.</summary>

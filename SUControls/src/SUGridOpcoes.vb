@@ -218,8 +218,8 @@ Partial Public Class SUGrid
         End Set
     End Property
 
-    ''' <summary>A column's style flags: 8192 makes it read-only, the low two bits align it
-    ''' (0 left, 1 right, 2 centre).</summary>
+    ''' <summary>A column's style flags: 8192 makes it read-only, 64 gives its cells a button, the low two
+    ''' bits align it (0 left, 1 right, 2 centre).</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property ColumnStyle(ByVal Index As Integer) As Integer Implements ISUGrid.ColumnStyle
         Get
@@ -230,6 +230,7 @@ Partial Public Class SUGrid
             c.Style = value
             c.Editable = (value And SUColumnStyle.csReadOnly) = 0
             c.Align = CType(value And 3, SUGridAlignment)
+            If (value And SUColumnStyle.csButton) <> 0 Then c.Button = True
             Redesenha()
         End Set
     End Property

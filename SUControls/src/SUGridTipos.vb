@@ -1123,6 +1123,8 @@ End Enum
 Public Module modSUInformacoes
     ''' <summary>The row index that reads the grid's ReferenceRow: grid(SULIDX, col) is ColumnText(col).</summary>
     Public Const SULIDX As Integer = -1
+    ''' <summary>ColumnStyle's flag under the name some controllers give it: the column's cells show a button.</summary>
+    Public Const ssStyleButton As Integer = SUColumnStyle.csButton
     ''' <summary>Refresh flags of SUGrid.Refresh: 0 repaints what is shown; this one also
     ''' re-measures the header.</summary>
     Public Const sugGridRefreshIconHeaderDefault As Integer = 1

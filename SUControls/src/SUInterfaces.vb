@@ -103,7 +103,7 @@ Partial Public Interface ISUGrid
     Property ColumnWidth(ByVal Index As Integer) As Short
     Property DataMode As Integer
     Property Recordset As Object
-    Default ReadOnly Property Item(ByVal Row As Integer, ByVal Col As Integer) As String
+    Default ReadOnly Property Celula(ByVal Row As Integer, ByVal Col As Integer) As String
 End Interface
 
 Public Interface ISUImage
