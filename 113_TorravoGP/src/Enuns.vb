@@ -1,6 +1,9 @@
 Public Enum enuContrPrev
     enumBaseCalculo = 1
     enumValorContribuicao = 2
+    ' Under the names the TCE-PE generation passes: the RPPS base and the contribution itself.
+    RPPS = enumBaseCalculo
+    Prev = enumValorContribuicao
 End Enum
 
 ''' <summary>

@@ -51,7 +51,7 @@ Public Class frmSomatorioVerba
         Controle.sbbButtonBar = sbbButtonBar
         Controle.tgrGratificacoesPELDEVEX = tgrGratificacoesPELDEVEX
         Controle.tgrAuxilioIndenizacoesPELDEVEX = tgrAuxilioIndenizacoesPELDEVEX
-        Controle.trgOutrasVerbasRALRANIX = trgOutrasVerbasRALRANIX
+        Controle.trgOutrasVerbasTCERO = trgOutrasVerbasRALRANIX
         Controle.tgrGratFuncaoCargoComissionadoPELDEVEX = tgrGratFuncaoCargoComissionadoPELDEVEX
 
         CriaAssociaControlador = Controle
@@ -261,38 +261,38 @@ Public Class frmSomatorioVerba
 
 
     Private Sub trgOutrasVerbasRALRANIX_Click() Handles trgOutrasVerbasRALRANIX.Click
-        Controlador.trgOutrasVerbasRALRANIX_Click()
+        Controlador.trgOutrasVerbasTCERO_Click()
 
     End Sub
 
     Private Sub trgOutrasVerbasRALRANIX_ButtonClick() Handles trgOutrasVerbasRALRANIX.ButtonClick
-        Controlador.trgOutrasVerbasRALRANIX_ButtonClick()
+        Controlador.trgOutrasVerbasTCERO_ButtonClick()
 
     End Sub
 
     Private Sub trgOutrasVerbasRALRANIX_RowDelete(ByVal Row As Integer) Handles trgOutrasVerbasRALRANIX.RowDelete
-        Controlador.trgOutrasVerbasRALRANIX_RowDelete(Row)
+        Controlador.trgOutrasVerbasTCERO_RowDelete(Row)
 
     End Sub
 
     Private Sub trgOutrasVerbasRALRANIX_RowInsert(ByVal Row As Integer) Handles trgOutrasVerbasRALRANIX.RowInsert
-        Controlador.trgOutrasVerbasRALRANIX_RowInsert(Row)
+        Controlador.trgOutrasVerbasTCERO_RowInsert(Row)
 
     End Sub
 
     Private Sub trgOutrasVerbasRALRANIX_keyPress(ByRef KeyAscii As Short) Handles trgOutrasVerbasRALRANIX.KeyPress
-        Controlador.trgOutrasVerbasRALRANIX_keyPress(KeyAscii)
+        Controlador.trgOutrasVerbasTCERO_keyPress(KeyAscii)
 
     End Sub
 
     Private Sub trgOutrasVerbasRALRANIX_Leave() Handles trgOutrasVerbasRALRANIX.Leave
-        Controlador.trgOutrasVerbasRALRANIX_Leave()
+        Controlador.trgOutrasVerbasTCERO_Leave()
 
     End Sub
 
 
     Private Sub trgOutrasVerbasRALRANIX_ColumnChange() Handles trgOutrasVerbasRALRANIX.ColumnChange
-        Controlador.trgOutrasVerbasRALRANIX_ColumnChange()
+        Controlador.trgOutrasVerbasTCERO_ColumnChange()
 
     End Sub
 

@@ -31,7 +31,7 @@ Partial Public Class frmVerbasFreqCarHoraria
                                                      .tgrDiariasPELDEVEX = Me.tgrDiariasPELDEVEX, _
                                                      .tgrSalarioPELDEVEX = Me.tgrSalarioPELDEVEX, _
                                                      .tgrExtrasPELDEVEX = Me.tgrExtrasPELDEVEX, _
-                                                     .trgAbateTetoRALRANIX = Me.trgAbateTetoRALRANIX}
+                                                     .trgAbateTetoTCERO = Me.trgAbateTetoRALRANIX}
     End Function
 
 
@@ -248,31 +248,31 @@ Partial Public Class frmVerbasFreqCarHoraria
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_Click() Handles trgAbateTetoRALRANIX.Click
-        Controlador.trgAbateTetoRALRANIX_Click()
+        Controlador.trgAbateTetoTCERO_Click()
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_ButtonClick() Handles trgAbateTetoRALRANIX.ButtonClick
-        Controlador.trgAbateTetoRALRANIX_ButtonClick()
+        Controlador.trgAbateTetoTCERO_ButtonClick()
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_RowDelete(ByVal Row As Integer) Handles trgAbateTetoRALRANIX.RowDelete
-        Controlador.trgAbateTetoRALRANIX_RowDelete(Row)
+        Controlador.trgAbateTetoTCERO_RowDelete(Row)
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_Fetch(ByRef Row As Integer, ByRef col As Short, ByRef Value As String) Handles trgAbateTetoRALRANIX.Fetch
-        Controlador.trgAbateTetoRALRANIX_Fetch(Row, col, Value)
+        Controlador.trgAbateTetoTCERO_Fetch(Row, col, Value)
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_RowInsert(ByVal Row As Integer) Handles trgAbateTetoRALRANIX.RowInsert
-        Controlador.trgAbateTetoRALRANIX_RowInsert(Row)
+        Controlador.trgAbateTetoTCERO_RowInsert(Row)
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_Leave() Handles trgAbateTetoRALRANIX.Leave
-        Controlador.trgAbateTetoRALRANIX_Leave()
+        Controlador.trgAbateTetoTCERO_Leave()
     End Sub
 
     Private Sub trgAbateTetoRALRANIX_CellValidate(ByRef Row As Integer, ByRef col As Short, ByRef Value As String, ByRef Cancel As Boolean) Handles trgAbateTetoRALRANIX.CellValidate
-        Controlador.trgAbateTetoRALRANIX_CellValidate(Row, col, Value, Cancel)
+        Controlador.trgAbateTetoTCERO_CellValidate(Row, col, Value, Cancel)
     End Sub
 
 #End Region

@@ -1,6 +1,6 @@
 Imports SULibrary.modSUSQL
 
-Public Class ArquivoSeqDAO
+Public Class SELLEBEXArquivoSeqDAO
 
 	''' <summary>
 	''' Never returns Nothing: an unknown SeqNumero gives an unsaved record with Id 0 and

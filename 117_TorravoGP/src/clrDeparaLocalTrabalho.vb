@@ -15,7 +15,7 @@ Public Class clrDeparaLocalTrabalho : Inherits SUControlador
     End Sub
 
     Private localTrabalhoDAO As DeparaLocalTrabalhoDAO
-    Private arquivoSeqDAO As ArquivoSeqDAO
+    Private arquivoSeqDAO As SELLEBEXArquivoSeqDAO
 
     Private arquivoSeq As ArquivoSeq
 
@@ -274,7 +274,7 @@ Public Class clrDeparaLocalTrabalho : Inherits SUControlador
             ajustaPropriedadesPadrao(Form)
             VBLibrary.VB6Methods.Screen6.MousePointer = 0 'enumMousePointer.vbDefault
 
-            arquivoSeqDAO = New ArquivoSeqDAO
+            arquivoSeqDAO = New SELLEBEXArquivoSeqDAO
             localTrabalhoDAO = New DeparaLocalTrabalhoDAO
 
             MontarComboLocalContabil()

@@ -10,7 +10,7 @@ Module modSIAPC2017
     ''' every affiliated employer. Returns True only when the whole run finishes without a cancel.
     ''' Any Exit Function leaves the result False.
     ''' </summary>
-    Public Function GeraVerbas_4_2017(parLocCriticas As clsCriticasRS, parForm As VBLibrary.VB6Form, dadosSelecaoFuncionario As Seleciona) As Boolean
+    Public Function GeraVerbas_4_2017(parLocCriticas As clsCriticasRS, parForm As frmSELLEBEXSiapcGera, dadosSelecaoFuncionario As Seleciona) As Boolean
         Dim locTextoArquivo As String = ""
         Dim locArqNome As String = ""
         Dim locRegValor As Double
@@ -60,7 +60,7 @@ Module modSIAPC2017
 
             locRegValor = 0
 
-            parForm.locRegProcesso = 0
+            parForm.Controlador.locRegProcesso = 0
             locTextoArquivo = ""
 
             parForm.pnlAviso.Caption = "Aguarde... Selecionando Verbas."
@@ -155,7 +155,7 @@ Module modSIAPC2017
                     While Not snpVerbasRS.EOF
                         ' On cancel the loop stops, but the trailer is still written and the
                         ' history is still committed. Only the return value reports the cancel.
-                        If parForm.locCancela Then Exit While
+                        If parForm.Controlador.locCancela Then Exit While
 
                         ' Lets the form repaint and lets the cancel button set locCancela during
                         ' the loop.
@@ -266,11 +266,11 @@ Module modSIAPC2017
                                 Call snpHistoricoGeracao.Close()
                             End If
 
-                            parForm.locRegProcesso = parForm.locRegProcesso + 1
+                            parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
                             ' The header goes out just before the first data line, so a run with
                             ' no lines has no header.
-                            If parForm.locRegProcesso = 1 Then
-                                Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                            If parForm.Controlador.locRegProcesso = 1 Then
+                                Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                             End If
                             Call VB6FileMethods.FilePrintLine6(1, locTipoReg)
 
@@ -338,9 +338,9 @@ Module modSIAPC2017
 
                             locTipoReg = VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "ddmmyyyy", 0, 0) & locLinha
 
-                            parForm.locRegProcesso = parForm.locRegProcesso + 1
-                            If parForm.locRegProcesso = 1 Then
-                                Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                            parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
+                            If parForm.Controlador.locRegProcesso = 1 Then
+                                Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                             End If
                             Call VB6FileMethods.FilePrintLine6(1, locTipoReg)
 
@@ -362,7 +362,7 @@ LeRegVerbas_Prox:
 
                             ' SqMovimento is the number of lines written so far. Lines skipped as
                             ' unchanged repeat the last number.
-                            glbSQL = glbSQL & parForm.locRegProcesso & ", "
+                            glbSQL = glbSQL & parForm.Controlador.locRegProcesso & ", "
                             glbSQL = glbSQL & """" & supDuplicaAspas(locLinhaGravacao) & """, "
                             glbSQL = glbSQL & """" & supDuplicaAspas(locTipoReg) & """, "
                             glbSQL = glbSQL & "#" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#, "
@@ -378,11 +378,11 @@ LeRegVerbas_MoveNext:
                     End While
 
                     lndTabVerba.DeleteAll()
-                    If parForm.locRegProcesso > 0 Then
+                    If parForm.Controlador.locRegProcesso > 0 Then
                         ' Trailer with the data-line count padded to 10 digits, for example 57
                         ' gives "FINALIZADOR0000000057". The header is not counted, and the
                         ' trailer is omitted when nothing was written.
-                        locTextoArquivo = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
+                        locTextoArquivo = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.Controlador.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
                         Call VB6FileMethods.FilePrintLine6(1, locTextoArquivo)
                     End If
 
@@ -398,7 +398,7 @@ LeRegVerbas_MoveNext:
 
                     ' Reached only when the work-table copy and the final select succeed. If
                     ' either fails, the function ends with False.
-                    If Not parForm.locCancela Then
+                    If Not parForm.Controlador.locCancela Then
                         GeraVerbas_4_2017 = True
                     End If
 
@@ -415,7 +415,7 @@ LeRegVerbas_MoveNext:
     ''' 0 writes pay-item lines; pass 1 writes totalizer lines. Both cover the current employer and
     ''' its affiliated employers.
     ''' </summary>
-    Public Function GeraFolha_2_2017(parLocCriticas As clsCriticasRS, parForm As VBLibrary.VB6Form, dadosSelecaoFuncionario As Seleciona) As Boolean
+    Public Function GeraFolha_2_2017(parLocCriticas As clsCriticasRS, parForm As frmSELLEBEXSiapcGera, dadosSelecaoFuncionario As Seleciona) As Boolean
         Dim snpHistoricoGeracao As DAORecordset = Nothing
         Dim snpHistoricoGeracao1 As DAORecordset = Nothing
         Dim locRegValor As Double
@@ -455,8 +455,8 @@ LeRegVerbas_MoveNext:
 
         locRegValor = 0
 
-        parForm.locRegProcesso = 0
-        parForm.locSegSelecionado = 0
+        parForm.Controlador.locRegProcesso = 0
+        parForm.Controlador.locSegSelecionado = 0
         locWHEREInCategoriaSalarial = ""
         locMatriculaAnt = 0
         locSqContratoAnt = 0
@@ -552,13 +552,13 @@ LeRegVerbas_MoveNext:
                 End If
 
                 ProcuraMascaraLotacao(dadosSelecaoFuncionario.cdOrganograma)
-                parForm.locNivelCabecalho = If(dadosSelecaoFuncionario.nrNivelTotalizacao > dadosSelecaoFuncionario.nrNivelSaltoPagina, dadosSelecaoFuncionario.nrNivelTotalizacao, dadosSelecaoFuncionario.nrNivelSaltoPagina)
-                If parForm.locNivelCabecalho > 0 Then
-                    Call VB6Methods.Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.locNivelCabecalho))
+                parForm.Controlador.locNivelCabecalho = If(dadosSelecaoFuncionario.nrNivelTotalizacao > dadosSelecaoFuncionario.nrNivelSaltoPagina, dadosSelecaoFuncionario.nrNivelTotalizacao, dadosSelecaoFuncionario.nrNivelSaltoPagina)
+                If parForm.Controlador.locNivelCabecalho > 0 Then
+                    Call VB6Methods.Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.Controlador.locNivelCabecalho))
                 End If
 
                 parForm.pnlAviso.Caption = "Aguarde... Selecionando Funcionários."
-                parForm.glfTipoSelecaoAgrupada = dadosSelecaoFuncionario.inOpcaoFiltragem.Value
+                parForm.Controlador.glfTipoSelecaoAgrupada = dadosSelecaoFuncionario.inOpcaoFiltragem.Value
 
                 If locIndiceEmp <> 1 Then
                     ' Only the first (current) employer uses the filter option chosen on the form.
@@ -827,7 +827,7 @@ LeRegVerbas_MoveNext:
                     snpHistoricoGeracao.Close()
 
                     locRegValor = 0
-                    parForm.locSegSelecionado = 0
+                    parForm.Controlador.locSegSelecionado = 0
                     locLinha = ""
                     locMatriculaAnt = 0
                     locSqContratoAnt = 0
@@ -885,7 +885,7 @@ LeRegVerbas_MoveNext:
                 Dim locCdEmpresaWhile As Short = glbCdEmpresa
 
                 While Not snpHistoricoGeracao.EOF
-                    If parForm.locCancela Then Exit While
+                    If parForm.Controlador.locCancela Then Exit While
 
                     VB6Methods.DoEvents6()
 
@@ -1014,7 +1014,7 @@ LeRegVerbas_MoveNext:
                         ' Both layouts give 12 characters. Grouped: 3-digit employer + 7-digit
                         ' registration + 2-digit contract, for example 5, 1234, 1 give
                         ' "005000123401". Otherwise: 10-digit registration + 2-digit contract.
-                        If parForm.locGeraAgrupado = 1 Then
+                        If parForm.Controlador.locGeraAgrupado = 1 Then
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdEmpresa").Value, "000", 0, 0), "@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000", 0, 0), "@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
                         Else
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
@@ -1118,9 +1118,9 @@ LeRegVerbas_MoveNext:
                             Call snpHistoricoGeracao1.Close()
                         End If
 
-                        parForm.locRegProcesso = parForm.locRegProcesso + 1
-                        If parForm.locRegProcesso = 1 Then
-                            Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                        parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
+                        If parForm.Controlador.locRegProcesso = 1 Then
+                            Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                         End If
                         Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
                         locCampoAux = ""
@@ -1224,7 +1224,7 @@ LeRegVerbas_MoveNext:
                                 locTipoReg = BuscaDescricao("TipoCalculo", snpHistoricoGeracao("tpCalculoGP").Value, "cdTipoCalculo", "dsTipoCalculo", "")
                         End Select
 
-                        If parForm.locGeraAgrupado = 1 Then
+                        If parForm.Controlador.locGeraAgrupado = 1 Then
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdEmpresa").Value, "000", 0, 0), "@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000", 0, 0), "@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
                         Else
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
@@ -1358,7 +1358,7 @@ LeRegVerbas_MoveNext:
 
                         ' This branch never writes the header. The header appears only if pass 0
                         ' wrote a line.
-                        parForm.locRegProcesso = parForm.locRegProcesso + 1
+                        parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
                         Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
                         locCampoAux = ""
                     End If
@@ -1373,7 +1373,7 @@ LeHistorico_Prox:
                         glbSQL = glbSQL & "dtCompetenciaAte, "
                         glbSQL = glbSQL & "dtGravacao) VALUES ("
                         glbSQL = glbSQL & "2, "
-                        glbSQL = glbSQL & parForm.locRegProcesso & ", "
+                        glbSQL = glbSQL & parForm.Controlador.locRegProcesso & ", "
                         glbSQL = glbSQL & """" & supDuplicaAspas(locLinha) & """, "
                         glbSQL = glbSQL & """" & supDuplicaAspas(locCampoAux) & """, "
                         glbSQL = glbSQL & "#" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#, "
@@ -1393,13 +1393,13 @@ LeHistorico_MoveNext:
             AbreDatabaseEmpresa(glbCdEmpresa)
 
             ' Put the filter option back from the value kept on the form, then clear it.
-            dadosSelecaoFuncionario.inOpcaoFiltragem.Value = parForm.glfTipoSelecaoAgrupada
-            parForm.glfTipoSelecaoAgrupada = ""
+            dadosSelecaoFuncionario.inOpcaoFiltragem.Value = parForm.Controlador.glfTipoSelecaoAgrupada
+            parForm.Controlador.glfTipoSelecaoAgrupada = ""
 
-            If parForm.locRegProcesso > 0 Then
+            If parForm.Controlador.locRegProcesso > 0 Then
                 ' Trailer with the total of lines from both passes, for example 1203 gives
                 ' "FINALIZADOR0000001203".
-                locCampoAux = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
+                locCampoAux = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.Controlador.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
                 Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
             End If
 
@@ -1413,7 +1413,7 @@ LeHistorico_MoveNext:
 
             VB6FileMethods.FileClose6(1)
 
-            If Not parForm.locCancela Then
+            If Not parForm.Controlador.locCancela Then
                 GeraFolha_2_2017 = True
             End If
 

@@ -8,7 +8,7 @@ Imports VBLibrary.VBRUN
 Imports VBLibrary
 
 Partial Module modSIAPC2018
-    Public Function GeraFolha_2_2018(ByVal parLocCriticas As clsCriticasRS, parForm As VB6Form, ByVal dadosSelecaoFuncionario As Seleciona) As Boolean
+    Public Function GeraFolha_2_2018(ByVal parLocCriticas As clsCriticasRS, parForm As frmSELLEBEXSiapcGera, ByVal dadosSelecaoFuncionario As Seleciona) As Boolean
 
         Dim snpFuncionario As DAORecordset, rsHistorico As DAORecordset
         Dim rpesTipoPrevidencia As TipoDePrevidencia
@@ -157,7 +157,7 @@ Partial Module modSIAPC2018
 
             parForm.Controlador.locNivelCabecalho = If(dadosSelecaoFuncionario.nrNivelTotalizacao > dadosSelecaoFuncionario.nrNivelSaltoPagina, dadosSelecaoFuncionario.nrNivelTotalizacao, dadosSelecaoFuncionario.nrNivelSaltoPagina)
 
-            If parForm.Controlador.locNivelCabecalho > 0 Then lonLen = Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.locNivelCabecalho))
+            If parForm.Controlador.locNivelCabecalho > 0 Then lonLen = Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.Controlador.locNivelCabecalho))
 
             parForm.lblPnlAviso.Text = "Aguarde... Selecionando Funcionários."
 

@@ -48,7 +48,7 @@ Partial Module modSIAPC2018
 
     End Sub
 
-    Private Function funGeraArquivoPagamentoPosFolha(ByRef parRegistroPagamentoPos As SULibrary.clsContainer, ByRef parForm As Form) As Boolean
+    Private Function funGeraArquivoPagamentoPosFolha(ByRef parRegistroPagamentoPos As SULibrary.clsContainer, ByRef parForm As frmSELLEBEXSiapcGera) As Boolean
 
         Dim lngNumArquivo As Integer
         Dim llngNumReg As Integer

@@ -38,7 +38,7 @@ WHERE EVT.EventoUId = '{3}'", sufixoOperacao, sufixoOperacao, sufixoOperacao, ev
                 evento.NrDocumentoLegal = rs("nrDocumentoLegal").Value
                 evento.DataPublicacaoDocumento = If(IsNull(rs("DtPublicacao").Value), Nothing, rs("DtPublicacao").Value)
                 evento.Descricao = String.Format("Texto Jurídico: {0}/{1} | Total de Documentos : {2}", evento.NrDocumentoLegal, evento.DtAnoDocumentoLegal, CType(rs("NrDocumentos").Value, String))
-                evento.EventoUid = Guid.Parse(rs("EventoUid").Value)
+                evento.EventoUid = System.Guid.Parse(rs("EventoUid").Value)
             End If
         Finally
             rs.FecharRecordSet()

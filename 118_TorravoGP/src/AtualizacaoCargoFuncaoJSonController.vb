@@ -15,7 +15,7 @@ Public Class AtualizacaoCargoFuncaoJSonController
 
 			' Rows are matched on year, legal document type and number. An event with no matching
 			' row yields no root.
-			For Each atualizacao In atualizacoesCargos.Where(Function(c) c.AnoTextoJuridico = evento.DtAnoDocumentoLegal And c.cdTipoDocumentoLegal = evento.CdTipoDocumentoLegal And c.NumeroTextoJuridico = evento.NrDocumentoLegal)
+			For Each atualizacao As AtualizacaoCargoFuncaoJSonAtualizacaoCargoDto In atualizacoesCargos.Where(Function(c) c.AnoTextoJuridico = evento.DtAnoDocumentoLegal And c.cdTipoDocumentoLegal = evento.CdTipoDocumentoLegal And c.NumeroTextoJuridico = evento.NrDocumentoLegal)
 
 				'Verificar se o documento legal já foi encaminhado anteriormente
 				Dim documentoLegalJaEnviado As Boolean = AtualizacaoCargoFuncaoDao.DocumentoLegalJaEnviado(evento.Operacao,

@@ -28,7 +28,7 @@ Public Class ComunicadorArquiteturaController
 
         ' The response body must be a GUID; Guid.Parse throws on anything else, and the header
         ' is then left unchanged.
-        AtualizarToken(New AuthToken(Guid.Parse(responseMessage), token))
+        AtualizarToken(New AuthToken(System.Guid.Parse(responseMessage), token))
         ' Clear removes every default header, so only the id of the unit just authenticated is
         ' sent on later requests.
         httpClient.DefaultRequestHeaders.Clear()

@@ -138,7 +138,7 @@ Public MustInherit Class Evento
                         Dim guidConvertido As Guid
                         ' Text that is not a Guid leaves Guid.Empty, since the TryParse result is
                         ' ignored.
-                        Guid.TryParse(campo.Value.ToString, guidConvertido)
+                        System.Guid.TryParse(campo.Value.ToString, guidConvertido)
                         propriedade.SetValue(evento, guidConvertido)
                     ElseIf propriedade.PropertyType Is GetType(Boolean) Then
                         propriedade.SetValue(evento, Convert.ToBoolean(campo.Value))

@@ -211,7 +211,7 @@ WHERE A.LoteUId = '{1}'
     End Function
 
     Friend Shared Sub MarcarComoProcessadoComSucesso(evento As Evento)
-        Dim uIdEventoRetorno As Guid = Guid.NewGuid()
+        Dim uIdEventoRetorno As Guid = System.Guid.NewGuid()
 
         ' The literal 6 must stay in step with Situacao.ProcessadoComSucesso, which is set on the
         ' object below. The object is updated only after the UPDATE returns.
@@ -244,7 +244,7 @@ WHERE UId = '{0}'", evento.UId), 512, glbDatabaseEmpresaODBC)
     End Sub
 
     Friend Shared Sub MarcarComoProcessadoComErro(evento As Evento)
-        Dim uIdEventoRetorno As Guid = Guid.NewGuid()
+        Dim uIdEventoRetorno As Guid = System.Guid.NewGuid()
 
         ' The literal 5 matches Situacao.ProcessadoComErro. The code is NULL in the database but
         ' an empty string on the object.
@@ -264,7 +264,7 @@ WHERE UId = '{1}'
     End Sub
 
     Friend Shared Sub MarcarComoProntoParaEnvio(evento As Evento)
-        Dim uIdEventoRetorno As Guid = Guid.NewGuid()
+        Dim uIdEventoRetorno As Guid = System.Guid.NewGuid()
 
         ' The literal 1 matches Situacao.ProntoParaEnvio. JaEnviado goes back to 0, so the event
         ' counts as not yet sent.
@@ -716,7 +716,7 @@ WHERE UIdCancelar = '{evento.UId}'"
     ''' is the default for Nothing. The returned GUID is the one written.
     ''' </summary>
     Public Shared Function InserirEvento(tipoEvento As TipoEvento, unidadeGestora As UnidadeGestora, operacao As String, situacao As Situacao, Optional uIdCancelar As Guid = Nothing) As Guid
-        Dim uIdNovoEvento As Guid = Guid.NewGuid()
+        Dim uIdNovoEvento As Guid = System.Guid.NewGuid()
 
         funExecutaSQLEx(String.Format("
 INSERT INTO DORVOLIX_EVENTOS(

@@ -22,7 +22,7 @@ Public Class LoteDao
     ''' before the JSON columns are written, because those writes select the row by this UId.
     ''' </summary>
     Public Shared Sub GravarLoteEnvio(lote As Lote)
-        Dim loteUId As Guid = Guid.NewGuid
+        Dim loteUId As Guid = System.Guid.NewGuid
         Dim uidString As String = loteUId.ToString.ToUpper
 
         ' SituacaoProcessamentoPacoteUId is added to both the column list and the value list,
@@ -182,12 +182,12 @@ WHERE SituacaoUId = {CType(Situacao.EnviadoEAguardandoRetorno, Integer)}"
             funConsultaSQLEx(SQL, 512, glbDatabaseEmpresaODBC, p)
 
             While Not p.EOF
-                lotes.Add(New Lote With {.UId = Guid.Parse(p!UId.Value.ToString),
+                lotes.Add(New Lote With {.UId = System.Guid.Parse(p!UId.Value.ToString),
                          .Data = CDate(p!Data.Value),
                          .TipoEventoUId = CType(CInt(p!TipoEventoUId.Value), TipoEvento),
                          .UnidadeGestora = p!UnidadeGestora.Value.ToString,
                          .SituacaoUId = CType(CInt(p!SituacaoUId.Value), Situacao),
-                         .IdRetorno = Guid.Parse(p!IdRetorno.Value.ToString),
+                         .IdRetorno = System.Guid.Parse(p!IdRetorno.Value.ToString),
                          .ChavePacote = CType(p!ChavePacote.Value, String),
                          .JSonPacoteEnviado = Convert.ToBoolean(CInt(p!JSonPacoteEnviado.Value)),
                          .PacoteFinalizado = Convert.ToBoolean(CInt(p!PacoteFinalizado.Value)),
@@ -229,7 +229,7 @@ FROM DORVOLIX_EVENTOLOTE L
             funConsultaSQLEx(SQL, 512, glbDatabaseEmpresaODBC, p)
 
             While Not p.EOF
-                lotes.Add(New Lote With {.UId = Guid.Parse(p!UId.Value.ToString),
+                lotes.Add(New Lote With {.UId = System.Guid.Parse(p!UId.Value.ToString),
                          .Data = CDate(p!Data.Value),
                          .TipoEventoUId = CType(CInt(p!TipoEventoUId.Value), TipoEvento),
                          .UnidadeGestora = p!UnidadeGestora.Value.ToString,

@@ -13,6 +13,10 @@ Partial Public Module Enums
         <Description(".")> Ponto = 3
         <Description("/")> Barra = 4
         <Description("-")> Traco = 5
+        ' Under the names the CSV importer uses: the company's characters at the start, the code's at the end.
+        QuantidadeCaracteresInicio = QuantidadeCaracteresEmpresa
+        QuantidadeCaracteresFim = QuantidadeCaracteresCodigo
+        Espaco = EspacoEmBranco
     End Enum
 
     Public Enum TipoVinculoVerbaTCE
