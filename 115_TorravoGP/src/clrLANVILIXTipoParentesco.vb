@@ -39,7 +39,7 @@ Public Class clrLANVILIXTipoParentesco
             supBeginTrans()
             Try
                 With Me
-                    If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> -1 Then
+                    If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> True Then
                         supRollback()
                         Exit Sub
                     End If
@@ -72,7 +72,7 @@ Public Class clrLANVILIXTipoParentesco
             supBeginTrans()
             Try
                 With Me
-                    If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> -1 Then
+                    If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> True Then
                         supRollback()
                         Exit Sub
                     End If
@@ -82,14 +82,14 @@ Public Class clrLANVILIXTipoParentesco
                         If Trim(locArray(Linha).campo1) <> "" And Trim(locArray(Linha).campo3) <> "" Then
                             strSQL = "INSERT into LANVILIX_GRAU_DEPENDENCIA (CD_GRAU_DEPENDENCIA ,CD_TIPO_PARENTESCO_TC) "
                             strSQL = strSQL & "Values (" & locArray(Linha).campo1 & "," & Val(locArray(Linha).campo3) & ")"
-                            If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> -1 Then
+                            If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> True Then
                                 supRollback()
                                 Exit Sub
                             End If
                         ElseIf Trim(locArray(Linha).campo1) <> "" And Trim(locArray(Linha).campo3) = "" Then
                             strSQL = "INSERT into LANVILIX_GRAU_DEPENDENCIA (CD_GRAU_DEPENDENCIA) "
                             strSQL = strSQL & "Values (" & locArray(Linha).campo1 & ")"
-                            If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> -1 Then
+                            If supCreateRecordset(strSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, tpATUALIZACAO, glbPlataforma) <> True Then
                                 supRollback()
                                 Exit Sub
                             End If
@@ -213,7 +213,7 @@ Public Class clrLANVILIXTipoParentesco
         ' supCreateRecordset returns -1 on success. Any other result is treated as a failure
         ' everywhere in this class.
         If supCreateRecordset(SQL, 0, glbDataBaseEmpresa, _
-        glbDatabaseEmpresaODBC, tpCONSULTA, glbPlataforma, rsDepedente) <> -1 Then
+        glbDatabaseEmpresaODBC, tpCONSULTA, glbPlataforma, rsDepedente) <> True Then
             Return -1
         End If
 
@@ -243,7 +243,7 @@ Public Class clrLANVILIXTipoParentesco
         ' grows it by one, so data sits at 1..UBound. Loops that start at 0 skip that slot only
         ' because its campo1 is empty.
         If supCreateRecordset("SELECT CdGrauDependencia, DsGrauDependencia FROM GRAUDEPENDENCIA ORDER BY CdGrauDependencia", 0, _
-                      glbDatabase, glbDataBaseODBC, tpCONSULTA, glbPlataforma, rsGrau) = -1 Then
+                      glbDatabase, glbDataBaseODBC, tpCONSULTA, glbPlataforma, rsGrau) = True Then
             Try
                 While Not rsGrau.EOF
                     ReDim Preserve locArray(VB6ArrayMethods.UBound6(locArray, 1) + 1)

@@ -51,7 +51,7 @@ Module modSIAPC2017
             glbSQL = "DROP TABLE " & NomeDatabaseGPWork & ".DBO." & locTabelaPrinciAgr & "; DROP TABLE " & locTabelaPrinciAgr
             supCreateRecordset(glbSQL, 128, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(4, TipoRecordset), glbPlataforma)
 
-            parForm.pnlAviso.Caption = "Aguarde... Gerando Verbas."
+            parForm.lblPnlAviso.Text = "Aguarde... Gerando Verbas."
 
             GeraVerbas_4_2017 = False
 
@@ -63,7 +63,7 @@ Module modSIAPC2017
             parForm.Controlador.locRegProcesso = 0
             locTextoArquivo = ""
 
-            parForm.pnlAviso.Caption = "Aguarde... Selecionando Verbas."
+            parForm.lblPnlAviso.Text = "Aguarde... Selecionando Verbas."
 
             ' The first pass must be the current employer, because only that pass creates the work
             ' table with SELECT INTO. Every later pass INSERTs into it with the same column order.
@@ -136,7 +136,7 @@ Module modSIAPC2017
                         If parForm.chkAtualiza.Value = VBRUN.CheckBoxConstants.vbChecked Then
                             supBeginTrans()
 
-                            If parForm.optTodos Then
+                            If parForm.optTodos.Checked Then
                                 ' A full resend replaces only history rows of record 4 whose From
                                 ' and To dates both equal this run's. Rows saved for other periods
                                 ' stay.
@@ -176,7 +176,7 @@ Module modSIAPC2017
                         ' skipped as unchanged. RecordCount in the message also includes the
                         ' duplicate rows.
                         locRegValor += 1
-                        parForm.pnlAviso.Caption = "Aguarde...Gerando Verbas " & CStr(locRegValor) & " de " & CStr(snpVerbasRS.RecordCount)
+                        parForm.lblPnlAviso.Text = "Aguarde...Gerando Verbas " & CStr(locRegValor) & " de " & CStr(snpVerbasRS.RecordCount)
 
                         If snpVerbasRS("CD_TIPO_REGISTRO").Value = 0 Then
 
@@ -248,7 +248,7 @@ Module modSIAPC2017
                             ' with a different end date finds no identical history line.
                             locTipoReg = VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "ddmmyyyy", 0, 0) & locLinha
 
-                            If parForm.optNovas Then
+                            If parForm.optNovas.Checked Then
                                 ' Only the first history row found under this key is compared.
                                 glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 4 and cdChave = """ & supDuplicaAspas(locLinhaGravacao) & """"
                                 If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao) Then
@@ -446,7 +446,7 @@ LeRegVerbas_MoveNext:
         Dim locSQLExclusao As String = ""
         Dim locListaTpCalculo As String = ""
 
-        parForm.pnlAviso.Caption = "Aguarde... Gerando Folha de Pagamento."
+        parForm.lblPnlAviso.Text = "Aguarde... Gerando Folha de Pagamento."
 
         GeraFolha_2_2017 = False
 
@@ -557,7 +557,7 @@ LeRegVerbas_MoveNext:
                     Call VB6Methods.Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.Controlador.locNivelCabecalho))
                 End If
 
-                parForm.pnlAviso.Caption = "Aguarde... Selecionando Funcionários."
+                parForm.lblPnlAviso.Text = "Aguarde... Selecionando Funcionários."
                 parForm.Controlador.glfTipoSelecaoAgrupada = dadosSelecaoFuncionario.inOpcaoFiltragem.Value
 
                 If locIndiceEmp <> 1 Then
@@ -590,7 +590,7 @@ LeRegVerbas_MoveNext:
                     glbSQL = glbSQL & " and ((dtCalcRescisao is null or dtCalcRescisao >= #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#)"
                     glbSQL = glbSQL & " or (dtRescisao is null or dtRescisao >= #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#))"
 
-                    If Not parForm.optTodos Then
+                    If Not parForm.optTodos.Checked Then
                         ' Year and month are tested separately. Each must lie between the start's
                         ' and the end's value.
                         glbSQL = glbSQL & " AND (year(Funcionario.DTADMISSAO) between " & Year(CDate(dadosSelecaoFuncionario.dtDe)) & " and " & Year(CDate(dadosSelecaoFuncionario.dtAte))
@@ -853,7 +853,7 @@ LeRegVerbas_MoveNext:
                     If parForm.chkAtualiza.Value = VBRUN.CheckBoxConstants.vbChecked Then
                         supBeginTrans()
 
-                        If parForm.optTodos Then
+                        If parForm.optTodos.Checked Then
                             glbSQL = "DELETE FROM SelleBexSiapcHistoricoGeracao WHERE  cdRegistro = 2 and dtCompetenciaDe = #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "# and dtCompetenciaAte =  #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "mm/dd/yyyy", 0, 0) & "# "
 
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(4, TipoRecordset), glbPlataforma) Then
@@ -895,7 +895,7 @@ LeRegVerbas_MoveNext:
                     End If
 
                     locRegValor = locRegValor + 1
-                    parForm.pnlAviso.Caption = "Aguarde...Gerando Folha de Pagamento " & CStr(locRegValor) & " de " & CStr(snpHistoricoGeracao.RecordCount)
+                    parForm.lblPnlAviso.Text = "Aguarde...Gerando Folha de Pagamento " & CStr(locRegValor) & " de " & CStr(snpHistoricoGeracao.RecordCount)
 
 
                     ' Each unchecked functional situation 1 to 4 drops its rows without writing or
@@ -1104,7 +1104,7 @@ LeRegVerbas_MoveNext:
                         ' the same text. A changed amount gives a new key rather than a match.
                         locLinha = locCampoAux
 
-                        If parForm.optNovas Then
+                        If parForm.optNovas.Checked Then
                             glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 2 and cdChave = """ & supDuplicaAspas(locLinha) & """"
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao1) Then
                                 Exit Function
@@ -1342,7 +1342,7 @@ LeRegVerbas_MoveNext:
                         locLinha = locCampoAux
 
 
-                        If parForm.optNovas Then
+                        If parForm.optNovas.Checked Then
                             glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 2 and cdChave = """ & supDuplicaAspas(locLinha) & """"
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao1) Then
                                 Exit Function

@@ -68,7 +68,7 @@ Public MustInherit Class ComunicadorController
     Protected Shared Function ObterEndPoint(lote As Lote, tipoEventoAttribute As TipoEventoAttribute) As String
         Dim endpoint As String = String.Empty
         ' Cancellation is decided from the first event only.
-        If lote.Eventos.Count > 0 AndAlso lote.Eventos(0).UIdCancelar <> Guid.Empty Then
+        If lote.Eventos.Count > 0 AndAlso lote.Eventos(0).UIdCancelar <> System.Guid.Empty Then
             endpoint = TratarEndPoint("servicosGerais/cancelarPorCodigoRegistroInformacao")
         End If
 
@@ -142,7 +142,7 @@ Public MustInherit Class ComunicadorController
         ''' Valid only with a non-empty Id and for less than 60 minutes after construction.
         ''' </summary>
         Public Function IsValid() As Boolean
-            If (Id = Guid.Empty) Then Return False
+            If (Id = System.Guid.Empty) Then Return False
             Return timeCounter.Elapsed.TotalMinutes < validadeTokenMinutos
         End Function
     End Class

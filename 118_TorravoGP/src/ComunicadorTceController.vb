@@ -118,7 +118,7 @@ Public Class ComunicadorTceController
                 ' Packages are used only when the event type asks for them and the first event is
                 ' not a cancellation. With an empty event list the cancellation test passes, so
                 ' only the attribute decides.
-                If (Not (lote.Eventos.Count > 0 AndAlso lote.Eventos(0).UIdCancelar <> Guid.Empty)) AndAlso tipoEvtAttr.UtilizaPacoteDeEnvio Then
+                If (Not (lote.Eventos.Count > 0 AndAlso lote.Eventos(0).UIdCancelar <> System.Guid.Empty)) AndAlso tipoEvtAttr.UtilizaPacoteDeEnvio Then
                     Dim jsonRetorno As String = String.Empty
 
                     IniciarEnvioPacote(lote, response, retornoObj, jsonRetorno, endPoint, tipoEvtAttr)

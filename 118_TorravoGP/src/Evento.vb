@@ -136,7 +136,7 @@ Public MustInherit Class Evento
                 If Not propriedade Is Nothing Then
                     If propriedade.PropertyType Is GetType(Guid) Then
                         Dim guidConvertido As Guid
-                        ' Text that is not a Guid leaves Guid.Empty, since the TryParse result is
+                        ' Text that is not a Guid leaves System.Guid.Empty, since the TryParse result is
                         ' ignored.
                         System.Guid.TryParse(campo.Value.ToString, guidConvertido)
                         propriedade.SetValue(evento, guidConvertido)
@@ -198,7 +198,7 @@ Public MustInherit Class Evento
         ' A non-empty UIdCancelar marks a cancellation. Its content comes from
         ' GerarCancelamentoDto and is checked by CancelamentoValidator, not by the type's
         ' validator.
-        If Me.UIdCancelar = Guid.Empty Then
+        If Me.UIdCancelar = System.Guid.Empty Then
             listaJSonDto = metodoGerarDto.Invoke(jsonController, New Object() {listaEventos})
         Else
             listaJSonDto = New List(Of RootJSonDto)
@@ -211,7 +211,7 @@ Public MustInherit Class Evento
         If listaJSonDto.Count > 0 Then
             Dim jsonDto = listaJSonDto(0)
 
-            If Me.UIdCancelar = Guid.Empty Then
+            If Me.UIdCancelar = System.Guid.Empty Then
                 Dim validador = Creator.CriarValidador(Me, _classesJSonControllers, _classesValidacoes)
                 Dim tipoJSonDto As Type = Creator.ObterTipoRootDto(Me, jsonController.GetType)
                 Dim metodoValidate As MethodInfo = validador.GetType.GetMethod("Validate", New Type() {tipoJSonDto})
@@ -269,7 +269,7 @@ Public MustInherit Class Evento
 
     Public Function AnalizarDependencias(evento As Evento, eventos As List(Of Evento), checked As Boolean, Optional analisarParaEnvio As Boolean = False) As String
         ' Cancellations carry no dependency analysis and always return an empty message.
-        If Me.UIdCancelar <> Guid.Empty Then Return String.Empty
+        If Me.UIdCancelar <> System.Guid.Empty Then Return String.Empty
 
         Dim mensagemErro As String
 

@@ -712,7 +712,7 @@ WHERE UIdCancelar = '{evento.UId}'"
     End Function
 
     ''' <summary>
-    ''' The UIdCancelar column and value are added only when the argument is not Guid.Empty, which
+    ''' The UIdCancelar column and value are added only when the argument is not System.Guid.Empty, which
     ''' is the default for Nothing. The returned GUID is the one written.
     ''' </summary>
     Public Shared Function InserirEvento(tipoEvento As TipoEvento, unidadeGestora As UnidadeGestora, operacao As String, situacao As Situacao, Optional uIdCancelar As Guid = Nothing) As Guid
@@ -735,8 +735,8 @@ VALUES(
     {5}
     {6}
 )",
-If(uIdCancelar <> Guid.Empty, ",UIdCancelar", String.Empty),
-uIdNovoEvento.ToString().ToUpper(), CInt(tipoEvento), If(unidadeGestora.Codigo, String.Empty).Replace("'", "''"), operacao, CInt(situacao), If(uIdCancelar <> Guid.Empty, $",'{uIdCancelar}'", String.Empty)), 512, glbDatabaseEmpresaODBC)
+If(uIdCancelar <> System.Guid.Empty, ",UIdCancelar", String.Empty),
+uIdNovoEvento.ToString().ToUpper(), CInt(tipoEvento), If(unidadeGestora.Codigo, String.Empty).Replace("'", "''"), operacao, CInt(situacao), If(uIdCancelar <> System.Guid.Empty, $",'{uIdCancelar}'", String.Empty)), 512, glbDatabaseEmpresaODBC)
 
         Return uIdNovoEvento
     End Function

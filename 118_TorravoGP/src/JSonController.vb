@@ -18,7 +18,7 @@ Public MustInherit Class JSonController(Of T As Evento, Dto As RootJSonDto)
 		Dim dtos As RootJSonDto
 
 		' Cancellations skip GerarJSonDto and property renaming.
-		If evento.UIdCancelar <> Guid.Empty Then
+		If evento.UIdCancelar <> System.Guid.Empty Then
 			dtos = GerarCancelamentoDto(evento)
 		Else
 			' GerarJSonDto must return a DTO for this event, or dtos is Nothing here.

@@ -88,7 +88,7 @@ Public Class LotesController
 
             Dim rootDto As RootJSonDto = Nothing
 
-            If evt.UIdCancelar = Guid.Empty Then
+            If evt.UIdCancelar = System.Guid.Empty Then
                 ' GerarJSonDto is called with a typed list holding this single event. Only the
                 ' first result is used, so each event gets its own batch.
                 Dim listaQueSeraGerada = CType(Activator.CreateInstance(GetType(List(Of )).MakeGenericType(classeEvento)), IList)
@@ -160,8 +160,8 @@ Public Class LotesController
         Dim tipoEventosDependenciasDtos As New List(Of DependenciasOrdemEnvio)
 
         For Each classe In _classesEventos
-            Dim atributoTipoEventoAttribute = Evento.ObterAtributoDaClasseDoEvento(Of Atributos.TipoEventoAttribute)(classe)
-            Dim atributosDependencia = Evento.ObterListaAtributoDaClasse(Of Atributos.DependenteDeAttribute)(classe).ToList()
+            Dim atributoTipoEventoAttribute = Evento.ObterAtributoDaClasseDoEvento(Of TipoEventoAttribute)(classe)
+            Dim atributosDependencia = Evento.ObterListaAtributoDaClasse(Of DependenteDeAttribute)(classe).ToList()
 
             If atributosDependencia.Count = 0 Then
                 tipoEventosDependenciasDtos.Add(New DependenciasOrdemEnvio() With {.TipoEvento = atributoTipoEventoAttribute.TipoEvento})
@@ -260,7 +260,7 @@ Public Class LotesController
 
         ' rootDto.Eventos must hold at least one event. A set UIdCancelar on the first event marks
         ' the whole batch as a cancellation.
-        evt.LoteDeCancelamentoDeEventos = (rootDto.Eventos(0).UIdCancelar <> Guid.Empty)
+        evt.LoteDeCancelamentoDeEventos = (rootDto.Eventos(0).UIdCancelar <> System.Guid.Empty)
         evt.Data = Now
         evt.Usuario = glbCdUsuario
         evt.TipoEventoUId = tipoEvento

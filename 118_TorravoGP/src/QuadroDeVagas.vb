@@ -94,7 +94,7 @@ Public Class QuadroDeVagas
         ' same key, and reruns in the month add nothing for a unit that already has it.
         Dim dtPrimeiroDiaCompetencia As Date = CDate(glbDtRef).PrimeiroDiaDoMes()
 
-        For Each unidadeGestora In unidadesGestoras
+        For Each unidadeGestora As Global.GP.Dominio.UnidadeGestora In unidadesGestoras
             If Not QuadroDeVagasDao.ExisteEvento(dtPrimeiroDiaCompetencia, unidadeGestora) Then
                 QuadroDeVagasDao.CriarEvento(dtPrimeiroDiaCompetencia, unidadeGestora)
             End If
@@ -103,7 +103,7 @@ Public Class QuadroDeVagas
         ' Runs only up to the fixed cutoff in the condition. It is called for every unit on each
         ' run, with no existence check here.
         If Date.Today <= New Date(2022, 1, 31) Then
-            For Each unidadeGestora In unidadesGestoras
+            For Each unidadeGestora As Global.GP.Dominio.UnidadeGestora In unidadesGestoras
                 QuadroDeVagasDao.CriaEventoQuadroVagas092021(unidadeGestora)
             Next
         End If

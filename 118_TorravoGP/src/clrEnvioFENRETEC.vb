@@ -713,7 +713,7 @@ Public Class clrEnvioFENRETEC : Inherits SUControlador
             Case 6
                 ' Events with a UIdCancelar are cancellations of another event and are labelled as
                 ' such instead of with their operation name.
-                Value = If(eventoAtual.UIdCancelar <> Guid.Empty, "Cancelamento", eventoAtual.NomeOperacao)
+                Value = If(eventoAtual.UIdCancelar <> System.Guid.Empty, "Cancelamento", eventoAtual.NomeOperacao)
 
             Case 7
                 Value = eventoAtual.Descricao
@@ -918,7 +918,7 @@ Public Class clrEnvioFENRETEC : Inherits SUControlador
         ' has no cancellation in the database. The database is queried on every row change.
         Dim merenda As Boolean = eventoAutomatico AndAlso eventoAtual.JaEnviado AndAlso
             eventoAtual.SituacaoUId = Situacao.ProcessadoComSucesso AndAlso eventoAtual.Operacao <> "E" AndAlso
-            eventoAtual.UIdCancelar = Guid.Empty AndAlso Not EventoDao.ExisteCancelamento(eventoAtual)
+            eventoAtual.UIdCancelar = System.Guid.Empty AndAlso Not EventoDao.ExisteCancelamento(eventoAtual)
 
         sbbButtonBar.Buttons.Item("Cancelar").Visible = merenda
     End Sub

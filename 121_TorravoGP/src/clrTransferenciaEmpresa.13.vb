@@ -379,7 +379,7 @@ Partial Public Class clrTransferenciaEmpresa
                 ' chosen number; otherwise glfInModuloCalculoDigito selects modulus 10 or 11 with
                 ' glfPesos and glfInDVResto.
                 If glfNroInscricaoTalraTor = "76002641000147" Then
-                    glfDigito = CShort(supCalculaDigitoModulo11(Right(CStr(glbItemSelect), 5), False))
+                    glfDigito = CShort(supCalculaDigitoModulo11(Strings.Right(CStr(glbItemSelect), 5), False))
                 ElseIf glfInModuloCalculoDigito = 10 Then
                     glfDigito = CalculaDigitoModulo10(CStr(glbItemSelect), glfPesos, glfInDVResto, 0)
                 Else

@@ -579,7 +579,7 @@ L_Default:
         Else
             Call supCommitTrans()
             ' Runs only after the commit, outside the transaction.
-            Call DeletaFiltroResultadoCod(LoccdMatricula, locSqcontrato)
+            Call DeletaFiltroResultadoCod(LoccdMatricula, locSqcontrato, 0)
         End If
 
 

@@ -65,7 +65,7 @@ Partial Public Class clrTransferenciaHistorico
     ''' company field gets focus back when the code is not registered. The company must exist in
     ''' RolEmpresas of the main database, or nothing is opened.
     ''' </summary>
-    Private Sub Abre_DataBaseEmpresaDestino(ByVal PIndex As Short)
+    Private Sub Abre_DataBaseEmpresaDestino(Optional ByVal PIndex As Short = 0)
         Try
             If Not modSUSQL.supCreateRecordset("SELECT * FROM RolEmpresas WHERE CdEmpresa = " & CStr(locCdEmpresa), 0, modSULIB.glbDatabase, modSUSQL.glbDataBaseODBC, TipoRecordset.Dynaset, modSUSQL.glbPlataforma, snpWork) Then
                 VB6Methods.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
