@@ -96,7 +96,7 @@ Partial Public Class clrGeraArquivoTCERO
             ' glbDtRef's, or when cedência or função selection is on. Otherwise Funcionario is
             ' read directly. The table name is Timer, the seconds since midnight, as six digits.
             If VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "mm/yyyy", 0, 0) <> VB6Methods.Format6(glbDtRef, "mm/yyyy", 0, 0) Or dadosSelecaoFuncionario.inCedencia Or dadosSelecaoFuncionario.inFuncao Then
-                tabWork = "Work" & Format(Timer, "000000")
+                tabWork = "Work" & Format(DateAndTime.Timer, "000000")
                 subTabWorkFuncionarioCriacao(tabWork, dadosSelecaoFuncionario, False, False, False)
             End If
 

@@ -173,7 +173,7 @@ SELECT
     PacoteFinalizado,
     SituacaoProcessamentoPacoteUId
 FROM DORVOLIX_EVENTOLOTE
-WHERE SituacaoUId = {CType(Situacao.EnviadoEAguardandoRetorno, Integer)}"
+WHERE SituacaoUId = {CType(Situacao.AguardandoProcessamento, Integer)}"
 
         Dim p As DAORecordset
         Dim lotes As New List(Of Lote)
