@@ -51,7 +51,7 @@ Public Class ImportadorCsvBaixaLogicaAtosNormativos
                 .DS_CONTEUDO = conteudo,
                 .TP_DADO = "N"c}
 
-            BaixaLogicaDados.Add(baixaLogicaDados)
+            Me.BaixaLogicaDados.Add(baixaLogicaDados)
             IncrementarSubProcessoJanelaProgresso()
             indice += 1
 

@@ -75,7 +75,7 @@ Public Class ImportadorCsvBaixaLogicaCargos
                 .DS_CONTEUDO = conteudo,
                 .TP_DADO = "N"c}
 
-            BaixaLogicaDados.Add(baixaLogicaDados)
+            Me.BaixaLogicaDados.Add(baixaLogicaDados)
             ' Runs right after the "N" row, so a position's history rows follow its data row.
             GerarBaixaLogicaHistoricoVagas(dt)
             IncrementarSubProcessoJanelaProgresso()

@@ -58,24 +58,24 @@ Public Class clrTCSPResponsavel
         Try
 
             Me.SelecaoFuncionario = New clsSelecionarFuncionario( _
-                                VB6Form:=Me.Form, _
-                                NomeFuncionario:=Me.txtNmFuncionario, _
-                                Matricula:=Me.txtCdMatricula, _
-                                SqContrato:=Me.mskSqContrato, _
-                                sqColigada:="", _
-                                AdicionaRestricaoAtivo:=False _
+                                Me.Form, _
+                                Me.txtNmFuncionario, _
+                                Me.txtCdMatricula, _
+                                Me.mskSqContrato, _
+                                "", _
+                                False _
                             )
 
             ajustaPropriedadesPadrao(Me.Form)
 
             If Not supCreateRecordset( _
-                sql:="SELECT CD_MATRICULA, SQ_CONTRATO FROM TCSP_RESPONSAVEL", _
-                connect:=0, _
-                DatabaseName:=glbDataBaseEmpresa, _
-                DbTypeName:=glbDatabaseEmpresaODBC, _
-                Recordset:=TipoRecordset.RsOpenForwardOnly, _
-                plataforma:=glbPlataforma, _
-                rs:=lvRs) Then
+                "SELECT CD_MATRICULA, SQ_CONTRATO FROM TCSP_RESPONSAVEL", _
+                0, _
+                glbDataBaseEmpresa, _
+                glbDatabaseEmpresaODBC, _
+                TipoRecordset.RsOpenForwardOnly, _
+                glbPlataforma, _
+                lvRs) Then
 
                 VB6Methods.Screen6.MousePointer = 0
                 Exit Sub

@@ -207,7 +207,7 @@ Friend Class clsBaixaLogicaSP
 
     End Function
     'verifica se existe a competencia que está sendo enviada
-    Public Function ExisteCompetenciaAtual(parCompetenciaAtual As Date, parTipoLayout As Int16, ByRef parIDBaixaLogica As Int16) As Boolean
+    Public Function ExisteCompetenciaAtual(parCompetenciaAtual As Date, parTipoLayout As Int16, Optional ByRef parIDBaixaLogica As Int16 = 0) As Boolean
 
         Dim sSQL As String
         Dim oExiste As New clsContainer

@@ -81,7 +81,7 @@ Partial Friend Class clsGeraAtosPessoal
             
             ' Every lotacao.Empresa must appear in the grouped company list. FirstOrDefault gives
             ' Nothing otherwise, and reading NomeFisicoDb then throws.
-            Dim empresaSelecionada = (From r In razoesSociais Where r.Empresa = lotacao.Empresa).FirstOrDefault
+            Dim empresaSelecionada = (From r In razoesSociais Where r.Codigo = lotacao.Empresa).FirstOrDefault
             Dim razaoSocial = empresaSelecionada.NomeFisicoDb
 
             Dim nmUnidadeDeLotacao = daoFuncionario.ObterNomeUnidadeDeLotacaoTceSP(funcionario.CdMatricula, funcionario.SqContrato, organograma, dataAtualizacao, razaoSocial)

@@ -63,7 +63,7 @@ Partial Public Class clrTransferenciaHistorico
 					' origin side and the destination is taken from LeOutraEmpresa; otherwise the
 					' current employee fills the destination side instead.
 					If glbCdEmpresa = Val(mskcdEmpresa.Text) Then
-						txtMatricula0.Text = VB6.Format(glbCdMatricula, "######-#")
+						txtMatricula0.Text = VB6.VB6Methods.Format6(glbCdMatricula, "######-#")
 						mskContrato0.Text = CStr(glbSqContrato)
 						mskcdFilial0.Text = BuscaInformacaoFuncionarioX(0, glbCdMatricula, glbSqContrato, "cdFilial")
 						mskcdFilial0.Description = BuscaDescricao(0, "Filial", mskcdFilial0.Text, "cdFilial", "nmFilial")
@@ -108,7 +108,7 @@ Partial Public Class clrTransferenciaHistorico
 						locCdEmpresa = CShort(mskcdEmpresa0.Text)
 						Call Abre_DataBaseEmpresaDestino(0)
 						mskcdEmpresa1.Description = LeituraEmpresa(CShort(mskcdEmpresa1.Text))
-						txtMatricula1.Text = VB6.Format(glbCdMatricula, "######-#")
+						txtMatricula1.Text = VB6.VB6Methods.Format6(glbCdMatricula, "######-#")
 						mskContrato1.Text = CStr(glbSqContrato)
 						mskcdFilial1.Text = BuscaInformacaoFuncionarioX(1, glbCdMatricula, glbSqContrato, "cdFilial")
 						mskcdFilial1.Description = BuscaDescricao(1, "Filial", mskcdFilial1.Text, "cdFilial", "nmFilial")

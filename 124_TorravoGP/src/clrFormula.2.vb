@@ -352,7 +352,7 @@ Partial Public Class clrFormula
             ' option is forced on and both boxes are locked for the rest of the screen's life.
             glbSQL = glbSQL & " AND VerbaTipoProcesso.CdTipoProcesso = 5 "
 
-            If supCreateRecordset(glbSQL, 512, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, modRotinas.dbOpenSnapshot, glbPlataforma, snpWork) Then
+            If supCreateRecordset(glbSQL, 512, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpWork) Then
 
                 If Not snpWork.EOF Then
                     chkConsiderarRetificacaoMovimento.Value = 0
