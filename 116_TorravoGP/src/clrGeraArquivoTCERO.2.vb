@@ -25,7 +25,7 @@ Partial Public Class clrGeraArquivoTCERO
        Dim objXML As clsXML
        Dim XMLDocPrincipal As XmlElement, XMLDocSecundario As XmlElement
        Dim strSQL As String
-       Dim indiceIDsParaGrauSocial As Integer()
+       Dim indiceIDsParaGrauSocial As String
        Dim snpConjugeEsocial As DAORecordset
        Dim ShCdOrganograma As Short
        Dim unidOrca As String
