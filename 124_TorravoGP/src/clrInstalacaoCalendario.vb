@@ -5,8 +5,9 @@ Imports Torravo.GP.modComum
 ''' <summary>
 ''' Controller of the calendar pay items screen (frmInstalacaoCalendario, "Verbas Calendário"). It
 ''' edits the rows of InstalacaoCalendario that the calculation reads (065 modESCALA): for a calendar
-''' kind (stCalendario) and, where the kind has them, one of its situations (cdSituacao: a leave
-''' reason for kinds 6 and 9, an absence for 7 and 10), the four pay items of the hours (worked,
+''' kind (stCalendario, 065's TipoCalendario) and, where the kind has them, one of its situations
+''' (cdSituacao: a leave reason for Afastamento and MovimentoCedencia, an absence for Falta and
+''' DiasafastamentoParteEmpresa, as 124's clrMotivoFalta reads them), the four pay items of the hours (worked,
 ''' extra night, extra day, extra night excess) and the two day-count options. A kind's rows for
 ''' each day type (tpDia) share these values. The kinds and situations offered are the ones the
 ''' table holds; the screen changes and removes rows, it does not create them.
@@ -250,19 +251,22 @@ Public Class clrInstalacaoCalendario
 #Region "Routines"
 
     ''' <summary>
-    ''' The kinds the calculation names (065 modCALCULO/modESCALA); the others by their number.
+    ''' The calendar kinds under 065's TipoCalendario (the codes the calculation gives stCalendario);
+    ''' an unknown code by its number.
     ''' </summary>
     Private Function DescricaoCalendario(ByVal parStCalendario As Integer) As String
-        Select Case parStCalendario
-            Case 2 : Return "Jornada"
-            Case 3 : Return "Cedência"
-            Case 4 : Return "Férias"
-            Case 5 : Return "Licença Prêmio"
-            Case 6 : Return "Afastamento"
-            Case 7 : Return "Falta"
-            Case 8 : Return "Cedência (saída)"
-            Case 9 : Return "Afastamento (cedência)"
-            Case Else : Return "Calendário " & parStCalendario
+        Select Case CType(parStCalendario, TipoCalendario)
+            Case TipoCalendario.JornadaMensal : Return "Jornada Mensal"
+            Case TipoCalendario.Trabalhado : Return "Trabalhado"
+            Case TipoCalendario.RepousoPerdido : Return "Repouso Perdido"
+            Case TipoCalendario.FeriasPeriodoAquisitivoAberto : Return "Férias - Período Aquisitivo Aberto"
+            Case TipoCalendario.FeriasPeriodoAquisitivoFechado : Return "Férias - Período Aquisitivo Fechado"
+            Case TipoCalendario.Afastamento : Return "Afastamento"
+            Case TipoCalendario.Falta : Return "Falta"
+            Case TipoCalendario.AvisoPrevio : Return "Aviso Prévio"
+            Case TipoCalendario.MovimentoCedencia : Return "Movimento de Cedência"
+            Case TipoCalendario.DiasafastamentoParteEmpresa : Return "Dias de Afastamento - Parte Empresa"
+            Case Else : Return CStr(parStCalendario)
         End Select
     End Function
 
@@ -295,9 +299,9 @@ Public Class clrInstalacaoCalendario
         cbocdSituacao.Clear()
         If Not supConsultaSQLParametros("SELECT DISTINCT cdSituacao FROM InstalacaoCalendario WHERE stCalendario = ? ORDER BY cdSituacao",
                                         glbDatabaseEmpresaODBC, rs, parStCalendario) Then Exit Sub
-        Select Case parStCalendario
-            Case 6, 9 : locTabela = "MotivoAfastamento"
-            Case 7, 10 : locTabela = "Ausencia"
+        Select Case CType(parStCalendario, TipoCalendario)
+            Case TipoCalendario.Afastamento, TipoCalendario.MovimentoCedencia : locTabela = "MotivoAfastamento"
+            Case TipoCalendario.Falta, TipoCalendario.DiasafastamentoParteEmpresa : locTabela = "Ausencia"
         End Select
         Do While Not rs.EOF
             Dim locCodigo = CInt(rs("cdSituacao").Value)
