@@ -38,7 +38,7 @@ Partial Public Class clrTORSATECCadastramentoDiaria
 
             glbSQL = "DELETE from TORSATECMovimentoDiaria where cdMatricula = " & LoccdMatricula & " and sqContrato = " & Val(mskSqContrato.Text)
 
-            If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, Recordset, glbPlataforma) Then GoTo L2
+            If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) Then GoTo L2
 
             'Implementação do LogAtualizacao
 
@@ -68,7 +68,7 @@ Partial Public Class clrTORSATECCadastramentoDiaria
                     glbSQL &= " AND dtPagamento = #" & Format6(LocMovimento(4, locContador), "mm/dd/YYYY") & "#"
                     glbSQL &= " AND SqMovimento = " & Val(LocMovimento(5, locContador))
 
-                    If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, Recordset, glbPlataforma) Then GoTo L2
+                    If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenDynaset, glbPlataforma) Then GoTo L2
 
                     'Implementação da Atualização.
                     locDescricaoLog = "EXC TCPAMOVIMENTO DIARIA- Matrícula:" & LocMovimento(1, locContador)

@@ -20,6 +20,8 @@ Partial Public Class clrTORSATECCadastramentoDiaria
 #Region " Windows API "
 
 	Private Declare Function GetSystemMetrics Lib "user32" (ByVal nIndex As Short) As Short
+	' The screen width in pixels (Win32 SM_CXSCREEN).
+	Private Const SM_CXSCREEN As Short = 0
 	
 #End Region
 	

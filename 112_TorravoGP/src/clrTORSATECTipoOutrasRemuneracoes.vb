@@ -133,8 +133,8 @@ Public Class clrTORSATECTipoOutrasRemuneracoes
             varDefault = "M0002 - Confirma a exclusão?"
         End If
 
-        varResp = SULibrary.modSULIB.supFMsgBox(varDefault, VBLibrary.VB6.VBMsgBoxStyle.vbYesNo + VBLibrary.VB6.VBMsgBoxStyle.vbDefaultButton1 + VBLibrary.VB6.VBMsgBoxStyle.vbQuestion, 0)
-        If varResp = VBLibrary.VB6.VbMsgBoxResult.vbYes Then
+        varResp = SULibrary.modSULIB.supFMsgBox(varDefault, MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.Question, 0)
+        If varResp = MsgBoxResult.Yes Then
             On Error GoTo L0
             varErro = 0
             If Not SULibrary.modSULIB.supVerificaAutorizacao(sbbButtonBar.Menu, "Exclui") Then

@@ -57,7 +57,7 @@ Public Class clrGrauParentesco
 
             VB6Methods.DoEvents6()
 
-            If glbPlataforma = SULibrary.modSUSQL.enumPlataforma.pfSQLNativeClient Then
+            If glbPlataforma = enuPlataforma.SQLServer Then
                 glbConnect = ""
                 glbNomeDatabase = glbDataBaseEmpresa.Name
             Else

@@ -76,7 +76,7 @@ Public Class clrTipoFonteRecurso
 
             ' The shared lookup dialog reads these globals. DAO needs the database name with an
             ' empty connect string, and ODBC needs the connect string with an empty name.
-            If glbPlataforma = SULibrary.modSUSQL.TIPOPLATAFORMA.DAO Then
+            If glbPlataforma = enuPlataforma.Access Then
                 glbConnect = ""
                 glbNomeDatabase = glbDataBaseEmpresa.Name
             Else

@@ -54,7 +54,7 @@ Public Class clrUnidadeOrcamentaria
 
             ' Each branch also blanks the other setting, so a value left by a previous lookup on
             ' the other platform is not picked up.
-            If SULibrary.modSUSQL.glbPlataforma = SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL Then
+            If SULibrary.modSUSQL.glbPlataforma = enuPlataforma.SQLServer Then
                 SULibrary.modSUSQL.glbConnect = ""
                 SULibrary.modSULIB.glbNomeDatabase = modComum.glbDataBaseEmpresa.Name
             Else
@@ -102,7 +102,7 @@ Public Class clrUnidadeOrcamentaria
     Public Sub mskCdUnidadeOrcamentaria_ButtonClick()
         Try
             VBLibrary.VB6Methods.DoEvents6()
-            If SULibrary.modSUSQL.glbPlataforma = SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL Then
+            If SULibrary.modSUSQL.glbPlataforma = enuPlataforma.SQLServer Then
                 SULibrary.modSUSQL.glbConnect = ""
                 SULibrary.modSULIB.glbNomeDatabase = modComum.glbDataBaseEmpresa.Name
             Else
@@ -196,7 +196,7 @@ Public Class clrUnidadeOrcamentaria
             ' rolled back if it fails.
             Select Case SULibrary.modSUSQL.glbPlataforma
 
-                Case SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL
+                Case enuPlataforma.SQLServer
                     SULibrary.modSUSQL.supBeginTrans()
                 Case Else
                     '' Define a transação com o Acess.
@@ -237,7 +237,7 @@ Public Class clrUnidadeOrcamentaria
             End If
 
             Select Case SULibrary.modSUSQL.glbPlataforma
-                Case SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL
+                Case enuPlataforma.SQLServer
                     SULibrary.modSUSQL.supBeginTrans()
                 Case Else
                     '' Define a transação com o Acess.
@@ -276,7 +276,7 @@ Public Class clrUnidadeOrcamentaria
 
                 Select Case SULibrary.modSUSQL.glbPlataforma
 
-                    Case SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL
+                    Case enuPlataforma.SQLServer
                         SULibrary.modSUSQL.supRollback()
                     Case Else
                         '' Restaura utilização da transação.
@@ -287,7 +287,7 @@ Public Class clrUnidadeOrcamentaria
             End If
 
             Select Case SULibrary.modSUSQL.glbPlataforma
-                Case SULibrary.modSUSQL.TipoPlataforma.PLT_MSSQL
+                Case enuPlataforma.SQLServer
                     SULibrary.modSUSQL.supCommitTrans()
                 Case Else
                     '' Restaura utilização da transação.

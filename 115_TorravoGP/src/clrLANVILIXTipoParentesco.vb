@@ -213,7 +213,7 @@ Public Class clrLANVILIXTipoParentesco
         ' supCreateRecordset returns -1 on success. Any other result is treated as a failure
         ' everywhere in this class.
         If supCreateRecordset(SQL, 0, glbDataBaseEmpresa, _
-        glbDatabaseEmpresaODBC, tpCONSULTA, glbPlataforma, rsDepedente) <> True Then
+        glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, rsDepedente) <> True Then
             Return -1
         End If
 
@@ -243,7 +243,7 @@ Public Class clrLANVILIXTipoParentesco
         ' grows it by one, so data sits at 1..UBound. Loops that start at 0 skip that slot only
         ' because its campo1 is empty.
         If supCreateRecordset("SELECT CdGrauDependencia, DsGrauDependencia FROM GRAUDEPENDENCIA ORDER BY CdGrauDependencia", 0, _
-                      glbDatabase, glbDataBaseODBC, tpCONSULTA, glbPlataforma, rsGrau) = True Then
+                      glbDatabase, glbDataBaseODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, rsGrau) = True Then
             Try
                 While Not rsGrau.EOF
                     ReDim Preserve locArray(VB6ArrayMethods.UBound6(locArray, 1) + 1)

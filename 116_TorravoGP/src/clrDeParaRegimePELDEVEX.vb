@@ -32,7 +32,7 @@ Public Class clrDeParaRegimePELDEVEX
         Try
 
             ' 36 is vbYesNo plus vbQuestion.
-            If supFMsgBox("Confirma a exclusão ?", 36, 0) = SULibrary.VBRUN.QButton.vbNo Then
+            If supFMsgBox("Confirma a exclusão ?", 36, 0) = MsgBoxResult.No Then
                 Exit Sub
             End If
 
@@ -131,7 +131,7 @@ Public Class clrDeParaRegimePELDEVEX
 
         Try
 
-            If supFMsgBox("Deseja abandonar as alterações para retornar a situação anterior? - Confirma?", 36, 0) = SULibrary.VBRUN.QButton.vbYes Then
+            If supFMsgBox("Deseja abandonar as alterações para retornar a situação anterior? - Confirma?", 36, 0) = MsgBoxResult.Yes Then
 
                 trgVinculoGP.Clear()
                 ' Discarding works by rereading the saved pairings from the database.

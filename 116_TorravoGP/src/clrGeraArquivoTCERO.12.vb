@@ -248,7 +248,7 @@ Partial Public Class clrGeraArquivoTCERO
 			Loop 
 			
 			' Drops the trailing comma left by the loop.
-			RetornaVerbasDestinoDecimoTerceiroSalarioVinculoEmpregaticio = CStr(VB6VariantMethods.Left6(strSQL, VB6Methods.Len6(strSQL) - 1))
+			RetornaVerbasDestinoDecimoTerceiroSalarioVinculoEmpregaticio = CStr(VB6Methods.Left6(strSQL, VB6Methods.Len6(strSQL) - 1))
 		Catch ex As Exception
 			Call supTrataErro(Err)
 		End Try

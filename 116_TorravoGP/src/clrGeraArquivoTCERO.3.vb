@@ -107,7 +107,7 @@ Partial Public Class clrGeraArquivoTCERO
             If (glbTableX <> "Funcionario") Then
                 glbSQL = subTabWorkFuncionarioSubstituicao(glbTableX, glbSQL)
             End If
-            funCreateRecordsetEx(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, SULibrary.TipoRecordset.Snapshot, SULibrary.TipoBloqueio.Optimista, snpFuncionario)
+            funCreateRecordsetEx(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, SULibrary.TipoRecordset.Snapshot, glbPlataforma, snpFuncionario)
 
             ' Nothing has been disabled yet, so only the mouse pointer needs restoring here.
             If snpFuncionario.EOF Then
@@ -217,7 +217,7 @@ Partial Public Class clrGeraArquivoTCERO
                         End If
 
                         ' Location description is cut to 255 characters.
-                        attMesAnoMovimento = sgXML.CriaElemento("lotacao", VBLibrary.VB6VariantMethods.Left6(BuscaDescricao("LOCAL", snpFuncionario("cdlocal").Value, "cdlocal", "Dslocal", ""), 255), attMesAnoMovimento.ParentNode)
+                        attMesAnoMovimento = sgXML.CriaElemento("lotacao", VBLibrary.VB6Methods.Left6(BuscaDescricao("LOCAL", snpFuncionario("cdlocal").Value, "cdlocal", "Dslocal", ""), 255), attMesAnoMovimento.ParentNode)
                         attMesAnoMovimento = sgXML.CriaElemento("dataadm", VBLibrary.VB6Methods.Format6(snpFuncionario("dtAdmissao").Value, "YYYY-MM-DD", 0, 0), attMesAnoMovimento.ParentNode)
                         attMesAnoMovimento = sgXML.CriaElemento("cargahoraria", BuscaCargaHorariaPessoalAtivos(snpFuncionario("cdMatricula").Value, snpFuncionario("Sqcontrato").Value, dataDeControle), attMesAnoMovimento.ParentNode)
                         attMesAnoMovimento = sgXML.CriaElemento("datanasc", VBLibrary.VB6Methods.Format6(snpFuncionario("dtNascimento").Value, "YYYY-MM-DD", 0, 0), attMesAnoMovimento.ParentNode)

@@ -113,7 +113,7 @@ Partial Public Class clrGeraArquivoTCERO : Inherits SULibrary.SUControlador
                     FormataPaiMae = "Desconhecida"
                 End If
             Else
-                FormataPaiMae = VB6VariantMethods.Left6(Nome, 255)
+                FormataPaiMae = VB6Methods.Left6(Nome, 255)
             End If
         Catch ex As Exception
             ' A Nothing name makes Trim throw, so it returns an empty string here, not the

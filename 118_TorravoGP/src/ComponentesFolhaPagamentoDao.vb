@@ -69,7 +69,7 @@ WHERE EventoUId = '{0}'", evento.UId)
 
     Friend Shared Function CarregarComponentesFolhaPagamentoDto(eventos As System.Collections.Generic.List(Of ComponentesFolhaPagamento)) As System.Collections.Generic.List(Of ComponentesFolhaPagamentoJSonDto)
         ' obtém o nome do database das empresas para tratar o JOIN da instrução SQL
-        Dim database = modSULIB.supRetornaParametro(modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
+        Dim database = modSUSQL.supRetornaParametro(modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
 
         ' The natureza table is qualified with the companies database name, while the query
         ' itself runs on the company connection.

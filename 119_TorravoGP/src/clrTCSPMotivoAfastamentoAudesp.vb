@@ -47,11 +47,9 @@ Public Class clrTCSPMotivoAfastamentoAudesp
         End Try
     End Sub
     Private Sub subInicializaGridAfastamentos()
-        Dim LocalTabelasRef As clsGridColumnTables
         Dim Coluna As clsGridColumn
         trgAfastamentos.Clear()
         glfGridAfastamentos = New clsGridData
-        Dim tpCon As New clsGridConsultas
 
         glfGridAfastamentos.ExcluirLinhaVaziaAoSair = True
         glfGridAfastamentos.Editavel = True
@@ -102,11 +100,9 @@ Public Class clrTCSPMotivoAfastamentoAudesp
 
 
     Private Sub subInicializaGridDesligamentos()
-        Dim LocalTabelasRef As clsGridColumnTables
         Dim Coluna As clsGridColumn
         trgAfastamentos.Clear()
         glfGridDesligamentos = New clsGridData
-        Dim tpCon As New clsGridConsultas
 
         glfGridDesligamentos.ExcluirLinhaVaziaAoSair = True
         glfGridDesligamentos.Editavel = True

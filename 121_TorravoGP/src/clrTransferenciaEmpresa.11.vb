@@ -45,7 +45,7 @@ Partial Public Class clrTransferenciaEmpresa
                 Case dbBoolean, dbByte, dbCurrency, dbDecimal, dbDouble, dbFloat, dbInteger, dbLong, dbSingle
                     ' Null numbers are written as 0, never as NULL.
                     MontaInsert2 = MontaInsert2 & supConverteNumeroFormatoAmericano(If(IsNull(snpTabelaOrigem2(i).Value), 0, snpTabelaOrigem2(i).Value))
-                Case dbChar, dbMemo, dbText
+                Case DAODataTypeEnum.dbChar, DAODataTypeEnum.dbMemo, DAODataTypeEnum.dbText
                     ' Null text becomes a single space; embedded double quotes are doubled because
                     ' the literal is delimited by double quotes.
                     MontaInsert2 = MontaInsert2 & """" & supDuplicaAspas(If(IsNull(snpTabelaOrigem2(i).Value), " ", snpTabelaOrigem2(i).Value)) & """"

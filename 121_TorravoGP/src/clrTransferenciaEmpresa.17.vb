@@ -291,9 +291,9 @@ Partial Public Class clrTransferenciaEmpresa
         Dim nTamChunk As Integer
         Dim nAuxChunk As Short
         Dim rdmFoto As VBLibrary.DAORecordset
-        Dim cFoto As String
+        Dim cFoto As Byte()
 
-        cFoto = ""
+        cFoto = Nothing
 
         ' An empty file name falls back to foto.bin in the current directory.
         If PnmArquivo = "" Then

@@ -397,16 +397,16 @@ Partial Public Class clrTransferenciaEmpresa
         ' Formats a salary band code with the mask of its salary structure. Both database handles
         ' are passed to supCreateRecordset, so the caller chooses which company is read.
         Dim rs As DAORecordset
-        Dim ErroCriaRs As SUParam
+        Dim ErroCriaRs As Boolean
 
         Try
 
             'Verifica se a Estrutura Salarial foi informada
             ErroCriaRs = supCreateRecordset("SELECT * FROM SalarioEstrutura where cdEstruturaSalarial = " & PEstruturaSalarial, 0, PEmpresa, PEmpresaODBC, TipoRecordset.dbOpenDynamic, glbPlataforma, rs)
 
-            ' A non-zero result means no recordset was created. The function returns an empty
+            ' A False result means no recordset was created. The function returns an empty
             ' string before rs is used or closed.
-            If ErroCriaRs <> 0 Then
+            If Not ErroCriaRs Then
                 EditaFaixaSalarial = ""
                 Exit Function
             End If

@@ -160,7 +160,7 @@ Partial Public Class clrFormula
         EhIncidenciaCalculoPessoa = supExisteSQL("Select Verba.cdVerba from Verba inner Join IncidenciaCalculo" & _
                                                     " on IncidenciaCalculo.cdVerba = Verba.cdVerba" & _
                                                     " where Verba.cdVerba = " & parcdVerba & _
-                                                    " and inValorPessoa = -1", TipoDado.dbInteger, glbDatabaseEmpresaODBC)
+                                                    " and inValorPessoa = -1", 0, glbDatabaseEmpresaODBC)
     End Function
 
 #End Region
