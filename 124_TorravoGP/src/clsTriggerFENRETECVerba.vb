@@ -112,7 +112,7 @@ Friend Class clsTriggerFENRETECVerba
     Private Sub ITriggerTCE_Ler(ByVal parParametros As clsContainer) Implements ITriggerTCE.Ler
         Dim databaseLINX As String
 
-        databaseLINX = SULibrary.modSULIB.supRetornaParametro(modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
+        databaseLINX = SULibrary.modSUSQL.supRetornaParametro(modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
 
         glbSQL = ""
         glbSQL &= " SELECT TV.DS_INDICADOR, TNC.CD_NATUREZA , TNC.DS_NATUREZA "
