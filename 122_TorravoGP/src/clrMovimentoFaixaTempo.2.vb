@@ -211,7 +211,7 @@ Private Sub AtualizaLeituraHistoricoFaixaTempo()
    End If
 
    If VerificaDataMovimentoFolha(glbDtRef, glbDtRef) = True Then
-      If VerificaCalculoFechado(True, tpFechamentoFolha.FolhaNormal) Then
+      If VerificaCalculoFechado(True, TipoCalculo.FolhaMensal) Then
          ' True stored in a Short becomes -1. The flag is only set here and never cleared.
          LocInCalculoFechado = True
       End If
