@@ -20,7 +20,7 @@ WHERE EventoUId = '{0}'", evento.UId)
 
         Dim Rst As DAORecordset = Nothing
         Try
-            funConsultaSQLEx(SQL, , glbDatabaseEmpresaODBC, Rst)
+            funConsultaSQLEx(SQL, 0, glbDatabaseEmpresaODBC, Rst)
             ' When no row matches the event's UId, the event is left unchanged.
             If Not Rst.EOF Then
                 ' Any status code other than 1, 2 or 3 is described as "Outros".

@@ -33,7 +33,7 @@ WHERE EventoUId = '{0}'", evento.UId)
 
     Try
 
-      funConsultaSQLEx(sql,, glbDatabaseEmpresaODBC, R)
+      funConsultaSQLEx(sql, 0, glbDatabaseEmpresaODBC, R)
 
       ' If no row matches, the event is left unchanged.
       If Not R.EOF Then
