@@ -10,7 +10,7 @@ Module modSIAPC2017
     ''' every affiliated employer. Returns True only when the whole run finishes without a cancel.
     ''' Any Exit Function leaves the result False.
     ''' </summary>
-    Public Function GeraVerbas_4_2017(parLocCriticas As clsCriticasRS, parForm As VBLibrary.VB6Form, dadosSelecaoFuncionario As Seleciona) As Boolean
+    Public Function GeraVerbas_4_2017(parLocCriticas As clsCriticasRS, parForm As frmSELLEBEXSiapcGera, dadosSelecaoFuncionario As Seleciona) As Boolean
         Dim locTextoArquivo As String = ""
         Dim locArqNome As String = ""
         Dim locRegValor As Double
@@ -51,7 +51,7 @@ Module modSIAPC2017
             glbSQL = "DROP TABLE " & NomeDatabaseGPWork & ".DBO." & locTabelaPrinciAgr & "; DROP TABLE " & locTabelaPrinciAgr
             supCreateRecordset(glbSQL, 128, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(4, TipoRecordset), glbPlataforma)
 
-            parForm.pnlAviso.Caption = "Aguarde... Gerando Verbas."
+            parForm.lblPnlAviso.Text = "Aguarde... Gerando Verbas."
 
             GeraVerbas_4_2017 = False
 
@@ -60,10 +60,10 @@ Module modSIAPC2017
 
             locRegValor = 0
 
-            parForm.locRegProcesso = 0
+            parForm.Controlador.locRegProcesso = 0
             locTextoArquivo = ""
 
-            parForm.pnlAviso.Caption = "Aguarde... Selecionando Verbas."
+            parForm.lblPnlAviso.Text = "Aguarde... Selecionando Verbas."
 
             ' The first pass must be the current employer, because only that pass creates the work
             ' table with SELECT INTO. Every later pass INSERTs into it with the same column order.
@@ -136,7 +136,7 @@ Module modSIAPC2017
                         If parForm.chkAtualiza.Value = VBRUN.CheckBoxConstants.vbChecked Then
                             supBeginTrans()
 
-                            If parForm.optTodos Then
+                            If parForm.optTodos.Checked Then
                                 ' A full resend replaces only history rows of record 4 whose From
                                 ' and To dates both equal this run's. Rows saved for other periods
                                 ' stay.
@@ -155,7 +155,7 @@ Module modSIAPC2017
                     While Not snpVerbasRS.EOF
                         ' On cancel the loop stops, but the trailer is still written and the
                         ' history is still committed. Only the return value reports the cancel.
-                        If parForm.locCancela Then Exit While
+                        If parForm.Controlador.locCancela Then Exit While
 
                         ' Lets the form repaint and lets the cancel button set locCancela during
                         ' the loop.
@@ -176,7 +176,7 @@ Module modSIAPC2017
                         ' skipped as unchanged. RecordCount in the message also includes the
                         ' duplicate rows.
                         locRegValor += 1
-                        parForm.pnlAviso.Caption = "Aguarde...Gerando Verbas " & CStr(locRegValor) & " de " & CStr(snpVerbasRS.RecordCount)
+                        parForm.lblPnlAviso.Text = "Aguarde...Gerando Verbas " & CStr(locRegValor) & " de " & CStr(snpVerbasRS.RecordCount)
 
                         If snpVerbasRS("CD_TIPO_REGISTRO").Value = 0 Then
 
@@ -248,7 +248,7 @@ Module modSIAPC2017
                             ' with a different end date finds no identical history line.
                             locTipoReg = VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "ddmmyyyy", 0, 0) & locLinha
 
-                            If parForm.optNovas Then
+                            If parForm.optNovas.Checked Then
                                 ' Only the first history row found under this key is compared.
                                 glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 4 and cdChave = """ & supDuplicaAspas(locLinhaGravacao) & """"
                                 If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao) Then
@@ -266,11 +266,11 @@ Module modSIAPC2017
                                 Call snpHistoricoGeracao.Close()
                             End If
 
-                            parForm.locRegProcesso = parForm.locRegProcesso + 1
+                            parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
                             ' The header goes out just before the first data line, so a run with
                             ' no lines has no header.
-                            If parForm.locRegProcesso = 1 Then
-                                Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                            If parForm.Controlador.locRegProcesso = 1 Then
+                                Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                             End If
                             Call VB6FileMethods.FilePrintLine6(1, locTipoReg)
 
@@ -338,9 +338,9 @@ Module modSIAPC2017
 
                             locTipoReg = VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "ddmmyyyy", 0, 0) & locLinha
 
-                            parForm.locRegProcesso = parForm.locRegProcesso + 1
-                            If parForm.locRegProcesso = 1 Then
-                                Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                            parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
+                            If parForm.Controlador.locRegProcesso = 1 Then
+                                Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                             End If
                             Call VB6FileMethods.FilePrintLine6(1, locTipoReg)
 
@@ -362,7 +362,7 @@ LeRegVerbas_Prox:
 
                             ' SqMovimento is the number of lines written so far. Lines skipped as
                             ' unchanged repeat the last number.
-                            glbSQL = glbSQL & parForm.locRegProcesso & ", "
+                            glbSQL = glbSQL & parForm.Controlador.locRegProcesso & ", "
                             glbSQL = glbSQL & """" & supDuplicaAspas(locLinhaGravacao) & """, "
                             glbSQL = glbSQL & """" & supDuplicaAspas(locTipoReg) & """, "
                             glbSQL = glbSQL & "#" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#, "
@@ -378,11 +378,11 @@ LeRegVerbas_MoveNext:
                     End While
 
                     lndTabVerba.DeleteAll()
-                    If parForm.locRegProcesso > 0 Then
+                    If parForm.Controlador.locRegProcesso > 0 Then
                         ' Trailer with the data-line count padded to 10 digits, for example 57
                         ' gives "FINALIZADOR0000000057". The header is not counted, and the
                         ' trailer is omitted when nothing was written.
-                        locTextoArquivo = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
+                        locTextoArquivo = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.Controlador.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
                         Call VB6FileMethods.FilePrintLine6(1, locTextoArquivo)
                     End If
 
@@ -398,7 +398,7 @@ LeRegVerbas_MoveNext:
 
                     ' Reached only when the work-table copy and the final select succeed. If
                     ' either fails, the function ends with False.
-                    If Not parForm.locCancela Then
+                    If Not parForm.Controlador.locCancela Then
                         GeraVerbas_4_2017 = True
                     End If
 
@@ -415,7 +415,7 @@ LeRegVerbas_MoveNext:
     ''' 0 writes pay-item lines; pass 1 writes totalizer lines. Both cover the current employer and
     ''' its affiliated employers.
     ''' </summary>
-    Public Function GeraFolha_2_2017(parLocCriticas As clsCriticasRS, parForm As VBLibrary.VB6Form, dadosSelecaoFuncionario As Seleciona) As Boolean
+    Public Function GeraFolha_2_2017(parLocCriticas As clsCriticasRS, parForm As frmSELLEBEXSiapcGera, dadosSelecaoFuncionario As Seleciona) As Boolean
         Dim snpHistoricoGeracao As DAORecordset = Nothing
         Dim snpHistoricoGeracao1 As DAORecordset = Nothing
         Dim locRegValor As Double
@@ -446,7 +446,7 @@ LeRegVerbas_MoveNext:
         Dim locSQLExclusao As String = ""
         Dim locListaTpCalculo As String = ""
 
-        parForm.pnlAviso.Caption = "Aguarde... Gerando Folha de Pagamento."
+        parForm.lblPnlAviso.Text = "Aguarde... Gerando Folha de Pagamento."
 
         GeraFolha_2_2017 = False
 
@@ -455,8 +455,8 @@ LeRegVerbas_MoveNext:
 
         locRegValor = 0
 
-        parForm.locRegProcesso = 0
-        parForm.locSegSelecionado = 0
+        parForm.Controlador.locRegProcesso = 0
+        parForm.Controlador.locSegSelecionado = 0
         locWHEREInCategoriaSalarial = ""
         locMatriculaAnt = 0
         locSqContratoAnt = 0
@@ -552,13 +552,13 @@ LeRegVerbas_MoveNext:
                 End If
 
                 ProcuraMascaraLotacao(dadosSelecaoFuncionario.cdOrganograma)
-                parForm.locNivelCabecalho = If(dadosSelecaoFuncionario.nrNivelTotalizacao > dadosSelecaoFuncionario.nrNivelSaltoPagina, dadosSelecaoFuncionario.nrNivelTotalizacao, dadosSelecaoFuncionario.nrNivelSaltoPagina)
-                If parForm.locNivelCabecalho > 0 Then
-                    Call VB6Methods.Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.locNivelCabecalho))
+                parForm.Controlador.locNivelCabecalho = If(dadosSelecaoFuncionario.nrNivelTotalizacao > dadosSelecaoFuncionario.nrNivelSaltoPagina, dadosSelecaoFuncionario.nrNivelTotalizacao, dadosSelecaoFuncionario.nrNivelSaltoPagina)
+                If parForm.Controlador.locNivelCabecalho > 0 Then
+                    Call VB6Methods.Len6(Monta_Lotacao(dadosSelecaoFuncionario.cdOrganograma, parForm.Controlador.locNivelCabecalho))
                 End If
 
-                parForm.pnlAviso.Caption = "Aguarde... Selecionando Funcionários."
-                parForm.glfTipoSelecaoAgrupada = dadosSelecaoFuncionario.inOpcaoFiltragem.Value
+                parForm.lblPnlAviso.Text = "Aguarde... Selecionando Funcionários."
+                parForm.Controlador.glfTipoSelecaoAgrupada = dadosSelecaoFuncionario.inOpcaoFiltragem.Value
 
                 If locIndiceEmp <> 1 Then
                     ' Only the first (current) employer uses the filter option chosen on the form.
@@ -590,7 +590,7 @@ LeRegVerbas_MoveNext:
                     glbSQL = glbSQL & " and ((dtCalcRescisao is null or dtCalcRescisao >= #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#)"
                     glbSQL = glbSQL & " or (dtRescisao is null or dtRescisao >= #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#))"
 
-                    If Not parForm.optTodos Then
+                    If Not parForm.optTodos.Checked Then
                         ' Year and month are tested separately. Each must lie between the start's
                         ' and the end's value.
                         glbSQL = glbSQL & " AND (year(Funcionario.DTADMISSAO) between " & Year(CDate(dadosSelecaoFuncionario.dtDe)) & " and " & Year(CDate(dadosSelecaoFuncionario.dtAte))
@@ -827,7 +827,7 @@ LeRegVerbas_MoveNext:
                     snpHistoricoGeracao.Close()
 
                     locRegValor = 0
-                    parForm.locSegSelecionado = 0
+                    parForm.Controlador.locSegSelecionado = 0
                     locLinha = ""
                     locMatriculaAnt = 0
                     locSqContratoAnt = 0
@@ -853,7 +853,7 @@ LeRegVerbas_MoveNext:
                     If parForm.chkAtualiza.Value = VBRUN.CheckBoxConstants.vbChecked Then
                         supBeginTrans()
 
-                        If parForm.optTodos Then
+                        If parForm.optTodos.Checked Then
                             glbSQL = "DELETE FROM SelleBexSiapcHistoricoGeracao WHERE  cdRegistro = 2 and dtCompetenciaDe = #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "# and dtCompetenciaAte =  #" & VB6Methods.Format6(dadosSelecaoFuncionario.dtAte, "mm/dd/yyyy", 0, 0) & "# "
 
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(4, TipoRecordset), glbPlataforma) Then
@@ -885,7 +885,7 @@ LeRegVerbas_MoveNext:
                 Dim locCdEmpresaWhile As Short = glbCdEmpresa
 
                 While Not snpHistoricoGeracao.EOF
-                    If parForm.locCancela Then Exit While
+                    If parForm.Controlador.locCancela Then Exit While
 
                     VB6Methods.DoEvents6()
 
@@ -895,7 +895,7 @@ LeRegVerbas_MoveNext:
                     End If
 
                     locRegValor = locRegValor + 1
-                    parForm.pnlAviso.Caption = "Aguarde...Gerando Folha de Pagamento " & CStr(locRegValor) & " de " & CStr(snpHistoricoGeracao.RecordCount)
+                    parForm.lblPnlAviso.Text = "Aguarde...Gerando Folha de Pagamento " & CStr(locRegValor) & " de " & CStr(snpHistoricoGeracao.RecordCount)
 
 
                     ' Each unchecked functional situation 1 to 4 drops its rows without writing or
@@ -1014,7 +1014,7 @@ LeRegVerbas_MoveNext:
                         ' Both layouts give 12 characters. Grouped: 3-digit employer + 7-digit
                         ' registration + 2-digit contract, for example 5, 1234, 1 give
                         ' "005000123401". Otherwise: 10-digit registration + 2-digit contract.
-                        If parForm.locGeraAgrupado = 1 Then
+                        If parForm.Controlador.locGeraAgrupado = 1 Then
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdEmpresa").Value, "000", 0, 0), "@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000", 0, 0), "@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
                         Else
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
@@ -1104,7 +1104,7 @@ LeRegVerbas_MoveNext:
                         ' the same text. A changed amount gives a new key rather than a match.
                         locLinha = locCampoAux
 
-                        If parForm.optNovas Then
+                        If parForm.optNovas.Checked Then
                             glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 2 and cdChave = """ & supDuplicaAspas(locLinha) & """"
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao1) Then
                                 Exit Function
@@ -1118,9 +1118,9 @@ LeRegVerbas_MoveNext:
                             Call snpHistoricoGeracao1.Close()
                         End If
 
-                        parForm.locRegProcesso = parForm.locRegProcesso + 1
-                        If parForm.locRegProcesso = 1 Then
-                            Call VB6FileMethods.FilePrintLine6(1, parForm.locCabecalho)
+                        parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
+                        If parForm.Controlador.locRegProcesso = 1 Then
+                            Call VB6FileMethods.FilePrintLine6(1, parForm.Controlador.locCabecalho)
                         End If
                         Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
                         locCampoAux = ""
@@ -1224,7 +1224,7 @@ LeRegVerbas_MoveNext:
                                 locTipoReg = BuscaDescricao("TipoCalculo", snpHistoricoGeracao("tpCalculoGP").Value, "cdTipoCalculo", "dsTipoCalculo", "")
                         End Select
 
-                        If parForm.locGeraAgrupado = 1 Then
+                        If parForm.Controlador.locGeraAgrupado = 1 Then
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdEmpresa").Value, "000", 0, 0), "@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000", 0, 0), "@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
                         Else
                             locCampoAux = locCampoAux & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("cdMatricula").Value, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0) & VB6Methods.Format6(VB6Methods.Format6(snpHistoricoGeracao("Sqcontrato").Value, "00", 0, 0), "@@", 0, 0)
@@ -1342,7 +1342,7 @@ LeRegVerbas_MoveNext:
                         locLinha = locCampoAux
 
 
-                        If parForm.optNovas Then
+                        If parForm.optNovas.Checked Then
                             glbSQL = "select * from SelleBexSiapcHistoricoGeracao where  cdRegistro = 2 and cdChave = """ & supDuplicaAspas(locLinha) & """"
                             If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(2, TipoRecordset), glbPlataforma, snpHistoricoGeracao1) Then
                                 Exit Function
@@ -1358,7 +1358,7 @@ LeRegVerbas_MoveNext:
 
                         ' This branch never writes the header. The header appears only if pass 0
                         ' wrote a line.
-                        parForm.locRegProcesso = parForm.locRegProcesso + 1
+                        parForm.Controlador.locRegProcesso = parForm.Controlador.locRegProcesso + 1
                         Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
                         locCampoAux = ""
                     End If
@@ -1373,7 +1373,7 @@ LeHistorico_Prox:
                         glbSQL = glbSQL & "dtCompetenciaAte, "
                         glbSQL = glbSQL & "dtGravacao) VALUES ("
                         glbSQL = glbSQL & "2, "
-                        glbSQL = glbSQL & parForm.locRegProcesso & ", "
+                        glbSQL = glbSQL & parForm.Controlador.locRegProcesso & ", "
                         glbSQL = glbSQL & """" & supDuplicaAspas(locLinha) & """, "
                         glbSQL = glbSQL & """" & supDuplicaAspas(locCampoAux) & """, "
                         glbSQL = glbSQL & "#" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/dd/yyyy", 0, 0) & "#, "
@@ -1393,13 +1393,13 @@ LeHistorico_MoveNext:
             AbreDatabaseEmpresa(glbCdEmpresa)
 
             ' Put the filter option back from the value kept on the form, then clear it.
-            dadosSelecaoFuncionario.inOpcaoFiltragem.Value = parForm.glfTipoSelecaoAgrupada
-            parForm.glfTipoSelecaoAgrupada = ""
+            dadosSelecaoFuncionario.inOpcaoFiltragem.Value = parForm.Controlador.glfTipoSelecaoAgrupada
+            parForm.Controlador.glfTipoSelecaoAgrupada = ""
 
-            If parForm.locRegProcesso > 0 Then
+            If parForm.Controlador.locRegProcesso > 0 Then
                 ' Trailer with the total of lines from both passes, for example 1203 gives
                 ' "FINALIZADOR0000001203".
-                locCampoAux = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
+                locCampoAux = "FINALIZADOR" & VB6Methods.Format6(VB6Methods.Format6(parForm.Controlador.locRegProcesso, "0000000000", 0, 0), "@@@@@@@@@@", 0, 0)
                 Call VB6FileMethods.FilePrintLine6(1, locCampoAux)
             End If
 
@@ -1413,7 +1413,7 @@ LeHistorico_MoveNext:
 
             VB6FileMethods.FileClose6(1)
 
-            If Not parForm.locCancela Then
+            If Not parForm.Controlador.locCancela Then
                 GeraFolha_2_2017 = True
             End If
 
