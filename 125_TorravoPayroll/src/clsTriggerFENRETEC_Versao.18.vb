@@ -4,22 +4,6 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class clsTriggerFENRETEC_Versao
     Implements clsTriggerTCE_DB
 
-    Private Const SqlRetornarUGFuncionario = "
-SELECT
-		@UG = UG.CD_UNIDADE_GESTORA
-	FROM FUNCIONARIO FUNC
-		INNER JOIN ORGANOGRAMA ORG ON ORG.cdOrganograma = (SELECT cdOrganograma FROM EMPRESA)	
-		INNER JOIN LOTACAO LOTACOES ON LOTACOES.cdOrganograma = ORG.cdOrganograma
-		INNER JOIN DORVOLIX_PARAMETRIZACAO_UG_NIVEL UGN ON UGN.CD_ORGANOGRAMA = LOTACOES.cdOrganograma
-												   AND UGN.CD_NIVEL = LOTACOES.NrNivel
-		INNER JOIN DORVOLIX_PARAMETRIZACAO_UG UG ON UG.CD_LOTACAO = LOTACOES.cdLotacao
-	WHERE cdMatricula = @Matricula
-	  AND sqContrato = @Contrato
-	  AND (SELECT LOT.cdLotacao
-		   FROM LOTACAO LOT
-		   WHERE LOT.cdOrganograma = ORG.cdOrganograma
-			 AND LOT.cdLocal = FUNC.CdLocal) LIKE LOTACOES.cdLotacao + '%'
-"
 
     Public Sub CriarProcedureBuscarUnidadeGestoraFuncionario()
         ' CREATE PROCEDURE fails when the name already exists, so dropping first lets this routine
