@@ -9,6 +9,7 @@ Imports VBLibrary
 ''' glbRelatorioCancelado, and the remaining steps still run.
 ''' </summary>
 Module DatabaseUpgrade5070200
+    Private snpWork As DAORecordset
     ''' <summary>
     ''' Seeds HistoricoAgenteNocivo with one row per employee contract that has a hazard code
     ''' (cdAgenteNocivo &gt; 0), is still active at glbDtRef, and has no history row yet. The NOT

@@ -186,6 +186,11 @@ Public Module modDeclaracoesVersao
 
     Public Const sysError As String = "Erro"
 
+    ''' <summary>VB6's Chr$: the character of the code, as text.</summary>
+    Public Function Chr(ByVal parCodigo As Integer) As String
+        Return Microsoft.VisualBasic.Strings.Chr(parCodigo).ToString()
+    End Function
+
     ''' <summary>VB6's SendKeys statement.</summary>
     Public Sub SendKeys(ByVal parTeclas As String, Optional ByVal parEspera As Boolean = False)
         supSendKeys(parTeclas, parEspera)
