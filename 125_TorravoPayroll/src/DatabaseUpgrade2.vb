@@ -1605,7 +1605,7 @@ Prox:
     ''' lookup, connection swap and restore. The only change made here is adding the twelve VlHoras
     ''' columns to the RaisValor table two years before glbDtRef.
     ''' </summary>
-    Private Sub zzz_AtualizaCamposOBSATIX1()
+    Friend Sub zzz_AtualizaCamposOBSATIX1()
         Dim rs As DAORecordset
         Dim tmpDataBase1 As DAODatabase, tmpDataBase2 As DAODatabase
         Dim dbEmpresa As DAODatabase

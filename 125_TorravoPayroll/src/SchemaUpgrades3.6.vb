@@ -37,7 +37,7 @@ Partial Module SchemaUpgrades3
 
         Call AtualizaCamposOBSATIX()
 
-        Call AtualizaCamposOBSATIX1()
+        Call DatabaseUpgrade2.zzz_AtualizaCamposOBSATIX1()
 
         Call AtualizaCampos2006()
 

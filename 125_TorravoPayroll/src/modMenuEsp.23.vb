@@ -178,7 +178,7 @@ trataErro:
         VerificaInclui_GPIPERGS()
         VerificaInclui_GPIPERGSATUARIAL()
         VerificaInclui_GPIPRN()
-        VerificaInclui_GPLibertas()
+        VerificaInclui_GPRalravik()
         VerificaInclui_GPMANAD()
         VerificaInclui_GPPROBO()
         VerificaInclui_GPSASSE()
