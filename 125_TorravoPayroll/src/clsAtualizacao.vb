@@ -59,11 +59,15 @@ Public Class clsAtualizacao
     End Function
 
     ''' <summary>
-    ''' Runs this company's steps on its open database (and, once per run, on the GP's), showing each
+    ''' Opens the company's database and runs its steps on it (and, once per run, on the GP's), showing each
     ''' in parProcessamento, then records the program's release on it. parVersaoErro holds the step
     ''' that is running, for the caller's error message.
     ''' </summary>
     Public Sub Atualizar(ByVal parCdEmpresa As Short, ByVal parProcessamento As clsJanelaProgresso, ByRef parVersaoErro As String, ByVal parUsarConfigHomologacao As Boolean)
+        glbCdEmpresa = parCdEmpresa
+        If Not AbreDatabaseEmpresaSimplificado(parCdEmpresa) Then
+            Throw New Exception(String.Format("Não foi possível abrir a base de dados da empresa {0}.", parCdEmpresa))
+        End If
         For Each locChave As String In glfVersoesExecutar
             parVersaoErro = locChave
             If parProcessamento IsNot Nothing Then
