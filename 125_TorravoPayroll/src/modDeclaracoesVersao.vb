@@ -19,7 +19,6 @@ Public Module modDeclaracoesVersao
     Public Const tpNoConsistency As TipoRecordset = TipoRecordset.ActionQuery
     Public Const CURSOR_TYPE_LOGS_QUERIES As TipoRecordset = TipoRecordset.ActionQuery
     ' Rows that may be changed (Edit, AddNew).
-    Public Const RECORDSET_TYPE_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const tpOpenDynaset As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const SQL_DBTIPORECORDSET_Dynamic As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const TIPO_SCROLLOCK As TipoRecordset = TipoRecordset.dbOpenDynaset
@@ -32,7 +31,6 @@ Public Module modDeclaracoesVersao
     Public Const TABLE_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const dynaset As TipoRecordset = TipoRecordset.dbOpenDynaset
     Public Const TP_RS_DYNASET As TipoRecordset = TipoRecordset.dbOpenDynaset
-    Public Const ADO_OPEN_DYNAMIC As TipoRecordset = TipoRecordset.dbOpenDynaset
     ' Rows read forwards once.
     Public Const tpARfrwd As TipoRecordset = TipoRecordset.ForwardOnly
     Public Const SCR_OpenForwardOnly As TipoRecordset = TipoRecordset.ForwardOnly
