@@ -5,7 +5,8 @@ Imports System.Reflection
 ''' (modVersionamento.VERSAO_RELEASE_SISTEMA) by running the release steps (clsVersaoBase) between
 ''' them, in order, and then records the release (modVersionamento.AtualizaVersaoRelease).
 ''' A step is known by the key ending its class name: the version's seven digits and the release's
-''' three ("V5200121003" is version 5200121, release 003); a step whose name carries no key cannot be
+''' three ("V5200121003" is version 5200121, release 003; "Version21_1_12_16Update" is 5210112,
+''' release 016); a step whose name carries no key cannot be
 ''' placed between two releases and is not run by the engine.
 ''' </summary>
 Public Class clsAtualizacao
@@ -104,9 +105,20 @@ Public Class clsAtualizacao
             Dim locChave As Text.RegularExpressions.Match
             For Each locTipo As Type In GetType(clsAtualizacao).Assembly.GetTypes()
                 If locTipo.IsSubclassOf(GetType(clsVersaoBase)) AndAlso Not locTipo.IsAbstract Then
+                    Dim locTexto As String = Nothing
                     locChave = Text.RegularExpressions.Regex.Match(locTipo.Name, "[0-9]{10}$")
-                    If locChave.Success AndAlso Not locPassos.ContainsKey(locChave.Value) Then
-                        locPassos.Add(locChave.Value, locTipo)
+                    If locChave.Success Then
+                        locTexto = locChave.Value
+                    Else
+                        ' "Version21_1_12_16Update": version 5.21.01.12 (5210112), release 016.
+                        locChave = Text.RegularExpressions.Regex.Match(locTipo.Name, "([0-9]{2})_([0-9]{1,2})_([0-9]{1,2})_([0-9]{1,3})")
+                        If locChave.Success Then
+                            locTexto = "5" & locChave.Groups(1).Value & locChave.Groups(2).Value.PadLeft(2, "0"c) &
+                                       locChave.Groups(3).Value.PadLeft(2, "0"c) & locChave.Groups(4).Value.PadLeft(3, "0"c)
+                        End If
+                    End If
+                    If locTexto IsNot Nothing AndAlso Not locPassos.ContainsKey(locTexto) Then
+                        locPassos.Add(locTexto, locTipo)
                     End If
                 End If
             Next
