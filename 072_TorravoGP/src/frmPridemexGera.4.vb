@@ -54,7 +54,7 @@ Partial Friend Class frmPridemexGera
 
         If (Format(Me.dadosSelecaoFuncionario.dtAte, "mm/yyyy") <> Format(glbDtRef, "mm/yyyy")) Or _
             Me.dadosSelecaoFuncionario.inCedencia Or Me.dadosSelecaoFuncionario.inFuncao Then
-            Me.locTabelaWork = "Work" & Format(Timer, "000000")
+            Me.locTabelaWork = "Work" & Format(DateAndTime.Timer, "000000")
             Call subTabWorkFuncionarioCriacao(Me.locTabelaWork, Me.dadosSelecaoFuncionario, False, False, False)
         End If
 

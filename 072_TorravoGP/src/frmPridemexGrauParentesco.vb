@@ -32,8 +32,8 @@ Friend Partial Class frmPridemexGrauParentesco
             End If
             ' With no earlier record, the button is re-enabled and focus returns to whichever
             ' field is editable.
-            If GLB_SNAPSHOT.EOF Then
-                GLB_SNAPSHOT.Close()
+            If glbSnapShot.EOF Then
+                glbSnapShot.Close()
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdAnterior.Enabled = True
                 If mskcd.Enabled = True Then
@@ -43,10 +43,10 @@ Friend Partial Class frmPridemexGrauParentesco
                 End If
                 Exit Sub
             End If
-            ' The row is cloned into snpWk before GLB_SNAPSHOT is closed, because TestaLido reads
+            ' The row is cloned into snpWk before glbSnapShot is closed, because TestaLido reads
             ' from snpWk.
-            snpWk = GLB_SNAPSHOT.Clone
-            GLB_SNAPSHOT.Close()
+            snpWk = glbSnapShot.Clone
+            glbSnapShot.Close()
             TestaLido()
             sbbButtonBar.ButtonEnabled("Exclui") = supPermiteExclusao(Me, False, False)
             sbbButtonBar.ButtonEnabled("Grava") = supPermiteGravacao(Me, False, False)
@@ -242,14 +242,14 @@ Trata_Erro:
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
-            If GLB_SNAPSHOT.EOF Then
-                GLB_SNAPSHOT.Close()
+            If glbSnapShot.EOF Then
+                glbSnapShot.Close()
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdPrimeiro.Enabled = True
                 Exit Sub
             End If
-            snpWk = GLB_SNAPSHOT.Clone
-            GLB_SNAPSHOT.Close()
+            snpWk = glbSnapShot.Clone
+            glbSnapShot.Close()
             TestaLido()
             sbbButtonBar.ButtonEnabled("Exclui") = supPermiteExclusao(Me, False, False)
             sbbButtonBar.ButtonEnabled("Grava") = supPermiteGravacao(Me, False, False)
@@ -282,8 +282,8 @@ Trata_Erro:
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
-            If GLB_SNAPSHOT.EOF Then
-                GLB_SNAPSHOT.Close()
+            If glbSnapShot.EOF Then
+                glbSnapShot.Close()
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdProximo.Enabled = True
                 If mskcd.Enabled = True Then
@@ -293,8 +293,8 @@ Trata_Erro:
                 End If
                 Exit Sub
             End If
-            snpWk = GLB_SNAPSHOT.Clone
-            GLB_SNAPSHOT.Close()
+            snpWk = glbSnapShot.Clone
+            glbSnapShot.Close()
             TestaLido()
             sbbButtonBar.ButtonEnabled("Exclui") = supPermiteExclusao(Me, False, False)
             sbbButtonBar.ButtonEnabled("Grava") = supPermiteGravacao(Me, False, False)
@@ -326,14 +326,14 @@ Trata_Erro:
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
-            If GLB_SNAPSHOT.EOF Then
-                GLB_SNAPSHOT.Close()
+            If glbSnapShot.EOF Then
+                glbSnapShot.Close()
                 Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 cmdUltimo.Enabled = True
                 Exit Sub
             End If
-            snpWk = GLB_SNAPSHOT.Clone
-            GLB_SNAPSHOT.Close()
+            snpWk = glbSnapShot.Clone
+            glbSnapShot.Close()
 
             TestaLido()
             sbbButtonBar.ButtonEnabled("Exclui") = supPermiteExclusao(Me, False, False)
@@ -458,12 +458,12 @@ PROC_ERR:
         End If
         ' MAX returns NULL on an empty table, so the suggestion starts at 1. Otherwise it is the
         ' highest code plus one, for example 12 gives 13. Gaps left by deletions are not reused.
-        If Not IsNull(GLB_SNAPSHOT("Ultimo").Value) Then
-            mskcd.Text = GLB_SNAPSHOT("Ultimo").Value + 1
+        If Not IsNull(glbSnapShot("Ultimo").Value) Then
+            mskcd.Text = glbSnapShot("Ultimo").Value + 1
         Else
             mskcd.Text = "1"
         End If
-        GLB_SNAPSHOT.Close()
+        glbSnapShot.Close()
     End Sub
 
     Private Sub TestaLido()

@@ -207,7 +207,7 @@ WHERE cdTipoConcurso = {cboTipo.ListIndex}
             sbbButtonBar.Buttons("Exclui").Enabled = supPermiteExclusao(Me.Form, False, False)
             ' Deleting needs both the user's permission and the state rule allowing rows to be
             ' removed from the grid.
-            sbbButtonBar.Buttons("Exclui").Enabled = sbbButtonBar.Buttons("Exclui").Enabled And locFactoryTriggerTCE.PodeInserirExcluirLinhaNoGrid()
+            sbbButtonBar.Buttons("Exclui").Enabled = sbbButtonBar.Buttons("Exclui").Enabled And locFactoryTriggerTCE.PodeInserirExcluirLinhaNoGrid(trgCargo)
             trgCargo.Rows = concursoCargos.Count
 
             ' The grid rows start at 1, and a row is selected only when at least one position

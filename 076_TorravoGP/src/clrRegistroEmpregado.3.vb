@@ -288,7 +288,7 @@ Partial Public Class clrRegistroEmpregado
     ''' PEnabled is ByRef: it is forced to 0 when the bond is not an intern category, and the
     ''' caller sees that value. The detail fields follow PEnabled, not the intern check itself.
     ''' </summary>
-    Public Sub subHabilitaDesabilitaEstagio(ByRef PEnabled As Short)
+    Public Sub subHabilitaDesabilitaEstagio(Optional ByRef PEnabled As Short = -1)
         Dim blnEstagiario As Boolean = funValidaEstagiario()
 
         If Not blnEstagiario Then

@@ -24,7 +24,7 @@ Public Class clrReintegracao
   Private LocDtAdmissao As String = ""
   Private locdtUltimaReintegracao As String = ""
 
-  Private WithEvents SelecaoFuncionario As clsSelecionarFuncionario
+  Friend WithEvents SelecaoFuncionario As clsSelecionarFuncionario
 
 
   Dim triggerTCE As ITriggerTCE

@@ -152,7 +152,7 @@ Public Class clrRelacaoObitos
             ' companies gives several rows.
             Dim cpfsPorGrupo As List(Of List(Of String)) = DividirLista(cpfs)
             'Percorre todas as empresas, cumprindo a diretriz de buscar em todas as bases
-            For Each empresa In glfDAORelacaoObito.ObterEmpresas
+            For Each empresa As Short In glfDAORelacaoObito.ObterEmpresas
                 InstanciaProgressoAtualiza("Buscando empresa " & empresa, " ", "Relação de Óbito", "", 0)
                 AbreDatabaseEmpresaSimplificado(empresa)
 

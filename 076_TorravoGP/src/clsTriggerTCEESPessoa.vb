@@ -196,7 +196,7 @@ Partial Friend Class clsTriggerTCEESPessoa
         End If
 
         '-- Limpa forçadamente o form do TCE.
-        clsTriggerTCE_LimparForm()
+        ITriggerTCE_LimparForm()
         ' The fields are cleared just before this, so a person with no row gets a blank tab
         ' instead of the previous person's values.
         If Not glbSnapShot.EOF Then

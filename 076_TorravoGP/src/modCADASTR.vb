@@ -287,7 +287,7 @@ Trata_Erro:
 
     End Sub
 
-    Sub GravaFerias(ByVal PMatricula As Object, ByVal PContrato As Object, ByRef PGravouOk As Object, ByVal PForm As VB6Form)
+    Sub GravaFerias(ByVal PMatricula As Object, ByVal PContrato As Object, ByRef PGravouOk As Object, ByVal PForm As Object)
 
         '+--------------------------------------------------------------------------------+
         '¦   Descrição: Rotina que cria as aquisições para o uso de um determinado       ¦
@@ -1020,7 +1020,7 @@ nova_matricula:
         End If
 
         'cria WORK para iniciar contador
-        locNomeWork = "WORK" & Format(Timer, "000000")
+        locNomeWork = "WORK" & Format(DateAndTime.Timer, "000000")
         If Not supCreateRecordset(" CREATE TABLE [" & locNomeWork & "] (" & " cdMatricula integer, descricao varchar(20))", 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.tpODBCDireto, glbPlataforma) Then
             Exit Function
         End If
