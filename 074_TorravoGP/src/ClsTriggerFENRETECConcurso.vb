@@ -344,7 +344,7 @@ Where IdCONC_Cargo = {0}", Me.cargo.Id)
 
         Finally
             ' The mouse pointer is restored on every exit path, including errors.
-            Screen6.MousePointer = Constants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Try
     End Function
 

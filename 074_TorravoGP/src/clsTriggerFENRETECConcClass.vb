@@ -312,7 +312,7 @@ WHERE IdCONC_Classificacao =  {classificado.ID}",
         If UltimaAlteracaoDePosseEnviadaEAceitaPeloTceEhProrrogacaoPorMotivoDeSaude(classificado.ID) Then
             colunaTipoAlteracaoPosse.Editable = True
             colunaDataPrevisaPosse.Editable = (classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.ProrrogacaoPorMotivoDeSaude)
-            colunaDataDesistencia.Editable = (classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistencia)
+            colunaDataDesistencia.Editable = (classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistente)
         ElseIf alteracaoEnviadaEAceita Then
             colunaTipoAlteracaoPosse.Editable = False
             colunaDataPrevisaPosse.Editable = False
@@ -350,7 +350,7 @@ WHERE IdCONC_Classificacao =  {classificado.ID}",
                     ' Choosing a type clears whichever date does not belong to it. That way no
                     ' orphan withdrawal date or expected date survives.
                     classificado.cdTipoAlteracaoPosse = Value
-                    If classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistencia Then
+                    If classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistente Then
                         colunaDataDesistencia.Editable = True
                     Else
                         classificado.dtDesistencia = String.Empty
@@ -384,7 +384,7 @@ WHERE IdCONC_Classificacao =  {classificado.ID}",
             ' fields consistent.
             Case "Data de Desistência"
                 If Not String.IsNullOrWhiteSpace(Value) AndAlso VB6Methods.IsDate6(Value) Then
-                    classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistencia                        'Desistência
+                    classificado.cdTipoAlteracaoPosse = Enums.FenreTecTipoAlteracaoPosse.Desistente                        'Desistência
                     gridClassificados.Refresh(Row)
                 End If
             Case "Data Prevista Posse"

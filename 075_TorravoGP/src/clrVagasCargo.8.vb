@@ -168,7 +168,7 @@ Partial Public Class clrVagasCargo
         Call InstanciaProgressoCria("Processando", 1, False, " ", " ", " ", " ", False)
         LocMantemFormAberto = True
         DoEvents6()
-        Processa2()
+        ProcessaFuncionarios()
         Call InstanciaProgressoDestroi()
         LocMantemFormAberto = False
         snpFuncionario.Close()

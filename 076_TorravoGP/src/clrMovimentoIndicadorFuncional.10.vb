@@ -251,7 +251,7 @@ Partial Public Class clrMovimentoIndicadorFuncional
         Dim rs As DAORecordset
 
         'VALIDAR DATA DE INICIAL MENOR QUE A DATA DE ADMISSÃO
-        Dim dataInicialCovid As Date = FormatarDataPorCultura(dtReferencia, Enums.IndicardorFormatoData.DDMMYYYY)
+        Dim dataInicialCovid As Date = FormatarDataPorCultura(dtReferencia, Enums.IndicardorFormatoData.PT_BR)
 
         If parGrava Then
             If Not funConsultaSQLEx("select dtAdmissao from funcionario" &
@@ -330,7 +330,7 @@ Partial Public Class clrMovimentoIndicadorFuncional
                 ' ObterDateTime returns Date.MinValue when this text is not a date, and the
                 ' comparison below then never rejects.
                 Dim dataInicio As String = VB6Methods.Format6(rs.Item("dtInicio").Value, "mm/dd/yyyy", 0, 0)
-                Dim dataInicioIndicador As Date = ObterDateTime(dataInicio, Enums.IndicardorFormatoData.MMDDYYYY)
+                Dim dataInicioIndicador As Date = ObterDateTime(dataInicio, Enums.IndicardorFormatoData.EN_US)
 
                 If dataInicialCovid < dataInicioIndicador Then
                     VB6FileMethods.FilePrintLine6(1, VB6Methods.Str6(cdMatricula) & "/" & VB6Methods.Str6(sqContrato) & ": Não é possível excluir um indicador de COVID de um período posterior. ")
@@ -423,7 +423,7 @@ Partial Public Class clrMovimentoIndicadorFuncional
         Dim yearIndex As Integer = 2
         Dim separadorDeData As String() = dataReferencia.ToString().Split("/")
 
-        If Enums.IndicardorFormatoData.DDMMYYYY = cultura Then
+        If Enums.IndicardorFormatoData.PT_BR = cultura Then
             dateIndex = 1
             monthIndex = 0
         Else

@@ -72,15 +72,15 @@ Partial Public Class clrMovimentoIndicadorFuncional
         supBeginTrans()
 
         ' The date is chosen once, from the first row in sort order, and is used for every row.
-        ' Only a valid dtDe together with a first row of FeriasGozadasEm selects the month start.
-        If VB6Methods.IsDate6(dadosSelecaoFuncionario.dtDe) And snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.FeriasGozadasEm Then
+        ' Only a valid dtDe together with a first row of Covid19 selects the month start.
+        If VB6Methods.IsDate6(dadosSelecaoFuncionario.dtDe) And snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.Covid19 Then
 
             ' This builds the first day of dtDe's month in mm/dd/yyyy. For example, 15/03/2021
             ' gives "03/2021", then "01/03/2021", then "03/01/2021".
             dtInicioFerias = VB6Methods.Format6(VB6Methods.Format6("01/" & VB6Methods.Format6(dadosSelecaoFuncionario.dtDe, "mm/yyyy"), "dd/mm/yyyy"), "mm/dd/yyyy")
             dtSistema = VB6Methods.Format6(glbDtRef, "mm/dd/yyyy")
 
-            If ObterDateTime(dtInicioFerias, Enums.IndicardorFormatoData.mm_dd_yyyy) > ObterDateTime(dtInicioFerias, Enums.IndicardorFormatoData.mm_dd_yyyy) Then
+            If ObterDateTime(dtInicioFerias, Enums.IndicardorFormatoData.EN_US) > ObterDateTime(dtInicioFerias, Enums.IndicardorFormatoData.EN_US) Then
                 dataCriticaCOVID = dtSistema
             Else
                 dataCriticaCOVID = dtInicioFerias
@@ -93,7 +93,7 @@ Partial Public Class clrMovimentoIndicadorFuncional
 
         ' The parsed date is written into new history rows and compared with dtInicio when
         ' removing. The string form feeds the SQL filters and DateAdd6.
-        dtCriticaCOVID = ObterDateTime(dataCriticaCOVID, Enums.IndicardorFormatoData.mm_dd_yyyy)
+        dtCriticaCOVID = ObterDateTime(dataCriticaCOVID, Enums.IndicardorFormatoData.EN_US)
 
 
         ' Output mode truncates CriticaCOVID.txt in the company directory on every run, and it
@@ -102,7 +102,7 @@ Partial Public Class clrMovimentoIndicadorFuncional
 
         While Not snpMovimento.EOF
 
-            If snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.FeriasGozadasEm Then 'COVID-19
+            If snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.Covid19 Then 'COVID-19
 
                 ' A True result skips the row entirely. No delete, insert, history change or
                 ' filter removal happens for it.
@@ -223,9 +223,9 @@ Partial Public Class clrMovimentoIndicadorFuncional
                     sql = sql & "dtInicio, "
                     sql = sql & "dtFim) "
                     sql = sql & "VALUES ("
-                    ' cdPessoa comes from the row only for FeriasGozadasEm. Other indicators use
+                    ' cdPessoa comes from the row only for Covid19. Other indicators use
                     ' glbCdPessoa.
-                    If snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.FeriasGozadasEm Then
+                    If snpMovimento("cdIndicador").Value = Enums.IndicadorFuncional.Covid19 Then
                         sql = sql & CDbl(snpMovimento("cdPessoa").Value)
                     Else
                         sql = sql & glbCdPessoa

@@ -386,7 +386,7 @@ Partial Public Class clrPessoa
 
             If (Me.locPossuiIntegracaoEDUSoft) Then
                 If (Me.objEDUSoftIntegracao.EhFuncionarioValidoParaControleByPessoa(loccdPessoa)) Then
-                    Me.objEDUSoftIntegracao.InserirControloleByPessoa(enuAlteracaoCadastralEduSoft.Alteracao, CShort(loccdPessoa))
+                    Me.objEDUSoftIntegracao.InserirControloleByPessoa(enuAlteracaoCadastralEduSoft.enuAlteracao, CShort(loccdPessoa))
                 End If
             End If
 

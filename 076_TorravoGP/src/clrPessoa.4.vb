@@ -88,7 +88,7 @@ Partial Public Class clrPessoa
 
             Screen6.MousePointer = MousePointerConstants.vbHourglass
 
-            Call GPLIB.ConsultaTabela("Nacionalidade", "")
+            Call modGPLIB.ConsultaTabela("Nacionalidade", "")
 
             If (glbItemSelect <> "") Then
                 mskcdNacionalidade.Text = glbItemSelect

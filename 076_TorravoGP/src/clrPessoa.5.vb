@@ -171,13 +171,13 @@ TrataErro:
 
             ' Only Create loads layout data. Read and Update do nothing.
             Select Case Oper
-                Case CRUD.Create
+                Case CRUD.Incluir
                     objS2200.ObtemFuncionario("cdpessoa", cdPessoa, "")
                     objS2400.ObtemFuncionario("cdpessoa", cdPessoa, "")
                     objS2299.ObtemFuncionarioComRescisao("Pessoa.cdpessoa", cdPessoa, "")
-                Case CRUD.Read
+                Case CRUD.Consultar
 
-                Case CRUD.Update
+                Case CRUD.Alterar
 
             End Select
 

@@ -167,7 +167,7 @@ Partial Public Class clrRegistroEmpregado
    Public Sub mskcdGrupoFuncional_ButtonClick()
       Try
          ' The pointer is reset after the lookup whether or not anything was picked.
-         VB6Methods.Screen6.MousePointer = vbArrow
+         VB6Methods.Screen6.MousePointer = MousePointerConstants.vbArrow
 
          modGPLIB.ConsultaTabela("GrupoFuncional", "")
 

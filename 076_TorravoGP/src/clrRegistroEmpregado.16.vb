@@ -289,14 +289,14 @@ Partial Public Class clrRegistroEmpregado
         supCommitTrans()
 
         'Excluir Lote FilaESocial( Leiaute 2.0 ) com codigo da configuração 2200
-        If funHabilitaeSocial("Empregado", False) AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.Evt2200, 0) Then
+        If funHabilitaeSocial("Empregado", False) AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Then
             ' Runs only when e-Social is enabled for Empregado and the initial load of event 2200
             ' has been sent.
             ExcluirFilaESocial(glfcdMatricula, CInt(mskSqContrato.Text), blnEnvioeSocial)
         End If
 
         'Excluir Lote FilaESocial( Leiaute 2.0 ) com codigo da configuração 2400
-        If funHabilitaeSocial("Empregado", False) AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.Evt2400, 0) Then
+        If funHabilitaeSocial("Empregado", False) AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2400, 0) Then
             ' Runs under the same rule as above, checked for event 2400.
             ExcluirFilaESocial2400(glfcdMatricula, CInt(mskSqContrato.Text), blnEnvioeSocial)
         End If

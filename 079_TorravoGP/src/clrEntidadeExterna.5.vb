@@ -224,8 +224,8 @@ Partial Public Class clrEntidadeExterna
                 End If
             End If
 
-            Select Case Me.Form.ActiveControl6
-                Case Me.cboContApr
+            Select Case True
+                Case Me.Form.ActiveControl6 Is Me.cboContApr
             End Select
             Exit Sub
         Catch ex As Exception

@@ -264,7 +264,7 @@ Partial Public Class clrEntidadeExternaPagto
                             locDtPagtoFolha = "01/" & Format6(mskDtPagamento.Text, "mm/yyyy")
                             If glfTpRazaoSocial = -1 Then
 
-                                Call CalculaFormula(glfTpRazaoSocial, 0, 0)
+                                Call modTABELAS.CalculaFormula(glfTpRazaoSocial, 0, 0)
 
                             Else
                                 slcSQL.Clear()
@@ -286,7 +286,7 @@ Partial Public Class clrEntidadeExternaPagto
                                         Format6(snpVerba1!vlDesconto.Value, "0.00")
                                 End If
 
-                                Call CalculaFormula(glfTpRazaoSocial, vlTabela, vlMinRetencao)
+                                Call modTABELAS.CalculaFormula(glfTpRazaoSocial, vlTabela, vlMinRetencao)
                             End If
                             ' Reset so only the formula result decides the withholding below.
                             txtvlIRRF.Text = "0"

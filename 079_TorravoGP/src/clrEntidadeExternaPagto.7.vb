@@ -470,7 +470,7 @@ Partial Public Class clrEntidadeExternaPagto
             Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             ' Loads the verbas before the amount fields are zeroed.
-            Call CarregaVerbas()
+            Call modTABELAS.CarregaVerbas()
 
             ' Gross value starts at 0 and cannot be typed on this screen.
             CType(Me.txtVlBruto, ISUControl).Text = "0"
