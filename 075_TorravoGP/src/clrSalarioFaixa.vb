@@ -62,10 +62,10 @@ Inherits SULibrary.SUControlador
         ' The recordset is read only when the call returns False.
         If supCreateRecordset("SELECT cdSalario, dsSalario FROM TIPOSALARIO",
                               128,
-                              glbDatabaseEmpresa(),
-                              glbDatabaseEmpresaODBC(),
+                              glbDatabaseEmpresa,
+                              glbDatabaseEmpresaODBC,
                               TipoRecordset.SOMENTE_LEITURA,
-                              glbPlataforma(),
+                              glbPlataforma,
                               snpTipoSalario) = False Then
             With snpTipoSalario
                 While Not (.EOF)
@@ -98,9 +98,9 @@ Inherits SULibrary.SUControlador
         ' Only monthly indicators (tpIndicador 'M') are matched. Val turns a blank or non-numeric
         ' code into 0.
         If supCreateRecordset("SELECT dsIndicador FROM IndicadorEconomico WHERE tpIndicador = 'M' and cdIndicador = " & Val(parIndicador), 0,
-                              glbDatabase(), glbDataBaseODBC(),
+                              glbDatabase, glbDataBaseODBC,
                               TipoRecordset.SOMENTE_LEITURA,
-                              glbPlataforma(),
+                              glbPlataforma,
                               rst) = False Then
             ' Returns an empty string when no indicator matches. When the query call does not
             ' return False, nothing is assigned and the result is Nothing.
@@ -148,10 +148,10 @@ Inherits SULibrary.SUControlador
                                         AND cdGrupoFaixaSalarial > 0
                                     ORDER BY cdGrupoFaixaSalarial DESC",
                                   0,
-                                  glbDataBaseEmpresa(),
-                                  glbDatabaseEmpresaODBC(),
+                                  glbDataBaseEmpresa,
+                                  glbDatabaseEmpresaODBC,
                                   TipoRecordset.SOMENTE_LEITURA,
-                                  glbPlataforma(),
+                                  glbPlataforma,
                                   RstCargo) = False Then
 
                 With RstCargo
@@ -176,10 +176,10 @@ Inherits SULibrary.SUControlador
                                                 AND cdGrupoFaixaSalarial > 0
                                             GROUP BY cdGrupoFaixaSalarial",
                                           0,
-                                          glbDataBaseEmpresa(),
-                                          glbDatabaseEmpresaODBC(),
+                                          glbDataBaseEmpresa,
+                                          glbDatabaseEmpresaODBC,
                                           TipoRecordset.SOMENTE_LEITURA,
-                                          glbPlataforma(),
+                                          glbPlataforma,
                                           RstCargo) = False Then
 
                         With RstCargo
@@ -202,10 +202,10 @@ Inherits SULibrary.SUControlador
                                                     AND cdGrupoFaixaSalarial IN(SELECT cdGrupoFaixaSalarial FROM SalarioFaixa)
                                                 GROUP BY cdGrupoFaixaSalarial",
                                               0,
-                                              glbDataBaseEmpresa(),
-                                              glbDatabaseEmpresaODBC(),
+                                              glbDataBaseEmpresa,
+                                              glbDatabaseEmpresaODBC,
                                               TipoRecordset.SOMENTE_LEITURA,
-                                              glbPlataforma(),
+                                              glbPlataforma,
                                               RstCargo) = False Then
 
                             With RstCargo
@@ -224,10 +224,10 @@ Inherits SULibrary.SUControlador
                                                         AND cdGrupoFaixaSalarial > 0" & "
                                                     GROUP BY cdGrupoFaixaSalarial",
                                                   0,
-                                                  glbDataBaseEmpresa(),
-                                                  glbDatabaseEmpresaODBC(),
+                                                  glbDataBaseEmpresa,
+                                                  glbDatabaseEmpresaODBC,
                                                   TipoRecordset.SOMENTE_LEITURA,
-                                                  glbPlataforma(),
+                                                  glbPlataforma,
                                                   RstCargo) = False Then
 
                                 With RstCargo
@@ -245,10 +245,10 @@ Inherits SULibrary.SUControlador
                                                         WHERE cdEstruturaSalarial = " & PEstrutura & "
                                                             AND cdGrupoFaixaSalarial > 0" & "
                                                         GROUP BY cdGrupoFaixaSalarial", 0,
-                                                      glbDataBaseEmpresa(),
-                                                      glbDatabaseEmpresaODBC(),
+                                                      glbDataBaseEmpresa,
+                                                      glbDatabaseEmpresaODBC,
                                                       TipoRecordset.SOMENTE_LEITURA,
-                                                      glbPlataforma(),
+                                                      glbPlataforma,
                                                       snpWork) = False Then
 
                                     ' The outer walk uses snpWork because RstCargo is reused for
@@ -269,10 +269,10 @@ Inherits SULibrary.SUControlador
                                                 If supCreateRecordset("Select * from MovimentoFuncao" & _
                                                                                " where cdEstruturaSalarial = " & CInt(PEstrutura) & _
                                                                                "   And cdGrupoFaixaSalarial =" & ![cdGrupoFaixaSalarial].Value, 0,
-                                                                      glbDataBaseEmpresa(),
-                                                                      glbDatabaseEmpresaODBC(),
+                                                                      glbDataBaseEmpresa,
+                                                                      glbDatabaseEmpresaODBC,
                                                                       TipoRecordset.SOMENTE_LEITURA,
-                                                                      glbPlataforma(),
+                                                                      glbPlataforma,
                                                                       RstCargo) = False Then
 
                                                     With RstCargo
@@ -313,10 +313,10 @@ Inherits SULibrary.SUControlador
                                                                         AND SalarioFaixa.cdGrupoFaixaSalarial = HistoricoSalarial.cdGrupoFaixaSalarial" & "
                                                                         AND SalarioFaixa.nrSequenciaFaixa = HistoricoSalarial.nrSequenciaFaixa)" & "
                                                             GROUP BY cdGrupoFaixaSalarial", 0,
-                                                          glbDataBaseEmpresa(),
-                                                          glbDatabaseEmpresaODBC(),
+                                                          glbDataBaseEmpresa,
+                                                          glbDatabaseEmpresaODBC,
                                                           TipoRecordset.SOMENTE_LEITURA,
-                                                          glbPlataforma(),
+                                                          glbPlataforma,
                                                           RstCargo) = False Then
 
                                         With RstCargo

@@ -76,7 +76,7 @@ Friend Class clsTriggerFENRETECPagamentos
 
         Dados = ObterRegistro(parParametros.Fields("cdEntidade").AsString, parParametros.Fields("dtPagamento").AsString, parParametros.Fields("sqPagamento").AsString)
 
-        Dim EhVisivel As Boolean = (parParametros.Fields("tpInscricao").AsInteger = IIf(glbParametrosGerais.EstadoBA, 11, 1)) Or parParametros.Fields("tpInscricao").AsInteger = 3
+        Dim EhVisivel As Boolean = (parParametros.Fields("tpInscricao").AsInteger = IIf(RetornaSiglaUFEmpresa() = "BA", 11, 1)) Or parParametros.Fields("tpInscricao").AsInteger = 3
 
         If Not Dados.EOF Then
             RegistroExiste = True
