@@ -29,7 +29,7 @@ Partial Public Class clrBeneficiario
         ' Reads the Lotacao rows of the chosen organograma once; each employee is then matched by
         ' a filter on this set, not by a new query.
         If supCreateRecordset(TeSQL, 64, glbDataBaseEmpresa, glbDataBaseFilter, CType(1, TipoRecordset), glbPlataforma, rsADO) = True Then
-            rsADO = rsADO.OpenRecordset(, RecordsetTypeEnum.dbOpenSnapshot)
+            rsADO = rsADO.OpenRecordset(, DAOEnums.RecordsetTypeEnum.dbOpenSnapshot)
             supBeginTrans()
 
             While Not snpFuncionario.EOF
@@ -46,7 +46,7 @@ Partial Public Class clrBeneficiario
 
                 ' In DAO a Filter applies only to recordsets opened afterwards, so a new snapshot
                 ' is opened for each employee.
-                snpWork = rsADO.OpenRecordset(, RecordsetTypeEnum.dbOpenSnapshot)
+                snpWork = rsADO.OpenRecordset(, DAOEnums.RecordsetTypeEnum.dbOpenSnapshot)
 
                 ' Employees with no matching lotação get no row in the work table.
                 If Not snpWork.EOF Then

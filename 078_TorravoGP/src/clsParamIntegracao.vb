@@ -39,7 +39,7 @@ Friend Class clsParamIntegracao
             clsContainer.InicializarDB("GPEDUPARAMETROS", glbDatabaseEmpresaODBC, 2)
 
             clsContainer.CamposChave = ""
-            clsContainer.Servico = enumContainerDBServico.Update
+            clsContainer.Servico = enumContainerDBServico.enuUpdate
             clsContainer.Data.LoadFromContainer(Me.glfDados, "", False)
 
             ' Returns False when the write fails (with a message) or when the log call fails (with
