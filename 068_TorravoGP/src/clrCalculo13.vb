@@ -156,11 +156,11 @@ Erro_CalculoInterrompido:
 				' LocTipoCalculo is set by CalculoInterrompido on each Calcula click.
 				Select Case LocTipoCalculo
 					Case 5
-						lTipoCalculo = Enums.TipoCalculo.ECalculoFichaFinanceira13Adiantamento
+						lTipoCalculo = Enums.TipoCalculo.Salario13Adiantamento
 					Case 6
-						lTipoCalculo = Enums.TipoCalculo.ECalculoFichaFinanceira13Anual
+						lTipoCalculo = Enums.TipoCalculo.Salario13Anual
 					Case 7
-						lTipoCalculo = Enums.TipoCalculo.ECalculoFichaFinanceira13Final
+						lTipoCalculo = Enums.TipoCalculo.Salario13Final
 				End Select
 				
 				GPForms.frmFichaFinanceira.Show(False, True, lTipoCalculo, dadosSelecaoFuncionario)

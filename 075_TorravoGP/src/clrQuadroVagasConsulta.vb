@@ -527,7 +527,7 @@ Public Class clrQuadroVagasConsulta
             Try
                 'Teste para ver se há informações para o mês especificado.
                 If snpCargo.EOF Then
-                    supSMsgBox("Distribuição de vagas não cadastrada.", SUControls.MsgBoxStyle.Exclamation + SUControls.MsgBoxStyle.OkOnly)
+                    supSMsgBox("Distribuição de vagas não cadastrada.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
                     Exit Sub
                 End If
 
