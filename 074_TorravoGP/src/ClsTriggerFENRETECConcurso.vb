@@ -71,7 +71,7 @@ ORDER BY CdGrauInstrucao"
         ColunaTipoDistribuicaoVaga.AddComboBoxItem(intIndice, CStr(0), "")
         intIndice += 1
 
-        For Each item As Object In [Enum].GetValues(GetType(Enums.FenreTecTipoDistribuicaoVaga))
+        For Each item In [Enum].GetValues(GetType(Enums.FenreTecTipoDistribuicaoVaga))
             Dim descricao As String = CType(item, Enums.FenreTecTipoDistribuicaoVaga).GetDescription()
 
             ColunaTipoDistribuicaoVaga.AddComboBoxItem(intIndice, CStr(item), Format6(item, "0", 0, 0) & " - " & descricao)
