@@ -24,11 +24,18 @@ Friend Class clsTriggerFENRETECComum
     Public Sub New(ByVal parForm As VB6Form, ByVal parMskConcurso As SUMask, ByVal parSomenteLeitura As Boolean)
         dao = New ConcursoPublicoDORVOLIXDao(glbDatabaseEmpresaODBC)
         somenteLeitura = parSomenteLeitura
-        chkProntoParaEnvioAoTce = New CheckBox With {.Name = "chkProntoParaEnvioAoTce", .Text = "Pronto para envio ao TCE", .AutoSize = True,
+        ' clrConcurso's consistency looks the mark up by this name among the form's own controls.
+        chkProntoParaEnvioAoTce = New CheckBox With {.Name = "chkProntoEnvioAoTce", .Text = "Pronto para envio ao TCE", .AutoSize = True,
                                                       .Enabled = Not parSomenteLeitura}
-        If parMskConcurso IsNot Nothing AndAlso parMskConcurso.Parent IsNot Nothing Then
-            chkProntoParaEnvioAoTce.Location = New Drawing.Point(parMskConcurso.Right + 8, parMskConcurso.Top + 2)
-            parMskConcurso.Parent.Controls.Add(chkProntoParaEnvioAoTce)
+        If parMskConcurso IsNot Nothing AndAlso parForm IsNot Nothing Then
+            Dim posicao As New Drawing.Point(parMskConcurso.Bounds.Right + 8, parMskConcurso.Bounds.Top + 2)
+            Dim pai As Control = parMskConcurso.Parent
+            While pai IsNot Nothing AndAlso pai IsNot parForm
+                posicao.Offset(pai.Location)
+                pai = pai.Parent
+            End While
+            chkProntoParaEnvioAoTce.Location = posicao
+            parForm.Controls.Add(chkProntoParaEnvioAoTce)
             chkProntoParaEnvioAoTce.BringToFront()
         End If
     End Sub
