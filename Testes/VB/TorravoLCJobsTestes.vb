@@ -5,7 +5,7 @@ Imports Xunit
 Namespace Testes.TorravoLC
 
     ''' <summary>LC's jobs behind the licence check, on data entered in the SQL Server stand-in
-    ''' (DSN LC of LCCETIL.INI, opened as Main opens it): a requisition's exclusive lot, a process's phases, a
+    ''' (DSN LC of LCCETIL.INI, opened as Main opens it): a requisition's exclusive lot, a process's phases and approval route, a
     ''' contract and its addenda, a supplier refused by the disqualification rule.</summary>
     <Collection("SULibrary.glbDataBaseODBC")>
     Public Class TrabalhosTestes
@@ -59,6 +59,24 @@ Namespace Testes.TorravoLC
             Assert.True(clsFaseProcessoService.existeFaseProcesso(2024, 1, 5, New List(Of String) From {"1", "2"}))
             Assert.False(clsFaseProcessoService.existeFaseProcesso(2024, 1, 5, New List(Of String) From {"1", "2", "7"}))
             Assert.False(clsFaseProcessoService.existeFaseProcesso(2024, 1, 6, New List(Of String) From {"1"}))
+        End Sub
+
+        ''' <summary>A process read as the screens hold it takes its approval route from its
+        ''' type, modality, price registry and law, and each step its order on that route.</summary>
+        <Fact>
+        Public Sub RoteiroDoProcesso()
+            Executa("DROP TABLE IF EXISTS PROCESSOLICITATORIO; CREATE TABLE PROCESSOLICITATORIO (nrProcesso INT, cdTipoProcesso SMALLINT, cdTipoModalidade SMALLINT, inRegistroPreco SMALLINT, CODIGO_LEI_LICITACAO SMALLINT)")
+            Executa("INSERT INTO PROCESSOLICITATORIO VALUES (1, 1, 0, 0, 1), (2, 4, 8, 0, 2), (3, 4, 8, 1, 2), (4, 4, 1, 0, 2), (5, 4, 1, 0, 1)")
+            Dim esperado = {({2, 70, 0}), ({3, 70, 80}), ({4, 0, 70}), ({6, 60, 90}), ({5, 60, 80})}
+            For nr = 1 To 5
+                Dim dados As New clsContainer
+                dados.LoadFromSQL("SELECT * FROM PROCESSOLICITATORIO WHERE nrProcesso = " & nr, glbDataBaseODBC)
+                Dim processo As New clsProcessoLicitatorio
+                processo.InicializaPorContainer(dados, New clsContainer, True)
+                Assert.Equal(esperado(nr - 1), {CInt(clsTramiteProcessoService.RetornaCodigoRoteiroProcesso(processo)),
+                             clsTramiteProcessoService.RetornaNumeroOrdemTramiteProcesso(processo, clsTramiteProcessoService.enuTramiteRoteiro.ReservaRecurso),
+                             clsTramiteProcessoService.RetornaNumeroOrdemTramiteProcesso(processo, clsTramiteProcessoService.enuTramiteRoteiro.Publicacao)})
+            Next
         End Sub
 
         ''' <summary>The contract is worth the sum of its lines each rounded to cents; its addenda
