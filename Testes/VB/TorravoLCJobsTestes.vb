@@ -5,8 +5,9 @@ Imports Xunit
 Namespace Testes.TorravoLC
 
     ''' <summary>LC's jobs behind the licence check, on data entered in the SQL Server stand-in
-    ''' (DSN LC of LCCETIL.INI, opened as Main opens it): a requisition's exclusive lot, a process's phases and approval route, a
-    ''' contract and its addenda, a supplier refused by the disqualification rule.</summary>
+    ''' (DSN LC of LCCETIL.INI, opened as Main opens it): a requisition's exclusive lot, a
+    ''' process's phases and approval route, a contract and its addenda, a supplier refused by the
+    ''' disqualification rule.</summary>
     <Collection("SULibrary.glbDataBaseODBC")>
     Public Class TrabalhosTestes
         Implements IDisposable
