@@ -582,7 +582,7 @@ TrataErro:
 		If Not dadosSelecaoFuncionario.inDemitidosMes Then
 			' Keeps contracts with no termination date, or terminated after one month past dtAte
 			' minus a day.
-			glbSQL = glbSQL & " AND (Funcionario.dtRescisao is null OR Funcionario.dtRescisao > #" & Format6(DateToDouble6(DateAdd6("m", 1, dadosSelecaoFuncionario.dtAte)) - 1, "mm/dd/yyyy", 0, 0) & "#) "
+			glbSQL = glbSQL & " AND (Funcionario.dtRescisao is null OR Funcionario.dtRescisao > #" & Format6(VB6Support.DateToDouble6(DateAdd6("m", 1, dadosSelecaoFuncionario.dtAte)) - 1, "mm/dd/yyyy", 0, 0) & "#) "
 		End If
 		glbSQL = glbSQL & " and Lotacao.cdOrganograma = " & dadosSelecaoFuncionario.cdOrganograma
 		' Only contracts with at least one MovimentoFixo row are kept; dates and items are

@@ -24,6 +24,7 @@ Partial Public Class clrImportacaoMvFixo
         ' Positions within a line are held in Short, so they must stay within 32767 characters.
         Dim locPosicaoArquivo As Short
         Dim locTempoProc As Short
+        Dim locNumeroCampo As Short
 
         If supCampoPreenchido(txtdsFormatacao) = False Then
             Exit Sub

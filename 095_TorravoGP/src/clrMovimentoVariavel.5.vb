@@ -21,6 +21,7 @@ Partial Public Class clrMovimentoVariavel
         Dim lngRow2 As Short
         Dim strTemp As String
         Dim strVerbas As String
+        Dim strSql As String
         Dim i As Short
 
         ' Temporary table name: "TMP" plus a number zero-padded to six digits, so 4321 gives

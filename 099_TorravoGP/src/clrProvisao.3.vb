@@ -213,7 +213,7 @@ Final:
         If supAmbienteDesktop() Then
             ' The difference of the two date values is a fraction of a day. For example, 0.5
             ' is shown as 12:00:00.
-            pnlExecucao.Caption = "Fim do Processo - Tempo de Execução => " & Format6(DateToDouble6(Now) - DateToDouble6(Tempo), "HH:MM:SS")
+            pnlExecucao.Caption = "Fim do Processo - Tempo de Execução => " & Format6(VB6Support.DateToDouble6(Now) - VB6Support.DateToDouble6(Tempo), "HH:MM:SS")
         End If
 
         ' The critique file is closed before VerificaCriticas runs.
@@ -332,7 +332,7 @@ Final:
 
         If supAmbienteDesktop() Then
             ' Tempo was taken from TimeOfDay, so the end time must use TimeOfDay as well.
-            pnlExecucao.Caption = "Fim do Processo - Tempo de Execução => " & Format6(DateToDouble6(TimeOfDay) - DateToDouble6(Tempo), "HH:MM:SS")
+            pnlExecucao.Caption = "Fim do Processo - Tempo de Execução => " & Format6(VB6Support.DateToDouble6(TimeOfDay) - VB6Support.DateToDouble6(Tempo), "HH:MM:SS")
         End If
 
         Screen6.MousePointer = MousePointerConstants.vbDefault
