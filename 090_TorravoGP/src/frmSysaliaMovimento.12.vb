@@ -34,6 +34,7 @@ Partial Class frmSysaliaMovimento
         Me.cboTipo = New SUControls.SUComboBox()
         Me.cmdCancelaProcesso = New SUControls.SUCommandButton()
         Me.pnlAviso = New SUControls.SUSSPanel()
+        Me.lblAviso = New SUControls.SULabel()
         Me.trgDataControl = New SUControls.SUGrid()
         Me.mskDtMov = New SUControls.SUMask()
         Me.sbbButtonBar = New SUControls.SUButtonBar()
@@ -181,6 +182,16 @@ Partial Class frmSysaliaMovimento
         Me.pnlAviso.Text = "Aguarde..."
         Me.pnlAviso.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.pnlAviso.Visible = False
+        '
+        'lblAviso
+        '
+        Me.lblAviso.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.lblAviso.Location = New System.Drawing.Point(103, 417)
+        Me.lblAviso.Name = "lblAviso"
+        Me.lblAviso.Size = New System.Drawing.Size(382, 17)
+        Me.lblAviso.Text = "Aguarde..."
+        Me.lblAviso.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblAviso.Visible = False
         '
         'trgDataControl
         '
@@ -438,6 +449,7 @@ Partial Class frmSysaliaMovimento
         Me.Controls.Add(Me.cboTipo)
         Me.Controls.Add(Me.cmdCancelaProcesso)
         Me.Controls.Add(Me.pnlAviso)
+        Me.Controls.Add(Me.lblAviso)
         Me.Controls.Add(Me.trgDataControl)
         Me.Controls.Add(Me.mskDtMov)
         Me.Controls.Add(Me.lblmsgAgrupada)

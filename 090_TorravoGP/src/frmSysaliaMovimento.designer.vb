@@ -11,6 +11,7 @@ Partial Class frmSysaliaMovimento
     Public WithEvents cboTipo As SUControls.SUComboBox
     Public WithEvents cmdCancelaProcesso As SUControls.SUCommandButton
     Public WithEvents pnlAviso As SUControls.SUSSPanel
+    Public WithEvents lblAviso As SUControls.SULabel
     Public WithEvents trgDataControl As SUControls.SUGrid
     Public WithEvents mskDtMov As SUControls.SUMask
     Public WithEvents sbbButtonBar As SUControls.SUButtonBar

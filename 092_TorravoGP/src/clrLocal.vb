@@ -660,7 +660,7 @@ Trata_Erro:
 
                 ' Both saving and deleting clear the stored filter results for tbMacro 4 inside
                 ' the transaction, before the commit.
-                DeletaFiltroResultadoCod(cdOrganograma:=0, cdArquivoEmpresa:=0, tbMacro:=4)
+                DeletaFiltroResultadoCod(0, 0, 4)
 
                 supCommitTrans()
             Catch ex As Exception
@@ -786,7 +786,7 @@ Trata_Erro:
                 Exit Sub
             End If
 
-            DeletaFiltroResultadoCod(cdOrganograma:=0, cdArquivoEmpresa:=0, tbMacro:=4)
+            DeletaFiltroResultadoCod(0, 0, 4)
 
             supCommitTrans()
         Catch ex As Exception

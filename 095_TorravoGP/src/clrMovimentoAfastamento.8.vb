@@ -210,7 +210,7 @@ Partial Public Class clrMovimentoAfastamento
         Dim historicoAfastamento As New HistoricoMovimentoAfastamentoViewModel
 
         ' A new Guid identifies the entry in the lists before it has any stored key.
-        historicoAfastamento.UId = Guid.NewGuid
+        historicoAfastamento.UId = System.Guid.NewGuid
         historicoAfastamento.CdMatricula = SelecaoFuncionario.Matricula
         historicoAfastamento.SqContrato = SelecaoFuncionario.Contrato
         historicoAfastamento.DtGravacao = Now.Date

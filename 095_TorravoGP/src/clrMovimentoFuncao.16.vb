@@ -144,7 +144,7 @@ Partial Public Class clrMovimentoFuncao
                             ReDim Preserve ArrayAnterior(UBound6(ArrayAnterior, 1) + 1)
                             ' Guid.Parse raises an exception when UId does not hold a GUID string,
                             ' and that ends the load.
-                            LocMovimentoSeq(CInt(locLinha)).Uid = Guid.Parse(locSQLINT("UId").Value)
+                            LocMovimentoSeq(CInt(locLinha)).Uid = System.Guid.Parse(locSQLINT("UId").Value)
                             ' The mask puts a hyphen before the last digit, so 1234567 becomes
                             ' "123456-7".
                             LocMovimentoSeq(CInt(locLinha)).campo1 = Format6(locSQLINT("cdMatricula").Value, "######-#", 0, 0)
@@ -240,7 +240,7 @@ Partial Public Class clrMovimentoFuncao
                         locLinha += 1
                         ReDim Preserve LocMovimentoSeq(UBound6(LocMovimentoSeq, 1) + 1)
                         ReDim Preserve ArrayAnterior(UBound6(ArrayAnterior, 1) + 1)
-                        LocMovimentoSeq(CInt(locLinha)).Uid = Guid.NewGuid()
+                        LocMovimentoSeq(CInt(locLinha)).Uid = System.Guid.NewGuid()
                         LocMovimentoSeq(CInt(locLinha)).campo1 = Format6(locFuncionario("cdMatricula").Value, "######-#", 0, 0)
                         LocMovimentoSeq(CInt(locLinha)).campo2 = locFuncionario("Sqcontrato").Value
                         LocMovimentoSeq(CInt(locLinha)).campo3 = CType(Me.mskcdSit, SUControls.ISUControl).Text

@@ -53,7 +53,7 @@ Partial Public Class clrMovimentoFuncao
 		ReDim Preserve ArrayAnterior(VB6ArrayMethods.UBound6(ArrayAnterior, 1) + 1)
 
 		Dim Uid As Guid
-		Uid = Guid.NewGuid()
+		Uid = System.Guid.NewGuid()
 		LocMovimentoSeq(VB6ArrayMethods.UBound6(LocMovimentoSeq, 1)).Uid = Uid
 		ArrayAnterior(VB6ArrayMethods.UBound6(ArrayAnterior, 1)).Uid = Uid
 

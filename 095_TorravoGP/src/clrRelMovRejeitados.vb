@@ -799,7 +799,7 @@ Public Class clrRelMovRejeitados
                         ' the level break. Both recordsets are ordered by cdLotacao for this
                         ' reason, and every prefix in the report must appear in snpControleQuebra.
                         ' When locNivelCabecalho = 0 the loop never runs.
-                        Do While Not (Left$(snpControleQuebra![cdLotacao].Value, LocTamanhoMascara) = Left$(snpRelatorio![cdLotacao].Value, LocTamanhoMascara) Or locNivelCabecalho = 0)
+                        Do While Not (Strings.Left(snpControleQuebra![cdLotacao].Value, LocTamanhoMascara) = Strings.Left(snpRelatorio![cdLotacao].Value, LocTamanhoMascara) Or locNivelCabecalho = 0)
                             snpControleQuebra.MoveNext()
                             Call Analisar_Quebra_De_Nivel(CShort(snpControleQuebra![nrNivel].Value))
                         Loop
@@ -1226,9 +1226,9 @@ Trata_Erro:
                     locLinha = Space(132)
 
                     If Nivel > 0 Then
-                        supMontaLinha(locLinha, Left("Total " & locTabNiveis(Nivel).nome & String6(16, "."), 60), 60, "E", 14)
+                        supMontaLinha(locLinha, Strings.Left("Total " & locTabNiveis(Nivel).nome & String6(16, "."), 60), 60, "E", 14)
                     Else
-                        supMontaLinha(locLinha, Left("Total Geral : " & String6(16, " "), 60), 60, "E", 14)
+                        supMontaLinha(locLinha, Strings.Left("Total Geral : " & String6(16, " "), 60), 60, "E", 14)
                     End If
 
                     supMontaLinha(locLinha, "(" & Format6(locTabNiveis(Nivel).Valor(1), "##,##0", 0, 0) & ")", 8, "D", 75)

@@ -401,7 +401,7 @@ ORDER BY dtInicioAfastamento DESC", CInt(SelecaoFuncionario.Matricula), SelecaoF
                     End If
 
                     Dim uidAfastamento As Guid
-                    Guid.TryParse(glbItemSelect, uidAfastamento)
+                    System.Guid.TryParse(glbItemSelect, uidAfastamento)
 
                     afastamentoImpressao = historicoAfastamentosDao.ObterAfastamentoImpressao(uidAfastamento)
                     HabilitarDesabilitarImpressao(True)

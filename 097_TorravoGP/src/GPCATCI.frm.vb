@@ -160,10 +160,10 @@ Partial Public Class clrCAT
             ' string. The other global is cleared so the lookup uses only one source.
             If glbPlataforma = 1 Then
                 glbConnect = ""
-                glbNomeDatabase = Torravo.Comum.glbDataBaseEmpresa.Name
+                glbNomeDatabase = modComum.glbDataBaseEmpresa.Name
             Else
                 glbNomeDatabase = ""
-                glbConnect = Torravo.Comum.glbDatabaseEmpresaODBC.Connect
+                glbConnect = modComum.glbDatabaseEmpresaODBC.Connect
             End If
 
             glbTituloConsulta = "Pessoas com Cadastro de Acidente de Trabalho"

@@ -495,7 +495,7 @@ Partial Public Class clrOperadoraConvenioSaude2
                 ' the transaction is rolled back before the message is shown.
                 If Not objVerba.PlanoSaudeDesvinculaFormula(CType(Val(mskcdVerbaBaseFuncionario.Text), Integer)) Then
                     supRollback()
-                    supSMsgBox("Ocorreu erro na desvinculação da fórmula. " & objVerba(2), vbExclamation)
+                    supSMsgBox("Ocorreu erro na desvinculação da fórmula. " & objVerba.Erro(2), vbExclamation)
                     VB6Methods.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                     objVerba = Nothing
                     Exit Sub

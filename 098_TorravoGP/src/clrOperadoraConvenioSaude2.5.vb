@@ -166,9 +166,9 @@ Partial Public Class clrOperadoraConvenioSaude2
                 If VB6.Format6(VB6.CDate6("01" & "/" & MonthYearMask.FormattedText), "yyyymmdd", 0, 0) >= VB6.Format6(glbDtRef, "yyyymmdd", 0, 0) Then
                     lo_Verba = New clsVerba
                     If lo_Verba.PlanoSaudeVinculaVerba(Val(mskcdVerbaBaseFuncionario.Text), Val(mskcdVerbaBaseEmpresa.Text), Val(mskcdVerbaBaseFaixaPart.Text), Val(mskcdVerbaInscricaoFunc.Text), False, glfVerbaFormulaAnt) = False Then
-                        Call supSMsgBox(lo_Verba.Erros(2), vbExclamation)
+                        Call supSMsgBox(lo_Verba.Erro(2), vbExclamation)
                         VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
-                        If lo_Verba.Erros(1) = "4009" Then
+                        If lo_Verba.Erro(1) = "4009" Then
                             If supFMsgBox("Deseja visualizar o arquivo de críticas?", vbQuestion + vbYesNo, 0) = vbYes Then
                                 Call supVisualizacaoRelatorio(True, lo_Verba.ArquivoCritica)
                             End If
@@ -640,7 +640,7 @@ Partial Public Class clrOperadoraConvenioSaude2
                         If glfVerbaFormulaAnt <> Val(mskcdVerbaBaseFuncionario.Text) Then
                             If lo_Verba.PlanoSaudeDesvinculaFormula(glfVerbaFormulaAnt) = False Then
                                 Call supRollback()
-                                Call supSMsgBox(lo_Verba.Erros(2), vbExclamation)
+                                Call supSMsgBox(lo_Verba.Erro(2), vbExclamation)
                                 VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                                 lo_Verba = Nothing
                                 Exit Sub
@@ -649,7 +649,7 @@ Partial Public Class clrOperadoraConvenioSaude2
                         '----------------------------------------------------------------------------
                         If lo_Verba.PlanoSaudeVinculaVerba(Val(mskcdVerbaBaseFuncionario.Text), Val(mskcdVerbaBaseEmpresa.Text), Val(mskcdVerbaBaseFaixaPart.Text), Val(mskcdVerbaInscricaoFunc.Text), True, glfVerbaFormulaAnt) = False Then
                             Call supRollback()
-                            Call supSMsgBox(lo_Verba.Erros(2), vbExclamation)
+                            Call supSMsgBox(lo_Verba.Erro(2), vbExclamation)
                             VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                             lo_Verba = Nothing
                             Exit Sub
