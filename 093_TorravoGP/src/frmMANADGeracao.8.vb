@@ -115,7 +115,7 @@ Partial Class frmMANADGeracao
             ' that form closes.
             glbSelecaoAutonomo.inTipoEntidade = 1
 
-            frmSelecionaEntidadeExternaMANAD.Show(1, Nothing)
+            supAbreFormModal(supInicializaFormModal(Of frmSelecionaEntidadeExterna, clrSelecionaEntidadeExterna)(), "", True)
 
         Catch ex As Exception
             supTrataErro(Err, Nothing)
