@@ -320,7 +320,7 @@ Partial Public Class clrMovimentoAfastamento
                         .Bloqueado = (.AfastamentoParaInterrupcaoFerias AndAlso
                                 DateExtension.AnoMes(.DtInicioAfastamento) < DateExtension.AnoMes(CDate(glbDtRef)) AndAlso
                                 DateExtension.AnoMes(.DtFimAfastamento) < DateExtension.AnoMes(CDate(glbDtRef))) OrElse
-                                .UIdAfastamentoInterrupcaoFerias <> Guid.Empty
+                                .UIdAfastamentoInterrupcaoFerias <> System.Guid.Empty
                     End If
 
                     If motivoAfastamentoAnterior IsNot Nothing Then
