@@ -33,4 +33,14 @@ Partial Public Class clrMovimentoFuncao
     Private Const TCDtInicioFundo As Short = 27
     Private Const TCDtFimFundo As Short = 28
 
+    ''' <summary>
+    ''' -1 while the screen is in staff-selection mode (optValor, the Seleciona button's mode), whose
+    ''' save GravaSeleciona does for every selected contract; 0 in single-employee mode.
+    ''' </summary>
+    Private ReadOnly Property supFlagEstipulante As Short
+        Get
+            Return If(optValor.Value, -1S, 0S)
+        End Get
+    End Property
+
 End Class
