@@ -148,7 +148,7 @@ Partial Public Class clrMovimentoAfastamento
             Dim evento As ISUGridExtensions.EventoAposAdicionarColuna = AddressOf AdicionouColunaCNPJMandatoEletivo
             ' The column takes up to 14 characters, the digit count of the mask, and reports its
             ' index through the callback.
-            trgMovimento.AdicionarColuna(TrueDBGrid60.Alignment.dbgLeft, SUGridColumnDataType.SUGRID_TEXT, True, "CNPJ Mandato Eletivo", TrueDBGrid60.Alignment.dbgLeft, False, 0, True, False, 14, "00,000,000/0000-00", False, SUGridScrollBar.SUGRID_SCROLLBAR_NONE, 17, True, SUGridVListType.SUGRID_VLIST_NONE, 25, False, True, False, evento)
+            trgMovimento.AdicionarColuna(SUGridAlignment.sugAlignLeft, SUGridColumnDataType.SUGRID_TEXT, True, "CNPJ Mandato Eletivo", SUGridAlignment.sugAlignLeft, False, 0, True, False, 14, "00,000,000/0000-00", False, SUGridScrollBar.SUGRID_SCROLLBAR_NONE, 17, True, SUGridVListType.SUGRID_VLIST_NONE, 25, False, True, False, evento)
             trgMovimento.Refresh(0)
         Else
             trgMovimento.ColumnVisible(CShort(locIdxColunaCargoRemun)) = True
@@ -163,7 +163,7 @@ Partial Public Class clrMovimentoAfastamento
         If Not trgMovimento.ExisteColunaWithHeaderText("Cargo Remunerado") Then
             Dim evento As ISUGridExtensions.EventoAposAdicionarColuna = AddressOf AdicionouColunaCargoRemun
             ' Boolean column edited through a combo list whose items are filled in the callback.
-            trgMovimento.AdicionarColuna(TrueDBGrid60.Alignment.dbgLeft, SUGridColumnDataType.SUGRID_BOOLEAN, True, "Cargo Remunerado", TrueDBGrid60.Alignment.dbgLeft, False, 0, False, False, 5, String.Empty, False, SUGridScrollBar.SUGRID_SCROLLBAR_NONE, 17, True, SUGridVListType.SUGRID_VLIST_COMBO, 20, False, True, False, evento)
+            trgMovimento.AdicionarColuna(SUGridAlignment.sugAlignLeft, SUGridColumnDataType.SUGRID_BOOLEAN, True, "Cargo Remunerado", SUGridAlignment.sugAlignLeft, False, 0, False, False, 5, String.Empty, False, SUGridScrollBar.SUGRID_SCROLLBAR_NONE, 17, True, SUGridVListType.SUGRID_VLIST_COMBO, 20, False, True, False, evento)
             trgMovimento.Refresh(0)
         Else
             trgMovimento.ColumnVisible(CShort(locIdxColunaCargoRemun)) = True
