@@ -364,7 +364,7 @@ Sub trgMovimento_fetch(ByRef Row As Integer, ByRef Col As Short, ByRef Value As 
         Try
             ' And binds tighter than Or, so column 2 is always blocked. Column 1 is blocked only
             ' in valor mode with Gera or Substitui checked.
-            If optValor.Value = True And (chkGera.Value = SUControls.CheckBoxConstants.Checked Or chkSubstitui.Value = SUControls.CheckBoxConstants.Checked) And trgMovimento.ColumnIndex = 1 Or trgMovimento.ColumnIndex = 2 Then
+            If optValor.Value = True And (chkGera.Value = CheckBoxConstants.vbChecked Or chkSubstitui.Value = CheckBoxConstants.vbChecked) And trgMovimento.ColumnIndex = 1 Or trgMovimento.ColumnIndex = 2 Then
                 KeyAscii = 0
                 Exit Sub
             End If
