@@ -1776,7 +1776,7 @@ saida_Impressao:
         Dim lcUpdate As String
 
         'Valores arredondados
-        glfVlMovimento += Module1.Arredondamento(CDbl(glfVlMovimento), CDbl(txtArredondamento.Text))
+        glfVlMovimento += Arredondamento(CDbl(glfVlMovimento), CDbl(txtArredondamento.Text))
 
         glfVlMovimento = funFormataValor(glfVlMovimento, 2)
 
