@@ -54,7 +54,7 @@ Partial Public Class clrMovimentoAfastamento
 
         Try
 
-            S2230.Incluir(matricula, contrato, dataInicio, motivoAfastamento, tpLancamento, enuOperAfast.Incluir)
+            S2230.Incluir(matricula, contrato, dataInicio, motivoAfastamento, tpLancamento, enuOperAfast.Original)
 
         Catch
             supTrataErro(Err)

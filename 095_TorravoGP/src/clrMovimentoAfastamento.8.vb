@@ -324,18 +324,18 @@ Partial Public Class clrMovimentoAfastamento
         ' ascending.
         If ordenacaoGridAfastamentos.IdxColuna = col Then
 
-            If ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C Then
-                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.D
+            If ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente Then
+                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Descendente
             Else
-                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C
+                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente
             End If
 
         Else
             ordenacaoGridAfastamentos.IdxColuna = col
-            ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C
+            ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente
         End If
 
-        Me.historicoAfastamentos = historicoAfastamentos.OrderByPropertyName(propertyName, If(ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C, ListOrderByDirection.Ascendant, ListOrderByDirection.Descendant)).ToList
+        Me.historicoAfastamentos = historicoAfastamentos.OrderByPropertyName(propertyName, If(ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente, ListOrderByDirection.Asc, ListOrderByDirection.Desc)).ToList
 
         If (afastamentoForaGrid) Then
             Me.IncluirNovaLinha()

@@ -187,7 +187,7 @@ Partial Public Class clrMovimentoAfastamento : Inherits SULibrary.SUControlador
     ''' resets the judicial process fields and the previous reason.
     ''' </summary>
     Public Sub ESocialRetificacao2230(motivoAfastamentoeSocialAnterior As Integer, motivoAfastamentoeSocialNovo As Integer)
-        If funcionarioSelecionado.TpRegimeContrato <> TipoRegimeContrato.CLT Then
+        If funcionarioSelecionado.TpRegimeContrato <> TipoRegimeContrato.Celetista Then
             trgMovimento.Column(22).Editable = False
             trgMovimento.Column(23).Editable = False
             If (motivoAfastamentoeSocialAnterior = 1 And motivoAfastamentoeSocialNovo = 3) OrElse (motivoAfastamentoeSocialAnterior = 3 And motivoAfastamentoeSocialNovo = 1) Then

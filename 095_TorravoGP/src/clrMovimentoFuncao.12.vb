@@ -777,7 +777,7 @@ Partial Public Class clrMovimentoFuncao
 
                     If Me.locPossuiIntegracaoEDUSoft Then
                         If objEDUSoftIntegracao.EhFuncionarioValidoParaControle(LoccdMatricula, CType(mskSqContrato.Text, Short)) Then
-                            objEDUSoftIntegracao.InserirControlole(enuAlteracaoCadastralEduSoft.Cargo, LoccdMatricula, CType(mskSqContrato.Text, Short))
+                            objEDUSoftIntegracao.InserirControlole(enuAlteracaoCadastralEduSoft.enuAlteracao, LoccdMatricula, CType(mskSqContrato.Text, Short))
                         End If
                     End If
 

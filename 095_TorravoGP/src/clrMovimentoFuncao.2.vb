@@ -78,7 +78,7 @@ Partial Public Class clrMovimentoFuncao
                 ' period is enough to delete the calculation after the loop.
                 If VerificaDataMovimentoFolha(ArrayAnterior(locContador).campo8, ArrayAnterior(locContador).campo9) = True Then
                     blnTemCalc = True
-                    If VerificaCalculoFechado(True, TipoCalculo.Movimentacao) <> 0 Then
+                    If VerificaCalculoFechado(True, TipoCalculo.FolhaMensal) <> 0 Then
                         Screen6.MousePointer = 0
                         supRollback()
                         Exit Sub
@@ -210,14 +210,14 @@ Partial Public Class clrMovimentoFuncao
 
         'Grava Atualização
         If blnTemCalc = True Then
-            DeletaCalculoMatricula(glbCdPessoa, LoccdMatricula, Val(mskSqContrato.Text), glbDtRef, TipoCalculo.Movimentacao, 1, False, False, False, 0, True, 0)
+            DeletaCalculoMatricula(glbCdPessoa, LoccdMatricula, Val(mskSqContrato.Text), glbDtRef, TipoCalculo.FolhaMensal, 1, False, False, False, 0, True, 0)
         End If
 
         glfHistorico = New clsHistorico
         glfHistorico.matricula = LoccdMatricula
         glfHistorico.Seq_Contrato = Val(mskSqContrato.Text)
 
-        If glfHistorico.Servico(CStr(Servico.Rubrica_Cargos) & "|" & TipoTabela.Historico & "|" & "EXCLUI", Nothing) = False Then
+        If glfHistorico.Servico(CStr(enuTipoHistorico.H_Cargo) & "|" & enuH_ServicoClasseHistorico.Servico_Exclui & "|" & "EXCLUI", Nothing) = False Then
             glfHistorico = Nothing
             Exit Sub
         End If
@@ -233,7 +233,7 @@ Partial Public Class clrMovimentoFuncao
 
         locString = "NULO|-1|-1"
 
-        If glfHistorico.Servico(CStr(Servico.Rubrica_ProgressoFuncional) & "|" & TipoTabela.Historico & "|" & locString, Nothing) = False Then
+        If glfHistorico.Servico(CStr(enuTipoHistorico.H_Salario) & "|" & enuH_ServicoClasseHistorico.Servico_Exclui & "|" & locString, Nothing) = False Then
             glfHistorico = Nothing
             Exit Sub
         End If

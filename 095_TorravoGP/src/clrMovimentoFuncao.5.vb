@@ -221,7 +221,7 @@ Partial Public Class clrMovimentoFuncao
                 glfHistorico.AdicionaItemArrayDataMovimentoContrato(itmAnterior.campo20, itmAnterior.campo21)
 
                 ' A false reply throws so that the transaction rolls back.
-                If Not glfHistorico.Servico(EnmAreaHistorico.Movimento_Funcao & "|" & EnmAcao.ExcluirSemMovimentoHistorico & "|GRAVA|" & itmAnterior.Uid.ToString, Nothing) Then
+                If Not glfHistorico.Servico(enuTipoHistorico.H_MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Servico_Exclui & "|GRAVA|" & itmAnterior.Uid.ToString, Nothing) Then
                     glfHistorico = Nothing
                     Throw New Exception(glbMensagemErroODBC)
                 End If
@@ -289,10 +289,10 @@ Partial Public Class clrMovimentoFuncao
                         locString = locString & "|" & LocMovimentoSeq(locContador).Uid.ToString
 
                         If locPossuiIntegracaoEDUSoft AndAlso objEDUSoftIntegracao.EhFuncionarioValidoParaControle(LoccdMatricula, mskSqContrato.Text) Then
-                            objEDUSoftIntegracao.InserirControlole(enuAlteracaoCadastralEduSoft.Funcao, LoccdMatricula, mskSqContrato.Text)
+                            objEDUSoftIntegracao.InserirControlole(enuAlteracaoCadastralEduSoft.enuAlteracao, LoccdMatricula, mskSqContrato.Text)
                         End If
 
-                        If Not .Servico(EnmAreaHistorico.Movimento_Funcao & "|" & EnmAcao.Incluir & "|SIM|" & locString, Nothing) Then
+                        If Not .Servico(enuTipoHistorico.H_MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|SIM|" & locString, Nothing) Then
                             glfHistorico = Nothing
                             Throw New Exception(glbMensagemErroODBC)
                         End If
