@@ -412,8 +412,8 @@ Partial Public Class clrMovimentoAfastamento
 
         listaItens.ForEach(Sub(item)
 
-                               trgMovimento.VListData(contadorLinha) = item.CdItem
-                               trgMovimento.VListText(contadorLinha) = item.NaItem
+                               trgMovimento.VListData(contadorLinha) = item.CD_ITEM
+                               trgMovimento.VListText(contadorLinha) = item.DS_ITEM
 
                                contadorLinha = contadorLinha + 1
 

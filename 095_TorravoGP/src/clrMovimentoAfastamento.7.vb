@@ -290,7 +290,7 @@ Partial Public Class clrMovimentoAfastamento
             Dim afastamentoAnterior = histAfastamentosNaoExcluidos(posAfastExcluido - 1)
 
             'Se o anterior é uma lic.maternidade e o registro excluido uma prorrogação, desbloqueia o anterior
-            If (afastamentoAnterior.CdMotivoAfastamento = codigoMotivoAfastamentoLicencaMaternidade) AndAlso (motivosAfastamentosProrrogamLicencaMaternidade.Exists(Function(am) am.Codigo = historicoAfastamento.CdMotivoAfastamento)) Then
+            If (afastamentoAnterior.CdMotivoAfastamento = codigoMotivoAfastamentoLicencaMaternidade) AndAlso (motivosAfastamentosProrrogamLicencaMaternidade.Exists(Function(am) am.CdAfastamento = historicoAfastamento.CdMotivoAfastamento)) Then
                 afastamentoAnterior.Bloqueado = False
                 afastamentoAnterior.InAfastamentoMaternidade = False
                 trgMovimento.Refresh(0)
