@@ -596,7 +596,7 @@ Partial Public Class clrMovimentoFuncao
                             ' The category-change rule applies only when eSocial events are
                             ' enabled and the initial load for S-2200 or S-2300 has been sent.
                             ' Otherwise any registered link is accepted.
-                            If funHabilitaeSocial("Eventos", False) And (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento._S_2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento._S_2300, 0)) Then
+                            If funHabilitaeSocial("Eventos", False) And (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0)) Then
 
                                 If (validacaoeSocial.ValidaMudancaVinculo(locCodigoVinculoAntes, CShort(Val(value))) = False) Then
                                     supSMsgBox("Existe evento de Trabalhador enviado para o ambiente do eSocial. Só é permitida alteração de Categoria de Trabalhadores de [102, 103, 105, 106, 111] para [101] ou de [101] para [111].", vbOKOnly + vbExclamation)

@@ -62,7 +62,7 @@ Partial Public Class clrMovimentoAfastamento
     ''' </summary>
     Private Sub VerificarSeEhNecessarioAbrirFolha(dataInicio As Date)
         'Se estiver habilitado o eSocial não deve abrir a folha, apenas mostrar uma mensagem informando que deve ser feito
-        If (Not funHabilitaeSocial("Eventos", False)) = 0 AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2200, 0) Then
+        If (Not funHabilitaeSocial("Eventos", False)) = 0 AndAlso eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Then
             ' The open payroll month comes from the global reference date, not from the movement
             ' being edited.
             Dim folhaAberta As Integer = CInt(DateExtension.AnoMes(CDate(glbDtRef)))

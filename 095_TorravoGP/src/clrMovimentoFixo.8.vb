@@ -30,8 +30,8 @@ Partial Public Class clrMovimentoFixo
             If funHabilitaeSocial("Empregado") Then
 
                 'Verifica se os eventos iniciais já foram enviados ao governo
-                If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2200, ) Or
-                   eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2300, ) Then
+                If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, ) Or
+                   eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2300, ) Then
 
 
                     ' Index 0 is never visited, so entries must be stored from index 1. This loop

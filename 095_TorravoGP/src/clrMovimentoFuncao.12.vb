@@ -947,8 +947,8 @@ Partial Public Class clrMovimentoFuncao
 
             ' eSocial is queued only after the initial load of event 2200 or 2300 was sent. It
             ' runs after the commit.
-            If eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_2200, 0) Or
-                eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_2300, 0) Then
+            If eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or
+                eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0) Then
                 EnviaeSocial(LoccdMatricula, Val(mskSqContrato.Text))
             End If
 
