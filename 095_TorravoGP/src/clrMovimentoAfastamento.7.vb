@@ -259,7 +259,7 @@ Partial Public Class clrMovimentoAfastamento
 
         ' Records that came from the loaded originals are only marked deleted, so the save can
         ' remove them. New unsaved records are simply dropped from the list.
-        If historicoAfastamentosOriginais.Exists(Function(p) p = afastamento) Then
+        If historicoAfastamentosOriginais.Exists(Function(p) p.UId = afastamento.UId) Then
             afastamento.SetarParaExcluido()
         Else
             historicoAfastamentos.Remove(afastamento)

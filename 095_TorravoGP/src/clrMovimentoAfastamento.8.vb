@@ -235,7 +235,7 @@ Partial Public Class clrMovimentoAfastamento
                         h.SqContrato = historicoAfastamento.SqContrato AndAlso
                         Not h.InterrupcaoDeFerias AndAlso
                         h.UId <> historicoAfastamento.UId AndAlso
-                        Not h.Deleted()).FirstOrDefault
+                        Not h.Excluido).FirstOrDefault
 
     End Function
 
