@@ -320,7 +320,7 @@ Partial Public Class clrMovimentoAfastamento
                         .Bloqueado = (.AfastamentoParaInterrupcaoFerias AndAlso
                                 DateExtension.AnoMes(.DtInicioAfastamento) < DateExtension.AnoMes(CDate(glbDtRef)) AndAlso
                                 DateExtension.AnoMes(.DtFimAfastamento) < DateExtension.AnoMes(CDate(glbDtRef))) OrElse
-                                .UIdAfastamentoInterrupcaoFerias <> Guid.Empty
+                                .UIdAfastamentoInterrupcaoFerias <> System.Guid.Empty
                     End If
 
                     If motivoAfastamentoAnterior IsNot Nothing Then
@@ -412,8 +412,8 @@ Partial Public Class clrMovimentoAfastamento
 
         listaItens.ForEach(Sub(item)
 
-                               trgMovimento.VListData(contadorLinha) = item.CdItem
-                               trgMovimento.VListText(contadorLinha) = item.NaItem
+                               trgMovimento.VListData(contadorLinha) = item.CD_ITEM
+                               trgMovimento.VListText(contadorLinha) = item.DS_ITEM
 
                                contadorLinha = contadorLinha + 1
 

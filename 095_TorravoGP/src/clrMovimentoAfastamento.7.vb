@@ -54,7 +54,7 @@ Partial Public Class clrMovimentoAfastamento
 
         Try
 
-            S2230.Incluir(matricula, contrato, dataInicio, motivoAfastamento, tpLancamento, enuOperAfast.Incluir)
+            S2230.Incluir(matricula, contrato, dataInicio, motivoAfastamento, tpLancamento, enuOperAfast.Original)
 
         Catch
             supTrataErro(Err)
@@ -259,7 +259,7 @@ Partial Public Class clrMovimentoAfastamento
 
         ' Records that came from the loaded originals are only marked deleted, so the save can
         ' remove them. New unsaved records are simply dropped from the list.
-        If historicoAfastamentosOriginais.Exists(Function(p) p = afastamento) Then
+        If historicoAfastamentosOriginais.Exists(Function(p) p.UId = afastamento.UId) Then
             afastamento.SetarParaExcluido()
         Else
             historicoAfastamentos.Remove(afastamento)
@@ -290,7 +290,7 @@ Partial Public Class clrMovimentoAfastamento
             Dim afastamentoAnterior = histAfastamentosNaoExcluidos(posAfastExcluido - 1)
 
             'Se o anterior é uma lic.maternidade e o registro excluido uma prorrogação, desbloqueia o anterior
-            If (afastamentoAnterior.CdMotivoAfastamento = codigoMotivoAfastamentoLicencaMaternidade) AndAlso (motivosAfastamentosProrrogamLicencaMaternidade.Exists(Function(am) am.Codigo = historicoAfastamento.CdMotivoAfastamento)) Then
+            If (afastamentoAnterior.CdMotivoAfastamento = codigoMotivoAfastamentoLicencaMaternidade) AndAlso (motivosAfastamentosProrrogamLicencaMaternidade.Exists(Function(am) am.CdAfastamento = historicoAfastamento.CdMotivoAfastamento)) Then
                 afastamentoAnterior.Bloqueado = False
                 afastamentoAnterior.InAfastamentoMaternidade = False
                 trgMovimento.Refresh(0)

@@ -210,7 +210,7 @@ Partial Public Class clrMovimentoAfastamento
         Dim historicoAfastamento As New HistoricoMovimentoAfastamentoViewModel
 
         ' A new Guid identifies the entry in the lists before it has any stored key.
-        historicoAfastamento.UId = Guid.NewGuid
+        historicoAfastamento.UId = System.Guid.NewGuid
         historicoAfastamento.CdMatricula = SelecaoFuncionario.Matricula
         historicoAfastamento.SqContrato = SelecaoFuncionario.Contrato
         historicoAfastamento.DtGravacao = Now.Date
@@ -235,7 +235,7 @@ Partial Public Class clrMovimentoAfastamento
                         h.SqContrato = historicoAfastamento.SqContrato AndAlso
                         Not h.InterrupcaoDeFerias AndAlso
                         h.UId <> historicoAfastamento.UId AndAlso
-                        Not h.Deleted()).FirstOrDefault
+                        Not h.Excluido).FirstOrDefault
 
     End Function
 
@@ -324,18 +324,18 @@ Partial Public Class clrMovimentoAfastamento
         ' ascending.
         If ordenacaoGridAfastamentos.IdxColuna = col Then
 
-            If ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C Then
-                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.D
+            If ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente Then
+                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Descendente
             Else
-                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C
+                ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente
             End If
 
         Else
             ordenacaoGridAfastamentos.IdxColuna = col
-            ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C
+            ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente
         End If
 
-        Me.historicoAfastamentos = historicoAfastamentos.OrderByPropertyName(propertyName, If(ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.C, ListOrderByDirection.Ascendant, ListOrderByDirection.Descendant)).ToList
+        Me.historicoAfastamentos = historicoAfastamentos.OrderByPropertyName(propertyName, If(ordenacaoGridAfastamentos.Ordem = Enums.Ordenacao.Ascendente, ListOrderByDirection.Asc, ListOrderByDirection.Desc)).ToList
 
         If (afastamentoForaGrid) Then
             Me.IncluirNovaLinha()
