@@ -62,6 +62,9 @@ namespace Torravo.GP
     {
         public static Torravo.GP.Homologacao Homologacao = new Torravo.GP.Homologacao();
 
+        /// <summary>The program's false flag, as the vale-transporte report reads it (GP.modGlobal.FALSO).</summary>
+        public const bool FALSO = false;
+
     }
 
 

@@ -20,6 +20,14 @@ Friend Module VisualBasic6_Support
         End Get
     End Property
 
+    ''' <summary>VB6's Screen object, as the GP screens set Screen.MousePointer (the GP names no
+    ''' other member of System.Windows.Forms.Screen but Toast's PrimaryScreen, which names it in full).</summary>
+    Public ReadOnly Property Screen As VBLibrary.VB6Screen
+        Get
+            Return VBLibrary.VB6Methods.Screen6
+        End Get
+    End Property
+
     Public ReadOnly Property App6 As VBLibrary.VB6App
         Get
             EnsureVB6LibraryInitialization()

@@ -24,6 +24,21 @@ Public Enum TipoCalculo
     DecimoTerceiro = DecimoTerceiroSalarioAnual
     Retroativo_mes_anterior = FolhaComplementar
 
+    ' The names other pieces give these kinds (from their callers' tests and SQL).
+    Mensal = FolhaMensal
+    tpcFolha = FolhaMensal
+    CalculoSalario = FolhaMensal
+    TDeHorasTrabalhadas = FolhaMensal
+    Adiantamento = FolhaAdiantamento
+    Adiantamento1aQuinzena = FolhaAdiantamento
+    Complementar = FolhaComplementar
+    ModalidadeComplementar = FolhaComplementar
+    CalculoRescisao = Rescisao
+    TDaRescisao = Rescisao
+    DecimoTerceiroSalario = DecimoTerceiroSalarioAnual
+    Folha_EBC = FolhaMensal
+    Adiantamento_EBC = FolhaAdiantamento
+
 End Enum
 
 ''' <summary>
@@ -57,6 +72,9 @@ Public Enum frmWaitProgressImage
     ' The warning of the TCE tables' state change: the window's image list holds no warning
     ' picture, so it shows none.
     Alerta = wpiNone
+    piPadrao = wpiProcess
+    Relatorio = wpiPrinter
+    piSC = wpiFenreTec
 End Enum
 
 ''' <summary>
@@ -66,6 +84,10 @@ Public Enum frmWaitProgressType
     wptNone = 0
     wptSingle = 1
     wptWithSubProcess = 2
+    tProgInfinita = wptNone
+    tProgBarra = wptSingle
+    tProgPercentual = wptSingle
+    ProgressType1 = wptSingle
 End Enum
 
 ''' <summary>
@@ -85,6 +107,9 @@ Public Enum enuAlteracaoCadastralEduSoft
     enuAlteracao = 2
     enuInclusao = 1
     enuDesligamento = 3
+    Alteracao = enuAlteracao
+    Cargo = enuAlteracao
+    Funcao = enuAlteracao
 End Enum
 
 Public Enum enumHorario
@@ -128,6 +153,18 @@ Public Enum enumContainerDBServico
     enuDelete = 4
     enuUpdateInsert = 5
     enuSomenteInsert = 6
+    Inclusao = enuinsert
+    DBIncluir = enuinsert
+    cSrvc_Inserir = enuinsert
+    EnumContainerDBServico_InsertBatch = enuinsert
+    Alteracao = enuUpdate
+    Update = enuUpdate
+    Atualizar = enuUpdate
+    contDBUpdate = enuUpdate
+    Selecao = enuSelect
+    csdbSelecionar = enuSelect
+    contDBSelect = enuSelect
+    ATUALIZA_OU_INCLUI = enuUpdateInsert
 End Enum
 
 Public Enum enuCalculoRetroativoEncargos
@@ -180,6 +217,38 @@ Public Enum enuTipoHistorico
     H_AlteraDataAdmissao
     H_LeiComp17320 = 33
     H_Converte_GeraFFH = 99
+    ' The names the screens give these areas (the request's field 0; a number after the name is
+    ' the area's value). The "propriedades" requests that carry tpRegistro, cdCargo, ... and an
+    ' Origem are the financial header's.
+    cargo = H_Cargo
+    TipoHst_Cargo = H_Cargo
+    Salario = H_Salario
+    Lotacao = H_Lotacao
+    TipoHst_Lotacao = H_Lotacao
+    ServicoLotacaoFuncionario = H_FichaFinanceiraHeader
+    eH_Historico_Funcionario = H_Lotacao
+    Vinculo = H_Vinculo
+    TipoHst_VinculoEmpregaticio = H_Vinculo
+    Vinculo_Empregaticio_6 = H_Vinculo
+    AgenteNocivo = H_AgenteNocivo
+    TipoHst_AgenteNocivo = H_AgenteNocivo
+    Bancario = H_Bancario
+    Historico_Bancario = H_Bancario
+    TipoHst_ContaCorrenteDePagto = H_Bancario
+    FUNDO_PREVIDENCIA = H_FundoPrevidencia
+    Funcionario_Fundo_Previdencia_17 = H_FundoPrevidencia
+    TipoHst_FundoPrevidencia = H_FundoPrevidencia
+    GrupoFuncional = H_GrupoFuncional
+    MovimentoContrato = H_MovimentoContrato
+    Dados_do_Conta_Corrente_21 = H_FichaFinanceiraHeader
+    Contrato = H_FichaFinanceiraHeader
+    H_CONTRATO = H_FichaFinanceiraHeader
+    COMPLEMENTO = H_FichaFinanceiraHeader
+    Contrato_Compensacao = H_FichaFinanceiraHeader
+    H_ServicoClasse = H_FichaFinanceiraHeader
+    PeriodoAquisitivoNecessidadeRecriar = H_FichaFinanceiraHeader
+    eH_Transf_Filial_Pedido = H_FichaFinanceiraHeader
+    TipoHistoricoCarreira = H_FichaFinanceiraHeader
 End Enum
 
 Public Enum enuH_ServicoClasseHistorico
@@ -209,6 +278,40 @@ Public Enum enuH_ServicoClasseHistorico
     Servico_CopiaFFH_TipoRegistro1_FeriasAdiantamento_Calculo = 24
     Servico_DesfazHistoricoSalarial_LeiComp17320 = 25
 
+    ' The names the screens give these actions (field 1; a number after the name is the action's
+    ' value), read from the fields each request carries against the routine that takes them.
+    Incluir_no_Mes = Servico_Grava
+    Novo = Servico_Grava
+    act_Inclusao = Servico_Grava
+    eHS_Incluir = Servico_Grava
+    Transferir = Servico_Grava
+    Corrige_Historico_1 = Servico_Grava
+    Exclui = Servico_Exclui
+    Incluir_Alterar_Funcional = Servico_Exclui
+    Exluir_vinculo_Anterior = Servico_Exclui
+    Atualizar_Data_Validade = Servico_Exclui
+    Insere_Historico_2 = Servico_Exclui
+    Altera_Anterior_Apaga_Futuro_2 = Servico_Exclui
+    Alterar = Servico_Atualiza
+    Alteracao = Servico_Atualiza
+    Alterar_Dados = Servico_Atualiza
+    Excluir_Historico = Servico_Atualiza
+    DESLIGAR_FUNCIONARIO = Servico_Atualiza
+    AlteraBancarioContrato = Servico_Atualiza
+    contratoInsert = Servico_Atualiza
+    enuinTransferencia = Servico_Atualiza
+    Inclusao_RECRIAR = Servico_Atualiza
+    eHS_Criar = Servico_Atualiza
+    H_contrato_dados = Servico_Atualiza
+    HC_cdCargo = Servico_Atualiza
+    Altera_Historico_Futuro_3 = Servico_Atualiza
+    Deleta_Historico_Futuro_3 = Servico_Atualiza
+    Finaliza_Historico_3 = Servico_Atualiza
+    Tabela_Principal = Servico_Gera
+    Atualizar_Documento_Legal = Servico_AtualizaCargoAtoLegal
+    DESLIGAR_FUNDOS_DE_PREVIDENCIA = Servico_Exclui_FundoPrevidencia_Alterados
+    Ultima_Operacao = Servico_Atualiza_FundoPrevidencia_PeriodoFechado
+    act_InclusaoAlteracao = Servico_ImportaArquivo
 End Enum
 
 ''' <summary>
@@ -343,6 +446,10 @@ Public Enum enuOperAfast
     RetificaRetorno = 4
     ExcluirRetorno = 5
 
+    ' A leave's first sending.
+    Incluir = Original
+    Inclusao = Original
+    adm_Ferias = Original
 End Enum
 
 ''' <summary>

@@ -29,7 +29,7 @@ Namespace Global.GP.Toast
                                          .ForeColor = SystemColors.InfoText}
             aviso.Controls.Add(texto)
             aviso.Height = Math.Max(80, TextRenderer.MeasureText(parMensagem, texto.Font, New Size(300, 0), TextFormatFlags.WordBreak).Height + 56)
-            Dim area = Screen.PrimaryScreen.WorkingArea
+            Dim area = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea
             aviso.Location = New Point(area.Right - aviso.Width - 8, area.Bottom - aviso.Height - 8)
 
             Dim relogio As New Timer With {.Interval = If(parSegundos > 0, parSegundos, SEGUNDOS_PADRAO) * 1000}

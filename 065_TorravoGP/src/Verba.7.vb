@@ -370,6 +370,11 @@ Partial Public Module Enums
         FolhaMensal = 9 'Constante do calculo (9)
         FolhaComplementar = 10 'Constante do calculo (10)
         FolhaMensal_Simulado = 11
+        TipoRescisao = Rescisao
+        TipoRescisaoComplementar = RescisaoComplementar
+        ECalculoFichaFinanceira13Adiantamento = Salario13Adiantamento
+        ECalculoFichaFinanceira13Anual = Salario13Anual
+        ECalculoFichaFinanceira13Final = Salario13Final
     End Enum
 
     ''' <summary>
@@ -442,6 +447,7 @@ Partial Public Module Enums
         Inativo = 2
         PensionistaEspecial = 3
         PensionistaPrevidenciario = 4
+        Pensionista = PensionistaEspecial
     End Enum
 
     Public Enum TceSpTipoLayout
@@ -509,6 +515,12 @@ Partial Public Module Enums
         ''' covers both.
         ''' </summary>
         <Description("Faixa Salarial e Verbas do Movimento Fixo")> VerbasEFaixas = 3
+        Faixa = FaixaSalarial
+        PorFaixas = FaixaSalarial
+        Verba = VerbasMovimentoFixo
+        PorVerbasMovimentoFixo = VerbasMovimentoFixo
+        Faixa_Verba = VerbasEFaixas
+        FaixaEVerba = VerbasEFaixas
     End Enum
 
     Public Enum TipoParametrosFolhaComplementarRetroativa
@@ -520,6 +532,7 @@ Partial Public Module Enums
         SalarioMaisIndicadorEconomicoComCorrecao = 4
         SomenteVariavel = 5
         CalcularSomenteEncargoPatronais = 6
+        EncargosPatronais = CalcularSomenteEncargoPatronais
     End Enum
 
     Public Enum TipoTransferencia
@@ -535,6 +548,9 @@ Partial Public Module Enums
     Public Enum Ordenacao
         Ascendente = 0
         Descendente = 1
+        ' Crescente / Decrescente.
+        C = Ascendente
+        D = Descendente
     End Enum
 
     ''' <summary>
@@ -544,11 +560,18 @@ Partial Public Module Enums
         LadoDireitoTopo = 0
         LadoDireitoAbaixoButtonBar = 1
         LadoDireitoAntesBotoesPosicaoButtonBar = 2
+        ' The layout screens' names (they open the fields' panel as 065's frmFormatacaoArquivo does).
+        topo = LadoDireitoTopo
+        Direita = LadoDireitoAbaixoButtonBar
+        DireitaForm = LadoDireitoAbaixoButtonBar
     End Enum
 
     Public Enum IndicardorFormatoData
         PT_BR = 1
         EN_US = 2
+        DDMMYYYY = PT_BR
+        MMDDYYYY = EN_US
+        mm_dd_yyyy = EN_US
     End Enum
 
     ''' <summary>
@@ -567,6 +590,7 @@ Partial Public Module Enums
         ''' it. It is also the first argument of two sequence rows.
         ''' </summary>
         Covid19 = 1005
+        FeriasGozadasEm = Covid19
     End Enum
 
     Public Class TipoReferenciaVerba

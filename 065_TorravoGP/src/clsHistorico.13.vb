@@ -82,12 +82,12 @@ Partial Public Class clsHistorico
         strSql = strSql & ", nrHorasSalarioFaixa = " & supConverteNumeroFormatoAmericano(Format(parNrHorasSalario, "0.00"))
         ' An empty pardtGravacao, or one that Val reads as 0, stamps the current time instead.
         If Val(pardtGravacao) = 0 Then
-            strSql = strSql & ", dtGravacao =#" & VB6.Format(Now, "mm/dd/yyyy HH:MM:SS") & "#"
+            strSql = strSql & ", dtGravacao =#" & VB6.VB6Methods.Format6(Now, "mm/dd/yyyy HH:MM:SS") & "#"
         Else
-            strSql = strSql & ", dtGravacao =#" & VB6.Format(pardtGravacao, "mm/dd/yyyy HH:MM:SS") & "#"
+            strSql = strSql & ", dtGravacao =#" & VB6.VB6Methods.Format6(pardtGravacao, "mm/dd/yyyy HH:MM:SS") & "#"
         End If
         ' dtGeracao always records when this statement was built, whatever dtGravacao holds.
-        strSql = strSql & ", dtGeracao =#" & VB6.Format(Now, "mm/dd/yyyy HH:MM:SS") & "#"
+        strSql = strSql & ", dtGeracao =#" & VB6.VB6Methods.Format6(Now, "mm/dd/yyyy HH:MM:SS") & "#"
 
         ' Rows written by these routines are marked with inSistema = 'S'.
         strSql = strSql & ", inSistema = 'S'"
@@ -100,7 +100,7 @@ Partial Public Class clsHistorico
         strSql = strSql & " and cdFuncaoCargo = """ & supDuplicaAspas(parFuncao) & """"
         ' The entry date comes from glfDtInicioHistorico, so it must be set before the call.
         ' "NULO" is not handled here.
-        strSql = strSql & " and dtHistorico = #" & VB6.Format(glfDtInicioHistorico, "mm/dd/yyyy") & "#"
+        strSql = strSql & " and dtHistorico = #" & VB6.VB6Methods.Format6(glfDtInicioHistorico, "mm/dd/yyyy") & "#"
         strSql = strSql & " and inSimulado = " & parSimulado
         strSql = strSql & " and cdMotivo =" & parcdMotivo
         strSql = strSql & " and inMovtoFuncao = " & parMovtoFuncao
@@ -142,9 +142,9 @@ Erro:
         ' removed. If both are dates, or both are "NULO", no date filter is added and all dates
         ' match.
         If glfDtInicioHistorico = "NULO" And pardtHistoricoMenorque & "" <> "NULO" Then
-            strSql = strSql & " AND dtHistorico < #" & VB6.Format(pardtHistoricoMenorque, "mm/dd/yyyy") & "#"
+            strSql = strSql & " AND dtHistorico < #" & VB6.VB6Methods.Format6(pardtHistoricoMenorque, "mm/dd/yyyy") & "#"
         ElseIf glfDtInicioHistorico <> "NULO" And pardtHistoricoMenorque & "" = "NULO" Then
-            strSql = strSql & " AND dtHistorico = #" & VB6.Format(glfDtInicioHistorico, "mm/dd/yyyy") & "#"
+            strSql = strSql & " AND dtHistorico = #" & VB6.VB6Methods.Format6(glfDtInicioHistorico, "mm/dd/yyyy") & "#"
         End If
 
         ' The default of -1 removes simulated and real entries alike. Only 0 restricts the delete
@@ -241,7 +241,7 @@ Erro:
                               "inSistema," &
                               "dtGeracao," &
                               "IdCalculoRetroFuncionarioPagto)" &
-                              " VALUES (" & glfcdMatricula & ", " & (glfSqcontrato) & ", " & parCdCargo & ", " & parnrNivelCargo & ", """ & supDuplicaAspas(parFuncao) & """, #" & VB6.Format(glfDtInicioHistorico, "mm/dd/yyyy") & "#" &
+                              " VALUES (" & glfcdMatricula & ", " & (glfSqcontrato) & ", " & parCdCargo & ", " & parnrNivelCargo & ", """ & supDuplicaAspas(parFuncao) & """, #" & VB6.VB6Methods.Format6(glfDtInicioHistorico, "mm/dd/yyyy") & "#" &
                               ", " & parSimulado &
                               ", " & parcdMotivo &
                               ", " & parGrupoSalarioFaixa &
@@ -262,7 +262,7 @@ Erro:
                               ", " & supConverteNumeroFormatoAmericano(Format(parNrHorasSalario, "0.00")) &
                               ", #" & Format(pardtGravacao, "mm/dd/yyyy HH:MM:SS") & "#" &
                               ", 'S'" &
-                              ", #" & VB6.Format(Now, "mm/dd/yyyy HH:MM:SS") & "#" &
+                              ", #" & VB6.VB6Methods.Format6(Now, "mm/dd/yyyy HH:MM:SS") & "#" &
                               String.Format(",{0}", If(idCalculoSalarioRetroativo = 0, "NULL", idCalculoSalarioRetroativo)) &
                               ")",
                               False,

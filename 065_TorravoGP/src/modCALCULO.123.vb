@@ -33,8 +33,8 @@ Partial Module modCALCULO
 
 
         '-------------------------
-        PDataInicio = VB6.Format("01/" & CStr(Month(PDataInicio)) & "/" & CStr(Year(PDataInicio)), "dd/mm/yyyy")
-        PDataPgto = VB6.Format("01/" & CStr(Month(PDataPgto)) & "/" & CStr(Year(PDataPgto)), "dd/mm/yyyy")
+        PDataInicio = VB6.VB6Methods.Format6("01/" & CStr(Month(PDataInicio)) & "/" & CStr(Year(PDataInicio)), "dd/mm/yyyy")
+        PDataPgto = VB6.VB6Methods.Format6("01/" & CStr(Month(PDataPgto)) & "/" & CStr(Year(PDataPgto)), "dd/mm/yyyy")
 
         '----
         glbSQL = "Select * FROM FichaFinanceira"
@@ -43,10 +43,10 @@ Partial Module modCALCULO
         glbSQL = glbSQL & " And (((dtCompetencia "
         ' The # date literals are read month-first, so the dates are reformatted as mm/dd/yyyy
         ' whatever the order used above.
-        glbSQL = glbSQL & "        Between #" & VB6.Format(PDataInicio, "mm/dd/yyyy") & "#"
+        glbSQL = glbSQL & "        Between #" & VB6.VB6Methods.Format6(PDataInicio, "mm/dd/yyyy") & "#"
         ' The first of the next month minus one day is the last day of the month, e.g. the 28th or
         ' 29th for a February start.
-        glbSQL = glbSQL & "            And #" & VB6.Format(DateAdd("d", -1, DateAdd("m", 1, PDataInicio)), "mm/dd/yyyy") & "#)"
+        glbSQL = glbSQL & "            And #" & VB6.VB6Methods.Format6(DateAdd("d", -1, DateAdd("m", 1, PDataInicio)), "mm/dd/yyyy") & "#)"
 
         ' With regime "C", a row qualifies by competence month or by payment month; with any other
         ' regime it needs both.
@@ -56,8 +56,8 @@ Partial Module modCALCULO
             glbSQL = glbSQL & "   And (dtPagamento "
         End If
 
-        glbSQL = glbSQL & "        Between #" & VB6.Format(PDataPgto, "mm/dd/yyyy") & "#"
-        glbSQL = glbSQL & "           And #" & VB6.Format(DateAdd("d", -1, DateAdd("m", 1, PDataPgto)), "mm/dd/yyyy") & "#))"
+        glbSQL = glbSQL & "        Between #" & VB6.VB6Methods.Format6(PDataPgto, "mm/dd/yyyy") & "#"
+        glbSQL = glbSQL & "           And #" & VB6.VB6Methods.Format6(DateAdd("d", -1, DateAdd("m", 1, PDataPgto)), "mm/dd/yyyy") & "#))"
 
         ' The employee keys and pNrPeriodo are placed into the SQL as bare literals and must be
         ' numeric.
@@ -82,7 +82,7 @@ Partial Module modCALCULO
                     '-mensal, mas se for Sexto distr.de adiant.-
                     If snpWorkFerias.Item("InPagtoFolha").Value = "S" Then
                         'Ajusta pelo Meio da Fold. para Cr/Meio da Fold. e Ps
-                        If Not ((VB6.Format(snpWork2.Item("DtPagamento").Value, "YYYYMM") = VB6.Format(glcDataCalculo, "YYYYMM") And VB6.Format(snpWork2.Item("DtCompetencia").Value, "YYYYMM") > VB6.Format(glcDataCalculo, "YYYYMM")) And snpInstalacaoGeral.Item("tpRegimeIR").Value = "M") Then
+                        If Not ((VB6.VB6Methods.Format6(snpWork2.Item("DtPagamento").Value, "YYYYMM") = VB6.VB6Methods.Format6(glcDataCalculo, "YYYYMM") And VB6.VB6Methods.Format6(snpWork2.Item("DtCompetencia").Value, "YYYYMM") > VB6.VB6Methods.Format6(glcDataCalculo, "YYYYMM")) And snpInstalacaoGeral.Item("tpRegimeIR").Value = "M") Then
                             locDtPagtoFerias = locDtPagtoFolha
                         End If
 

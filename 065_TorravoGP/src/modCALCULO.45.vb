@@ -138,11 +138,11 @@ Partial Public Module modCALCULO
             locrs.Close()
 
             'Verifica se tem Tabelas IR e INSS para o mês anterior e o posterior
-            Call TestaExistenciaTabela(TpTabela:="IR", TpReferencia:=DatadoprimeiroDiaMesAnterior)
-            Call TestaExistenciaTabela(TpTabela:="IR", TpReferencia:=DatadoprimeiroDiaMesSeguinte)
-            Call TestaExistenciaTabela(TpTabela:="INSS", TpReferencia:=DatadoCalculoDefValido)
-            Call TestaExistenciaTabela(TpTabela:="INSS", TpReferencia:=DatadoprimeiroDiaMesAnterior)
-            Call TestaExistenciaTabela(TpTabela:="INSS", TpReferencia:=DatadoprimeiroDiaMesSeguinte)
+            Call TestaExistenciaTabela(tabela:="IR", mes:=DatadoprimeiroDiaMesAnterior)
+            Call TestaExistenciaTabela(tabela:="IR", mes:=DatadoprimeiroDiaMesSeguinte)
+            Call TestaExistenciaTabela(tabela:="INSS", mes:=DatadoCalculoDefValido)
+            Call TestaExistenciaTabela(tabela:="INSS", mes:=DatadoprimeiroDiaMesAnterior)
+            Call TestaExistenciaTabela(tabela:="INSS", mes:=DatadoprimeiroDiaMesSeguinte)
 
             '*** Verificar Adiantamento de 13° Salário
             If GlcTipoCalculo = 8 Then

@@ -34,6 +34,14 @@ Partial Public Module modCALCULO
         Beneficios = 9
         ComplementarAssistencial = 10
         enuRRA = 10
+        ' The vacation and payroll kinds as the vacation screen, the RPPS statement and the
+        ' grouped companies' supplementary payroll name them.
+        enuFerias = 3
+        FeriasNormal = 3
+        enuFolhaMensal = 9
+        FolhaNormal = 9
+        FeriasComplementar = 2
+        ComplementarRescisao = 10
     End Enum
 
     Public Enum eTipoCalculo

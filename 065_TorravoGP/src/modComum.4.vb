@@ -41,7 +41,7 @@ Partial Module modComum
     ''' </summary>
     Public Function GeraMovimentoIndicador(PSql As Object, PTabelaWork As Object, PTabelaFuncionario As Object, _
                                            PIndicador As Object, ByRef PHistorico As Boolean, _
-                                           PDtInicio As Object, PdtFim As Object) As Short
+                                           Optional PDtInicio As Object = "", Optional PdtFim As Object = "") As Short
 
         Dim Sql As String
         Dim vCdTabela As Short

@@ -261,7 +261,9 @@ TrataErro:
         End If
     End Sub
 
-    Public Sub InstanciaProgressoAtualiza(parMsg1 As String, parMsg2 As String, Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parValor As Double = 0)
+    ''' <summary>Shows the messages in the progress window (opening it when none is open); True
+    ''' when its user has asked to cancel (modATOLEGAL's loop tests it).</summary>
+    Public Function InstanciaProgressoAtualiza(parMsg1 As String, parMsg2 As String, Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parValor As Double = 0) As Boolean
         Dim msg As String
 
         If glbInstanciaProgresso_lazy IsNot Nothing AndAlso glbInstanciaProgresso_lazy.CreatedByLazy Then glbInstanciaProgresso_lazy = Nothing
@@ -282,7 +284,8 @@ TrataErro:
         End If
 
         'fim-Spinner
-    End Sub
+        Return glbInstanciaProgresso_lazy IsNot Nothing AndAlso glbInstanciaProgresso_lazy.Cancelado
+    End Function
 
     Public Sub InstanciaProgressoDestroi()
         If glbInstanciaProgresso IsNot Nothing Then

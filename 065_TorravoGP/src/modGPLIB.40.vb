@@ -122,7 +122,7 @@ Partial Public Module modGPLIB
    '/// <param name="PdtFim">Parâmetros para data de Fim.</param> 
    '/// <returns>Retorna False para fora do periodo da movimentações</returns>
    ''/--------------------------------------------------------------------------------------
-   Public Function VerificaDataMovimentoFolha(ByVal PDtInicio As String, ByVal PdtFim As String) As Boolean
+   Public Function VerificaDataMovimentoFolha(ByVal PDtInicio As String, Optional ByVal PdtFim As String = "") As Boolean
 
       ' An invalid start date always gives False, whatever the end date.
       If VB6Methods.IsDate6(PDtInicio) Then 'So verifica se contem data valida no inicio

@@ -17,6 +17,7 @@ Partial Public Class clrCalculoValeTransp
     Dim snpFuncionarioLinha As DAORecordset
     Dim snpMovimentoTransporte As DAORecordset
     Dim snpLinhaPeriodo As DAORecordset
+    Dim snpMovtoMensal As DAORecordset 'the employee's monthly vale-transporte movements (clrCalculoValeTransp.5)
     Dim SnpPeriodoTransporte As DAORecordset
     Dim SnpEscala As DAORecordset
     Dim snpInstalacaoGeral As DAORecordset

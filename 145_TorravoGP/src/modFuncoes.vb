@@ -283,7 +283,7 @@ Module modFuncoes
     ''' ANSI entry point: lpBuffer must already hold nBufferLength characters; the return is the
     ''' length written, or the size needed when the buffer is too small.
     ''' </summary>
-    Private Declare Function GetTempPath Lib "kernel32" _
+    Public Declare Function GetTempPath Lib "kernel32" _
 Alias "GetTempPathA" (ByVal nBufferLength As Integer, _
 ByVal lpBuffer As String) As Integer
 
