@@ -301,6 +301,14 @@ namespace GARMETIX.GP.Utils
 
         Cedencia,
 
-        Ferias
+        Ferias,
+
+        /// <summary>Maternity leave: the S-2230 layout sends its own eSocial motive.</summary>
+        Licenca_Maternidade,
+
+        // The names the GP screens give these kinds.
+        tpAfastTemp = Afastamento,
+        comDataPrevRetorno = Afastamento,
+        enuAfast_Ferias = Ferias
     }
 }

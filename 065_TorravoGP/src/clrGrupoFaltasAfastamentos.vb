@@ -985,7 +985,7 @@ TrataErro:
 
         locSQL = locSQL & "VALUES ("
         locSQL = locSQL & CDbl(Val(mskcdGrupo.Text))
-        locSQL = locSQL & ", " & Chr$(34) & supDuplicaAspas(mskDescricao.Text) & Chr$(34)
+        locSQL = locSQL & ", " & Chr(34) & supDuplicaAspas(mskDescricao.Text) & Chr(34)
         locSQL = locSQL & ")"
 
         'Cria o objeto Recordset.

@@ -43,7 +43,7 @@ Public Class clsJanelasAtivas
         If lista.Count = 0 Then Exit Sub
         Using frm As New frmJanelasAtivas
             If frm.ShowDialog(lista, TryCast(glfMdi.ActiveMdiChild, VB6Form)) = DialogResult.OK AndAlso frm.JanelaSelecionada IsNot Nothing Then
-                frm.JanelaSelecionada.Form.Activate()
+                CType(frm.JanelaSelecionada.Form, Form).Activate()
             End If
         End Using
     End Sub

@@ -62,7 +62,7 @@ Partial Public Class frmDataFolha
         Call InstanciaProgressoAtualiza("", "Atualizando", "Header da Ficha Financeira", " ", 0)
         Call VB6Methods.DoEvents6()
 
-        If objClass.Servico(cdServico:="26") Then
+        If objClass.Servico(parString:="26") Then
             locProcesso = True
         End If
 
@@ -78,7 +78,7 @@ Partial Public Class frmDataFolha
         Call VB6Methods.DoEvents6()
 
         ' If service 25 fails, nothing else in this step runs and it reports False.
-        If objClass.Servico(cdServico:="25") Then ' serviço de geração do header do histórico
+        If objClass.Servico(parString:="25") Then ' serviço de geração do header do histórico
             ' Picks terminated contracts that have a verba 1297 entry in the financial record but
             ' no header for that competence.
             If supCreateRecordset("SELECT FICHA.cdmatricula, FICHA.sqcontrato, FICHA.dtCompetencia, FICHA.tpcalculo" &
@@ -100,7 +100,7 @@ Partial Public Class frmDataFolha
 
                         ' Builds the missing header for each row, using the matricula, contract
                         ' and competence set just above.
-                        Call .Servico(cdServico:="30" & "|" & "12" & "")
+                        Call .Servico(parString:="30" & "|" & "12" & "")
 
                         recFicha.MoveNext()
                     Loop

@@ -186,7 +186,7 @@ Partial Module modCALCULO
 			End If
 		Else
 			snpBaseEncargos.Filter = glbSQL
-			glbSnapShot = snpBaseEncargos.OpenRecordset(Nothing, RecordsetTypeEnum.dbOpenSnapshot)
+			glbSnapShot = snpBaseEncargos.OpenRecordset(Nothing, VBLibrary.DAOEnums.RecordsetTypeEnum.dbOpenSnapshot)
 		End If
 TextoComum:
 		' Seeds the current type and contract from the first row, so the contract test below does

@@ -74,13 +74,13 @@ Partial Public Module modComum
         lpBuffer = Space(32)
         nSize = 32
         GetComputerName(lpBuffer, nSize)
-        lpBuffer = Left(lpBuffer, 32)
+        lpBuffer = VB.Left(lpBuffer, 32)
 
         Contexto = lpBuffer
         ' The name is cut at the first null character that the API writes into the 32-space
         ' buffer.
         auxPosicao = InStr(Contexto, Chr(0))
-        Contexto = Left(Contexto, auxPosicao - 1)
+        Contexto = VB.Left(Contexto, auxPosicao - 1)
 
         NomeDaEstacaoDeTrabalho = Contexto
 

@@ -421,7 +421,7 @@ Partial Module modGPLIB
 
     End Function
 
-    Public Function LIB_PermiteLotacao(ByVal PcdPessoa As String, ByVal PUnion As Boolean, ByVal PMatricula As Integer, ByVal PContrato As Short) As Short
+    Public Function LIB_PermiteLotacao(ByVal PcdPessoa As String, Optional ByVal PUnion As Boolean = True, Optional ByVal PMatricula As Integer = 0, Optional ByVal PContrato As Short = 0) As Short
         ' The return type is Short, so False is stored as 0 and True as -1.
         LIB_PermiteLotacao = False
 

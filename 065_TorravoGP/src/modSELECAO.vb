@@ -638,7 +638,7 @@ Saída:
                             Else
                                 txSelecao = txSelecao & " Or "
                             End If
-                            txSelecao = txSelecao & "ICLotacaoOrganograma.cdLotacao Like " & Chr$(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr$(34)
+                            txSelecao = txSelecao & "ICLotacaoOrganograma.cdLotacao Like " & Chr(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr(34)
                         Next
                         txSelecao = txSelecao & ")"
                         TMPSQL = txSelecao
@@ -667,18 +667,18 @@ Saída:
                                 txSelecao = txSelecao & " Or "
                             End If
                             If dadosSelecaoFuncionario.cdOrganograma > 100 Then
-                                txSelecao = txSelecao & "TMPSELECAOMATRICULAQUEBRA.cdLotacaoQuebra Like " & Chr$(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr$(34)
+                                txSelecao = txSelecao & "TMPSELECAOMATRICULAQUEBRA.cdLotacaoQuebra Like " & Chr(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr(34)
                             Else
                                 'Tratamento para ver se o cdLotacao existirá alguma FFH com aquele cód. se não existir, vai tentar achar alguma lotação onde já foi válido alguma vez.
                                 If dadosSelecaoFuncionario.inConsideraLotacaoTodoPeriodo = False Then
-                                    txSelecao = txSelecao & "Lotacao.cdLotacao Like " & Chr$(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr$(34)
+                                    txSelecao = txSelecao & "Lotacao.cdLotacao Like " & Chr(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr(34)
                                 Else
-                                    txSelecao = txSelecao & " (Lotacao.cdLotacao Like " & Chr$(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr$(34)
+                                    txSelecao = txSelecao & " (Lotacao.cdLotacao Like " & Chr(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr(34)
                                     txSelecao = txSelecao & "     Or EXISTS (Select 1 FROM FichaFinanceiraHeader FH"
                                     txSelecao = txSelecao & "                 Where FH.cdMatricula = " & PTabela & ".cdMatricula"
                                     txSelecao = txSelecao & "                   And FH.sqContrato = " & PTabela & ".sqContrato"
                                     txSelecao = txSelecao & "                   And FH.dtCompetencia BETWEEN #" & Format6(dtInicio, "mm/dd/yyyy", 0, 0) & "# And #" & Format6(dtTermino, "mm/dd/yyyy", 0, 0) & "#"
-                                    txSelecao = txSelecao & "                   And FH.cdLocalTrabalho In (Select L2.cdLocal FROM LOTACAO L2 WHERE L2.cdlotacao Like " & Chr$(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr$(34) & " And L2.cdorganograma = " & CStr(dadosSelecaoFuncionario.cdOrganograma) & " And L2.cdLocal <> 0)))"
+                                    txSelecao = txSelecao & "                   And FH.cdLocalTrabalho In (Select L2.cdLocal FROM LOTACAO L2 WHERE L2.cdlotacao Like " & Chr(34) & supDuplicaAspas(Trim$(dadosSelecaoFuncionario.SelecaoLotacao(intQtdeSelecaoLotacao))) & "%" & Chr(34) & " And L2.cdorganograma = " & CStr(dadosSelecaoFuncionario.cdOrganograma) & " And L2.cdLocal <> 0)))"
                                 End If
                             End If
                         Next

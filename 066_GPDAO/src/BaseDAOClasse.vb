@@ -65,14 +65,14 @@ Public Class BaseDAO
     End Function
 
     ''' <summary>Inserts the model as a new row (Identity columns are left to the database).</summary>
-    Protected Sub Incluir(Of T)(model As T, tabela As String)
+    Public Sub Incluir(Of T)(model As T, tabela As String)
         Dim colunas = Persistidas(GetType(T)).Where(Function(p) Not p.IsDefined(GetType(IdentityAttribute), True)).ToList()
         Executa($"INSERT INTO {tabela} ({String.Join(", ", colunas.Select(Function(p) p.Name))}) VALUES ({String.Join(", ", colunas.Select(Function(p) "?"))})",
                 colunas.Select(Function(p) Valor(model, p)))
     End Sub
 
     ''' <summary>Writes the model's values over the row of the same PrimaryKey.</summary>
-    Protected Sub Alterar(Of T)(model As T, tabela As String)
+    Public Sub Alterar(Of T)(model As T, tabela As String)
         Dim chaves = Chave(GetType(T))
         Dim colunas = Persistidas(GetType(T)).Where(Function(p) Not p.IsDefined(GetType(IdentityAttribute), True) AndAlso Not chaves.Contains(p)).ToList()
         Executa($"UPDATE {tabela} SET {String.Join(", ", colunas.Select(Function(p) p.Name & " = ?"))} WHERE {Condicao(chaves)}",
@@ -80,7 +80,7 @@ Public Class BaseDAO
     End Sub
 
     ''' <summary>Deletes the row of the model's PrimaryKey.</summary>
-    Protected Sub Excluir(Of T)(model As T, tabela As String)
+    Public Sub Excluir(Of T)(model As T, tabela As String)
         Dim chaves = Chave(GetType(T))
         Executa($"DELETE FROM {tabela} WHERE {Condicao(chaves)}", chaves.Select(Function(p) Valor(model, p)))
     End Sub

@@ -106,7 +106,7 @@ Module modFuncoes
     Public Const URL_VALIDA As String = "DS_URL_VALIDA"
     Public Const NR_RENOVACAO_SENHA As String = "NR_DIAS_RENOVACAO_SENHA"
     Public Const DATA_ALT_SENHA As String = "DT_PEDIDO_ALTERACAO"
-    Public Const GUID As String = "CD_CHAVE"
+    Private Const GUID As String = "CD_CHAVE" ' Private: a Public GUID hid System.Guid from the whole GP program (no caller reads it)
     Public Const GUID_VALIDA As String = "GUID_VALIDA"
     Public Const VALIDA_PRIMEIRO_ACESSO As String = "VALIDA_PRIMEIRO_ACESSO"
     ''' <summary>

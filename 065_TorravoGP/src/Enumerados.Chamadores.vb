@@ -1,0 +1,40 @@
+''' <summary>The record kinds of a file layout's sections (frmFormatacaoArquivo's subParametroCampo:
+''' 1 header, 2 detail, 3 trailer).</summary>
+Public Enum enuTela
+    header = 1
+    detalhe = 2
+    trailer = 3
+End Enum
+
+''' <summary>How the real-margin calculation takes its discounts (the options 124's
+''' clsParametroMargemRealBLL lists: 1 all, 2 by priority, 3 only while there is balance).</summary>
+Public Enum OpcaDescontotipo
+    SomenteDescontaTodas = 1
+    SomenteDesconta_ate_Prioridade = 2
+    SomenteSeTemSaldo = 3
+End Enum
+
+''' <summary>The worker categories of the GPS guide (102's clrEmissaoGps: 1 employees, 2 the
+''' individual contributors).</summary>
+Public Enum eTipoTrabalhador
+    tpAutonomo = 2
+End Enum
+
+''' <summary>The eSocial leave motives the S-2230 layout gives by itself (eSocial table 18:
+''' 17, maternity leave).</summary>
+Public Enum TipoLicenca
+    TIPO_LICENCA_MATERNIDADE = 17
+End Enum
+
+Partial Module modComum
+
+    ''' <summary>The date format of the #...# literals of the program's SQL (month first).</summary>
+    Public Const gblFormatoUS As String = "mm/dd/yyyy"
+
+    ''' <summary>parValor as a SQL text literal: between single quotes, its own quotes doubled
+    ''' (clsMovimentoContabil: dsConteudo = 'Sim').</summary>
+    Public Function GblSTR(ByVal parValor As Object) As String
+        Return "'" & Replace(CStr(parValor), "'", "''") & "'"
+    End Function
+
+End Module
