@@ -10,7 +10,7 @@ Public Module Concurso
     ''' cannot be opened and 0 when nothing matches. The count is returned as a Short, so it must
     ''' stay within 32767.
     ''' </summary>
-    Public Function ConcursoFuncionarioContratado(pTipoConcurso As Short, pConcurso As Double, pCargo As Short, pInscricao As Double) As Short
+    Public Function ConcursoFuncionarioContratado(pTipoConcurso As Short, pConcurso As Double, pCargo As Short, Optional pInscricao As Double = 0) As Short
 
         ConcursoFuncionarioContratado = 0
 

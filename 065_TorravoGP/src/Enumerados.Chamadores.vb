@@ -31,6 +31,15 @@ Partial Module modComum
     ''' <summary>The date format of the #...# literals of the program's SQL (month first).</summary>
     Public Const gblFormatoUS As String = "mm/dd/yyyy"
 
+    ' The Win32 codes of the keys and menus that modGPLIB (GetKeyState) and modMenuEspecifico
+    ' (GetMenuString) pass.
+    Public Const VK_TAB As Integer = 9
+    Public Const VK_SHIFT As Integer = 16
+    Public Const MF_BYPOSITION As Integer = &H400
+
+    ''' <summary>clsContainerDB's delete service as the transfer screens name it (121).</summary>
+    Public Const DB_APAGAR As enumContainerDBServico = enumContainerDBServico.enuDelete
+
     ''' <summary>parValor as a SQL text literal: between single quotes, its own quotes doubled
     ''' (clsMovimentoContabil: dsConteudo = 'Sim').</summary>
     Public Function GblSTR(ByVal parValor As Object) As String

@@ -75,6 +75,7 @@ Public Enum frmWaitProgressImage
     piPadrao = wpiProcess
     Relatorio = wpiPrinter
     piSC = wpiFenreTec
+    None = wpiNone
 End Enum
 
 ''' <summary>
@@ -88,6 +89,9 @@ Public Enum frmWaitProgressType
     tProgBarra = wptSingle
     tProgPercentual = wptSingle
     ProgressType1 = wptSingle
+    ' 125's update screens: the update with its sub-process bar, the start's single bar.
+    Normal = wptWithSubProcess
+    Principal = wptSingle
 End Enum
 
 ''' <summary>
@@ -165,6 +169,9 @@ Public Enum enumContainerDBServico
     csdbSelecionar = enuSelect
     contDBSelect = enuSelect
     ATUALIZA_OU_INCLUI = enuUpdateInsert
+    cdbIncluir = enuinsert
+    INCLUIR = enuinsert
+    dbServicoUPDATE = enuUpdate
 End Enum
 
 Public Enum enuCalculoRetroativoEncargos

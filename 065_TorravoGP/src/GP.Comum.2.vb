@@ -39,7 +39,7 @@ Public Class clsGPLIB
     Function MontaFaixa(ByVal PcdEstruturaSalarial As Int16, _
                          ByVal PGrupoFaixaSalarial As Int16, _
                          ByVal PSequenciaFaixa As Int16, _
-                         ByVal PinDescricao As Int16, _
+                         Optional ByVal PinDescricao As Int16 = 0, _
                          Optional ByVal parSemValor As Boolean = False, _
                          Optional ByVal parDataReferencia As String = "") As String
         Dim lcDadosFaixaSalarial As String

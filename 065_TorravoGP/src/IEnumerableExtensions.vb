@@ -9,6 +9,8 @@ Public Module IEnumerableExtensions
     Public Enum ListOrderByDirection As Integer
         Asc = 0
         Desc = 1
+        Ascendant = Asc
+        Descendant = Desc
     End Enum
 
     ''' <summary>

@@ -448,6 +448,9 @@ Partial Public Module Enums
         PensionistaEspecial = 3
         PensionistaPrevidenciario = 4
         Pensionista = PensionistaEspecial
+        ' 125's TCE-PE version rows ("Pensionista Previdenciário", "Pensionista Especial").
+        Pensionista_Via_Tabela_de_Pagamento = PensionistaPrevidenciario
+        Pensionista_Sem_Vinculo_Servidor_Público = PensionistaEspecial
     End Enum
 
     Public Enum TceSpTipoLayout
@@ -564,6 +567,11 @@ Partial Public Module Enums
         topo = LadoDireitoTopo
         Direita = LadoDireitoAbaixoButtonBar
         DireitaForm = LadoDireitoAbaixoButtonBar
+    End Enum
+
+    ''' <summary>The salary history's motives the retroactive calculation records (9000).</summary>
+    Public Enum MotivoHistorico
+        _9000 = 9000
     End Enum
 
     Public Enum IndicardorFormatoData

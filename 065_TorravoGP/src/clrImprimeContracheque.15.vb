@@ -240,7 +240,7 @@ Partial Public Class clrImprimeContracheque
         locCalculo = 0
         locI = 0
         locVlExtenso = ""
-        locVlExtenso = SULibrary.modSULIB.glbGenericas.NumeroPorExtenso(VB6Methods.Format6(parValor, "0.00", 0, 0), True)
+        locVlExtenso = modRotinas.glbGenericas.NumeroPorExtenso(VB6Methods.Format6(parValor, "0.00", 0, 0), True)
         CompletaExtenso()
 
     End Sub

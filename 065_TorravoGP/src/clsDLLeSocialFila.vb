@@ -506,7 +506,7 @@ Public Class clsDLLeSocialFila
         Return eSocialFilaManagerDLL.GetServerNameFromDSN(pNomeDSN)
     End Function
 
-    Public Function MontarConnectionString(servidor As String, nomeBanco As String, User As String, passwd As String, descriptografarSenha As Boolean) As String
+    Public Function MontarConnectionString(servidor As String, nomeBanco As String, User As String, passwd As String, Optional descriptografarSenha As Boolean = True) As String
         Return eSocialFilaManagerDLL.MontarConnectionString(servidor, nomeBanco, User, passwd, descriptografarSenha)
     End Function
 

@@ -44,8 +44,8 @@ Public Class clsQuadroVagas
     ''' </summary>
     Public Function RetornaControleQuadroVagas(
            pCargo As Int16,
-           PCondicao As Int16,
-           pValidaTPCargoTemporario As Boolean) As Boolean
+           Optional PCondicao As Int16 = 1,
+           Optional pValidaTPCargoTemporario As Boolean = False) As Boolean
 
         Dim snpWork As DAORecordset
         Dim pSql As String

@@ -730,7 +730,7 @@ Public Class clseSocialValida
     ''' <param name="parObjeto"></param>
     ''' <param name="parItemData"></param>
     ''' <remarks></remarks>
-    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As VB6ComboBox, parItemData As String)
+    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As VB6ComboBox, parItemData As Object)
         Dim wValor As String
         Dim wCont As Short
         wValor = Trim(parItemData)
@@ -748,7 +748,7 @@ Public Class clseSocialValida
     ''' <summary>
     ''' Same logic as the VB6ComboBox overload. The three overloads must be changed together.
     ''' </summary>
-    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As SUComboBox, parItemData As String)
+    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As SUComboBox, parItemData As Object)
         Dim wValor As String
         Dim wCont As Short
         wValor = Trim(parItemData)
@@ -764,7 +764,7 @@ Public Class clseSocialValida
     ''' <summary>
     ''' Same logic as the VB6ComboBox overload. The three overloads must be changed together.
     ''' </summary>
-    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As ISUComboBox, parItemData As String)
+    Public Sub DefinirComboBoxIndexPorItemData(parObjeto As ISUComboBox, parItemData As Object)
         Dim wValor As String
         Dim wCont As Short
         wValor = Trim(parItemData)

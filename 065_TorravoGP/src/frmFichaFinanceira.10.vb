@@ -25,7 +25,7 @@ Partial Public Class frmFichaFinanceira
         Dim strNomeBase As String
         ' The DATABASE value of the ODBC connect string qualifies ProcessoAdmJud, so the INSS and
         ' IRRF subqueries read that database.
-        strNomeBase = SULibrary.modSULIB.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
+        strNomeBase = SULibrary.modSUSQL.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
 
         ' Column order is the contract with locArrayHeader. The placeholders (0 as CPF, 0 as
         ' Rescisao, '' separators, 0 as vlIntegral) keep every later column at its index. Adding

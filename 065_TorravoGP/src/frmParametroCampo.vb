@@ -152,7 +152,7 @@ Public Class frmParametroCampo
             End If
 
             If snpWork.EOF Then
-                supSMsgBox("Código não cadastrado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                supSMsgBox("Código não cadastrado.", MsgBoxStyle.Exclamation)
                 ' An unknown code is reset to "0", so the next Leave exits before querying.
                 mskCdIndicador.Text = "0"
                 supVoltaCampo(mskCdIndicador)
@@ -185,7 +185,7 @@ Public Class frmParametroCampo
 
             End Select
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), VBLibrary.VBRUN.MsgBoxStyle.Critical)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -302,7 +302,7 @@ Public Class frmParametroCampo
             ' Fields 183 and 193 are exempt from the 16-position limit.
             If locnrCampoBoletim <> 183 And locnrCampoBoletim <> 193 Then
                 If optConteudo.Value = True And Val(mskvlTamanhoCampo.Text) > 16 And loctpCampo.Value = "N" Then
-                    supSMsgBox("Tamanho máximo para um campo numérico é 16 posições.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                    supSMsgBox("Tamanho máximo para um campo numérico é 16 posições.", MsgBoxStyle.Exclamation)
                     supVoltaCampo(mskvlTamanhoCampo)
                     Exit Sub
                 End If
@@ -383,13 +383,13 @@ Public Class frmParametroCampo
                     If glbParametroCampo.nrCampoBoletim <> 206 Then
                         If mskcdVerba.Enabled = True Then
                             If Val(mskcdVerba.Text) = 0 Then
-                                supSMsgBox("Tipo de Verba não informado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                                supSMsgBox("Tipo de Verba não informado.", MsgBoxStyle.Exclamation)
                                 supVoltaCampo(chkTipoVerba(0))
                                 Exit Sub
                             End If
                         Else
                             If Val(mskCdIndicador.Text) = 0 Then
-                                supSMsgBox("Tipo de Indicador não informado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                                supSMsgBox("Tipo de Indicador não informado.", MsgBoxStyle.Exclamation)
                                 supVoltaCampo(mskCdIndicador)
                                 Exit Sub
                             End If
@@ -424,7 +424,7 @@ Public Class frmParametroCampo
                 cmdCancela_Click()
             End If
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), VBLibrary.VBRUN.MsgBoxStyle.Critical)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -735,7 +735,7 @@ Public Class frmParametroCampo
                 End If
 
                 If snpVerbas.EOF Then
-                    supSMsgBox("Código do nível não cadastrado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                    supSMsgBox("Código do nível não cadastrado.", MsgBoxStyle.Exclamation)
                     supVoltaCampo(mskcdVerba)
                     snpVerbas.Close()
                     Exit Sub
@@ -760,7 +760,7 @@ Public Class frmParametroCampo
                     glbSnapShot.Close()
 
                     If snpVerbas.EOF = True Then
-                        supSMsgBox("Código não cadastrado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                        supSMsgBox("Código não cadastrado.", MsgBoxStyle.Exclamation)
                         supVoltaCampo(mskcdVerba)
                         snpVerbas.Close()
                         Exit Sub
@@ -777,7 +777,7 @@ Public Class frmParametroCampo
                     End If
 
                     If snpVerbas.EOF Then
-                        supSMsgBox("Código não cadastrado.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                        supSMsgBox("Código não cadastrado.", MsgBoxStyle.Exclamation)
                         supVoltaCampo(mskcdVerba)
                         snpVerbas.Close()
                         Exit Sub
@@ -806,7 +806,7 @@ Public Class frmParametroCampo
                 ' caption as 0.
                 If Val(mskNrRepeticoes.Text) * Val(lblnrAlturaCampo.Caption) + glbParametroCampo.nrLinha > Val(lblnrAlturaRel.Caption) Then
 
-                    supSMsgBox("Número de repetições ultrapassa a capacidade do contracheque.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                    supSMsgBox("Número de repetições ultrapassa a capacidade do contracheque.", MsgBoxStyle.Exclamation)
                     supVoltaCampo(mskNrRepeticoes)
                 End If
             End If
@@ -917,7 +917,7 @@ Public Class frmParametroCampo
 
         ' A width over 16 stops here with a message. The previous example and mask are kept.
         If Val(mskvlTamanhoCampo.Text) > 16 Then
-            supSMsgBox("Tamanho máximo para um campo numérico é 16 posições.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+            supSMsgBox("Tamanho máximo para um campo numérico é 16 posições.", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
 
@@ -996,7 +996,7 @@ Public Class frmParametroCampo
 
             subColocaMascaraCampo()
         Catch ex As Exception
-            supSMsgBox(supRetornaErroTraduzido(Err, True), VBLibrary.VBRUN.MsgBoxStyle.Critical)
+            supSMsgBox(supRetornaErroTraduzido(Err, True), MsgBoxStyle.Critical)
         End Try
 
     End Sub
@@ -1006,7 +1006,7 @@ Public Class frmParametroCampo
         Try
 
             If txtdsConteudoInformado.Text = "" Then
-                supSMsgBox("Este campo tem conteúdo obrigatório.", VBLibrary.VBRUN.MsgBoxStyle.Exclamation)
+                supSMsgBox("Este campo tem conteúdo obrigatório.", MsgBoxStyle.Exclamation)
                 supVoltaCampo((txtdsConteudoInformado))
                 Exit Sub
             End If

@@ -203,7 +203,7 @@ Partial Public Class clrManutencaoEmpresa
     End Function
 
 
-    Private Function ValidaNroFichaInicial(pTipoGeracao As Object, PFilial As Object, pPreenchimento As Object, pNroinicial As Object, pApartirDe As Object) As Boolean
+    Private Function ValidaNroFichaInicial(pTipoGeracao As Object, PFilial As Object, pPreenchimento As Object, pNroinicial As Object, Optional pApartirDe As Object = 0) As Boolean
 
         ' Only fill mode 0 is checked against the counted records. Any other mode returns True
         ' without querying.

@@ -136,7 +136,7 @@ Partial Public Module modCONTABIL
             End If
             ' An empty list becomes "0," so the IN clause stays valid. Mid drops the trailing
             ' comma, e.g. "12,15," becomes "12,15".
-            If VBLibrary.VB6Methods.Trim6(locVerbas) = "" Then locVerbas = "0,"
+            If Trim6(locVerbas) = "" Then locVerbas = "0,"
             glbSQL = glbSQL + " and FichaFinanceira.cdverba in (" & VBLibrary.VB6Methods.Mid6(locVerbas, 1, VBLibrary.VB6Methods.Len6(locVerbas) - 1) & ")"
 
             glbSQL = glbSQL & funSQLSelecao(locTabelaWorkSele, dadosSelecaoFuncionario)

@@ -22,7 +22,7 @@ Partial Public Module modComum
     ''' four procedures, from sp_TMPSELECAOMATRICULAQUEBRA on, have no such check and are dropped
     ''' and recreated on every call, whatever the argument.
     ''' </summary>
-    Public Sub Cria_Stored_Procedure_SQLserver(PStored_Procedure As Object)
+    Public Sub Cria_Stored_Procedure_SQLserver(Optional PStored_Procedure As Object = "")
         ' LinhaSQL holds vbCrLf, which is two characters and exactly fills the fixed length of 2.
         ' It puts real line breaks between the fragments of the generated procedure text. The
         ' diagnostic procedure depends on this, because its "--" comments run to the end of the

@@ -91,7 +91,7 @@ Partial Public Module modComum
 
     End Function
 
-    Function TrataNulo(ByVal parDado As Object, ByVal parTipo As String) As Object
+    Function TrataNulo(ByVal parDado As Object, Optional ByVal parTipo As String = "V") As Object
         TrataNulo = parDado
         Select Case parTipo
             Case "V" 'Valor  A BASE SO TEM SMALLMONEY

@@ -218,7 +218,7 @@ TrataErro:
     End Sub
 
     'inicio-Spinner
-    Public Sub InstanciaProgressoCria(parTitulo As String, parImagem As Short, Optional parBotaCancela As Boolean = False, Optional parMsg1 As String = "", Optional parMsg2 As String = "", Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parMostraBarra As Boolean = False)
+    Public Sub InstanciaProgressoCria(Optional parTitulo As String = "", Optional parImagem As Short = 1, Optional parBotaCancela As Boolean = False, Optional parMsg1 As String = "", Optional parMsg2 As String = "", Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parMostraBarra As Boolean = False)
 
         Dim msg As String
 
@@ -263,7 +263,7 @@ TrataErro:
 
     ''' <summary>Shows the messages in the progress window (opening it when none is open); True
     ''' when its user has asked to cancel (modATOLEGAL's loop tests it).</summary>
-    Public Function InstanciaProgressoAtualiza(parMsg1 As String, parMsg2 As String, Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parValor As Double = 0) As Boolean
+    Public Function InstanciaProgressoAtualiza(Optional parMsg1 As String = "", Optional parMsg2 As String = "", Optional parMsg3 As String = "", Optional parMsg4 As String = "", Optional parValor As Double = 0) As Boolean
         Dim msg As String
 
         If glbInstanciaProgresso_lazy IsNot Nothing AndAlso glbInstanciaProgresso_lazy.CreatedByLazy Then glbInstanciaProgresso_lazy = Nothing

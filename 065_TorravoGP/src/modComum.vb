@@ -379,7 +379,7 @@ Partial Public Module modComum
 
     End Function
 
-    Public Function Procuraverba(ByVal PVerba As String, ByVal PParametro As String) As String
+    Public Function Procuraverba(ByVal PVerba As String, Optional ByVal PParametro As String = "A") As String
 
         Dim varAux As DAORecordset
         Dim varSelect As String

@@ -156,9 +156,9 @@ Partial Public Module modFILTRO
 				SQL &= "     END, "
 				SQL &= "     DS_TP_INSCRICAO = "
 				SQL &= "     CASE TP_INSCRICAO"
-				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCNPJ & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTpInscricao(objHistoricoTSReversao.TipoInscricaoTSCNPJ))
-				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCPF & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTpInscricao(objHistoricoTSReversao.TipoInscricaoTSCPF))
-				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCEI & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTpInscricao(objHistoricoTSReversao.TipoInscricaoTSCEI))
+				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCNPJ & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTipoInscricaoTS(objHistoricoTSReversao.TipoInscricaoTSCNPJ))
+				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCPF & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTipoInscricaoTS(objHistoricoTSReversao.TipoInscricaoTSCPF))
+				SQL &= "        WHEN " & objHistoricoTSReversao.TipoInscricaoTSCEI & " THEN " & funSQLAjustaString(objHistoricoTSReversao.dsTipoInscricaoTS(objHistoricoTSReversao.TipoInscricaoTSCEI))
 				SQL &= "     END, "
 				' The count is inclusive: a period that starts and ends on the same day counts 1
 				' day, and the 1st to the 10th of a month counts 10.

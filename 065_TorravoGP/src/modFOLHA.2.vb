@@ -5,7 +5,7 @@ Imports SULibrary.modSULIB
 Imports VBLibrary
 
 Partial Public Module modFOLHA
-    Public Function BuscaValorFicha(ByVal pInRetificacao, ByVal PTipoValor, ByVal pcdMatricula, ByVal pSqContrato, ByVal PData, ByVal PtpCalculo, ByVal PsqHabilitacao, ByVal PVerba, ByVal PFicha) As Double
+    Public Function BuscaValorFicha(ByVal pInRetificacao, ByVal PTipoValor, ByVal pcdMatricula, ByVal pSqContrato, ByVal PData, ByVal PtpCalculo, ByVal PsqHabilitacao, Optional ByVal PVerba = 0, Optional ByVal PFicha = " ") As Double
 
         Dim locCdVerba As Int16
         Dim locCdVerbaAux As Int16

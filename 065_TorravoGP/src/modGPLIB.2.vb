@@ -6,7 +6,7 @@ Imports SULibrary
 
 Partial Public Module modGPLIB
 
-    Public Function GeraProxSq(ByVal parLimite As Integer, ByVal parnmTabela As String, ByVal parNmCampo As String, ByVal parAndWhere As String) As Integer
+    Public Function GeraProxSq(ByVal parLimite As Integer, ByVal parnmTabela As String, ByVal parNmCampo As String, Optional ByVal parAndWhere As String = "") As Integer
         Dim Sql As String, rc As Integer, rsc As DAORecordset
 
         ' parAndWhere is appended right after the limit test, so it must be empty or begin with "

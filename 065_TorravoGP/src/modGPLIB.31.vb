@@ -23,7 +23,7 @@ Partial Public Module modGPLIB
     ''' fails, and True otherwise. Statements already run in this call are not undone here when a
     ''' later one fails.
     ''' </summary>
-    Public Function DeletaCalculoMatricula(ByVal PcdPessoa As Object, ByVal pcdMatricula As Object, ByVal pSqContrato As Object, ByVal PData As Object, ByVal PTipoCalculo As Object, ByVal PsqHabilitacao As Object, ByVal PSimulado As Object, ByVal PDeletaWork As Object, ByVal PDeletaGeral As Object, Optional ByVal PFerias As Short = 0, Optional ByVal PAlterouProgramacaoAnterior As Boolean = True, Optional ByVal PRescisaoRetroativa As Short = 0) As Boolean
+    Public Function DeletaCalculoMatricula(ByVal PcdPessoa As Object, ByVal pcdMatricula As Object, ByVal pSqContrato As Object, ByVal PData As Object, ByVal PTipoCalculo As Object, ByVal PsqHabilitacao As Object, Optional ByVal PSimulado As Object = False, Optional ByVal PDeletaWork As Object = False, Optional ByVal PDeletaGeral As Object = False, Optional ByVal PFerias As Short = 0, Optional ByVal PAlterouProgramacaoAnterior As Boolean = True, Optional ByVal PRescisaoRetroativa As Short = 0) As Boolean
         Dim dts As DAORecordset
         Dim dts1 As DAORecordset
         Dim dts2 As DAORecordset

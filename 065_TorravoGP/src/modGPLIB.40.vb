@@ -74,7 +74,7 @@ Partial Public Module modGPLIB
    '/// <param name="PMsg">Parâmetros para exibição de mensagem.</param> 
    '/// <returns>Retorna -1 para fechado.</returns>
    ''/--------------------------------------------------------------------------------------
-   Public Function VerificaCalculoFechado(ByVal PMsg As Short, Optional ByVal tpCalculo As Integer = 9) As Short
+   Public Function VerificaCalculoFechado(Optional ByVal PMsg As Short = -1, Optional ByVal tpCalculo As Integer = 9) As Short
       ' plocInexistente stays 0, so a missing enabling record shows no message and returns 0.
       VerificaCalculoFechado = VerificaCalculoFechadoData(PMsg, glbDtRef, , tpCalculo)
    End Function

@@ -154,7 +154,7 @@ Partial Public Module modGPLIB
         MontaChavePessoa = ChavePessoa
     End Function
 
-    Public Function MontaFaixa(ByVal PcdEstruturaSalarial As Short, ByVal PGrupoFaixaSalarial As Short, ByVal PSequenciaFaixa As Short, ByVal PinDescricao As Short, Optional parSemValor As Boolean = False, Optional parDataReferencia As String = "") As String
+    Public Function MontaFaixa(ByVal PcdEstruturaSalarial As Short, ByVal PGrupoFaixaSalarial As Short, ByVal PSequenciaFaixa As Short, Optional ByVal PinDescricao As Short = 0, Optional parSemValor As Boolean = False, Optional parDataReferencia As String = "") As String
         Return (New clsGPLIB With {
             .DataBaseEmpresa = glbDatabaseEmpresaODBC
         }).MontaFaixa(PcdEstruturaSalarial, PGrupoFaixaSalarial, PSequenciaFaixa, PinDescricao, parSemValor, parDataReferencia)

@@ -9,7 +9,7 @@ Public Module modROTINASGP
     ''' With pSub 0 or below the subtopic is ignored and the first matching topic row is used.
     ''' Returns "" when the query fails or finds no row.
     ''' </summary>
-    Function DsTopico(Pano As Integer, pTopico As Integer, pSub As Integer) As String
+    Function DsTopico(Pano As Integer, pTopico As Integer, Optional pSub As Integer = 0) As String
         DsTopico = ""
         If pSub > 0 Then
             glbSQL = "SELECT TOP 1 * FROM DirfTopico where dtAnoBase = " & Pano & " and cdTopico = " & pTopico & " and cdSubTopico = " & pSub

@@ -5,6 +5,9 @@
 ''' </summary>
 Public Module modRotinas
 
+    ''' <summary>MessageBox's Yes answer, as 016's and 038's modRotinas hold it.</summary>
+    Public Const IDYES As Short = 6
+
     Public glbGenericas As New SULibrary.clsGenericas
     Public glbRotinas As New clsRotinas
     Public glbErro As Integer

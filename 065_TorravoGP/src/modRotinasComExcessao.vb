@@ -34,8 +34,8 @@ Public Module modRotinasComExcessao
     ''' <param name="parParametros">Número de parâmetros existentes no comando.</param>
     ''' <returns>True - comando executado com sucesso; False - caso ocorrer erro.</returns>
     Public Function funExecutaSQLEx(parSQL As String, _
-                                    parParametros As Integer, _
-                                    parDatabase As DAODatabase) As Boolean
+                                    Optional parParametros As Integer = 0, _
+                                    Optional parDatabase As DAODatabase = Nothing) As Boolean
         funExecutaSQLEx = supExecutaSQL(parSQL, _
                                         parParametros, _
                                         parDatabase)
@@ -77,9 +77,9 @@ Public Module modRotinasComExcessao
                                          parParametros As Integer, _
                                          parDatabase As DAODatabase, _
                                          parDatabaseODBC As DAODatabase, _
-                                         parRecordSet As TipoRecordset, _
-                                         parPlataforma As Integer, _
-                                         ByRef parVariavelRecordSet As DAORecordset) As Boolean
+                                         Optional parRecordSet As TipoRecordset = TipoRecordset.dbOpenSnapshot, _
+                                         Optional parPlataforma As Integer = 0, _
+                                         Optional ByRef parVariavelRecordSet As DAORecordset = Nothing) As Boolean
         ' This works like the overload above, but the created recordset comes back through
         ' parVariavelRecordSet.
         funCreateRecordsetEx = (supCreateRecordset(parSQL, _

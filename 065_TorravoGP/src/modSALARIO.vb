@@ -46,8 +46,8 @@ Public Module modSALARIO
 
     Public Sub BuscaSalario(parMatricula As String, parContrato As String, ParEscala As String, parInFuncao As Short, ByVal parData As String, ByRef retTpPagto As String,
                             ByRef retSlrFixo As Double, ByRef retSlrFaixa As Double, ByRef retDiasMes As Short,
-                            ByRef retDiasSlrFixo As Short, ByRef retDiasSlrFaixa As Short, ByRef retDiasValidade As Short, ByRef retSlrFixoFaixaMes As Double, PSimulado As Short,
-                            PHrsMvtoVerba2100 As Double, Optional ByVal retcdCargo As Short = 0, Optional retcdFuncaoCargo As Short = 0, Optional ByRef retcdEstruturaSalarial As Short = 0, Optional ByRef retcdGrupoFaixaSalarial As Short = 0,
+                            ByRef retDiasSlrFixo As Short, ByRef retDiasSlrFaixa As Short, ByRef retDiasValidade As Short, ByRef retSlrFixoFaixaMes As Double, Optional PSimulado As Short = 0,
+                            Optional PHrsMvtoVerba2100 As Double = 0, Optional ByVal retcdCargo As Short = 0, Optional retcdFuncaoCargo As Short = 0, Optional ByRef retcdEstruturaSalarial As Short = 0, Optional ByRef retcdGrupoFaixaSalarial As Short = 0,
                             Optional ByRef retnrSequenciaFaixa As Short = 0, Optional ByRef retProporcionalizaDias As Short = 0)
         'PHrsMvtoVerba2100 considera as horas referentes ao movimento de uma verba no período
         Dim locSlrSimuladoAux As Short
@@ -895,7 +895,7 @@ Final:
     End Sub
 
     Public Function GeraHistoricoSalarial(PMatricula As Object, PSequencia As Object, PData As Object, pCargo As Object, PnrNivelCargo As Object, PFuncao As Object, ByVal pMotivo As Object, PMotivoAnt As Object,
-    PSequenciaFaixa As Object, PGrupoSalarioFaixa As Object, PcdEstruturaSalarial As Object, ByVal PDtValidade As Object, ByVal PDtFinalValidade As Object, ByVal PMovtoFuncao As Object, PTPPagamento As Object, PSimulado As Short, Optional parOrigemLog As Short = 0,
+    PSequenciaFaixa As Object, PGrupoSalarioFaixa As Object, PcdEstruturaSalarial As Object, ByVal PDtValidade As Object, Optional ByVal PDtFinalValidade As Object = "", Optional ByVal PMovtoFuncao As Object = False, Optional PTPPagamento As Object = "", Optional PSimulado As Short = 0, Optional parOrigemLog As Short = 0,
     Optional ByVal parOrigemMovimentoContrato As Boolean = False, Optional ByVal idCalculoRetroativo As Integer = 0, Optional usarDataFolhaParaAtualizarHeader As Boolean = False) As Short
         Dim locSlrAntFaixa As Double
         Dim locSlrAntFixo As Double

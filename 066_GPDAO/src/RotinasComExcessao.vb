@@ -35,7 +35,7 @@ Public Module RotinasComExcessao
     ''' <param name="parDatabase">Referencia ao banco de dados</param>
     ''' <remarks>
     ''' <include file='../inc/eventos.xml' path='eventos/evento[@nome="funExecutaSQLEx"]/*'/></remarks>
-    Public Function funExecutaSQLEx(parSQL As String, parParametros As Integer, parDatabase As VBLibrary.DAODatabase) As Boolean
+    Public Function funExecutaSQLEx(parSQL As String, Optional parParametros As Integer = 0, Optional parDatabase As VBLibrary.DAODatabase = Nothing) As Boolean
         'Cearto executou a pesquisa
         funExecutaSQLEx = modSUSQL.supExecutaSQL(parSQL, parParametros, parDatabase)
 

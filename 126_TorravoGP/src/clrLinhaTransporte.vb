@@ -895,7 +895,7 @@ Public Class clrLinhaTransporte
             ' Recupera Instalacao Geral.
             If Not supCreateRecordset(
             "SELECT * FROM InstalacaoGeral",
-            DAO.RecordsetOptionEnum.dbFailOnError,
+            DAOEnums.RecordsetOptionEnum.dbFailOnError,
             glbDataBaseEmpresa, glbDatabaseEmpresaODBC, RecordsetTypeEnum.dbOpenDynaset, glbPlataforma, snpInstalacaoGeral) Then
                 Call supSMsgBox("Instalação Geral não está cadastrada.", vbExclamation)
                 Call SendKeys("^{F4}", False)
