@@ -26,7 +26,17 @@ Public Enum TipoLicenca
     TIPO_LICENCA_MATERNIDADE = 17
 End Enum
 
+''' <summary>The legal act movement kinds (AtoTipoMovimento) the cedência screen books: 5, as
+''' clrMovimentoCedencia sets glbcdTipoMovimentoAto for a cession.</summary>
+Public Enum enuTpMoviPrinc
+    Cedencia = 5
+End Enum
+
 Partial Module modComum
+
+    ''' <summary>The company database's file name, in the company's folder (0007\GPCETIL.MDB, as
+    ''' frmDataFolha's backup lists it).</summary>
+    Public glbNomeBancoDadosGP As String = "GPCETIL"
 
     ''' <summary>The date format of the #...# literals of the program's SQL (month first).</summary>
     Public Const gblFormatoUS As String = "mm/dd/yyyy"

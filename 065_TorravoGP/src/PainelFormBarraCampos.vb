@@ -627,7 +627,7 @@ Public Class PainelFormBarraCampos
                 With CType(locControl, SUMask)
                     .Text = .Text & " &" & TabBoletim(gridCampos.RowIndex).nrCampoBoletim
                 End With
-                CType(locControl, SUMask).TextBox.SelStart = Len6(locControl)
+                CType(locControl, SUMask).TextBox.SelectionStart = Len6(locControl)
                 CType(locControl, SUMask).SetFocus()
             End If
         Catch

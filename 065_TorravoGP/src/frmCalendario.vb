@@ -55,7 +55,7 @@ Partial Public Class frmCalendario
 			
 			' With no active form or control, the popup falls back to the position stored from the
 			' last placement.
-			Dim objObj As Object = VB6Methods.Screen6.ActiveForm?.ActiveControl6
+			Dim objObj As Object = TryCast(VB6Methods.Screen6.ActiveForm, VBLibrary.VB6Form)?.ActiveControl6
 			
 			If Not objObj Is Nothing Then
 				If TypeOf objObj Is SUGrid Then

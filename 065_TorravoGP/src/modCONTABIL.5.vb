@@ -189,7 +189,7 @@ Partial Public Module modCONTABIL
                     glbSQL = glbSQL + ")"
                     ' With no pay items, the insert has no cdverba filter and copies every
                     ' matching row of the employee.
-                    If VBLibrary.VB6Methods.Trim6(locVerbas) <> "" Then
+                    If Trim6(locVerbas) <> "" Then
                         glbSQL = glbSQL + " and FichaFinanceira.cdverba in (" & VBLibrary.VB6Methods.Mid6(locVerbas, 1, VBLibrary.VB6Methods.Len6(locVerbas) - 1) & ")"
                         If glbPlataforma = TipoPlataforma.ORACLE Then
                             If VBLibrary.VB6Methods.Len6(locComandoCom) > 30000 Then

@@ -71,6 +71,13 @@ Public Class BaseDAO
                 colunas.Select(Function(p) Valor(model, p)))
     End Sub
 
+    ''' <summary>Inserts each model of the list as a new row of the table, in the list's order.</summary>
+    Public Sub IncluirLista(Of T)(lista As IEnumerable(Of T), tabela As String)
+        For Each model In lista
+            Incluir(model, tabela)
+        Next
+    End Sub
+
     ''' <summary>Writes the model's values over the row of the same PrimaryKey.</summary>
     Public Sub Alterar(Of T)(model As T, tabela As String)
         Dim chaves = Chave(GetType(T))
