@@ -1442,7 +1442,7 @@ Public Class clsFichaFinanceiraGrid
     End Function
 
     Private Sub AtualizaHoras()
-        For Each x In VerbasGrid
+        For Each x As FichaFinanceiraModel In VerbasGrid
             x.qtHorasIntegral = x.vlIntegral / _valorMensal
             x.qtHorasMensal = x.vlMensal / _valorMensal
         Next
