@@ -26,6 +26,18 @@ Public Enum TipoLicenca
     TIPO_LICENCA_MATERNIDADE = 17
 End Enum
 
+''' <summary>The leave screen's kind a TCE trigger gives the leave (ITriggerTCE.BuscaTipoAfastamentoTela):
+''' the plain record's, 0, as every trigger with no screen of its own returns.</summary>
+Public Enum TipoTelaAfastamento
+    Ficha = 0
+End Enum
+
+''' <summary>The kinds of the rejected pay items' history (HistoricoVerbaRejeitada.INDICADOR_TIPO): the
+''' real margin's, 1, the kind clsHistoricoVerbaRejeitadaBLL takes when none is set.</summary>
+Public Enum enuIndicadorTipo
+    MargemReal = 1
+End Enum
+
 ''' <summary>The legal act movement kinds (AtoTipoMovimento) the cedência screen books: 5, as
 ''' clrMovimentoCedencia sets glbcdTipoMovimentoAto for a cession.</summary>
 Public Enum enuTpMoviPrinc

@@ -505,7 +505,7 @@ Partial Public Class clsMovimentoContabil
         glbSQL = "Select count(*) as numero From sysobjects"
         ' Doubling single quotes keeps a table name with ' inside the string literal.
         glbSQL &= " Where category=0 and name = 'SP_" & Replace(parnmTabela, "'", "''") & "'"
-        If Not supCreateRecordset(glbSQL, tpConsulta, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.tpSnapShot, glbPlataforma) Then Exit Function
+        If Not supCreateRecordset(glbSQL, tpConsulta.tpExecute, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.tpSnapShot, glbPlataforma) Then Exit Function
         ' The count is read from the shared glbSnapShot, which this call overwrites along with
         ' glbSQL.
         If glbSnapShot("Numero").Value > 0 Then
@@ -525,6 +525,6 @@ Partial Public Class clsMovimentoContabil
         glbSQL = "Update ICTipo Set inOpcaoFiltragemFolha = '" & Replace(pOpcaoSeleciona, "'", "''") & "'"
         glbSQL = glbSQL & " where nrAnoExercicio =" & pAno
         glbSQL = glbSQL & " and nrMesExercicio =" & PMes
-        If Not supCreateRecordset(glbSQL, tpConsulta, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.tpTable, glbPlataforma) Then Exit Sub
+        If Not supCreateRecordset(glbSQL, tpConsulta.tpExecute, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.tpTable, glbPlataforma) Then Exit Sub
     End Sub   
 End Class

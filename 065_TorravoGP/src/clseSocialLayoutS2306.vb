@@ -95,7 +95,7 @@ Public Class clseSocialLayoutS2306
         Dim chave As Chaves.GP.ChaveS2306 = ObterChave(cdMatricula, sqContrato)
         Dim lista As List(Of CamposCritica)
 
-        If GARMETIX.eSocial.modeSocial.GPPreparadoParaGerarEventos() Then
+        If modeSocial.GPPreparadoParaGerarEventos() Then
             lista = glfOperacoes_S2306.Excluir(chave)
         End If
 

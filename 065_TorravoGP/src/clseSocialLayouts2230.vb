@@ -117,7 +117,7 @@ Public Class clseSocialLayoutS2230
         ' below still runs.
         If GPPreparadoParaGerarEventos() Then
             If parOperacao = enuOperAfast.Original Then
-                _result = glfOperacoes_S2230.Incluir(_chave, partpLancamento, 0, False, GARMETIX.GP.Utils.IndicacaoRetificacao.obproNao, False, Nothing)
+                _result = glfOperacoes_S2230.Incluir(_chave, partpLancamento, 0, False, GARMETIX.GP.Utils.IndicacaoRetificacao.Original, False, Nothing)
             ElseIf parOperacao = enuOperAfast.Retificacao Then
                 _result = glfOperacoes_S2230.Retificar(_chave, 0, partpLancamento, False, Nothing)
             ElseIf parOperacao = enuOperAfast.retorno Then
