@@ -153,6 +153,15 @@ Partial Public Module modSULIB
         Return Permite(parForm, "Exclui", parSemMensagem, parExigeBotao)
     End Function
 
+    ''' <summary>supPermiteGravacao and supPermiteExclusao under the names 104 gives them.</summary>
+    Public Function SUPermiteGravacao(ByVal parForm As Object, Optional ByVal parSemMensagem As Boolean = False, Optional ByVal parExigeBotao As Boolean = False) As Boolean
+        Return Permite(parForm, "Grava", parSemMensagem, parExigeBotao)
+    End Function
+
+    Public Function SUPermiteExclusao(ByVal parForm As Object, Optional ByVal parSemMensagem As Boolean = False, Optional ByVal parExigeBotao As Boolean = False) As Boolean
+        Return Permite(parForm, "Exclui", parSemMensagem, parExigeBotao)
+    End Function
+
     Private Function Permite(ByVal parForm As Object, ByVal parAcao As String, ByVal parSemMensagem As Boolean, ByVal parExigeBotao As Boolean) As Boolean
         Dim barra = BarraDe(FormDe(parForm))
         If barra Is Nothing Then Return True
@@ -283,6 +292,16 @@ Public Class frmCaminhoArquivo
     Public ReadOnly filArquivo As New SUFileListBox With {.Location = New Point(216, 30), .Size = New Size(200, 220)}
     Private ReadOnly cmdOK As New Button With {.Text = "OK", .Location = New Point(254, 258), .Size = New Size(75, 24), .DialogResult = DialogResult.OK}
     Private ReadOnly cmdCancela As New Button With {.Text = "Cancela", .Location = New Point(340, 258), .Size = New Size(75, 24), .DialogResult = DialogResult.Cancel}
+
+    ''' <summary>VB6's Caption: the window's title.</summary>
+    Public Property Caption As String
+        Get
+            Return Text
+        End Get
+        Set(value As String)
+            Text = value
+        End Set
+    End Property
 
     Public Sub New()
         Text = "Selecione o arquivo"

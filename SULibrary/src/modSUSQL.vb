@@ -154,7 +154,7 @@ Partial Public Module modSUSQL
     Public Function supExecutaSQLParametros(ByVal parSQL As String, ByVal parBanco As VBLibrary.DAODatabase, ParamArray parValores As Object()) As Boolean
         Try
             Using cmd = ComandoComParametros(parBanco, parSQL, parValores)
-                cmd.ExecuteNonQuery()
+                glbRegistrosExecuteSQL = cmd.ExecuteNonQuery()
             End Using
             Return True
         Catch ex As Exception
@@ -230,7 +230,7 @@ Partial Public Module modSUSQL
 
     ''' <summary>Undoes the program's transaction; False (the reason in glbMensagemErroODBC) when the
     ''' database raised — the transaction is left closed all the same.</summary>
-    Public Function supRollback() As Boolean
+    Public Function supRollback(Optional ByVal parPlataforma As Object = Nothing) As Boolean
         If Not glbInTransacao Then Return True
         Try
             If glbWorkSpaceTransacao IsNot Nothing Then glbWorkSpaceTransacao.Rollback() Else BancoOuPadrao(Nothing).Rollback()
