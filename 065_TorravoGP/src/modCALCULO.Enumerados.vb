@@ -35,9 +35,10 @@ Partial Public Module modCALCULO
         ComplementarAssistencial = 10
         enuRRA = 10
         ' The vacation and payroll kinds as the vacation screen, the RPPS statement and the
-        ' grouped companies' supplementary payroll name them.
+        ' grouped companies' supplementary payroll name them (the RPPS statement's combo holds 9,
+        ' 6 and 0 "Ambos"; its FolhaNormal/FeriasNormal test is frmDemonstrativoRPPS.5's 9-or-0).
         enuFerias = 3
-        FeriasNormal = 3
+        FeriasNormal = 0
         enuFolhaMensal = 9
         FolhaNormal = 9
         FeriasComplementar = 2

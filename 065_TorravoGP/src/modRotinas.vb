@@ -49,6 +49,12 @@ Public Module modRotinas
         Return SULibrary.modSULIB.supTrataErro(parErr, parRotina)
     End Function
 
+    ''' <summary>The library's error report of a routine and its message (beside the one above,
+    ''' which hides the library's of the same name).</summary>
+    Public Function supTrataErro(ByVal parRotina As String, ByVal parMensagem As String) As Boolean
+        Return SULibrary.modSULIB.supTrataErro(parRotina, parMensagem)
+    End Function
+
     ''' <summary>
     ''' The value of an entry of a profile (INI) file into lpReturnedString (at most nSize - 1
     ''' characters, then a null), lpDefault when the file, section or entry is missing; returns the
