@@ -139,7 +139,7 @@ Public Class clseSocialLayoutS1005
     ''' </summary>
     Function ObtemEmpresasAgrupadasPorNaturezaJuridica() As List(Of EmpresaAgrupada)
 
-        Return glfOperacoes_S1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FUNDO_PUBLICO_ADM_DIRETA_MUNICIPAL)
+        Return glfOperacoes_S1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FundoPúblicoDaAdministracaoDiretaMunicipal)
 
     End Function
 

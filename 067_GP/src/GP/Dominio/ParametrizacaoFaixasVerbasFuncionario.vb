@@ -20,5 +20,7 @@ Public Class ParametrizacaoFaixasVerbasFuncionario
     Public Property NrNivelCargo As Integer
     Public Property CdFuncaoCargo As String
     Public Property TpPagamento As Char
+    ''' <summary>The band's reference month (065 modCALCULO.92 picks the band of the calculation's month by it).</summary>
+    Public Property dtRef As Date
 End Class
 End Namespace
