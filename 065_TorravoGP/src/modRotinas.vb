@@ -5,6 +5,9 @@
 ''' </summary>
 Public Module modRotinas
 
+    ''' <summary>MessageBox's Yes answer, as 016's and 038's modRotinas hold it.</summary>
+    Public Const IDYES As Short = 6
+
     Public glbGenericas As New SULibrary.clsGenericas
     Public glbRotinas As New clsRotinas
     Public glbErro As Integer
@@ -44,6 +47,12 @@ Public Module modRotinas
     ''' <summary>The library's error report (shown, logged); True when the caller is to stop.</summary>
     Public Function supTrataErro(ByVal parErr As ErrObject, Optional ByVal parRotina As Object = Nothing) As Boolean
         Return SULibrary.modSULIB.supTrataErro(parErr, parRotina)
+    End Function
+
+    ''' <summary>The library's error report of a routine and its message (beside the one above,
+    ''' which hides the library's of the same name).</summary>
+    Public Function supTrataErro(ByVal parRotina As String, ByVal parMensagem As String) As Boolean
+        Return SULibrary.modSULIB.supTrataErro(parRotina, parMensagem)
     End Function
 
     ''' <summary>
