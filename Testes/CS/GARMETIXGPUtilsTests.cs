@@ -34,10 +34,11 @@ namespace Testes.GPUtils
         {
             foreach (Type tabela in typeof(MotivoDesligamento).Assembly.GetTypes().Where(t => t.IsEnum))
             {
-                var itens = tabela.GetFields(BindingFlags.Public | BindingFlags.Static);
+                // The described items are the table's codes; other names are the screens' aliases.
+                var itens = tabela.GetFields(BindingFlags.Public | BindingFlags.Static)
+                    .Where(f => f.GetCustomAttribute<DescriptionAttribute>() != null).ToList();
                 var codigos = itens.Select(f => Convert.ToInt64(f.GetValue(null))).ToList();
-                var descricoes = itens.Select(f => f.GetCustomAttribute<DescriptionAttribute>())
-                    .Where(d => d != null).Select(d => d.Description).ToList();
+                var descricoes = itens.Select(f => f.GetCustomAttribute<DescriptionAttribute>().Description).ToList();
 
                 Assert.True(codigos.Distinct().Count() == codigos.Count, tabela.Name + ": código repetido");
                 Assert.True(descricoes.Distinct().Count() == descricoes.Count, tabela.Name + ": descrição repetida");
