@@ -66,4 +66,15 @@ Partial Public Class clrRescisao
         enuTipoRescisaoComplementar = 2
     End Enum
 
+    ''' <summary>
+    ''' The notice kinds in cmbTipoAvisoPrevio's order (subCarregaComboAvisoPrevio): stored as
+    ''' 'D', 'I', 'T' and 'S'.
+    ''' </summary>
+    Friend Enum eTipoAvisoPrevio As Integer
+        apDescontado = 0
+        apIndenizado = 1
+        apTrabalhado = 2
+        apAusenteDispensado = 3
+    End Enum
+
 End Class

@@ -319,7 +319,7 @@ ErrorHandler:
 		locnmDir = CurDir6("")
 		' LocDtMovimento is only assigned in sbbButtonBar_Limpa, which is called below and
 		' rebuilds this name from glbDtRef.
-		locnmArquivo.Value = "CGED" & VB6.Year(LocDtMovimento) & ".M" & Format6(VB6.Month(LocDtMovimento), "00")
+		locnmArquivo.Value = "CGED" & Year(LocDtMovimento) & ".M" & Format6(Month(LocDtMovimento), "00")
 
 		Me.txtNmArquivo.Clear()
 		' Limpa is called with focus handling off, because Form_Paint sets the first focus.

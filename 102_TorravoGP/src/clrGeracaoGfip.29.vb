@@ -70,10 +70,10 @@ Partial Public Class clrGeracaoGfip
                     Call subRecureAgenteNocivoRetificadora(glfRegistro30CompetenciaAnterior, locinGerouBeneficio, snpFuncionario("cdCategoriaTrabalhador").Value, snpFuncionario("cdAgenteNocivo").Value, locAfastMaternidade)
                     ' The Mid$ statement replaces characters in place within the field's slice, so
                     ' the record keeps its length and other fields keep their positions.
-                    Mid$(glfRegistro30CompetenciaAnterior, Layout30.Item(16).PosIni, Layout30.Item(16).Tamanho) = locValor1
-                    Mid$(glfRegistro30CompetenciaAnterior, Layout30.Item(17).PosIni, Layout30.Item(17).Tamanho) = locValor2
-                    Mid$(glfRegistro30CompetenciaAnterior, Layout30.Item(20).PosIni, Layout30.Item(20).Tamanho) = locValor3
-                    Mid$(glfRegistro30CompetenciaAnterior, Layout30.Item(21).PosIni, Layout30.Item(21).Tamanho) = locValor4
+                    Mid$(glfRegistro30CompetenciaAnterior, Layout30(16).PosIni, Layout30(16).Tamanho) = locValor1
+                    Mid$(glfRegistro30CompetenciaAnterior, Layout30(17).PosIni, Layout30(17).Tamanho) = locValor2
+                    Mid$(glfRegistro30CompetenciaAnterior, Layout30(20).PosIni, Layout30(20).Tamanho) = locValor3
+                    Mid$(glfRegistro30CompetenciaAnterior, Layout30(21).PosIni, Layout30(21).Tamanho) = locValor4
                     locRegistro = glfRegistro30CompetenciaAnterior
                     GoTo subFimRegistro30
                 Else
@@ -425,7 +425,7 @@ TrataErro3:
                     If Format6(DateAdd6("m", 1, snpFuncionario("dtRescisao").Value), "mm/yyyy") = Format6(Format6(mskdtCompetencia.Text, "00/0000"), "mm/yyyy") And chkCompetencia13.Value = 0 Then
                         locRegistro = locRegistro & "000000000000000"
                         GoTo FimRegistro30
-                    ElseIf CDate6(snpFuncionario("dtRescisao").Value) > CDate6(DateToDouble6(DateAdd6("m", 1, locDtCompetencia)) - 1) And chkCompetencia13.Value = 0 Then
+                    ElseIf CDate6(snpFuncionario("dtRescisao").Value) > CDate6(VB6Support.DateToDouble6(DateAdd6("m", 1, locDtCompetencia)) - 1) And chkCompetencia13.Value = 0 Then
                         locRegistro = locRegistro & "000000000000000"
                         GoTo FimRegistro30
                     End If
@@ -613,10 +613,10 @@ GravaArquivo:
                 GravaMovimento(0, 0, 0, "", LocRegistro00, 0, 0)
             End If
             If LocRegistro10 <> "" Then
-                GravaMovimento(10, 0, 0, Mid(LocRegistro10, Layout10.Item(2).PosIni, Layout10.Item(2).Tamanho) & Mid(LocRegistro10, Layout10.Item(3).PosIni, Layout10.Item(3).Tamanho), LocRegistro10, locEmpresas.Item(locY).campo1, 0)
+                GravaMovimento(10, 0, 0, Mid(LocRegistro10, Layout10(2).PosIni, Layout10(2).Tamanho) & Mid(LocRegistro10, Layout10(3).PosIni, Layout10(3).Tamanho), LocRegistro10, locEmpresas(locY).campo1, 0)
             End If
             If locRegistro12 <> "" Then
-                GravaMovimento(12, 0, 0, Mid(locRegistro12, Layout12.Item(2).PosIni, Layout12.Item(2).Tamanho) & Mid(locRegistro12, Layout12.Item(3).PosIni, Layout12.Item(3).Tamanho), locRegistro12, locEmpresas.Item(locY).campo1, 0)
+                GravaMovimento(12, 0, 0, Mid(locRegistro12, Layout12(2).PosIni, Layout12(2).Tamanho) & Mid(locRegistro12, Layout12(3).PosIni, Layout12(3).Tamanho), locRegistro12, locEmpresas(locY).campo1, 0)
             End If
             LocRegistro00 = ""
             LocRegistro10 = ""
@@ -624,7 +624,7 @@ GravaArquivo:
         End If
         ' The key is layout fields 2 to 5 read back from the built record, so those fields must
         ' sit at their layout positions.
-        GravaMovimento(30, snpFuncionario("cdMatricula").Value, snpFuncionario("Sqcontrato").Value, Mid(locRegistro, Layout30.Item(2).PosIni, Layout30.Item(2).Tamanho) & Mid(locRegistro, Layout30.Item(3).PosIni, Layout30.Item(3).Tamanho) & Mid(locRegistro, Layout30.Item(4).PosIni, Layout30.Item(4).Tamanho) & Mid(locRegistro, Layout30.Item(5).PosIni, Layout30.Item(5).Tamanho), locRegistro, locEmpresas.Item(locY).campo1, glfCdUltimaModalidade)
+        GravaMovimento(30, snpFuncionario("cdMatricula").Value, snpFuncionario("Sqcontrato").Value, Mid(locRegistro, Layout30(2).PosIni, Layout30(2).Tamanho) & Mid(locRegistro, Layout30(3).PosIni, Layout30(3).Tamanho) & Mid(locRegistro, Layout30(4).PosIni, Layout30(4).Tamanho) & Mid(locRegistro, Layout30(5).PosIni, Layout30(5).Tamanho), locRegistro, locEmpresas(locY).campo1, glfCdUltimaModalidade)
 
         LocRegistro30 = ""
         Exit Sub
@@ -633,7 +633,7 @@ FimGravaRegistro30:
         If optTipoSEFIP1.Value = True Then
             ' Placeholder with a one-space key and record; the modality is offset by 1000, so
             ' modality 9 is stored as 1009.
-            GravaMovimento(30, snpFuncionario("cdMatricula").Value, snpFuncionario("Sqcontrato").Value, Space(1), Space(1), locEmpresas.Item(locY).campo1, 1000 + glfCdUltimaModalidade)
+            GravaMovimento(30, snpFuncionario("cdMatricula").Value, snpFuncionario("Sqcontrato").Value, Space(1), Space(1), locEmpresas(locY).campo1, 1000 + glfCdUltimaModalidade)
         End If
         ' A record that was not written is kept in LocRegistro30; a written one leaves it empty.
         LocRegistro30 = locRegistro

@@ -13,6 +13,15 @@ Partial Public Class clrGeracaoGfip
 
 #End Region 'Código gerado pelo SoftDesigner - Não remova nem edite!!!
 
+    ''' <summary>
+    ''' FL_SITUACAO of a Sefip_historico_competencia header: the checks of an earlier generation
+    ''' read only the active ones (0); a header whose generation is undone is deactivated.
+    ''' </summary>
+    Friend Enum enumSEFIPStatus As Integer
+        enumMovimentoAtivo = 0
+        enumMovimentoDesativado = 1
+    End Enum
+
     Friend Structure TypRegistro
         Implements System.ICloneable
         Dim cdLayout As Short

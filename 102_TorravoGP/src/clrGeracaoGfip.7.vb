@@ -150,7 +150,7 @@ Partial Public Class clrGeracaoGfip
                         Else
                             locVlrDescontado2013o = 0
                         End If
-                    ElseIf CDate6(snpFuncionario("dtRescisao").Value) > CDate6(DateToDouble6(DateAdd6("m", 1, locDtCompetencia)) - 1) And chkCompetencia13.Value = 0 Then
+                    ElseIf CDate6(snpFuncionario("dtRescisao").Value) > CDate6(VB6Support.DateToDouble6(DateAdd6("m", 1, locDtCompetencia)) - 1) And chkCompetencia13.Value = 0 Then
                         locVlrDescontado2013o = 0
                     End If
                     If chkCompetencia13.Value = 0 Then

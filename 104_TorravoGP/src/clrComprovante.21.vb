@@ -5,8 +5,8 @@ Imports VBLibrary.VB6Methods
 Partial Public Class clrComprovante
     Inherits SUControlador
     Private dadosSelecaoFuncionario As Seleciona = New Seleciona()
-    Private locNmArquivo As String = ""
-    Private locNmDir As String = ""
+    Friend locNmArquivo As String = ""
+    Friend locNmDir As String = ""
     Private LocMascara As String = ""
     Private LocEmpresa As New VB6FixedString(133)
     Private locEndereco As New VB6FixedString(133)

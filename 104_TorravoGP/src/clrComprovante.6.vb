@@ -250,7 +250,7 @@ Partial Public Class clrComprovante
         End Try
 
     End Function
-    Private Sub ImprimeGravaLinha(ByRef pLinha As String, ByVal pParametrosImpressao As String)
+    Private Sub ImprimeGravaLinha(ByRef pLinha As String, Optional ByVal pParametrosImpressao As String = "")
 
         'funcao responsavel por gravar ou imprimir linha de arquivo
         'caso seja necessario efetuar inserts na tabela WEB...

@@ -45,7 +45,7 @@ Public Class clrComprovanteEletronico
             sbbButtonBar.Buttons("Gera").Enabled = False
             glfIdPrimeiraVez = True
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -57,7 +57,7 @@ Public Class clrComprovanteEletronico
                 sbbButtonBar_Limpa()
             End If
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -65,7 +65,7 @@ Public Class clrComprovanteEletronico
 
         Try
 
-            VB6.Screen.MousePointer = VB6.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
 
             ' If the reference year is the current year, the previous year is proposed. An earlier
@@ -89,11 +89,11 @@ Public Class clrComprovanteEletronico
             sbbButtonBar.Buttons.Item("Gera").Enabled = False
 
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
 
         Finally
 
-            VB6.Screen.MousePointer = VB6.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         End Try
 
@@ -108,7 +108,7 @@ Public Class clrComprovanteEletronico
                     Call cmdGera_Click()
             End Select
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -120,7 +120,7 @@ Public Class clrComprovanteEletronico
                 txtPSTDestino.Text = strPasta
             End If
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
         End Try
     End Sub
 
@@ -132,7 +132,7 @@ Public Class clrComprovanteEletronico
         Dim rec As DAORecordset = Nothing
         Try
 
-            VB6.Screen.MousePointer = VB6.MousePointerConstants.vbHourglass
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             ' These stay disabled during the run because DoEvents would otherwise let a second run
             ' or a folder change start halfway through.
@@ -186,7 +186,7 @@ Public Class clrComprovanteEletronico
             Do While Not rec.EOF
                 ' Lets the progress window's cancel button be processed. XML files written before
                 ' a cancel are kept.
-                DoEvents()
+                DoEvents6()
 
                 If glbInstanciaProgresso.BarraProgressoVisivel Then
                     If glbInstanciaProgresso.Cancelado Then
@@ -271,7 +271,7 @@ Public Class clrComprovanteEletronico
                 ' percentage.
                 glbInstanciaProgresso.MaxProcessValue = rec.RecordCount
                 Do While rec.EOF = False
-                    DoEvents()
+                    DoEvents6()
                     If glbInstanciaProgresso.BarraProgressoVisivel Then
                         If glbInstanciaProgresso.Cancelado Then
 
@@ -340,14 +340,14 @@ Public Class clrComprovanteEletronico
             End If
             Call supLimpaForm(Form)
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
             sbbButtonBar.Enabled = True
         Finally
             ' Runs on every exit, including errors and the early Exit Sub paths.
             If Not rec Is Nothing Then
                 rec.Close()
             End If
-            VB6.Screen.MousePointer = VB6.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Try
     End Sub
 
@@ -371,7 +371,7 @@ Public Class clrComprovanteEletronico
             sbbButtonBar.Buttons("Gera").Enabled = True
 
         Catch ex As Exception
-            supTrataErro(VB6.Err, Nothing)
+            supTrataErro(Err, Nothing)
         End Try
     End Sub
 

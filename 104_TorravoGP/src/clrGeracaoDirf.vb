@@ -16,6 +16,8 @@ Partial Public Class clrGeracaoDirf
     ''' </summary>
     Private Const FORMATO_VALOR_GERACAO As String = "#####0.00"
     Private Const FORMATO_QTMESES_GERACAO As String = "##0."
+    ''' <summary>The months of the glfVl arrays: 1 to 12 and the 13th salary.</summary>
+    Private Const glcMeses As Short = 13
 #End Region
 
 #Region "Variáveis"

@@ -20,7 +20,7 @@ Partial Public Class clrGeracaoRais
                           AND Year(dtcompetencia)  = {2}
                           AND MONTH(dtcompetencia) = {3}
                           AND tpCalculo IN(1,9) 
-                     GROUP BY tpCalculo ", PMatricula, pSqContrato, plocAnoBase, pUltMesRef), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                     GROUP BY tpCalculo ", PMatricula, pSqContrato, plocAnoBase, pUltMesRef), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 			' Grouping by tpCalculo leaves 0, 1 or 2 rows. The result is True when neither type or
 			' both types 1 and 9 exist in the month.
 			RescisaoTransitaFolhaMensal = rsLocal.RecordCount <> 1
@@ -47,7 +47,7 @@ Partial Public Class clrGeracaoRais
                                               WHERE cdTopico = 18
                                            )
                            AND Year(dtcompetencia) = {2}
-                     ORDER BY dtcompetencia DESC ", PMatricula, pSqContrato, plocAnoBase), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                     ORDER BY dtcompetencia DESC ", PMatricula, pSqContrato, plocAnoBase), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 
 			If Not rsLocal.EOF Then
 				GetUltimoMesReferencia = rsLocal("mes").Value
@@ -77,7 +77,7 @@ Partial Public Class clrGeracaoRais
                                              WHERE cdTopico = 18
                                           ) 
                          AND YEAR(dtcompetencia)  = {2}
-                         AND MONTH(dtcompetencia) = {3}", PMatricula, pSqContrato, plocAnoBase, pUltMesRef), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                         AND MONTH(dtcompetencia) = {3}", PMatricula, pSqContrato, plocAnoBase, pUltMesRef), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 
 			If Not rsLocal.EOF Then
 				CalculaHorasSemanaisRescisao = rsLocal("HorasSemana").Value
@@ -122,7 +122,7 @@ Partial Public Class clrGeracaoRais
                           FROM RAISAcerto 
                          WHERE nrMatricula = {0}
                            AND sqContrato  = {1}
-                           AND dtAnoBase   = {2}", snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                           AND dtAnoBase   = {2}", snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 				If Not rsLocal.EOF Then
 					GetHorasSemanais = rsLocal("QtHorasSemana").Value
 				End If
@@ -155,7 +155,7 @@ Partial Public Class clrGeracaoRais
                                                WHERE cdtopico  = 18 
                                                  AND dtAnoBase = {7} 
                                             ) 
-                          GROUP BY tpCalculo  ", snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase, snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase, pUltimoMesReferencia, glfAnoBase), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                          GROUP BY tpCalculo  ", snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase, snpEmpregados("cdMatricula").Value, snpEmpregados("sqContrato").Value, glfAnoBase, pUltimoMesReferencia, glfAnoBase), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 
 				If Not rsLocal.EOF Then
 
@@ -231,7 +231,7 @@ Partial Public Class clrGeracaoRais
 			If Not SULibrary.modSUSQL.supCreateRecordset(String.Format("SELECT cdGrupoCboFuncao, CdCboFuncao 
                          FROM CargoFuncao
                         WHERE cdCargo  =   {0}
-                          AND cdFuncao = ""{1}""", snpEmpregados("cdCargo").Value, SULibrary.modSULIB.supDuplicaAspas(snpEmpregados("cdFuncaoCargo").Value)), 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                          AND cdFuncao = ""{1}""", snpEmpregados("cdCargo").Value, SULibrary.modSULIB.supDuplicaAspas(snpEmpregados("cdFuncaoCargo").Value)), 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 
 				If Not rsLocal.EOF Then
 
@@ -254,7 +254,7 @@ Partial Public Class clrGeracaoRais
 
 			If Not SULibrary.modSUSQL.supCreateRecordset("SELECT cdGrupoCboCargo, cdCboCargo 
                         FROM Cargo
-                       WHERE cdCargo = " & snpEmpregados("cdCargo").Value, 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
+                       WHERE cdCargo = " & snpEmpregados("cdCargo").Value, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, rsLocal) Then
 
 				If Not rsLocal.EOF Then
 
@@ -285,7 +285,7 @@ Partial Public Class clrGeracaoRais
 
 		If Not SULibrary.modSUSQL.supCreateRecordset("SELECT * 
                         FROM Escala 
-                       WHERE cdEscala = " & snpEmpregados("cdEscalaTrabalho").Value, 0, GP.Comum.modComum.glbDataBaseEmpresa, GP.Comum.modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, snpRaisErrosTMP) Then
+                       WHERE cdEscala = " & snpEmpregados("cdEscalaTrabalho").Value, 0, modComum.glbDataBaseEmpresa, modComum.glbDatabaseEmpresaODBC, 2, SULibrary.modSUSQL.glbPlataforma, snpRaisErrosTMP) Then
 
 			If Not snpRaisErrosTMP.EOF Then
 

@@ -3,7 +3,7 @@ Imports SULibrary
 #End Region
 
 Module modROTINASA
-    Public Sub DeletaComprovanteWEB(ByVal PnrAnoBase As Int16, ByVal pCdEmpresa As Int16, ByVal PcdPessoa As Double)
+    Public Sub DeletaComprovanteWEB(ByVal PnrAnoBase As Int16, ByVal pCdEmpresa As Int16, Optional ByVal PcdPessoa As Double = 0)
         Dim pSQL As String = ""
 
         If supLeLicencaModulos(5, False) = False Then Exit Sub

@@ -8,7 +8,7 @@ Imports GP.BasePagto
 Friend Class ISIOPEGeraClass
     Implements ISIOPEGera
 
-    Public Property COMPETENCIA As String
+    Public Property COMPETENCIA As String Implements ISIOPEGera.COMPETENCIA
         Set(pardtCompetencia As String)
 
         End Set
@@ -21,7 +21,7 @@ Friend Class ISIOPEGeraClass
 
     End Function
 
-    Public Property NOMEARQUIVO As String
+    Public Property NOMEARQUIVO As String Implements ISIOPEGera.NOMEARQUIVO
         Set(parnmArquivo As String)
 
         End Set
@@ -30,7 +30,7 @@ Friend Class ISIOPEGeraClass
         End Get
     End Property
 
-    Public Property nomeTabelaTemporaria As String
+    Public Property nomeTabelaTemporaria As String Implements ISIOPEGera.nomeTabelaTemporaria
         Set(parnmTabela As String)
 
         End Set

@@ -87,7 +87,7 @@ Friend Class clsSiope2021
 
 #Region "Métodos Públicos"
 
-    Public Property nomeTabelaTemporaria() As String
+    Public Property nomeTabelaTemporaria() As String Implements ISIOPEGera.nomeTabelaTemporaria
         Get
             nomeTabelaTemporaria = glfnmTabelaTemporaria
         End Get
@@ -95,7 +95,7 @@ Friend Class clsSiope2021
             glfnmTabelaTemporaria = Value
         End Set
     End Property
-    Public Property NOMEARQUIVO() As String
+    Public Property NOMEARQUIVO() As String Implements ISIOPEGera.NOMEARQUIVO
         Get
             NOMEARQUIVO = glfnmArquivo
         End Get
@@ -103,7 +103,7 @@ Friend Class clsSiope2021
             glfnmArquivo = Value
         End Set
     End Property
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISIOPEGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

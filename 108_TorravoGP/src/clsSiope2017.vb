@@ -98,7 +98,7 @@ Friend Class clsSiope2017
 
     End Function
 
-    Public Property nomeTabelaTemporaria As String
+    Public Property nomeTabelaTemporaria As String Implements ISIOPEGera.nomeTabelaTemporaria
         Get
             Return glfnmTabelaTemporaria
         End Get
@@ -107,7 +107,7 @@ Friend Class clsSiope2017
         End Set
     End Property
 
-    Public Property NOMEARQUIVO() As String
+    Public Property NOMEARQUIVO() As String Implements ISIOPEGera.NOMEARQUIVO
         Get
             NOMEARQUIVO = glfnmArquivo
         End Get
@@ -116,7 +116,7 @@ Friend Class clsSiope2017
         End Set
     End Property
 
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISIOPEGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

@@ -75,7 +75,7 @@ Friend Class clsSiope2018 : Implements ISIOPEGera
     Private locSalvaCaminho As String = ""
 
     Private locTabelaDespesas As String = ""
-    Public Property nomeTabelaTemporaria As String
+    Public Property nomeTabelaTemporaria As String Implements ISIOPEGera.nomeTabelaTemporaria
         Get
             nomeTabelaTemporaria = glfnmTabelaTemporaria
         End Get
@@ -84,7 +84,7 @@ Friend Class clsSiope2018 : Implements ISIOPEGera
         End Set
     End Property
 
-    Public Property NOMEARQUIVO As String
+    Public Property NOMEARQUIVO As String Implements ISIOPEGera.NOMEARQUIVO
         Get
             NOMEARQUIVO = glfnmArquivo
         End Get
@@ -93,7 +93,7 @@ Friend Class clsSiope2018 : Implements ISIOPEGera
         End Set
     End Property
 
-    Public Property COMPETENCIA As String
+    Public Property COMPETENCIA As String Implements ISIOPEGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

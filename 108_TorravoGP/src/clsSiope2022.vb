@@ -85,7 +85,7 @@ Friend Class clsSiope2022
     Private locSalvaCaminho As String = ""
     Private locTabelaDespesas As String = ""
 
-    Public Property nomeTabelaTemporaria() As String
+    Public Property nomeTabelaTemporaria() As String Implements ISIOPEGera.nomeTabelaTemporaria
         Get
             nomeTabelaTemporaria = glfnmTabelaTemporaria
         End Get
@@ -94,7 +94,7 @@ Friend Class clsSiope2022
         End Set
     End Property
 
-    Public Property NOMEARQUIVO() As String
+    Public Property NOMEARQUIVO() As String Implements ISIOPEGera.NOMEARQUIVO
         Get
             NOMEARQUIVO = glfnmArquivo
         End Get
@@ -103,7 +103,7 @@ Friend Class clsSiope2022
         End Set
     End Property
 
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISIOPEGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

@@ -141,8 +141,8 @@ Partial Friend Class frmSiprevGeraXML
                 ElementoOrgao = ConfigDoc.CriaElemento("dadosOrgao", Nothing, Orgao)
 
                 ' *** ESCREVE O ELEMENTO DO ÓRGÃO ***
-                ConfigDoc.CriaAtributo(ElementoOrgao, "nome", Left(Trim(BuscaDescricao("SiprevCargos", snpWork("cdPoder").Value, "cdPoderOrgao", "dsOrgao", "")), 100))
-                ConfigDoc.CriaAtributo(ElementoOrgao, "razaoSocial", Left(Trim(BuscaDescricao("SiprevCargos", snpWork("cdPoder").Value, "cdPoderOrgao", "dsOrgao", "")), 100))
+                ConfigDoc.CriaAtributo(ElementoOrgao, "nome", Strings.Left(Trim(BuscaDescricao("SiprevCargos", snpWork("cdPoder").Value, "cdPoderOrgao", "dsOrgao", "")), 100))
+                ConfigDoc.CriaAtributo(ElementoOrgao, "razaoSocial", Strings.Left(Trim(BuscaDescricao("SiprevCargos", snpWork("cdPoder").Value, "cdPoderOrgao", "dsOrgao", "")), 100))
                 ConfigDoc.CriaAtributo(ElementoOrgao, "cnpj", snpWork("nrInscricao").Value)
 
                 glbSQL = "SELECT top 1 cdTipoEmpresaTS  from SiprevTipoEmpresaTS where dsTipoSErvico = 'S'"
@@ -166,8 +166,8 @@ Partial Friend Class frmSiprevGeraXML
                     ' "11" and telefone "32345678", and any other length writes no telefone
                     ' attribute.
                     If VB6Methods.Len6(glbSnapShot("nrFone").Value) = 10 Then   ' Se digitado com DDD 40010101
-                        ConfigDoc.CriaAtributo(ElementoOrgao, "dddTelefone", Left(glbSnapShot("nrFone").Value, 2))           ' 40
-                        ConfigDoc.CriaAtributo(ElementoOrgao, "telefone", Right(glbSnapShot("nrFone").Value, 8)) ' 10101010
+                        ConfigDoc.CriaAtributo(ElementoOrgao, "dddTelefone", Strings.Left(glbSnapShot("nrFone").Value, 2))           ' 40
+                        ConfigDoc.CriaAtributo(ElementoOrgao, "telefone", Strings.Right(glbSnapShot("nrFone").Value, 8)) ' 10101010
                     ElseIf VB6Methods.Len6(glbSnapShot("nrFone").Value) = 8 Then        ' Se sem
                         ConfigDoc.CriaAtributo(ElementoOrgao, "telefone", glbSnapShot("nrFone").Value)     ' 10101010 
                     End If
@@ -177,12 +177,12 @@ Partial Friend Class frmSiprevGeraXML
                     ' Any non-empty fax is cut to its last 8 characters, so a leading area code is
                     ' dropped. "1132345679" gives "32345679".
                     If VB6Methods.Len6(glbSnapShot("nrFoneFax").Value) <> 0 Then
-                        ConfigDoc.CriaAtributo(ElementoOrgao, "fax", Right(glbSnapShot("nrFoneFax").Value, 8))
+                        ConfigDoc.CriaAtributo(ElementoOrgao, "fax", Strings.Right(glbSnapShot("nrFoneFax").Value, 8))
                     ElseIf VB6Methods.Len6(glbSnapShot("nrFone").Value) = 8 Then
                         ConfigDoc.CriaAtributo(ElementoOrgao, "telefone", glbSnapShot("nrFoneFax").Value)     ' 10101010 
                     End If
                     ' The email is trimmed and then cut to 40 characters.
-                    ConfigDoc.CriaAtributo(ElementoOrgao, "email", Left(Trim(glbSnapShot("email").Value), 40))
+                    ConfigDoc.CriaAtributo(ElementoOrgao, "email", Strings.Left(Trim(glbSnapShot("email").Value), 40))
 
 
                 End If
@@ -222,25 +222,25 @@ Partial Friend Class frmSiprevGeraXML
                         If Not supCreateRecordset(glbSQL, False, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenForwardOnly, glbPlataforma) Then Exit Function
                         If glbSnapShot.EOF = False Then
                             ElementoEndereco = ConfigDoc.CriaElemento("endereco", Nothing, ElementoOrgao)
-                            ConfigDoc.CriaAtributo(ElementoEndereco, "logradouro", Left(Trim(glbSnapShot("dsEndereco").Value), 40))
+                            ConfigDoc.CriaAtributo(ElementoEndereco, "logradouro", Strings.Left(Trim(glbSnapShot("dsEndereco").Value), 40))
                             ConfigDoc.CriaAtributo(ElementoEndereco, "numero", glbSnapShot("nrEndereco").Value)
                             If Trim(glbSnapShot("dsComplemento").Value) <> "" Then
                                 ConfigDoc.CriaAtributo(ElementoEndereco, "complemento", glbSnapShot("dsComplemento").Value)
                             End If
 
-                            ConfigDoc.CriaAtributo(ElementoEndereco, "bairro", Left(glbSnapShot("NmBairro").Value, 30))
+                            ConfigDoc.CriaAtributo(ElementoEndereco, "bairro", Strings.Left(glbSnapShot("NmBairro").Value, 30))
                             If Val(glbSnapShot("cdCep").Value) > 0 Then
                                 ConfigDoc.CriaAtributo(ElementoEndereco, "cep", glbSnapShot("cdCep").Value)
                             End If
                             ' municipio is the UF code followed by the first four characters of
                             ' the municipality code. For example, UF "35" with municipality
                             ' "50308" gives "355030".
-                            ConfigDoc.CriaAtributo(ElementoEndereco, "municipio", glbSnapShot("cdUF").Value & Left(glbSnapShot("cdMunicipio").Value, 4))
+                            ConfigDoc.CriaAtributo(ElementoEndereco, "municipio", glbSnapShot("cdUF").Value & Strings.Left(glbSnapShot("cdMunicipio").Value, 4))
                             glbSnapShot.Close()
                         End If
                     Else
                         ElementoEndereco = ConfigDoc.CriaElemento("endereco", Nothing, ElementoOrgao)
-                        ConfigDoc.CriaAtributo(ElementoEndereco, "logradouro", Left(Trim(glbSnapShot("dsEndereco").Value), 40))
+                        ConfigDoc.CriaAtributo(ElementoEndereco, "logradouro", Strings.Left(Trim(glbSnapShot("dsEndereco").Value), 40))
                         ConfigDoc.CriaAtributo(ElementoEndereco, "numero", glbSnapShot("nrEndereco").Value)
                         If Trim(glbSnapShot("dsComplemento").Value) <> "" Then
                             ConfigDoc.CriaAtributo(ElementoEndereco, "complemento", glbSnapShot("dsComplemento").Value)
@@ -250,7 +250,7 @@ Partial Friend Class frmSiprevGeraXML
                         If Val(glbSnapShot("cdCep").Value) > 0 Then
                             ConfigDoc.CriaAtributo(ElementoEndereco, "cep", glbSnapShot("cdCep").Value)
                         End If
-                        ConfigDoc.CriaAtributo(ElementoEndereco, "municipio", glbSnapShot("cdUF").Value & Left(glbSnapShot("cdMunicipio").Value, 4))
+                        ConfigDoc.CriaAtributo(ElementoEndereco, "municipio", glbSnapShot("cdUF").Value & Strings.Left(glbSnapShot("cdMunicipio").Value, 4))
                     End If
                 End If
 
@@ -311,18 +311,18 @@ Partial Friend Class frmSiprevGeraXML
                     ' gets the same representative.
                     If glbSnapShot.EOF = False Then
                         ElementoRepresentanteLegal = ConfigDoc.CriaElemento("representanteLegal", Nothing, ElementoUnidadeGestora)
-                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "nome", Left(Trim(glbSnapShot("nmResponsavel").Value), 50))
+                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "nome", Strings.Left(Trim(glbSnapShot("nmResponsavel").Value), 50))
                         ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "numeroCPF", glbSnapShot("nrCPF").Value)
                         ' The position is found in two steps: the responsible person's
                         ' registration gives cdCargo in Funcionario, and cdCargo gives dsCargo in
                         ' arqCargo. The result is cut to 50 characters.
-                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "cargo", Left(Trim(BuscaDescricao(arqCargo, BuscaDescricao("Funcionario", glbSnapShot("cdMatriculaResp").Value, "cdMatricula", "cdCargo", ""), "cdCArgo", "dsCargo", "")), 50))
+                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "cargo", Strings.Left(Trim(BuscaDescricao(arqCargo, BuscaDescricao("Funcionario", glbSnapShot("cdMatriculaResp").Value, "cdMatricula", "cdCargo", ""), "cdCArgo", "dsCargo", "")), 50))
 
                         ' Phone and area code are cut to 8 and 2 characters, and email to 40,
                         ' without checking their lengths.
-                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "telefone", Left(Trim(glbSnapShot("nrFoneRespons").Value), 8))
-                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "dddTelefone", Left(Trim(glbSnapShot("nrDDDRespons").Value), 2))
-                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "email", Left(Trim(glbSnapShot("dsEmailRespons").Value), 40))
+                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "telefone", Strings.Left(Trim(glbSnapShot("nrFoneRespons").Value), 8))
+                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "dddTelefone", Strings.Left(Trim(glbSnapShot("nrDDDRespons").Value), 2))
+                        ConfigDoc.CriaAtributo(ElementoRepresentanteLegal, "email", Strings.Left(Trim(glbSnapShot("dsEmailRespons").Value), 40))
                     End If
                 End If
 
@@ -337,7 +337,7 @@ Partial Friend Class frmSiprevGeraXML
             Loop
 
             ' *** SALVA E DESTROI O DOCUMENTO XML ***
-            If Right(txtNMArquivo.Text, 1) = "\" Then
+            If Strings.Right(txtNMArquivo.Text, 1) = "\" Then
                 ' A backslash is added only when the path lacks one, so "C:\Saida" and "C:\Saida\"
                 ' both save to "C:\Saida\ORGAO.XML".
                 Call ConfigDoc.SalvaDocumento(txtNMArquivo.Text & "ORGAO.XML")

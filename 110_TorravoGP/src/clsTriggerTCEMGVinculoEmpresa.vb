@@ -238,7 +238,7 @@ Partial Public Class clsTriggerTCEMGVinculoEmpresa
         End If
 
         ' The form is cleared first, so a contract without a row shows blank fields.
-        clsTriggerTCE_LimparForm()
+        ITriggerTCE_LimparForm()
 
         If glbSnapShot.EOF = False Then
 

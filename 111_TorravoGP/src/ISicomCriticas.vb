@@ -4,6 +4,16 @@ Imports VBLibrary
 <VB6AnnotationAttribute(UseClassSuffix:=True)>
 Interface ISicomCriticas
 
+    ''' <summary>The findings (CriticasImpeditivas, Criticas) that Inicializa starts and the report reads.</summary>
+    ReadOnly Property Container As clsContainer
+    ''' <summary>The layouts' numbers, as AdicionarCritica's parCdLayout takes them.</summary>
+    ReadOnly Property IDE As Short
+    ReadOnly Property PESSOA As Short
+    ReadOnly Property TEREM As Short
+    ReadOnly Property FLPGO As Short
+    ReadOnly Property RESPINF As Short
+    ReadOnly Property VIAP As Short
+    ReadOnly Property AFAST As Short
     Sub Inicializa()
     Sub AdicionarCriticaImpeditiva(parCdLayout As Short, parMemCritica As String)
     Sub AdicionarCritica(parCdLayout As Short, identificador As Object, parnmCampo As String, parMemCritica As String)

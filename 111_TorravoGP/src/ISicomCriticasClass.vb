@@ -8,7 +8,7 @@ Imports VBLibrary
 Class ISicomCriticasClass
     Implements ISicomCriticas
 
-    Public ReadOnly Property Container As clsContainer
+    Public ReadOnly Property Container As clsContainer Implements ISicomCriticas.Container
         Get
 
         End Get
@@ -17,27 +17,27 @@ Class ISicomCriticasClass
     ''' One read-only Short per layout name, the same type as the parCdLayout and parTipoLayout
     ''' arguments used below.
     ''' </summary>
-    Public ReadOnly Property IDE As Short
+    Public ReadOnly Property IDE As Short Implements ISicomCriticas.IDE
         Get
 
         End Get
     End Property
-    Public ReadOnly Property PESSOA As Short
+    Public ReadOnly Property PESSOA As Short Implements ISicomCriticas.PESSOA
         Get
 
         End Get
     End Property
-    Public ReadOnly Property TEREM As Short
+    Public ReadOnly Property TEREM As Short Implements ISicomCriticas.TEREM
         Get
 
         End Get
     End Property
-    Public ReadOnly Property FLPGO As Short
+    Public ReadOnly Property FLPGO As Short Implements ISicomCriticas.FLPGO
         Get
 
         End Get
     End Property
-    Public ReadOnly Property RESPINF As Short
+    Public ReadOnly Property RESPINF As Short Implements ISicomCriticas.RESPINF
         Get
 
         End Get
@@ -57,12 +57,12 @@ Class ISicomCriticasClass
 
         End Get
     End Property
-    Public ReadOnly Property VIAP As Short
+    Public ReadOnly Property VIAP As Short Implements ISicomCriticas.VIAP
         Get
 
         End Get
     End Property
-    Public ReadOnly Property AFAST As Short
+    Public ReadOnly Property AFAST As Short Implements ISicomCriticas.AFAST
         Get
 
         End Get

@@ -3,6 +3,9 @@ Imports VBLibrary
 <VB6AnnotationAttribute(UseClassSuffix:=True)>
 Interface ISicomGera
 
+    ''' <summary>The competence (dd/mm/yyyy) the copy and the generation work on.</summary>
+    Property COMPETENCIA As String
+
     Function CopiaDadosCompetenciaAnterior() As Boolean
 
     ''' <summary>

@@ -15,7 +15,7 @@ Class ISicomGeraClass
     ''' <summary>
     ''' The competence is held as a String, not a Date.
     ''' </summary>
-    Property COMPETENCIA As String
+    Property COMPETENCIA As String Implements ISicomGera.COMPETENCIA
         Get
 
         End Get

@@ -100,7 +100,7 @@ Partial Friend Class clsSicom2017
         End Set
     End Property
 
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             Return glfdtCompetencia
         End Get

@@ -766,7 +766,7 @@ Friend Class clsSicom2018
         End Set
     End Property
 
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             Return glfdtCompetencia
         End Get

@@ -697,7 +697,7 @@ Friend Class clsSicom2019
     ''' Competence as a date string for the first day of the month. The FLPGO header and detail
     ''' derive the month's first and last day from it.
     ''' </summary>
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             Return glfdtCompetencia
         End Get

@@ -388,7 +388,7 @@ Partial Class clsSicom2020
     End Property
 
 
-    Property COMPETENCIA() As String
+    Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             Return glfdtCompetencia
         End Get

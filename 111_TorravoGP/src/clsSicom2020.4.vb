@@ -35,7 +35,7 @@ Partial Friend Class clsSicom2020
         Dim lfNmTabelaHeader As String = parnmTabela + "_HEADER"
         Dim lfNmTabelaDetalhe As String = parnmTabela + "_DETALHE"
 
-        Dim GerarMatricula As New TceMG.Sicom.Negocio.GeradorMatricula
+        Dim GerarMatricula As New GeradorMatricula
 
         ' The work tables are created and then filled, in this order. The select below joins both
         ' of them.

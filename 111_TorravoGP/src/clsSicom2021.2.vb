@@ -353,7 +353,7 @@ Partial Friend Class clsSicom2021
     End Property
 
     '===============================================================================================================
-    Property COMPETENCIA() As String
+    Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

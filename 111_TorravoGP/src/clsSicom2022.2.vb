@@ -386,7 +386,7 @@ Partial Friend Class clsSicom2022
         End Set
     End Property
 
-    Public Property COMPETENCIA() As String
+    Public Property COMPETENCIA() As String Implements ISicomGera.COMPETENCIA
         Get
             COMPETENCIA = glfdtCompetencia
         End Get

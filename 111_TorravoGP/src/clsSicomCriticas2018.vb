@@ -30,37 +30,37 @@ Friend Class clsSicomCriticas2018
 		
 	End Sub
 	
-	Public ReadOnly Property Container() As SULibrary.clsContainer
+	Public ReadOnly Property Container() As SULibrary.clsContainer Implements ISicomCriticas.Container
 		Get
 			Container = containerXML
 		End Get
 	End Property
 	
-	Public ReadOnly Property IDE() As Short
+	Public ReadOnly Property IDE() As Short Implements ISicomCriticas.IDE
 		Get
 			IDE = FIELD_IDE
 		End Get
 	End Property
 	
-	Public ReadOnly Property PESSOA() As Short
+	Public ReadOnly Property PESSOA() As Short Implements ISicomCriticas.PESSOA
 		Get
 			PESSOA = FIELD_PESSOA
 		End Get
 	End Property
 	
-	Public ReadOnly Property TEREM() As Short
+	Public ReadOnly Property TEREM() As Short Implements ISicomCriticas.TEREM
 		Get
 			TEREM = FIELD_TEREM
 		End Get
 	End Property
 	
-	Public ReadOnly Property FLPGO() As Short
+	Public ReadOnly Property FLPGO() As Short Implements ISicomCriticas.FLPGO
 		Get
 			FLPGO = FIELD_FLPGO
 		End Get
 	End Property
 	
-	Public ReadOnly Property RESPINF() As Short
+	Public ReadOnly Property RESPINF() As Short Implements ISicomCriticas.RESPINF
 		Get
 			RESPINF = FIELD_RESPINF
 		End Get
@@ -83,13 +83,13 @@ Friend Class clsSicomCriticas2018
         End Get
     End Property
 
-    Public ReadOnly Property VIAP As Short
+    Public ReadOnly Property VIAP As Short Implements ISicomCriticas.VIAP
         Get
             Return FIELD_VIAP
         End Get
     End Property
 
-    Public ReadOnly Property AFAST As Short
+    Public ReadOnly Property AFAST As Short Implements ISicomCriticas.AFAST
         Get
             Return FIELD_AFAST
         End Get

@@ -31,7 +31,7 @@ Friend Class clsSicomCriticas2020
     'Mapear criticas de cada modulo do Layout
     ''-------------------------------------------
 
-    Public ReadOnly Property Container() As clsContainer
+    Public ReadOnly Property Container() As clsContainer Implements ISicomCriticas.Container
         Get
             Container = containerXML
         End Get
@@ -41,27 +41,27 @@ Friend Class clsSicomCriticas2020
     ''' Section codes stay 0 until Inicializa assigns them. Before that, every section lookup uses
     ''' code 0.
     ''' </summary>
-    ReadOnly Property IDE() As Short
+    ReadOnly Property IDE() As Short Implements ISicomCriticas.IDE
         Get
             IDE = FIELD_IDE
         End Get
     End Property
-    ReadOnly Property PESSOA() As Short
+    ReadOnly Property PESSOA() As Short Implements ISicomCriticas.PESSOA
         Get
             PESSOA = FIELD_PESSOA
         End Get
     End Property
-    ReadOnly Property TEREM() As Short
+    ReadOnly Property TEREM() As Short Implements ISicomCriticas.TEREM
         Get
             TEREM = FIELD_TEREM
         End Get
     End Property
-    ReadOnly Property FLPGO() As Short
+    ReadOnly Property FLPGO() As Short Implements ISicomCriticas.FLPGO
         Get
             FLPGO = FIELD_FLPGO
         End Get
     End Property
-    ReadOnly Property RESPINF() As Short
+    ReadOnly Property RESPINF() As Short Implements ISicomCriticas.RESPINF
         Get
             RESPINF = FIELD_RESPINF
         End Get
@@ -81,12 +81,12 @@ Friend Class clsSicomCriticas2020
             VERBAS = FIELD_VERBAS
         End Get
     End Property
-    ReadOnly Property VIAP() As Short
+    ReadOnly Property VIAP() As Short Implements ISicomCriticas.VIAP
         Get
             VIAP = FIELD_VIAP
         End Get
     End Property
-    ReadOnly Property AFAST() As Short
+    ReadOnly Property AFAST() As Short Implements ISicomCriticas.AFAST
         Get
             AFAST = FIELD_AFAST
         End Get

@@ -39,37 +39,37 @@ Friend Class clsSicomCriticas2021
         Me.parDataCompetenciaFinal = parDataCompetenciaFinal
     End Sub
 
-    Public ReadOnly Property Container() As clsContainer
+    Public ReadOnly Property Container() As clsContainer Implements ISicomCriticas.Container
         Get
             Return containerXML
         End Get
     End Property
 
-    Public ReadOnly Property IDE() As Short
+    Public ReadOnly Property IDE() As Short Implements ISicomCriticas.IDE
         Get
             Return FIELD_IDE
         End Get
     End Property
 
-    Public ReadOnly Property PESSOA() As Short
+    Public ReadOnly Property PESSOA() As Short Implements ISicomCriticas.PESSOA
         Get
             Return FIELD_PESSOA
         End Get
     End Property
 
-    Public ReadOnly Property TEREM() As Short
+    Public ReadOnly Property TEREM() As Short Implements ISicomCriticas.TEREM
         Get
             Return FIELD_TEREM
         End Get
     End Property
 
-    Public ReadOnly Property FLPGO() As Short
+    Public ReadOnly Property FLPGO() As Short Implements ISicomCriticas.FLPGO
         Get
             Return FIELD_FLPGO
         End Get
     End Property
 
-    Public ReadOnly Property RESPINF() As Short
+    Public ReadOnly Property RESPINF() As Short Implements ISicomCriticas.RESPINF
         Get
             Return FIELD_RESPINF
         End Get
@@ -93,13 +93,13 @@ Friend Class clsSicomCriticas2021
         End Get
     End Property
 
-    Public ReadOnly Property VIAP() As Short
+    Public ReadOnly Property VIAP() As Short Implements ISicomCriticas.VIAP
         Get
             Return FIELD_VIAP
         End Get
     End Property
 
-    Public ReadOnly Property AFAST() As Short
+    Public ReadOnly Property AFAST() As Short Implements ISicomCriticas.AFAST
         Get
             Return FIELD_AFAST
         End Get
