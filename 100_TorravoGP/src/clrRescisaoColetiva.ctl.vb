@@ -279,6 +279,11 @@ TrataErro:
         End If
 
     End Sub
+    ''' <summary>Closes the screen (Form_Load defers it until Load has returned).</summary>
+    Private Sub FechaFormulario()
+        Me.Form.Close()
+    End Sub
+
     Public Sub Form_Load() 'subrotina e principal quando abre a tela
         On Error GoTo TrataErro
         ' The screen will not open while frmCalculoRescisao is open. BeginInvoke waits until Load
@@ -286,7 +291,7 @@ TrataErro:
         If FormularioAberto(Of frmCalculoRescisao)() IsNot Nothing Then
             supSMsgBox("É necessário fechar a funcionalidade Cálculo da Rescisão.", MsgBoxStyle.Exclamation)
             If supAmbienteDesktop() Then
-                Me.Form.BeginInvoke(Sub() Me.Form.Close())
+                Me.Form.BeginInvoke(New MethodInvoker(AddressOf FechaFormulario))
             End If
             Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
             Exit Sub

@@ -283,7 +283,7 @@ ErrorHandler:
 		End If
 		
 		'Controle de Foco em Tela
-		ajustaPropriedadesPadrao(frmClrGeracaoCaged42)
+		ajustaPropriedadesPadrao(Me.Form)
 		
 		glbContextIDFuncao = 117000
 		glbSQL = "Select TOP 1 * from InstalacaoBiro"

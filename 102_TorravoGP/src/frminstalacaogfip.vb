@@ -120,7 +120,7 @@ Partial Public Class frminstalacaogfip
         Try
             ' Clears any selection left by the mouse release, leaving only the caret in the
             ' percentage field.
-            txtPcIsencaoFilantropia.TextBox.SelLength = 0
+            txtPcIsencaoFilantropia.TextBox.SelectionLength = 0
         Catch ex As Exception
             supTrataErro(Err, Nothing)
         End Try

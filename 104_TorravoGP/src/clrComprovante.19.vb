@@ -35,7 +35,7 @@ Inherits SUControlador
         ' From base year 2013 the XML statement is generated as well, and its failure aborts the
         ' whole statement.
         If Val(mskAnoBase.Text) >= 2013 Then
-            If Not GeraComprovanteRendimentosPagosXML(snpFuncionario.Bookmark) Then
+            If Not GeraComprovanteRendimentosPagosXML(VB6Support.ByteArrayToString6(snpFuncionario.Bookmark)) Then
                 GoTo TrataErro
             End If
         End If

@@ -457,12 +457,12 @@ Partial Public Class clrEscala
             ' Copy pen draws the given color as is, regardless of what is already on the picture.
             Fig0.DrawMode = VBRUN.DrawModeConstants.vbCopyPen
             For x = 1 To 6
-                Fig0.Line(VBRUN.GraphicsOptions.None, x, 0, x, 6, Color.DarkGray)
+                Fig0.Line(VBRUN.GraphicsOptions.None, x, 0, x, 6, ToOleColor6(Color.DarkGray))
             Next x
 
             '-- linhas horizontais
             For Y = 1 To 5
-                Fig0.Line(VBRUN.GraphicsOptions.None, 0, Y, 7, Y, Color.DarkGray)
+                Fig0.Line(VBRUN.GraphicsOptions.None, 0, Y, 7, Y, ToOleColor6(Color.DarkGray))
             Next Y
         End If
 

@@ -343,7 +343,7 @@ Trata_Erro:
         Dim lcSQL As String = ""
         On Error GoTo Trata_Erro
 
-        If Trim(txtdsVinculoEmpregaticio.Text) = "" Then
+        If Strings.Trim(txtdsVinculoEmpregaticio.Text) = "" Then
             Call supVoltaCampo(txtdsVinculoEmpregaticio)
             Exit Sub
         End If
@@ -608,7 +608,7 @@ Trata_Erro:
             Call eSocial_LogParametrosCalculo_Grava("Vículo da Empresa", "INC VINCULOEMPREGATICIO - cdVinculoEmpregaticio = " & Me.mskcdVinculoEmpregaticio.Text & " DsVinculoEmpregaticio  : " & Me.txtdsVinculoEmpregaticio.Text)
         Else
             lcSQL = "UPDATE VinculoEmpregaticio SET "
-            lcSQL &= "DsVinculoEmpregaticio = '" & Replace(Me.txtdsVinculoEmpregaticio.Text, "'", "''") & "', "
+            lcSQL &= "DsVinculoEmpregaticio = '" & Strings.Replace(Me.txtdsVinculoEmpregaticio.Text, "'", "''") & "', "
             If cboInFGTS.ListIndex = 0 Then
                 lcSQL &= "InFGTS = '1', "
             ElseIf cboInFGTS.ListIndex = 1 Then
@@ -672,7 +672,7 @@ Trata_Erro:
         ' ---------------------------------------------------
         ' Se valor do campo alterado faz retornar org. quebra
         ' ---------------------------------------------------
-        If Trim(LocDsVinculoEmpregaticio) <> Trim(txtdsVinculoEmpregaticio.Text) Then
+        If Strings.Trim(LocDsVinculoEmpregaticio) <> Strings.Trim(txtdsVinculoEmpregaticio.Text) Then
             Call AtualizaOrganogramaQuebra("VinculoEmpregaticio")
         End If
 
@@ -1161,7 +1161,7 @@ Trata_Erro:
 
         Call LeituraCategoriaTrabalhador()
 
-        If Trim(MskCdCategoria.Description) = "" Then
+        If Strings.Trim(MskCdCategoria.Description) = "" Then
             Call supSMsgBox("Categoria do Trabalhador não cadastrada.", vbOKOnly + vbExclamation)
             Call supVoltaCampo(MskCdCategoria)
         End If
