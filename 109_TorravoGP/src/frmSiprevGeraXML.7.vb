@@ -24,7 +24,7 @@ Partial Friend Class frmSiprevGeraXML
             dadosSelecaoFuncionario.inMostraFuncao.Value = "S"
 
 
-            dadosSelecaoFuncionario.inSituacaoFuncional(SituaçãoFuncional.Alocado) = True
+            dadosSelecaoFuncionario.inSituacaoFuncional(SituacaoFuncional.Ativo) = True
 
             ' The result stays False on every early exit or exception and becomes True only after
             ' the recordset opens.
