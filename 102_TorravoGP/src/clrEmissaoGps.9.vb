@@ -139,7 +139,7 @@ Partial Public Class clrEmissaoGps
             ' The report is opened only once and reused for every later pending slip, through
             ' locAbriuRelatorio.
             If locAbriuRelatorio = False Then
-                If supInicializaRelatorio(pdHI:=174, pdSQL:="<@<SR>@>") = False Then
+                If supInicializaRelatorio(parCdRelatorio:=174, parParametros:="<@<SR>@>") = False Then
                     GoTo L0
                 End If
                 locAbriuRelatorio = True
@@ -157,12 +157,12 @@ Partial Public Class clrEmissaoGps
 
 
         glbSQL = glbSQL & " order by Lotacao.CdLotacao"
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                     pdDatabase:=glbDataBaseEmpresa, _
-                     pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                     pdTipoRecord:=dbOpenDynaset, _
-                     pdPlataforma:=glbPlataforma, _
-                     pdRecordset:=snpControleQuebra) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                     Banco:=glbDataBaseEmpresa, _
+                     BancoODBC:=glbDatabaseEmpresaODBC, _
+                     TipoRecordset:=dbOpenDynaset, _
+                     Plataforma:=glbPlataforma, _
+                     snpResult:=snpControleQuebra) Then
 
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
@@ -239,7 +239,7 @@ L0:
         ' glbSQL is reused here only as a text buffer for the job line.
         glbSQL = parCdCargo & " - " & parDsCargo
 
-        supImprimeLinha(pdValor:=glbSQL, pdFlag:="<N>")
+        supImprimeLinha(parLinha:=glbSQL, parFormato:="<N>")
 
         supImprimeLinha()
 
@@ -256,7 +256,7 @@ L0:
             glbSQL = String6(locTabNiveis(locContador).Nivel, " ") & _
                     locTabNiveis(locContador).nome
 
-            supImprimeLinha(pdValor:=glbSQL, pdFlag:="<N>")
+            supImprimeLinha(parLinha:=glbSQL, parFormato:="<N>")
         Next
 
 
@@ -294,11 +294,11 @@ L0:
             End If
 
 
-            supImprimeLinha(pdValor:=locTabNiveis(Nivel).nome, _
-                        pdFlag:="<CR>")
+            supImprimeLinha(parLinha:=locTabNiveis(Nivel).nome, _
+                        parFormato:="<CR>")
 
             ' The count sits at column 62, after 61 spaces, in a four-character field.
-            supImprimeLinha(pdValor:=String6(61, " ") _
+            supImprimeLinha(parLinha:=String6(61, " ") _
                     & "Quantidade de Funcionarios: " & _
                     Format6(locTabNiveis(Nivel).reglidos, "@@@@"))
 
@@ -337,12 +337,12 @@ L0:
 
         glbSQL = glbSQL & " AND NrInscricao = " & CDbl(locInscricaoTom)
 
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                        pdDatabase:=glbDataBaseEmpresa, _
-                        pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                        pdTipoRecord:=dbOpenDynaset, _
-                        pdPlataforma:=glbPlataforma, _
-                        pdRecordset:=snpFPASTomador) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                        Banco:=glbDataBaseEmpresa, _
+                        BancoODBC:=glbDatabaseEmpresaODBC, _
+                        TipoRecordset:=dbOpenDynaset, _
+                        Plataforma:=glbPlataforma, _
+                        snpResult:=snpFPASTomador) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -357,12 +357,12 @@ L0:
 
             glbSQL = glbSQL & " AND NrInscricao = " & 0
 
-            If Not supCreateRecordset(pdsql:=glbSQL, _
-                            pdDatabase:=glbDataBaseEmpresa, _
-                            pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                            pdTipoRecord:=dbOpenDynaset, _
-                            pdPlataforma:=glbPlataforma, _
-                            pdRecordset:=snpFPASTomador) Then
+            If Not supCreateRecordset(SQL:=glbSQL, _
+                            Banco:=glbDataBaseEmpresa, _
+                            BancoODBC:=glbDatabaseEmpresaODBC, _
+                            TipoRecordset:=dbOpenDynaset, _
+                            Plataforma:=glbPlataforma, _
+                            snpResult:=snpFPASTomador) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 Exit Sub
             End If
@@ -386,12 +386,12 @@ L0:
         'pegando os dados da Instalacao
         glbSQL = "SELECT * from InstalacaoGPS  "
 
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                     pdDatabase:=glbDataBaseEmpresa, _
-                     pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                     pdTipoRecord:=dbOpenDynaset, _
-                     pdPlataforma:=glbPlataforma, _
-                     pdRecordset:=SnpInstalGPS) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                     Banco:=glbDataBaseEmpresa, _
+                     BancoODBC:=glbDatabaseEmpresaODBC, _
+                     TipoRecordset:=dbOpenDynaset, _
+                     Plataforma:=glbPlataforma, _
+                     snpResult:=SnpInstalGPS) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -399,11 +399,11 @@ L0:
         ' Stays 0 when no absence reason is linked to the installation's cdverba.
         locCdAfastamentoMaternidade = 0
         glbSQL = "SELECT cdAfastamento FROM motivoAfastamentoIntervalo WHERE cdVerbaHorasDia = " & SnpInstalGPS("cdverba").Value
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                                pdDatabase:=glbDataBaseEmpresa, _
-                                pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                                pdTipoRecord:=dbOpenDynaset, _
-                                pdPlataforma:=glbPlataforma) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                                Banco:=glbDataBaseEmpresa, _
+                                BancoODBC:=glbDatabaseEmpresaODBC, _
+                                TipoRecordset:=dbOpenDynaset, _
+                                Plataforma:=glbPlataforma) Then
             Exit Sub
         End If
 
@@ -421,12 +421,12 @@ L0:
 
         glbSQL = glbSQL & " AND NrInscricao = " & CDbl(locInscricao)
 
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                        pdDatabase:=glbDataBaseEmpresa, _
-                        pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                        pdTipoRecord:=dbOpenDynaset, _
-                        pdPlataforma:=glbPlataforma, _
-                        pdRecordset:=SnpFPASEmpresa) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                        Banco:=glbDataBaseEmpresa, _
+                        BancoODBC:=glbDatabaseEmpresaODBC, _
+                        TipoRecordset:=dbOpenDynaset, _
+                        Plataforma:=glbPlataforma, _
+                        snpResult:=SnpFPASEmpresa) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -486,11 +486,11 @@ L0:
             ' supConverteNumeroFormatoAmericano before it is placed into the SQL text.
             glbSQL = glbSQL & " VlTotal > " & supConverteNumeroFormatoAmericano(Format6(SnpInstalGPS("vlLimite").Value, "0.00"))
 
-            If Not supCreateRecordset(pdsql:=glbSQL, _
-                            pdDatabase:=glbDataBaseEmpresa, _
-                            pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                            pdTipoRecord:=dbOpenSnapshot, _
-                            pdPlataforma:=glbPlataforma) Then
+            If Not supCreateRecordset(SQL:=glbSQL, _
+                            Banco:=glbDataBaseEmpresa, _
+                            BancoODBC:=glbDatabaseEmpresaODBC, _
+                            TipoRecordset:=dbOpenSnapshot, _
+                            Plataforma:=glbPlataforma) Then
                 Exit Sub
             End If
 
@@ -534,12 +534,12 @@ L0:
                 glbSQL = glbSQL & " AND NrInscricao = " & CDbl(locInscricaoTom)
             End If
 
-            If Not supCreateRecordset(pdsql:=glbSQL, _
-                                  pdDatabase:=glbDataBaseEmpresa, _
-                                  pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                                  pdTipoRecord:=dbOpenDynaset, _
-                                  pdPlataforma:=glbPlataforma, _
-                                  pdRecordset:=snpgpsPendente) Then
+            If Not supCreateRecordset(SQL:=glbSQL, _
+                                  Banco:=glbDataBaseEmpresa, _
+                                  BancoODBC:=glbDatabaseEmpresaODBC, _
+                                  TipoRecordset:=dbOpenDynaset, _
+                                  Plataforma:=glbPlataforma, _
+                                  snpResult:=snpgpsPendente) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 Exit Sub
             End If
@@ -577,11 +577,11 @@ L0:
                     glbSQL = glbSQL & " AND NrInscricao = " & CDbl(locInscricaoTom)
                 End If
 
-                If Not supCreateRecordset(pdsql:=glbSQL, _
-                                pdDatabase:=glbDataBaseEmpresa, _
-                                pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                                pdTipoRecord:=dbOpenSnapshot, _
-                                pdPlataforma:=glbPlataforma) Then
+                If Not supCreateRecordset(SQL:=glbSQL, _
+                                Banco:=glbDataBaseEmpresa, _
+                                BancoODBC:=glbDatabaseEmpresaODBC, _
+                                TipoRecordset:=dbOpenSnapshot, _
+                                Plataforma:=glbPlataforma) Then
 
                     Exit Sub
                 End If
@@ -609,11 +609,11 @@ REGISTROPENDENTEJAEMITIDO:
             glbSQL = glbSQL & " AND NrInscricao = " & CDbl(locInscricaoTom)
         End If
 
-        If Not supCreateRecordset(pdsql:=glbSQL, _
-                        pdDatabase:=glbDataBaseEmpresa, _
-                        pdODBCConnect:=glbDatabaseEmpresaODBC, _
-                        pdTipoRecord:=dbOpenSnapshot, _
-                        pdPlataforma:=glbPlataforma) Then
+        If Not supCreateRecordset(SQL:=glbSQL, _
+                        Banco:=glbDataBaseEmpresa, _
+                        BancoODBC:=glbDatabaseEmpresaODBC, _
+                        TipoRecordset:=dbOpenSnapshot, _
+                        Plataforma:=glbPlataforma) Then
             Exit Sub
         End If
 

@@ -46,7 +46,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
 
       ' -----------------------------------------------------------------------
       ' Cria o Recordset com os dados do próximo Pagamento
-      If supCreateRecordset(
+      If CriaRecordsetFormatado(
         "SELECT DISTINCT TOP 1 * " & vbNewLine &
         "                             FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
         "                            WHERE cdEntidade = {0}" & vbNewLine &
@@ -73,7 +73,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
         ' There is no payment on the typed date, so take the latest earlier date and the lowest
         ' sequence within it. With no valid date the filter is empty, so this finds nothing the
         ' first query missed.
-        If supCreateRecordset(
+        If CriaRecordsetFormatado(
           "SELECT DISTINCT TOP 1 * " & vbNewLine &
           "                             FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
           "                            WHERE cdEntidade = {0}" & vbNewLine &
@@ -96,7 +96,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
         snpPagamento.Close()
         ' The first payment of that date is the one already on screen, so move to the latest
         ' earlier date instead.
-        If supCreateRecordset(
+        If CriaRecordsetFormatado(
           "SELECT DISTINCT TOP 1 * " & vbNewLine &
           "                                 FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
           "                                WHERE cdEntidade = {0}" & vbNewLine &
@@ -201,7 +201,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
 
       ' -----------------------------------------------------------------------
       ' Cria o Recordset com os dados do próximo pagamento
-      If supCreateRecordset(
+      If CriaRecordsetFormatado(
         "SELECT DISTINCT TOP 1 * " & vbNewLine &
         "                            FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
         "                           WHERE cdEntidade = {0}" & vbNewLine &
@@ -231,7 +231,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
         snpPagamento.Close()
 
         ' There is no higher sequence on this date, so look for a payment dated after it.
-        If supCreateRecordset(
+        If CriaRecordsetFormatado(
           "SELECT DISTINCT TOP 1 * " & vbNewLine &
           "                             FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
           "                            WHERE cdEntidade = {0}" & vbNewLine &
@@ -325,7 +325,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
 
       ' -----------------------------------------------------------------------
       ' Cria o Recordset com os dados do próximo Pagamento
-      If supCreateRecordset(
+      If CriaRecordsetFormatado(
         "SELECT DISTINCT TOP 1 * " & vbNewLine &
         "                             FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
         "                            WHERE cdEntidade = {0}" & vbNewLine &
@@ -350,7 +350,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
         snpPagamento.Close()
 
         ' Earliest date after the typed one, with the highest sequence within it.
-        If supCreateRecordset(
+        If CriaRecordsetFormatado(
           "SELECT DISTINCT TOP 1 * " & vbNewLine &
           "                             FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
           "                            WHERE cdEntidade = {0}" & vbNewLine &
@@ -370,7 +370,7 @@ Partial Public Class clrEntidadeExternaPagtoDirf
       ElseIf (Val(Me.msksqPagamento.Text) = snpPagamento.Fields("sqPagamento").Value) Then
         ' -----------------------------------------------------------------------
         ' Procura o próximo elemento
-        If supCreateRecordset(
+        If CriaRecordsetFormatado(
           "SELECT DISTINCT TOP 1 * " & vbNewLine &
           "                                 FROM ENTIDADEEXTERNAPAGAMENTOOUTROS " & vbNewLine &
           "                                WHERE cdEntidade = {0}" & vbNewLine &
@@ -507,5 +507,14 @@ Partial Public Class clrEntidadeExternaPagtoDirf
     End Try
 
   End Sub
+
+  ''' <summary>
+  ''' Opens a query whose {0}, {1}, ... are filled with parValores (String.Format), with its database, connect,
+  ''' platform, kind and recordset in the order this screen's navigation passes them.
+  ''' </summary>
+  Private Function CriaRecordsetFormatado(ByVal parSQL As String, ByVal parBanco As Object, ByVal parBancoODBC As Object, ByVal parPlataforma As Object,
+                                          ByVal parTipo As TipoRecordset, ByRef parRecordset As DAORecordset, ByVal ParamArray parValores() As Object) As Boolean
+    Return supCreateRecordset(String.Format(parSQL, parValores), 0, parBanco, parBancoODBC, parTipo, parPlataforma, parRecordset)
+  End Function
 
 End Class

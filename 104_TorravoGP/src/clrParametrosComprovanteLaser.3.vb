@@ -216,7 +216,7 @@ Partial Public Class clrParametrosComprovanteLaser
                                         ' placed in glbItemSelect before the call and read back
                                         ' from it afterwards.
                                         modROTINASGP.TrocaCaracteres(" ", "_")
-                                        glbItemSelect = SULibrary.modSULIB.glbGenericas.RetiraAcentuacao(CStr(glbItemSelect))
+                                        glbItemSelect = glbGenericas.RetiraAcentuacao(CStr(glbItemSelect))
                                         ' Each name is followed by the separator, so the line ends
                                         ' with one. For example, NOME and CPF with ";" give
                                         ' "NOME;CPF;".
@@ -251,7 +251,7 @@ Partial Public Class clrParametrosComprovanteLaser
                             glbParametro = glfRegistro
                             modGPLIB.TiraEnter()
                             glfRegistro = glbParametro
-                            glfRegistro = SULibrary.modSULIB.glbGenericas.RetiraAcentuacao(glfRegistro)
+                            glfRegistro = glbGenericas.RetiraAcentuacao(glfRegistro)
                             FilePrintLine6(glfNumeroArquivoDestino, glfRegistro)
                             FileClose6(glfNumeroArquivoDestino)
                             glbArqErrosAberto = False

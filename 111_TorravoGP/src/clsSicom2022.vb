@@ -217,7 +217,7 @@ Partial Class clsSicom2022
         ' GRAUDEPENDENCIA_TCE is read from the database named in the main connection. The
         ' unqualified GrauDependencia join resolves in the database of the connection that runs
         ' the insert.
-        Dim NomeBDPessoal As String = SULibrary.modSULIB.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
+        Dim NomeBDPessoal As String = SULibrary.modSUSQL.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
 
         SQL = "Select cdEmpresa,nmFisicoDB From ROLEMPRESAS"
         DataCompetencia = VB6Methods.Format6(glfdtCompetencia, "MM-DD-YYYY", 0, 0)
