@@ -162,7 +162,7 @@ Partial Public Class clrEmissaoGps
                      BancoODBC:=glbDatabaseEmpresaODBC, _
                      TipoRecordset:=dbOpenDynaset, _
                      Plataforma:=glbPlataforma, _
-                     snpResult:=snpControleQuebra) Then
+                     Recordset:=snpControleQuebra) Then
 
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
@@ -342,7 +342,7 @@ L0:
                         BancoODBC:=glbDatabaseEmpresaODBC, _
                         TipoRecordset:=dbOpenDynaset, _
                         Plataforma:=glbPlataforma, _
-                        snpResult:=snpFPASTomador) Then
+                        Recordset:=snpFPASTomador) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -362,7 +362,7 @@ L0:
                             BancoODBC:=glbDatabaseEmpresaODBC, _
                             TipoRecordset:=dbOpenDynaset, _
                             Plataforma:=glbPlataforma, _
-                            snpResult:=snpFPASTomador) Then
+                            Recordset:=snpFPASTomador) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 Exit Sub
             End If
@@ -391,7 +391,7 @@ L0:
                      BancoODBC:=glbDatabaseEmpresaODBC, _
                      TipoRecordset:=dbOpenDynaset, _
                      Plataforma:=glbPlataforma, _
-                     snpResult:=SnpInstalGPS) Then
+                     Recordset:=SnpInstalGPS) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -426,7 +426,7 @@ L0:
                         BancoODBC:=glbDatabaseEmpresaODBC, _
                         TipoRecordset:=dbOpenDynaset, _
                         Plataforma:=glbPlataforma, _
-                        snpResult:=SnpFPASEmpresa) Then
+                        Recordset:=SnpFPASEmpresa) Then
             Screen6.MousePointer = MousePointerConstants.vbDefault
             Exit Sub
         End If
@@ -539,7 +539,7 @@ L0:
                                   BancoODBC:=glbDatabaseEmpresaODBC, _
                                   TipoRecordset:=dbOpenDynaset, _
                                   Plataforma:=glbPlataforma, _
-                                  snpResult:=snpgpsPendente) Then
+                                  Recordset:=snpgpsPendente) Then
                 Screen6.MousePointer = MousePointerConstants.vbDefault
                 Exit Sub
             End If

@@ -169,7 +169,7 @@ Partial Class frmRMIPRecurso
         '
         Me.lbldsTopico_039.AutoSize = true
         Me.lbldsTopico_039.BackColor = System.Drawing.SystemColors.Control
-        Me.lbldsTopico_039.BackStyle = VBRUN.VB6BackStyleConstants.vbTransparent
+        Me.lbldsTopico_039.BackStyle = VB6BackStyleConstants.Transparent
         Me.lbldsTopico_039.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.lbldsTopico_039.ForeColor = System.Drawing.SystemColors.ControlText
         Me.lbldsTopico_039.Location = New System.Drawing.Point(38, 60)
@@ -183,7 +183,7 @@ Partial Class frmRMIPRecurso
         '
         Me.lbldsTopico_000.AutoSize = true
         Me.lbldsTopico_000.BackColor = System.Drawing.SystemColors.Control
-        Me.lbldsTopico_000.BackStyle = VBRUN.VB6BackStyleConstants.vbTransparent
+        Me.lbldsTopico_000.BackStyle = VB6BackStyleConstants.Transparent
         Me.lbldsTopico_000.Font = New System.Drawing.Font("Microsoft Sans Serif", 8!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0,Byte))
         Me.lbldsTopico_000.ForeColor = System.Drawing.SystemColors.ControlText
         Me.lbldsTopico_000.Location = New System.Drawing.Point(25, 82)

@@ -263,7 +263,7 @@ Public Class clrGrauInstrucao
 
                 ' Delete is enabled only when a stored mapping exists and the user has permission.
                 If Not rsAux.EOF Then
-                    sbbButtonBar.Buttons("Exclui").Enabled = SUPermiteExclusao(Form, False, False)
+                    sbbButtonBar.Buttons("Exclui").Enabled = supPermiteExclusao(Form, False, False)
                 End If
 
                 rsAux.Close()
@@ -282,7 +282,7 @@ Public Class clrGrauInstrucao
                         ' state.
                         SULibrary.supSMsgBox("Falta Informação Em Evento Ocorrência - Grau de Instrução para efetuar esse cadastramento!", MsgBoxStyle.Exclamation)
                     Else
-                        sbbButtonBar.Buttons("Grava").Enabled = SUPermiteGravacao(Form, False, False)
+                        sbbButtonBar.Buttons("Grava").Enabled = supPermiteGravacao(Form, False, False)
                     End If
 
                     Do While Not rsEvento.EOF
@@ -452,7 +452,7 @@ Public Class clrGrauInstrucao
 
                     ' Grava is enabled on any validation of column 3, even when the value did not
                     ' change.
-                    sbbButtonBar.Buttons("Grava").Enabled = SUPermiteGravacao(Form, False, False)
+                    sbbButtonBar.Buttons("Grava").Enabled = supPermiteGravacao(Form, False, False)
 
                     If SULibrary.supCreateRecordset("SELECT TOP 1 * 
                                     FROM RaisGrauInstrucao ", 0, glbDataBaseEmpresa,
@@ -461,7 +461,7 @@ Public Class clrGrauInstrucao
 
                     ' Delete becomes available as soon as any mapping is already stored.
                     If Not rsAux.EOF Then
-                        sbbButtonBar.Buttons("Exclui").Enabled = SUPermiteExclusao(Form, False, False)
+                        sbbButtonBar.Buttons("Exclui").Enabled = supPermiteExclusao(Form, False, False)
                     End If
 
                     'Verifica se o valor do campo foi alterado
