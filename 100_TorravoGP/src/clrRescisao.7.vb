@@ -26,7 +26,7 @@ Partial Public Class clrRescisao
 
             ' A complementary termination queues a rectification of the termination event, not an
             ' exclusion.
-            If funHabilitaeSocial("Empregado") And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evtAdmissao) Then
+            If funHabilitaeSocial("Empregado") And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200) Then
                 EnviaParaFilaeSocial_RetificaResc(LoccdMatricula, mskSqContrato.Text, mskDtDesligamento.Text)
             End If
 
@@ -254,7 +254,7 @@ Partial Public Class clrRescisao
                 If idTipoRescisao = 1 Then
                     ' The exclusion is queued only when eSocial is enabled for employees and the
                     ' initial load of the admission event was already sent.
-                    If funHabilitaeSocial("Empregado") And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evtAdmissao) Then
+                    If funHabilitaeSocial("Empregado") And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200) Then
                         EnviaParaFilaeSocial_ExcluiResc(LoccdMatricula, mskSqContrato.Text, mskDtDesligamento.Text)
                     End If
                 End If

@@ -577,7 +577,7 @@ Partial Public Class clrEscala
         Next
 
         '4.6.40
-        If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S_2300, 0) Then
+        If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2300, 0) Then
             EnviaeSocial(Val(mskCdEscala.Text))
         End If
 

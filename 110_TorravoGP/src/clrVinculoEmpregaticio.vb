@@ -512,7 +512,7 @@ Trata_Erro:
         ' change only along the paths named in the message. The old value comes from the database
         ' row and the new one from the screen, where an empty field counts as 0.
         If (lcCdVinculoEmpregaticio > 0) Then
-            If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2300, 0)) Then
+            If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0)) Then
                 If Not clsSocialValida.ValidaMudancaCategoriaeSocial(lcCdVinculoEmpregaticio, CShort(Val(mskcdCategoriaTrabalhador_eSocial.Text))) Then
                     Call supSMsgBox("Existe evento de Trabalhador enviado para o ambiente do eSocial. Só é permitida alteração de Categoria de Trabalhadores do eSocial de [102, 103, 105, 106, 111] para [101] ou de [101] para [111].", vbOKOnly + vbExclamation)
                     Call supVoltaCampo(mskcdCategoriaTrabalhador_eSocial)
@@ -692,7 +692,7 @@ Trata_Erro:
         ' Runs only after the commit, so an error while generating the eSocial data does not undo
         ' the saved record. Nothing is generated until an S-2200 or S-2300 initial load has been
         ' sent.
-        If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2300, 0)) Then
+        If (eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0)) Then
             ' Se já tem tudo enviado, manda criar o evento
             Call EnviaeSocial(CInt(Val(Me.mskcdVinculoEmpregaticio.Text)))
         End If
