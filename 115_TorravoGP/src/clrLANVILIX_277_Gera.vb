@@ -333,7 +333,7 @@ Public Class clrLANVILIX_277_Gera
                 Exit Sub
             End If
 
-            glbNovoParametrosRelatorio.inSaidaRelatorio = 0
+            [AS].Comum.modXLIB.glbNovoParametrosRelatorio.inSaidaRelatorio = 0
             imprimirCelulas(funcionario)
 
         Next

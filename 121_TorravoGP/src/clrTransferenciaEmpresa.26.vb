@@ -75,7 +75,7 @@ Partial Public Class clrTransferenciaEmpresa
             ' And binds tighter than AndAlso, so the eSocial checks run only when the CNPJ roots
             ' match, and both of them are then always evaluated. The block applies only when
             ' eSocial is enabled and the initial S-1000 load has already been sent.
-            If CNPJsIguais(glbCdEmpresa, glfCdEmpresa) AndAlso funHabilitaeSocial("SEMTAGESOCIAL", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evtS1000, 0) Then
+            If CNPJsIguais(glbCdEmpresa, glfCdEmpresa) AndAlso funHabilitaeSocial("SEMTAGESOCIAL", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S1000, 0) Then
                 modSULIB.supSMsgBox("Não é permitida a transferência de funcionário para Empresa do mesmo CNPJ. A movimentação para o mesmo CNPJ implica no envio de informações para o eSocial.", vbExclamation + vbOKOnly)
                 modSULIB.supVoltaCampo(mskcdEmpresa)
                 Exit Sub
@@ -414,7 +414,7 @@ Partial Public Class clrTransferenciaEmpresa
                 ' The eSocial lookup is used only when eSocial is enabled for the employer and the
                 ' initial S-2200 load has been sent. Otherwise any registered termination type is
                 ' accepted.
-                If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evtS2200, 0) Then
+                If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Then
                     MskCdTipoDesligamento.Description = LeituraTipoDesligamentoeSocial(VB.Val(CType(MskCdTipoDesligamento, ISUControl).Text))
 
                     ' LeituraTipoDesligamentoeSocial has already shown its own message, so this

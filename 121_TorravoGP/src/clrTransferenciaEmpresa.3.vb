@@ -56,7 +56,7 @@ Partial Public Class clrTransferenciaEmpresa
     Private Function EhFuncionarioSemVinculoEmpregaticioComAEmprera(parcdMatricula As Integer, parsqContrato As Int16, Optional parMsg As Boolean = True) As Boolean
 
         ' And evaluates both operands, so the queue lookup runs even when events are disabled.
-        If funHabilitaeSocial("Eventos", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evento2200, 0) Then
+        If funHabilitaeSocial("Eventos", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Then
 
             'INICIO - #60096 - Incluir mensagem sobre vínculo empregatício.
             If eSocial_EhFuncionarioSemVinculoEmpregaticioComAEmprera(parcdMatricula, parsqContrato) Then
@@ -81,7 +81,7 @@ Partial Public Class clrTransferenciaEmpresa
         Dim obje1000 As New clseSocialLayoutS1000
 
         If funHabilitaeSocial("Eventos", False) Then
-            If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evento2200, parcdEmpresaDestino) Then
+            If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, parcdEmpresaDestino) Then
                 'INICIO - #74018 - Fila2200 parou de enviar todos os eventos de S2200 que possui enviado para o destino validando o final S1000 de carga inicial ou desligamento.
                 'd.	Eventos 2200/2206 a partir da carga inicial ou desligamento do S1000 para cada estabelecimento/empresa.
                 If obje1000.ConsultaSituacaoEventoInicialOutraEmpresaS1000(parcdEmpresaDestino) = "" Then
@@ -100,7 +100,7 @@ Partial Public Class clrTransferenciaEmpresa
 
         Dim obje2299 As New clseSocialLayoutS2299
         If funHabilitaeSocial("Eventos", False) Then
-            If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.evento2200, 0) Then
+            If eSocialFila.eSocial_EnviadoCargaInicialEvento(EnumEvento.S2200, 0) Then
                 obje2299.IncluirViaTranferenciaEmpresa(parcdMatricula, parsqContrato)
             End If
         End If

@@ -197,7 +197,7 @@ Partial Public Class clrTransferenciaEmpresa
 
             ' Once eSocial is enabled and the S-2200 initial load has been sent, only exit reasons
             ' whose eSocial motive is in this fixed list are offered.
-            If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.Layout_S2200, 0) Then
+            If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Then
                 glbSQL &= " where td.cdMtvDeslig_eSocial in (11,12,13,25,28,29,30)"
             End If
 
@@ -279,7 +279,7 @@ Partial Public Class clrTransferenciaEmpresa
 
             ' The same-CNPJ block applies only when eSocial is enabled and the S-1000 initial load
             ' has been sent. Otherwise a transfer between companies sharing a CNPJ is allowed.
-            If CNPJsIguais(glbCdEmpresa, glfCdEmpresa) AndAlso (funHabilitaeSocial("SEMTAGESOCIAL", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.Layout_S1000, 0)) Then
+            If CNPJsIguais(glbCdEmpresa, glfCdEmpresa) AndAlso (funHabilitaeSocial("SEMTAGESOCIAL", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S1000, 0)) Then
                 Call TrocaTab(picTabs, 0)
                 Call supSMsgBox("Não é permitida a transferência de funcionário para Empresa do mesmo CNPJ. A movimentação para o mesmo CNPJ implica no envio de informações para o eSocial.", vbExclamation)
                 Call supVoltaCampo(mskcdEmpresa)
@@ -385,7 +385,7 @@ Partial Public Class clrTransferenciaEmpresa
                 Call CarregaOcorrencia(glfCdMatricula, glfSqContrato)
             End If
 
-            If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.Layout_S2200, 0) Then
+            If funHabilitaeSocial("Empregador", False) And eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Then
                 ' Without a valid S-2200 the remaining eSocial checks are skipped. S-2205 and
                 ' S-2206 are rejected only when such an event exists and is invalid.
                 If Not objeSocialS2200.PossuiS2200Valido(glfCdMatricula, glfSqContrato) Then

@@ -490,8 +490,8 @@ L1:
 
             ' Dependant data is regenerated for eSocial only when the initial load of event S-2200
             ' or S-2300 has already been sent. Before that, this screen queues nothing.
-            If eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2200, 0) Or _
-                eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.eSocial_S2300, 0) Then
+            If eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or _
+                eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0) Then
 
                 InstanciaProgressoCria("Aguarde", 1, False, "Gerando eventos para o eSocial, este processo poderá demorar alguns minutos.", "", "", "", False)
                 EnviaeSocial()
