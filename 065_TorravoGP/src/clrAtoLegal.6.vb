@@ -19,7 +19,7 @@ Partial Public Class clrAtoLegal
     ''' </summary>
     Private Sub Leitura()
 
-        Dim snpTemp As SUSQLServer.SUSQLServer.Recordset
+        Dim snpTemp As VBLibrary.DAORecordset
 
         If Val(Me.txtNrDocto.Text) = 0 And Val(Me.mskDtAnoDocumento.Text) = 0 And Val(Me.mskcdTipoDocumentoLegal.Text) = 0 Then
             If supCampoPreenchido(Me.mskcdTipoDocumentoLegal) Then
@@ -432,8 +432,8 @@ Partial Public Class clrAtoLegal
 
             If supValidaCampo(Me.mskDtAnoDocumento) = False Then Exit Sub
             If Val(Me.mskDtAnoDocumento.Text) = 0 Then
-                Select Case Me.Form.ActiveControl6
-                    Case Me.txtNrDocto
+                Select Case True
+                    Case Me.Form.ActiveControl6 Is Me.txtNrDocto
                 End Select
             End If
 

@@ -316,7 +316,7 @@ Public Class clrGrupoFaltasAfastamentos
         If parNrColuna = ColunaGridTipo.Codigo Then
             If (parNrLinhaAtual <> 0) AndAlso (parNrLinhaAtual <= UBound6(glfArrayFaltaAfas, 1)) Then
 
-                locMascara = glfGrupo.TipoItemString(glfArrayFaltaAfas(parNrLinhaAtual).tpItem)
+                locMascara = glfGrupo.dsMascaraEdicao(glfArrayFaltaAfas(parNrLinhaAtual).tpItem)
 
                 ' The mask depends on the row's type. It is only reassigned when it differs, so
                 ' moving between rows of the same type leaves the column untouched.

@@ -27,7 +27,7 @@ Public Class clsArquivoDAL
 
   End Function
 
-  Public Function Obtem(ByVal parID As Double) As clsContainer
+  Public Function Obtem(Optional ByVal parID As Double = 0) As clsContainer
 
     Dim objContainer As New clsContainer
     Dim strSQL As String

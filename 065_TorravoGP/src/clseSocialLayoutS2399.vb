@@ -80,7 +80,7 @@ TrataErro:
             If parOperacao = enuOperDesligamentoSV.Original Then
                 xListaResultado = glfOperacoes_S2399.Incluir(xChave)
             ElseIf parOperacao = enuOperDesligamentoSV.Retificacao Then
-                xListaResultado = glfOperacoes_S2399.Retificar(xChave)
+                xListaResultado = glfOperacoes_S2399.Retificar(xChave, 0)
             End If
 
             ' A Nothing or empty result adds nothing, and the caller gets an empty list.

@@ -230,9 +230,9 @@ Partial Public Class clrTORSATECCadastramentoDiaria
         Try
             If Me.Form.ActiveControl6 Is optMatricula Then
             Else
-                Select Case Me.Form.ActiveControl6
+                Select Case True
 
-                    Case optDiaria
+                    Case Me.Form.ActiveControl6 Is optDiaria
 
 
                 End Select

@@ -333,7 +333,7 @@ Public Class clrLANVILIX_277_Gera
                 Exit Sub
             End If
 
-            [AS].Comum.modXLIB.glbNovoParametrosRelatorio.inSaidaRelatorio = 0
+            Global.AS.Comum.modXLIB.glbNovoParametrosRelatorio.inSaidaRelatorio = 0
             imprimirCelulas(funcionario)
 
         Next

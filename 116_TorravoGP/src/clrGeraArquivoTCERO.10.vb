@@ -264,8 +264,8 @@ Partial Public Class clrGeraArquivoTCERO
     End Function
 
     Private Function RelatorioCriticas_Init() As Boolean
-        [AS].Comum.modXLIB.glbNovoParametrosRelatorio.Carrega(179)
-        [AS].Comum.modXLIB.glbNovoParametrosRelatorio.inOrientacao = 2 'Paisagem
+        Global.AS.Comum.modXLIB.glbNovoParametrosRelatorio.Carrega(179)
+        Global.AS.Comum.modXLIB.glbNovoParametrosRelatorio.inOrientacao = 2 'Paisagem
         Return supInicializaRelatorio(0, "<@" & glbNomeEmpresa & "@><@Validações TCE-RO@><@" & mskPeriodo.FormattedText & "@><@" & "@><NP>", Nothing)
     End Function
 
