@@ -145,7 +145,7 @@ Public Class clseSocialLayoutS1005
 
     Function ObtemEmpresasAgrupadasPorNaturezaJuridica(CodEmpresa As Integer) As List(Of EmpresaAgrupada)
 
-        Return glfOperacoes_S1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FUNDO_PUBLICO_ADM_DIRETA_MUNICIPAL, CodEmpresa)
+        Return glfOperacoes_S1005.ObtemEmpresasAgrupadasPorNaturezaJuridica(EnumNaturezaJuridica.FundoPúblicoDaAdministracaoDiretaMunicipal, CodEmpresa)
 
     End Function
 

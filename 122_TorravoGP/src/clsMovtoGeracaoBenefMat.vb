@@ -122,7 +122,7 @@ Friend Class clsMovtoGeracaoBenefMat
 
             objGravar = New clsContainerDB
             objGravar.InicializarDB("MOVIMENTO_GERACAO_BENEFICIO", glbDatabaseEmpresaODBC, 2)
-            objGravar.Servico = ServicoAlterar
+            objGravar.Servico = enumContainerDBServico.Alteracao
 
             objGravar.Data.LoadFromContainer(parDados, "", False)
 
