@@ -385,7 +385,7 @@ trata_erro:
 
                 ' Timer counts seconds since midnight, and the six digits make the name differ
                 ' from one run to the next, e.g. 3723.4 s gives "Work003723".
-                locFuncionario = "Work" & Format(Timer, "000000")
+                locFuncionario = "Work" & Format(DateAndTime.Timer, "000000")
 
                 subTabWorkFuncionarioCriacao(locFuncionario, dadosSelecaoFuncionario, False, False, False)
 
@@ -451,11 +451,11 @@ trata_erro:
 
             ' DoEvents lets a click on cmdCancelaProcesso be handled, so the flag below can change
             ' during the run.
-            DoEvents()
+            DoEvents6()
 
             If glbRelatorioCancelado Then Exit Do
 
-            DoEvents()
+            DoEvents6()
 
             For locCont = 1 To UBound(locPeriodo)
 
@@ -574,7 +574,7 @@ trata_erro:
             qtd = qtd + 1
             If supAmbienteDesktop() Then pnlAviso.Caption = qtd & " de " & snpWork1.RecordCount
             If supAmbienteDesktop() Then cmdCancelaProcesso.Refresh()
-            DoEvents()
+            DoEvents6()
             snpWork1.MoveNext()
 
         Loop
@@ -711,7 +711,7 @@ trata_erro:
                 ' Moves focus off the code cell after the chosen code has been written into it.
                 SendKeys("{TAB}", False)
                 ' Cleared so the next lookup does not reuse this choice.
-                glbItemSelect = Null
+                glbItemSelect = Null6
             End If
 
             Screen.MousePointer = vbDefault

@@ -7,7 +7,7 @@ Imports SUControls
 Imports VBLibrary.VB6Methods
 Imports VBLibrary.VBRUN
 
-Public Class clrMatriculaDePara
+Partial Public Class clrMatriculaDePara
     Inherits SUControlador
 
     Public Sub New(parForm As ISUForm)

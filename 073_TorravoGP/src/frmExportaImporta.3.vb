@@ -17,7 +17,7 @@ Partial Public Class frmExportaImporta
     Dim locQuantidadeRestoBlob As Short
     Dim locTamanhoBlob As Integer
     Dim locTamanhoParte As Short
-    Dim locBuffer As String
+    Dim locBuffer As Object
 
     Dim Resposta As Short
 

@@ -35,7 +35,7 @@ Partial Public Class frmExportaImporta
         Do While Not VB6FileMethods.EOF6(locArquivo)
             ' le proxima linha
             locLinha = VB6FileMethods.FileLineInput6(locArquivo)
-            locLinha = Decode(locLinha)
+            locLinha = Decode(locLinha, 0)
 
             locContador = locContador + 1
             pnlAviso.Caption = "Carregando Tabela Temporaria... " & locContador

@@ -4,7 +4,7 @@ Imports VBLibrary
 Imports VBLibrary.VB6FileMethods
 Imports VBLibrary.VB6Methods
 
-Module modDUPLI
+Partial Module modDUPLI
     Private snpPessoa As DAORecordset
     Private snpPessoaClone As DAORecordset
     Private snpFuncionario As DAORecordset

@@ -157,9 +157,9 @@ Friend Class frmGeraHorasTrabalhadas
             glbSQL = glbSQL & " Where dtCompetencia = #" & Format6(PData, "mm/dd/yyyy", 0, 0) & "#"
             ' An employee with a termination date is also matched against rescission entries, so
             ' one already paid through the rescission gets no worked-hours entry.
-            glbSQL = glbSQL & " AND ( tpCalculo  = " & TipoCalculo.TDeHorasTrabalhadas
+            glbSQL = glbSQL & " AND ( tpCalculo  = " & TipoCalculo.FolhaMensal
             If Not IsNull(sncFuncionario("dtRescisao").Value) Then
-                glbSQL = glbSQL & " or tpCalculo  = " & TipoCalculo.TDaRescisao
+                glbSQL = glbSQL & " or tpCalculo  = " & TipoCalculo.Rescisao
             End If
             glbSQL = glbSQL & " ) And sqHabilitacao = 1" 'sbmFolhaNormal
             glbSQL = glbSQL & " And cdVerba = 2200"
@@ -213,7 +213,7 @@ Friend Class frmGeraHorasTrabalhadas
                     glbItemSelect = VerificaVinculoVerba(sncFuncionario("cdVinculoEmpregaticio").Value, 2200, "D")
                     ' This is the default type. It changes to TDaRescisao only when the value is
                     ' taken from a rescission entry below.
-                    locTpCalculo = Val(TipoCalculo.TDeHorasTrabalhadas)
+                    locTpCalculo = Val(TipoCalculo.FolhaMensal)
 
 
                     ' verificar se existe ponto presente na verba para que seja ajustado proporcional a qtd do integral
@@ -221,7 +221,7 @@ Friend Class frmGeraHorasTrabalhadas
                     glbSQL = "SELECT vlIntegral"
                     glbSQL = glbSQL & " From FichaFinanceira"
                     glbSQL = glbSQL & " Where dtCompetencia = #" & Format6(PData, "mm/dd/yyyy", 0, 0) & "#"
-                    glbSQL = glbSQL & " AND tpCalculo  = " & TipoCalculo.TDeHorasTrabalhadas
+                    glbSQL = glbSQL & " AND tpCalculo  = " & TipoCalculo.FolhaMensal
                     glbSQL = glbSQL & " AND sqHabilitacao = 1" 'sbmFolhaNormal
                     glbSQL = glbSQL & " AND cdVerba = " & glbItemSelect
                     glbSQL = glbSQL & "AND cdmatricula = " & sncFuncionario("cdMatricula").Value
@@ -245,7 +245,7 @@ Friend Class frmGeraHorasTrabalhadas
                             glbSQL = "SELECT vlIntegral"
                             glbSQL = glbSQL & " From FichaFinanceira"
                             glbSQL = glbSQL & " Where dtCompetencia = #" & Format6(PData, "mm/dd/yyyy", 0, 0) & "#"
-                            glbSQL = glbSQL & " AND tpCalculo  = " & TipoCalculo.TDaRescisao
+                            glbSQL = glbSQL & " AND tpCalculo  = " & TipoCalculo.Rescisao
                             glbSQL = glbSQL & " AND sqHabilitacao = 1" 'sbmFolhaNormal
                             glbSQL = glbSQL & " AND cdVerba = " & glbItemSelect
                             glbSQL = glbSQL & "AND cdmatricula = " & sncFuncionario("cdMatricula").Value
@@ -255,7 +255,7 @@ Friend Class frmGeraHorasTrabalhadas
                             If Not locSNCValorIntegral.EOF Then
                                 locVlAuxiliar = (locSNCValorIntegral("vlIntegral").Value / arrayVerbaFicha(arrayVerbaApontador(2200).Apontador).qtIntegral) * arrayVerbaFicha(arrayVerbaApontador(2200).Apontador).QtMensal
                                 locVlNormalAusente = locSNCValorIntegral("vlIntegral").Value
-                                locTpCalculo = Val(TipoCalculo.TDaRescisao)
+                                locTpCalculo = Val(TipoCalculo.Rescisao)
                             Else
                                 locVlAuxiliar = 0
                                 locVlNormalAusente = 0

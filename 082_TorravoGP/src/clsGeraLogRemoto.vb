@@ -290,7 +290,7 @@ Public Class clsGeraLogRemoto
             ApplicationExit6()
         End If
 
-        parProcessamento.Show(mdiPrincipal, "Enviando Diagnóstico de Empregados para Analytics, Aguarde...", "Executando diagnósticos. Aguarde...", False, frmWaitProgressType.ProgressType1, "", "", rcValidacao.RecordCount, 0, frmWaitProgressImage.Relatorio, False)
+        parProcessamento.Show(mdiPrincipal, "Enviando Diagnóstico de Empregados para Analytics, Aguarde...", "Executando diagnósticos. Aguarde...", False, frmWaitProgressType.wptSingle, "", "", rcValidacao.RecordCount, 0, frmWaitProgressImage.wpiPrinter, False)
 
         Dim validacoes As Integer = 0
         While Not rcValidacao.EOF
@@ -415,7 +415,7 @@ Public Class clsGeraLogRemoto
                 ApplicationExit6()
             End If
 
-            parProcessamento.Show(mdiPrincipal, "Executando Diagnóstico de Ficha Financeira para Analytics, Aguarde...", "Executando diagnósticos. Aguarde...", False, frmWaitProgressType.ProgressType1, "", "", rcEmpresas.RecordCount, 0, frmWaitProgressImage.Relatorio, False)
+            parProcessamento.Show(mdiPrincipal, "Executando Diagnóstico de Ficha Financeira para Analytics, Aguarde...", "Executando diagnósticos. Aguarde...", False, frmWaitProgressType.wptSingle, "", "", rcEmpresas.RecordCount, 0, frmWaitProgressImage.wpiPrinter, False)
 
             Dim empresasDiagnosticadas As Integer = 0
 

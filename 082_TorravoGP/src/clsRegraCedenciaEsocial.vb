@@ -101,7 +101,7 @@ Public Class clsRegraCedenciaEsocial
             dataFimAux = VBLibrary.VB6Methods.Format6(dataFimAux, "MM/dd/yyyy", 0, 0)
             ' The DATABASE parameter of the connection string prefixes the category table, which
             ' lives in another database.
-            bancoCadastroUnico = SULibrary.modSULIB.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
+            bancoCadastroUnico = SULibrary.modSUSQL.supRetornaParametro(SULibrary.modSUSQL.glbDataBaseODBC.Connect, "DATABASE", "")
             strSQL = ""
             ' top (1) together with order by dtInicio desc picks the latest matching secondment.
             strSQL = strSQL & " SELECT top (1) HC.cd_matricula_esocial as matricCed "

@@ -92,9 +92,9 @@ Public Module ModCalculoSalarialRetroativo
         Dim datasCalculo As New List(Of DataCalculoRetroativo)
 
         Select Case tipoCalculo
-            Case Enums.TipoCalculoRetroativo.PorFaixas
+            Case Enums.TipoCalculoRetroativo.FaixaSalarial
                 datasCalculo = ObterDatasDeCalculoPorFaixas(faixasSalariais, dataLimite)
-            Case Enums.TipoCalculoRetroativo.PorVerbasMovimentoFixo
+            Case Enums.TipoCalculoRetroativo.VerbasMovimentoFixo
                 datasCalculo = ObterDatasDeCalculoPorVerbasDoMovimentoFixo(verbasMovimentoFixo)
             Case Else
                 ' Any value other than the two above falls back to the combined bands plus fixed
@@ -245,7 +245,7 @@ Public Module ModCalculoSalarialRetroativo
     End Sub
 
     Public Sub DeletarFichaFinanceiraMensalFuncionario(ByVal cdPessoas As Integer, ByVal cdMatricula As String, ByVal sqContrato As Short, ByVal dataFolha As String)
-        DeletaCalculoMatricula(cdPessoas, cdMatricula, sqContrato, dataFolha, TipoCalculo.Mensal, 1, False, False, False, 0, True, 0)
+        DeletaCalculoMatricula(cdPessoas, cdMatricula, sqContrato, dataFolha, TipoCalculo.FolhaMensal, 1, False, False, False, 0, True, 0)
     End Sub
 
     Public Sub DeletarHistoricoSalarialGeradoCalculoMensal(ByVal dadosFuncionario As clsSelecionarFuncionario, ByVal dadosSalarial As ParametrizacaoFaixasVerbasFuncionario, ByVal dataCalculoFolha As String)

@@ -236,9 +236,9 @@ Partial Public Class frmCalcSalRetroativo
             evitarEventoClickRadionButton = True
             ' The flag set above keeps the click handlers from reacting to these programmatic
             ' changes, and it must be cleared right after.
-            optTipoCalculoFaixa.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.Faixa
-            optTipoCalculoVerba.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.Verba
-            optTipoCalculoFaixaEVerba.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.Faixa_Verba
+            optTipoCalculoFaixa.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.FaixaSalarial
+            optTipoCalculoVerba.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.VerbasMovimentoFixo
+            optTipoCalculoFaixaEVerba.Checked = calculoRetroFuncionario.tpCalculoRetroativo = Enums.TipoCalculoRetroativo.VerbasEFaixas
             evitarEventoClickRadionButton = False
 
             'Desabilita o componente tela para evitar alterações

@@ -487,11 +487,11 @@ Partial Public Class frmCalcSalRetroativo
     ''' </summary>
     Private Function ObterTipoCalculoRetroativo() As Enums.TipoCalculoRetroativo
         If optTipoCalculoFaixa.Checked Then
-            Return Enums.TipoCalculoRetroativo.Faixa
+            Return Enums.TipoCalculoRetroativo.FaixaSalarial
         ElseIf optTipoCalculoVerba.Checked Then
-            Return Enums.TipoCalculoRetroativo.Verba
+            Return Enums.TipoCalculoRetroativo.VerbasMovimentoFixo
         Else
-            Return Enums.TipoCalculoRetroativo.FaixaEVerba
+            Return Enums.TipoCalculoRetroativo.VerbasEFaixas
         End If
     End Function
 

@@ -393,10 +393,10 @@ Partial Public Class frmCalculoFolha
                Select Case locCalculo
                   Case TipoCalculo.Folha
                      tpCalc = TipoCalculo.Folha
-                  Case TipoCalculo.Adiantamento
-                     tpCalc = TipoCalculo.Adiantamento
-                  Case TipoCalculo.Complementar
-                     tpCalc = TipoCalculo.Complementar
+                  Case TipoCalculo.FolhaAdiantamento
+                     tpCalc = TipoCalculo.FolhaAdiantamento
+                  Case TipoCalculo.FolhaComplementar
+                     tpCalc = TipoCalculo.FolhaComplementar
                End Select
 
 
@@ -597,12 +597,12 @@ encerraCalculoFolha:
                glbFichaFinanceirainModulo = "Folha"
 
             Case "Adiantamento"
-               locCalculo = TipoCalculo.Adiantamento
+               locCalculo = TipoCalculo.FolhaAdiantamento
                Caption = "Cálculo Adiantamento"
                glbFichaFinanceirainModulo = "Adiantamento"
 
             Case "Complementar"
-               locCalculo = TipoCalculo.Complementar
+               locCalculo = TipoCalculo.FolhaComplementar
                Caption = "Cálculo Complementar e Retroativo"
                glbFichaFinanceirainModulo = "Complementar"
 

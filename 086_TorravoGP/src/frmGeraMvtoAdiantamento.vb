@@ -838,7 +838,7 @@ Sair:
                                    snpWork("cdMatricula").Value,
                                    snpWork("sqContrato").Value,
                                    glbDtRef,
-                                   TipoCalculo.Adiantamento,
+                                   TipoCalculo.FolhaAdiantamento,
                                    glcSqHabilitacao,
                                    False,
                                    False,
@@ -993,7 +993,7 @@ TrataErro:
                 glbSQL = glbSQL & "VALUES ("
                 glbSQL = glbSQL & snpWork("cdMatricula").Value
                 glbSQL = glbSQL & ", " & snpWork("sqContrato").Value
-                glbSQL = glbSQL & ", " & TipoCalculo.Adiantamento
+                glbSQL = glbSQL & ", " & TipoCalculo.FolhaAdiantamento
                 glbSQL = glbSQL & ", " & glcSqHabilitacao
                 glbSQL = glbSQL & ", " & snpWork("sqIntegracao").Value
                 glbSQL = glbSQL & ", " & snpWork("SqMovimento").Value
@@ -1027,7 +1027,7 @@ TrataErro:
 
                     glbSQL = glbSQL & snpWork("cdMatricula").Value
                     glbSQL = glbSQL & ", " & snpWork("sqContrato").Value
-                    glbSQL = glbSQL & ", " & TipoCalculo.Adiantamento
+                    glbSQL = glbSQL & ", " & TipoCalculo.FolhaAdiantamento
                     glbSQL = glbSQL & ", " & glcSqHabilitacao
                     glbSQL = glbSQL & ", " & If(chkAdtoFolhaCompl.Value, "8888", "9999")
                     glbSQL = glbSQL & ", " & 1

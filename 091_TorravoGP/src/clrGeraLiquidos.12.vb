@@ -69,7 +69,7 @@ Partial Public Class clrGeraLiquidos
                         glbSQL += "   and cdMatricula = " & snpSelecao("cdMatricula").Value
                         glbSQL += "   and sqContrato = " & snpSelecao("Sqcontrato").Value
 
-                        Call supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, Constantes.dbOpenSnapshot, glbPlataforma, snpbloqueado)
+                        Call supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpbloqueado)
 
                         Do While Not snpbloqueado.EOF
                             If Not IsDate6(snpbloqueado("dtFimBloqueio").Value) Then
@@ -287,7 +287,7 @@ sai1:
         glbSQL += " and cdTipoRegistro = 2 "
 
 
-        If supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, Constantes.dbOpenSnapshot, glbPlataforma, snpFormatacaoArquivo) = False Then
+        If supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpFormatacaoArquivo) = False Then
 
             With snpFormatacaoArquivo
                 If .EOF = False Then
@@ -317,7 +317,7 @@ sai1:
         glbSQL += " and FormatacaoArquivo.cdCampo = 9005 " 'campo acumulador
         glbSQL += " and CampoBaseDados.cdCampo =  FormatacaoArquivo.nrCampoAcumulador"
 
-        If supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, Constantes.dbOpenSnapshot, glbPlataforma, snpCampoTotalizacao) = False Then
+        If supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpCampoTotalizacao) = False Then
 
             With snpCampoTotalizacao
                 If .EOF = False Then

@@ -139,7 +139,7 @@ Partial Public Class clrLiquidoParcelamento
 
             ' The loop starts at index 1, so element 0 of the array is never considered. A row is
             ' deleted only when it is marked "S" and has a registration.
-            For locContador = 1 To VB6Methods.UBound6(LocMovimento, 1)
+            For locContador = 1 To VB6ArrayMethods.UBound6(LocMovimento, 1)
 
                 If LocMovimento(locContador).campo11 = "S" Then
 

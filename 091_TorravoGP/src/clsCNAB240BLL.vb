@@ -225,7 +225,7 @@ Friend Class clsCNAB240BLL
     ''' agreement set by SetarPropriedades.
     ''' </summary>
     Public Sub PreencherRegistroHeaderArquivo(pDados As SULibrary.clsContainer) Implements clsCNAB240.PreencherRegistroHeaderArquivo
-        Remessa.Empresa.Inscricao.Tipo = TipoInscricao.CNPJ
+        Remessa.Empresa.Inscricao.Tipo = TipoInscricao.CgcCnpj
         Remessa.Empresa.Inscricao.Numero = Val(cntEmpresa.get_FieldByName("NrInscricao").AsCurrency)
         Remessa.Empresa.Convenio = Trim(locCdConvenio)
         Remessa.Empresa.ContaCorrente.Agencia.Codigo = locNrAgenciadebito
@@ -250,8 +250,8 @@ Friend Class clsCNAB240BLL
     Public Sub Inicializa()
     End Sub
     Public Sub PreencherRegistroHeaderLote(pDados As SULibrary.clsContainer) Implements clsCNAB240.PreencherRegistroHeaderLote
-        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.Servico.TipoDoServico = TipoServico.PagamentoSalariosSalarios
-        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.Servico.FormaLancamento = FormaLancamento.CreditoEmContaCorquadeTiaBanco
+        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.Servico.TipoDoServico = TipoServico.PagamentoSalarios
+        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.Servico.FormaLancamento = FormaLancamento.CreditoEmContaCorrente_Salario
         ' For example, a calculation name "FOLHA", sequence "2" and a movement in May give
         ' "FOLHA Sq2 Ref05/" followed by the four-digit year. In a custom format, "/" is the
         ' current culture's date separator.
@@ -270,15 +270,15 @@ Friend Class clsCNAB240BLL
             Remessa.EnderecoEmpresa.Estado = endfilial.get_FieldByName("SgUF").AsString
         End If
 
-        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.FormaPagamento = FormaPagamento.PagtoComCreditoEmContaCorrente
+        Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.Header.FormaPagamento = FormaPagamento.DebitoContaCorrente
     End Sub
     Public Sub PreencherRegistroDetalheSegmentoA(pDados As SULibrary.clsContainer, instrucaoMovimento As CodigoInstrucaoMovimento) Implements clsCNAB240.PreencherRegistroDetalheSegmentoA
         Dim contagencia As SULibrary.clsContainer
         Dim segmentoA As New SegmentoA(Nothing)
 
-        segmentoA.Movimento.Tipo = TipoMovimento.InclusaoRegistroDetalheIncluir
+        segmentoA.Movimento.Tipo = TipoMovimento.Inclusao
         segmentoA.Movimento.Codigo = instrucaoMovimento
-        segmentoA.Favorecido.CodigoCamaraCentralizadora = CodigoCamaraCentralizadora.TED_BradescoOutroBanco
+        segmentoA.Favorecido.CodigoCamaraCentralizadora = CodigoCamaraCentralizadora.TED_STR_CIP
         ' The employee's own bank number is used only for the agency lookup. The file's bank
         ' field gets the clearing code (CodigoCompensacao) instead.
         Dim CodBanco = pDados.get_FieldByName("nrBancoContaCorrente").AsInteger
@@ -300,10 +300,10 @@ Friend Class clsCNAB240BLL
         ' "12342".
         segmentoA.Credito.SeuNumero = pDados.get_FieldByName("cdMatricula").AsString & pDados.get_FieldByName("sqContrato").AsString
         segmentoA.Credito.DataPagamento = locDtCredito
-        segmentoA.Credito.Moeda.Tipo = TipoMoeda.PercentualMoedaSubstituidaSeuNumero
+        segmentoA.Credito.Moeda.Tipo = TipoMoeda.Real
         segmentoA.Credito.Moeda.Quantidade = 0.00
         segmentoA.Credito.ValorPagamento = pDados.get_FieldByName("VlParcela").AsCurrency
-        segmentoA.Aviso = Aviso.DebitadoEmConta
+        segmentoA.Aviso = Aviso.NaoEmiteAviso
         ' PreencherRegistroDetalheSegmentoB links to the last SegmentoA in this list, so A and
         ' B must be added in pairs, A first.
         Remessa.Servicos.Pagamentos.PagtoCredCcChequeOpDocPagtoAutenticacao.SegmentosA.Add(segmentoA)

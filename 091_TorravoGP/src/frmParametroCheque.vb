@@ -109,7 +109,7 @@ TrataErro:
             Call supLimpaForm(Me)
             locPrimeiraVez = False
             'Trabalhar com botões para incluir os campos no boletim' 
-            barraCampos = New PainelFormBarraCampos(Me, True, Enums.PosicaoPainelForm.Direita, 343, 500)
+            barraCampos = New PainelFormBarraCampos(Me, True, Enums.PosicaoPainelForm.LadoDireitoAbaixoButtonBar, 343, 500)
             Call supVoltaCampo(mskcdRelatorio)
         End If
 
@@ -694,7 +694,7 @@ TrataErro:
         'Caso o usuário tenha movido o mouse para arrastar o controle
         If EstaArrastando(lbldsCampo(Index), Button, UltimoMouseDown, New PointF(x, Y)) Then
             DesenharSilhuetaAoArrastar(lbldsCampo(Index))
-            lbldsCampo(Index).Drag(vbBeginDrag)
+            lbldsCampo(Index).Drag(VBRUN.DragConstants.vbBeginDrag)
             Exit Sub
         End If
 
@@ -728,7 +728,7 @@ TrataErro:
 
         'Código colocado para tratar o evento depois que o usuário solta o click' 
         'do mouse no evento DragDrop' 
-        lbldsCampo(Index).Drag(vbEndDrag)
+        lbldsCampo(Index).Drag(VBRUN.DragConstants.vbEndDrag)
         Exit Sub
 TrataErro:
         Call supTrataErro(Err, Nothing)
@@ -1319,7 +1319,7 @@ TrataErro:
     Private Sub AjustaPictureBox(ByVal picAjustar As SUPictureBox, ByVal picBordaAjustar As SUPictureBox, ByVal picBordaGeralAjustar As SUPictureBox, ByVal qtdLinhas As Integer, ByVal qtdColunas As Integer)
 
         subAlteraParametrosPic(picAjustar, vbTransparent, True, False, True, False, "Courier New", 9.75, False, Color.Black, Color.White)
-        subAlteraParametrosPic(picBordaGeralAjustar, vbFixedSingle, True, False, True, False, "Courier New", 9.75, False, Color.Black, SystemColors.Control)
+        subAlteraParametrosPic(picBordaGeralAjustar, VB6BorderStyleConstants.vbFixedSingle, True, False, True, False, "Courier New", 9.75, False, Color.Black, SystemColors.Control)
 
         picAjustar.Top = 0
         picAjustar.Left = 0
