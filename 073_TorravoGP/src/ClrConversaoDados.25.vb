@@ -134,7 +134,7 @@ Partial Public Class clrConversaoDados
                 locString &= Mid(locLinha, 33, 13)
                 ' A failure here stops the whole import. Lines already stored remain in the
                 ' database.
-                If Not glfHistorico.Servico(eTabelas.HistoricoFundoPrevidencia & "|" & eOperacoesHistorico.Inclusao & "|" & locString, Nothing) Then
+                If Not glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_ImportaArquivo & "|" & locString, Nothing) Then
                     glfHistorico = Nothing
                     Exit Sub
                 End If

@@ -167,4 +167,12 @@ TrataErro:
 	Public WithEvents mskdtCompetenciaAte As SUControls.ISUMask
 #End Region
 
+	''' <summary>
+	''' Leaves the running state Executa entered: the cancel button it offered (glbBotaoCancela = -1)
+	''' is no longer offered to the progress window.
+	''' </summary>
+	Private Sub ExitExecutando()
+		glbBotaoCancela = 0
+	End Sub
+
 End Class

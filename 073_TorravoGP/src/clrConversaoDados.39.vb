@@ -745,7 +745,7 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 									locString = locString & "0"
 								End If
 
-								glfHistorico.Servico(enuTipoHistorico.TipoHst_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.act_InclusaoAlteracao & "|" & locString, Nothing)
+								glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_ImportaArquivo & "|" & locString, Nothing)
 							End If
 							glbSnapShot.Close()
 						End If
@@ -776,7 +776,7 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 									locString = locString & "0"
 								End If
 
-								glfHistorico.Servico(enuTipoHistorico.TipoHst_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.act_InclusaoAlteracao & "|" & locString, Nothing)
+								glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_ImportaArquivo & "|" & locString, Nothing)
 							End If
 							glbSnapShot.Close()
 						End If
@@ -1319,7 +1319,7 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 											locString = locString & "0"
 										End If
 
-										glfHistorico.Servico(enuTipoHistorico.TipoHst_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.act_InclusaoAlteracao & "|" & locString, Nothing)
+										glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_ImportaArquivo & "|" & locString, Nothing)
 									End If
 									glbSnapShot.Close()
 								End If
@@ -1963,7 +1963,7 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 										' Lotação history starts on the exact admission date. The
 										' entries after it start on the first of the admission
 										' month, so 15/03/1998 becomes 01/03/1998.
-										If Not glfHistorico.Servico(enuTipoHistorico.TipoHst_Lotacao & "|" & enuH_ServicoClasseHistorico.act_Inclusao & "|" & locLocal, Nothing) Then
+										If Not glfHistorico.Servico(enuTipoHistorico.H_Lotacao & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & locLocal, Nothing) Then
 											LocCancela = True
 										Else
 											Dim proprieds As Object = VB6Methods.CreateObject6("Scripting.Dictionary", "")
@@ -1973,8 +1973,8 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 											' travel in proprieds.
 											proprieds.CompareMode = 1
 											locString = "propriedades"
-											proprieds("nrServico") = enuTipoHistorico.TipoHst_Cargo
-											proprieds("Acao") = enuH_ServicoClasseHistorico.act_Inclusao
+											proprieds("nrServico") = enuTipoHistorico.H_Cargo
+											proprieds("Acao") = enuH_ServicoClasseHistorico.Servico_Grava
 											proprieds("dtHistorico") = VB6Methods.Format6("01/" & VB6Methods.Format6(DateValue(VB6Methods.Format6(Mid(locLinha, 111, 8), "00/00/0000", 0, 0)), "mm/yyyy", 0, 0), "dd/mm/yyyy", 0, 0)
 											proprieds("dtValidade") = "NULO"
 											proprieds("CdMotivo") = 1
@@ -2003,16 +2003,16 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 											proprieds("sqVaga") = 0
 											proprieds("cdAgenteNocivo") = Mid(locLinha, 402, 2)
 
-											If Not glfHistorico.Servico(enuTipoHistorico.TipoHst_Cargo & "|" & enuH_ServicoClasseHistorico.act_Inclusao & "|" & locString, proprieds) Then
+											If Not glfHistorico.Servico(enuTipoHistorico.H_Cargo & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & locString, proprieds) Then
 												LocCancela = True
 											Else
 												proprieds = Nothing
 												locString = VB6Methods.Format6("01/" & VB6Methods.Format6(DateValue(VB6Methods.Format6(Mid(locLinha, 111, 8), "00/00/0000", 0, 0)), "mm/yyyy", 0, 0), "dd/mm/yyyy", 0, 0)
-												If Not glfHistorico.Servico(enuTipoHistorico.TipoHst_VinculoEmpregaticio & "|" & enuH_ServicoClasseHistorico.act_Inclusao & "|" & Val(locCdVinculoEmpregaticio), Nothing) Then
+												If Not glfHistorico.Servico(enuTipoHistorico.H_Vinculo & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & Val(locCdVinculoEmpregaticio), Nothing) Then
 													LocCancela = True
 												Else
 													glfHistorico.DataInicioHistorico = VB6Methods.Format6("01/" & VB6Methods.Format6(DateValue(VB6Methods.Format6(Mid(locLinha, 111, 8), "00/00/0000", 0, 0)), "mm/yyyy", 0, 0), "dd/mm/yyyy", 0, 0)
-													If Not glfHistorico.Servico(enuTipoHistorico.TipoHst_AgenteNocivo & "|" & enuH_ServicoClasseHistorico.act_Inclusao & "|" & Val(Mid(locLinha, 402, 2)), Nothing) Then
+													If Not glfHistorico.Servico(enuTipoHistorico.H_AgenteNocivo & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & Val(Mid(locLinha, 402, 2)), Nothing) Then
 														LocCancela = True
 													Else
 														glfHistorico.DataInicioHistorico = VB6Methods.Format6("01/" & VB6Methods.Format6(DateValue(VB6Methods.Format6(Mid(locLinha, 111, 8), "00/00/0000", 0, 0)), "mm/yyyy", 0, 0), "dd/mm/yyyy", 0, 0)
@@ -2039,8 +2039,8 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 														proprieds = VB6Methods.CreateObject6("Scripting.Dictionary", "")
 														proprieds.CompareMode = 1
 														locString = "propriedades"
-														proprieds("nrServico") = enuTipoHistorico.TipoHst_ContaCorrenteDePagto
-														proprieds("Acao") = enuH_ServicoClasseHistorico.act_InclusaoAlteracao
+														proprieds("nrServico") = enuTipoHistorico.H_Bancario
+														proprieds("Acao") = enuH_ServicoClasseHistorico.Servico_ImportaArquivo
 														proprieds("cdBeneficiario") = 0
 														proprieds("tpPensao") = 0
 														' Bank and agency here come from the raw fields at
@@ -2079,7 +2079,7 @@ Partial Public Class clrConversaoDados : Inherits SUControlador
 																proprieds("TpContaCC") = 0
 															End If
 														End If
-														If Not glfHistorico.Servico(enuTipoHistorico.TipoHst_ContaCorrenteDePagto & "|" & enuH_ServicoClasseHistorico.act_InclusaoAlteracao & "|" & locString, proprieds) Then
+														If Not glfHistorico.Servico(enuTipoHistorico.H_Bancario & "|" & enuH_ServicoClasseHistorico.Servico_ImportaArquivo & "|" & locString, proprieds) Then
 															LocCancela = True
 														End If
 													End If

@@ -159,8 +159,8 @@ Partial Public Class clrImportacaoConv
             ' The service key has the form type|action|name, and the last part is this variable's
             ' name.
             Dim serv As String = "propriedades"
-            propriedades("nrServico") = enuTipoHistorico.Historico_Bancario
-            propriedades("Acao") = enuH_ServicoClasseHistorico.AlteraBancarioContrato
+            propriedades("nrServico") = enuTipoHistorico.H_Bancario
+            propriedades("Acao") = enuH_ServicoClasseHistorico.Servico_Atualiza
             ' Val returns 0 for an empty or non-numeric field instead of raising an error, so bad
             ' numeric values here are stored as 0 rather than logged.
             propriedades("cdBeneficiario") = Val(ck)
@@ -172,7 +172,7 @@ Partial Public Class clrImportacaoConv
             ' is.
             propriedades("DgContaCorrente") = ch
             propriedades("TpContaCC") = Val(ci)
-            If Not hist.Servico(enuTipoHistorico.Historico_Bancario & "|" & enuH_ServicoClasseHistorico.AlteraBancarioContrato & "|" & serv, propriedades) Then
+            If Not hist.Servico(enuTipoHistorico.H_Bancario & "|" & enuH_ServicoClasseHistorico.Servico_Atualiza & "|" & serv, propriedades) Then
                 hist = Nothing
                 propriedades = Nothing
                 Call supRollback()
@@ -184,8 +184,8 @@ Partial Public Class clrImportacaoConv
             propriedades = VB6Methods.CreateObject6("Scripting.Dictionary", "")
             propriedades.CompareMode = 1
             serv = "propriedades"
-            propriedades("nrServico") = enuTipoHistorico.Contrato_Compensacao
-            propriedades("Acao") = enuH_ServicoClasseHistorico.contratoInsert
+            propriedades("nrServico") = enuTipoHistorico.H_FichaFinanceiraHeader
+            propriedades("Acao") = enuH_ServicoClasseHistorico.Servico_Atualiza
             propriedades("tpRegistro") = 0  '0=Compensação, 1=Transferência
             propriedades("cdCargo") = 0
             propriedades("cdFuncaoCargo") = 0
@@ -225,7 +225,7 @@ Partial Public Class clrImportacaoConv
             ' Records which form produced the history entry.
             propriedades("Origem") = Me.Form.Name
 
-            If Not hist.Servico(enuTipoHistorico.Contrato_Compensacao & "|" & enuH_ServicoClasseHistorico.contratoInsert & "|" & serv, propriedades) Then
+            If Not hist.Servico(enuTipoHistorico.H_FichaFinanceiraHeader & "|" & enuH_ServicoClasseHistorico.Servico_Atualiza & "|" & serv, propriedades) Then
                 hist = Nothing
                 propriedades = Nothing
                 Call supRollback()

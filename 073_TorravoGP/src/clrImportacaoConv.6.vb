@@ -321,7 +321,7 @@ Partial Public Class clrImportacaoConv
 
     ' The history is saved first. Only if this succeeds does service 21 below update the
     ' employee's current data, so a failed history never changes the employee.
-    If (Not locRegHist.Servico(CStr(3) & "|" & CStr(enuH_ServicoClasseHistorico.Alterar) & "|" & locHistorico, Nothing)) Then
+    If (Not locRegHist.Servico(CStr(3) & "|" & CStr(enuH_ServicoClasseHistorico.Servico_Atualiza) & "|" & locHistorico, Nothing)) Then
       locNrRegistro.Value = VB6Methods.Format6(VB6Methods.Format6(VB6Methods.Str6(glbTotalRegistros), "#,###,###,###", 0, 0), "@@@@@@@@@@@@@@", 0, 0)
       locNrErro.Value = VB6Methods.Str6(Err.Number)
       ' A message containing "violada" is logged as a duplicate record; any other error is logged
@@ -349,8 +349,8 @@ Partial Public Class clrImportacaoConv
     ' case.
     locItem.CompareMode = 1
     locHistorico = "propriedades"
-    locItem("nrServico") = enuTipoHistorico.COMPLEMENTO
-    locItem("Acao") = enuH_ServicoClasseHistorico.Alterar
+    locItem("nrServico") = enuTipoHistorico.H_FichaFinanceiraHeader
+    locItem("Acao") = enuH_ServicoClasseHistorico.Servico_Atualiza
     locItem("tpRegistro") = 0
 
     locItem("cdCargo") = locHistoricoSalarialWork(1).CdCargo 'Para nao ler todos os ITens do Funcionário
@@ -388,7 +388,7 @@ Partial Public Class clrImportacaoConv
 
     ' Service 21 uses the same Alterar action, with locItem carrying the current cargo, function,
     ' band and fixed pay values.
-    If (Not locRegHist.Servico(CStr(21) & "|" & CStr(enuH_ServicoClasseHistorico.Alterar) & "|" & locHistorico, locItem)) Then
+    If (Not locRegHist.Servico(CStr(21) & "|" & CStr(enuH_ServicoClasseHistorico.Servico_Atualiza) & "|" & locHistorico, locItem)) Then
       locNrRegistro.Value = VB6Methods.Format6(VB6Methods.Format6(VB6Methods.Str6(glbTotalRegistros), "#,###,###,###", 0, 0), "@@@@@@@@@@@@@@", 0, 0)
       locNrErro.Value = VB6Methods.Str6(Err.Number)
       If InStr(ErrorToString, "violada") > 0 Then

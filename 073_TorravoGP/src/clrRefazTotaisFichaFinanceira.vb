@@ -378,7 +378,7 @@ UnexpectedError:
         Try
 
             dadosSelecaoFuncionario.inMostraDataDeAte.Value = "N"
-            Call Show(dadosSelecaoFuncionario)
+            Call GPForms.frmSeleciona.Show(dadosSelecaoFuncionario)
             ' The chosen start date is copied back as mm/yyyy into the month field.
             CType(Me.mskDtDe, SUControls.ISUControl).Text = Format6(dadosSelecaoFuncionario.dtDe, "mm/yyyy", 0, 0)
 

@@ -228,8 +228,8 @@ Partial Public Module modGPES
                     ' "CdFuncao" and "cdFuncao" name the same entry.
                     varDadosH.CompareMode = 1
 
-                    varDadosH.Item("nrServico") = enuTipoHistorico.MovimentoContrato
-                    varDadosH.Item("Acao") = enuH_ServicoClasseHistorico.Novo
+                    varDadosH.Item("nrServico") = enuTipoHistorico.H_MovimentoContrato
+                    varDadosH.Item("Acao") = enuH_ServicoClasseHistorico.Servico_Grava
 
                     varDadosH.Item("CdFuncao") = CShort(snpFun("cdFuncao").Value)
 
@@ -279,7 +279,7 @@ Partial Public Module modGPES
 
                     ' The key is the service, the action and "propriedades" joined by "|". sChave
                     ' never changes inside the loop.
-                    objHistorico.Servico(enuTipoHistorico.MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Novo & "|" & sChave, varDadosH)
+                    objHistorico.Servico(enuTipoHistorico.H_MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & sChave, varDadosH)
                 End If
 
                 snpFun.MoveNext()

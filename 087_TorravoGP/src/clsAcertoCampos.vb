@@ -120,16 +120,16 @@ Friend Class clsAcertoCampos
 						Else
 							glfHistorico.DataInicioHistorico = VB6Methods.Format6(Me.glfDtAcertoCampos, "dd/mm/yyyy", 0, 0)
 						End If
-						If Not glfHistorico.Servico(enuTipoHistorico.Vinculo_Empregaticio_6 & "|" & enuH_ServicoClasseHistorico.Insere_Historico_2, Nothing) Then
+						If Not glfHistorico.Servico(enuTipoHistorico.H_Vinculo & "|" & enuH_ServicoClasseHistorico.Servico_Exclui, Nothing) Then
 							supSMsgBox("Ocorreu erro ao gerar o histórico de vínculo empregatício do funcionário.", vbExclamation)
 							Exit Function
 						End If
-						If Not glfHistorico.Servico(enuTipoHistorico.Vinculo_Empregaticio_6 & "|" & enuH_ServicoClasseHistorico.Corrige_Historico_1 & "|" & Val(parParametros("cdVinculoNovo")), Nothing) Then
+						If Not glfHistorico.Servico(enuTipoHistorico.H_Vinculo & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & Val(parParametros("cdVinculoNovo")), Nothing) Then
 							supSMsgBox("Ocorreu erro ao gerar o histórico de vínculo empregatício do funcionário.", vbExclamation)
 							Exit Function
 						End If
 					Else
-						If Not glfHistorico.Servico(enuTipoHistorico.Vinculo_Empregaticio_6 & "|" & enuH_ServicoClasseHistorico.Altera_Historico_Futuro_3 & "|" & Val(parParametros("cdVinculoNovo")) & "|" & glfDtAcertoCampos, Nothing) Then
+						If Not glfHistorico.Servico(enuTipoHistorico.H_Vinculo & "|" & enuH_ServicoClasseHistorico.Servico_Atualiza & "|" & Val(parParametros("cdVinculoNovo")) & "|" & glfDtAcertoCampos, Nothing) Then
 							supSMsgBox("Ocorreu erro ao gerar o histórico de vínculo empregatício do funcionário.", vbExclamation)
 							Exit Function
 						End If
@@ -152,8 +152,8 @@ Friend Class clsAcertoCampos
 			locObjProp.CompareMode = 1
 			' Resets the start date, which may have been moved to the admission month above.
 			glfHistorico.DataInicioHistorico = Me.glfDtAcertoCampos
-			locObjProp.Item("nrServico") = enuTipoHistorico.Dados_do_Conta_Corrente_21
-			locObjProp.Item("Acao") = enuH_ServicoClasseHistorico.Deleta_Historico_Futuro_3
+			locObjProp.Item("nrServico") = enuTipoHistorico.H_FichaFinanceiraHeader
+			locObjProp.Item("Acao") = enuH_ServicoClasseHistorico.Servico_Atualiza
 			' Only cdVinculoEmpregaticio carries data from this correction. Every other key holds
 			' a fixed value.
 			locObjProp.Item("tpRegistro") = 0
@@ -186,7 +186,7 @@ Friend Class clsAcertoCampos
 			locObjProp.Item("tpContaCC") = -1
 			locObjProp.Item("cdAgenteNocivo") = -1
 			locObjProp.Item("Origem") = ""
-			If Not glfHistorico.Servico(enuTipoHistorico.Dados_do_Conta_Corrente_21 & "|" & enuH_ServicoClasseHistorico.Deleta_Historico_Futuro_3 & "|" & locAux, locObjProp) Then
+			If Not glfHistorico.Servico(enuTipoHistorico.H_FichaFinanceiraHeader & "|" & enuH_ServicoClasseHistorico.Servico_Atualiza & "|" & locAux, locObjProp) Then
 				GoTo Conv_Err
 			End If
 			locObjProp = Nothing
@@ -273,7 +273,7 @@ Conv_Err:
 					strFuturos = ""
 					strFuturos = "NULO|"
 					strFuturos = strFuturos & parParametros("cdFundoPrevidencia") & "|" & Val(0)
-					If Not glfHistorico.Servico(enuTipoHistorico.Funcionario_Fundo_Previdencia_17 & "|" & enuH_ServicoClasseHistorico.Corrige_Historico_1 & "|" & strFuturos, Nothing) Then
+					If Not glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & strFuturos, Nothing) Then
 						glfHistorico = Nothing
 						Exit Function
 					End If
@@ -307,7 +307,7 @@ Conv_Err:
 			' recordset and returns True. A failed call returns False.
 			If VB6Methods.Format6(snpWork("dtInicio").Value, "mm/yyyy", 0, 0) = VB6Methods.Format6(Me.glfDtAcertoCampos, "mm/yyyy", 0, 0) Then
 				glfHistorico.DataInicioHistorico = VB6Methods.Format6(snpWork("dtInicio").Value, "dd/mm/yyyy", 0, 0)
-				If glfHistorico.Servico(enuTipoHistorico.Funcionario_Fundo_Previdencia_17 & "|" & enuH_ServicoClasseHistorico.Altera_Anterior_Apaga_Futuro_2 & "|" & Val(PCdFundoPrevidencia), Nothing) Then
+				If glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_Exclui & "|" & Val(PCdFundoPrevidencia), Nothing) Then
 					GoTo Conv_Err
 				End If
 				snpWork.Close()
@@ -323,7 +323,7 @@ Conv_Err:
 				' month 02.
 				vstrNovo = VB6Methods.Format6(VB6VariantMethods.DateAdd6("d", (-1), Me.glfDtAcertoCampos), "mm/yyyy", 0, 0)
 				vStrant = VB6Methods.Format6("01/" & vstrNovo, "dd/mm/yyyy", 0, 0) & "|" & PCdFundoPrevidencia & "|NULO"
-				If Not glfHistorico.Servico(enuTipoHistorico.Funcionario_Fundo_Previdencia_17 & "|" & enuH_ServicoClasseHistorico.Finaliza_Historico_3 & "|" & vStrant, Nothing) Then
+				If Not glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_Atualiza & "|" & vStrant, Nothing) Then
 					snpWork.Close()
 					zzzFinalizaHistoricoFundoPrevidencia = False
 					Exit Function
@@ -356,7 +356,7 @@ Conv_Err:
 		vStrant = ""
 		vstrNovo = ""
 		vStrant = "NULO|" & PCdFundoPrevidencia & "|" & PNrInscricaoFundoPrev
-		If Not glfHistorico.Servico(enuTipoHistorico.Funcionario_Fundo_Previdencia_17 & "|" & enuH_ServicoClasseHistorico.Corrige_Historico_1 & "|" & vStrant, Nothing) Then
+		If Not glfHistorico.Servico(enuTipoHistorico.H_FundoPrevidencia & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & vStrant, Nothing) Then
 			zzzGravaHistoricoFundoPrevidencia = False
 			Exit Function
 		End If
