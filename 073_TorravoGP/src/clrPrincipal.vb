@@ -1307,4 +1307,41 @@ Controle_Erro:
 #End Region
 
 
+    ''' <summary>
+    ''' "Verifica Campo Digitado com Enter": in the company database's user tables, a text column
+    ''' (char, varchar, nchar, nvarchar) whose value holds an Enter typed into it (carriage return or
+    ''' line feed) gets each of them replaced by a space, as VerificaNulo goes over the same tables
+    ''' for NULLs. A column whose update fails is left as it was.
+    ''' </summary>
+    Private Sub VerificaEnter()
+        Dim snpTabelas As DAORecordset = Nothing
+        Dim snpCampos As DAORecordset = Nothing
+        Dim locTabela As String
+        Dim locCampo As String
+
+        VB6Methods.DoEvents6()
+        glbSQL = "Select name from sysObjects where type = 'U' AND name <> 'dtproperties' order by name"
+        If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma, snpTabelas) Then Exit Sub
+        Do While Not snpTabelas.EOF
+            locTabela = snpTabelas("name").Value
+            If supAmbienteDesktop Then panStatus.Caption = locTabela
+            If supConsultaSQLParametros("select syscolumns.name from syscolumns, sysobjects where sysobjects.type = 'U' and sysobjects.name = ?" &
+                                        " and sysobjects.id = syscolumns.id and syscolumns.xtype in (167, 175, 231, 239) order by syscolumns.colid",
+                                        glbDatabaseEmpresaODBC, snpCampos, locTabela) Then
+                Do While Not snpCampos.EOF
+                    locCampo = "[" & Replace(snpCampos("name").Value, "]", "]]") & "]"
+                    glbSQL = "Update [" & Replace(locTabela, "]", "]]") & "]"
+                    glbSQL = glbSQL & " set " & locCampo & " = Replace(Replace(" & locCampo & ", Char(13), ' '), Char(10), ' ')"
+                    glbSQL = glbSQL & " where " & locCampo & " like '%' + Char(13) + '%' or " & locCampo & " like '%' + Char(10) + '%'"
+                    If Not supCreateRecordset(glbSQL, 128, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, TipoRecordset.ActionQuery, glbPlataforma) Then
+                    End If
+                    snpCampos.MoveNext()
+                Loop
+                snpCampos.Close()
+            End If
+            snpTabelas.MoveNext()
+        Loop
+        snpTabelas.Close()
+    End Sub
+
 End Class
