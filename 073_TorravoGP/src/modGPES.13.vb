@@ -511,7 +511,7 @@ FimFor:
             ' dtInicioFaixa condition here, only tpregistro = 0. Existing values for those headers
             ' are therefore overwritten on every run.
             If Not supExecutaSQL( _
-                                    SQL:=" UPDATE  FFH " & _
+                                    " UPDATE  FFH " & _
                                        " SET " & _
                                        " FFH.vlSalarioFaixa = " & _
                                        " (SELECT TOP 1 HistoricoSalarial.vlSalarioFaixa" & _
@@ -532,25 +532,25 @@ FimFor:
                                        " AND FFH.cdGrupoFaixaSalarial > 0 " & _
                                        " AND FFH.nrSequenciaFaixa > 0 " & _
                                        " AND FFH.tpregistro = 0 ", _
-                                       Options:=0, _
-                                       BancoODBC:=glbDatabaseEmpresaODBC) Then
+                                       0, _
+                                       glbDatabaseEmpresaODBC) Then
                 glbRelatorioCancelado = True
                 Exit Function
             End If
 
             ' The result is not checked. A failed drop does not change the return value.
-            Call supExecutaSQL(SQL:="DROP PROCEDURE sp_WORK_NBCASP", _
-                               Options:=640, _
-                               BancoODBC:=glbDatabaseEmpresaODBC)
+            Call supExecutaSQL("DROP PROCEDURE sp_WORK_NBCASP", _
+                               640, _
+                               glbDatabaseEmpresaODBC)
 
             AtualizaFFH_SalarioFaixa = True
 
         Catch ex As Exception
             AtualizaFFH_SalarioFaixa = False
 
-            Call supExecutaSQL(SQL:="DROP PROCEDURE sp_WORK_NBCASP", _
-                               Options:=640, _
-                               BancoODBC:=glbDatabaseEmpresaODBC)
+            Call supExecutaSQL("DROP PROCEDURE sp_WORK_NBCASP", _
+                               640, _
+                               glbDatabaseEmpresaODBC)
         End Try
 
     End Function

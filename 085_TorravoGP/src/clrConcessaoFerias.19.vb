@@ -220,7 +220,7 @@ Fim:
         Try
             ' Errors are passed to supTrataErro and not rethrown, so the caller carries on even if
             ' the record is not queued.
-            objeSocial.Incluir(parCdMatricula, parSqContrato, pardtIni, 0, TipoGeracaoAfastTemporario.enuAfast_Ferias, enuOperAfast.adm_Ferias)
+            objeSocial.Incluir(parCdMatricula, parSqContrato, pardtIni, 0, TipoGeracaoAfastTemporario.Ferias, enuOperAfast.Original)
         Catch ex As Exception
             supTrataErro(Err, Nothing)
         End Try
@@ -232,7 +232,7 @@ Fim:
         Dim objeSocial As New clseSocialLayoutS2230
 
         Try
-            objeSocial.Excluir(parCdMatricula, parSqContrato, pardtIni, TipoGeracaoAfastTemporario.enuAfast_Ferias, 0)
+            objeSocial.Excluir(parCdMatricula, parSqContrato, pardtIni, TipoGeracaoAfastTemporario.Ferias, 0)
 
         Catch ex As Exception
             supTrataErro(Err, Nothing)
