@@ -155,7 +155,7 @@ Public Class clrCalculoFerias
             cboTipoCalculo.ListIndex = 0
             '<ECM U00360>
             '<UCM parCodigoUCM=U00361> Incluir o código abaixo no evento Leave do objeto cboTipoCalculo, conforme especificação.
-            GlcTipoCalculo = enuTipoCalculo.enuFerias
+            GlcTipoCalculo = TipoCalculo.Ferias
             '<ECM U00361>
 
         Catch ex As Exception
@@ -189,7 +189,7 @@ Public Class clrCalculoFerias
                     ' The form is closed before the vacation financial record opens with the same
                     ' employee selection.
                     supFechaForm()
-                    GPForms.frmFichaFinanceira.Show(False, True, enuTipoCalculo.enuFerias, dadosSelecaoFuncionario)
+                    GPForms.frmFichaFinanceira.Show(False, True, TipoCalculo.Ferias, dadosSelecaoFuncionario)
             End Select
 
         Catch ex As Exception
@@ -303,7 +303,7 @@ Public Class clrCalculoFerias
                 ' Monthly payroll is forced only if it is not yet closed.
                 If CDbl(glbParametro) > 0 Then
                     SqlSelecaoFerias()
-                    If Not VerificaCalculoFechado(False, enuTipoCalculo.enuFolhaMensal) Then
+                    If Not VerificaCalculoFechado(False, TipoCalculo.FolhaMensal) Then
                         GoTo Calcula_Folha_Mensal
                     End If
                 Else
@@ -327,13 +327,13 @@ Public Class clrCalculoFerias
                 End If
             End If
 Calcula:
-            GlcTipoCalculo = enuTipoCalculo.enuFerias
+            GlcTipoCalculo = TipoCalculo.Ferias
             GlcOpcaoCalculo = enuOpcaoCalculo.enuNormal
             glcDtInicioCalculo = mskDataDe.FormattedText
             glcDtFimCalculo = mskDataAte.FormattedText
 
             If cboTipoCalculo.ListIndex = 0 Then
-                GlcTipoCalculo = enuTipoCalculo.enuFerias
+                GlcTipoCalculo = TipoCalculo.Ferias
             Else
                 GlcTipoCalculo = enuTipoCalculo.enuAdiantamentoFerias
             End If
@@ -377,7 +377,7 @@ Inicio_Calculo:
 
             ' On the automatic monthly pass, the selection already built by SqlSelecaoFerias is
             ' kept instead of being rebuilt.
-            If Not (GlcTipoCalculo = enuTipoCalculo.enuFolhaMensal And glcSQL <> "") Then
+            If Not (GlcTipoCalculo = TipoCalculo.FolhaMensal And glcSQL <> "") Then
                 SqlSelecaoFerias()
                 If Format6(mskDataDe.FormattedText, "yyyy/mm", 0, 0) > Format6(glbDtRef, "yyyy/mm", 0, 0) Then
                     locSQLFerias = "Select * from Funcionario where " & glcSQL
@@ -399,7 +399,7 @@ Inicio_Calculo:
 
             ' A vacation run whose De date falls after the payroll month is calculated as
             ' retroactive.
-            If GlcTipoCalculo = enuTipoCalculo.enuFerias And locSQLFerias <> "" Then
+            If GlcTipoCalculo = TipoCalculo.Ferias And locSQLFerias <> "" Then
                 GlcOpcaoCalculo = enuOpcaoCalculo.enuFeriasRetroativas
             End If
 
@@ -408,7 +408,7 @@ Inicio_Calculo:
             ' After a retroactive vacation run, while the monthly payroll is still open, the
             ' monthly calculation of those same employees is deleted through the work table, which
             ' is then dropped.
-            If locSQLFerias <> "" And GlcTipoCalculo = enuTipoCalculo.enuFerias And Not VerificaCalculoFechado(False, enuTipoCalculo.enuFolhaMensal) Then
+            If locSQLFerias <> "" And GlcTipoCalculo = TipoCalculo.Ferias And Not VerificaCalculoFechado(False, TipoCalculo.FolhaMensal) Then
 
                 ' Timer6 gives seconds since midnight, so the name carries six digits of that
                 ' count.
@@ -423,7 +423,7 @@ Inicio_Calculo:
 
                 End If
 
-                Call DeletaCalculoGeral("", Me.Form, glbDtRef, enuTipoCalculo.enuFolhaMensal, 1, 0, False, True, locTabelaWork, False)
+                Call DeletaCalculoGeral("", Me.Form, glbDtRef, TipoCalculo.FolhaMensal, 1, 0, False, True, locTabelaWork, False)
 
                 glbSQL = "Drop Table " & locTabelaWork
                 If Not supCreateRecordset(glbSQL, 0, glbDataBaseEmpresa, glbDatabaseEmpresaODBC, CType(4, TipoRecordset), glbPlataforma) Then
@@ -461,7 +461,7 @@ Inicio_Calculo:
 Calcula_Folha_Mensal:
             locParmAutomatico = True
 
-            GlcTipoCalculo = enuTipoCalculo.enuFolhaMensal
+            GlcTipoCalculo = TipoCalculo.FolhaMensal
             GlcOpcaoCalculo = enuOpcaoCalculo.enuNormal
             glcSqHabilitacao = 1
             glcDtInicioCalculo = glbDtRef
@@ -557,7 +557,7 @@ Calcula_Folha_Mensal:
             cboTipoCalculo.AddItem("Férias", -1)
             cboTipoCalculo.ListIndex = 0
             '<UCM parCodigoUCM=U00358> Incluir o -código abaixo no evento Load do objeto Form, conforme especificação
-            GlcTipoCalculo = enuTipoCalculo.enuFerias
+            GlcTipoCalculo = TipoCalculo.Ferias
             GlcOpcaoCalculo = enuOpcaoCalculo.enuNormal
             Call SegurancaVerbaCalculoVerifica(Me.Form)
             '<ECM U00358>
