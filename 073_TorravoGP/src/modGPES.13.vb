@@ -228,8 +228,8 @@ Partial Public Module modGPES
                     ' "CdFuncao" and "cdFuncao" name the same entry.
                     varDadosH.CompareMode = 1
 
-                    varDadosH.Item("nrServico") = enuTipoHistorico.MovimentoContrato
-                    varDadosH.Item("Acao") = enuH_ServicoClasseHistorico.Novo
+                    varDadosH.Item("nrServico") = enuTipoHistorico.H_MovimentoContrato
+                    varDadosH.Item("Acao") = enuH_ServicoClasseHistorico.Servico_Grava
 
                     varDadosH.Item("CdFuncao") = CShort(snpFun("cdFuncao").Value)
 
@@ -279,7 +279,7 @@ Partial Public Module modGPES
 
                     ' The key is the service, the action and "propriedades" joined by "|". sChave
                     ' never changes inside the loop.
-                    objHistorico.Servico(enuTipoHistorico.MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Novo & "|" & sChave, varDadosH)
+                    objHistorico.Servico(enuTipoHistorico.H_MovimentoContrato & "|" & enuH_ServicoClasseHistorico.Servico_Grava & "|" & sChave, varDadosH)
                 End If
 
                 snpFun.MoveNext()
@@ -511,7 +511,7 @@ FimFor:
             ' dtInicioFaixa condition here, only tpregistro = 0. Existing values for those headers
             ' are therefore overwritten on every run.
             If Not supExecutaSQL( _
-                                    SQL:=" UPDATE  FFH " & _
+                                    " UPDATE  FFH " & _
                                        " SET " & _
                                        " FFH.vlSalarioFaixa = " & _
                                        " (SELECT TOP 1 HistoricoSalarial.vlSalarioFaixa" & _
@@ -532,25 +532,25 @@ FimFor:
                                        " AND FFH.cdGrupoFaixaSalarial > 0 " & _
                                        " AND FFH.nrSequenciaFaixa > 0 " & _
                                        " AND FFH.tpregistro = 0 ", _
-                                       Options:=0, _
-                                       BancoODBC:=glbDatabaseEmpresaODBC) Then
+                                       0, _
+                                       glbDatabaseEmpresaODBC) Then
                 glbRelatorioCancelado = True
                 Exit Function
             End If
 
             ' The result is not checked. A failed drop does not change the return value.
-            Call supExecutaSQL(SQL:="DROP PROCEDURE sp_WORK_NBCASP", _
-                               Options:=640, _
-                               BancoODBC:=glbDatabaseEmpresaODBC)
+            Call supExecutaSQL("DROP PROCEDURE sp_WORK_NBCASP", _
+                               640, _
+                               glbDatabaseEmpresaODBC)
 
             AtualizaFFH_SalarioFaixa = True
 
         Catch ex As Exception
             AtualizaFFH_SalarioFaixa = False
 
-            Call supExecutaSQL(SQL:="DROP PROCEDURE sp_WORK_NBCASP", _
-                               Options:=640, _
-                               BancoODBC:=glbDatabaseEmpresaODBC)
+            Call supExecutaSQL("DROP PROCEDURE sp_WORK_NBCASP", _
+                               640, _
+                               glbDatabaseEmpresaODBC)
         End Try
 
     End Function
