@@ -135,7 +135,7 @@ Partial Public Class frmDemonstrativoRPPS
             ' The Folha and Férias breakdown appears only for FolhaNormal or FeriasNormal; the 13º
             ' Salário line always appears. The same test decides the right-hand column rows, which
             ' keeps both columns on matching rows.
-            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.FolhaMensal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.Ferias Then
+            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FolhaNormal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FeriasNormal Then
                 'Folha '
                 '------'
                 locLinha = Space(132)
@@ -170,7 +170,7 @@ Partial Public Class frmDemonstrativoRPPS
             locLinhaGeral.Insert()
             locLinhaGeral.FieldByName("dsLinha").AsString = locLinha
 
-            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.FolhaMensal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.Ferias Then
+            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FolhaNormal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FeriasNormal Then
                 'Folha '
                 '------'
                 locLinha = Space(132)
@@ -207,7 +207,7 @@ Partial Public Class frmDemonstrativoRPPS
             locLinhaGeral.Insert()
             locLinhaGeral.FieldByName("dsLinha").AsString = locLinha
 
-            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.FolhaMensal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.Ferias Then
+            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FolhaNormal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FeriasNormal Then
                 locLinha = Space(132)
                 supMontaLinha(locLinha, "                           Folha e Férias:  ", 45)
                 supMontaLinha(locLinha, Format6(locRelacaoContribuintes.FieldByName("vlPassivoAtuarialFolFer").Sum, FORMATO_DE_VALOR_MONETARIO), 15, "D", 45)
@@ -247,7 +247,7 @@ Partial Public Class frmDemonstrativoRPPS
             supMontaLinha(locLinha, Format6(locRelacaoContribuintes.FieldByName("vlContribuicaoRPPS").Sum, FORMATO_DE_VALOR_MONETARIO), 15, "D", 117)
             locLinhaGeral.FieldByName("dsLinha").AsString = locLinha
 
-            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.FolhaMensal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.Ferias Then
+            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FolhaNormal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FeriasNormal Then
                 'Folha'
                 '-----'
                 locLinhaGeral.MoveNext()
@@ -280,7 +280,7 @@ Partial Public Class frmDemonstrativoRPPS
             supMontaLinha(locLinha, Format6(locTotalContribuicaoEmpresa, FORMATO_DE_VALOR_MONETARIO), 15, "D", 117)
             locLinhaGeral.FieldByName("dsLinha").AsString = locLinha
 
-            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.FolhaMensal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = TipoCalculo.Ferias Then
+            If cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FolhaNormal Or cboTipoCalculo.ItemData(cboTipoCalculo.ListIndex) = enuTipoCalculo.FeriasNormal Then
                 'Folha'
                 '-----'
                 locLinhaGeral.MoveNext()
