@@ -9,6 +9,8 @@ Namespace Global.GP.Dominio
         Public Property TpInscricao As Integer
         Public Property NrInscricao As Decimal
         Public Property CdNaturezaJuridica As Integer
+        Public Property inPermiteFaltaAfastFerias As Boolean
+        Public Property inUtilizaAtoLegal As Boolean
     End Class
 
     ''' <summary>

@@ -107,6 +107,14 @@ WHERE cdEmpresa = {empresa}", 512, conexao).FirstOrDefault()
     End Function
 
     ''' <summary>
+    ''' The columns named as separate strings (each may itself list several, comma-joined), as the
+    ''' GP screens call it.
+    ''' </summary>
+    Public Overloads Function Obter(empresa As Integer, campo As String, ParamArray outrosCampos As String()) As EmpresaModel
+        Return Obter(empresa, {campo}.Concat(outrosCampos).ToArray())
+    End Function
+
+    ''' <summary>
     ''' Same query against EMPRESA in the named physical database.
     ''' </summary>
     Public Function ObterPorNomeFisico(empresa As Integer, nmBancoFisico As String, Optional campos() As String = Nothing) As EmpresaModel

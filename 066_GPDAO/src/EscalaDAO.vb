@@ -31,4 +31,12 @@ WHERE cdEscala = {escala}
 
 	End Function
 
+	''' <summary>
+	''' The columns named as separate strings (each may itself list several, comma-joined), as the
+	''' GP screens call it.
+	''' </summary>
+	Public Function Obter(escala As Integer, dataReferencia As Date, campo As String, ParamArray outrosCampos As String()) As EscalaModel
+		Return Obter(escala, dataReferencia, {campo}.Concat(outrosCampos).ToArray())
+	End Function
+
 End Class

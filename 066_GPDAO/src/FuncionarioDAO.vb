@@ -46,6 +46,14 @@ WHERE cdMatricula = {1}
     End Function
 
     ''' <summary>
+    ''' The columns named as separate strings (each may itself list several, comma-joined), as the
+    ''' GP screens call it.
+    ''' </summary>
+    Function Obter(matricula As Integer, contrato As Integer, campo As String, ParamArray outrosCampos As String()) As FuncionarioModel
+        Return Obter(matricula, contrato, {campo}.Concat(outrosCampos).ToArray())
+    End Function
+
+    ''' <summary>
     ''' The company code is resolved to its physical database name among the grouped companies,
     ''' and the query runs against that database.
     ''' </summary>

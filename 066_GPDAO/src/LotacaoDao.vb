@@ -267,7 +267,7 @@ WHERE nrAnoExercicio = {0}
   ''' Deletes the unit and, through the prefix match, all its sub-units. For example, "01" also
   ''' removes "0101".
   ''' </summary>
-  Public Sub Excluir(organograma As Integer, lotacao As String)
+  Public Overloads Sub Excluir(organograma As Integer, lotacao As String)
     Call funExecutaSQLEx(String.Format("
 DELETE FROM Lotacao 
 WHERE cdOrganograma = {0}

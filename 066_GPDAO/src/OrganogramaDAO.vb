@@ -66,6 +66,14 @@ WHERE CdOrganograma = " & organograma & "",
             Import.MAXIMA, Conexao).FirstOrDefault
     End Function
 
+    ''' <summary>
+    ''' The columns named as separate strings (each may itself list several, comma-joined), as the
+    ''' GP screens call it.
+    ''' </summary>
+    Public Function Obter(organograma As Integer, campo As String, ParamArray outrosCampos As String()) As OrganogramaModel
+        Return Obter(organograma, {campo}.Concat(outrosCampos).ToArray())
+    End Function
+
     Public Function QuantidadeDeOrganogramas() As Integer
         Dim rst As DAORecordset = Nothing
 

@@ -461,9 +461,9 @@ Public Class clrRelatorioAvisoNGDInsuficiente
                 If snpFuncionarioGlobal("nrAviso").Value = 1 Then
                     ' The extra filter ends with a Jet date literal (#mm/dd/yyyy#) that limits the
                     ' document data to this evaluation's date.
-                    qryAux = QueryHabilita(glfCdTipoDocumentoReduzido1, glfNrDocumento1, snpFuncionarioGlobal("cdMatricula").Value, snpFuncionarioGlobal("Sqcontrato").Value, dadosSelecaoFuncionario.dtDe, dadosSelecaoFuncionario.dtAte, "24 and dtAvaliacao = #" & VB6Methods.Format6(snpFuncionarioGlobal("dtAvaliacao").Value, "mm/dd/yyyy", 0, 0) & "# ", False, dadosSelecaoFuncionario, False, -1)
+                    QueryHabilita(glfCdTipoDocumentoReduzido1, glfNrDocumento1, snpFuncionarioGlobal("cdMatricula").Value, snpFuncionarioGlobal("Sqcontrato").Value, dadosSelecaoFuncionario.dtDe, dadosSelecaoFuncionario.dtAte, "24 and dtAvaliacao = #" & VB6Methods.Format6(snpFuncionarioGlobal("dtAvaliacao").Value, "mm/dd/yyyy", 0, 0) & "# ", False, dadosSelecaoFuncionario, False, -1)
                 Else
-                    qryAux = QueryHabilita(glfCdTipoDocumentoReduzido2, glfNrDocumento2, snpFuncionarioGlobal("cdMatricula").Value, snpFuncionarioGlobal("Sqcontrato").Value, dadosSelecaoFuncionario.dtDe, dadosSelecaoFuncionario.dtAte, "24 and dtAvaliacao = #" & VB6Methods.Format6(snpFuncionarioGlobal("dtAvaliacao").Value, "mm/dd/yyyy", 0, 0) & "# ", False, dadosSelecaoFuncionario, False, -1)
+                    QueryHabilita(glfCdTipoDocumentoReduzido2, glfNrDocumento2, snpFuncionarioGlobal("cdMatricula").Value, snpFuncionarioGlobal("Sqcontrato").Value, dadosSelecaoFuncionario.dtDe, dadosSelecaoFuncionario.dtAte, "24 and dtAvaliacao = #" & VB6Methods.Format6(snpFuncionarioGlobal("dtAvaliacao").Value, "mm/dd/yyyy", 0, 0) & "# ", False, dadosSelecaoFuncionario, False, -1)
                 End If
 
                 ' 12/02/2003

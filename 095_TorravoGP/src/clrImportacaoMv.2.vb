@@ -672,7 +672,7 @@ raiz8:
             ' period, and the others against VerificaDataMovimentoFolha.
             If InStr(LocVerbasFaltas, Format6(LocVerba, "0000", 0, 0)) > 0 Then
 
-                glbItemSelect = PeriodoApuracaoFaltas(locrsFuncionarioTemp("CdEscalaTrabalho").Value)
+                glbItemSelect = modComum.PeriodoApuracaoFaltas(locrsFuncionarioTemp("CdEscalaTrabalho").Value)
                 ' PeriodoApuracaoFaltas yields the end date. The start date is read through
                 ' supRetiraRetorno right after that call.
                 LocDataInicioApuracao = supRetiraRetorno()

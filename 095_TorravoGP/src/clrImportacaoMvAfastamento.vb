@@ -474,7 +474,7 @@ Partial Public Class clrImportacaoMvAfastamento
                                 ' pode ter mais de um periodo de apuracao
                                 ' mudado para buscar todos periodos e ver se esta contido em algum deles
 
-                                glbItemSelect = PeriodoApuracaoFaltas(cdEscalaTrab)
+                                glbItemSelect = modComum.PeriodoApuracaoFaltas(cdEscalaTrab)
                                 ' Keep these three steps in this order. supRetiraRetorno runs
                                 ' after PeriodoApuracaoFaltas has set glbItemSelect, and the end
                                 ' date is taken from glbItemSelect only after that.
@@ -604,7 +604,7 @@ Partial Public Class clrImportacaoMvAfastamento
                                     End If
                                     sncFuncionario.Close()
 
-                                    glbItemSelect = PeriodoApuracaoFaltas(cdEscalaTrab)
+                                    glbItemSelect = modComum.PeriodoApuracaoFaltas(cdEscalaTrab)
                                     LocDataInicioApuracao = supRetiraRetorno()
                                     locDataFimApuracao = glbItemSelect
 

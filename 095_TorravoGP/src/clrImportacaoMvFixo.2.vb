@@ -615,7 +615,7 @@ ValidaMatricula:
 
         If InStr(LocVerbasFaltas, Format6(SubSqcontrato, "0000", 0, 0)) > 0 Then
 
-            glbItemSelect = PeriodoApuracaoFaltas(subTab("CdEscalaTrabalho").Value)
+            glbItemSelect = modComum.PeriodoApuracaoFaltas(subTab("CdEscalaTrabalho").Value)
             LocDataInicioApuracao = supRetiraRetorno()
             locDataFimApuracao = glbItemSelect
             If PeriodoApuracao("01/" & Format6(locDse, "mm/yyyy", 0, 0), "01/" & Format6(locDse, "mm/yyyy", 0, 0), LocDataInicioApuracao, locDataFimApuracao) Then

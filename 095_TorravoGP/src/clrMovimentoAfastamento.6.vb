@@ -326,7 +326,7 @@ Partial Public Class clrMovimentoAfastamento
                     If motivoAfastamentoAnterior IsNot Nothing Then
                         If _
                             motivosAfastamentosProrrogamLicencaMaternidade.Exists(
-                                Function(motivoAfastamento) motivoAfastamento.UId = .UIdMotivoDoAfastamento) AndAlso
+                                Function(motivoAfastamento) motivoAfastamento.CdAfastamento = .CdMotivoAfastamento) AndAlso
                                 motivoAfastamentoAnterior.CdMotivoAfastamento = codigoMotivoAfastamentoLicencaMaternidade Then
                             ' The flag on the previous row stops RowDelete from removing it
                             ' while an extension follows it.

@@ -70,7 +70,7 @@ Partial Public Class clrMovimentoFalta
             ' Keeps only the part before "@" as a number, so "12@0" becomes 12.
             glfNrSequenciaIndicador = Val(Mid(glfNrSequenciaIndicador, 1, InStr(glfNrSequenciaIndicador, "@") - 1))
 
-            glbItemSelect = PeriodoApuracaoFaltas(glfCdEscalaTrabalho)
+            glbItemSelect = modComum.PeriodoApuracaoFaltas(glfCdEscalaTrabalho)
 
             glfDataInicioApuracao = supRetiraRetorno()
             glfDataFimApuracao = CStr(glbItemSelect)

@@ -461,7 +461,7 @@ Trata_Erro:
             glfMantemFormAberto = True 'rfc30310
             ' Lets the progress window paint before the long call blocks the UI thread.
             DoEvents6()
-            Call FuncionarioGeralTabela()
+            Call FuncionarioGeral_sem()
             Call modComum.InstanciaProgressoDestroi()
             glfMantemFormAberto = False 'rfc30310
         Else
