@@ -95,23 +95,15 @@ FROM EMPRESA
     End Function
 
     ''' <summary>
-    ''' With campos Nothing every column is read. The names are joined unquoted into the SELECT
+    ''' With campos Nothing or none every column is read; a name may list several, comma-joined. The names are joined unquoted into the SELECT
     ''' list. Gives the default value when no row matches.
     ''' </summary>
-    Public Overloads Function Obter(empresa As Integer, Optional campos() As String = Nothing) As EmpresaModel
+    Public Overloads Function Obter(empresa As Integer, ParamArray campos() As String) As EmpresaModel
         Return supEnumeraSQL(Of EmpresaModel)($"
 SELECT
-    {If(campos IsNot Nothing, String.Join(",", campos), "*")}
+    {If(campos IsNot Nothing AndAlso campos.Length > 0, String.Join(",", campos), "*")}
 FROM EMPRESA
 WHERE cdEmpresa = {empresa}", 512, conexao).FirstOrDefault()
-    End Function
-
-    ''' <summary>
-    ''' The columns named as separate strings (each may itself list several, comma-joined), as the
-    ''' GP screens call it.
-    ''' </summary>
-    Public Overloads Function Obter(empresa As Integer, campo As String, ParamArray outrosCampos As String()) As EmpresaModel
-        Return Obter(empresa, {campo}.Concat(outrosCampos).ToArray())
     End Function
 
     ''' <summary>
