@@ -36,7 +36,7 @@ Namespace JalbeniaInfra
     Public Interface IColecao
         Inherits IEnumerable
         ''' <summary>Adds parItem under parChave (none when Nothing or "").</summary>
-        Sub Adiciona(ByVal parItem As Object, ByVal parChave As String)
+        Sub Adiciona(ByVal parItem As Object, Optional ByVal parChave As String = "")
         Sub Add(ByVal parItem As Object, Optional ByVal parChave As String = Nothing)
         ''' <summary>The object at position parIndice (from 1) or under the key parIndice.</summary>
         Default ReadOnly Property Item(ByVal parIndice As Object) As Object
@@ -53,7 +53,7 @@ Namespace JalbeniaInfra
         Private ReadOnly _itens As New List(Of Object)
         Private ReadOnly _chaves As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
-        Public Sub Adiciona(ByVal parItem As Object, ByVal parChave As String) Implements IColecao.Adiciona
+        Public Sub Adiciona(ByVal parItem As Object, Optional ByVal parChave As String = "") Implements IColecao.Adiciona
             If Not String.IsNullOrEmpty(parChave) Then _chaves.Add(parChave, parItem)
             _itens.Add(parItem)
         End Sub

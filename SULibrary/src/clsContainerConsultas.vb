@@ -130,6 +130,11 @@ Partial Public Class clsContainer
         FilterApplyWhere(String.Join(" AND ", condicoes))
     End Sub
 
+    ''' <summary>The total of the field over the rows the filter kept (SumWhere over them).</summary>
+    Public Function FilterSum(ByVal parCampo As String) As Decimal
+        Return SumWhere(parCampo)
+    End Function
+
     ''' <summary>Brings back the rows a filter kept out (no filter).</summary>
     Public Sub FilterClear()
         FilterApplyWhere("")
@@ -232,6 +237,11 @@ Partial Public Class clsContainerField
             _container.DefineFormula(Name, value)
         End Set
     End Property
+
+    ''' <summary>Sets the value (Value).</summary>
+    Public Sub SetValue(ByVal parValor As Object)
+        Value = parValor
+    End Sub
 
     ''' <summary>The value as text, without the spaces around it.</summary>
     Public ReadOnly Property TrimString As String

@@ -19,6 +19,12 @@ Public Class clsGridColumn
     Public Property TipoColuna As enuGridColumnType
     Public Property Editavel As Boolean = True
     Public Property Obrigatorio As Boolean
+    ''' <summary>The object that validates this column's cells: its subValidateCell&lt;Nome&gt;(valor)
+    ''' As Boolean is called by name, and False refuses the value.</summary>
+    Public Property subValidateCell As Object
+    ''' <summary>The object that answers this column's button: its subClickConsulta&lt;Nome&gt;() is
+    ''' called by name instead of the grid's ClickButton event.</summary>
+    Public Property subClickButton As Object
     Public Property Visivel As Boolean = True
     ''' <summary>A button in the cell that raises clsGridData.ClickButton (a look-up).</summary>
     Public Property ExibirBotaoConsulta As Boolean

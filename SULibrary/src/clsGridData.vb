@@ -207,6 +207,10 @@ Public Class clsGridData
             Cancel = True
             Exit Sub
         End If
+        If c.subValidateCell IsNot Nothing AndAlso Not CBool(CallByName(c.subValidateCell, "subValidateCell" & c.Nome, CallType.Method, Value)) Then
+            Cancel = True
+            Exit Sub
+        End If
         RaiseEvent ValidateCell(Row, Col, c.Nome, Value, Cancel)
         If Cancel Then Exit Sub
         If c.TipoColuna = enuGridColumnType.Maiusculas Then Value = Value.ToUpper()
@@ -248,7 +252,13 @@ Public Class clsGridData
 
     Private Sub _grid_ButtonClick() Handles _grid.ButtonClick
         Dim col = _grid.ColumnIndex
-        If col >= 1 AndAlso col <= _colunas.Count Then RaiseEvent ClickButton(_colunas(col - 1).Nome)
+        If col < 1 OrElse col > _colunas.Count Then Exit Sub
+        Dim c = _colunas(col - 1)
+        If c.subClickButton IsNot Nothing Then
+            CallByName(c.subClickButton, "subClickConsulta" & c.Nome, CallType.Method)
+        Else
+            RaiseEvent ClickButton(c.Nome)
+        End If
     End Sub
 #End Region
 

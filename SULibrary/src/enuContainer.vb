@@ -867,6 +867,8 @@ Public Enum enuContainerComparisonOperator
     ComparisonO_Like = ctnLike
     constanteIgual = ctnEqual
     coNotEqualTo = ctnNotEqual
+    conLike = ctnLike
+    opCOpIn = ctnListHas
 End Enum
 
 ''' <summary>Browse (look-up window) a grid column opens; Nenhum for none.</summary>

@@ -39,6 +39,7 @@ Public Enum XL_FORMATO
     XL_FORMATO_GERAL = Geral
     XL_FORMATO_PERCENTUAL = Percentual
     xlPersonalizado = Personalizado
+    XL_Personalizado = Personalizado
     XL_FORMATO_NUMERICO = Numero
     XL_Texto_Geral = Texto
     xlsPadrao = Geral
@@ -536,6 +537,7 @@ End Enum
 Public Enum enuIndiceCores
     Nenhuma = -4142
     Automatica = -4105
+    Automática = Automatica
     Transparente = Nenhuma
     Preto = 1
     alBranco = 2

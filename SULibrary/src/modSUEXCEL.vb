@@ -18,6 +18,7 @@ Partial Public Module modSUEXCEL
     Public Const xlsFundoCinzaEscuro As enuIndiceCores = enuIndiceCores.CinzaClaro50
     Public Const xlSemBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Nenhuma
     Public Const xlsBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
+    Public Const xlBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const XL_EXTERNO As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const XL_BORDASAINDO As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const XL_BORDAS_CIMA_BAIXO_ESQ_DIR As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno

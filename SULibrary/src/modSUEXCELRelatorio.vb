@@ -214,7 +214,7 @@ Partial Public Module modSUEXCEL
     End Sub
 
     ''' <summary>Moves the report's row on parIncremento rows.</summary>
-    Public Sub supXLSPulaLinha(ByVal parIncremento As Integer, ByRef parLinha As Integer)
+    Public Sub supXLSPulaLinha(Optional ByVal parIncremento As Integer = 1, Optional ByRef parLinha As Integer = 0)
         parLinha += parIncremento
     End Sub
 

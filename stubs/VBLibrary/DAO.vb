@@ -176,6 +176,12 @@ Public Class DAODBEngine
         IO.File.Copy(SrcName, DstName)
     End Sub
 
+    ''' <summary>DAO RepairDatabase: without Jet there is nothing to repair in the file; it must
+    ''' exist (DAO's 3024).</summary>
+    Public Sub RepairDatabase(ByVal Name As String)
+        If Not IO.File.Exists(Name) Then Err.Raise(3024, , "Não foi possível encontrar o arquivo '" & Name & "'.")
+    End Sub
+
     ''' <summary>DAO Errors: the errors of the last database operation that failed.</summary>
     Public ReadOnly Property Errors As New DAOErrors()
 
@@ -284,6 +290,16 @@ Partial Public Class DAOField
         Get
             Return _rs.LinhaCorrente
         End Get
+    End Property
+
+    ''' <summary>Value under its Portuguese name.</summary>
+    Public Property Valor As Object
+        Get
+            Return Value
+        End Get
+        Set(value As Object)
+            Me.Value = value
+        End Set
     End Property
 
     ''' <summary>The column's name; set only on a field made with New, before it is appended.</summary>

@@ -105,6 +105,15 @@ Partial Public Class DAORecordset
         Return Item(Name)
     End Function
 
+    Public Function Cell(ByVal Name As Object) As DAOField
+        Return Item(Name)
+    End Function
+
+    ''' <summary>The value of the field of that name (or 0-based position) on the current row.</summary>
+    Public Function Value(ByVal Name As Object) As Object
+        Return Item(Name).Value
+    End Function
+
     ''' <summary>DAO Filter: the condition (a WHERE, as DataView reads it: =, &lt;&gt;, AND, OR, LIKE,
     ''' IN, #dates#) that OpenRecordset applies.</summary>
     Public Property Filter As String = ""

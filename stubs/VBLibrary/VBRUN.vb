@@ -24,6 +24,7 @@ Public Enum VB6BackStyleConstants
     Opaque = 1
     vbTransparent = 0
     vbOpaque = 1
+    [False] = 0
     vbBSTransparent = 0
     cc0Transparent = 0
     b6Transparent = 0
