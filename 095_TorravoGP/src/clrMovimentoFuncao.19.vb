@@ -728,7 +728,7 @@ Partial Public Class clrMovimentoFuncao
 						End If
 						
 						'Valida vinculo inicial (Evento 2200) e Atualização do Trabalhador(Escopo Individual evento 2204) enviados para o ambiente Produção
-						If (funHabilitaeSocial("Eventos", False) And ((eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2205, 0)))) Then
+						If (funHabilitaeSocial("Eventos", False) And ((eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2200, 0) Or eSocialFila.eSocial_EnviadoCargaInicialEvento(GARMETIX.eSocial.Layouts.EnumEvento.S2300, 0)))) Then
 							If (seSocialValida.ValidaMudancaVinculo(locCdVinculo, CShort(Val(value))) = False) Then
 								Call supSMsgBox("Existe evento de Trabalhador enviado para o ambiente do eSocial. Só é permitida alteração de Categoria de Trabalhadores de [102, 103, 105, 106, 111] para [101] ou de [101] para [111].", vbExclamation)
 								Cancel = True
