@@ -26,7 +26,7 @@ Partial Module ConstantesSICONFI_RREO_ANEXO04
         'Linhas que irao ser totalizadas para formar a linha
         Public ListaLinhaFilha As Integer()
 
-        Public Sub New(ByVal parDescrisao As String, parFormatacaoLinha As FormatacaoLinha, parNivelLinha As NivelLinha, parListaLinhaFilha As Integer())
+        Public Sub New(ByVal parDescrisao As String, parFormatacaoLinha As FormatacaoLinha, parNivelLinha As NivelLinha, Optional parListaLinhaFilha As Integer() = Nothing)
             Me.Descricao = parDescrisao
             Me.FormatacaoLinha = parFormatacaoLinha
             Me.NivelLinha = parNivelLinha

@@ -21,7 +21,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
     '=  Parametros...: parIncremento: número de linhas para saltar
     '=                 parLinha: número da linha corrente - referência
     '===========================================================================================
-    Private Sub subXLSPulaLinha(ByVal parIncremento As Short, ByRef parLinha As Integer)
+    Private Sub subXLSPulaLinha(Optional ByVal parIncremento As Short = 1, Optional ByRef parLinha As Integer = 0)
 
         ' The line counter advances in both modes, so the caller's row numbering is the same
         ' whether the sheet is drawn or not.

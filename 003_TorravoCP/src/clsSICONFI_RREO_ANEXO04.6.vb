@@ -168,7 +168,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
     ''' calling it twice adds two rows. The container must already define nrNivel and
     ''' dsTotaliza.
     ''' </summary>
-    Private Sub subInsereLinhas(parNrLinha As Integer, parnrNivel As Integer, pardsLinha As String, parDados As clsContainer, parTotaliza As String)
+    Private Sub subInsereLinhas(parNrLinha As Integer, parnrNivel As Integer, pardsLinha As String, parDados As clsContainer, Optional parTotaliza As String = "")
 
         ' Dados referente a Linha da Chave nrLinha 
         parDados.Insert()

@@ -4,7 +4,7 @@ Imports CP.ExportadorStimulsoft
 Partial Public Module modAnexo8_RREO
 
     'XLS: pulado linha
-    Private Sub subXLSPulaLinha(ByVal parIncremento As Short, ByRef parLinha As Integer)
+    Private Sub subXLSPulaLinha(Optional ByVal parIncremento As Short = 1, Optional ByRef parLinha As Integer = 0)
         If glfGeracao = enuAnexosTipoGeracao.eGeracaoTela Then
             SULibrary.modSUEXCEL.supXLSPulaLinha(parIncremento, parLinha)
         Else 'eGeracaoIA
