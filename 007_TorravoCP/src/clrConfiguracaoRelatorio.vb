@@ -787,8 +787,8 @@ Public Class clrConfiguracaoRelatorio
             If Me.txtdsTitulo1.Visible Then
                 locCabecalho = If(IsNull(snpParametrosRelatorio("dsTituloPrincipal").Value), "", snpParametrosRelatorio("dsTituloPrincipal").Value)
 
-                glbSQL = glbSQL & "dsTituloPrincipal = " & Chr$(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo1.Text, glbnrTitulo1)) & Chr$(34)
-                glbSQL = glbSQL & ", nmFonteTitulo = " & Chr$(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr$(34)
+                glbSQL = glbSQL & "dsTituloPrincipal = " & Chr(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo1.Text, glbnrTitulo1)) & Chr(34)
+                glbSQL = glbSQL & ", nmFonteTitulo = " & Chr(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr(34)
             End If
 
             ' Title 2 is written when it has text now or had text at load. Clearing a loaded title
@@ -808,28 +808,28 @@ Public Class clrConfiguracaoRelatorio
                 If Trim(Me.txtdsTitulo2.Text) = "" Then
                     glbSQL = glbSQL & "dsCabecalho1 = " & funSQLAjustaString("")
                 Else
-                    glbSQL = glbSQL & "dsCabecalho1 = " & Chr$(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo2.Text, glbnrTitulo2)) & Chr$(34)
+                    glbSQL = glbSQL & "dsCabecalho1 = " & Chr(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo2.Text, glbnrTitulo2)) & Chr(34)
                 End If
-                glbSQL = glbSQL & ", nmFonteCabecalho1 = " & Chr$(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr$(34)
+                glbSQL = glbSQL & ", nmFonteCabecalho1 = " & Chr(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr(34)
             End If
 
 
             If Me.txtdsTitulo3.Visible Then
                 locCabecalho = If(IsNull(snpParametrosRelatorio("dsCabecalho2").Value), "", snpParametrosRelatorio("dsCabecalho2").Value)
                 If Me.txtdsTitulo1.Visible Or Me.txtdsTitulo2.Visible Then
-                    glbSQL = glbSQL & ", dsCabecalho2 = " & Chr$(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo3.Text, glbnrTitulo3)) & Chr$(34)
+                    glbSQL = glbSQL & ", dsCabecalho2 = " & Chr(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo3.Text, glbnrTitulo3)) & Chr(34)
                 Else
-                    glbSQL = glbSQL & "dsCabecalho2 = " & Chr$(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo3.Text, glbnrTitulo3)) & Chr$(34)
+                    glbSQL = glbSQL & "dsCabecalho2 = " & Chr(34) & supDuplicaAspas(funMoveCabecalho(locCabecalho, Me.txtdsTitulo3.Text, glbnrTitulo3)) & Chr(34)
                 End If
-                glbSQL = glbSQL & ", nmFonteCabecalho2 = " & Chr$(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr$(34)
+                glbSQL = glbSQL & ", nmFonteCabecalho2 = " & Chr(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr(34)
             End If
 
             ' And binds tighter than Or here, matching the title 2 test above. The comma is added
             ' only when a title clause was written.
             If Me.txtdsTitulo1.Visible Or Me.txtdsTitulo2.Visible And (Me.txtdsTitulo2.Text <> "" Or locdsTitulo2 <> "") Or Me.txtdsTitulo3.Visible Then
-                glbSQL = glbSQL & ", nmFonteDados = " & Chr$(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr$(34)
+                glbSQL = glbSQL & ", nmFonteDados = " & Chr(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr(34)
             Else
-                glbSQL = glbSQL & "nmFonteDados = " & Chr$(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr$(34)
+                glbSQL = glbSQL & "nmFonteDados = " & Chr(34) & supDuplicaAspas(Me.txtdsFonte.Text) & Chr(34)
             End If
 
             ' All four font sizes take the single data size. Non-numeric text stores 0.
@@ -896,14 +896,14 @@ Public Class clrConfiguracaoRelatorio
             glbSQL = glbSQL & ", " & Me.cboImprimeRodape.ListIndex
             glbSQL = glbSQL & ", " & If(IsNumeric6(Me.msknrSaltoLinhas.Text) = True, Me.msknrSaltoLinhas.Text, 0)
             ' Empty comments are stored as a single space.
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario1.Text) = "", " ", Me.txtdsComentario1.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario2.Text) = "", " ", Me.txtdsComentario2.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario3.Text) = "", " ", Me.txtdsComentario3.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro1.Text) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro2.Text) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro3.Text) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro4.Text) & Chr$(34)
-            glbSQL = glbSQL & ", " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro5.Text) & Chr$(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario1.Text) = "", " ", Me.txtdsComentario1.Text)) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario2.Text) = "", " ", Me.txtdsComentario2.Text)) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario3.Text) = "", " ", Me.txtdsComentario3.Text)) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(Me.txtcdParametro1.Text) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(Me.txtcdParametro2.Text) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(Me.txtcdParametro3.Text) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(Me.txtcdParametro4.Text) & Chr(34)
+            glbSQL = glbSQL & ", " & Chr(34) & supDuplicaAspas(Me.txtcdParametro5.Text) & Chr(34)
             ' Val reads leading digits only, so "12A" stores 12 and "A1" stores 0.
             glbSQL = glbSQL & ", " & Val(Me.mskcdParametro6.Text)
             glbSQL = glbSQL & ", " & Val(Me.msknrMargemSuperior.Text)
@@ -913,14 +913,14 @@ Public Class clrConfiguracaoRelatorio
             glbSQL = "UPDATE PPAConfiguracaoRelatorio" & " SET "
             glbSQL = glbSQL & "idRodape = " & Me.cboImprimeRodape.ListIndex
             glbSQL = glbSQL & ", nrLinhasSalto = " & If(IsNumeric6(Me.msknrSaltoLinhas.Text) = True, Me.msknrSaltoLinhas.Text, 0)
-            glbSQL = glbSQL & ", dsComentario1 = " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario1.Text) = "", " ", Me.txtdsComentario1.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", dsComentario2 = " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario2.Text) = "", " ", Me.txtdsComentario2.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", dsComentario3 = " & Chr$(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario3.Text) = "", " ", Me.txtdsComentario3.Text)) & Chr$(34)
-            glbSQL = glbSQL & ", cdItemInformadoParametro1 = " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro1.Text) & Chr$(34)
-            glbSQL = glbSQL & ", cdItemInformadoParametro2 = " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro2.Text) & Chr$(34)
-            glbSQL = glbSQL & ", cdItemInformadoParametro3 = " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro3.Text) & Chr$(34)
-            glbSQL = glbSQL & ", cdItemInformadoParametro4 = " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro4.Text) & Chr$(34)
-            glbSQL = glbSQL & ", cdItemInformadoParametro5 = " & Chr$(34) & supDuplicaAspas(Me.txtcdParametro5.Text) & Chr$(34)
+            glbSQL = glbSQL & ", dsComentario1 = " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario1.Text) = "", " ", Me.txtdsComentario1.Text)) & Chr(34)
+            glbSQL = glbSQL & ", dsComentario2 = " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario2.Text) = "", " ", Me.txtdsComentario2.Text)) & Chr(34)
+            glbSQL = glbSQL & ", dsComentario3 = " & Chr(34) & supDuplicaAspas(If(Trim(Me.txtdsComentario3.Text) = "", " ", Me.txtdsComentario3.Text)) & Chr(34)
+            glbSQL = glbSQL & ", cdItemInformadoParametro1 = " & Chr(34) & supDuplicaAspas(Me.txtcdParametro1.Text) & Chr(34)
+            glbSQL = glbSQL & ", cdItemInformadoParametro2 = " & Chr(34) & supDuplicaAspas(Me.txtcdParametro2.Text) & Chr(34)
+            glbSQL = glbSQL & ", cdItemInformadoParametro3 = " & Chr(34) & supDuplicaAspas(Me.txtcdParametro3.Text) & Chr(34)
+            glbSQL = glbSQL & ", cdItemInformadoParametro4 = " & Chr(34) & supDuplicaAspas(Me.txtcdParametro4.Text) & Chr(34)
+            glbSQL = glbSQL & ", cdItemInformadoParametro5 = " & Chr(34) & supDuplicaAspas(Me.txtcdParametro5.Text) & Chr(34)
             glbSQL = glbSQL & ", cdItemInformadoParametro6 = " & Val(Me.mskcdParametro6.Text)
             glbSQL = glbSQL & ", nrLinhasMargemSuperior = " & Val(Me.msknrMargemSuperior.Text)
             glbSQL = glbSQL & ", nrEspacosMargemEsquerda = " & Val(Me.msknrMargemEsquerda.Text)

@@ -4,7 +4,6 @@ Imports VB6 = VBLibrary.VB6Methods
 Imports VBR = VBLibrary.VBRUN
 Imports SUConst = SULibrary.modSUGeral
 Imports SUTipos = SULibrary.modSUGeral
-Imports Screen = VisualBasic6_Support.Screen6
 Imports SULibrary
 Imports GARMETIX.Financeira.Dominio.VariaveisGlobais
 
@@ -34,7 +33,7 @@ Partial Public Class frmRazaoReceita
         ' Val returns 0 for text that does not start with a number.
         Dim locCdUnidadeGestora As Integer = Val(mskcdUG.Text)
 
-        Screen.MousePointer = VBR.MousePointerConstants.vbHourglass
+        Screen6.MousePointer = VBR.MousePointerConstants.vbHourglass
 
         ' locUmTipo becomes -1 (True) once a term is added, so " OR " is inserted only between
         ' terms and never before the first one.
@@ -113,7 +112,7 @@ Partial Public Class frmRazaoReceita
             ' A failed query resets the cursor and leaves without opening the report.
             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpReceita) Then
             Else
-                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                 Exit Sub
             End If
 
@@ -161,7 +160,7 @@ Partial Public Class frmRazaoReceita
 
                     If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                     Else
-                        Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                        Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                         Exit Sub
                     End If
                 Else
@@ -195,7 +194,7 @@ Partial Public Class frmRazaoReceita
                     End If
                     If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                     Else
-                        Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                        Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                         Exit Sub
                     End If
                 End If
@@ -215,7 +214,7 @@ Partial Public Class frmRazaoReceita
                 End If
                 If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                 Else
-                    Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                    Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                     Exit Sub
                 End If
             End If
@@ -230,7 +229,7 @@ Partial Public Class frmRazaoReceita
             End If
             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpReceita) Then
             Else
-                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                 Exit Sub
             End If
         End If
@@ -240,7 +239,7 @@ Partial Public Class frmRazaoReceita
             supSMsgBox("Não existem registros a serem impressos.", vbExclamation + vbOKOnly)
             'UPGRADE_NOTE: Object snpReceita may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
             snpReceita.Close()
-            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -256,13 +255,13 @@ Partial Public Class frmRazaoReceita
         ' snpMovtoAcumulado is open at this point only in single-revenue mode, which is why only
         ' that mode closes it on failure.
         If FugPublicarAssinantesRelatorio(loccdRelatorio, locCdUnidadeGestora, enuTipoSaidaRelatorio.enuTexto, locLivroAuxiliar) = False Then
-            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
             If Val(mskCdReceita.Text) <> 999999 Then
                 'UPGRADE_NOTE: Object snpMovtoAcumulado may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
                 snpMovtoAcumulado.Close()
             End If
         ElseIf supInicializaRelatorio(loccdRelatorio, locLivroAuxiliar) = False Then
-            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
             If Val(mskCdReceita.Text) <> 999999 Then
                 'UPGRADE_NOTE: Object snpMovtoAcumulado may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 
@@ -308,7 +307,7 @@ Partial Public Class frmRazaoReceita
 
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         Else
@@ -337,7 +336,7 @@ Partial Public Class frmRazaoReceita
 
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         End If
@@ -354,7 +353,7 @@ Partial Public Class frmRazaoReceita
                         glbSQL = glbSQL & " And cdUnidadeGestora = " & snpReceita.Fields("cdUnidadeGestora").Value
                         If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                         Else
-                            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                             Exit Sub
                         End If
                     End If
@@ -413,7 +412,7 @@ Partial Public Class frmRazaoReceita
                             glbSQL += " ORDER BY DtMovimento, cdTipoMovimento, NrSequencia"
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         Else
@@ -452,7 +451,7 @@ Partial Public Class frmRazaoReceita
 
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         End If
@@ -489,7 +488,7 @@ Partial Public Class frmRazaoReceita
                         glbSQL += " ORDER BY DtMovimento, cdTipoMovimento, NrSequencia"
                         If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                         Else
-                            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                             Exit Sub
                         End If
                     End If
@@ -533,7 +532,7 @@ Partial Public Class frmRazaoReceita
                             glbSQL += " ORDER BY DtMovimento, cdTipoMovimento, CdHistoricoPadrao"
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         Else
@@ -570,7 +569,7 @@ Partial Public Class frmRazaoReceita
                             glbSQL += " ORDER BY DtMovimento, cdTipoMovimento, CdHistoricoPadrao "
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                             Else
-                                Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                                Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                                 Exit Sub
                             End If
                         End If
@@ -606,7 +605,7 @@ Partial Public Class frmRazaoReceita
                         glbSQL += " ORDER BY DtMovimento, cdTipoMovimento, CdHistoricoPadrao "
                         If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovimento) Then
                         Else
-                            Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+                            Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
                             Exit Sub
                         End If
                     End If
@@ -796,7 +795,7 @@ Partial Public Class frmRazaoReceita
             supFinalizaRelatorio()
 
         End If
-        Screen.MousePointer = VBR.MousePointerConstants.vbDefault
+        Screen6.MousePointer = VBR.MousePointerConstants.vbDefault
         'UPGRADE_NOTE: Object snpReceita may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
         snpReceita.Close()
 

@@ -20,6 +20,12 @@ Public Module modRotinas
         Return SULibrary.modSUSQL.supIsNull(Value)
     End Function
 
+    ''' <summary>VB's Day(data): the day of the month. The project imports System.Windows.Forms, whose
+    ''' Day enum would otherwise take the callers' Day(...).</summary>
+    Public Function Day(ByVal parData As Date) As Integer
+        Return DateAndTime.Day(parData)
+    End Function
+
     ''' <summary>VB's SendKeys, through the library's.</summary>
     Public Sub SendKeys(ByVal parString As String, Optional ByVal parWait As Boolean = False)
         SULibrary.modSULIB.supSendKeys(parString, parWait)

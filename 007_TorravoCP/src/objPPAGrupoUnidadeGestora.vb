@@ -1,7 +1,6 @@
 Imports VBLibrary
 Imports SULibrary
 Imports GARMETIX.Financeira.Dominio
-Imports Screen = VisualBasic6_Support.Screen6
 Imports System.Globalization
 
 ''' <summary>
@@ -115,7 +114,7 @@ Public Class objPPAGrupoUnidadeGestora
         If ((c_lng_cdGrupoUnidadeGestora >= 9000) And (c_lng_cdGrupoUnidadeGestora <= 9500)) Then
             'OK
         Else
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             ' An open transaction is rolled back and released before the message, so it does not
             ' stay pending after the refusal.
             If glbInTransacao Then
@@ -141,7 +140,7 @@ Public Class objPPAGrupoUnidadeGestora
 
         '# Executa instrução Sql.
         If Not supCreateRecordset(locSQL, If(glbInTransacao, 2048, 0), glbDataBasePA, glbDataBasePAODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             Call supSubLiberaGravacao()
             Exit Function
         End If
@@ -153,7 +152,7 @@ Public Class objPPAGrupoUnidadeGestora
         ' The default #12/30/1899# is the zero Date value and marks that no movement date was
         ' passed. In that case the global movement date is logged instead.
         If Not funIncluiLog(If(pardtMovimento = #12/30/1899#, VariaveisGlobais.glbDtMovimento, pardtMovimento), modFuncoesGerais.mdiPrincipal.ActiveForm.Caption, glbServico, "A") Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -172,7 +171,7 @@ Public Class objPPAGrupoUnidadeGestora
 
 
             If Not funIncluiLogCompleto(modFuncoesGerais.mdiPrincipal.ActiveForm.Caption, glbServico) Then
-                Screen.MousePointer = 0
+                Screen6.MousePointer = 0
                 If glbInTransacao Then
                     Call sugRollback()
                     Call supSubLiberaGravacao()
@@ -301,7 +300,7 @@ funApagaRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_lng_cdGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -316,7 +315,7 @@ funApagaRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_dat_dtVigencia) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -333,7 +332,7 @@ funApagaRegistro_GrupoUnidadeGestora_Erro:
 
         '# Executa instrução Sql.
         If Not supCreateRecordset(locSQL, If(glbInTransacao, 2048, 0), glbDataBasePA, glbDataBasePAODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpClasse) Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             Call supSubLiberaGravacao()
             Exit Function
         End If
@@ -378,7 +377,7 @@ funApagaRegistro_GrupoUnidadeGestora_Erro:
                 '# Executa instrução Sql.
                 If Not supCreateRecordset(locSQL, If(glbInTransacao, 2048, 0), glbDataBasePA, glbDataBasePAODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, locSnapShotConsolidado) Then
                     snpClasse.Close()
-                    Screen.MousePointer = 0
+                    Screen6.MousePointer = 0
                     Call supSubLiberaGravacao()
                     Exit Function
                 Else
@@ -440,7 +439,7 @@ funApagaRegistro_GrupoUnidadeGestora_Erro:
 
             ExisteRegistro = False
             If parMensagem Then
-                Screen.MousePointer = 0
+                Screen6.MousePointer = 0
                 If glbInTransacao Then
                     Call sugRollback()
                     Call supSubLiberaGravacao()
@@ -497,7 +496,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_lng_cdGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -512,7 +511,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_dat_dtVigencia) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -529,7 +528,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_int_idSituacao) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -544,7 +543,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_str_dsGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -559,7 +558,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_str_inGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -613,7 +612,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
                 locTextoGrupo = Replace(locTextoGrupo, ")", "")
 
                 If Not funMontaListaCodigos(locTextoGrupo, locTextoGrupo) Then
-                    Screen.MousePointer = 0
+                    Screen6.MousePointer = 0
                     Call supSMsgBox("O campo inGrupoUnidadeGestora deve conter apenas códigos de Unidade Gestora separados por vírgula (funAtualizaRegistro_GrupoUnidadeGestora)!", vbCritical)
                     Exit Function
                 End If
@@ -684,7 +683,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
 
         '#Executa instrução Sql.
         If Not supCreateRecordset(locSQL, If(glbInTransacao, 2048, 0), glbDataBasePA, glbDataBasePAODBC, TipoRecordset.dbOpenSnapshot, glbPlataforma) Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             Call supSubLiberaGravacao()
             Exit Function
         End If
@@ -697,7 +696,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
         glbServico = glbServico & " dtVigência: " & c_dat_dtVigencia
 
         If Not funIncluiLog(If(pardtMovimento = #12/30/1899#, VariaveisGlobais.glbDtMovimento, pardtMovimento), modFuncoesGerais.mdiPrincipal.ActiveForm.Caption, glbServico, "A") Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -717,7 +716,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
 
 
                 If Not funIncluiLogCompleto(modFuncoesGerais.mdiPrincipal.ActiveForm.Caption, glbServico) Then
-                    Screen.MousePointer = 0
+                    Screen6.MousePointer = 0
                     If glbInTransacao Then
                         Call sugRollback()
                         Call supSubLiberaGravacao()
@@ -750,7 +749,7 @@ funLeRegistro_GrupoUnidadeGestora_Erro:
 
                 If locAlterou Then
                     If Not funIncluiLogCompleto(modFuncoesGerais.mdiPrincipal.ActiveForm.Caption, glbServico) Then
-                        Screen.MousePointer = 0
+                        Screen6.MousePointer = 0
                         If glbInTransacao Then
                             Call sugRollback()
                             Call supSubLiberaGravacao()
@@ -821,7 +820,7 @@ funAtualizaRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_lng_cdGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -836,7 +835,7 @@ funAtualizaRegistro_GrupoUnidadeGestora_Erro:
         '# no inicio e no final do conteúdo. Ex.: Trim("   teste   ")
         '# é igual a "teste".
         If Trim(c_dat_dtVigencia) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -853,7 +852,7 @@ funAtualizaRegistro_GrupoUnidadeGestora_Erro:
 
         '# Executa instrução Sql.
         If Not supCreateRecordset(locSQL, If(glbInTransacao, 2048, 0), glbDataBasePA, glbDataBasePAODBC, TipoRecordset.dbOpenDynaset, glbPlataforma, snpClasse) Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             Call supSubLiberaGravacao()
             Exit Function
         End If
@@ -1064,7 +1063,7 @@ subConsulta_GrupoUnidadeGestora_Erro:
         On Error GoTo funCritica_GrupoUnidadeGestora_Erro
 
         If Trim(c_lng_cdGrupoUnidadeGestora) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()
@@ -1074,7 +1073,7 @@ subConsulta_GrupoUnidadeGestora_Erro:
         End If
 
         If Trim(c_dat_dtVigencia) = "" Then
-            Screen.MousePointer = 0
+            Screen6.MousePointer = 0
             If glbInTransacao Then
                 Call sugRollback()
                 Call supSubLiberaGravacao()

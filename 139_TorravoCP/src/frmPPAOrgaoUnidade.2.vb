@@ -418,7 +418,7 @@ funAlteraUGMovimento_Sair:
                     glbPlataforma,
                     rstVersao) Then
             '--> Erro em Create Recordset
-            VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             ' The pointer is reset to default only on failure paths; the success path leaves
             ' it as it is.
             GoTo funAtualizaEntidadeTCE_Sair
@@ -445,7 +445,7 @@ funAlteraUGMovimento_Sair:
                         glbPlataforma,
                         rstUnidade) Then
                 '--> Erro em Create Recordset
-                VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 GoTo funAtualizaEntidadeTCE_Sair
             End If
 
@@ -472,7 +472,7 @@ funAlteraUGMovimento_Sair:
                             TipoRecordset.Somente_Atualizacao,
                             glbPlataforma) Then
                         '--> Erro em Create Recordset
-                        VB6.Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
+                        Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                         GoTo funAtualizaEntidadeTCE_Sair
                     End If
 

@@ -779,7 +779,7 @@ FinalizaFormatacao:
 
             ' The mouse pointer is reset only inside the document type branch, which is the same
             ' branch where the document work takes place.
-            VB6.Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         End If
 
     End Sub
