@@ -566,6 +566,25 @@ Public Class RecordSetFinanceira
         End Set
     End Property
 
+    'O valor do campo pelos outros nomes que os chamadores lhe dao (Item, Campo, DBValue)
+    Public ReadOnly Property Item(ByVal parNomeCampo) As Object
+        Get
+            Return Value(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property Campo(ByVal parNomeCampo) As Object
+        Get
+            Return Value(parNomeCampo)
+        End Get
+    End Property
+
+    Public ReadOnly Property DBValue(ByVal parNomeCampo) As Object
+        Get
+            Return Value(parNomeCampo)
+        End Get
+    End Property
+
 #Region "IDisposable Support"
 
     ' IDisposable
