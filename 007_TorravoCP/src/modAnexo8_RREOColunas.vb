@@ -1,0 +1,38 @@
+''' <summary>
+''' As colunas da planilha do Anexo 8 do RREO (educação) pelos nomes que os quadros lhes dão, o
+''' alinhamento das células (E/D/C, como supXLSImprimeCelula os lê) e as bordas finas dos quadros.
+''' </summary>
+Partial Public Module modAnexo8_RREO
+
+    ' Colunas dos quadros de restos a pagar (da descrição, 01 a 03, à do cancelado, 07 a 09)
+    Private Const COLUNA_LRF_01 As Short = 1
+    Private Const COLUNA_LRF_02 As Short = 2
+    Private Const COLUNA_LRF_03 As Short = 3
+    Private Const COLUNA_LRF_04 As Short = 4
+    Private Const COLUNA_LRF_05 As Short = 5
+    Private Const COLUNA_LRF_06 As Short = 6
+    Private Const COLUNA_LRF_07 As Short = 7
+    Private Const COLUNA_LRF_08 As Short = 8
+    Private Const COLUNA_LRF_09 As Short = 9
+
+    ' Colunas dos quadros de despesa por nível de ensino
+    Private Const PRIMEIRACOL As Short = 1
+    Private Const SEGUNDACOL As Short = 2
+    Private Const TERCEIRACOL As Short = 3
+    Private Const QUARTACOL As Short = 4
+    Private Const QUINTACOL As Short = 5
+    Private Const SEXTACOL As Short = 6
+    Private Const SETIMACOL As Short = 7
+    Private Const OITAVACOL As Short = 8
+    Private Const NONACOL As Short = 9
+
+    ' Alinhamento horizontal e vertical das células
+    Private Const gsESQUERDA As String = "E"
+    Private Const gsDIREITA As String = "D"
+    Private Const gsCENTRO As String = "C"
+
+    ' Bordas finas: o contorno do quadro e as verticais entre as colunas
+    Private Const xbeContornoFino As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Contorno
+    Private Const xbiVerticalFino As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Vertical
+
+End Module

@@ -1,0 +1,16 @@
+''' <summary>
+''' As constantes que a tela do Anexo II do PPA compara e monta (verdadeiro/falso, texto vazio,
+''' ponto e zero das máscaras da classificação institucional, o "S"/"N" dos parâmetros do PPA).
+''' </summary>
+Partial Public Class frmPPASPAnexoII
+
+    Private Const sCHARVERDADEIRO As Boolean = True
+    Private Const sCHARFALSO As Boolean = False
+    Private Const sCHARLIVRE As String = ""
+    Private Const sCHARPONTO As String = "."
+    Private Const cgPONTO As String = "."
+    Private Const cgZERO As String = "0"
+    Private Const sCHARSIM As String = "S"
+    Private Const sCHARNAO As String = "N"
+
+End Class
