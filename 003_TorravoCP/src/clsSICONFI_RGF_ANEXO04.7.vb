@@ -18,7 +18,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO04
     ''' in column 3 and the year-to-date value in column 4. When both line lists are empty, only the
     ''' title is printed, but the row still advances.
     ''' </summary>
-    Private Sub subImprimeValoresLinha(parTitulo As String, parColunaTitulo As Int16, parLinhaSomar As String, Optional parLinhaSubtrair As String = "", Optional parinTipoValor As enuValorPositivoNegativo = enuValorPositivoNegativo.vlPositivo, Optional parEstiloFonte As SULibrary.XL_ESTILO = XL_ESTILO.xlsNone, Optional parCorFundo As enuIndiceCores = enuIndiceCores.Branca)
+    Private Sub subImprimeValoresLinha(parTitulo As String, parColunaTitulo As Int16, Optional parLinhaSomar As String = "", Optional parLinhaSubtrair As String = "", Optional parinTipoValor As enuValorPositivoNegativo = enuValorPositivoNegativo.vlPositivo, Optional parEstiloFonte As SULibrary.XL_ESTILO = XL_ESTILO.xlsNone, Optional parCorFundo As enuIndiceCores = enuIndiceCores.Branca)
 
         subXLSImprimeCelula(parTitulo, locLinhaXLS, parColunaTitulo, "E", locFonteXLS, parEstiloFonte, "", , parCorFundo, "", XL_FORMATO.xlsPadrao)
         subXLSAgrupaCelulas(locLinhaXLS, parColunaTitulo, locLinhaXLS, 2, 0, False)
