@@ -12,6 +12,8 @@ Public Module modRotinas
     Public glbRotinas As New clsRotinas
     Public glbErro As Integer
     Public glbInd As Short
+    ' Uma mensagem está sendo mostrada (a validação que a mostrou segura a saída do campo)
+    Public glbMsgBoxAtivo As Boolean
     ' VB6's Empty: callers compare texts with it and pass it where no value is given.
     Public ReadOnly Empty As Object = Nothing
 
