@@ -322,7 +322,7 @@ Partial Module modConsultas
     Function funBuscaOrgaoUnidade(parCdOrgao As Integer, _
                                   parcdUnidade As Integer, _
                                   parCdUG As Integer, _
-                                  parMensagem As Boolean) As String
+                                  Optional parMensagem As Boolean = False) As String
 
         ' Department 0 is passed so only the órgão and unit are looked up.
         funBuscaOrgaoUnidade = funBuscaOrgaoUnidadeDepartamento(parCdOrgao, parcdUnidade, 0, parCdUG, parMensagem)

@@ -64,7 +64,7 @@ Partial Module modFuncoesGerais
     ''' <param name="parSomenteFontesAtivas">Quando preenchido como TRUE o sistema apresenta somente as fontes de recursos ativas.</param>
     ''' <param name="parFiltroSQL">Para filtros mais específicos como por exemplo por vigência da fonte de recurso.</param>
     ''' <returns>Retorna uma string com a descrição da fonte de recurso. Quando não encontra retorna uma string vazia.</returns>
-    Public Function funBuscaFonteRecurso(ByVal parCdFonteRecurso As Integer, ByVal parMensagem As Boolean, Optional ByVal parSomenteFontesAtivas As Boolean = False, Optional ByVal parExercicioVigente As Short = 0, Optional parFiltroSQL As String = "") As String
+    Public Function funBuscaFonteRecurso(ByVal parCdFonteRecurso As Integer, Optional ByVal parMensagem As Boolean = False, Optional ByVal parSomenteFontesAtivas As Boolean = False, Optional ByVal parExercicioVigente As Short = 0, Optional parFiltroSQL As String = "") As String
         Dim rst As DAORecordset
 
         Try

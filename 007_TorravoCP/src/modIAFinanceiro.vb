@@ -451,7 +451,7 @@ Module modIAFinanceiro
     ''' parRestricaoSQL is appended after AND exactly as given, so it must be a complete condition.
     ''' Returns "" when the query fails or no row matches.
     ''' </summary>
-    Public Function funBuscaUG(parCdUnidadeGestora As Integer, parMensagem As Boolean, Optional parRestricaoSQL As String = "") As String
+    Public Function funBuscaUG(parCdUnidadeGestora As Integer, Optional parMensagem As Boolean = False, Optional parRestricaoSQL As String = "") As String
 
         Dim vrSQL As String
 
