@@ -6,4 +6,21 @@ Public Enum enuTipoSaidaRelatorio
     enuExcel = 2
     enuGerador = 3
 
+    ' Other names the reports give the spreadsheet output (the annexes' XLS, the PPA's planilha)
+    Excel = enuExcel
+    ExcelBR = enuExcel
+    Excel_97__2003 = enuExcel
+    Planilha = enuExcel
+    REP_IMPRESSAO_XLS = enuExcel
+    RelatorioXLS = enuExcel
+    XLS = enuExcel
+    enuPlanilha = enuExcel
+    enuSaidaExcel = enuExcel
+    enuTST_XLS = enuExcel
+    enuTipoSaidaExcel = enuExcel
+    sstPlanilha = enuExcel
+    sudtPlanilha = enuExcel
+    trExcel = enuExcel
+    tsr_Excel = enuExcel
+
 End Enum
