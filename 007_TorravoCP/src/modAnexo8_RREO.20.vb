@@ -17,11 +17,11 @@ Partial Public Module modAnexo8_RREO
     'XLS: imprime celula
     Private Sub subXLSImprimeCelula(ByVal parConteudo As Object, ByVal parLinha As Integer, ByVal parColuna As Short, Optional ByVal parAlinhamento As String = "", _
                                     Optional ByVal parTamFonte As Short = 0, Optional ByVal parEstiloFonte As SULibrary.XL_ESTILO = 0, Optional ByVal parNomeFonte As String = "", Optional ByVal parCorFonte As SULibrary.enuIndiceCores = 0, _
-                                    Optional ByVal parCorFundo As SULibrary.enuIndiceCores = 0, Optional ByVal parAlinhaVertical As String = "", Optional ByVal parFormato As SULibrary.XL_FORMATO = 0, Optional ByVal parFormatoPersonalizado As String = "", _
+                                    Optional ByVal parCorFundo As SULibrary.enuIndiceCores = 0, Optional ByVal parAlinhaVertical As String = "", Optional ByVal xlFormato As SULibrary.XL_FORMATO = 0, Optional ByVal parFormatoPersonalizado As String = "", _
                                     Optional ByVal parRetornoAutomatico As Boolean = False, Optional ByVal parRecuo As Short = 0)
         If glfGeracao = enuAnexosTipoGeracao.eGeracaoTela Then
             SULibrary.modSUEXCEL.supXLSImprimeCelula(parConteudo, parLinha, parColuna, parAlinhamento, parTamFonte, parEstiloFonte, parNomeFonte, parCorFonte, _
-                                                                parCorFundo, parAlinhaVertical, parFormato, parFormatoPersonalizado, parRetornoAutomatico, parRecuo)
+                                                                parCorFundo, parAlinhaVertical, xlFormato, parFormatoPersonalizado, parRetornoAutomatico, parRecuo)
         Else 'eGeracaoIA
             If glfModeloGeracao <> 6 Then 'quadro A nao vai para os dados para o agente IA
                 ' The row and column recorded here are the same ones the screen layout would use,
