@@ -275,7 +275,7 @@ Public Structure typPPAHierarquiaPlanoConta
     Dim idPlanoContaNivel As String
     Dim idPlanoConta As String
 End Structure
-Public Structure typPPAPlanoContaGrupos
+Partial Public Structure typPPAPlanoContaGrupos
     Dim idGrupoAssunto As String
     Dim idPlanoContaVigencia As String
     Dim cdPlanoContaGrupos As String
