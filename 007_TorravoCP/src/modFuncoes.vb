@@ -1,10 +1,11 @@
 Imports SULibrary
 
 ''' <summary>
-''' Rotinas das linhas calculadas dos anexos do SICONFI (RREO e RGF): soma de um campo de valor
-''' sobre as linhas do quadro e o ajuste do sinal do valor calculado.
+''' CP's module of general functions (Torravo.CP.modFuncoes: its callers qualify and import it by that
+''' name), with the functions written from their callers: the SICONFI annexes' computed lines (a value
+''' field summed over the lines, the sign adjustment) and the application code edited by the mask.
 ''' </summary>
-Public Module modSICONFILinhas
+Public Module modFuncoes
 
     ''' <summary>
     ''' Soma do campo parCampo nas linhas do quadro cujo nrLinha está em parLinhas (números
@@ -34,6 +35,25 @@ Public Module modSICONFILinhas
             Case Else
                 Return parValor
         End Select
+
+    End Function
+
+    ''' <summary>
+    ''' O código (número, texto digitado com ou sem os pontos da máscara, ou campo) na máscara de
+    ''' código de aplicação, completado com zeros à esquerda; vazio (ou nulo) fica vazio.
+    ''' </summary>
+    Public Function funEditaCodigoAplicacao(ByVal parcdAplicacao As Object) As String
+
+        If parcdAplicacao Is Nothing OrElse IsDBNull(parcdAplicacao) Then Return ""
+
+        Dim locDigitos As String = ""
+        For Each locCaractere As Char In CStr(parcdAplicacao)
+            If Char.IsDigit(locCaractere) Then locDigitos &= locCaractere
+        Next
+
+        If locDigitos = "" Then Return ""
+
+        Return New CodigoAplicacaoSRV().AplicarMascaraCodigoAplicacao(CInt(locDigitos))
 
     End Function
 
