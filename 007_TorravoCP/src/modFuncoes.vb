@@ -57,4 +57,14 @@ Public Module modFuncoes
 
     End Function
 
+    ''' <summary>
+    ''' A descrição do departamento (órgão, unidade e departamento da UG): a mesma busca de
+    ''' funBuscaOrgaoUnidadeDepartamento, pelo nome com que as telas e relatórios a chamam aqui.
+    ''' </summary>
+    Public Function funBuscaDepartamento(ByVal parCdOrgao As Integer, ByVal parcdUnidade As Integer, ByVal parCdDepartamento As Integer, ByVal parCdUG As Integer, Optional ByVal parMensagem As Boolean = False) As String
+
+        Return funBuscaOrgaoUnidadeDepartamento(parCdOrgao, parcdUnidade, parCdDepartamento, parCdUG, parMensagem)
+
+    End Function
+
 End Module
