@@ -15,4 +15,9 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
     Private Const xlBordaInternaNenhuma As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Nenhuma
     Private Const xlBordaInternaFina As SULibrary.XL_BORDAINTERNA = SULibrary.modSUEXCEL.XL_BORDA_interna_fina
 
+    ' As bordas pelos nomes do Excel (o contorno, a de cima, as verticais de dentro)
+    Private Const xlEdgeOutline As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Contorno
+    Private Const xlEdgeTop As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Superior
+    Private Const xlInsideVertical As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Vertical
+
 End Class

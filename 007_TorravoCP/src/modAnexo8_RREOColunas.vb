@@ -35,4 +35,11 @@ Partial Public Module modAnexo8_RREO
     Private Const xbeContornoFino As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Contorno
     Private Const xbiVerticalFino As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Vertical
 
+    ' As bordas pelos nomes do Excel (a de cima, a de baixo, as laterais, as verticais de dentro)
+    Private Const xlEdgeTop As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Superior
+    Private Const xlEdgeBottom As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Inferior
+    Private Const xlEdgeLeft As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Esquerda
+    Private Const xlEdgeRight As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Direita
+    Private Const xlInsideVertical As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Vertical
+
 End Module
