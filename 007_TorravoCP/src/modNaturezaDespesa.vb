@@ -1041,7 +1041,7 @@ LbErro:
         mvarSQLParcial = mvarSQLParcial & " Where PPO.idNaturezaDespesa = " & idNaturezaDespesa & " AND PPO.dtAlteracao > " & funSQLAjustaData(parDtVigencia)
         mvarSQLParcial = mvarSQLParcial & "   AND PPO.idSituacao = " & enuSituacaoOcorrenciaNatureza.NATDESPESA_ATIVADA
 
-        If Not supCreateRecordset(mvarSQLParcial, pDatabase:=glbDataBasePA, pDatabaseODBC:=glbDataBasePAODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs1) Then
+        If Not supCreateRecordset(mvarSQLParcial, Banco:=glbDataBasePA, BancoODBC:=glbDataBasePAODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs1) Then
             GoTo LbFim
         End If
 
@@ -1078,7 +1078,7 @@ LbErro:
         ' Only plans running in or after the validity year are checked.
         mvarSQLVerificar = mvarSQLVerificar & " WHERE A.DTFINALPPA >= " & Year(parDtVigencia)
 
-        If Not supCreateRecordset(mvarSQLVerificar, pDatabase:=glbDataBasePA, pDatabaseODBC:=glbDataBasePAODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs1) Then
+        If Not supCreateRecordset(mvarSQLVerificar, Banco:=glbDataBasePA, BancoODBC:=glbDataBasePAODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs1) Then
             GoTo LbFim
         End If
 
@@ -1110,7 +1110,7 @@ LbErro:
         mvarSQLVerificar = mvarSQLVerificar & " FROM LDO A "
         mvarSQLVerificar = mvarSQLVerificar & " WHERE A.DtAnoReferencia  >= " & Year(parDtVigencia)
 
-        If Not supCreateRecordset(mvarSQLVerificar, pDatabase:=glbDataBasePA, pDatabaseODBC:=glbDataBasePAODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs1) Then
+        If Not supCreateRecordset(mvarSQLVerificar, Banco:=glbDataBasePA, BancoODBC:=glbDataBasePAODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs1) Then
             GoTo LbFim
         End If
 
@@ -1225,8 +1225,8 @@ LbErro:
                         SULIB.glbSQL = SULIB.glbSQL & " AND YEAR(dtVigencia) = " & Val(Left(Year(glbDtMovimento), 2) & VB6Methods.Format6(mvarAno, "00"))
                     End If
                     SULIB.glbSQL = SULIB.glbSQL & " AND idSituacao = 0"
-                    If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBaseLOA(mvarAno), pDatabaseODBC:=glbDataBaseLOAODBC(mvarAno),
-                                          pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+                    If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBaseLOA(mvarAno), BancoODBC:=glbDataBaseLOAODBC(mvarAno),
+                                          TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
                         GoTo LbFim
                     End If
 
@@ -1255,7 +1255,7 @@ LbErro:
                 SULIB.glbSQL = "SELECT cdDespesa, 0 cdDespesaSecundaria FROM Despesa WHERE " & mvarCriterioRelacaoCat
                 SULIB.glbSQL = SULIB.glbSQL & " UNION "
                 SULIB.glbSQL = SULIB.glbSQL & "SELECT cdDespesa, cdDespesaSecundaria FROM DespesaSecundaria WHERE " & mvarCriterioRelacaoCat
-                If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBaseLOA(mvarAno), pDatabaseODBC:=glbDataBaseLOAODBC(mvarAno), pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+                If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBaseLOA(mvarAno), BancoODBC:=glbDataBaseLOAODBC(mvarAno), TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
                     GoTo LbFim
                 End If
 
@@ -1297,7 +1297,7 @@ LbErro:
 
                     ' Only movements on or after the validity date block.
                     SULIB.glbSQL = SULIB.glbSQL & " and dtMovimento >= " & funSQLAjustaData(parDtVigencia)
-                    If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDatabaseMvto, pDatabaseODBC:=glbDatabaseMvtoODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs1) Then
+                    If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDatabaseMvto, BancoODBC:=glbDatabaseMvtoODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs1) Then
                         GoTo LbFim
                     End If
 
@@ -1342,7 +1342,7 @@ LbContinue1:
                 ' the critica report.
                 SULIB.glbSQL = "SELECT TOP 1 cdCategoriaNivel1 FROM RELCATEGORIAITENS"
                 SULIB.glbSQL = SULIB.glbSQL & " WHERE " & mvarCriterioRelacaoCat
-                If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBaseLOA(mvarAno), pDatabaseODBC:=glbDataBaseLOAODBC(mvarAno), pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+                If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBaseLOA(mvarAno), BancoODBC:=glbDataBaseLOAODBC(mvarAno), TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
                     GoTo LbFim
                 Else
                     If mvarRs.RecordCount > 0 Then
@@ -1372,7 +1372,7 @@ LbContinue2:
 
                 SULIB.glbSQL = "SELECT TOP 1 cdCategoriaNivel1 FROM RELDESPESAELEMENTO"
                 SULIB.glbSQL = SULIB.glbSQL & " WHERE " & mvarCriterioRelacaoCat
-                If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBaseLOA(mvarAno), pDatabaseODBC:=glbDataBaseLOAODBC(mvarAno), pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+                If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBaseLOA(mvarAno), BancoODBC:=glbDataBaseLOAODBC(mvarAno), TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
                     GoTo LbFim
                 Else
                     If mvarRs.RecordCount > 0 Then
@@ -1436,7 +1436,7 @@ LbContinue3:
                     SULIB.glbSQL = SULIB.glbSQL & "WHERE cdCategoriaNivel1 = " & funRetornaNivel(parCatEconomica, 1)
                     SULIB.glbSQL = SULIB.glbSQL & " AND  cdCategoriaNivel2 = " & funRetornaNivel(parCatEconomica, 2)
                     SULIB.glbSQL = SULIB.glbSQL & " AND idNaturezaDespesa <> 0"
-                    If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBaseLOA(mvarAno), pDatabaseODBC:=glbDataBaseLOAODBC(mvarAno), pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+                    If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBaseLOA(mvarAno), BancoODBC:=glbDataBaseLOAODBC(mvarAno), TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
                         GoTo LbFim
                     Else
                         If mvarRs.RecordCount > 0 Then
@@ -1486,7 +1486,7 @@ LbContinue4:
             SULIB.glbSQL = SULIB.glbSQL & "   AND PPAContabilizacaoReferencia.dtVigencia < " & funSQLAjustaData(mvarVigenciaFinalPPA)
         End If
 
-        If Not supCreateRecordset(SULIB.glbSQL, pDatabase:=glbDataBasePA, pDatabaseODBC:=glbDataBasePAODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+        If Not supCreateRecordset(SULIB.glbSQL, Banco:=glbDataBasePA, BancoODBC:=glbDataBasePAODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
             GoTo LbFim
         End If
 
@@ -1638,7 +1638,7 @@ LbFim:
         End If
         ' fim Tratamento de versão
 
-        If Not supCreateRecordset(mvarSQLPPALDO, pDatabase:=glbDataBasePA, pDatabaseODBC:=glbDataBasePAODBC, pTipoRecordSet:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, pRs:=mvarRs) Then
+        If Not supCreateRecordset(mvarSQLPPALDO, Banco:=glbDataBasePA, BancoODBC:=glbDataBasePAODBC, TipoRecordset:=TipoRecordset.enuRecOpenForwardOnly, plataforma:=glbPlataforma, Recordset:=mvarRs) Then
             Exit Function
         End If
 
