@@ -42,4 +42,8 @@ Partial Public Module modAnexo8_RREO
     Private Const xlEdgeRight As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Direita
     Private Const xlInsideVertical As SULibrary.XL_BORDAINTERNA = SULibrary.XL_BORDAINTERNA.Vertical
 
+    ' Formatos dos valores: número com duas casas, percentual
+    Private Const xlNumberDec2 As SULibrary.XL_FORMATO = SULibrary.XL_FORMATO.Numero
+    Private Const xlPercent As SULibrary.XL_FORMATO = SULibrary.XL_FORMATO.Percentual
+
 End Module
