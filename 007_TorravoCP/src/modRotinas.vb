@@ -14,6 +14,8 @@ Public Module modRotinas
     Public glbInd As Short
     ' Uma mensagem está sendo mostrada (a validação que a mostrou segura a saída do campo)
     Public glbMsgBoxAtivo As Boolean
+    ' A configuração do relatório (os campos compartilhados de ConfiguracaoRelatorio) pelo nome global com que relatórios a leem
+    Public ReadOnly glbConfiguracaoRelatorio As New ConfiguracaoRelatorio
     ' VB6's Empty: callers compare texts with it and pass it where no value is given.
     Public ReadOnly Empty As Object = Nothing
 
