@@ -7,7 +7,7 @@ Partial Public Class clsPlanoCtaSellenorAssunto
     ''' grupos da conta já carregados em Inicializar quando o cache está ligado, senão pela consulta
     ''' SQLBuscaGrupo do grupo (a última revisão do grupo na vigência, que contém a conta).
     ''' </summary>
-    Private Function funBuscaGrupo(ByVal parGrupo As enuCodigoGruposAssuntoPlano) As Boolean
+    Public Function funBuscaGrupo(ByVal parGrupo As enuCodigoGruposAssuntoPlano) As Boolean
 
         If glfUsaCacheTodosGruposporCC AndAlso glfDictGruposPorContaContabil IsNot Nothing Then
             Return glfDictGruposPorContaContabil.Contains(CShort(parGrupo))
