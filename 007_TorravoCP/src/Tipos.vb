@@ -132,6 +132,8 @@ Public Enum enumTipoInstituicao
     enuFundo = 7
     enuOrgaoEstadual = 8
     enuOrgaoFederal = 9
+    ' Other names callers give these members
+    PREFEITURA = enuPrefeitura
 End Enum
 
 Public Enum enumTipoOperacaoImplantacaoSld

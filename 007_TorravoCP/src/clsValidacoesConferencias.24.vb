@@ -55,6 +55,8 @@ Partial Public Class clsValidacoesConferencias
     Friend Enum enuTipoRegra As System.Int32
         enuImpeditiva = -1
         enuAdvertencia = 0
+    ' Other names callers give these members
+    Advertencia = enuAdvertencia
     End Enum
 
     Friend Enum enuMovimentoControleDisp As System.Int32

@@ -4,4 +4,8 @@ Public Enum enuPlataforma
     ''' </summary>
     Access = 1
     SQLServer = 2
+    ' Other names callers give these members
+    enuSQLServer = SQLServer
+    eSQLServer = SQLServer
+    enuAccess = Access
 End Enum

@@ -4,4 +4,7 @@
 Public Enum enuTipoMovimentacao
     enuUnilateral = 0
     enuBilateral = 1
+    ' Other names callers give these members
+    Unilateral = enuUnilateral
+    Bilateral = enuBilateral
 End Enum

@@ -4,4 +4,7 @@
 Public Enum enuTipoNatureza
     Despesa = 1
     Receita = 2
+    ' Other names callers give these members
+    enuDespesa = Despesa
+    enuReceita = Receita
 End Enum

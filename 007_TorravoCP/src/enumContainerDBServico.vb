@@ -12,4 +12,8 @@ Public Enum enumContainerDBServico
     enuSomenteInsert = 7
     ' No service given: fugReplicaAlteracaoCadastroUsuario takes it as insert-only.
     enuNULL = -1
+    ' Other names callers give these members
+    Insert = enuInsert
+    Update = enuUpdate
+    Delete = enuDelete
 End Enum

@@ -8,4 +8,7 @@ Public Enum enumPoder
     enuPoderAdmIndireta = 3
     enuConsolidado = 9999
 
+    ' Other names callers give these members
+    enumPoder_LEGISLATIVO = enuPoderLegislativo
+    enumPoder_EXECUTIVO = enuPoderExecutivo
 End Enum

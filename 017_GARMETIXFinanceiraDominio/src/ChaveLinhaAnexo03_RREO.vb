@@ -16,4 +16,6 @@ Public Enum ChaveLinhaAnexo03_RREO
     'Nome do campo: A105_RendimentosAplicacoesRecursosPrevidenciarios - TBRREO_A in TBRREO_CAMPO - CDREDUCEDOCAMPO: 275 - PLO Item 5)
     RendimentosAplicacoesRecursosPrevidenciarios = 275
 
+    ' Other names callers give these members
+    Receita_CorrenteLiquida = ReceitaCorrenteLiquida
 End Enum

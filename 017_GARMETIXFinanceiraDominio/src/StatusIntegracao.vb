@@ -10,4 +10,6 @@ Public Enum StatusIntegracao As Integer
     ' Names of the PM integration: integrated, or still in its natural (unused) state.
     IntegracaoOK = HABILITADA
     Natural = NAO_UTILIZA
+    ' Other names callers give these members
+    NaoUtiliza = NAO_UTILIZA
 End Enum

@@ -69,4 +69,9 @@ Public Enum TipoFundamentoLegalEnum
     Decreto_SemNrML = Decreto
     Lei_SemNrML = Lei
     DecretoLegislativo_SemNrML = DecretoLegislativo
+    ' Other names callers give these members
+    <Description("5 - Lei")>
+    Lei_ordinaria = LeiOrdinaria
+    <Description("21 - Lei Autorizativa")>
+    lei_autorizativa = LeiAutorizativa
 End Enum

@@ -16,4 +16,6 @@ Public Enum TipoLiquidacaoEnum
     LiquidacaoSubempenho = 3
     PrestacaoContas = 4
     AdiantamentoPrestar = 5
+    ' Other names callers give these members
+    Restos = enuRestos
 End Enum

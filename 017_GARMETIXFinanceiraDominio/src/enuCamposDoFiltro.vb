@@ -246,4 +246,11 @@ Public Enum enuCamposDoFiltro
   DTA_LIQ_ORDCPAGT_OPBCA = enuCamposDoFiltro_DataLiquidacao
   COD_TPDCTOPGT_ORDCPAGT_OPBCA = enuCamposDoFiltro_TipoDocumento
   DTA_EMSTD_LIQ_ORDCPAGT_OPBCA = DataEmissaoDocumentoLiquidacao
+    ' Other names callers give these members
+    enuCredor = Credor
+    enuDetalhamentoFonte = DetalhamentoFonte
+    enuOrgao = Orgao
+    enuClassificacaoInstitucional = ClassificacaoInstitucional
+    enuOrdemCronologica = OrdemCronologica
+    enuDespesa = Despesa
 End Enum

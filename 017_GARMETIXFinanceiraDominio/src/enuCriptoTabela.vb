@@ -71,4 +71,7 @@ Public Enum enuCriptoTabela
     ParametroIntegracaoContratos = enuCriptoTabela_ParametroIntegracaoContrato
     IntegracaoContrato = enuCriptoTabela_ParametroIntegracaoContrato
     CertificadoDigital = enuCriptoTabela_CertificadoDigital
+    ' Other names callers give these members
+    CriptoTabela_NaturezaReceitaRelacionamento = enuCriptoTabela_NaturezaReceitaRelacionamento
+    enuPPAPlanoContaOcorrencia = PPAPlanoContaOcorrencia
 End Enum

@@ -53,4 +53,6 @@ Public Enum enuTipoBaseDados
     ' CP's names for the centralized base (idFormaContabilizacao).
     enuCentralizadora = enuBaseCentralizada
     UnicoCentralizado = enuBaseCentralizada
+    ' Other names callers give these members
+    Centralizadora = enuCentralizadora
 End Enum

@@ -15,4 +15,8 @@ Public Enum enuidAplicacao
   NaoInformado = enuNaoUtiliza
   CodigoAplicacao = enuUtilizaCodigoAplicacao
   DetalhamentoFR = enuUtilizaDetalhamentoFonteRecursos
+    ' Other names callers give these members
+    UtilizaCodigoAplicacao = enuUtilizaCodigoAplicacao
+    enuCodigoAplicacao = CodigoAplicacao
+    Nao_Utiliza = NaoUtiliza
 End Enum

@@ -235,4 +235,8 @@ Public Enum enumEngrenagem
     ' the entry screen's checks, which then check no event of their own.
     Nenhuma = 0
     Nenhum = 0
+    ' Other names callers give these members
+    PagamentoEmpenho = enuPagamentoEmpenho
+    LancamentoContabil = enuLancamentoContabil
+    AnulacaoEmpenho = enuAnulacaoEmpenho
 End Enum

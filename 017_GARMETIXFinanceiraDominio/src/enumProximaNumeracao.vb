@@ -249,4 +249,12 @@ Public Enum enumProximaNumeracao
     PPLRequisicao = enumProximaNumeracao_REQUISICAODESPESA
     SACRegraAprovacao = enumProximaNumeracao_ADM_REGRA
     ChequeBordero = 114
+    ' Other names callers give these members
+    PlanoContaVigencia = PLANO_CONTA_VIGENCIA
+    FonteDestinacaoVigencia = FONTEDESTINACAO_VIGENCIA
+    PlanoContaNivel = PLANO_CONTA_NIVEL
+    FonteDestinacaoNivel = FONTEDESTINACAO_NIVEL
+    enu_NATUREZA_VIGENCIA = NATUREZA_VIGENCIA
+    PlanoConta = PLANO_CONTA
+    enuPlanoContaOcorrencia = PLANO_CONTA_OCORRENCIA
 End Enum

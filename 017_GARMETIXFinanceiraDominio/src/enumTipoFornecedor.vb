@@ -15,4 +15,7 @@ Public Enum enumTipoFornecedor As Integer
     EstrangeiroOrgNaoGoverEdu = 10
     EstrangeiroOrgNaoGoverEduOutro = 11
     EstrangeiroOrgNaoGoverOutro = 12
+    ' Other names callers give these members
+    PessoaFisica = PESSOA_FISICA
+    PessoaJuridica = PESSOA_JURIDICA
 End Enum

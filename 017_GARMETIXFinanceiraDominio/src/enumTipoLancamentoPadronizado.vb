@@ -25,4 +25,8 @@ Public Enum enumTipoLancamentoPadronizado As Integer
     ' continue from 16.
     AJUSTECC_CREDITO_DISPONIBILIZADO = 16
     AJUSTECC_CREDITO_RECEBIDO = 17
+    ' Other names callers give these members
+    TipoLancamentoPadronizado_ContabilizacaoAutomaticaDDR = enuTipoLancamentoPadronizado_ContabilizacaoAutomaticaDDR
+    TipoLancamentoPadronizado_ImplantacaoSaldos = enuTipoLancamentoPadronizado_ImplantacaoSaldos
+    TipoLancamentoPadronizado_EncerramentoExercicio = enuTipoLancamentoPadronizado_EncerramentoExercicio
 End Enum
