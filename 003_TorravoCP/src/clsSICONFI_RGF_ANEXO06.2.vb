@@ -151,7 +151,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
             ' The sheet starts on row 2. Each subXLSPulaLinha call moves locLinhaXLS forward by
             ' the given count.
             locLinhaXLS = 2
-            subXLSImprimeCelula(UCase(modSULIB.glbGenericas.NomeCliente & " - " & modConstantesGerais.glbUFPrefeitura & locDsPoder), locLinhaXLS, 1, "E", 0, XL_ESTILO.Normal, "", enuIndiceCores.Nenhuma, enuIndiceCores.Nenhuma, "", XL_FORMATO.Geral, "", False, 0, "")
+            subXLSImprimeCelula(UCase(glbGenericas.NomeCliente & " - " & modConstantesGerais.glbUFPrefeitura & locDsPoder), locLinhaXLS, 1, "E", 0, XL_ESTILO.Normal, "", enuIndiceCores.Nenhuma, enuIndiceCores.Nenhuma, "", XL_FORMATO.Geral, "", False, 0, "")
             subXLSAgrupaCelulas(locLinhaXLS, 1, locLinhaXLS, 3, 0, False)
             subXLSPulaLinha(1, locLinhaXLS)
             subXLSImprimeCelula("RELATÓRIO DE GESTÃO FISCAL", locLinhaXLS, 1, "E", 0, XL_ESTILO.Normal, "", enuIndiceCores.Nenhuma, enuIndiceCores.Nenhuma, "", XL_FORMATO.Geral, "", False, 0, "")

@@ -151,7 +151,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
                     lvpRelatorio.ConfiguraVariavel("cdUG", CStr(Val(Me.glfCdUG)))
                     lvpRelatorio.ConfiguraVariavel("dtAnoExercicio", CStr(Year(glbDtMovimento)))
                     lvpRelatorio.ConfiguraVariavel("nmBancoPPA", glbPrefixoPPA & "PPA")
-                    lvpRelatorio.ConfiguraVariavel("nmCliente", SULibrary.modSULIB.glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
+                    lvpRelatorio.ConfiguraVariavel("nmCliente", glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
                     lvpRelatorio.ConfiguraVariavel("dsPeriodo", funRetornaPeriodoPorExtenso())
                     lvpRelatorio.ConfiguraVariavel("dsFonte", modImpressaoRelatorios.ObterInformacoesRodape())
                     ' Only glfChkMilharesValues = 1 selects thousands; any other value keeps
@@ -300,7 +300,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
                 lvpRelatorio.ConfiguraVariavel("cdUG", CStr(Val(Me.glfCdUG)))
                 lvpRelatorio.ConfiguraVariavel("dtAnoExercicio", CStr(Year(glbDtMovimento)))
                 lvpRelatorio.ConfiguraVariavel("nmBancoPPA", glbPrefixoPPA & "PPA")
-                lvpRelatorio.ConfiguraVariavel("nmCliente", SULibrary.modSULIB.glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
+                lvpRelatorio.ConfiguraVariavel("nmCliente", glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
                 lvpRelatorio.ConfiguraVariavel("dsPeriodo", funRetornaPeriodoPorExtenso())
                 lvpRelatorio.ConfiguraVariavel("dsFonte", modImpressaoRelatorios.ObterInformacoesRodape())
                 lvpRelatorio.ConfiguraVariavel("chkMilhares", CStr(If(Me.glfChkMilharesValues = 1, 1000, 1)))

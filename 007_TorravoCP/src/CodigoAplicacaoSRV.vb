@@ -90,11 +90,11 @@ Public Class CodigoAplicacaoSRV
 
     Private Function RetornarTamanhoPrefixoMascaraCodigoAplicacao() As Integer
         ' Position of the first dot minus one: 2 for "##.###", and -1 when the mask has no dot.
-        Return VB6Methods.Len6(VB6VariantMethods.Left6(glbMascaraAplicacao, InStr(1, glbMascaraAplicacao, "."))) - 1
+        Return VB6Methods.Len6(Left6(glbMascaraAplicacao, InStr(1, glbMascaraAplicacao, "."))) - 1
     End Function
 
     Private Function RetornarMascaraPrefixoMascaraCodigoAplicacao() As String
-        Return CStr(VB6VariantMethods.Left6(glbMascaraAplicacao.Replace("#", "0"), RetornarTamanhoPrefixoMascaraCodigoAplicacao()))
+        Return CStr(Left6(glbMascaraAplicacao.Replace("#", "0"), RetornarTamanhoPrefixoMascaraCodigoAplicacao()))
     End Function
 
     Private Function RetornarTamanhoSufixoMascaraCodigoAplicacao() As Integer

@@ -557,13 +557,13 @@ Public Class RelConferenciaDDRDAO
     End Function
 
     Private Function RetornarTamanhoPrefixoMascaraCodigoAplicacao() As Integer
-        Dim tamanho As Integer = VB6Methods.Len6(VB6VariantMethods.Left6(Me.MascaraAplicacao, InStr(1, Me.MascaraAplicacao, "."))) - 1
+        Dim tamanho As Integer = VB6Methods.Len6(Left6(Me.MascaraAplicacao, InStr(1, Me.MascaraAplicacao, "."))) - 1
         If tamanho >= 0 Then Return tamanho
         Return 0
     End Function
 
     Private Function RetornarMascaraPrefixoMascaraCodigoAplicacao() As String
-        Return CStr(VB6VariantMethods.Left6(Me.MascaraAplicacao.Replace("#", "0"), Me.RetornarTamanhoPrefixoMascaraCodigoAplicacao))
+        Return CStr(Left6(Me.MascaraAplicacao.Replace("#", "0"), Me.RetornarTamanhoPrefixoMascaraCodigoAplicacao))
     End Function
 
     Private Function RetornarTamanhoSufixoMascaraCodigoAplicacao() As Integer

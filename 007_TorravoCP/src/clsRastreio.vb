@@ -113,7 +113,7 @@ Public Class clsRastreio
         If parAtivaRastreioTransacao Then
             ' A new tracer is installed only when enabling. Disabling leaves the current
             ' Rastreador in place.
-            SULibrary.modSULIB.glbGenericas.Rastreador = New clsRastreio
+            glbGenericas.Rastreador = New clsRastreio
         End If
     End Sub
 End Class

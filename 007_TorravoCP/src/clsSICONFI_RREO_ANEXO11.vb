@@ -561,7 +561,7 @@ Public Class clsSICONFI_RREO_ANEXO11
                 ' From 2018 all title texts are upper case; earlier years use mixed case.
                 If glbExercicio > 2017 Then
                     lcPublicaTipoFont = "E"
-                    lcEntidade = modSULIB.glbGenericas.NomeCliente.ToUpper()
+                    lcEntidade = glbGenericas.NomeCliente.ToUpper()
                     lcELaboracao = "RELATÓRIO RESUMIDO DA EXECUÇÃO ORÇAMENTÁRIA"
                     lcAnexo = "DEMONSTRATIVO DA RECEITA DE ALIENAÇÃO DE ATIVOS E APLICAÇÃO DOS RECURSOS"
                     DsOrcamentos = "ORÇAMENTOS FISCAL E DA SEGURIDADE SOCIAL"
@@ -572,7 +572,7 @@ Public Class clsSICONFI_RREO_ANEXO11
                     lcIdConjuncao = " DE "
                 Else
                     lcPublicaTipoFont = "C"
-                    lcEntidade = modSULIB.glbGenericas.NomeCliente
+                    lcEntidade = glbGenericas.NomeCliente
                     lcELaboracao = "Relatório Resumido da Execução Orçamentária"
                     lcAnexo = "Demonstrativo da Receita de Alienação de Ativos e Aplicação dos Recursos"
                     DsOrcamentos = "Orçamentos Fiscal e da Seguridade Social"

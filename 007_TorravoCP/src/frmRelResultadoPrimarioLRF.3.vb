@@ -126,13 +126,13 @@ Partial Public Class frmRelResultadoPrimarioLRF
                         If snpRelTabela("idNaturezaDespesa").Value = 0 Then
                             'receita
                             supMontaLinha(locLinha, snpRelTabela("cdNaturezaReceita").Value, Len6(snpRelTabela("cdNaturezaReceita").Value), "E", 8)
-                            supMontaLinha(locLinha, VB6VariantMethods.Left6(snpRelTabela("dsNaturezaReceita").Value, 38), 38, "E", 32)
+                            supMontaLinha(locLinha, Left6(snpRelTabela("dsNaturezaReceita").Value, 38), 38, "E", 32)
                             supMontaLinha(locLinha, "Arrecadação Bruta", 17, "E", 92)
                             supMontaLinha(locLinha, "Dedução", 7, "E", 125)
                         Else
                             'Despesa
                             supMontaLinha(locLinha, snpRelTabela("cdNaturezaDespesa").Value, Len6(snpRelTabela("cdNaturezaDespesa").Value), "E", 8)
-                            supMontaLinha(locLinha, VB6VariantMethods.Left6(snpRelTabela("dsNaturezaDespesa").Value, 38), 38, "E", 32)
+                            supMontaLinha(locLinha, Left6(snpRelTabela("dsNaturezaDespesa").Value, 38), 38, "E", 32)
                             supMontaLinha(locLinha, "Valor Liquidado", 16, "E", 94)
                             supMontaLinha(locLinha, "Valor Empenhado", 16, "E", 117)
                         End If
@@ -244,13 +244,13 @@ Partial Public Class frmRelResultadoPrimarioLRF
                         supMontaLinha(locLinha, snpRelTabela("cdNaturezaReceita").Value, Len6(snpRelTabela("cdNaturezaReceita").Value), "E", 8)
                         supMontaLinha(locLinha, "Arrecadação Bruta", 17, "E", 92)
                         supMontaLinha(locLinha, "Dedução", 7, "E", 125)
-                        supMontaLinha(locLinha, VB6VariantMethods.Left6(snpRelTabela("dsNaturezaReceita").Value, 38), 38, "E", 32)
+                        supMontaLinha(locLinha, Left6(snpRelTabela("dsNaturezaReceita").Value, 38), 38, "E", 32)
                     Else
                         'despesa
                         supMontaLinha(locLinha, snpRelTabela("cdNaturezaDespesa").Value, Len6(snpRelTabela("cdNaturezaDespesa").Value), "E", 8)
                         supMontaLinha(locLinha, "Valor Liquidado", 16, "E", 94)
                         supMontaLinha(locLinha, "Valor Empenhado", 16, "E", 117)
-                        supMontaLinha(locLinha, VB6VariantMethods.Left6(snpRelTabela("dsNaturezaDespesa").Value, 38), 38, "E", 32)
+                        supMontaLinha(locLinha, Left6(snpRelTabela("dsNaturezaDespesa").Value, 38), 38, "E", 32)
                     End If
                     ' Setting year and month back to 0 makes the year line and the first month
                     ' print for this group.

@@ -152,7 +152,7 @@ Partial Public Module modAnexo8_RREO
                 ' period dates. The two can differ.
                 lobjRelatorio.ConfiguraVariavel("dtAnoExercicio", CStr(Year(VariaveisGlobais.glbDtMovimento)))
                 lobjRelatorio.ConfiguraVariavel("nmBancoPPA", glbPrefixoPPA & "PPA")
-                lobjRelatorio.ConfiguraVariavel("nmCliente", modSULIB.glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
+                lobjRelatorio.ConfiguraVariavel("nmCliente", glbGenericas.NomeCliente & "-" & glbUFPrefeitura)
                 lobjRelatorio.ConfiguraVariavel("dsPeriodo", funRetornaPeriodoPorExtenso(CShort(glfMesInicial), CShort(glfMesFinal)))
                 lobjRelatorio.ConfiguraVariavel("dsFonte", modImpressaoRelatorios.ObterInformacoesRodape())
                 ' This is the divisor the report applies: 1000 for values in thousands, otherwise

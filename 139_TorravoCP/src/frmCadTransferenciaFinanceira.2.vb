@@ -22,7 +22,7 @@ Partial Public Class frmCadTransferenciaFinanceira
 		Call modSUEXCEL.supXLSAjustaColuna(3, 40.0#)
 		Call modSUEXCEL.supXLSAjustaColuna(4, 16.0#)
 		
-		Call modSUEXCEL.supXLSImprimeCelula(Trim(SULibrary.modSULIB.glbGenericas.NomeCliente) & " - " & glbUFPrefeitura, locLinhaXLS, 1, "C", 10, XL_ESTILO.XLS_NEGRITO)
+		Call modSUEXCEL.supXLSImprimeCelula(Trim(glbGenericas.NomeCliente) & " - " & glbUFPrefeitura, locLinhaXLS, 1, "C", 10, XL_ESTILO.XLS_NEGRITO)
 		Call modSUEXCEL.supXLSAgrupaCelulas(locLinhaXLS, 1, locLinhaXLS, 4)
 		Call modSUEXCEL.supXLSPulaLinha(1, locLinhaXLS)
 		

@@ -224,7 +224,7 @@ sair:
     End Sub
 
     Private Sub cbotpUnidOrcam_Change() Handles cbotpUnidOrcam.Change
-        SULibrary.modSULIB.glbGenericas.CompletaComboBox(cbotpUnidOrcam)
+        glbGenericas.CompletaComboBox(cbotpUnidOrcam)
     End Sub
 
     Private Sub cbotpUnidOrcam_Leave() Handles cbotpUnidOrcam.Leave

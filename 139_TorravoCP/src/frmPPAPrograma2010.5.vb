@@ -72,7 +72,7 @@ Partial Public Class frmPPAPrograma2010
         ICELEXC = 1
         
         ' -- Imprime o Nome do Cliente e a UF da Prefeitura.
-        SUEXCEL.supXLSImprimeCelula(Trim(SULibrary.modSULIB.glbGenericas.NomeCliente) & " - " & glbUFPrefeitura, ICELEXC, 1, "C")
+        SUEXCEL.supXLSImprimeCelula(Trim(glbGenericas.NomeCliente) & " - " & glbUFPrefeitura, ICELEXC, 1, "C")
         SUEXCEL.supXLSAgrupaCelulas(ICELEXC, 1, ICELEXC, 10)
         
         SUEXCEL.supXLSPulaLinha(1, ICELEXC)

@@ -69,7 +69,7 @@ Partial Public Class frmProgResumidoPPA
 		
 		'Monta o Cabeçalho
 		locCabecEsquerdo = " " & vbCr & " "
-		locCabecCentral = Trim(SULibrary.modSULIB.glbGenericas.NomeCliente) & "-" & modConstantesGerais.glbUFPrefeitura & vbCr & " "
+		locCabecCentral = Trim(glbGenericas.NomeCliente) & "-" & modConstantesGerais.glbUFPrefeitura & vbCr & " "
 		locCabecDireito = " " & vbCr & " "
 		
 		If glbIdModulo = "" Then
