@@ -44,6 +44,12 @@ Public Class clsMotorRegras
         Return False
     End Function
 
+    ''' <summary>Runs the rule parRegra directly on parDados (as Executa: not available here, so
+    ''' False with DescricaoErro, also written in parRetorno when it is a container).</summary>
+    Public Function ExecutaDireto(ByVal parRegra As String, ByVal parDados As Object, ByRef parRetorno As Object) As Boolean
+        Return Executa("", parRegra, 0, TryCast(parDados, clsContainer), TryCast(parRetorno, clsContainer))
+    End Function
+
     Public Sub Desconecta()
         _modulo = ""
     End Sub

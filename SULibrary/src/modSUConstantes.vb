@@ -887,6 +887,20 @@ Public Module modSUConstantes
     Public Const IDYES As Integer = MsgBoxResult.Yes
     Public Const IDNO As Integer = MsgBoxResult.No
     ''' <summary>The question asked before a form with changes not saved is left.</summary>
+    ' CP's query modules (cp-core3-03): kinds of recordset (read-only) and options (none).
+    Public Const vbListaSomenteLeitura As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const cTpSQLSybaseSQLServer As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const citSnapshot As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const RecordsetStaticRO As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const abrirRecordSet As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const TAB_TABELA_ESTATICA As TipoRecordset = TipoRecordset.dbOpenSnapshot
+    Public Const citSQL As Integer = 0
+    Public Const desConnection As Integer = 0
+    Public Const abrirRecordSetLeitura As Integer = 0
+    Public Const tabNaoInfNulo As Integer = 0
+    Public Const enuSnapShot As Integer = 0
+    ''' <summary>The options CP's searches give their queries (none unless the program sets them).</summary>
+    Public glbModoPesquisa As Integer = 0
     ''' <summary>A check's result: no loop found (0) or a warning (-1, True).</summary>
     Public Const LOOP_OK As Short = 0
     Public Const LOOP_AVISO As Short = -1
@@ -1597,6 +1611,32 @@ End Enum
 
 Public Enum MsgBoxResultEnum
     msgBotaoNao = MsgBoxResult.No
+End Enum
+
+''' <summary>A grid column's alignment under CP's names.</summary>
+Public Enum enuGridColumnAlign
+    enuGgrLeft = SUControls.SUGridAlignment.sugAlignLeft
+    enuGgrRight = SUControls.SUGridAlignment.sugAlignRight
+End Enum
+
+''' <summary>A container field's type (AddField) under CP's names.</summary>
+Public Enum enuDataFieldType
+    tpAsLong = enuContainerDataType.ctnInteger
+    tpAsCurrency = enuContainerDataType.ctnCurrency
+    tpAsString = enuContainerDataType.ctnString
+    tpAsDate = enuContainerDataType.ctnDate
+End Enum
+
+''' <summary>A query's options as CP names them: the error shown (none asked), or kept silent (128).</summary>
+Public Enum enuTratarErro
+    enuMostrarMensagem = 0
+    enuSemTratamento = 128
+End Enum
+
+''' <summary>supSMsgBox's kinds under CP's names.</summary>
+Public Enum tpDialogo
+    dlgInforma = MsgBoxStyle.Information
+    dlgAtencao = MsgBoxStyle.Exclamation
 End Enum
 
 ''' <summary>supVerificaErro's answers under other names: retry, clear the form (or turn the

@@ -19,6 +19,7 @@ Partial Public Module modSUEXCEL
     Public Const xlSemBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Nenhuma
     Public Const xlsBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const xlBordaExterna As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
+    Public Const covIndiceNenhum As enuIndiceCores = enuIndiceCores.Nenhuma
     Public Const XL_EXTERNO As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const XL_BORDASAINDO As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
     Public Const XL_BORDAS_CIMA_BAIXO_ESQ_DIR As XL_BORDAEXTERNA = XL_BORDAEXTERNA.Contorno
