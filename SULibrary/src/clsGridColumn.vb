@@ -25,6 +25,9 @@ Public Class clsGridColumn
     ''' <summary>The object that answers this column's button: its subClickConsulta&lt;Nome&gt;() is
     ''' called by name instead of the grid's ClickButton event.</summary>
     Public Property subClickButton As Object
+    ''' <summary>The object told of a value kept in Dados: its subAfterValidateCell&lt;Nome&gt;(valor)
+    ''' As Boolean is called by name; False refuses the value.</summary>
+    Public Property subAfterValidateCell As Object
     Public Property Visivel As Boolean = True
     ''' <summary>A button in the cell that raises clsGridData.ClickButton (a look-up).</summary>
     Public Property ExibirBotaoConsulta As Boolean

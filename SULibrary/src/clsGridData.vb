@@ -51,6 +51,19 @@ Public Class clsGridData
         _colunas.Add(New clsGridColumn(parNome, parTipo, parTitulo))
     End Sub
 
+    ''' <summary>Adds a column for each field of the container that has none yet, of the field's kind
+    ''' (the kinds share the field types' numbers), titled by its name.</summary>
+    Public Sub CarregaColunasContainer(ByVal parContainer As clsContainer)
+        For i = 1 To parContainer.FieldCount
+            Dim campo = parContainer.Field(i)
+            If IndiceColuna(campo.Name) = 0 Then AdicionaColuna(campo.Name, CType(campo.DataType, enuGridColumnType))
+        Next
+    End Sub
+
+    ''' <summary>The object told of a new row: its &lt;grid's name&gt;subDepoisInserir() is called by
+    ''' name after DepoisInserir.</summary>
+    Public Property subDepoisInserir As Object
+
     Public Function ColunaPorNome(ByVal parNome As String) As clsGridColumn
         Dim indice = IndiceColuna(parNome)
         If indice = 0 Then Err.Raise(5, "clsGridData.ColunaPorNome", "A coluna " & parNome & " não existe no grid.")
@@ -217,6 +230,10 @@ Public Class clsGridData
         Dados.Index = Row
         If Not Dados.FieldExists(c.Nome) Then Dados.AddField(c.Nome, enuContainerDataType.ctnString)
         Dados.FieldByName(c.Nome).Value = If(texto = "" AndAlso Dados.FieldByName(c.Nome).DataType <> enuContainerDataType.ctnString, Nothing, CObj(Value))
+        If c.subAfterValidateCell IsNot Nothing AndAlso Not CBool(CallByName(c.subAfterValidateCell, "subAfterValidateCell" & c.Nome, CallType.Method, Value)) Then
+            Cancel = True
+            Exit Sub
+        End If
         RaiseEvent DepoisValidateCell(Row, Col, c.Nome, Value, Cancel)
     End Sub
 
@@ -229,6 +246,7 @@ Public Class clsGridData
         Dados.Insert()
         _grid.Rows = Dados.Count
         RaiseEvent DepoisInserir(Dados.Count)
+        If subDepoisInserir IsNot Nothing Then CallByName(subDepoisInserir, _grid.Name & "subDepoisInserir", CallType.Method)
     End Sub
 
     ''' <summary>The user removes a row (or leaves an empty last one): taken from Dados unless refused.</summary>
