@@ -15,8 +15,13 @@ Public Enum enuidAplicacao
   NaoInformado = enuNaoUtiliza
   CodigoAplicacao = enuUtilizaCodigoAplicacao
   DetalhamentoFR = enuUtilizaDetalhamentoFonteRecursos
-    ' Other names callers give these members
-    UtilizaCodigoAplicacao = enuUtilizaCodigoAplicacao
-    enuCodigoAplicacao = CodigoAplicacao
-    Nao_Utiliza = NaoUtiliza
+  ' Other names callers give these members (Sim/Aplicacao where the reports test that application codes are used,
+  ' semAplicacao/Nenhum where they test that none is)
+  UtilizaCodigoAplicacao = enuUtilizaCodigoAplicacao
+  enuCodigoAplicacao = CodigoAplicacao
+  Nao_Utiliza = NaoUtiliza
+  Sim = enuUtilizaCodigoAplicacao
+  Aplicacao = enuUtilizaCodigoAplicacao
+  semAplicacao = enuNaoUtiliza
+  Nenhum = enuNaoUtiliza
 End Enum
