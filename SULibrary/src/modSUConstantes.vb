@@ -1637,6 +1637,11 @@ End Enum
 Public Enum tpDialogo
     dlgInforma = MsgBoxStyle.Information
     dlgAtencao = MsgBoxStyle.Exclamation
+    dlgExclama = MsgBoxStyle.Exclamation
+    dlgConfirma = MsgBoxStyle.Question
+    ''' <summary>The Yes and No buttons: dlgSim + dlgNao is YesNo.</summary>
+    dlgSim = MsgBoxStyle.YesNo
+    dlgNao = 0
 End Enum
 
 ''' <summary>supVerificaErro's answers under other names: retry, clear the form (or turn the
