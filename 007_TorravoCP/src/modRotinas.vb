@@ -12,12 +12,22 @@ Public Module modRotinas
     Public glbRotinas As New clsRotinas
     Public glbErro As Integer
     Public glbInd As Short
+    ' Uma mensagem está sendo mostrada (a validação que a mostrou segura a saída do campo)
+    Public glbMsgBoxAtivo As Boolean
+    ' A configuração do relatório (os campos compartilhados de ConfiguracaoRelatorio) pelo nome global com que relatórios a leem
+    Public ReadOnly glbConfiguracaoRelatorio As New ConfiguracaoRelatorio
     ' VB6's Empty: callers compare texts with it and pass it where no value is given.
     Public ReadOnly Empty As Object = Nothing
 
     ''' <summary>VB6's IsNull: True for a database null (or Nothing), through the library's test.</summary>
     Public Function IsNull(ByVal Value As Object) As Boolean
         Return SULibrary.modSUSQL.supIsNull(Value)
+    End Function
+
+    ''' <summary>VB's Day(data): the day of the month. The project imports System.Windows.Forms, whose
+    ''' Day enum would otherwise take the callers' Day(...).</summary>
+    Public Function Day(ByVal parData As Date) As Integer
+        Return DateAndTime.Day(parData)
     End Function
 
     ''' <summary>VB's SendKeys, through the library's.</summary>
