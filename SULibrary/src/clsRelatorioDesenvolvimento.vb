@@ -17,6 +17,8 @@ Public Class clsRelatorioDesenvolvimento
 
     ''' <summary>The report file (.mrt) the report is laid out by.</summary>
     Public Property CaminhoRelatorio As String = ""
+    ''' <summary>The report's parameter text (what the caller published the report with), kept with it.</summary>
+    Public Property Parametros As String = ""
 
     ''' <summary>Gives the report a connection by name (a later one of the same name replaces it).</summary>
     Public Sub AdicionaConexao(ByVal parNome As String, ByVal parConexao As String)

@@ -143,6 +143,11 @@ Partial Public Module VB6Methods
         Return CStr(Expression)
     End Function
 
+    ''' <summary>VB6 CCur: a number (or a text read as one, in the current culture) as Currency, 4 decimals.</summary>
+    Public Function CCur(ByVal Expression As Object) As Decimal
+        Return Math.Round(CDec(Expression), 4, MidpointRounding.ToEven)
+    End Function
+
     Public Function CDec6(ByVal Expression As Object) As Decimal
         Return CDec(Expression)
     End Function
