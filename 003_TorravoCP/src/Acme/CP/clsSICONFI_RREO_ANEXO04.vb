@@ -1,7 +1,6 @@
 Imports Torravo.CP
 Imports SULibrary
 
-Namespace Global.Acme.CP
 Partial Public Class clsSICONFI_RREO_ANEXO04
 
     ''' <summary>
@@ -272,4 +271,3 @@ Partial Public Class clsSICONFI_RREO_ANEXO04
 
 
 End Class
-End Namespace
