@@ -30,6 +30,7 @@ Partial Public Class frmRelSIOPS
     ''' </summary>
     Dim glfMaxLinha As Short
     Dim glfNrColunaFinalXLS As Integer
+    Dim glfNrColunaInicialXLS As Integer = 1
     Dim glfnrChavePrimaria As Short
     Dim glfNrVersao As Short
     Dim glfDtAno1 As Short
