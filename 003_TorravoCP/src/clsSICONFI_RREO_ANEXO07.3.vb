@@ -221,29 +221,29 @@ Partial Public Class clsSICONFI_RREO_ANEXO07
             If glbExercicio <= 2016 And glfInd = glfLoopRelatorio And glfInd > 0 Or glbExercicio >= 2017 And glfInd = glfLoopRelatorio And (glfLoopRelatorio = 0 Or glfInd > 0) Then
                 'Total: Processados  + Não-Processados
                 subXLSImprimeCelula(IIf(glfGeracaoRelatorio, "TOTAL (III) = (I+II)", 30), glfLinhaXLS, 1, "E", 8, , , , enuIndiceCores.VERDE_TORRAVO_8)
-                subXLSImprimeCelula(glfTotalGeral.Item(1) / glfMilhares, glfLinhaXLS, 2, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(2) / glfMilhares, glfLinhaXLS, 3, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(1) / glfMilhares, glfLinhaXLS, 2, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(2) / glfMilhares, glfLinhaXLS, 3, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
                 ' Items 3 and 4 swap columns by year. Up to 2011 item 3 goes to column 4 and item
                 ' 4 to column 5. From 2012 item 4 lands under "Pagos" (column 4) and item 3 under
                 ' "Cancelados" (column 5).
-                subXLSImprimeCelula(glfTotalGeral.Item(3) / glfMilhares, glfLinhaXLS, IIf(Year(glbDtMovimento) <= 2011, 4, 5), "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(4) / glfMilhares, glfLinhaXLS, IIf(Year(glbDtMovimento) <= 2011, 5, 4), "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(3) / glfMilhares, glfLinhaXLS, IIf(Year(glbDtMovimento) <= 2011, 4, 5), "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(4) / glfMilhares, glfLinhaXLS, IIf(Year(glbDtMovimento) <= 2011, 5, 4), "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
                 ' The processed balance e is (a+b)-(c+d) from items 1 to 4. Example:
                 ' 100+50-(30+20) = 100. If glfMilhares is 1000, 250000 prints as 250.
-                subXLSImprimeCelula(((glfTotalGeral.Item(1) + glfTotalGeral.Item(2)) - (glfTotalGeral.Item(3) + glfTotalGeral.Item(4))) / glfMilhares, glfLinhaXLS, 6, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(8) / glfMilhares, glfLinhaXLS, 7, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(5) / glfMilhares, glfLinhaXLS, 8, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(9) / glfMilhares, glfLinhaXLS, 9, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(7) / glfMilhares, glfLinhaXLS, 10, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
-                subXLSImprimeCelula(glfTotalGeral.Item(6) / glfMilhares, glfLinhaXLS, 11, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(((glfTotalGeral(1) + glfTotalGeral(2)) - (glfTotalGeral(3) + glfTotalGeral(4))) / glfMilhares, glfLinhaXLS, 6, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(8) / glfMilhares, glfLinhaXLS, 7, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(5) / glfMilhares, glfLinhaXLS, 8, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(9) / glfMilhares, glfLinhaXLS, 9, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(7) / glfMilhares, glfLinhaXLS, 10, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(glfTotalGeral(6) / glfMilhares, glfLinhaXLS, 11, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
                 ' The non-processed balance k is (f+g)-(i+j), built from items 8, 5, 7 and 6. Item
                 ' 9 (column 9, Liquidados) is shown but not subtracted. Example: 80+20-(40+10) =
                 ' 50.
-                subXLSImprimeCelula(((glfTotalGeral.Item(5) + glfTotalGeral.Item(8)) - (glfTotalGeral.Item(6) + glfTotalGeral.Item(7))) / glfMilhares, glfLinhaXLS, 12, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                subXLSImprimeCelula(((glfTotalGeral(5) + glfTotalGeral(8)) - (glfTotalGeral(6) + glfTotalGeral(7))) / glfMilhares, glfLinhaXLS, 12, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
                 If glbExercicio >= CDbl("2015") Then
                     ' The grand balance L = e+k divides each part by glfMilhares separately, so it
                     ' matches the sum of columns 6 and 12 as printed.
-                    subXLSImprimeCelula((((glfTotalGeral.Item(1) + glfTotalGeral.Item(2)) - (glfTotalGeral.Item(3) + glfTotalGeral.Item(4))) / glfMilhares) + (((glfTotalGeral.Item(5) + glfTotalGeral.Item(8)) - (glfTotalGeral.Item(6) + glfTotalGeral.Item(7))) / glfMilhares), glfLinhaXLS, 13, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
+                    subXLSImprimeCelula((((glfTotalGeral(1) + glfTotalGeral(2)) - (glfTotalGeral(3) + glfTotalGeral(4))) / glfMilhares) + (((glfTotalGeral(5) + glfTotalGeral(8)) - (glfTotalGeral(6) + glfTotalGeral(7))) / glfMilhares), glfLinhaXLS, 13, "D", glfFonteXLS, , , , enuIndiceCores.VERDE_TORRAVO_8, , glfMascaraXLS)
                 End If
 
                 subXLSPulaLinha(1, glfLinhaXLS)
