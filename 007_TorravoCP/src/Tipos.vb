@@ -134,6 +134,10 @@ Public Enum enumTipoInstituicao
     enuOrgaoFederal = 9
     ' Other names callers give these members
     PREFEITURA = enuPrefeitura
+    ' The SICONFI annexes' names (RGF 01, RREO 07: the municipality 1 beside the council 2)
+    MUNICIPIO = enuPrefeitura
+    enumTipoInstituicao_MUNICIPIO = enuPrefeitura
+    CAMARA = enuCamaraMunicipal
 End Enum
 
 Public Enum enumTipoOperacaoImplantacaoSld
