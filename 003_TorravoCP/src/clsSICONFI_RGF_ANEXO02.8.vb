@@ -52,7 +52,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
             strSQL = strSQL + " AND UnidadeGestora.cdUnidadeGestora NOT IN (" & glfUGRPPS & ") "
         End If
 
-        If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TpRs_ForwardReadOnly, glbPlataforma, rsTemp)) = 0 Then
+        If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma, rsTemp)) = 0 Then
 
 
             If Not rsTemp.EOF Then
@@ -147,7 +147,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
 
             ' rsTemp is reused for each query. Outputs change only when a query succeeds and
             ' returns a row, and COALESCE makes the sums return a row.
-            If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TpRs_ForwardReadOnly, glbPlataforma, rsTemp)) = 0 Then
+            If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma, rsTemp)) = 0 Then
                 If Not rsTemp.EOF Then
                     ' This query assigns rather than adds, so any values the caller passed in are
                     ' replaced. Outputs the mode does not use are zeroed.
@@ -202,7 +202,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
                 End If
                 strSQL = strSQL + ") A"
 
-                If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TpRs_ForwardReadOnly, glbPlataforma, rsTemp)) = 0 Then
+                If (Not supCreateRecordset(strSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma, rsTemp)) = 0 Then
                     If Not rsTemp.EOF Then
                         If parPeriodo = enuLRFPeriodoRestos.enuLRFQuadrimestral Then
                             ' This block accumulates, so it relies on the previous query having

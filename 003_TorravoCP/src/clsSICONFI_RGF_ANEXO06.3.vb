@@ -60,7 +60,7 @@ Dim locSaldoRestosAux3 As Decimal
    
       glbSQL = glbSQL & " GROUP BY idTipo, idNivel ORDER BY idTipo, idNivel"
 
-      If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, Tipo_Somente_Leitura, glbPlataforma, snpRelatorio) Then Exit Sub
+      If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelatorio) Then Exit Sub
       Do Until snpRelatorio.EOF
          If glbRelatorioCancelado Then Exit Do
          If snpRelatorio("idTipo").Value = 1 Then locDividaConsolidada = locDividaConsolidada + If(IsNull(snpRelatorio("SaldoQuadrimestre1").Value), 0, (snpRelatorio("SaldoQuadrimestre1").Value))
@@ -89,7 +89,7 @@ Dim locSaldoRestosAux3 As Decimal
       glbSQL = glbSQL & " AND SaldoContaContabil.cdUnidadeGestora NOT IN (" & glfUGRPPS & ") "
    End If
 
-   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, Tipo_Somente_Leitura, glbPlataforma, snpRelatorio) Then Exit Sub
+   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelatorio) Then Exit Sub
    Do Until snpRelatorio.EOF
       If glbRelatorioCancelado Then Exit Do
       ' locSaldoLiquidoDivida is not reset above. It relies on the local Decimal starting at 0 on
@@ -116,7 +116,7 @@ Dim locSaldoRestosAux3 As Decimal
 
    ' This call has no recordset argument, so its rows are read through glbSnapShot and not
    ' snpRelatorio.
-   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, Tipo_Somente_Leitura, glbPlataforma) Then Exit Sub
+   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma) Then Exit Sub
    Do Until glbSnapShot.EOF
       locSaldoLiquidoDivida = locSaldoLiquidoDivida - If(IsNull(glbSnapShot("SaldoQuadrimestre1").Value), 0, (glbSnapShot("SaldoQuadrimestre1").Value))
       glbSnapShot.MoveNext
@@ -188,7 +188,7 @@ Dim locSaldoRestosAux3 As Decimal
    Else
        glbSQL = glbSQL & "AND idPoder = 3"
    End If
-   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, Tipo_Somente_Leitura, glbPlataforma) Then Exit Sub
+   If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma) Then Exit Sub
    Do Until glbSnapShot.EOF
       ' Indices for cdConta 3 and 4 are added, so the limit uses their combined percentage.
       locPercentual = locPercentual + glbSnapShot("pcIndice").Value

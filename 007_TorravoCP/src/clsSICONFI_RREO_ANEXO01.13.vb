@@ -116,7 +116,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
         ' method ends with only the zeroed totals.
         If supCreateRecordset(glbSQL, 0, _
                             glbDatabaseMvto, _
-                            glbDatabaseMvtoODBC, clsForwardOnly, glbPlataforma) = 0 Then
+                            glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma) = 0 Then
 
             If Not glbSnapShot.EOF Then
                 Do While Not glbSnapShot.EOF
@@ -166,7 +166,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
 
             If supCreateRecordset(glbSQL, 0, _
                 glbDatabaseMvto, _
-                glbDatabaseMvtoODBC, clsForwardOnly, glbPlataforma) = 0 Then
+                glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma) = 0 Then
 
                 If Not glbSnapShot.EOF Then
                     ' Only the initial forecast is corrected; the annual forecast keeps the
@@ -413,7 +413,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
                 'Total das Despesas
                 If supCreateRecordset(glbSQL, 0, _
                                     glbDatabaseMvto, _
-                                    glbDatabaseMvtoODBC, clsForwardOnly, glbPlataforma) = 0 Then
+                                    glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma) = 0 Then
 
                     If Not glbSnapShot.EOF Then
                         Do While Not glbSnapShot.EOF
@@ -515,7 +515,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
                     ' glfTemIntra untouched.
                     If supCreateRecordset(glbSQL, 0, _
                                         glbDatabaseMvto, _
-                                        glbDatabaseMvtoODBC, clsForwardOnly, glbPlataforma, snpReceitaIntra) = 0 Then
+                                        glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpReceitaIntra) = 0 Then
 
                         Do While Not snpReceitaIntra.EOF
                             'previsão inicial
@@ -618,7 +618,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
 
                     If supCreateRecordset(glbSQL, 0, _
                                         glbDatabaseMvto, _
-                                        glbDatabaseMvtoODBC, clsForwardOnly, glbPlataforma, snpDespesaIntra) = 0 Then
+                                        glbDatabaseMvtoODBC, TipoRecordset.ForwardOnly, glbPlataforma, snpDespesaIntra) = 0 Then
 
                         Do While Not snpDespesaIntra.EOF
                             glfVlOrcadoIntraIni = glfVlOrcadoIntraIni + _

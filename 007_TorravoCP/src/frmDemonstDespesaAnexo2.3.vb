@@ -117,7 +117,7 @@ Partial Public Class frmDemonstDespesaAnexo2
         glbSQL &= " ORDER BY cdOrgao, cdUnidade, cdDepartamento"
 
         ' If the query fails, the method returns without printing anything.
-        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, supCursorTypeForwardOnly, glbPlataforma, snpDespesa) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.CursorTypeForwardOnly, glbPlataforma, snpDespesa) Then
             Exit Sub
         End If
 
@@ -154,7 +154,7 @@ Partial Public Class frmDemonstDespesaAnexo2
             glbSQL &= " GROUP BY cdOrgao, cdUnidade, cdDepartamento"
             glbSQL &= " ORDER BY cdOrgao, cdUnidade, cdDepartamento"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, supCursorTypeForwardOnly, glbPlataforma, snpDespesaCorrecao) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.CursorTypeForwardOnly, glbPlataforma, snpDespesaCorrecao) Then
                 Exit Sub
             End If
         End If

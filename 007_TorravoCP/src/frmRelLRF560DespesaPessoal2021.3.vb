@@ -238,7 +238,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
                     locUnidadeGestora = glbSnapShot("cdUnidadeGestora").Value
                 Else
                     glbSnapShot.Close()
-                    supSMsgBox("M1161 - Entidade não cadastrada!", VB_Exclamation)
+                    supSMsgBox("M1161 - Entidade não cadastrada!", vbExclamation)
                     supVoltaCampo(mskcdEntidade)
                     Exit Sub
                 End If
@@ -293,7 +293,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
 
                 ''verifica se nível é 3
                 If funRetornaNivel(locNivel, 1) <> 3 Then
-                    supSMsgBox("Categoria ecônomica inválida para despesa.", VB_Exclamation)
+                    supSMsgBox("Categoria ecônomica inválida para despesa.", vbExclamation)
                     mskcdNivel.Text = ""
                     supVoltaCampo(mskcdNivel)
                     Exit Sub
@@ -306,7 +306,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
                 ' (False). A code without a description is rejected only when no saved record was
                 ' found.
                 If String.IsNullOrWhiteSpace(mskcdNivel.Description) = True AndAlso CBool(Not locInclui) Then
-                    supSMsgBox("Natureza da Despesa inexistente.", VB_Exclamation)
+                    supSMsgBox("Natureza da Despesa inexistente.", vbExclamation)
                     supVoltaCampo(mskcdNivel)
                     Exit Sub
                 End If
@@ -365,7 +365,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
 
         If glbSnapShot.EOF = False Then
             If glbSnapShot.EOF = False Then
-                supSMsgBox("A Natureza da Despesa escolhida tem nível superior cadastrado.", VB_Exclamation)
+                supSMsgBox("A Natureza da Despesa escolhida tem nível superior cadastrado.", vbExclamation)
                 glbSnapShot.Close()
                 funVerificaNivelSupInfCadastrado = True
             End If
@@ -403,7 +403,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
             ' Only the first returned row is compared, numerically through Val, against the typed
             ' code.
             If glbSnapShot.EOF = False AndAlso glbSnapShot("cdNivel").Value > Val(mskcdNivel.Text) Then
-                supSMsgBox("A Natureza da Despesa escolhida tem nível inferior cadastrado.", VB_Exclamation)
+                supSMsgBox("A Natureza da Despesa escolhida tem nível inferior cadastrado.", vbExclamation)
                 glbSnapShot.Close()
 
                 funVerificaNivelSupInfCadastrado = True
@@ -429,12 +429,12 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
                     End If
                     ' With fiscal year 2021, only 2020 and 2021 are accepted.
                     If Val(mskdtAno.Text) > glbExercicio Or Val(mskdtAno.Text) < glbExercicio - 1 Then
-                        supSMsgBox("M1601 - Ano inválido!", VB_Exclamation)
+                        supSMsgBox("M1601 - Ano inválido!", vbExclamation)
                         supVoltaCampo(mskdtAno)
                         Exit Sub
                     End If
                     If cmbTabela.ListIndex = 2 AndAlso (Val(mskdtAno.Text) <> glbExercicio - 1 And Val(mskdtAno.Text) <> glbExercicio) Then
-                        supSMsgBox("Ano inválido para opção selecionada!", VB_Exclamation)
+                        supSMsgBox("Ano inválido para opção selecionada!", vbExclamation)
                         supVoltaCampo(mskdtAno)
                         Exit Sub
                     End If

@@ -310,7 +310,7 @@ Partial Public Class frmRelLRF560RCLRP
         glbSQL = glbSQL & " AND cdNivel = " & Val(txtcdCatEconomica.Text)
 
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READONLY, glbPlataforma, snpRelTabela) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelTabela) Then
             Call sugRollBack()
             GoTo TrataErro
         End If
@@ -335,8 +335,8 @@ Partial Public Class frmRelLRF560RCLRP
             glbSQL = glbSQL & " AND cdNivel = " & Val(txtcdCatEconomica.Text)
 
             ' INSERT, UPDATE and DELETE statements go through supCreateRecordset with
-            ' TR_RECORDSET_READWRITE and no target recordset.
-            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READWRITE, glbPlataforma) Then
+            ' TipoRecordset.Dynaset and no target recordset.
+            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.Dynaset, glbPlataforma) Then
                 Call sugRollBack()
                 snpRelTabela.Close()
                 GoTo TrataErro
@@ -401,7 +401,7 @@ TrataErro:
         End If
 
         ' Retorna erro caso haja falha ao criar o recordset
-        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READONLY, glbPlataforma, snpRelTabela) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelTabela) Then
             Call sugRollBack()
             GoTo TrataErro
         End If
@@ -477,7 +477,7 @@ TrataErro:
         ' and account pair in the whole table.
         glbSQL = glbSQL & " WHERE cdNivel = " & Val(txtcdCatEconomica.Text)
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READONLY, glbPlataforma, snpRelTabela) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelTabela) Then
             Call sugRollBack()
             GoTo TrataErro
         End If
@@ -506,7 +506,7 @@ TrataErro:
             glbSQL = glbSQL & ", " & Val(txtCatAnterior.Text)
             glbSQL = glbSQL & ")"
 
-            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READWRITE, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.Dynaset, glbPlataforma) Then
                 Call sugRollBack()
                 snpRelTabela.Close()
                 GoTo TrataErro
@@ -535,7 +535,7 @@ TrataErro:
 
                 glbSQL = glbSQL & " AND cdNivel = " & Val(txtcdCatEconomica.Text)
 
-                If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READWRITE, glbPlataforma) Then
+                If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.Dynaset, glbPlataforma) Then
                     Call sugRollBack()
                     snpRelTabela.Close()
                     GoTo TrataErro
@@ -597,7 +597,7 @@ TrataErro:
             glbSQL = glbSQL & " WHERE cdRelatorio = 296"
 
             ' With no target recordset passed, the result is read from glbSnapShot.
-            If Not supCreateRecordset(glbSQL, 0, glbDataBaseTC, glbDataBaseTCODBC, TR_RECORDSET_READONLY, glbPlataforma) Then
+            If Not supCreateRecordset(glbSQL, 0, glbDataBaseTC, glbDataBaseTCODBC, TipoRecordset.SomenteLeitura, glbPlataforma) Then
                 GoTo TrataErro
             End If
 
@@ -641,7 +641,7 @@ TrataErro:
 
         glbSQL = glbSQL & " ORDER BY RelLRFRCLAnalitica.idTipo, RelLRFRCLAnalitica.cdConta, cdNivel"
 
-        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READONLY, glbPlataforma, snpRelTabela) Then
+        If Not supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelTabela) Then
             Exit Sub
         End If
 
@@ -1105,7 +1105,7 @@ FinalNaturezaAdmitida:
                 ' found, its previous-year code is shown and Exclui is enabled.
                 glbSQL = glbSQL & " AND cdNivel = " & Val(txtcdCatEconomica.Text)
 
-                If (supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TR_RECORDSET_READONLY, glbPlataforma, snpRelTabela) = True) Then
+                If (supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snpRelTabela) = True) Then
 
                     If Not (snpRelTabela.EOF) Then
                         ' The stored previous-year code is shown with the twelve-digit mask.

@@ -32,7 +32,7 @@ Partial Public Class frmRelSIOPS
                 glbSQL = "SELECT dsDiretorio FROM DiretorioBases " & _
                     " WHERE dtExercicio = " & CStr(glbExercicio + 1)
                 If Not supCreateRecordset(glbSQL, 0, glbDataBasePA, _
-                                      glbDataBasePAODBC, TIPO_DBRECORDSET_SNAPSHOT, _
+                                      glbDataBasePAODBC, TipoRecordset.dbOpenSnapshot, _
                                       glbPlataforma, rsQuaExe) Then
                     GoTo Saida
                 End If
@@ -70,14 +70,14 @@ Partial Public Class frmRelSIOPS
                     ' Expense uses 6. Everything else uses 9.
                     If Not parDespesa And Not parSubfuncao And parSubfuncaoAgrup9 Then
                         If Not supCreateRecordset(fugRetornaSQL(8, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
                     ElseIf Not parDespesa And parSubfuncao And parSubfuncaoAgrup9 Then
                         'Busca outras deduções
                         If Not supCreateRecordset(fugRetornaSQL(7, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
@@ -85,13 +85,13 @@ Partial Public Class frmRelSIOPS
                         boolOutrasDeducoes = True
                     ElseIf parDespesa Then
                         If Not supCreateRecordset(fugRetornaSQL(6, parSubfuncaoAgrup9), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
                     Else
                         If Not supCreateRecordset(fugRetornaSQL(9, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If

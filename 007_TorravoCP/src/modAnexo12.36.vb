@@ -160,7 +160,7 @@ Partial Public Module modAnexo12
 
             ' The second query runs only if the first succeeded. parVlTotalSuperavit is set only
             ' if both succeeded; otherwise it stays 0.
-            If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TIPO_RS_SOMENTE_LEITURA, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
+            If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
                 If Not snSaldoSuperavitAnterior.EOF Then
                     parVlSuperavit = If(IsNull(snSaldoSuperavitAnterior("vlSuperavit").Value), 0, snSaldoSuperavitAnterior("vlSuperavit").Value)
                 End If
@@ -182,7 +182,7 @@ Partial Public Module modAnexo12
                     lcSQL = lcSQL & " AND DATAVIEW_SALDO_DESPESA.cdUnidadeGestora = " & CLng(Val(glfCdUG))
                 End If
 
-                If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TIPO_RS_SOMENTE_LEITURA, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
+                If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
                     If Not snSaldoSuperavitAnterior.EOF Then
                         parvlReabCredAdicionalRealizado = If(IsNull(snSaldoSuperavitAnterior("vlReabCredAdicionalRealizado").Value), 0, snSaldoSuperavitAnterior("vlReabCredAdicionalRealizado").Value)
                     End If
@@ -215,7 +215,7 @@ Partial Public Module modAnexo12
 
         Dim lcRetorno As String = ""
         If supCreateRecordset(lcSql, 0, glbDatabaseMvto, glbDatabaseMvtoODBC,
-                                      TIPO_RS_SOMENTE_LEITURA, glbPlataforma,
+                                      TipoRecordset.SomenteLeitura, glbPlataforma,
                                       snpDespesaDotacao) = SUCESSO Then
             ' When several rows match, the value comes from the current row right after opening.
             If snpDespesaDotacao.RecordCount > 0 Then

@@ -64,7 +64,7 @@ Partial Public Module modAnexo13
                             glbSQL = glbSQL & " WHERE cdUnidadeGestora < 8000 AND idFormaContabilizacao > 1"
                             If parUG = "9998" Then glbSQL = glbSQL & " AND idTipoInstituicao IN (1,2,7)"
                             glbSQL = glbSQL & " ORDER BY cdUnidadeGestora"
-                            If supCreateRecordset(glbSQL, supOpenDefault, glbDatabaseMvto, glbDatabaseMvtoODBC, supORToAbrirSomenteLeitura, glbPlataforma, lRecordSet) Then
+                            If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, lRecordSet) Then
                                 Do While lRecordSet.EOF = False
                                     glbSQL = "SELECT idMesBloqueado FROM MovimentoBloqueado "
                                     ' Month 13 is the closing period. A unit with no row for it is
@@ -73,7 +73,7 @@ Partial Public Module modAnexo13
 
                                     ' If the query cannot be opened, the function stops and
                                     ' returns False.
-                                    If supCreateRecordset(glbSQL, supOpenDefault, glbDatabaseMvto, glbDatabaseMvtoODBC, supORToAbrirSomenteLeitura, glbPlataforma, lRecordSet2) = False Then
+                                    If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, lRecordSet2) = False Then
                                         VisualBasic6_Support.Screen6.MousePointer = vbDefault
                                         Exit Function
                                     Else
