@@ -11,5 +11,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
     Private Const xlAzulClaro25 As SULibrary.enuIndiceCores = SULibrary.enuIndiceCores.AzulClaro
     ' "Contido em": a linha entra no total quando seu tipo está na lista ("1,3,6,...")
     Private Const xlContidoEm As SULibrary.enuContainerComparisonOperator = SULibrary.enuContainerComparisonOperator.ctnListHas
+    ' "Igual": a linha entra no total quando sua conta é a dada
+    Private Const xlIgual As SULibrary.enuContainerComparisonOperator = SULibrary.enuContainerComparisonOperator.ctnEqual
 
 End Class

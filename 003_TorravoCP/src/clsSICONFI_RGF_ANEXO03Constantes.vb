@@ -2,5 +2,6 @@
 Partial Public Class clsSICONFI_RGF_ANEXO03
 
     Private Const CENTRO_ALINHADO As String = "C"
+    Private Const LEFT_ALINHADO As String = "E"
 
 End Class

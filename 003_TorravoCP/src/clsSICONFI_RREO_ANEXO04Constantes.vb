@@ -6,6 +6,7 @@
 Partial Public Class clsSICONFI_RREO_ANEXO04
 
     Private Const gcNENHUM As SULibrary.enuIndiceCores = 0
+    Private Const COR_BRANCO As SULibrary.enuIndiceCores = SULibrary.enuIndiceCores.BRANCO
     Private Const gc15 As SULibrary.enuIndiceCores = SULibrary.enuIndiceCores.Cinza25
     Private Const xlEstiloNenhum As SULibrary.XL_ESTILO = SULibrary.XL_ESTILO.Normal
     Private Const xlFormatoNenhum As SULibrary.XL_FORMATO = SULibrary.XL_FORMATO.Geral
