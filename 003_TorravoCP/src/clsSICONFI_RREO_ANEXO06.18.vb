@@ -280,7 +280,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO06
         glfDespesasPrimarias.FieldByName("vlDespesaEmpenhadaAteBimestreAnoAnterior").AsCurrency = 0
     End Sub
 
-    Private Sub subInsereLinhaMetas(parDescricao As String, parID As Short, pvlCorrente As Decimal, parVlAnterior As Decimal)
+    Private Sub subInsereLinhaMetas(parDescricao As String, parID As Short, Optional pvlCorrente As Decimal = 0, Optional parVlAnterior As Decimal = 0)
         Dim linhaAnexo06 As Anexo06LinhaViewModel = Nothing
         ' Rows numbered above 390 take no layout line. They do not advance the cursor, need no
         ' match and keep parDescricao.

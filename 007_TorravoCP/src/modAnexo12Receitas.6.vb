@@ -194,7 +194,7 @@ TrataErro:
 
     End Function
 
-    Public Sub subSetaValores(parQUADRO As clsContainer, parColuna As Int16, parLinha As Int16, parConteudo As Object, parNovaLinha As Boolean)
+    Public Sub subSetaValores(parQUADRO As clsContainer, parColuna As Int16, parLinha As Int16, parConteudo As Object, Optional parNovaLinha As Boolean = False)
 
         Try
             If parNovaLinha Then
