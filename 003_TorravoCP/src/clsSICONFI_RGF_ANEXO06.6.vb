@@ -34,33 +34,33 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3, SULibrary.XL_BORDAEXTERNA.BDR_SUPER)
 
         'Operações de Crédito Internas e Externas
-        Call subXLSImprimeCelula("Operações de Crédito Internas e Externas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , "90")
+        Call subXLSImprimeCelula("Operações de Crédito Internas e Externas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , "90")
         ' Internal and external borrowing is the accumulated "vlAtePeriodo" sum of these lines.
         ' Anticipation borrowing below uses the "vlNoPeriodo" of a single line instead.
         locVlCalculo1 = modFuncoes.funRetornaValorCalculado(locDados, "vlAtePeriodo", "22,23,26,27,28,29,30,32,33,34,35,36")
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
         ' The limit percentage is fetched here but only printed in the later limit row.
         locVlPercResult(1) = FunRetornaPercentual(6)
 
         If locRCL <> 0 Then
-            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
         Else
-            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , )
+            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , )
         End If
 
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
         'Operações de Crédito por Antecipação da Receita Orçamentária
-        Call subXLSImprimeCelula("Operações de Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , "100")
+        Call subXLSImprimeCelula("Operações de Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , "100")
         locVlCalculo1 = modFuncoes.funRetornaValorCalculado(locDados, "vlNoPeriodo", "51")
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
         locVlPercResult(2) = FunRetornaPercentual(7)
 
         If locRCL <> 0 Then
-            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
         Else
-            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , )
+            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , )
         End If
 
         Call subXLSPulaLinha(1, locLinhaXLS)
@@ -71,7 +71,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
-        Call subXLSImprimeCelula("Crédito Externas e Internas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , , "110")
+        Call subXLSImprimeCelula("Crédito Externas e Internas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , "110")
         ' Reset so the limit amount prints 0 when the RCL or the percentage is zero, instead of
         ' carrying over the borrowing amount from the row above.
         locVlCalculo1 = 0
@@ -82,10 +82,10 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
                 locVlCalculo1 = (locRCL * locVlPercResult(1)) / 100
             End If
         End If
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
         ' The percentage is printed as stored, unlike the borrowing rows, where it is computed
         ' from the amount and the RCL.
-        Call subXLSImprimeCelula(locVlPercResult(1), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+        Call subXLSImprimeCelula(locVlPercResult(1), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
 
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
@@ -95,15 +95,15 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
-        Call subXLSImprimeCelula("Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , , "120")
+        Call subXLSImprimeCelula("Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , "120")
         locVlCalculo1 = 0
         If locRCL <> 0 Then
             If locVlPercResult(2) <> 0 Then
                 locVlCalculo1 = (locRCL * locVlPercResult(2)) / 100
             End If
         End If
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
-        Call subXLSImprimeCelula(locVlPercResult(2), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
+        Call subXLSImprimeCelula(locVlPercResult(2), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
 
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3, SULibrary.XL_BORDAEXTERNA.BDR_ROD)
@@ -143,17 +143,17 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3, SULibrary.XL_BORDAEXTERNA.BDR_SUPER)
 
         'Operações de Crédito Internas e Externas
-        Call subXLSImprimeCelula("Operações de Crédito Internas e Externas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , "90")
+        Call subXLSImprimeCelula("Operações de Crédito Internas e Externas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , "90")
         ' Same line list and column as the 2017 routine, so both years read internal and external
         ' borrowing identically.
         locVlCalculo1 = modFuncoes.funRetornaValorCalculado(locDados, "vlAtePeriodo", "22,23,26,27,28,29,30,32,33,34,35,36")
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
         locVlPercResult(1) = FunRetornaPercentual(6)
 
         If locRCL <> 0 Then
-            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
         Else
-            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , )
+            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , )
         End If
 
 
@@ -166,7 +166,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
-        Call subXLSImprimeCelula("Crédito Externas e Internas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , , "110")
+        Call subXLSImprimeCelula("Crédito Externas e Internas", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , "110")
         ' Reset so the limit prints 0 when the RCL or percentage is zero, rather than reusing the
         ' borrowing amount just printed.
         locVlCalculo1 = 0
@@ -175,22 +175,22 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
                 locVlCalculo1 = (locRCL * locVlPercResult(1)) / 100
             End If
         End If
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
-        Call subXLSImprimeCelula(locVlPercResult(1), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
+        Call subXLSImprimeCelula(locVlPercResult(1), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
 
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
         'Operações de Crédito por Antecipação da Receita Orçamentária
-        Call subXLSImprimeCelula("Operações de Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , "100")
+        Call subXLSImprimeCelula("Operações de Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , "100")
         locVlCalculo1 = modFuncoes.funRetornaValorCalculado(locDados, "vlNoPeriodo", "51")
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
         locVlPercResult(2) = FunRetornaPercentual(7)
 
         If locRCL <> 0 Then
-            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+            Call subXLSImprimeCelula(locVlCalculo1 / locRCL * 100, locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
         Else
-            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , , )
+            Call subXLSImprimeCelula("-", locLinhaXLS, 3, "C", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_TEXTO, , , , )
         End If
 
         Call subXLSPulaLinha(1, locLinhaXLS)
@@ -202,15 +202,15 @@ Partial Public Class clsSICONFI_RGF_ANEXO06
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3)
 
-        Call subXLSImprimeCelula("Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , , "120")
+        Call subXLSImprimeCelula("Crédito por Antecipação da Receita", locLinhaXLS, 1, "E", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , 0, , , , "120")
         locVlCalculo1 = 0
         If locRCL <> 0 Then
             If locVlPercResult(2) <> 0 Then
                 locVlCalculo1 = (locRCL * locVlPercResult(2)) / 100
             End If
         End If
-        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , , )
-        Call subXLSImprimeCelula(locVlPercResult(2), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , , )
+        Call subXLSImprimeCelula(locVlCalculo1 / locValor, locLinhaXLS, 2, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , locMascaraXLS, , , , )
+        Call subXLSImprimeCelula(locVlPercResult(2), locLinhaXLS, 3, "D", 8, SULibrary.XL_ESTILO.XL_ESTILO_NORMAL, , 0, 0, , SULibrary.XL_FORMATO.XL_FORMATO_PERCENTUAL, , , , )
 
         Call subXLSPulaLinha(1, locLinhaXLS)
         Call SULibrary.modSUEXCEL.supXLSPoeBordas(locLinhaXLS - 1, 1, locLinhaXLS - 1, 3, SULibrary.XL_BORDAEXTERNA.BDR_ROD)
