@@ -13,5 +13,10 @@ Public Enum enumQuadrosAnexo8
     QUADRO_OUTRAS_CONTROLE = 8
     QUADRO_RESTOS_A_PAGAR = 9
     QUADRO_FLUXO_FINANCEIRO = 10
+    ' No section (0): set while titles and headings print, as modAnexo8_RREO.10/.19 set glfQuadro = 0
+    QUADRO_NADA = 0
+    QUADRO_NONE = 0
+    Nenhum = 0
+    QUADRO_INICIALIZA_VALORES = 0
 
 End Enum

@@ -232,7 +232,7 @@ Public Class frmDemonstFinanCaixa
 
         ' Cash rows are also summed on their own. This feeds the DISPONIBILIDADE Caixa line and is
         ' subtracted to give the Bancos line.
-        If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.Caixa Then
+        If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.enuCGA_Caixa Then
           locTotalCaixa += ((If(vlSaldoImplantacao, snpSaldoAnt("SaldoImplantacao").Value, snpSaldoAnt("saldo").Value) +
                              snpSaldoAnt("debitodia").Value) - snpSaldoAnt("CreditoDia").Value)
         End If
@@ -300,7 +300,7 @@ Public Class frmDemonstFinanCaixa
         ' Accounts outside the cash group feed the bank movement lines. Their credits print as
         ' cheques and notices on the entry side, and their debits print as bank deposits on the
         ' exit side.
-        If snpSaldoAnt("cdGrupoAssunto").Value <> enuCodigoGruposAssuntoPlano.Caixa Then
+        If snpSaldoAnt("cdGrupoAssunto").Value <> enuCodigoGruposAssuntoPlano.enuCGA_Caixa Then
           locTotalGeralDebito += snpSaldoAnt("debitodia").Value
           locTotalGeralCredito += snpSaldoAnt("CreditoDia").Value
         End If
@@ -673,7 +673,7 @@ Public Class frmDemonstFinanCaixa
     ConfiguracaoRelatorio.PreecheConfiguracaoRelatorio(loccdRelatorio, glbDataBaseODBC)
 
     parClausulaGrupoAssunto = enuCodigoGruposAssuntoPlano.ContaMovimento & "," & enuCodigoGruposAssuntoPlano.ContaVinculada & "," & enuCodigoGruposAssuntoPlano.ContaEncerramento
-    parClausulaGrupoAssuntoCaixa = enuCodigoGruposAssuntoPlano.Caixa
+    parClausulaGrupoAssuntoCaixa = enuCodigoGruposAssuntoPlano.enuCGA_Caixa
 
     If optQuebra(1).Value Then
       If Not funMontaSQLPorVinculacao(parClausulaGrupoAssunto, parClausulaGrupoAssuntoCaixa) Then
@@ -942,7 +942,7 @@ Public Class frmDemonstFinanCaixa
     glfContasBancosECaixa = (fugRetornaContaContabilVariosGrupos(Array6(enuCodigoGruposAssuntoPlano.ContaMovimento,
                                                                         enuCodigoGruposAssuntoPlano.ContaVinculada,
                                                                         enuCodigoGruposAssuntoPlano.ContaEncerramento,
-                                                                        enuCodigoGruposAssuntoPlano.Caixa),
+                                                                        enuCodigoGruposAssuntoPlano.enuCGA_Caixa),
                                                                 CDate6("31/12/" & glbExercicio),
                                                                 Val(mskcdUG.Text), 0, "-1", "A", "", True))
   End Sub
@@ -1197,10 +1197,10 @@ Public Class frmDemonstFinanCaixa
         glfDsGrupoAssunto = snpSaldoAnt("dsGrupoAssunto").Value
 
         ' Cash rows add to the cash total and print the group title on every cash row.
-        If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.Caixa Then
+        If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.enuCGA_Caixa Then
           locTotalCaixa += ((If(vlSaldoImplantacao, snpSaldoAnt("SaldoImplantacao").Value, snpSaldoAnt("saldo").Value) +
                              snpSaldoAnt("debitodia").Value) - snpSaldoAnt("CreditoDia").Value)
-          If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.Caixa Then
+          If snpSaldoAnt("cdGrupoAssunto").Value = enuCodigoGruposAssuntoPlano.enuCGA_Caixa Then
             ImprimeDescricaoGrupo()
           End If
         End If
@@ -1219,7 +1219,7 @@ Public Class frmDemonstFinanCaixa
 
           supImprimeLinha(locLinha)
 
-          If snpSaldoAnt("cdGrupoAssunto").Value <> enuCodigoGruposAssuntoPlano.Caixa Then
+          If snpSaldoAnt("cdGrupoAssunto").Value <> enuCodigoGruposAssuntoPlano.enuCGA_Caixa Then
             vlCabecalho = "Vinculação da Fonte: " & locdsTipoVinculoFonte
             supImprimeLinha(vlCabecalho, "<N>")
           End If
