@@ -9,5 +9,7 @@ Public Enum enumSistema
     TORRAVO_RF = 4
     TORRAVO_IA = 5
     TORRAVO_AD = 6
+    ' No system (0): what clsSICONFI_RREO_ANEXO14 and clsES_PCARelPre pass InitDatabaseGlobal
+    Nenhum = 0
 
 End Enum
