@@ -9,4 +9,10 @@ Public Enum enumQuadrosAnexo12
     QUADRO_RESTOS = 4
     QUADRO_RESTOS_NAOPROCESSADOS = 5
     QUADRO_RESTOS_PROCESSADOS_NPLIQUIDADOS = 6
+    ' CP's modAnexo12 names (.17, .24): the revenue, prior-year balances and expense tables, none
+    qNENHUM = QUADRO_NAOADICIONA
+    eQuadroNenhum = QUADRO_NAOADICIONA
+    eQuadroReceita = QUADRO_RECEITAS
+    eQuadroReceitaExercicioAnterior = QUADRO_SALDOS_EXERCICIOS_ANTERIORES
+    eQuadroDespesa = QUADRO_DESPESAS
 End Enum
