@@ -240,8 +240,8 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
             glfClsValores.FilterFields = "cdConta,idTipo,nrMes,nrAno"
             glfClsRelatorio.FilterFields = "idTipo,cdConta"
             glfQuadroXLS = 3
-            subTotalizaTipo(1, glfCdContaRevisao, enuContainerComparisonOperator.NotIn, True)
-            subFiltroRelatorio(1, glfCdContaRevisao, enuContainerComparisonOperator.NotIn)
+            subTotalizaTipo(1, glfCdContaRevisao, enuContainerComparisonOperator.ctnListHasNot, True)
+            subFiltroRelatorio(1, glfCdContaRevisao, enuContainerComparisonOperator.ctnListHasNot)
 
             curTotalAno = glfClsRelatorio.FilterSum("ValorAno")
             curTotalAnterior = glfClsRelatorio.FilterSum("ValorAnt")

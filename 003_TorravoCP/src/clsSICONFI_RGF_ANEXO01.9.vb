@@ -233,8 +233,8 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
       glfClsRelatorio.FilterFields = "idTipo,cdConta"
       ' The first total row reads account glfCdContaRevisao (12) of type 1. Its three sums are the
       ' base from which the excluded items are subtracted further down.
-      subTotalizaTipo(1, CStr(glfCdContaRevisao), enuContainerComparisonOperator.opCOpEqual, True)
-      subFiltroRelatorio(1, CStr(glfCdContaRevisao), enuContainerComparisonOperator.opCOpEqual)
+      subTotalizaTipo(1, CStr(glfCdContaRevisao), enuContainerComparisonOperator.ctnEqual, True)
+      subFiltroRelatorio(1, CStr(glfCdContaRevisao), enuContainerComparisonOperator.ctnEqual)
 
       dvla = glfClsRelatorio.FilterSum("ValorAno")
       dvlaAnt = glfClsRelatorio.FilterSum("ValorAnt")

@@ -358,8 +358,8 @@ Public Class frmBalancoPatrimonialAnexo14_STN
                     ' reduced by one. For a prefix "ABC25." and exercise 2025 this gives
                     ' "ABC24_CPE2024". Those two characters must be numeric, or the subtraction
                     ' throws.
-                    glbSQL = Left(glbPrefixoSql, Len(glbPrefixoSql) - 3) & _
-                             CInt(Left(Right(glbPrefixoSql, 3), 2) - 1) & "_CPE" & CInt(glbExercicio - 1)
+                    glbSQL = Strings.Left(glbPrefixoSql, Len(glbPrefixoSql) - 3) & _
+                             CInt(Strings.Left(Strings.Right(glbPrefixoSql, 3), 2) - 1) & "_CPE" & CInt(glbExercicio - 1)
 
                     conSaldos = funAnexo14MontaSQL_Patrimonial(glbSQL, True,
                                                            Month(mskdtMesInicial.Text), glfMes,

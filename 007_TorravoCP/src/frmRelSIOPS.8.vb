@@ -56,8 +56,8 @@ Partial Public Class frmRelSIOPS
                     ' "24_CPC" becomes "24_CPE2024". If that text is absent, Replace leaves the
                     ' string unchanged.
                     dbProximo = glbWorkSpace.OpenDatabase("", DAOEnums.DriverPromptEnum.dbDriverNoPrompt, False, _
-                            Replace(glbDataBaseODBC.Connect, Right(CStr(fExercicio), 2) & "_CPC", _
-                            Right(CStr(fExercicio), 2) & "_CPE" & CStr(fExercicio)))
+                            Replace(glbDataBaseODBC.Connect, Strings.Right(CStr(fExercicio), 2) & "_CPC", _
+                            Strings.Right(CStr(fExercicio), 2) & "_CPE" & CStr(fExercicio)))
 
                     ' From here on, every GoTo Saida still commits the transaction. Only an
                     ' exception rolls it back.
