@@ -106,7 +106,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
         glfClsRelatorio.MoveFirst()
     End Sub
 
-    Private Sub subTotalizaTipo(ByVal parTipo As Short, ByVal parContas As String, ByVal parOperadorComparacaoConta As enuContainerComparisonOperator, ByVal parSomarDespesa As Boolean)
+    Private Sub subTotalizaTipo(ByVal parTipo As Short, Optional ByVal parContas As String = "", Optional ByVal parOperadorComparacaoConta As enuContainerComparisonOperator = enuContainerComparisonOperator.ctnListHas, Optional ByVal parSomarDespesa As Boolean = False)
         Dim vcurValor As Decimal
 
         glfClsTotalMeses.MoveFirst()
@@ -155,7 +155,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
 
     End Sub
 
-    Private Function subFiltroRelatorio(ByVal parTipo As Short, ByVal parContas As String, ByVal parOperadorComparacaoConta As enuContainerComparisonOperator)
+    Private Function subFiltroRelatorio(ByVal parTipo As Short, Optional ByVal parContas As String = "", Optional ByVal parOperadorComparacaoConta As enuContainerComparisonOperator = enuContainerComparisonOperator.ctnListHas)
         'Define o operador de comparacao para o campo Conta
         glfClsRelatorio.FilterComparisonOperator("cdConta") = parOperadorComparacaoConta
 
