@@ -222,22 +222,22 @@ Partial Public Class frmRelacionaNaturezasSIOPS
             .PermiteInserirRegistros = False
             .Editavel = True
 
-            .AdicionaColuna("Selecionado", GridColumnType.enuCheck, " ")
-            .AdicionaColuna("cdConta", GridColumnType.enuNumber, "Código")
-            .AdicionaColuna("cdNatureza", GridColumnType.enuString, "Natureza")
-            .AdicionaColuna("dsConta", GridColumnType.enuString, "Descrição")
-            .AdicionaColuna("cdNaturezaSIOPS", GridColumnType.enuString, "Natureza SIOPS")
-            .AdicionaColuna("dsNaturezaSIOPS", GridColumnType.enuString, "Descrição")
-            .AdicionaColuna("idNivel", GridColumnType.enuNumber, "Nível")
-            .AdicionaColuna("idNaturezaReceitaVigenciaSIOPS", GridColumnType.enuNumber, "Vigência") 'K000056
-            .AdicionaColuna("idNaturezaDespesaVigenciaSIOPS", GridColumnType.enuNumber, "Vigência") 'K000056
+            .AdicionaColuna("Selecionado", enuGridColumnType.enuCheckBox, " ")
+            .AdicionaColuna("cdConta", enuGridColumnType.enuNumber, "Código")
+            .AdicionaColuna("cdNatureza", enuGridColumnType.enuString, "Natureza")
+            .AdicionaColuna("dsConta", enuGridColumnType.enuString, "Descrição")
+            .AdicionaColuna("cdNaturezaSIOPS", enuGridColumnType.enuString, "Natureza SIOPS")
+            .AdicionaColuna("dsNaturezaSIOPS", enuGridColumnType.enuString, "Descrição")
+            .AdicionaColuna("idNivel", enuGridColumnType.enuNumber, "Nível")
+            .AdicionaColuna("idNaturezaReceitaVigenciaSIOPS", enuGridColumnType.enuNumber, "Vigência") 'K000056
+            .AdicionaColuna("idNaturezaDespesaVigenciaSIOPS", enuGridColumnType.enuNumber, "Vigência") 'K000056
 
             .ColunaPorNome("Selecionado").Tamanho = 2
             .ColunaPorNome("cdConta").Tamanho = 9
             ' Natureza is sized to the longer of the revenue and expense masks, so either kind of
             ' code fits in the same grid.
             .ColunaPorNome("cdNatureza").Tamanho = If(VBLibrary.VB6Methods.Len6(glbMascaraReceita) > VBLibrary.VB6Methods.Len6(glbMascaraDespesa), VBLibrary.VB6Methods.Len6(glbMascaraReceita), VBLibrary.VB6Methods.Len6(glbMascaraDespesa))
-            .ColunaPorNome("cdNatureza").AlinhamentoConteudo = GridAlignment.enuEsquerda
+            .ColunaPorNome("cdNatureza").AlinhamentoConteudo = SUGridAlignment.sugAlignLeft
             ' Descrição takes whatever is left of 66, so the two columns always total 66. With
             ' mask lengths 13 and 17: Natureza 17, Descrição 49.
             .ColunaPorNome("dsConta").Tamanho = 66 - If(VBLibrary.VB6Methods.Len6(glbMascaraReceita) > VBLibrary.VB6Methods.Len6(glbMascaraDespesa), VBLibrary.VB6Methods.Len6(glbMascaraReceita), VBLibrary.VB6Methods.Len6(glbMascaraDespesa))
@@ -247,7 +247,7 @@ Partial Public Class frmRelacionaNaturezasSIOPS
             .ColunaPorNome("idNaturezaDespesaVigenciaSIOPS").Tamanho = 20 'K000056
 
             .ColunaPorNome("cdNaturezaSIOPS").ExibirBotaoConsulta = True
-            .ColunaPorNome("cdNaturezaSIOPS").AlinhamentoConteudo = GridAlignment.enuEsquerda
+            .ColunaPorNome("cdNaturezaSIOPS").AlinhamentoConteudo = SUGridAlignment.sugAlignLeft
             .ColunaPorNome("cdNaturezaSIOPS").Editavel = True
             .ColunaPorNome("cdNaturezaSIOPS").Largura = 19
             ' Clicks on the lookup button in this column are routed back to this form.
@@ -272,13 +272,13 @@ Partial Public Class frmRelacionaNaturezasSIOPS
             .PermiteInserirRegistros = False
             .Editavel = False
 
-            .AdicionaColuna("cdConta", GridColumnType.enuNumber, "Código")
-            .AdicionaColuna("cdNatureza", GridColumnType.enuString, "Natureza")
-            .AdicionaColuna("dsConta", GridColumnType.enuString, "Descrição")
+            .AdicionaColuna("cdConta", enuGridColumnType.enuNumber, "Código")
+            .AdicionaColuna("cdNatureza", enuGridColumnType.enuString, "Natureza")
+            .AdicionaColuna("dsConta", enuGridColumnType.enuString, "Descrição")
 
             .ColunaPorNome("cdConta").Tamanho = 10
             .ColunaPorNome("cdNatureza").Tamanho = 20
-            .ColunaPorNome("cdNatureza").AlinhamentoConteudo = GridAlignment.enuEsquerda
+            .ColunaPorNome("cdNatureza").AlinhamentoConteudo = SUGridAlignment.sugAlignLeft
             .ColunaPorNome("dsConta").Tamanho = 50
 
             .MontaGrid()
