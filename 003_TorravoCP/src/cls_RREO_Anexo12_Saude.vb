@@ -128,7 +128,7 @@ Public Class cls_RREO_Anexo12_Saude
 
             ' The annex container is read only after the print routine above has run for the
             ' chosen period and UG.
-            objContainer = funRetornaContainerAnexo12()
+            objContainer = modAnexo12Receitas.funRetornaContainerAnexo12()
             funGeraContainerIA = objConversor.Convert(objContainer, False)
 
         Catch objErro As Exception

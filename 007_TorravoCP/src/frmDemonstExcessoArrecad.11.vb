@@ -335,12 +335,12 @@ Partial Public Class frmDemonstExcessoArrecad
                 ' This filter sums the collected amounts for the source, which are then compared
                 ' with the sum of its splits below.
                 locContFonteRecurso.FilterFields = "cdFonteRecurso"
-                locContFonteRecurso.FilterComparisonOperator("cdFonteRecurso") = enuContainerComparisonOperator.conEqual
+                locContFonteRecurso.FilterComparisonOperator("cdFonteRecurso") = enuContainerComparisonOperator.ctnEqual
                 locContFonteRecurso.Filter.FieldByName("cdFonteRecurso").AsInteger = locContFonteRecursoRateio.FieldByName("cdFonteRecurso").AsInteger
                 Dim locValorRP As Decimal = locContFonteRecurso.FilterSum("SomaValor")
 
                 locContFonteRecursoRateio.FilterFields = "cdFonteRecurso"
-                locContFonteRecursoRateio.FilterComparisonOperator("cdFonteRecurso") = enuContainerComparisonOperator.conEqual
+                locContFonteRecursoRateio.FilterComparisonOperator("cdFonteRecurso") = enuContainerComparisonOperator.ctnEqual
                 locContFonteRecursoRateio.Filter.FieldByName("cdFonteRecurso").AsInteger = locContFonteRecursoRateio.FieldByName("cdFonteRecurso").AsInteger
 
                 Dim locValorRateio As Decimal = locContFonteRecursoRateio.FilterSum("SomaValor")

@@ -130,7 +130,7 @@ Partial Public Class frmDemonstExcessoArrecad
 
                     If aux1 <> auxContReceita.FieldByName("cdFonteRecurso").AsInteger Then
                         auxContReceita.FilterFields = "cdFonteRecurso"
-                        auxContReceita.FilterComparisonOperator("cdFonteRecurso") = SULibrary.enuContainerComparisonOperator.Equal_To
+                        auxContReceita.FilterComparisonOperator("cdFonteRecurso") = SULibrary.enuContainerComparisonOperator.ctnEqual
                         auxContReceita.Filter.FieldByName("cdFonteRecurso").AsInteger = auxContReceita.FieldByName("cdFonteRecurso").AsInteger
                         aux1 = auxContReceita.FieldByName("cdFonteRecurso").AsInteger
                         ' Calcular o percentual de cada fonte recurso
@@ -381,7 +381,7 @@ Partial Public Class frmDemonstExcessoArrecad
                 Dim auxFonteRecurso As Integer = auxFonteRec(aux1_a5)
 
                 locContFonteRecursoRateio.FilterFields = "cdFonteRecursoRateio"
-                locContFonteRecursoRateio.FilterComparisonOperator("cdFonteRecursoRateio") = SULibrary.enuContainerComparisonOperator.Equal_To
+                locContFonteRecursoRateio.FilterComparisonOperator("cdFonteRecursoRateio") = SULibrary.enuContainerComparisonOperator.ctnEqual
                 locContFonteRecursoRateio.Filter.FieldByName("cdFonteRecursoRateio").AsInteger = auxFonteRecurso
                 auxTotal = locContFonteRecursoRateio.FilterSum("SomaValor")
                 locContFonteRecursoRateio.FilterClear()

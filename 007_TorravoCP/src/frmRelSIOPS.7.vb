@@ -43,7 +43,7 @@ Partial Public Class frmRelSIOPS
         ' If the recordset cannot be opened, the default cursor is restored before leaving,
         ' because the normal exit path does that only when the report was not cancelled.
         If Not supCreateRecordset(fugRetornaSQL(2, False), 0, modConstantesGerais.glbDatabaseMvto, modConstantesGerais.glbDatabaseMvtoODBC, TipoRecordset.Dynaset, glbPlataforma, snpAcumulado) Then
-            Screen.MousePointer = MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -179,7 +179,7 @@ Partial Public Class frmRelSIOPS
         End If
 
         If glbRelatorioCancelado = False Then
-            Screen.MousePointer = MousePointerConstants.vbDefault
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End If
 
     End Sub

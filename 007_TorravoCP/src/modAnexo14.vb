@@ -613,7 +613,7 @@ Module modAnexo14
                   WHERE cdRelatorio = " & parCdRelatorio
 
         If supConsultaSQL(strSQL, enuTipoBDSUGov.ContadorPublico, glbDatabaseCP, rs) = c_bErro Then
-            Screen.MousePointer = vbDefault
+            Screen6.MousePointer = vbDefault
             rs.Close()
             Return strValor
         End If
