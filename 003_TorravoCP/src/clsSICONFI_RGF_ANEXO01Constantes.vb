@@ -13,5 +13,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO01
     Private Const xlContidoEm As SULibrary.enuContainerComparisonOperator = SULibrary.enuContainerComparisonOperator.ctnListHas
     ' "Igual": a linha entra no total quando sua conta é a dada
     Private Const xlIgual As SULibrary.enuContainerComparisonOperator = SULibrary.enuContainerComparisonOperator.ctnEqual
+    Private Const TpRecSet_FwdOnly As SULibrary.TipoRecordset = SULibrary.TipoRecordset.ForwardOnly
+    Private Const xlBordaFinaContinua As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Contorno
 
 End Class

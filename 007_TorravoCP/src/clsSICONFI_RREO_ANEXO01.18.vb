@@ -241,7 +241,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO01
                 If glbExercicio <= 2016 Then
                     ' The border row is glfLinhaXLS - 1, so it lands on the filled row only if
                     ' the skip above advanced glfLinhaXLS by one.
-                    subXLSPoeBordas(glfLinhaXLS - 1, 3, glfLinhaXLS - 1, If(Val(CStr(glfDtMesFinal)) = 12, 13, 12), eBordaExterna.ebNenhuma, 0, 0, eBordaInterna.ebHorizontal, -4138, 0, 0, 0)
+                    subXLSPoeBordas(glfLinhaXLS - 1, 3, glfLinhaXLS - 1, If(Val(CStr(glfDtMesFinal)) = 12, 13, 12), XL_BORDAEXTERNA.Nenhuma, 0, 0, XL_BORDAINTERNA.Horizontal, -4138, 0, 0, 0)
                 Else
                     subXLSPoeBordas(glfLinhaXLS - 1, 1, glfLinhaXLS - 1, If(Val(CStr(glfDtMesFinal)) = 12, 13, 12), eBordaExterna.ebTodas, -4138, 0, eBordaInterna.ebHorizontal, -4138, 0, 0, 0)
                 End If

@@ -155,7 +155,7 @@ Public Class clsSICONFI_RREO_ANEXO10
         Dim SnapConfig As DAORecordset = Nothing
         ' If the configuration query fails, nothing is produced at all, not even the container
         ' rows.
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, tpForward, glbPlataforma, SnapConfig) = TABELA_OK Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, tpForward, glbPlataforma, SnapConfig) = True Then
             With SnapConfig
                 ' Without a configuration row, the line skip count and footer settings keep their
                 ' previous values.
@@ -334,7 +334,7 @@ Public Class clsSICONFI_RREO_ANEXO10
 
             glbSQL = "SELECT * FROM ParametrosRelatorio "
             glbSQL &= "WHERE cdRelatorio = " & glfCdRelatorio
-            If supCreateRecordset(glbSQL, 0, glbDatabaseCP, glbDataBaseCPODBC, tpForward, glbPlataforma) = TABELA_OK Then
+            If supCreateRecordset(glbSQL, 0, glbDatabaseCP, glbDataBaseCPODBC, tpForward, glbPlataforma) = True Then
 
                 If glbSnapShot.EOF = False Then
                     ' A null or blank closing text prints nothing. Otherwise the text spans
@@ -478,7 +478,7 @@ Public Class clsSICONFI_RREO_ANEXO10
         glbSQL = "SELECT inPlanilha" &
                  " FROM Usuario" &
                  " WHERE cdUsuario = """ & glbCdUsuario & """"
-        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, tpForward, glbPlataforma, SnapShot) = TABELA_OK Then
+        If supCreateRecordset(glbSQL, 0, glbDatabase, glbDataBaseODBC, tpForward, glbPlataforma, SnapShot) = True Then
             If SnapShot.EOF Then
                 vTP = 1
             Else

@@ -146,7 +146,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
             supMontaLinha(locLinha, "Entidade :", 10)
             glbSQL = "SELECT nmEntidade FROM EntidadeLRF WHERE cdEntidade = " &
                      snpRelTabela!cdEntidade
-            If supCreateRecordset(glbSQL, 0, glbDatabaseCP, glbDataBaseCPODBC, , glbPlataforma) = DAO_OK Then
+            If supCreateRecordset(glbSQL, 0, glbDatabaseCP, glbDataBaseCPODBC, , glbPlataforma) = True Then
                 If Not glbSnapShot.EOF Then
                     supMontaLinha(locLinha, glbSnapShot!nmEntidade, 66, "E", 12)
                 End If
@@ -280,7 +280,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
 
                 End If
 
-                If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, , glbPlataforma, snpRelTabela) = DAO_OK Then
+                If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, , glbPlataforma, snpRelTabela) = True Then
                     ' EOF is tested before vlMes is read. Only the first matching row is looked
                     ' at, and a zero value does not count as recorded.
                     If (Not snpRelTabela.EOF) AndAlso snpRelTabela!vlMes <> 0 Then

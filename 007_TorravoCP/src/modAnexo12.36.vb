@@ -73,7 +73,7 @@ Partial Public Module modAnexo12
                     End If
 
                     ' The percentage is bold only when locColuna is 1.
-                    subXLSImprimeCelula(locPercen, locLinhaSuperavit + 1, 10, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_PORCEN, "", False, 0)
+                    subXLSImprimeCelula(locPercen, locLinhaSuperavit + 1, 10, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 End If
 
                 glfQuadroXML = 1
@@ -97,7 +97,7 @@ Partial Public Module modAnexo12
                         locPercen = ((parDefTotalCol3 + (locValorDeficitSuperavitC * -1)) / parDefTotalCol2) * 100
                     End If
 
-                    subXLSImprimeCelula(locPercen, locLinhaDeficit + 1, 7 + 2, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_PORCEN, "", False, 0)
+                    subXLSImprimeCelula(locPercen, locLinhaDeficit + 1, 7 + 2, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 End If
 
                 glfQuadroXML = 3

@@ -612,7 +612,7 @@ Module modAnexo14
         strSQL = "SELECT dsCaminhoFigura FROM PARAMETROSRELATORIO 
                   WHERE cdRelatorio = " & parCdRelatorio
 
-        If supConsultaSQL(strSQL, enuTipoBDSUGov.ContadorPublico, glbDatabaseCP, rs) = c_bErro Then
+        If supConsultaSQL(strSQL, enuTipoBDSUGov.ContadorPublico, glbDatabaseCP, rs) = False Then
             Screen6.MousePointer = vbDefault
             rs.Close()
             Return strValor
@@ -1427,7 +1427,7 @@ Module modAnexo14
 
                 sSQLGeral += " GROUP BY CC.cdNivelContabil, PCN.nrNivel"
 
-                If supCreateRecordset(sSQLGeral, enuTipoBDSUGov.Monitora_TCE, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpSnapshot, glbPlataforma, rs) = c_bErro Then
+                If supCreateRecordset(sSQLGeral, enuTipoBDSUGov.Monitora_TCE, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpSnapshot, glbPlataforma, rs) = False Then
                     GoTo ExitProcedure
                 End If
 

@@ -46,4 +46,8 @@ Partial Public Module modAnexo8_RREO
     Private Const xlNumberDec2 As SULibrary.XL_FORMATO = SULibrary.XL_FORMATO.Numero
     Private Const xlPercent As SULibrary.XL_FORMATO = SULibrary.XL_FORMATO.Percentual
 
+    ' O contorno grosso dos quadros e o estilo negrito dos títulos
+    Private Const xbeContornoGrosso As SULibrary.XL_BORDAEXTERNA = SULibrary.XL_BORDAEXTERNA.Contorno Or SULibrary.XL_BORDAEXTERNA.Grossa
+    Private Const enuXLSBold As SULibrary.XL_ESTILO = SULibrary.XL_ESTILO.Negrito
+
 End Module
