@@ -53,7 +53,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
 
         ' Signers are published into locCabec before the report is initialised, because the header
         ' text is handed to supXLSInicializaRelatorio.
-        If Not FugPublicarAssinantesRelatorio(glfCdRelatorio, glfCdUG, XLS, locCabec) Then Exit Sub
+        If Not FugPublicarAssinantesRelatorio(glfCdRelatorio, glfCdUG, enuTipoSaidaRelatorio.XLS, locCabec) Then Exit Sub
         If Not supXLSInicializaRelatorio(glfCdRelatorio, locCabec, True) Then Exit Sub
 
         supXLSTratadorEventos(New clsXLSTrataEventos)
@@ -332,7 +332,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
 
             ' When the additional-information call returns False, the standard closing comment is
             ' printed instead.
-            If Not fugImprimeInformacaoAdicionalRelatorio(glfCdUG, glfCdRelatorio, XLS, VB6Methods.CDate6("01/" & glfDtMesInicial & "/" & glbExercicio), fugRetornaUltimoDiaMes("01/" & glfDtMesFinal & "/" & glbExercicio), locLinhaXLS, 8, Nothing, 105, 1, False, 0, 0, #12/30/1899#) Then
+            If Not fugImprimeInformacaoAdicionalRelatorio(glfCdUG, glfCdRelatorio, enuTipoSaidaRelatorio.XLS, VB6Methods.CDate6("01/" & glfDtMesInicial & "/" & glbExercicio), fugRetornaUltimoDiaMes("01/" & glfDtMesFinal & "/" & glbExercicio), locLinhaXLS, 8, Nothing, 105, 1, False, 0, 0, #12/30/1899#) Then
                 Call ImprimeComentarioFinal()
             End If
 

@@ -50,7 +50,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO03
             ' OrElse short-circuits, so the workbook is initialized only after the signers were
             ' published into locCalc. If either call fails, nothing is written and the method
             ' exits.
-            If Not FugPublicarAssinantesRelatorio(glfCdRelatorio, locUgCriacao, XLS, locCalc) OrElse Not supXLSInicializaRelatorio(glfCdRelatorio, locCalc) Then
+            If Not FugPublicarAssinantesRelatorio(glfCdRelatorio, locUgCriacao, enuTipoSaidaRelatorio.XLS, locCalc) OrElse Not supXLSInicializaRelatorio(glfCdRelatorio, locCalc) Then
                 Exit Sub
             End If
 
@@ -378,7 +378,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO03
                 ' The UG passed is glbCdUgCriacao only for accounting form 3 or virtual archive
                 ' bases, and 9999 otherwise. The dates repeat the locDtDe/locDtAte computation.
                 ' ImprimeComentarioFinal runs only when this call returns False.
-                If Not fugImprimeInformacaoAdicionalRelatorio(IIf(glbFormaContabilizacao = 3 Or glbFormaContabilizacao = TIPO_BASE_ARQUI_VIRTUAIS, glbCdUgCriacao, locUgCriacao), glfCdRelatorio, XLS, VB6Methods.CDate6("01/" & glfDtMesInicial & "/" & glbExercicio), fugRetornaUltimoDiaMes(CDate("01/" & glfDtMesFinal & "/" & glbExercicio)), locLinhaXLS, IIf(glfImprimeSemestral, 5, 6)) Then
+                If Not fugImprimeInformacaoAdicionalRelatorio(IIf(glbFormaContabilizacao = 3 Or glbFormaContabilizacao = TIPO_BASE_ARQUI_VIRTUAIS, glbCdUgCriacao, locUgCriacao), glfCdRelatorio, enuTipoSaidaRelatorio.XLS, VB6Methods.CDate6("01/" & glfDtMesInicial & "/" & glbExercicio), fugRetornaUltimoDiaMes(CDate("01/" & glfDtMesFinal & "/" & glbExercicio)), locLinhaXLS, IIf(glfImprimeSemestral, 5, 6)) Then
                     ImprimeComentarioFinal()
                 End If
             End If
