@@ -37,7 +37,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8ReceitasEnsino.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8ReceitasEnsino.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8ReceitasEnsino.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_DESPESAS_FUNDEB
@@ -51,7 +51,7 @@ Partial Public Module modAnexo8_RREO
                         ' column 9 to field 8.
                         glfAnexo8DespesasFundeb.Field(parColuna - 1).AsCurrency = 0
                     Else
-                        glfAnexo8DespesasFundeb.Field(parColuna - 1).AsCurrency = CCur(parConteudo)
+                        glfAnexo8DespesasFundeb.Field(parColuna - 1).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_DED_INDIC_FUNDEB
@@ -67,7 +67,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8DedIndicFundeb.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8DedIndicFundeb.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8DedIndicFundeb.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_EXERC_SUBSEQUENTE
@@ -81,7 +81,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8ExercSubsequente.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8ExercSubsequente.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8ExercSubsequente.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_MANUTENCAO_RECEITA
@@ -99,7 +99,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8ManutencaoReceita.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8ManutencaoReceita.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8ManutencaoReceita.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_MANUTENCAO_DESPESA
@@ -111,7 +111,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8ManutencaoDespesa.Field(parColuna - 1).AsCurrency = 0
                     Else
-                        glfAnexo8ManutencaoDespesa.Field(parColuna - 1).AsCurrency = CCur(parConteudo)
+                        glfAnexo8ManutencaoDespesa.Field(parColuna - 1).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_DEDUCOES_INSTITUC
@@ -125,7 +125,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8DeducoesConstit.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8DeducoesConstit.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8DeducoesConstit.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_OUTRAS_CONTROLE
@@ -137,7 +137,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8OutrasControle.Field(parColuna - 1).AsCurrency = 0
                     Else
-                        glfAnexo8OutrasControle.Field(parColuna - 1).AsCurrency = CCur(parConteudo)
+                        glfAnexo8OutrasControle.Field(parColuna - 1).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_RESTOS_A_PAGAR
@@ -157,7 +157,7 @@ Partial Public Module modAnexo8_RREO
                     If Not VBLibrary.VB6Methods.IsNumeric6(parConteudo) Then
                         glfAnexo8RestosAPagar.Field(parColuna - locTempPadrao).AsCurrency = 0
                     Else
-                        glfAnexo8RestosAPagar.Field(parColuna - locTempPadrao).AsCurrency = CCur(parConteudo)
+                        glfAnexo8RestosAPagar.Field(parColuna - locTempPadrao).AsCurrency = CDec(parConteudo)
                     End If
                 End If
             Case enumQuadrosAnexo8.QUADRO_FLUXO_FINANCEIRO
@@ -174,9 +174,9 @@ Partial Public Module modAnexo8_RREO
                     Else
                         Select Case parColuna
                             Case 6
-                                glfAnexo8FluxoFinanceiro.FieldByName("vlFundeb").AsCurrency = CCur(parConteudo)
+                                glfAnexo8FluxoFinanceiro.FieldByName("vlFundeb").AsCurrency = CDec(parConteudo)
                             Case 9
-                                glfAnexo8FluxoFinanceiro.FieldByName("vlValor").AsCurrency = CCur(parConteudo)
+                                glfAnexo8FluxoFinanceiro.FieldByName("vlValor").AsCurrency = CDec(parConteudo)
                         End Select
                     End If
                 End If
