@@ -52,7 +52,7 @@ Partial Module ConstantesSICONFI_RREO_ANEXO04
 
         Public ListaConta As String()
 
-        Public Sub New(ByVal parNome As String, ByVal parSinal As Integer, parExercicioAtual As Boolean, parListaConta As String())
+        Public Sub New(ByVal parNome As String, ByVal parSinal As Integer, parExercicioAtual As Boolean, Optional parListaConta As String() = Nothing)
             Me.Nome = parNome
             Me.Sinal = parSinal
 
