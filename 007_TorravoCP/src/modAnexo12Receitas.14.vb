@@ -100,14 +100,14 @@ Partial Public Module modAnexo12Receitas
                 subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlOrcado").AsCurrency / locValor, locLinhaXLS, 4, "D", locFonteXLS, 0, "", 0, 0, "", locMascaraXLS, "", False, 0)
                 subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlOrcadoAtualizado").AsCurrency / locValor, locLinhaXLS, 5, "D", locFonteXLS, 0, "", 0, 0, "", locMascaraXLS, "", False, 0)
                 subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlDespesaEmpenhada_l").AsCurrency / locValor, locLinhaXLS, 6, "D", locFonteXLS, 0, "", 0, 0, "", locMascaraXLS, "", False, 0)
-                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percl").AsCurrency, locLinhaXLS, 7, "D", locFonteXLS, 0, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percl").AsCurrency, locLinhaXLS, 7, "D", locFonteXLS, 0, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlDespesaLiquidada_m").AsCurrency / locValor, locLinhaXLS, 8, "D", locFonteXLS, 0, "", 0, 0, "", locMascaraXLS, "", False, 0)
-                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percm").AsCurrency, locLinhaXLS, 9, "D", locFonteXLS, 0, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percm").AsCurrency, locLinhaXLS, 9, "D", locFonteXLS, 0, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 ' The column 10-11 merge and its borders are only drawn when the final month is
                 ' 12.
                 If Val(glfnrMesFinal) = 12 Then
 
-                    subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlInscricaoRP").AsCurrency, locLinhaXLS, 10, "D", locFonteXLS, 0, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+                    subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlInscricaoRP").AsCurrency, locLinhaXLS, 10, "D", locFonteXLS, 0, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                     subXLSAgrupaCelulas(locLinhaXLS, 10, locLinhaXLS, 11, 0, False)
                     subXLSPoeBordas(locLinhaXLS, 9, locLinhaXLS, 9, XL_SIMPLES, -4138, 0, 0, 0, 0, 0, 0)
                 End If
@@ -124,12 +124,12 @@ Partial Public Module modAnexo12Receitas
             subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlOrcado").AsCurrency / locValor, locLinhaXLS, 4, "D", locFonteXLS, 1, "", 0, 0, "", locMascaraXLS, "", False, 0)
             subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlOrcadoAtualizado").AsCurrency / locValor, locLinhaXLS, 5, "D", locFonteXLS, 1, "", 0, 0, "", locMascaraXLS, "", False, 0)
             subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlDespesaEmpenhada_l").AsCurrency / locValor, locLinhaXLS, 6, "D", locFonteXLS, 1, "", 0, 0, "", locMascaraXLS, "", False, 0)
-            subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percl").AsCurrency, locLinhaXLS, 7, "D", locFonteXLS, 1, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+            subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percl").AsCurrency, locLinhaXLS, 7, "D", locFonteXLS, 1, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
             subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlDespesaLiquidada_m").AsCurrency / locValor, locLinhaXLS, 8, "D", locFonteXLS, 1, "", 0, 0, "", locMascaraXLS, "", False, 0)
-            subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percm").AsCurrency, locLinhaXLS, 9, "D", locFonteXLS, 1, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+            subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("Percm").AsCurrency, locLinhaXLS, 9, "D", locFonteXLS, 1, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
             If Val(glfnrMesFinal) = 12 Then
 
-                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlInscricaoRP").AsCurrency, locLinhaXLS, 10, "D", locFonteXLS, 1, "", 0, 0, "", FEDER_PERCENTUAL, "", False, 0)
+                subXLSImprimeCelula(glfDespesaSubfuncao.FieldByName("vlInscricaoRP").AsCurrency, locLinhaXLS, 10, "D", locFonteXLS, 1, "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 subXLSAgrupaCelulas(locLinhaXLS, 10, locLinhaXLS, 11, 0, False)
                 subXLSPoeBordas(locLinhaXLS, 9, locLinhaXLS, 9, XL_SIMPLES, -4138, 0, 0, 0, 0, 0, 0)
                 subXLSPoeBordas(locLinhaXLS, 10, locLinhaXLS, 11, XL_DIREITA, -4138, 0, 0, 0, 0, 0, 0)
