@@ -46,7 +46,7 @@ Public Class NaturezaDespesaSiopeDAO
         glfTipoRelacionamento = parTipoRelacionamento
         glfDataVigencia = parDataVigencia
         glfNaturezaDAO = New NaturezaDAO
-        If glfNaturezaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
+        If glfNaturezaDAO.Inicializar(enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
             glfDataVigenciaFim = parDataVigenciaFim
             Inicializar = True
         Else
@@ -614,7 +614,7 @@ Trata_erro:
         Dim NaturezaDAO As New NaturezaDAO
         Dim sql As String
 
-        NaturezaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento)
+        NaturezaDAO.Inicializar(enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento)
         sql = NaturezaDAO.SQLObterTodasNaturezas()
 
         If ordenarConsulta Then
@@ -627,7 +627,7 @@ Trata_erro:
         Dim NaturezaDAO As New NaturezaDAO
         Dim sql As String
 
-        NaturezaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento)
+        NaturezaDAO.Inicializar(enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento)
         sql = NaturezaDAO.SQLObterTodasNaturezasAnaliticas()
         sql = sql & vbNewLine & SQLOrdenacaoNaturezas()
         SQLObterTodasNaturezasAnaliticas = sql
@@ -684,7 +684,7 @@ Finaliza:
         LocalNatureza = New VB6Dictionary
         Containernatureza = New clsContainer
 
-        If Not NaturezaDespesaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, Me.DataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
+        If Not NaturezaDespesaDAO.Inicializar(enuTipoNatureza.Despesa, Me.DataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
             Exit Function
         End If
 
@@ -745,7 +745,7 @@ TrataErro:
 
             Containernatureza = New clsContainer
 
-            If Not NaturezaDespesaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, Me.DataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
+            If Not NaturezaDespesaDAO.Inicializar(enuTipoNatureza.Despesa, Me.DataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
                 Return False
             End If
 
@@ -796,7 +796,7 @@ TrataErro:
         glfDataVigencia = parDataVigencia
         glfDataVigenciaFim = parDataVigencia
         glfNaturezaDAO = New NaturezaDAO
-        If glfNaturezaDAO.Inicializar(NaturezaTorravo.enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
+        If glfNaturezaDAO.Inicializar(enuTipoNatureza.Despesa, glfDataVigencia, glfOrigemNatureza, glfTipoRelacionamento) Then
 
             InicializarPorOrigemNatureza = True
         Else
