@@ -32,7 +32,7 @@ Partial Public Class frmRelSIOPS
                 glbSQL = "SELECT dsDiretorio FROM DiretorioBases " & _
                     " WHERE dtExercicio = " & CStr(glbExercicio + 1)
                 If Not supCreateRecordset(glbSQL, 0, glbDataBasePA, _
-                                      glbDataBasePAODBC, TIPO_DBRECORDSET_SNAPSHOT, _
+                                      glbDataBasePAODBC, TipoRecordset.dbOpenSnapshot, _
                                       glbPlataforma, rsQuaExe) Then
                     GoTo Saida
                 End If
@@ -56,8 +56,8 @@ Partial Public Class frmRelSIOPS
                     ' "24_CPC" becomes "24_CPE2024". If that text is absent, Replace leaves the
                     ' string unchanged.
                     dbProximo = glbWorkSpace.OpenDatabase("", DAOEnums.DriverPromptEnum.dbDriverNoPrompt, False, _
-                            Replace(glbDataBaseODBC.Connect, Right(CStr(fExercicio), 2) & "_CPC", _
-                            Right(CStr(fExercicio), 2) & "_CPE" & CStr(fExercicio)))
+                            Replace(glbDataBaseODBC.Connect, Strings.Right(CStr(fExercicio), 2) & "_CPC", _
+                            Strings.Right(CStr(fExercicio), 2) & "_CPE" & CStr(fExercicio)))
 
                     ' From here on, every GoTo Saida still commits the transaction. Only an
                     ' exception rolls it back.
@@ -70,14 +70,14 @@ Partial Public Class frmRelSIOPS
                     ' Expense uses 6. Everything else uses 9.
                     If Not parDespesa And Not parSubfuncao And parSubfuncaoAgrup9 Then
                         If Not supCreateRecordset(fugRetornaSQL(8, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
                     ElseIf Not parDespesa And parSubfuncao And parSubfuncaoAgrup9 Then
                         'Busca outras deduções
                         If Not supCreateRecordset(fugRetornaSQL(7, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
@@ -85,13 +85,13 @@ Partial Public Class frmRelSIOPS
                         boolOutrasDeducoes = True
                     ElseIf parDespesa Then
                         If Not supCreateRecordset(fugRetornaSQL(6, parSubfuncaoAgrup9), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If
                     Else
                         If Not supCreateRecordset(fugRetornaSQL(9, False), 0, Nothing, _
-                                              dbProximo, TIPO_DBRECORDSET_SNAPSHOT, _
+                                              dbProximo, TipoRecordset.dbOpenSnapshot, _
                                               glbPlataforma, rsQuaExe) Then
                             GoTo Saida
                         End If

@@ -73,7 +73,7 @@ Partial Public Module modAnexo12
                     End If
 
                     ' The percentage is bold only when locColuna is 1.
-                    subXLSImprimeCelula(locPercen, locLinhaSuperavit + 1, 10, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_PORCEN, "", False, 0)
+                    subXLSImprimeCelula(locPercen, locLinhaSuperavit + 1, 10, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 End If
 
                 glfQuadroXML = 1
@@ -97,7 +97,7 @@ Partial Public Module modAnexo12
                         locPercen = ((parDefTotalCol3 + (locValorDeficitSuperavitC * -1)) / parDefTotalCol2) * 100
                     End If
 
-                    subXLSImprimeCelula(locPercen, locLinhaDeficit + 1, 7 + 2, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_PORCEN, "", False, 0)
+                    subXLSImprimeCelula(locPercen, locLinhaDeficit + 1, 7 + 2, "D", locFonteXLS, If(locColuna = 1, XL_NEGRITO, XL_NORMAL), "", 0, 0, "", XL_FORMATO.Percentual, "", False, 0)
                 End If
 
                 glfQuadroXML = 3
@@ -160,7 +160,7 @@ Partial Public Module modAnexo12
 
             ' The second query runs only if the first succeeded. parVlTotalSuperavit is set only
             ' if both succeeded; otherwise it stays 0.
-            If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TIPO_RS_SOMENTE_LEITURA, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
+            If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
                 If Not snSaldoSuperavitAnterior.EOF Then
                     parVlSuperavit = If(IsNull(snSaldoSuperavitAnterior("vlSuperavit").Value), 0, snSaldoSuperavitAnterior("vlSuperavit").Value)
                 End If
@@ -182,7 +182,7 @@ Partial Public Module modAnexo12
                     lcSQL = lcSQL & " AND DATAVIEW_SALDO_DESPESA.cdUnidadeGestora = " & CLng(Val(glfCdUG))
                 End If
 
-                If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TIPO_RS_SOMENTE_LEITURA, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
+                If supCreateRecordset(lcSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.SomenteLeitura, glbPlataforma, snSaldoSuperavitAnterior) = SUCESSO Then
                     If Not snSaldoSuperavitAnterior.EOF Then
                         parvlReabCredAdicionalRealizado = If(IsNull(snSaldoSuperavitAnterior("vlReabCredAdicionalRealizado").Value), 0, snSaldoSuperavitAnterior("vlReabCredAdicionalRealizado").Value)
                     End If
@@ -215,7 +215,7 @@ Partial Public Module modAnexo12
 
         Dim lcRetorno As String = ""
         If supCreateRecordset(lcSql, 0, glbDatabaseMvto, glbDatabaseMvtoODBC,
-                                      TIPO_RS_SOMENTE_LEITURA, glbPlataforma,
+                                      TipoRecordset.SomenteLeitura, glbPlataforma,
                                       snpDespesaDotacao) = SUCESSO Then
             ' When several rows match, the value comes from the current row right after opening.
             If snpDespesaDotacao.RecordCount > 0 Then
