@@ -74,4 +74,13 @@ Public Enum TipoFundamentoLegalEnum
     Lei_ordinaria = LeiOrdinaria
     <Description("21 - Lei Autorizativa")>
     lei_autorizativa = LeiAutorizativa
+    ' Names 139's legal-amendment checks give them (their messages name '5 - Lei', '1-Decreto', '11-Projeto de Lei')
+    <Description("5 - Lei")>
+    TipoLei = Lei
+    <Description("1 - Decreto")>
+    TipoDecreto = Decreto
+    <Description("11 - Projeto de Lei")>
+    TipoProjetoLei = ProjetoLei
+    <Description("3 - Resolução")>
+    Resolução = Resolucao
 End Enum

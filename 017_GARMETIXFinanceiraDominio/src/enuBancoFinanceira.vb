@@ -189,4 +189,9 @@ Public Enum enuBancoFinanceira
     INCMS = 10
     <Description("INCMS")>
     enuIN = INCMS
+    ' The PPA tables CP's PPA exports and transfers read (PPAVPD, PPATransferenciaFinanceira).
+    <Description("PPA")>
+    PPAExercicio = Banco_PA
+    <Description("PPA")>
+    PPA_OnLine = Banco_PA
 End Enum
