@@ -283,7 +283,7 @@ funConsultaUnidadeConcessora_Sair_Label:
         ' Codes of zero or below return False without a message.
         If pliCodigo > 0 Then
 
-            Dim lObjUsuario As UsuarioViewModel = CType(New UsuarioServico(False), IUsuarioServico).ObterPorCdUsuarioSistema(pliCodigo, glbDatabaseMvtoODBC)
+            Dim lObjUsuario As UsuarioViewModel = CType(New GARMETIX.Financeira.Aplicacao.UsuarioServico(False), IUsuarioServico).ObterPorCdUsuarioSistema(pliCodigo, glbDatabaseMvtoODBC)
             If lObjUsuario IsNot Nothing Then
                 parCodigo = CStr(pliCodigo)
                 parDescricao = lObjUsuario.nmUsuarioSistema

@@ -71,7 +71,7 @@ Partial Public Class frmDetalhamentoContaCorrenteTCE
             Return glbItemSelect
         Else
             Dim fonterecurso As FonteRecursoViewModel
-            fonterecurso = New FonteRecursoServico(False).Consultar(glfDadosFormulario.FieldByName("idFuncionalidade").AsInteger, glbDataBaseCPODBC)
+            fonterecurso = New GARMETIX.Financeira.Aplicacao.FonteRecursoServico(False).Consultar(glfDadosFormulario.FieldByName("idFuncionalidade").AsInteger, glbDataBaseCPODBC)
 
             'Tratamento de corner case em que é possível o usuário cadastrar elementos comuns sem informar a fonte de recurso
             If fonterecurso IsNot Nothing Then

@@ -253,7 +253,7 @@ Partial Public Class frmRelacaoNomes
             ElseIf snpRelatorio.Fields("idTipo").Value = 1 Then
                 ' 9999 is passed as given to funBuscadsReceita for every revenue lookup in this
                 ' function.
-                supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999), 60), 60, "E", 69)
+                supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999, False), 60), 60, "E", 69)
                 locCategoria = funBuscaDadosCatEconomica(snpRelatorio.Fields("cdReduzido").Value)
                 supMontaLinha(locLinha, locCategoria, 20, "E", 47)
             End If
@@ -325,7 +325,7 @@ Partial Public Class frmRelacaoNomes
             End If
 
             supMontaLinha(locLinha, snpRelatorio.Fields("cdReduzido").Value, 5, "D", 39)
-            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999), 60), 60, "E", 69)
+            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999, False), 60), 60, "E", 69)
             locCategoria = funBuscaDadosCatEconomica(snpRelatorio.Fields("cdReduzido").Value)
             supMontaLinha(locLinha, locCategoria, 20, "E", 47)
 
@@ -366,7 +366,7 @@ Partial Public Class frmRelacaoNomes
             End If
 
             supMontaLinha(locLinha, snpRelatorio.Fields("cdReduzido").Value, 5, "D", 39)
-            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999), 60), 60, "E", 69)
+            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999, False), 60), 60, "E", 69)
             locCategoria = funBuscaDadosCatEconomica(snpRelatorio.Fields("cdReduzido").Value)
             supMontaLinha(locLinha, locCategoria, 20, "E", 47)
 
@@ -425,7 +425,7 @@ Partial Public Class frmRelacaoNomes
             End If
 
             supMontaLinha(locLinha, snpRelatorio.Fields("cdReduzido").Value, 5, "D", 39)
-            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999), 60), 60, "E", 69)
+            supMontaLinha(locLinha, Strings.Left(funBuscadsReceita(snpRelatorio.Fields("cdReduzido").Value, 9999, False), 60), 60, "E", 69)
             locCategoria = funBuscaDadosCatEconomica(snpRelatorio.Fields("cdReduzido").Value)
             supMontaLinha(locLinha, locCategoria, 20, "E", 47)
 

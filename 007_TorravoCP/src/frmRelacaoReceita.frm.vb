@@ -138,9 +138,9 @@ Partial Public Class frmRelacaoReceita
                     ' column shown, the description moves right by the revenue mask length plus 2.
                     If snpRelatorio("ContaRedutora").Value = 2 Then
                         If chkCategoria.Value = 1 Then
-                            supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value)), 40, "E", 10 + Len6(glbMascaraReceita))
+                            supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value), False), 40, "E", 10 + Len6(glbMascaraReceita))
                         Else
-                            supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value)), 40, "E", 8)
+                            supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value), False), 40, "E", 8)
                         End If
                     Else
                         If chkCategoria.Value = 1 Then
@@ -272,7 +272,7 @@ Partial Public Class frmRelacaoReceita
                     End With
                 Else
                     If snpRelatorio("ContaRedutora").Value = 2 Then
-                        supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value)), 40, "E", 8 + locTamanhoCategoria)
+                        supMontaLinha(locLinha, funBuscadsReceita(CInt(snpRelatorio("cdReceita").Value), CInt(snpRelatorio("cdUnidadeGestora").Value), False), 40, "E", 8 + locTamanhoCategoria)
                     Else
                         supMontaLinha(locLinha, Mid(CStr(snpRelatorio("dsNaturezaReceita").Value), 1, 40), 40, "E", 8 + locTamanhoCategoria)
                     End If

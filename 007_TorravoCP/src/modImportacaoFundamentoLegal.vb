@@ -182,7 +182,7 @@ Public Module modImportacaoFundamentoLegal
 
         Dim fundamentoLegalViewModel As FundamentoLegalViewModel
         Dim fundamentoLegalExistente As FundamentoLegalViewModel
-        Dim ementaServico As New EmentaServico(False)
+        Dim ementaServico As New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False)
         Dim fundamentoServico As New FundamentoLegalServico(False)
 
         fundamentoLegalViewModel = New FundamentoLegalViewModel

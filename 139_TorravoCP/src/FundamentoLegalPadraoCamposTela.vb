@@ -278,7 +278,7 @@ Public Class FundamentoLegalPadraoCamposTela
             'elimina as UGs que são de outra forma de contabilização.
             If RestringeUGsPelaFormaContabilizacao Then
 
-                lstUGs = (New UnidadeGestoraServico(False)).ObterTodasAtivas(glbDatabaseMvtoODBC)
+                lstUGs = (New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)).ObterTodasAtivas(glbDatabaseMvtoODBC)
 
                 ' UGsRelacionadas must be a comma list of integers, because CInt throws on an
                 ' empty or non-numeric item. Output keeps the input order. Example: "10,20,30"
@@ -535,7 +535,7 @@ Public Class FundamentoLegalPadraoCamposTela
 
             Dim lstUnidadeGestora As ICollection(Of UnidadeGestoraViewModel)
 
-            lstUnidadeGestora = (New UnidadeGestoraServico(False)).ObterTodasAtivas(glbDatabaseMvtoODBC)
+            lstUnidadeGestora = (New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)).ObterTodasAtivas(glbDatabaseMvtoODBC)
 
             For Each obUnidadeGestora In lstUnidadeGestora
 
@@ -1059,7 +1059,7 @@ Public Class FundamentoLegalPadraoCamposTela
 
         Dim objRetornoEmentaModal As EmentaViewModel
 
-        objRetornoEmentaModal = (New EmentaServico(False)).ObterModalEmenta(glbUFPrefeitura,
+        objRetornoEmentaModal = (New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False)).ObterModalEmenta(glbUFPrefeitura,
                                                                             glbExercicio,
                                                                             glbDtMovimento,
                                                                             glbUsaSICOM,
@@ -1089,7 +1089,7 @@ Public Class FundamentoLegalPadraoCamposTela
             Exit Sub
         End If
 
-        objEmentaModel = (New EmentaServico(False)).ObterPorCodigo(CInt(glfmskcdEmenta.Text),
+        objEmentaModel = (New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False)).ObterPorCodigo(CInt(glfmskcdEmenta.Text),
                                                                    glbDataBasePAODBC)
 
         If objEmentaModel Is Nothing Then

@@ -78,14 +78,14 @@ Partial Public Class frmFundamentoLegal
         subAssociaObjetos()
 
         ' Later handlers use these services, so they rely on Form_Load having run first.
-        glfEmentaServico = New EmentaServico(False)
+        glfEmentaServico = New GARMETIX.Financeira.PL.Aplicacao.EmentaServico(False)
         glfFundamentoServico = New FundamentoLegalServico(False)
         glfTextoJuridicoServico = New TextoJuridicoServico(False)
         glfTextoJuridicoPublicidadeServico = New TextoJuridicoPublicidadeServico(False)
         glfTextoJuridicoArquivoServico = New TextoJuridicoArquivoServico(False)
         glfScOrcamentoTceServico = New ScOrcamentoTCeServico(False)
         glfMovimentoServico = New MovimentoServico(False)
-        glfUnidadeGestoraservico = New UnidadeGestoraServico(False)
+        glfUnidadeGestoraservico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
 
         chkUtilizaOutrasUnidades.Visible = funPodeRelacionarUgs()
 

@@ -347,7 +347,7 @@ Partial Public Class frmFundamentoLegal
 
         ' The same idFormaContabilizacao = 1 test is passed to the lookup and later controls
         ' whether the field can be edited.
-        Dim unidadeGestoraModel = New UnidadeGestoraServico(False).Obter(parCdUG, glbDatabaseMvtoODBC, glbParametroDTO.idFormaContabilizacao = 1, False)
+        Dim unidadeGestoraModel = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False).Obter(parCdUG, glbDatabaseMvtoODBC, glbParametroDTO.idFormaContabilizacao = 1, False)
 
         If unidadeGestoraModel Is Nothing Then ' Não existe e não permite manutenção
             supSMsgBox("Unidade Gestora não cadastrada!", MsgBoxStyle.Information)

@@ -75,14 +75,14 @@ Partial Public Class frmFundamentoLegal
     ''' Second list for attached files, separate from the working list above.
     ''' </summary>
     Private glfTextoJuridicoArquivoOriginalModel As List(Of TextoJuridicoArquivoViewModel)
-    Private glfEmentaServico As EmentaServico
+    Private glfEmentaServico As GARMETIX.Financeira.PL.Aplicacao.EmentaServico
     Private glfFundamentoServico As FundamentoLegalServico
     Private glfTextoJuridicoServico As TextoJuridicoServico
     Private glfTextoJuridicoPublicidadeServico As TextoJuridicoPublicidadeServico
     Private glfTextoJuridicoArquivoServico As TextoJuridicoArquivoServico
     Private glfScOrcamentoTceServico As ScOrcamentoTCeServico
     Private glfMovimentoServico As MovimentoServico
-    Private glfUnidadeGestoraservico As UnidadeGestoraServico
+    Private glfUnidadeGestoraservico As GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico
 
     Private glfStatusProcesso As Short
     Private glfPreenchendoCamposTela As Boolean

@@ -437,7 +437,7 @@ L0:
         Dim ID As Integer
         Dim comando As String = ""
 
-        Dim idObjetivo = objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel, glbDataBasePAODBC)
+        Dim idObjetivo = objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel.Text, glbDataBasePAODBC)
 
         ' Restricts the lookup to targets of the objective currently typed.
         comando = " ID_OBJETIVO_DESENVOLVIMENTO_SUSTENTAVEL = " & idObjetivo
@@ -455,7 +455,7 @@ L0:
         If supValidaCampo(mskcdObjetivoDesenvolvimentoSustentavel) Then
             If mskcdObjetivoDesenvolvimentoSustentavel.Text <> "" Then
 
-                mskcdObjetivoDesenvolvimentoSustentavel.Description = servico.ObterDescricao(servico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel, glbDataBasePAODBC), glbDataBasePAODBC)
+                mskcdObjetivoDesenvolvimentoSustentavel.Description = servico.ObterDescricao(servico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel.Text, glbDataBasePAODBC), glbDataBasePAODBC)
 
                 ' An empty description means the objective code was not found, so the code is
                 ' cleared and focus returns.
@@ -493,7 +493,7 @@ L0:
 
                         ' Membership is checked only after the target is known to exist, so the
                         ' description is already filled when this test fails.
-                        If Not metaServico.ExisteMetaPorObjetivo(objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel, glbDataBasePAODBC), metaServico.ObterIDPorCodigo(mskcdMetaDesenvolvimentoSustentavel.Text, glbDataBasePAODBC), glbDataBasePAODBC) Then
+                        If Not metaServico.ExisteMetaPorObjetivo(objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel.Text, glbDataBasePAODBC), metaServico.ObterIDPorCodigo(mskcdMetaDesenvolvimentoSustentavel.Text, glbDataBasePAODBC), glbDataBasePAODBC) Then
                             supSMsgBox("Meta de Desenvolvimento Sustentável não pertence ao Objetivo de Desenvolvimento Sustentável informado.", vbExclamation)
                             mskcdMetaDesenvolvimentoSustentavel.Text = ""
                             supVoltaCampo(mskcdMetaDesenvolvimentoSustentavel)
@@ -576,7 +576,7 @@ L0:
         If meta IsNot Nothing Then
             mskcdMetaDesenvolvimentoSustentavel.Description = meta.Descricao
         End If
-        mskcdObjetivoDesenvolvimentoSustentavel.Description = objetivoServico.ObterDescricao(objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel, glbDataBasePAODBC), glbDataBasePAODBC)
+        mskcdObjetivoDesenvolvimentoSustentavel.Description = objetivoServico.ObterDescricao(objetivoServico.ObterIDPorCodigo(mskcdObjetivoDesenvolvimentoSustentavel.Text, glbDataBasePAODBC), glbDataBasePAODBC)
         cmdRemoveOBS.Enabled = True
         supVoltaCampo(mskcdObjetivoDesenvolvimentoSustentavel)
     End Sub

@@ -906,7 +906,7 @@ Public Class frmPPAProjAtividade
     ''' the other uses "MM/AAAA".
     ''' </summary>
     Private Function ObterMascaraMesAno() As String
-        Dim tipoPlanilha = CType(New UsuarioServico(False), IUsuarioServico).ObterTipoPlanilha(glbcdUsuarioAutentica, glbDatabaseMvtoODBC)
+        Dim tipoPlanilha = CType(New GARMETIX.Financeira.Aplicacao.UsuarioServico(False), IUsuarioServico).ObterTipoPlanilha(glbcdUsuarioAutentica, glbDatabaseMvtoODBC)
         If tipoPlanilha = TipoPlanilhaEnu.Antigo Then
             Return "MM/YYYY"
         Else

@@ -824,7 +824,7 @@ Partial Public Class frmPPARelMetasAcoesGoverno
                         parProgressBar.EscondeJanela()
                         ' The report period is the whole year of glbExercicio, from 1 January to
                         ' 31 December.
-                        rpt = fugCreateDevReport(940, "TCE-PE-Metas-Acoes-Governo.mrt", mskcdGrupoUG, "01/01/" & glbExercicio, "31/12/" & glbExercicio)
+                        rpt = fugCreateDevReport(940, "TCE-PE-Metas-Acoes-Governo.mrt", mskcdGrupoUG.Text, "01/01/" & glbExercicio, "31/12/" & glbExercicio)
 
                         If FugPublicarAssinantesRelatorio(rpt, 940, mskcdGrupoUG, "") Then
 

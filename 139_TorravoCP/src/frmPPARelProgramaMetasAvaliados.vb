@@ -702,18 +702,18 @@ Partial Public Class frmPPARelProgramaMetasAvaliados
                     If optClassificacaoPrograma_1.Value = True Then
                         ' The date range given to the report is the session exercise glbExercicio,
                         ' not the PPA span or the selected period.
-                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliadosAnalitico.mrt", mskcdGrupoUG,
+                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliadosAnalitico.mrt", mskcdGrupoUG.Text,
                                                   "01/01/" & glbExercicio, "31/12/" & glbExercicio)
                     Else
-                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliadosAnalitico_2.mrt", mskcdGrupoUG,
+                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliadosAnalitico_2.mrt", mskcdGrupoUG.Text,
                                                    "01/01/" & glbExercicio, "31/12/" & glbExercicio)
                     End If
                 Else
                     If optClassificacaoPrograma_1.Value = True Then
-                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliados.mrt", mskcdGrupoUG,
+                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliados.mrt", mskcdGrupoUG.Text,
                                                    "01/01/" & glbExercicio, "31/12/" & glbExercicio)
                     Else
-                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliados_2.mrt", mskcdGrupoUG,
+                        locRD = fugCreateDevReport(643, "PPARelProgramaMetasAvaliados_2.mrt", mskcdGrupoUG.Text,
                                                    "01/01/" & glbExercicio, "31/12/" & glbExercicio)
                     End If
                 End If

@@ -1252,9 +1252,9 @@ Partial Public Class frmPPARelPropostaProgramaSetAcoes
                         If optClassificacaoPrograma_1.Value = True Then
                             ' The period covers the whole glbExercicio year, not the year picked
                             ' in cboExercicio.
-                            relatorio = fugCreateDevReport(loccdRelatorio, "PPARelPropostaProgramaSetAcoes.mrt", mskcdGrupoUG, "01/01/" & glbExercicio, "31/12/" & glbExercicio, "", 1, False, 0, 0, #12/30/1899#)
+                            relatorio = fugCreateDevReport(loccdRelatorio, "PPARelPropostaProgramaSetAcoes.mrt", mskcdGrupoUG.Text, "01/01/" & glbExercicio, "31/12/" & glbExercicio, "", 1, False, 0, 0, #12/30/1899#)
                         Else
-                            relatorio = fugCreateDevReport(loccdRelatorio, "PPARelPropostaProgramaSetAcoes_2.mrt", mskcdGrupoUG, "01/01/" & glbExercicio, "31/12/" & glbExercicio, "", 1, False, 0, 0, #12/30/1899#)
+                            relatorio = fugCreateDevReport(loccdRelatorio, "PPARelPropostaProgramaSetAcoes_2.mrt", mskcdGrupoUG.Text, "01/01/" & glbExercicio, "31/12/" & glbExercicio, "", 1, False, 0, 0, #12/30/1899#)
                         End If
                         ' Variables and containers are set and the report is shown only when this
                         ' returns True.
