@@ -282,4 +282,7 @@ Public Enum enumHistoricoPadrao
   RenovacaoRemuneracao = enuHistoricoPadrao_SaidaNaoConsideradaBanco
   ReapresentacaoCancPagto = enuHistoricoPadrao_EntradaNaoContabilizada
   ReapresentacaoCancPerdaPagto = enuHistoricoPadrao_SaidaNaoContabilizada
+  ' The movement codes CP's TCE current-account balances write by number (cdTipoMovimento 464 debit, 465 credit).
+  cdTipoMovimento464 = enuHistoricoPadrao_Debito
+  cdTipoMovimento465 = enuHistoricoPadrao_Credito
 End Enum
