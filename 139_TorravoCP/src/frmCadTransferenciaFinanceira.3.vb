@@ -198,8 +198,8 @@ trata:
                     mskcdUGOrigem.Description = funBuscaUGLocal(CShort(Val(mskcdUGOrigem.Text)))
                     mskcdUGDestino.Description = funBuscaUGLocal(CShort(Val(mskcdUGDestino.Text)))
                 Else
-                    mskcdUGOrigem.Description = funBuscaUG(Val(mskcdUGOrigem.Text), True, False)
-                    mskcdUGDestino.Description = funBuscaUG(Val(mskcdUGDestino.Text), True, False)
+                    mskcdUGOrigem.Description = funBuscaUG(Val(mskcdUGOrigem.Text), True)
+                    mskcdUGDestino.Description = funBuscaUG(Val(mskcdUGDestino.Text), True)
                 End If
             End If
 

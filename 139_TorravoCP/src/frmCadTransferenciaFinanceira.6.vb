@@ -70,8 +70,8 @@ Partial Public Class frmCadTransferenciaFinanceira
                     dsOrigem = funBuscaOrgaoUnidade(rsTmp("cdOrgaoUGOrigem").Value, 0, 0, False)
                     dsDestino = funBuscaOrgaoUnidade(rsTmp("cdOrgaoUGDestino").Value, 0, 0, False)
                 Else
-                    dsOrigem = funBuscaUG(Val(rsTmp("cdOrgaoUGOrigem").Value), False, False)
-                    dsDestino = funBuscaUG(Val(rsTmp("cdOrgaoUGDestino").Value), False, False)
+                    dsOrigem = funBuscaUG(Val(rsTmp("cdOrgaoUGOrigem").Value), False)
+                    dsDestino = funBuscaUG(Val(rsTmp("cdOrgaoUGDestino").Value), False)
                 End If
 
                 ' "00" pads codes to at least two digits, so 5 prints as "05 - " followed by the
