@@ -32,7 +32,7 @@ Partial Public Class clsFiltro
         If parConsulta Then
             ' Outside Access, the browse form connects through the ODBC string. Under Access it
             ' uses an empty connect string and the database name instead.
-            If glbPlataforma <> SGDB.ACCESS Then
+            If glbPlataforma <> enuPlataforma.Access Then
                 glbConnect = glbDataBaseCPODBC.Connect
             Else
                 glbConnect = ""
@@ -127,7 +127,7 @@ Partial Public Class clsFiltro
 
         If parConsulta Then
 
-            If glbPlataforma <> SGDB.ACCESS Then
+            If glbPlataforma <> enuPlataforma.Access Then
                 glbConnect = glbDataBasePAODBC.Connect
             Else
                 glbConnect = ""
@@ -183,7 +183,7 @@ Partial Public Class clsFiltro
         glbSQL = glbSQL & " UNION ALL  Select 'Investimento' AS Descricao  , '3' As idEsfera ) Esfera"
 
         If parConsulta Then
-            If glbPlataforma <> SGDB.ACCESS Then
+            If glbPlataforma <> enuPlataforma.Access Then
                 glbConnect = glbDatabaseMvtoODBC.Connect
             Else
                 glbConnect = ""
@@ -250,7 +250,7 @@ Partial Public Class clsFiltro
         glbSQL = glbSQL & " Order By cdSubprograma"
 
         If parConsulta Then
-            If glbPlataforma <> SGDB.ACCESS Then
+            If glbPlataforma <> enuPlataforma.Access Then
                 glbConnect = glbDataBaseCPODBC.Connect
             Else
                 glbConnect = ""
@@ -432,7 +432,7 @@ Partial Public Class clsFiltro
 
         If parConsulta Then
 
-            If glbPlataforma <> SGDB.ACCESS Then
+            If glbPlataforma <> enuPlataforma.Access Then
                 glbConnect = glbDataBasePAODBC.Connect
             Else
                 glbConnect = ""

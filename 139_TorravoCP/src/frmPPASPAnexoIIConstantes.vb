@@ -12,5 +12,8 @@ Partial Public Class frmPPASPAnexoII
     Private Const cgZERO As String = "0"
     Private Const sCHARSIM As String = "S"
     Private Const sCHARNAO As String = "N"
+    ' The numbers 0 and 1 (no length limit, version 0, the first character of Mid).
+    Private Const sCHARL0 As Integer = 0
+    Private Const sCHARL1 As Integer = 1
 
 End Class
