@@ -397,7 +397,7 @@ Public Class clsControleRetencao
         While Not lctnr_Retencao.EOF
             c_int_dtAnoEmissaoDoctoExtra = lctnr_Retencao.FieldByName("dtAnoEmissao").AsInteger
             c_str_nrDocumentoExtra = lctnr_Retencao.FieldByName("nrEmpenho").AsString
-            c_int_idTipo = enuidTipo_BaixaSemOrigem
+            c_int_idTipo = enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
             c_lng_cdContaContabil = lctnr_Retencao.FieldByName("cdContaContabil").AsInteger
             c_int_cdUnidadeGestora = lctnr_Retencao.FieldByName("cdUnidadeGestora").AsInteger
             c_cur_vlRetencao = lctnr_Retencao.FieldByName("Saldo").AsCurrency
@@ -454,7 +454,7 @@ Public Class clsControleRetencao
         lstr_SQL = lstr_SQL & " WHERE cdUnidadeGestora = " & CStr(c_int_cdUnidadeGestora)
         lstr_SQL = lstr_SQL & "   AND idEmpenho = " & CStr(c_int_idEmpenho)
         lstr_SQL = lstr_SQL & "   AND dtAnoEmissao = " & CStr(c_int_dtAnoEmissao)
-        lstr_SQL = lstr_SQL & "   AND idTipo = " & enuidTipo_OrigemSemBaixa
+        lstr_SQL = lstr_SQL & "   AND idTipo = " & enumIdTipoRetencao.enuidTipo_OrigemSemBaixa
         ' Only rows with no document extra are deleted. The update below handles those with one
         ' (dtAnoEmissaoDoctoExtra > 0), so the two steps never touch the same row.
         lstr_SQL = lstr_SQL & "   AND dtAnoEmissaoDoctoExtra = 0"
@@ -480,7 +480,7 @@ Public Class clsControleRetencao
                 ' below. Otherwise that step, which does not filter on type, would turn them into
                 ' OrigemSemBaixa.
                 lstr_SQL = "DELETE FROM ControleRetencao"
-                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enuidTipo_BaixaSemOrigem
+                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
                 lstr_SQL = lstr_SQL & "   AND cdUnidadeGestoraDoctoExtra = " & CStr(c_int_cdUnidadeGestora)
                 lstr_SQL = lstr_SQL & "   AND dtAnoEmissaoDoctoExtra = " & CStr(c_int_dtAnoEmissao)
 
@@ -505,7 +505,7 @@ Public Class clsControleRetencao
             lstr_SQL = lstr_SQL & "     , nrEmpenho = " & funSQLAjustaString("000000")
             lstr_SQL = lstr_SQL & "     , dtAnoEmissao = 0"
             lstr_SQL = lstr_SQL & "     , nrSequenciaSubempenho = 0"
-            lstr_SQL = lstr_SQL & "     , idTipo = " & enuidTipo_BaixaSemOrigem
+            lstr_SQL = lstr_SQL & "     , idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
             lstr_SQL = lstr_SQL & " WHERE cdUnidadeGestora = " & CStr(c_int_cdUnidadeGestora)
             lstr_SQL = lstr_SQL & "   AND idEmpenho = " & CStr(c_int_idEmpenho)
             lstr_SQL = lstr_SQL & "   AND dtAnoEmissao = " & CStr(c_int_dtAnoEmissao)
@@ -551,7 +551,7 @@ Public Class clsControleRetencao
                         lstr_SQL_Update = lstr_SQL_Update & "   SET dtAnoEmissaoDoctoExtra = 0"
                         lstr_SQL_Update = lstr_SQL_Update & "     , cdUnidadeGestoraDoctoExtra = 0"
                         lstr_SQL_Update = lstr_SQL_Update & "     , nrDocumentoExtra = " & funSQLAjustaString("000000")
-                        lstr_SQL_Update = lstr_SQL_Update & "     , idTipo = " & enuidTipo_OrigemSemBaixa
+                        lstr_SQL_Update = lstr_SQL_Update & "     , idTipo = " & enumIdTipoRetencao.enuidTipo_OrigemSemBaixa
                         lstr_SQL_Update = lstr_SQL_Update & "     , dsHistorico = " & funSQLAjustaString(lstr_ObsVinculo & " Docto. Extra " & c_str_nrEmpenho & " excluído em " & c_date_dtMovimento & " pelo usuário " & glbnmUsuario & ".")
                         lstr_SQL_Update = lstr_SQL_Update & " WHERE cdUnidadeGestora = " & CStr(c_int_cdUnidadeGestora)
                         lstr_SQL_Update = lstr_SQL_Update & "   AND nrLancamento = " & lrec_Retencao("nrLancamento").Value
@@ -730,11 +730,11 @@ Public Class clsControleRetencao
 
         ' A BaixaSemOrigem with no accounting baixa is merged into an existing row for the same
         ' document extra instead of inserting a duplicate.
-        If c_int_idTipo = enuidTipo_BaixaSemOrigem And c_lng_nrLancamentoContabilBaixa = 0 Then
+        If c_int_idTipo = enumIdTipoRetencao.enuidTipo_BaixaSemOrigem And c_lng_nrLancamentoContabilBaixa = 0 Then
             lstr_SQL = "SELECT nrLancamento"
             lstr_SQL = lstr_SQL & "  FROM ControleRetencao"
             lstr_SQL = lstr_SQL & " WHERE cdUnidadeGestora = " & CStr(c_int_cdUnidadeGestora)
-            lstr_SQL = lstr_SQL & "   AND idTipo = " & enuidTipo_BaixaSemOrigem
+            lstr_SQL = lstr_SQL & "   AND idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
             lstr_SQL = lstr_SQL & "   AND cdUnidadeGestoraDoctoExtra = " & CStr(c_int_cdUnidadeGestoraDoctoExtra)
             lstr_SQL = lstr_SQL & "   AND nrDocumentoExtra = " & funSQLAjustaString(c_str_nrDocumentoExtra)
             lstr_SQL = lstr_SQL & "   AND dtAnoEmissaoDoctoExtra = " & CStr(c_int_dtAnoEmissaoDoctoExtra)
@@ -827,7 +827,7 @@ Public Class clsControleRetencao
             ' the origin number otherwise. This also changes the object's fields, not only the
             ' statement.
             If c_lng_nrLancamentoContabilOrigem = 0 And c_lng_nrLancamentoContabilBaixa = 0 And c_lng_nrSequencia <> 0 And c_int_dtAnoEmissao = 0 And c_int_dtAnoEmissaoDoctoExtra = 0 Then
-                If c_int_idTipo = enuidTipo_BaixaSemOrigem Then
+                If c_int_idTipo = enumIdTipoRetencao.enuidTipo_BaixaSemOrigem Then
                     c_lng_nrLancamentoContabilBaixa = c_lng_nrSequencia
                 Else
                     c_lng_nrLancamentoContabilOrigem = c_lng_nrSequencia
@@ -836,7 +836,7 @@ Public Class clsControleRetencao
 
             ' A row keeps only one side. BaixaSemOrigem never keeps an origin number, and the
             ' other types never keep a baixa number.
-            If c_int_idTipo = enuidTipo_BaixaSemOrigem Then
+            If c_int_idTipo = enumIdTipoRetencao.enuidTipo_BaixaSemOrigem Then
                 c_lng_nrLancamentoContabilOrigem = 0
             Else
                 c_lng_nrLancamentoContabilBaixa = 0
@@ -942,7 +942,7 @@ Public Class clsControleRetencao
             lstr_SQL = lstr_SQL & "   AND nrEmpenho = " & funSQLAjustaString(c_str_nrEmpenho)
             lstr_SQL = lstr_SQL & "   AND nrSequenciaSubempenho = " & CStr(c_int_nrSequenciaSubempenho)
             lstr_SQL = lstr_SQL & "   AND dtAnoEmissao = " & CStr(c_int_dtAnoEmissao)
-            lstr_SQL = lstr_SQL & "   AND idTipo = " & enuidTipo_Vinculado
+            lstr_SQL = lstr_SQL & "   AND idTipo = " & enumIdTipoRetencao.enuidTipo_Vinculado
 
             If c_lng_nrSequencia > 0 Then
                 lstr_SQL = lstr_SQL & "   AND ( nrLancamentoContabilOrigem = " & CStr(c_lng_nrSequencia)
@@ -999,7 +999,7 @@ Public Class clsControleRetencao
         lstr_SQL = lstr_SQL & "   AND nrEmpenho = " & funSQLAjustaString(c_str_nrEmpenho)
         lstr_SQL = lstr_SQL & "   AND nrSequenciaSubempenho = " & CStr(c_int_nrSequenciaSubempenho)
         lstr_SQL = lstr_SQL & "   AND dtAnoEmissao = " & CStr(c_int_dtAnoEmissao)
-        lstr_SQL = lstr_SQL & "   AND idTipo = " & enuidTipo_Vinculado
+        lstr_SQL = lstr_SQL & "   AND idTipo = " & enumIdTipoRetencao.enuidTipo_Vinculado
 
         ' A non-zero sequence matches a row holding it as nrSequencia or as either the origin or
         ' the baixa accounting number.
@@ -1337,7 +1337,7 @@ Public Class clsControleRetencao
             If Round6(c_cur_vlSaldoDoctoExtra, 2) = Round6(c_cur_vlAnulacaoDoctoExtra, 2) Then
 
                 lstr_SQL = "DELETE FROM ControleRetencao"
-                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enuidTipo_BaixaSemOrigem
+                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
                 lstr_SQL = lstr_SQL & "   AND cdUnidadeGestora = " & c_var_ItensSelecionados(lint_Qtd)(3)
                 lstr_SQL = lstr_SQL & "   AND nrLancamento = " & c_var_ItensSelecionados(lint_Qtd)(0)
 
@@ -1348,7 +1348,7 @@ Public Class clsControleRetencao
             Else
 
                 lstr_SQL = "UPDATE ControleRetencao SET vlRetencao = " & funSQLAjustaNumericoDecimal(Round6(c_cur_vlSaldoDoctoExtra, 2) - Round6(c_cur_vlAnulacaoDoctoExtra, 2))
-                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enuidTipo_BaixaSemOrigem
+                lstr_SQL = lstr_SQL & " WHERE idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem
                 lstr_SQL = lstr_SQL & "   AND cdUnidadeGestora = " & c_var_ItensSelecionados(lint_Qtd)(3)
                 lstr_SQL = lstr_SQL & "   AND nrLancamento = " & c_var_ItensSelecionados(lint_Qtd)(0)
 
@@ -1360,13 +1360,13 @@ Public Class clsControleRetencao
 
             ' The document's type comes from the first matching row of the document, which by now
             ' may be the clone inserted above.
-            If funRetornaidTipoControleRetencao() = enuidTipo_Vinculado Then
+            If funRetornaidTipoControleRetencao() = enumIdTipoRetencao.enuidTipo_Vinculado Then
 
                 lstr_SQL = "UPDATE ControleRetencao"
                 lstr_SQL = lstr_SQL & " SET dtAnoEmissaoDoctoExtra = 0 "
                 lstr_SQL = lstr_SQL & "   ,  cdUnidadeGestoraDoctoExtra = 0"
                 lstr_SQL = lstr_SQL & "   ,  nrDocumentoExtra = " & funSQLAjustaString("000000")
-                lstr_SQL = lstr_SQL & "   ,  idTipo = " & enuidTipo_OrigemSemBaixa
+                lstr_SQL = lstr_SQL & "   ,  idTipo = " & enumIdTipoRetencao.enuidTipo_OrigemSemBaixa
 
                 ' The value is only rewritten when the row was split. Otherwise the row is
                 ' unlinked and keeps its value.
@@ -1653,13 +1653,13 @@ Public Class clsControleRetencao
         lstr_SQL = lstr_SQL & " SET vlRetencao = " & funSQLAjustaNumericoDecimal(lint_vlRetencao)
         lstr_SQL = lstr_SQL & "   , dtAnoEmissaoDoctoExtra = " & CStr(lint_dtAnoEmissaoDoctoExtra)
         lstr_SQL = lstr_SQL & "   , nrDocumentoExtra = " & funSQLAjustaString(lint_nrDocumentoExtra)
-        lstr_SQL = lstr_SQL & "   , idTipo = " & enuidTipo_Vinculado
+        lstr_SQL = lstr_SQL & "   , idTipo = " & enumIdTipoRetencao.enuidTipo_Vinculado
         lstr_SQL = lstr_SQL & "   , cdUnidadeGestoraDoctoExtra = " & CStr(lint_cdUnidadeGestoraDoctoExtra)
 
         ' The accounting sequence fills the opposite side. A row that was BaixaSemOrigem gains its
         ' origin, and otherwise it gains its baixa.
         If lint_nrSequencia <> 0 Then
-            If lint_IdTipo = enuidTipo_BaixaSemOrigem Then
+            If lint_IdTipo = enumIdTipoRetencao.enuidTipo_BaixaSemOrigem Then
                 lstr_SQL = lstr_SQL & " , nrLancamentoContabilOrigem = " & lint_nrSequencia
             Else
                 lstr_SQL = lstr_SQL & " , nrLancamentoContabilBaixa = " & lint_nrSequencia
@@ -1756,7 +1756,7 @@ Public Class clsControleRetencao
 
             Call lctn_Dados.LoadFromSQL(lstr_SQL, glbDatabaseMvtoODBC, 0, False)
 
-            If Not lctn_Dados.EOF And c_int_idTipo <> enuidTipo_BaixaSemOrigem Then
+            If Not lctn_Dados.EOF And c_int_idTipo <> enumIdTipoRetencao.enuidTipo_BaixaSemOrigem Then
                 supSMsgBox("Existem Detalhamentos de Contribuição Previdenciária para a retenção.", vbExclamation)
                 ExcluirLancamentoRetencao = False
                 lctn_Dados = Nothing
@@ -2071,7 +2071,7 @@ Public Class clsControleRetencao
     End Function
 
     Public Function funExisteBaixaSemOrigem(ByVal parCdUnidadeGestora As Integer, ByVal pardtAnoEmissao As Integer, ByVal parnrEmpenho As String) As Boolean
-        Return supExisteSQL("SELECT TOP 1 1 FROM ControleRetencao" & " WHERE cdUnidadeGestoraDoctoExtra = " & parCdUnidadeGestora & "   AND dtAnoEmissaoDoctoExtra = " & pardtAnoEmissao & "   AND nrDocumentoExtra = " & funSQLAjustaString(parnrEmpenho) & "   AND idTipo = " & enuidTipo_BaixaSemOrigem, 0, glbDatabaseMvtoODBC)
+        Return supExisteSQL("SELECT TOP 1 1 FROM ControleRetencao" & " WHERE cdUnidadeGestoraDoctoExtra = " & parCdUnidadeGestora & "   AND dtAnoEmissaoDoctoExtra = " & pardtAnoEmissao & "   AND nrDocumentoExtra = " & funSQLAjustaString(parnrEmpenho) & "   AND idTipo = " & enumIdTipoRetencao.enuidTipo_BaixaSemOrigem, 0, glbDatabaseMvtoODBC)
     End Function
 
     Public Function funExisteControleRetencao(ByVal parCdUnidadeGestora As Integer, ByVal pardtAnoEmissao As Integer, ByVal parnrEmpenho As String) As Boolean
