@@ -189,4 +189,7 @@ Public Enum enuBancoFinanceira
     INCMS = 10
     <Description("INCMS")>
     enuIN = INCMS
+    ' The planning database's PPANaturezaReceita tables (modNaturezaReceita, which reads them also through glbDataBasePAODBC).
+    <Description("PPA")>
+    Plano = Banco_PA
 End Enum
