@@ -303,7 +303,7 @@ Partial Public Class frmRazaoReceita
                             ' The record-type filter is appended with the prefix " AND Movimento",
                             ' so it must come after the WHERE terms and before any UNION or ORDER
                             ' BY.
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                             Else
@@ -332,7 +332,7 @@ Partial Public Class frmRazaoReceita
                             End If
 
                             ' O Filtro por tipo de registro só é aplicado para movimentação live(antigo)
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                             If supCreateRecordset(glbSQL, 0, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.tpLeitura, glbPlataforma, snpMovtoAcumulado) Then
                             Else
@@ -381,7 +381,7 @@ Partial Public Class frmRazaoReceita
                             Else
                                 glbSQL = glbSQL & " AND " & locFiltroMovimento
                             End If
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                             ' This is a bitwise And of the two values, and any non-zero result
                             ' appends quota rows. The UNION ALL branch must keep the same 16
@@ -430,7 +430,7 @@ Partial Public Class frmRazaoReceita
                             Else
                                 glbSQL = glbSQL & " AND " & locFiltroMovimento
                             End If
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                             If (locBloqueiaCota And glbCotaPorReceita) <> 0 Then
                                 glbSQL = glbSQL & " UNION ALL "
@@ -468,7 +468,7 @@ Partial Public Class frmRazaoReceita
                         Else
                             glbSQL = glbSQL & " AND " & locFiltroMovimento
                         End If
-                        glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                        glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                         If (locBloqueiaCota And glbCotaPorReceita) <> 0 Then
                             glbSQL = glbSQL & " UNION ALL "
@@ -507,7 +507,7 @@ Partial Public Class frmRazaoReceita
                             Else
                                 glbSQL = glbSQL & " AND " & locFiltroMovimento
                             End If
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
                             ' Each side of the union is grouped separately, before UNION ALL. The
                             ' ' ' idBcteFinanceiro in the quota part keeps both sides at six
                             ' columns.
@@ -547,7 +547,7 @@ Partial Public Class frmRazaoReceita
                             Else
                                 glbSQL = glbSQL & " AND " & locFiltroMovimento
                             End If
-                            glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                            glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                             glbSQL += " GROUP BY cdUnidadeGestora, DtMovimento, CdHistoricoPadrao, CdTipoMovimento, idBcteFinanceiro "
                             If (locBloqueiaCota And glbCotaPorReceita) <> 0 Then
@@ -584,7 +584,7 @@ Partial Public Class frmRazaoReceita
                         Else
                             glbSQL = glbSQL & " AND " & locFiltroMovimento
                         End If
-                        glbSQL = glbSQL + fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
+                        glbSQL = glbSQL + glfFiltroTipoRegistro.fugConsulta_SQL_Tipo_Registro(modFuncoes.fugRetornaValorCombo(cboTipoRegistro), " AND Movimento")
 
                         glbSQL += " GROUP BY cdUnidadeGestora, DtMovimento, CdHistoricoPadrao, CdTipoMovimento, idBcteFinanceiro "
                         If (locBloqueiaCota And glbCotaPorReceita) <> 0 Then

@@ -79,7 +79,7 @@ Partial Public Class frmSituacaoEmpenho
             ' there.
             If supGravaUnicoAtributoImpressora(lcImpressora, 1, 2) Then
 
-                Screen6.MousePointer = MousePointerConstants.vbHourglass
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
                 Dim mscmd As String
                 ' The <MS:nn> and <ME:nn> values are zero-padded to two digits, so a margin of 3
@@ -205,7 +205,7 @@ Partial Public Class frmSituacaoEmpenho
 
                         ' If the query fails, the method returns at once.
                         If Not supCreateRecordset(glbSQL, Nothing, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.eSnapShot, glbPlataforma, snpValoresEmpenho) Then
-                            Screen6.MousePointer = MousePointerConstants.vbDefault
+                            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                             Exit Sub
                         End If
 
@@ -365,7 +365,7 @@ Partial Public Class frmSituacaoEmpenho
                         glbSQL = glbSQL & " AND ValoresEmpenho.cdUnidadeGestora = " & snpRelatorio("cdUnidadeGestora").Value
 
                         If Not supCreateRecordset(glbSQL, Nothing, glbDatabaseMvto, glbDatabaseMvtoODBC, TipoRecordset.eSnapShot, glbPlataforma, snpValoresEmpenho) Then
-                            Screen6.MousePointer = MousePointerConstants.vbDefault
+                            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                             Exit Sub
                         End If
 
@@ -436,7 +436,7 @@ Partial Public Class frmSituacaoEmpenho
 
 ' Reached after a normal end and after a failure to add signatories or to initialize the report.
 Finaliza:
-                If supGravaUnicoAtributoImpressora(lcImpressora, 1, 1) Then Screen6.MousePointer = MousePointerConstants.vbDefault
+                If supGravaUnicoAtributoImpressora(lcImpressora, 1, 1) Then Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
             End If
         End If
