@@ -36,7 +36,7 @@ Partial Public Class frmRazaoCredor
         Dim locTipoSelecao As Boolean = SelecionouUGCentralizadaDescentralizada(locUGsCentralizadas)
 
         Try
-            Screen.MousePointer = HOURGLASS
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbHourglass
 
             glfListaUGsCentralizadas = ""
 
@@ -45,7 +45,7 @@ Partial Public Class frmRazaoCredor
             If (locRd.EOF) Then
                 supSMsgBox(M1950, vbInformation)
                 locRd.Close()
-                Screen.MousePointer = SYSDEFAULT
+                Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
                 Exit Sub
             End If
 
@@ -101,7 +101,7 @@ Partial Public Class frmRazaoCredor
             ' The report is finalized only if supInicializaRelatorio succeeded, including when the
             ' loop exits early through cancellation or a failed ImprimeMovimento.
             If locImprimiuRelatorio Then Call supFinalizaRelatorio()
-            Screen.MousePointer = SYSDEFAULT
+            Screen6.MousePointer = VBRUN.MousePointerConstants.vbDefault
         End Try
     End Sub
 
