@@ -19,9 +19,9 @@ Partial Public Class clsExclusaoEmpenho
     ''' </summary>
     Private Function funExcluiTabela(ByVal parNomeTabela As String,
                                      ByVal parConsideraSequenciaSubEmpenho As Boolean,
-                                     ByVal parConsideraIdEmpenho As Boolean,
-                                     ByVal parSQL As String,
-                                     ByVal parBancoDados As enuBancoFinanceira,
+                                     Optional ByVal parConsideraIdEmpenho As Boolean = False,
+                                     Optional ByVal parSQL As String = "",
+                                     Optional ByVal parBancoDados As enuBancoFinanceira = enuBancoFinanceira.CPE,
                                      Optional parNomeCampoAnoEmissao As String = "dtAnoEmissao") As Boolean
         Dim clsDelete As String, DesTipoDB As SULibrary.modSUSQL.enuDesTipoDB
         Dim l_DataBase As DAODatabase = Nothing

@@ -291,14 +291,14 @@ Partial Public Class clsExclusaoEmpenho
             End If
 
             'Estadual
-            If Not funExcluiTabela("PPAContasControleEmpenho", False, , "dtexercicio = " & glbExercicio, enuBanco.PL) Then
+            If Not funExcluiTabela("PPAContasControleEmpenho", False, , "dtexercicio = " & glbExercicio, enuBancoFinanceira.PL) Then
                 'função já apresenta a mensagem
                 Return False
             End If
 
             ' This table lives in the ES database, just as the PPA control above lives in PL and
             ' is filtered by the current exercise.
-            If Not funExcluiTabela("ES_DoctosEmpenho", True, , , enuBanco.ES) Then
+            If Not funExcluiTabela("ES_DoctosEmpenho", True, , , enuBancoFinanceira.TC) Then
                 'função já apresenta a mensagem
                 Return False
             End If
@@ -314,63 +314,63 @@ Partial Public Class clsExclusaoEmpenho
             ' dtAnoEmpenho instead of dtAnoEmissao.
             If glbUFPrefeitura = "RJ" Then
 
-                If Not funExcluiTabela("RJ_DocumentoNotaFiscal", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoNotaFiscal", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("RJ_DocumentoRecibo", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoRecibo", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("RJ_DocumentoBilhete", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoBilhete", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("RJ_DocumentoFolhaPagto", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoFolhaPagto", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("RJ_DocumentoDiarias", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoDiarias", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("RJ_DocumentoDiversos", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("RJ_DocumentoDiversos", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
             ElseIf glbUFPrefeitura = "SC" Then
                 'Federal
-                If Not funExcluiTabela("SC_DocumentoNotaFiscal", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoNotaFiscal", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("SC_DocumentoRecibo", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoRecibo", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("SC_DocumentoBilhete", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoBilhete", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("SC_DocumentoFolhaPagto", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoFolhaPagto", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("SC_DocumentoDiarias", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoDiarias", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
 
-                If Not funExcluiTabela("SC_DocumentoDiversos", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+                If Not funExcluiTabela("SC_DocumentoDiversos", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
                     'função já apresenta a mensagem
                     Return False
                 End If
@@ -413,62 +413,62 @@ Partial Public Class clsExclusaoEmpenho
             End If
         End If
 
-        If Not funExcluiTabela("SC_DocumentoBilhete", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoBilhete", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("SC_DocumentoDiarias", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoDiarias", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("SC_DocumentoDiversos", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoDiversos", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("SC_DocumentoFolhaPagto", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoFolhaPagto", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("SC_DocumentoNotaFiscal", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoNotaFiscal", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("SC_DocumentoRecibo", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("SC_DocumentoRecibo", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoBilhete", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoBilhete", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoDiarias", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoDiarias", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoDiversos", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoDiversos", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoFolhaPagto", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoFolhaPagto", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoNotaFiscal", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoNotaFiscal", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
 
-        If Not funExcluiTabela("RJ_DocumentoRecibo", True, True, , enuBanco.ES, "dtAnoEmpenho") Then
+        If Not funExcluiTabela("RJ_DocumentoRecibo", True, True, , enuBancoFinanceira.TC, "dtAnoEmpenho") Then
             'função já apresenta a mensagem
             Return False
         End If
