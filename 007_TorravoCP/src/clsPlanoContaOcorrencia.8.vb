@@ -109,7 +109,7 @@ Partial Public Class clsPlanoContaOcorrencia : Implements IContainerObjeto
         glfButtonBar.ButtonEnabled("Nova Conta") = glfTipoBaseDados = fugRetornaTipoBaseDados()
         subDesabilitaCampos(False)
         glfMskCdContaContabil.Enabled = True
-        glfchkDeposito.Value = CB_UNCHECKED
+        glfchkDeposito.Value = VBRUN.CheckBoxConstants.vbUnchecked
         glfchkDeposito.Enabled = False
         glfMskCdContaContabil.Enabled = True
 
@@ -137,7 +137,7 @@ Partial Public Class clsPlanoContaOcorrencia : Implements IContainerObjeto
 
     Private Sub subLimpaCampos()
         glfPlanoContaFuncionamento.funLimpa()
-        glfchkUtilizaFuncionamento.Value = CB_UNCHECKED
+        glfchkUtilizaFuncionamento.Value = VBRUN.CheckBoxConstants.vbUnchecked
         glfCboSituacao.ListIndex = 0
         glfMskDSConta.Clear()
         glfMskDsFuncao.Clear()
@@ -153,12 +153,12 @@ Partial Public Class clsPlanoContaOcorrencia : Implements IContainerObjeto
         glfcboIdSuperavitFinanc.Enabled = True
         glflblIdSuperavitFinanc.Enabled = True
         glfCboNaturezaSaldo.ListIndex = 0
-        glfchkPermiteInversao.Value = CB_UNCHECKED
-        glfchkPermiteInversaoCorrente.Value = CB_UNCHECKED
-        glfChkEventoPadrao.Value = CB_UNCHECKED
-        glfchkRetificadora.Value = CB_UNCHECKED
-        glfchkTransito.Value = CB_UNCHECKED
-        glfchkDeposito.Value = CB_UNCHECKED
+        glfchkPermiteInversao.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        glfchkPermiteInversaoCorrente.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        glfChkEventoPadrao.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        glfchkRetificadora.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        glfchkTransito.Value = VBRUN.CheckBoxConstants.vbUnchecked
+        glfchkDeposito.Value = VBRUN.CheckBoxConstants.vbUnchecked
         glfMskCdFonteRecurso.Clear()
         glfMskGrupoUG.Clear()
         Call subConfiguraTipoContaTCE()
