@@ -6,6 +6,9 @@ Imports GARMETIX.Financeira.Dominio.Core
 Public Enum enuNaturezaSaldo
     enuNaturezaSaldoDevedora = 1
     enuNaturezaSaldoCredora = 2
+    ' Other names callers give these members
+    enuNaturezaDebito = enuNaturezaSaldoDevedora
+    enuNaturezaCredito = enuNaturezaSaldoCredora
 End Enum
 
 Public Enum enuTipoContabil
