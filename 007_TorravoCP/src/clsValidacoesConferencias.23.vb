@@ -270,7 +270,7 @@ Partial Public Class clsValidacoesConferencias
         ssql &= "   AND CD_DESPESA_MDE_ASPS IN (1,2) "
         ' Only movements inside glfMesRegra are checked, from the first to the last day of the
         ' month. VC56, by contrast, accumulates everything up to month end.
-        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao, modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao)
+        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra)), funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra)))
         ssql &= String.Format("  AND NOT EXISTS ({0})", ssqlGrupoDespesa)
         ssql &= String.Format("  AND NOT EXISTS ({0})", ssqlGrupoDespesaS_ASPS)
         ' Plain UNION removes identical rows. A movement caught by both branch 3 and the 2022
@@ -292,7 +292,7 @@ Partial Public Class clsValidacoesConferencias
         ssql &= "   AND MOVIMENTO.cdTipoMovimento IN (464, 465) "
         ssql &= "   AND MOVIMENTO.cdUnidadeGestora IN " & glfinGrupoUnidadeGestora
         ssql &= "   AND CD_DESPESA_MDE_ASPS = 0"
-        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao, modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao)
+        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra)), funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra)))
         ssql &= String.Format("  AND EXISTS ({0})", ssqlGrupoDespesaS_ASPS)
         ssql &= " UNION "
         ' Branch 3: the flag is 0, but the expense is registered as education group 1.
@@ -311,7 +311,7 @@ Partial Public Class clsValidacoesConferencias
         ssql &= "   AND MOVIMENTO.cdTipoMovimento IN (464, 465) "
         ssql &= "   AND MOVIMENTO.cdUnidadeGestora IN " & glfinGrupoUnidadeGestora
         ssql &= "   AND CD_DESPESA_MDE_ASPS = 0"
-        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao, modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao)
+        ssql &= String.Format("  AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra)), funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra)))
         ssql &= String.Format("  AND EXISTS ({0})", ssqlGrupoDespesa)
 
         ' From 2022 on, expenses with a nonzero ID_COMPLEMENTO_FONTE are also listed when
@@ -335,7 +335,7 @@ Partial Public Class clsValidacoesConferencias
             ssql &= "                     AND MOVIMENTO.cdDespesa > 0"
             ssql &= "                     AND MOVIMENTO.cdTipoMovimento IN (464, 465) "
             ssql &= "                     AND MOVIMENTO.cdUnidadeGestora IN " & glfinGrupoUnidadeGestora
-            ssql &= String.Format("                    AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao, modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao)
+            ssql &= String.Format("                    AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra)), funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra)))
             ssql &= "                     AND DESPESA.ID_COMPLEMENTO_FONTE <> 0 "
             ssql &= "                    AND EXISTS ( "
             ssql &= " SELECT SUBGRUPO_DESPESA_EDUCACAO.ID_GRUPO"
@@ -376,7 +376,7 @@ Partial Public Class clsValidacoesConferencias
             ssql &= "       AND MOVIMENTO.cdDespesa > 0"
             ssql &= "       AND MOVIMENTO.cdTipoMovimento IN (464, 465) "
             ssql &= "       AND MOVIMENTO.cdUnidadeGestora IN " & glfinGrupoUnidadeGestora
-            ssql &= String.Format("      AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao, modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra).funSQLAjustaData_SQLSemConversao)
+            ssql &= String.Format("      AND MOVIMENTO.dtMovimento BETWEEN {0} AND {1}", funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaPrimeiroDiadoMes(glfMesRegra)), funSQLAjustaData_SQLSemConversao(modCalendario.fugRetornaUltimoDiadoMes(glfMesRegra)))
             ssql &= "       AND DESPESA.ID_COMPLEMENTO_FONTE <> 0 "
             ssql &= String.Format("      AND EXISTS ({0})", ssqlGrupoDespesaS_ASPS)
         End If
