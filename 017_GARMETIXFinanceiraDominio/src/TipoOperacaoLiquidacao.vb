@@ -12,4 +12,8 @@ Public Enum TipoOperacaoLiquidacao
     LiquidaConta = enuLiquidacao
     Estorno = enuEstorno
     EstornaConta = enuEstorno
+    ' CP's liquidation document form: issue and reversal (its cboEstorno).
+    EmissaoLiquidacao = enuLiquidacao
+    EstornoLiquidacao = enuEstorno
+    Estornolquidacao = enuEstorno
 End Enum
