@@ -194,4 +194,7 @@ Public Enum enuBancoFinanceira
     PPAExercicio = Banco_PA
     <Description("PPA")>
     PPA_OnLine = Banco_PA
+    ' The planning database's PPANaturezaReceita tables (modNaturezaReceita, which reads them also through glbDataBasePAODBC).
+    <Description("PPA")>
+    Plano = Banco_PA
 End Enum
