@@ -203,7 +203,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO02
         Try
             Dim vSql As New AutoStringBuilder
 
-            If glbTipoInstituicao = enuTipoInstituicao.tpPrefeitura Then
+            If glbTipoInstituicao = enumTipoInstituicao.enuPrefeitura Then
 
                 vSql = "SELECT Despesa.cdFuncao, Despesa.cdPrograma, "
 
@@ -254,7 +254,7 @@ Partial Public Class clsSICONFI_RREO_ANEXO02
         Try
             Dim vSql As New AutoStringBuilder
 
-            If glbTipoInstituicao = enuTipoInstituicao.tpPrefeitura Then
+            If glbTipoInstituicao = enumTipoInstituicao.enuPrefeitura Then
                 vSql = "SELECT TOP 1 cdFuncao, cdPrograma, SUM(vlMovimento) AS vlCorrecao "
                 vSql += "FROM Despesa, Movimento "
                 vSql += "WHERE Despesa.cdDespesa = Movimento.cdDespesa"

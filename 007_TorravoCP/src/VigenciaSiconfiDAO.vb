@@ -170,43 +170,43 @@ Public Class VigenciaSiconfiDAO
         glfExercicioNovaVigencia = parExercicio
         glfExercicioVigenciaAtual = parExercicio - 1
 
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.PlanoContaVigencia) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.PlanoContaVigencia, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.FonteDestinacaoVigencia) Then
-            Return False
-        End If
-
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.iNaturezaVigencia) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.FonteDestinacaoVigencia, glbDataBasePAODBC) Then
             Return False
         End If
 
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.Funcao) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.iNaturezaVigencia, glbDataBasePAODBC) Then
             Return False
         End If
 
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.RubricaFinanceira) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.Funcao, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaTipo) Then
+
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.RubricaFinanceira, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaTipoDocumento) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaTipo, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaDomicilio) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaTipoDocumento, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.CaixaLancamentoTipo) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.NotaDespesaDomicilio, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.SubFuncao) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.CaixaLancamentoTipo, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.PlanoContaNivel) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.SubFuncao, glbDataBasePAODBC) Then
             Return False
         End If
-        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.FonteDestinacaoNivel) Then
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.PlanoContaNivel, glbDataBasePAODBC) Then
+            Return False
+        End If
+        If Not fugRecalculaProximaNumeracao(enumProximaNumeracao.FonteDestinacaoNivel, glbDataBasePAODBC) Then
             Return False
         End If
 
