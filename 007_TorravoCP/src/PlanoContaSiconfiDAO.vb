@@ -96,7 +96,7 @@ Public Class PlanoContaSiconfiDAO
 
                 mySQL = "SELECT * FROM PLANO_CONTA_RELACIONAMENTO WHERE ID = " & Trim(contaId)
                 containerdb = New clsContainerDB
-                containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO")
+                containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO", enuBancoFinanceira.enuPA)
                 containerdb.GeraId = True
                 containerdb.CamposChave = "ID"
                 containerdb.Servico = enumContainerDBServico.enuUpdate
@@ -140,7 +140,7 @@ Public Class PlanoContaSiconfiDAO
                 dataFinal = VB6VariantMethods.DateAdd6("D", -1, rs("DATA_INICIO_VIGENCIA").Value)
             End If
             containerdb = New clsContainerDB
-            containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO")
+            containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO", enuBancoFinanceira.enuPA)
             containerdb.GeraId = True
             containerdb.CamposChave = "ID"
             containerdb.Servico = enumContainerDBServico.enuInsert
@@ -229,7 +229,7 @@ PROC_ERR:
         On Error GoTo PROC_ERR
 
         containerdb = New clsContainerDB
-        containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO")
+        containerdb.Inicializar("PLANO_CONTA_RELACIONAMENTO", enuBancoFinanceira.enuPA)
         containerdb.GeraId = True
         containerdb.CamposChave = "ID"
         containerdb.Servico = enumContainerDBServico.enuInsert

@@ -86,7 +86,7 @@ Public Class VigenciaSiconfiDAO
         Dim lvReplaceNumber As Regex = New Regex("[0-9]")
 
         Dim lvContNaturezaCorrigir As New clsContainerDB
-        lvContNaturezaCorrigir.Inicializar("NATUREZA")
+        lvContNaturezaCorrigir.Inicializar("NATUREZA", enuBancoFinanceira.enuPA)
         ' No ID generation: rows are matched by ID and only the level column is written.
         lvContNaturezaCorrigir.GeraId = False
         lvContNaturezaCorrigir.CampoID = "ID"
@@ -284,7 +284,7 @@ Public Class VigenciaSiconfiDAO
         Dim lvCont As New clsContainer
         Dim lvContainerDB As New clsContainerDB
 
-        lvContainerDB.Inicializar("FONTEDESTINACAO_NIVEL")
+        lvContainerDB.Inicializar("FONTEDESTINACAO_NIVEL", enuBancoFinanceira.enuPA)
         lvContainerDB.GeraId = True
         lvContainerDB.CampoID = "ID"
         lvContainerDB.CamposChave = "ID"
@@ -354,7 +354,7 @@ Public Class VigenciaSiconfiDAO
         Dim lvContainer As New clsContainer
 
 
-        lvContainerDB.Inicializar("FONTEDESTINACAO_VIGENCIA")
+        lvContainerDB.Inicializar("FONTEDESTINACAO_VIGENCIA", enuBancoFinanceira.enuPA)
         lvContainerDB.GeraId = True
         lvContainerDB.CampoID = "ID"
         lvContainerDB.CamposChave = "ID"
@@ -509,7 +509,7 @@ Public Class VigenciaSiconfiDAO
         Dim lvCont As New clsContainer
         Dim lvContainerDB As New clsContainerDB
 
-        lvContainerDB.Inicializar("PLANO_CONTA_NIVEL")
+        lvContainerDB.Inicializar("PLANO_CONTA_NIVEL", enuBancoFinanceira.enuPA)
         lvContainerDB.GeraId = True
         lvContainerDB.CampoID = "ID"
         lvContainerDB.CamposChave = "ID"
@@ -557,7 +557,7 @@ Public Class VigenciaSiconfiDAO
         Dim lvContainer As New clsContainer
 
 
-        lvContainerDB.Inicializar("PLANO_CONTA_VIGENCIA")
+        lvContainerDB.Inicializar("PLANO_CONTA_VIGENCIA", enuBancoFinanceira.enuPA)
         lvContainerDB.GeraId = True
         lvContainerDB.CampoID = "ID"
         lvContainerDB.CamposChave = "ID"

@@ -762,7 +762,7 @@ Public Class clsSICONFI_RREO_ANEXO10
             subXLSPulaLinha(1, parLinha)
 
             subXLSPoeBordas(parLinha - 1, 1, parLinha, 5, XL_BORDAEXTERNA.xlDelimitarTudo, -4138)
-            subXLSPintaCelulas(parLinha - 1, 1, parLinha + 2, 5, enuIndiceCores.CinzaClaro50)
+            supXLSPintaCelulas(parLinha - 1, 1, parLinha + 2, 5, enuIndiceCores.CinzaClaro50)
         End If
 
         Dim Fontetipo As Int16
