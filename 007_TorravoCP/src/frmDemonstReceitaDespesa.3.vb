@@ -52,7 +52,7 @@ Partial Public Class frmDemonstReceitaDespesa
         If Not snpDespesa.EOF Then
             If snpDespesa("cdCategoriaNivel1").Value = 4 Then
                 locContaDespesa += 1
-                locdsCatEconomica = funBuscaCatEconomica(snpDespesa.Campos("cdCategoriaNivel1").Value, snpDespesa.Campos("cdCategoriaNivel2").Value)
+                locdsCatEconomica = funBuscaCatEconomica(snpDespesa.Campos("cdCategoriaNivel1").Value, snpDespesa.Campos("cdCategoriaNivel2").Value, 0, 0, 0, 0, 0, 0)
 
                 If locdsCatEconomica = "" Then
                     Call supXLSImprimeCelula(" Cat. Econômica inválida", locLinhaXLS, 5)
@@ -151,7 +151,7 @@ TrataErro:
         If Not snpDespesa.EOF Then
             If snpDespesa("cdCategoriaNivel1").Value = 4 And snpDespesa("Tipo").Value = 6 Then
                 locContaDespesa += 1
-                locdsCatEconomica = funBuscaCatEconomica(snpDespesa.Campos("cdCategoriaNivel1").Value, snpDespesa.Campos("cdCategoriaNivel2").Value)
+                locdsCatEconomica = funBuscaCatEconomica(snpDespesa.Campos("cdCategoriaNivel1").Value, snpDespesa.Campos("cdCategoriaNivel2").Value, 0, 0, 0, 0, 0, 0)
 
                 If locdsCatEconomica = "" Then
                     Call supXLSImprimeCelula(" Cat. Econômica inválida", locLinhaXLS, 5)
@@ -248,7 +248,7 @@ TrataErro:
 
         ' No EOF check is made, so snpDespesa must be on a row; at EOF this read fails and only
         ' the error message is shown.
-        locdsCatEconomica = funBuscaCatEconomica(snpDespesa("cdCategoriaNivel1").Value, snpDespesa("cdCategoriaNivel2").Value)
+        locdsCatEconomica = funBuscaCatEconomica(snpDespesa("cdCategoriaNivel1").Value, snpDespesa("cdCategoriaNivel2").Value, 0, 0, 0, 0, 0, 0)
 
         If locdsCatEconomica = "" Then
             Call supXLSImprimeCelula(" Cat. Econômica inválida", locLinhaXLS, 5)

@@ -311,7 +311,7 @@ Partial Public Class frmDemonstReceitaDespesa
             ' and the count is compared with locReceitaCapital below.
             locContaReceita += 1
 
-            locdsCatEconomica = funBuscaCatEconomica(snpRelatorio("cdCategoriaNivel1").Value, snpRelatorio("cdCategoriaNivel2").Value)
+            locdsCatEconomica = funBuscaCatEconomica(snpRelatorio("cdCategoriaNivel1").Value, snpRelatorio("cdCategoriaNivel2").Value, 0, 0, 0, 0, 0, 0)
             ' An empty description prints a placeholder. Otherwise only the first 25 characters
             ' are written.
             If locdsCatEconomica = "" Then

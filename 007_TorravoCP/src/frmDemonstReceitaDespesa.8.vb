@@ -37,7 +37,7 @@ Partial Public Class frmDemonstReceitaDespesa
                 modSUEXCEL.supXLSImprimeCelula(" (-) Dedução para o FUNDEB", locLinhaXLS, 1)
             End If
         Else
-            locdsCatEconomica = funBuscaCatEconomica(snpRelatorio("cdCategoriaNivel1").Value, snpRelatorio("cdCategoriaNivel2").Value)
+            locdsCatEconomica = funBuscaCatEconomica(snpRelatorio("cdCategoriaNivel1").Value, snpRelatorio("cdCategoriaNivel2").Value, 0, 0, 0, 0, 0, 0)
             If locdsCatEconomica = "" Then
                 modSUEXCEL.supXLSImprimeCelula(" Cat. Econômica inválida", locLinhaXLS, 1)
             Else
