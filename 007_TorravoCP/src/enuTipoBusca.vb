@@ -13,4 +13,7 @@ Public Enum enuTipoBusca
     ''' Value 4 has no counterpart in enuTipoBuscaFonte, which shares values 1 to 3 with this enum.
     ''' </summary>
     AlteradoPeloUsuario = 4
+    ' The singular names the SIOPE/SIOPS natures services give the same searches
+    Relacionada = Relacionadas
+    NaoRelacionada = NaoRelacionadas
 End Enum
