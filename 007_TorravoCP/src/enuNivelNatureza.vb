@@ -6,4 +6,6 @@ Public Enum enuNivelNatureza
     Analitica = 2
     Sintetica = 3
     ApartirNivel2 = 4
+    ' The natures services' name for every level (no level filter, as Ambas)
+    Todas = Ambas
 End Enum

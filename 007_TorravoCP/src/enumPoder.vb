@@ -11,4 +11,8 @@ Public Enum enumPoder
     ' Other names callers give these members
     enumPoder_LEGISLATIVO = enuPoderLegislativo
     enumPoder_EXECUTIVO = enuPoderExecutivo
+    enumPoder_CONSOLIDADO = enuConsolidado
+    Executivo = enuPoderExecutivo
+    Legislativo = enuPoderLegislativo
+    enuPoderIndireta = enuPoderAdmIndireta
 End Enum
