@@ -1,5 +1,5 @@
 ' Period numbers of the RGF annex 2 (debt) columns: the Valores() index (1 to 3, the periods)
-' and funRetornaValor's parTipo (1 previous balance, 2 to 4 the periods).
+' and funRetornaValor's mesInicial (1 previous balance, 2 to 4 the periods).
 Partial Public Class clsSICONFI_RGF_ANEXO02
 
     Private Const PrimeiroQuadrimestre As Short = 1

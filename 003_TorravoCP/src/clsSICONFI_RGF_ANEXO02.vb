@@ -298,24 +298,24 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
     End Function
 
 
-    Private Function funRetornaValor(parTipo As Short,
-                                     parLinhaSomar As String,
-                                     parLinhaSubtrair As String,
-                                     parinTipoValor As enuValorPositivoNegativo,
-                                     Optional parDados As clsContainer = Nothing) As Decimal
+    Private Function funRetornaValor(mesInicial As Short,
+                                     nrLinhaDividaConsolidada As String,
+                                     nrLinhaDeducao As String,
+                                     inverteValorPositivoNegativo As enuValorPositivoNegativo,
+                                     Optional data As clsContainer = Nothing) As Decimal
 
         Dim locCampoValor As String = ""
         ' When no container is passed, the consolidated-debt container is used. If both are
         ' Nothing, SaveIndex throws a NullReferenceException.
-        Dim locConta As clsContainer = If(parDados IsNot Nothing, parDados, glfclsDividaConsolidada)
+        Dim locConta As clsContainer = If(data IsNot Nothing, data, glfclsDividaConsolidada)
 
         ' This is paired with LoadIndex at the end of the method, around the two calculations.
         Call locConta.SaveIndex()
 
         locCampoValor = ""
-        ' parTipo 1 is the previous balance, 2 and 3 are the first and second period, and 4 is
+        ' mesInicial 1 is the previous balance, 2 and 3 are the first and second period, and 4 is
         ' always the third four-month column. Any other value leaves the field name empty.
-        Select Case parTipo
+        Select Case mesInicial
 
             Case 1
                 locCampoValor = "vlSaldoAnterior"
@@ -331,12 +331,12 @@ Partial Public Class clsSICONFI_RGF_ANEXO02
                 locCampoValor = "vlQuadrimestre3"
         End Select
 
-        ' The lines in parLinhaSubtrair are taken away from the lines in parLinhaSomar before the
+        ' The lines in nrLinhaDeducao are taken away from the lines in nrLinhaDividaConsolidada before the
         ' sign adjustment is applied.
-        funRetornaValor = funRetornaValorCalculado(locConta, locCampoValor, parLinhaSomar) -
-                      funRetornaValorCalculado(locConta, locCampoValor, parLinhaSubtrair)
+        funRetornaValor = funRetornaValorCalculado(locConta, locCampoValor, nrLinhaDividaConsolidada) -
+                      funRetornaValorCalculado(locConta, locCampoValor, nrLinhaDeducao)
 
-        funRetornaValor = funAjustaValorPositivoNegativo(funRetornaValor, parinTipoValor)
+        funRetornaValor = funAjustaValorPositivoNegativo(funRetornaValor, inverteValorPositivoNegativo)
 
         Call locConta.LoadIndex()
 
