@@ -415,7 +415,7 @@ Partial Public Class clsSICONFI_RGF_ANEXO03
         ' Returns 0 when the key is not found in glfValoresRCLPeriodo.
         funObterValoresContainerRCL = Nothing
 
-        If glfValoresRCLPeriodo.Locate(v_key:=parChave, v_fieldName:="Chave") Then
+        If glfValoresRCLPeriodo.Locate("Chave", parChave) Then
             Select Case parColuna
                 Case 1      '********* Exercício Anterior
                     ' Column 1 is the previous exercise, taken as the total of the last 12 months.

@@ -136,7 +136,7 @@ Partial Public Class frmRelLRF560DespesaPessoal2021
 
         ' locdsPoder holds one 22-character slot per power. For example, idPoder 3 reads
         ' characters 45 to 66.
-        supMontaLinha(locLinha, Mid$(locdsPoder, ((snpRelTabela!idPoder - 1) * 22) + 1, 22), 22, "E", 1)
+        supMontaLinha(locLinha, Mid$(locdsPoder, ((snpRelTabela!idPoder.Value - 1) * 22) + 1, 22), 22, "E", 1)
         supImprimeLinha(locLinha)
 
         'LINHA 4
