@@ -11,5 +11,9 @@ Public Enum enumSistema
     TORRAVO_AD = 6
     ' No system (0): what clsSICONFI_RREO_ANEXO14 and clsES_PCARelPre pass InitDatabaseGlobal
     Nenhum = 0
+    esNenhum = Nenhum
+    Indefinido = Nenhum
+    ' The CP system, as the SICONFI annexes and clsMovimento name it
+    CP = TORRAVO_CP
 
 End Enum
