@@ -4,4 +4,6 @@
 Public Enum enuidUtilizaSecundaria
     enuNaoUsaSecundaria = 1
     enuUsaSecundaria = 2
+    ' RREO annex 14's name (the secondary expenses are on)
+    sim = enuUsaSecundaria
 End Enum

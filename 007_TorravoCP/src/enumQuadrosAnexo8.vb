@@ -18,5 +18,6 @@ Public Enum enumQuadrosAnexo8
     QUADRO_NONE = 0
     Nenhum = 0
     QUADRO_INICIALIZA_VALORES = 0
+    QUADRO_INDEFINIDO = 0
 
 End Enum
