@@ -239,6 +239,8 @@ Public Enum enuAnexosTipoGeracao
     eGeracaoSIOPE = 4
     eGeracaoContainer = 5
     eGeracaoIA = 6
+    ' The IA container generation, as RREO annex 12 (health) names it
+    agRGF_IA = eGeracaoIA
 End Enum
 
 Public Enum enuAgrupaDespesa
