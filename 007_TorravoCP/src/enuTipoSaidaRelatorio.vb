@@ -22,5 +22,10 @@ Public Enum enuTipoSaidaRelatorio
     sudtPlanilha = enuExcel
     trExcel = enuExcel
     tsr_Excel = enuExcel
+    ' The annexes' names for the generator output, where fugImprimeInformacaoAdicionalRelatorio
+    ' fills the note and signature into the container they read back (RREO 01, 06)
+    Container = enuGerador
+    Tela = enuGerador
+    TipoSaidaOBJETO = enuGerador
 
 End Enum
