@@ -45,6 +45,17 @@ Partial Public Class clsValidacoesConferencias
         ValidaRelacionamentoDespesaSaudeEducacao = 59
         ValidaSaldoCorrenteDisponibilidadeExtraorcamentaria = 60
         ValidaCronogramaDesembolso = 61
+    ' Other names callers give these members (the registration texts and the funValidate_VCnn bodies agree)
+        DepreciacaoGarmetixPp = RegistroDepreciacaoPP
+        RelacionamentoDestinacaoRecurso = RelacionamentoDestinacaoRecursos
+        RelacionamentoPlanoDeContasDaMSC = RelacionamentoPlanoContasMSC
+        NaturezaDaReceitaDesativadaComMovimentacao = ValidaMovimentacaoReceita
+        NaturezaDaDespesaDesativadaComMovimentacao = ValidaMovimentacaoDespesa
+        ValidacaoIntegridadeBase = ValidaBaseCliente
+        ConciliacaoDDR8211 = ValidaSaldoCreditoNivelContabilEmpALiquidar
+        ConciliacaoDDR8213 = ValidaSaldoCreditoNivelContabilEmpAPagar
+        ConciliacaoDDR8213_2Ord = ValidaSaldoCreditoNivelContabilConsignacoes
+        ConciliacaoDDR82121 = ValidaSaldoCreditoNivelContabilEmpEmLiquidacao
     End Enum
 
     Friend Enum enuSituacao As System.Int32
