@@ -56,6 +56,51 @@ Partial Public Class clsValidacoesConferencias
         ConciliacaoDDR8213 = ValidaSaldoCreditoNivelContabilEmpAPagar
         ConciliacaoDDR8213_2Ord = ValidaSaldoCreditoNivelContabilConsignacoes
         ConciliacaoDDR82121 = ValidaSaldoCreditoNivelContabilEmpEmLiquidacao
+    ' Rules VC01 to VC41, numbered in the order CadastrarRegrasIniciais registers them (the order it keeps for
+    ' 42 to 61 above); each funValidate_VCnn body checks what its rule's text says
+        AtualizacaoDoPlanoDeContas = 1
+        Convenios = 2
+        ReservasDeSaldo = 3
+        EncerramentoEmpenhosInscritosRestosEntreExercicios = 4
+        SaldoAnterior = 5
+        DisponibilidadeFinanceiraAClassificar = 6
+        SaldosIdenticos = 7
+        EncerramentoEmpenhosInscritosRestosProcessadosEntreExercicios = 8
+        EmpenhosXContratos = 9
+        EmpenhosGlobaisEEstimativos = 10
+        EmpenhosRecursosAntecipados = 11
+        IntegracaoCMPP = 12
+        SaldoAtual = 13
+        EncerramentoMes13 = 14
+        EncerramentoMes14 = 15
+        NaturezaDoSaldo = 16
+        SaldoEmpenhosDeRestos = 17
+        DividaConsolidada = 18
+        SaldoOrcamentarioPorDestinacaoRecurso = 19
+        OrdensBancariasEmitidas = 20
+        ContasEncerradas = 21
+        AtualizacaoParcialGP = 22
+        SaldosCorrentesInvertidos = 23
+        IdentificadorSuperavitFinanceirodasContas = 24
+        BloqueioGarmetixAr = 25
+        IntegridadeMovimentosDDR = 26
+        BalancoFinanceiroIgualdadeEntreRegistros2016 = 27
+        BalancoPatrimonialIgualdadeEntreRegistros2016 = 28
+        DemonstracaoFluxoCaixa2016 = 29
+        ElementoComumObrigatorio = 30
+        IntegracaoGOVBRxGOVBRLC2017 = 31
+        EncerramentoParcial2017 = 32
+        ContaContabilUnilateral2017 = 33
+        EmpenhoExtraPagar2017 = 34
+        EmpenhoExtraPagarSemOrigem2017 = 35
+        NaturezasDesativadasComSaldoConta2017 = 36
+        QuebraSequenciaNumEmpSC = 37
+        ContaDesativadaComSaldo = 38
+        IntegridadeDosSaldosContabeis = 39
+        ContabilizacaoPendente = 40
+        NatDespAnaliticaRelac = 41
+        BloquearMesGarmetixAr = BloqueioGarmetixAr
+        AjustaSaldosCorrentesValidaFontesFisiscaisSP = AjusteSaldosCorrentesDotacaoUtilizada
     End Enum
 
     Friend Enum enuSituacao As System.Int32
