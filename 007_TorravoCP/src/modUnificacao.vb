@@ -153,7 +153,7 @@ Public Module modUnificacao
 
     End Function
 
-    Public Function funBuscaCatEconomica(parcdNivel1 As Short, parcdNivel2 As Short, parcdNivel3 As Short, parcdNivel4 As Short, parcdNivel5 As Short, parcdNivel6 As Short, parcdNivel7 As Short, parcdNivel8 As Short, Optional parMensagem As Boolean = False, Optional ByVal parDtVigencia As Date = #12/30/1899#, Optional parcdNivel9 As Short = 0, Optional parRetornaDescricaoDesativada As Boolean = Falso) As String
+    Public Function funBuscaCatEconomica(parcdNivel1 As Short, parcdNivel2 As Short, parcdNivel3 As Short, parcdNivel4 As Short, parcdNivel5 As Short, parcdNivel6 As Short, parcdNivel7 As Short, Optional parcdNivel8 As Short = 0, Optional parMensagem As Boolean = False, Optional ByVal parDtVigencia As Date = #12/30/1899#, Optional parcdNivel9 As Short = 0, Optional parRetornaDescricaoDesativada As Boolean = Falso) As String
 
         Dim strCatEconomica As String
         Dim objNatureza As clsNaturezaReceita
