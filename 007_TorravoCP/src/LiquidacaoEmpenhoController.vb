@@ -232,7 +232,7 @@ Public Class LiquidacaoEmpenhoController
     ''' </summary>
     Public Function funTrataUnidadeGestora(ByVal parCodigoUnidadeGestora As Short) As Short
 
-        Dim lUnidadeGestoraServico As New UnidadeGestoraServico(False)
+        Dim lUnidadeGestoraServico As New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
         If lUnidadeGestoraServico.Obter(parCodigoUnidadeGestora, glbDatabaseMvtoODBC, False, False).IdFormaContabilizacao = enuTipoBaseDados.BASE_CONCENTRADORA Then
             Return glbCdUgCriacao
         Else

@@ -178,7 +178,7 @@ Public Class OrdemPagamentoPadraoTela
     End Sub
 
     Private Function ObterSequenciaEmpenhoUG() As Integer
-        Dim oUG As IUnidadeGestoraServico = New UnidadeGestoraServico(False)
+        Dim oUG As IUnidadeGestoraServico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
         Dim oUGDominio As UnidadeGestoraDominio
         oUGDominio = oUG.Obter(Me.CodigoUnidadeGestora, glbDatabaseMvtoODBC, False, False)
         ObterSequenciaEmpenhoUG = oUGDominio.idSequenciaEmpenhoUG

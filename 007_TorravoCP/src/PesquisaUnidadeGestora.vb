@@ -42,7 +42,7 @@ Public Class PesquisaUnidadeGestora
 
 		glfGrupoUnidadeGestora = New objGrupoUnidadeGestora()
 
-		glfUnidadeGestoraServico = New UnidadeGestoraServico(False)
+		glfUnidadeGestoraServico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
 	End Sub
 
 #End Region

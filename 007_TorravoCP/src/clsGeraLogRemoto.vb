@@ -480,7 +480,7 @@ Public Class clsGeraLogRemoto
     End Sub
 
     Private Function ObterListaTodasUGsAtivas() As List(Of UnidadeGestoraViewModel)
-        Dim locService As IUnidadeGestoraServico = New UnidadeGestoraServico(False)
+        Dim locService As IUnidadeGestoraServico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
 
         Return locService.ObterTodasAtivas(glbDatabaseMvtoODBC)
     End Function

@@ -528,7 +528,7 @@ erro_funVC40:
         Dim vlRetorno As Boolean = True
         Dim CadastroVigente As Boolean
 
-        Dim servico As New UnidadeGestoraServico(False)
+        Dim servico As New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
         Dim todasUGs As ICollection(Of UnidadeGestoraViewModel) = servico.ObterTodasAtivas(glbDatabaseMvtoODBC)
         ' Turns a list such as "(1, 12, 3)" into "#1#12#3#", so the lookup below matches "#1#"
         ' only as a whole code and never inside "#12#".

@@ -332,7 +332,7 @@ Public Class frmFonteRecursoDePara
 
             glfFonteConsignacaoPara.DeleteAll()
 
-            Dim result As List(Of FonteRecursoViewModel) = New FonteRecursoServico(False).ObterTodos(glbDataBaseCPODBC)
+            Dim result As List(Of FonteRecursoViewModel) = New GARMETIX.Financeira.Aplicacao.FonteRecursoServico(False).ObterTodos(glbDataBaseCPODBC)
 
             If result IsNot Nothing AndAlso result.Count > 0 Then
                 For Each fonte As FonteRecursoViewModel In result
@@ -368,7 +368,7 @@ Public Class frmFonteRecursoDePara
 
             gfFonteOriginalDe.DeleteAll()
 
-            Dim result As List(Of FonteRecursoViewModel) = New FonteRecursoServico(False).ObterTodos(glbDataBaseCPODBC)
+            Dim result As List(Of FonteRecursoViewModel) = New GARMETIX.Financeira.Aplicacao.FonteRecursoServico(False).ObterTodos(glbDataBaseCPODBC)
 
             If result IsNot Nothing AndAlso result.Count > 0 Then
                 For Each fonte As FonteRecursoViewModel In result

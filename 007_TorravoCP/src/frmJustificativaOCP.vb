@@ -35,7 +35,7 @@ Partial Public Class frmJustificativaOCP
 
         Dim flUgViewModel As UnidadeGestoraViewModel
 
-        flUgViewModel = CType(New UnidadeGestoraServico(False), IUnidadeGestoraServico).Obter(parCodigoUnidadeGestora, glbDatabaseMvtoODBC, False, False)
+        flUgViewModel = CType(New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False), IUnidadeGestoraServico).Obter(parCodigoUnidadeGestora, glbDatabaseMvtoODBC, False, False)
 
         ' Pads the unit code to four digits, e.g. 12 becomes "0012".
         lblUnidadeGestora.Text = String.Format("{0:0000} - {1}", flUgViewModel.CdUnidadeGestora, flUgViewModel.DsUnidadeGestora)

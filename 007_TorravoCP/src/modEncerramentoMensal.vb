@@ -341,7 +341,7 @@ Public Module modEncerramentoMensal
 
                     End If
 
-                    Dim locServico = New UnidadeGestoraServico(False)
+                    Dim locServico = New GARMETIX.Financeira.Aplicacao.UnidadeGestoraServico(False)
 
                     locPeriodoAberto = locServico.ObterUgsComPeriodoAberto(locUnidadeGestora, pardtMesFinal, glbDatabaseMvtoODBC)
 

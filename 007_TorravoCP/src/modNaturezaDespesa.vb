@@ -1157,7 +1157,7 @@ LbErro:
         mvarSQLVerificar = mvarSQLVerificar & "   AND PCAT.dtAlteracao > " & funSQLAjustaData(parDtVigencia)
         mvarSQLVerificar = mvarSQLVerificar & "   AND P.idNaturezaDespesa = " & idNaturezaDespesa
 
-        CarregaSQL_PA(pSQL:=mvarSQLVerificar, pContainer:=vContainerPPA)
+        CarregaSQL_PA(parSQL:=mvarSQLVerificar, parContainer:=vContainerPPA)
         If Not vContainerPPA.EOF Then
             ' Validando vigenci com ano maior que o primeiro da reforma
             mvarVigenciaFinalPPA = If(Year(vContainerPPA.FieldByName("DataFinal").AsDate) > 2000, vContainerPPA.FieldByName("DataFinal").AsDate, #12/30/1899#)
@@ -1865,7 +1865,7 @@ Trata_Erro:
         mvarSQL = mvarSQL & "                             Where PCO.idNaturezaDespesa = PPACO.idNaturezaDespesa"
         mvarSQL = mvarSQL & "                               AND PCO.dtAlteracao <= " & funSQLAjustaData(parDtVigencia) & ")"
 
-        CarregaSQL_PA(pSQL:=mvarSQL, pContainer:=mvarCont)
+        CarregaSQL_PA(parSQL:=mvarSQL, parContainer:=mvarCont)
 
         fugRetornaNaturezaDespesaGrupo = mvarCont.FieldByName("idNaturezaDespesa").Join(",")
         If fugRetornaNaturezaDespesaGrupo = "" Then fugRetornaNaturezaDespesaGrupo = "-1"
@@ -1899,7 +1899,7 @@ Trata_Erro:
         mvarSQL = mvarSQL & "                             AND PCG.idGrupoAssunto = PPG.idGrupoAssunto"
         mvarSQL = mvarSQL & "                             AND PCG.dtAlteracao <= " & funSQLAjustaData(parDtVigencia) & ")"
 
-        CarregaSQL_PA(pSQL:=mvarSQL, pContainer:=mvarCont)
+        CarregaSQL_PA(parSQL:=mvarSQL, parContainer:=mvarCont)
 
         fugRetornaGrupoAssuntoNaturezaDespesa = mvarCont.FieldByName("cdGrupoAssunto").Join(",")
         If fugRetornaGrupoAssuntoNaturezaDespesa = "" Then fugRetornaGrupoAssuntoNaturezaDespesa = parValorVazio
@@ -1918,7 +1918,7 @@ Trata_Erro:
         mvarSQL = "SELECT TOP 1 idNaturezaDespesa FROM PPANaturezaDespesa WHERE idNaturezaDespesaVigencia = " & paridNaturezaDespesaVigencia
         fugExisteRegistrosVigenciaNaturezaDespesa = False
 
-        CarregaSQL_PA(pSQL:=mvarSQL, pContainer:=mvarContainer)
+        CarregaSQL_PA(parSQL:=mvarSQL, parContainer:=mvarContainer)
         If Not mvarContainer.EOF Then fugExisteRegistrosVigenciaNaturezaDespesa = True
 
         mvarContainer = Nothing
