@@ -117,7 +117,7 @@ Public Class EmpenhoSRV
     ''' Returns False, the default value, when the DAO load fails.
     ''' </summary>
     Public Function CarregaValoresBaseLegalContratacao(ByRef parDados As clsContainer, parCampoOrdenacao As String) As Boolean
-        Dim mycDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim mycDAO As EmpenhoDAO = New EmpenhoDAO
         If mycDAO.CarregaValoresBaseLegalContratacao(parDados, parCampoOrdenacao) Then
             Return True
         End If
@@ -128,7 +128,7 @@ Public Class EmpenhoSRV
     ''' this ID.
     ''' </summary>
     Public Function ObterDescricaoBaseLegalContratacao(parBaseLegalContratacao As Short) As String
-        Dim vgrDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim vgrDAO As EmpenhoDAO = New EmpenhoDAO
         Dim vgrDados As clsContainer
         If vgrDAO.CarregaValoresBaseLegalContratacao(vgrDados, "") Then
             If (vgrDados.Locate("ID", parBaseLegalContratacao)) Then
@@ -143,14 +143,14 @@ Public Class EmpenhoSRV
 #Region "Identificador de Despesa Funcionario"
     Public Function CarregaValoresIdentificadorDespesaFuncionario(ByRef parDados As clsContainer,
                                                                   parCampoOrdenacao As String) As Boolean
-        Dim mycDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim mycDAO As EmpenhoDAO = New EmpenhoDAO
         If mycDAO.CarregaValoresIdentificadorDespesaFuncionario(parDados, parCampoOrdenacao) Then
             Return True
         End If
     End Function
 
     Public Function ObterDescricaoIdentificadorDespesaFuncionario(parIdentificadorDespesaFuncionario As Short) As String
-        Dim vgrDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim vgrDAO As EmpenhoDAO = New EmpenhoDAO
         Dim vgrDados As clsContainer
         If vgrDAO.CarregaValoresIdentificadorDespesaFuncionario(vgrDados, "") Then
             If (vgrDados.Locate("ID", parIdentificadorDespesaFuncionario)) Then
@@ -165,14 +165,14 @@ Public Class EmpenhoSRV
 #Region "Tipo Instrumento Contratual"
     Public Function CarregaValoresTipoInstrumentoContratual(ByRef parDados As clsContainer,
                                                             parCampoOrdenacao As String) As Boolean
-        Dim mycDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim mycDAO As EmpenhoDAO = New EmpenhoDAO
         If mycDAO.CarregaValoresTipoInstrumentoContratual(parDados, parCampoOrdenacao) Then
             Return True
         End If
     End Function
 
     Public Function ObterDescricaoTipoInstrumentoContratual(parTipoInstrumentoContratual As Short) As String
-        Dim vgrDAO As Financeiro.EmpenhoDAO = New Financeiro.EmpenhoDAO
+        Dim vgrDAO As EmpenhoDAO = New EmpenhoDAO
         Dim vgrDados As clsContainer
         If vgrDAO.CarregaValoresTipoInstrumentoContratual(vgrDados, "") Then
             If (vgrDados.Locate("ID", parTipoInstrumentoContratual)) Then
