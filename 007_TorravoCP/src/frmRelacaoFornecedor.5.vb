@@ -122,21 +122,21 @@ Partial Public Class frmRelacaoFornecedor
                 supMontaLinha(locLinha, Format6(snpRelatorio.Fields("cdUnidadeGestora").Value, "0000", 0, 0), 4, "D", 1)
                 supMontaLinha(locLinha, snpRelatorio.Fields("cdFornecedor").Value, 5, "D", 6)
                 supMontaLinha(locLinha, Mid$(snpRelatorio.Fields("nmFornecedor").Value, 1, 46), 46, "E", 12)
-                If snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CPF Then
+                If snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.PESSOA_FISICA Then
                     supMontaLinha(locLinha, "CPF", 3, "E", 59)
                     ' A CPF is zero-padded to 11 digits before masking, e.g. 1234567890 becomes
                     ' "012.345.678-90". A null value prints blank.
                     supMontaLinha(locLinha, Format6(If(IsNull(snpRelatorio.Fields("nrCGCCPF").Value), "", Format6(CStr(snpRelatorio.Fields("nrCGCCPF").Value), "00000000000", 0, 0)), "&&&.&&&.&&&-&&", 0, 0), 18, "E", 64)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CNPJ Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.PESSOA_JURIDICA Then
                     supMontaLinha(locLinha, "CNPJ", 4, "E", 59)
                     ' A CNPJ is zero-padded to 14 digits, e.g. 12345678000199 becomes
                     ' "12.345.678/0001-99".
                     supMontaLinha(locLinha, Format6(If(IsNull(snpRelatorio.Fields("nrCGCCPF").Value), "", Format6(CStr(snpRelatorio.Fields("nrCGCCPF").Value), "00000000000000", 0, 0)), "&&.&&&.&&&/&&&&-&&", 0, 0), 18, "E", 64)
                     supMontaLinha(locLinha, Mid$(snpRelatorio.Fields("nrInscricaoEstadual").Value, 1, 18), 18, "E", 83)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CTPS Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.CTPS Then
                     supMontaLinha(locLinha, "CTPS", 4, "E", 59)
                     supMontaLinha(locLinha, snpRelatorio.Fields("nrInscricaoEstadual").Value, 25, "E", 64)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.RG Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.Identidade Then
                     supMontaLinha(locLinha, "RG", 4, "E", 59)
                     supMontaLinha(locLinha, snpRelatorio.Fields("nrInscricaoEstadual").Value, 25, "E", 64)
                 ElseIf snpRelatorio.Fields("idTipoFornecedor").Value > TipoFornecedor.SituacaoProvisoriaPrefeitura And snpRelatorio.Fields("idTipoFornecedor").Value < TipoFornecedor.InscricaoGeral Then
@@ -151,17 +151,17 @@ Partial Public Class frmRelacaoFornecedor
             Else
                 supMontaLinha(locLinha, snpRelatorio.Fields("cdFornecedor").Value, 5, "D", 2)
                 supMontaLinha(locLinha, Mid$(snpRelatorio.Fields("nmFornecedor").Value, 1, 47), 47, "E", 8)
-                If snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CPF Then
+                If snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.PESSOA_FISICA Then
                     supMontaLinha(locLinha, "CPF", 3, "E", 57)
                     supMontaLinha(locLinha, Format6(If(IsNull(snpRelatorio.Fields("nrCGCCPF").Value), "", Format6(CStr(snpRelatorio.Fields("nrCGCCPF").Value), "00000000000", 0, 0)), "&&&.&&&.&&&-&&", 0, 0), 18, "E", 62)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CNPJ Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.PESSOA_JURIDICA Then
                     supMontaLinha(locLinha, "CNPJ", 4, "E", 57)
                     supMontaLinha(locLinha, Format6(If(IsNull(snpRelatorio.Fields("nrCGCCPF").Value), "", Format6(CStr(snpRelatorio.Fields("nrCGCCPF").Value), "00000000000000", 0, 0)), "&&.&&&.&&&/&&&&-&&", 0, 0), 18, "E", 62)
                     supMontaLinha(locLinha, Mid$(snpRelatorio.Fields("nrInscricaoEstadual").Value, 1, 18), 18, "E", 81)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.CTPS Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.CTPS Then
                     supMontaLinha(locLinha, "CTPS", 4, "E", 57)
                     supMontaLinha(locLinha, snpRelatorio.Fields("nrInscricaoEstadual").Value, 25, "E", 62)
-                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = TipoFornecedor.RG Then
+                ElseIf snpRelatorio.Fields("idTipoFornecedor").Value = enumTipoFornecedor.Identidade Then
                     supMontaLinha(locLinha, "RG", 4, "E", 57)
                     supMontaLinha(locLinha, snpRelatorio.Fields("nrInscricaoEstadual").Value, 25, "E", 62)
                 ElseIf snpRelatorio.Fields("idTipoFornecedor").Value > TipoFornecedor.SituacaoProvisoriaPrefeitura And snpRelatorio.Fields("idTipoFornecedor").Value < TipoFornecedor.InscricaoGeral Then
