@@ -181,7 +181,7 @@ Partial Public Class frmConsultaRazaoContrato
         blnRetorno = True
         ' The form closes on activation when ExisteGrupoContratoCadastrado returns False.
         If objContrato.ExisteGrupoContratoCadastrado(blnRetorno, strGrupo, 0) = False Then
-            SugFechaForm(Me)
+            supFechaForm(Me)
         End If
     End Sub
 

@@ -226,7 +226,7 @@ Partial Public Class frmDocumentosEmpenhoFENRETEC
                         supSMsgBox("Não há valor Pago para este Subempenho!", vbCritical)
                     End If
                 End If
-                SugFechaForm(Me)
+                supFechaForm(Me)
             End If
         End If
     End Sub

@@ -236,7 +236,7 @@ Partial Public Class frmDocumentosEmpenhoTCERJ
                 ElseIf glbTipoEmpenho = 3 Then
                     supSMsgBox("Não há valor Pago para este Subempenho!", vbCritical)
                 End If
-                SugFechaForm(Me)
+                supFechaForm(Me)
             End If
         End If
 

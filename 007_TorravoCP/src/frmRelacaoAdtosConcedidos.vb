@@ -135,7 +135,7 @@ Public Class frmRelacaoAdtosConcedidos
             If glbidAntecipacaoRecurso = enuidAntecipacaoRecurso.enuNaoUsaAntecipacaoRecurso Then
                 Me.Tag = ""
                 Call supSMsgBox("M1423 - Parâmetro Antecipação de Recurso desativado!", vbExclamation)
-                Call SugFechaForm(Me)
+                Call supFechaForm(Me)
             End If
         End If
 

@@ -211,7 +211,7 @@ Partial Public Module modExportaDados
             ' every related file from the archive itself, so other entries return True.
             Select Case parListaTabelas.FieldByName("nmTabela").AsString
                 Case "FONTEDESTINACAO"
-                    Return funImportaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, parTabMsgErro, parAtualizaInformacoes, enuOrigemFonteDestinacao.SICONFI)
+                    Return funImportaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, parTabMsgErro, parAtualizaInformacoes, enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi)
                 Case Else
                     Return True
             End Select
@@ -252,7 +252,7 @@ Partial Public Module modExportaDados
 
                 Case "FONTEDESTINACAO"
 
-                    Return funImportaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, parTabMsgErro, parAtualizaInformacoes, enuOrigemFonteDestinacao.SIGFIS)
+                    Return funImportaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, parTabMsgErro, parAtualizaInformacoes, enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Sigfis)
 
                 Case Else
                     Return True
@@ -398,7 +398,7 @@ TrataErro:
         Dim glfVigencia As Boolean = False
         Dim glfListaHierarquiaAux As New List(Of String)
 
-        If parOrigemFonte = enuOrigemFonteDestinacao.SIGFIS Then
+        If parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Sigfis Then
             ' Read before any table is written, so it tells whether the exercise already had a
             ' SIGFIS vigência before this import. funAtualizaFontesSIGFIS receives that earlier
             ' state, not the state after the import.
@@ -415,21 +415,21 @@ TrataErro:
 
         'Cria a Fonte Destinação SICONFI
 
-        glfTabelaDBFonte = funImportaConfiguraCarregaFonteDestinacaoOrigem(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_ORIGEM", "FONTEDESTINACAO_ORIGEM_SIGFIS"))
+        glfTabelaDBFonte = funImportaConfiguraCarregaFonteDestinacaoOrigem(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_ORIGEM", "FONTEDESTINACAO_ORIGEM_SIGFIS"))
         ' File names take the _SIGFIS suffix for that origin. Tables are processed parent first:
         ' vigência, nível, fonte, ocorrência, hierarquia, relacionamento. Each step remaps its
         ' links through the maps the previous steps built.
-        glfTabelaDBVigencia = funImportaConfiguraCarregaFonteDestinacaoVigencia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_VIGENCIA", "FONTEDESTINACAO_VIGENCIA_SIGFIS"))
-        glfTabelaDBNivel = funImportaConfiguraCarregaFonteDestinacaoNivel(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_NIVEL", "FONTEDESTINACAO_NIVEL_SIGFIS"))
-        glfTabelaDBOriginal = funImportaConfiguraCarregaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO", "FONTEDESTINACAO_SIGFIS"))
-        glfTabelaDBOcorrencia = funImportaConfiguraCarregaFonteDestinacaoOcorrencia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_OCORRENCIA", "FONTEDESTINACAO_OCORRENCIA_SIGFIS"))
-        glfTabelaDBOcorrenciaFilho = funImportaConfiguraCarregaFonteDestinacaoHierarquia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_HIERARQUIA", "FONTEDESTINACAO_HIERARQUIA_SIGFIS"), True)
+        glfTabelaDBVigencia = funImportaConfiguraCarregaFonteDestinacaoVigencia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_VIGENCIA", "FONTEDESTINACAO_VIGENCIA_SIGFIS"))
+        glfTabelaDBNivel = funImportaConfiguraCarregaFonteDestinacaoNivel(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_NIVEL", "FONTEDESTINACAO_NIVEL_SIGFIS"))
+        glfTabelaDBOriginal = funImportaConfiguraCarregaFonteDestinacao(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO", "FONTEDESTINACAO_SIGFIS"))
+        glfTabelaDBOcorrencia = funImportaConfiguraCarregaFonteDestinacaoOcorrencia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_OCORRENCIA", "FONTEDESTINACAO_OCORRENCIA_SIGFIS"))
+        glfTabelaDBOcorrenciaFilho = funImportaConfiguraCarregaFonteDestinacaoHierarquia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_HIERARQUIA", "FONTEDESTINACAO_HIERARQUIA_SIGFIS"), True)
         ' The same file is loaded a second time with False. This container receives only the new
         ' hierarchy pairs selected below.
-        Dim glfTabelaDBOcorrenciaFilhoRegras As clsContainerDB = funImportaConfiguraCarregaFonteDestinacaoHierarquia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_HIERARQUIA", "FONTEDESTINACAO_HIERARQUIA_SIGFIS"), False)
-        glfTabelaDBRelacionamento = funImportaConfiguraCarregaFonteDestinacaoRelacionamento(parArquivoZip, parListaTabelas, parArquivoOrigem, parOrigemFonte, If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "FONTEDESTINACAO_RELACIONAMENTO", "FONTEDESTINACAO_RELACIONAMENTO_SIGFIS"))
+        Dim glfTabelaDBOcorrenciaFilhoRegras As clsContainerDB = funImportaConfiguraCarregaFonteDestinacaoHierarquia(parArquivoZip, parListaTabelas, parArquivoOrigem, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_HIERARQUIA", "FONTEDESTINACAO_HIERARQUIA_SIGFIS"), False)
+        glfTabelaDBRelacionamento = funImportaConfiguraCarregaFonteDestinacaoRelacionamento(parArquivoZip, parListaTabelas, parArquivoOrigem, parOrigemFonte, If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "FONTEDESTINACAO_RELACIONAMENTO", "FONTEDESTINACAO_RELACIONAMENTO_SIGFIS"))
 
-        glfNmOrigem = If(parOrigemFonte = enuOrigemFonteDestinacao.SICONFI, "Matriz de Saldos Contábeis", "SIGFIS")
+        glfNmOrigem = If(parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Siconfi, "Matriz de Saldos Contábeis", "SIGFIS")
 
         ' Origin rows are written as read, and no IDs are changed here.
         If glfTabelaDBFonte.Data.Count > 0 Then
@@ -741,7 +741,7 @@ TrataErro:
         'Atualizar VIGENCIA dos SIGFIS
         '---------------------------------------------------------------------------------------------
 
-        If (parOrigemFonte = enuOrigemFonteDestinacao.SIGFIS AndAlso glfTabelaDBVigencia.Data.Count > 0) Then
+        If (parOrigemFonte = enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Sigfis AndAlso glfTabelaDBVigencia.Data.Count > 0) Then
             ' Runs only for SIGFIS when the file had vigência rows, and only after all other
             ' writes succeeded.
             If Not funAtualizaFontesSIGFIS(glfVigencia) Then
@@ -761,7 +761,7 @@ TrataErro:
         ' and an Id of 0 both return False.
         Dim dtVigencia As DateTime = New DateTime(glbExercicio, 1, 1)
 
-        glfServico.Inicializar(dtVigencia, enuOrigemFonteDestinacao.SIGFIS)
+        glfServico.Inicializar(dtVigencia, enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Sigfis)
 
         Dim glfVigencia As New FonteDestinacaoVigencia
 

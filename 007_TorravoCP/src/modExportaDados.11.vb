@@ -40,7 +40,7 @@ Partial Public Module modExportaDados
         ' gives 01/01/2024.
         dataVigencia = New DateTime(glbExercicio, 1, 1)
 
-        myFonteDestinacaoSRV.Inicializar(dataVigencia, enuOrigemFonteDestinacao.SIGFIS)
+        myFonteDestinacaoSRV.Inicializar(dataVigencia, enuOrigemFonteDestinacao.enuOrigemFonteDestinacao_Sigfis)
 
         myVigencia = New FonteDestinacaoVigencia
         If Not myFonteDestinacaoSRV.ObterVigencia(myVigencia) Then

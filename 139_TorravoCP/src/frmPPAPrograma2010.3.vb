@@ -56,7 +56,7 @@ Partial Public Class frmPPAPrograma2010
         ' an activation before the form has been painted.
         If locPrimeiraVez <> 0 AndAlso locFechaform = True Then
             Call supSMsgBox("Parametros de PPA não foram informados, não é possível cadastrar programa.", vbExclamation)
-            Call SugFechaForm(Me)
+            Call supFechaForm(Me)
         End If
     End Sub
 

@@ -217,7 +217,7 @@ Partial Public Class frmProjetosAndamento
     End Function
 
     Private Sub Form_Activate()
-        If glfFechaForm Then SugFechaForm(Me)
+        If glfFechaForm Then supFechaForm(Me)
     End Sub
 
     Private Sub Form_Load()
