@@ -34,4 +34,26 @@ Public Enum enuidProcessos
     'PROCESSOS DO EXECUTIVO (OBSOLETOS?)
     enuEmElaboracao = 0
     enuAlteraFundamentoLegal = 5600
+    ' Other names callers give these members (139: frmHistoricoAlteracoesLegais' captions,
+    ' frmAcompAlteracoesLegais' buttons and its subExecutarProcesso)
+    prcEnviaLegislativo = enuEnviarLegislativo
+    prcAprovacao = enuAprovar
+    prcArquivamentoLegislativo = enuArquivarLegislativo
+    prcArquivamentoExecutivo = enuArquivarExecutivo
+    prcReabertura = enuReabrir
+    prcRevisao = enuRevisar
+    prcConcluirProcesso = enuConcluir
+    cpProcessoEnviarLegislativo = enuEnviarLegislativo
+    cpProcessoAprovar = enuAprovar
+    cpProcessoReabrir = enuReabrir
+    cpProcessoRevisar = enuRevisar
+    cpProcessoConcluir = enuConcluir
+    cpProcessoExcluirAlteracao = enuExcluir
+    cpProcessoConsultarAlteracao = enuConsultar
+    cpEnviaLegislativo = enuEnviarLegislativo
+    cpAprova = enuAprovar
+    cpReabreAlteracao = enuReabrir
+    cpAnalistaRevisa = enuRevisar
+    cpConclui = enuConcluir
+    cpPropriedades = enuPropriedades
 End Enum
