@@ -238,12 +238,12 @@ Partial Public Class clsContaCorrenteTCE
                 ' vlSaldo is credits minus debits, so a negative value is a debit balance. For
                 ' example, debits 100 and credits 30 give vlSaldo -70, which is a debit balance of
                 ' 70. The same sign rule applies to vlSaldoVencimentos.
-                sclCamposSomatorios = "coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("D") & " Then a.vlMovimento Else 0 End),0) As vlDebitos" & _
-                                ", coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("C") & " Then a.vlMovimento Else 0 End),0) As vlCreditos" & _
-                                ", coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("D") & " Then a.vlMovimento * -1 Else a.vlMovimento End),0) As vlSaldo" & _
-                                ", coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("D") & " Then a.vlVencimento Else 0 End),0) As vlDebitosVencimentos" & _
-                                ", coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("C") & " Then a.vlVencimento Else 0 End),0) As vlCreditosVencimentos" & _
-                                ", coalesce(SUM(Case When a.idTipoValor = " & SULibrary.modFuncoesString.funSQLAjustaString("D") & " Then a.vlVencimento * -1 Else a.vlVencimento End),0) As vlSaldoVencimentos"
+                sclCamposSomatorios = "coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("D") & " Then a.vlMovimento Else 0 End),0) As vlDebitos" & _
+                                ", coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("C") & " Then a.vlMovimento Else 0 End),0) As vlCreditos" & _
+                                ", coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("D") & " Then a.vlMovimento * -1 Else a.vlMovimento End),0) As vlSaldo" & _
+                                ", coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("D") & " Then a.vlVencimento Else 0 End),0) As vlDebitosVencimentos" & _
+                                ", coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("C") & " Then a.vlVencimento Else 0 End),0) As vlCreditosVencimentos" & _
+                                ", coalesce(SUM(Case When a.idTipoValor = " & modFuncoesString.funSQLAjustaString("D") & " Then a.vlVencimento * -1 Else a.vlVencimento End),0) As vlSaldoVencimentos"
 
                 sclCamposElementos = ""
 
